@@ -1,0 +1,55 @@
+Partial Class frmAuswertungen
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents cmdExit As System.Windows.Forms.Button
+    Friend WithEvents LL As evrilix.ListLabel13.ListLabel
+    Friend WithEvents tabMain As C1.Win.C1Command.C1DockingTab
+    Friend WithEvents docPersonen As C1.Win.C1Command.C1DockingTabPage
+    Friend WithEvents lblPersonen As System.Windows.Forms.Label
+    Friend WithEvents cmdDesign As System.Windows.Forms.Button
+    Friend WithEvents cmdPrint As System.Windows.Forms.Button
+    Friend WithEvents cmdPreview As System.Windows.Forms.Button
+    Friend WithEvents grdPersonen As C1.Win.C1FlexGrid.C1FlexGrid
+    Friend WithEvents lblWiesenabschnitte As System.Windows.Forms.Label
+    Friend WithEvents grdWiesenabschnitte As C1.Win.C1FlexGrid.C1FlexGrid
+    Friend WithEvents lblWiesen As System.Windows.Forms.Label
+    Friend WithEvents grdWiesen As C1.Win.C1FlexGrid.C1FlexGrid
+    Friend WithEvents lblTaetigkeiten As System.Windows.Forms.Label
+    Friend WithEvents grdTaetigkeit As C1.Win.C1FlexGrid.C1FlexGrid
+    Friend WithEvents lblWirtschaftsjahr As System.Windows.Forms.Label
+    Friend WithEvents cboWirtschaftsjahr As System.Windows.Forms.ComboBox
+    Friend WithEvents docMaschinen As C1.Win.C1Command.C1DockingTabPage
+    Friend WithEvents grpTermine As System.Windows.Forms.GroupBox
+    Friend WithEvents lblBindestrich As System.Windows.Forms.Label
+    Friend WithEvents radHeute As System.Windows.Forms.RadioButton
+    Friend WithEvents dtFilterBis As System.Windows.Forms.DateTimePicker
+    Friend WithEvents rad2Wochen As System.Windows.Forms.RadioButton
+    Friend WithEvents dtFilterVon As System.Windows.Forms.DateTimePicker
+    Friend WithEvents radMonat As System.Windows.Forms.RadioButton
+    Friend WithEvents radWoche As System.Windows.Forms.RadioButton
+    Friend WithEvents radJahr As System.Windows.Forms.RadioButton
+    Friend WithEvents lblMaschinenWiesen As System.Windows.Forms.Label
+    Friend WithEvents grdMaschinenWiesen As C1.Win.C1FlexGrid.C1FlexGrid
+    Friend WithEvents lblMaschinenWiesenabschnitte As System.Windows.Forms.Label
+    Friend WithEvents grdMaschinenWiesenabschnitte As C1.Win.C1FlexGrid.C1FlexGrid
+    Friend WithEvents lblMaschinen As System.Windows.Forms.Label
+    Friend WithEvents cmdMaschinenDesign As System.Windows.Forms.Button
+    Friend WithEvents cmdMaschinenPrint As System.Windows.Forms.Button
+    Friend WithEvents cmdMaschinenPreview As System.Windows.Forms.Button
+    Friend WithEvents grdMaschinen As C1.Win.C1FlexGrid.C1FlexGrid
+    Friend WithEvents docMittel As C1.Win.C1Command.C1DockingTabPage
+    Friend WithEvents lblMittelart As System.Windows.Forms.Label
+    Friend WithEvents grdMittelart As C1.Win.C1FlexGrid.C1FlexGrid
+    Friend WithEvents lblMittelWiesen As System.Windows.Forms.Label
+    Friend WithEvents grdMittelWiesen As C1.Win.C1FlexGrid.C1FlexGrid
+    Friend WithEvents lblMittelWiesenabschnitt As System.Windows.Forms.Label
+    Friend WithEvents grdMittelWiesenabschnitte As C1.Win.C1FlexGrid.C1FlexGrid
+    Friend WithEvents lblMittel As System.Windows.Forms.Label
+    Friend WithEvents cmdMittelDesign As System.Windows.Forms.Button
+    Friend WithEvents cmdMittelPrint As System.Windows.Forms.Button
+    Friend WithEvents cmdMittelPreview As System.Windows.Forms.Button
+    Friend WithEvents grdMittel As C1.Win.C1FlexGrid.C1FlexGrid
+    Friend WithEvents chknormal As System.Windows.Forms.CheckBox
+    Friend WithEvents chkalternativ As System.Windows.Forms.CheckBox
+    Friend WithEvents chkDetail As System.Windows.Forms.CheckBox
+End Class

@@ -1,0 +1,54 @@
+Partial Class frmAuswertungen
+	Inherits System.Windows.Forms.Form
+
+	Friend WithEvents docLieferscheine As C1.Win.C1Command.C1DockingTabPage
+	Friend WithEvents cmdLieferscheinDesign As System.Windows.Forms.Button
+	Friend WithEvents cmdLieferscheinPreview As System.Windows.Forms.Button
+	Friend WithEvents lblLieferscheineSorten As System.Windows.Forms.Label
+	Friend WithEvents grdLieferscheineSorten As C1.Win.C1FlexGrid.C1FlexGrid
+	Friend WithEvents lblLieferscheineWiesen As System.Windows.Forms.Label
+	Friend WithEvents grdLieferscheineWiesen As C1.Win.C1FlexGrid.C1FlexGrid
+	Friend WithEvents lblLieferscheineWiesenab As System.Windows.Forms.Label
+	Friend WithEvents grdLieferscheineWiesenab As C1.Win.C1FlexGrid.C1FlexGrid
+	Friend WithEvents cmdPreviewPrintGrafik As System.Windows.Forms.Button
+	Friend WithEvents cmdLFDesignGrafik As System.Windows.Forms.Button
+	Friend WithEvents lblQualitaet As System.Windows.Forms.Label
+	Friend WithEvents grdLieferscheineQuali As C1.Win.C1FlexGrid.C1FlexGrid
+	Friend WithEvents cmdPersonGrafik As System.Windows.Forms.Button
+	Friend WithEvents cmdMaschinenGrafik As System.Windows.Forms.Button
+	Friend WithEvents cmdMittelGrafik As System.Windows.Forms.Button
+	Friend WithEvents cmdDesignPersonGrafik As System.Windows.Forms.Button
+	Friend WithEvents cmdDesignMaschinenGrafik As System.Windows.Forms.Button
+	Friend WithEvents cmdDesignMittelGrafik As System.Windows.Forms.Button
+	Friend WithEvents docVersteigerung As C1.Win.C1Command.C1DockingTabPage
+	Friend WithEvents lblVersteigerungQualitaet As System.Windows.Forms.Label
+	Friend WithEvents grdVersteigerungQualitaet As C1.Win.C1FlexGrid.C1FlexGrid
+	Friend WithEvents cmdVersteigerungDesignGrafik As System.Windows.Forms.Button
+	Friend WithEvents cmdVersteigerungGrafik As System.Windows.Forms.Button
+	Friend WithEvents cmdVersteigerungDesign As System.Windows.Forms.Button
+	Friend WithEvents cmdVersteigerungPrint As System.Windows.Forms.Button
+	Friend WithEvents cmdPreviewVersteigerung As System.Windows.Forms.Button
+	Friend WithEvents lblVersteigerungSorten As System.Windows.Forms.Label
+	Friend WithEvents grdVersteigerungSorten As C1.Win.C1FlexGrid.C1FlexGrid
+	Friend WithEvents lblVersteigerungWiesen As System.Windows.Forms.Label
+	Friend WithEvents grdVersteigerungWiesen As C1.Win.C1FlexGrid.C1FlexGrid
+	Friend WithEvents lblVersteigerungWiesenab As System.Windows.Forms.Label
+	Friend WithEvents grdVersteigerungWiesenab As C1.Win.C1FlexGrid.C1FlexGrid
+	Friend WithEvents grpPersonenAuswertung As System.Windows.Forms.GroupBox
+	Friend WithEvents radTatigkeitenPersonen As System.Windows.Forms.RadioButton
+	Friend WithEvents radPersonenPersonen As System.Windows.Forms.RadioButton
+	Friend WithEvents radWiesenPersonen As System.Windows.Forms.RadioButton
+	Friend WithEvents radWiesenabPersonen As System.Windows.Forms.RadioButton
+	Friend WithEvents grpMaschinenAuswertung As System.Windows.Forms.GroupBox
+	Friend WithEvents radWiesenabMaschinen As System.Windows.Forms.RadioButton
+	Friend WithEvents radMaschinenMaschinen As System.Windows.Forms.RadioButton
+	Friend WithEvents radWiesenMaschinen As System.Windows.Forms.RadioButton
+	Friend WithEvents grpMittelAuswertung As System.Windows.Forms.GroupBox
+	Friend WithEvents radWiesenabMittel As System.Windows.Forms.RadioButton
+	Friend WithEvents radMittelMittel As System.Windows.Forms.RadioButton
+	Friend WithEvents radWiesenMittel As System.Windows.Forms.RadioButton
+	Friend WithEvents radMittelartMittel As System.Windows.Forms.RadioButton
+	Friend WithEvents docKomplett As C1.Win.C1Command.C1DockingTabPage
+	Friend WithEvents docKostenrechnung As C1.Win.C1Command.C1DockingTabPage
+	Friend WithEvents lblKomplettMaschinen As System.Windows.Forms.Label
+End Class

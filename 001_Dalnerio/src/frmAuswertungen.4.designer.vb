@@ -1,0 +1,53 @@
+Partial Class frmAuswertungen
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents grdKomplettMaschinen As C1.Win.C1FlexGrid.C1FlexGrid
+    Friend WithEvents lblKomplettWiesen As System.Windows.Forms.Label
+    Friend WithEvents grdKomplettWiesen As C1.Win.C1FlexGrid.C1FlexGrid
+    Friend WithEvents lblKomplettWiesenab As System.Windows.Forms.Label
+    Friend WithEvents grdKomplettWiesenab As C1.Win.C1FlexGrid.C1FlexGrid
+    Friend WithEvents lblKomplettPersonen As System.Windows.Forms.Label
+    Friend WithEvents grdKomplettPersonen As C1.Win.C1FlexGrid.C1FlexGrid
+    Friend WithEvents lblKomplettMittel As System.Windows.Forms.Label
+    Friend WithEvents grdKomplettMittel As C1.Win.C1FlexGrid.C1FlexGrid
+    Friend WithEvents cmdKomplettDesign As System.Windows.Forms.Button
+    Friend WithEvents cmdKomplettPrint As System.Windows.Forms.Button
+    Friend WithEvents cmdKomplettPreview As System.Windows.Forms.Button
+    Friend WithEvents grpKomplettAuswertung As System.Windows.Forms.GroupBox
+    Friend WithEvents radWiesenabKomplett As RadioButton
+    Friend WithEvents radWiesenKomplett As RadioButton
+    Friend WithEvents chkMaschinenkomplett As CheckBox
+    Friend WithEvents chkpersonenkomplett As CheckBox
+    Friend WithEvents lblKomplettanzeige As Label
+    Friend WithEvents chkMittelkomplett As CheckBox
+    Friend WithEvents lblKostenWiesen As Label
+    Friend WithEvents grdKostenWiesen As C1.Win.C1FlexGrid.C1FlexGrid
+    Friend WithEvents lblKostenWiesenab As Label
+    Friend WithEvents grdKostenWiesenab As C1.Win.C1FlexGrid.C1FlexGrid
+    Friend WithEvents lblKostenBetriebe As Label
+    Friend WithEvents grdKostenBetriebe As C1.Win.C1FlexGrid.C1FlexGrid
+    Friend WithEvents grpKostenrechnung As GroupBox
+    Friend WithEvents radKostenBetriebe As RadioButton
+    Friend WithEvents radKostenWiesenab As RadioButton
+    Friend WithEvents radKostenWiesen As RadioButton
+    Friend WithEvents cmdKostenDesign As Button
+    Friend WithEvents cmdKostenPreview As Button
+    Friend WithEvents chkMaterialKomplett As CheckBox
+    Friend WithEvents lblKomplettMaterial As Label
+    Friend WithEvents grdKomplettMaterial As C1.Win.C1FlexGrid.C1FlexGrid
+    Friend WithEvents docEndabrechnung As C1.Win.C1Command.C1DockingTabPage
+    Friend WithEvents cmdEndAbDesign As Button
+    Friend WithEvents cmdEndAbPreview As Button
+    Friend WithEvents grpEndabrechnung As GroupBox
+    Friend WithEvents radEndAbWiesenab As RadioButton
+    Friend WithEvents radEndAbWiesen As RadioButton
+    Friend WithEvents lblEndAbWiesen As Label
+    Friend WithEvents grdEndAbWiesen As C1.Win.C1FlexGrid.C1FlexGrid
+    Friend WithEvents lblEndAbWiesenab As Label
+    Friend WithEvents grdEndAbWiesenab As C1.Win.C1FlexGrid.C1FlexGrid
+    Friend WithEvents lblEndAbKlass As Label
+    Friend WithEvents grdEndAbKlass As C1.Win.C1FlexGrid.C1FlexGrid
+    Friend WithEvents lblLFFilter As Label
+    Friend WithEvents cboLFFilterKultur As ComboBox
+    Friend WithEvents cmdSelectAllSorten As Button
+End Class

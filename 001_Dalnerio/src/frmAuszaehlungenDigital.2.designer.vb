@@ -1,0 +1,55 @@
+Partial Class frmAuszaehlungenDigital
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents lblResults As System.Windows.Forms.Label
+    Friend WithEvents lblWiesesorte As System.Windows.Forms.Label
+    Friend WithEvents cmdDesign As System.Windows.Forms.Button
+    Friend WithEvents cmdPrint As System.Windows.Forms.Button
+    Friend WithEvents cmdPreview As System.Windows.Forms.Button
+    Friend WithEvents cmdFind As System.Windows.Forms.Button
+    Friend WithEvents grdResults As C1.Win.C1FlexGrid.C1FlexGrid
+    Friend WithEvents grdWiesen As C1.Win.C1FlexGrid.C1FlexGrid
+    Friend WithEvents cmdAddRow As System.Windows.Forms.Button
+    Friend WithEvents cmdExit As System.Windows.Forms.Button
+    Friend WithEvents lblDatum As System.Windows.Forms.Label
+    Friend WithEvents lblArt As System.Windows.Forms.Label
+    Friend WithEvents lblMethode As System.Windows.Forms.Label
+    Friend WithEvents cboArt As System.Windows.Forms.ComboBox
+    Friend WithEvents cboMethode As System.Windows.Forms.ComboBox
+    Friend WithEvents cboAnwender As System.Windows.Forms.ComboBox
+    Friend WithEvents lblAnwender As System.Windows.Forms.Label
+    Friend WithEvents lblZaehlergebnisse As System.Windows.Forms.Label
+    Friend WithEvents grdAuszaehlung As C1.Win.C1FlexGrid.C1FlexGrid
+    Friend WithEvents cmdAddAuszaehlung As System.Windows.Forms.Button
+    Friend WithEvents cmdNeueZaehlung As System.Windows.Forms.Button
+    Friend WithEvents cmdDelAuszaehlung As System.Windows.Forms.Button
+    Friend WithEvents cmdSaveAuszaehlung As System.Windows.Forms.Button
+    Friend WithEvents LL As evrilix.ListLabel13.ListLabel
+    Friend WithEvents lblCode As System.Windows.Forms.Label
+    Friend WithEvents picDelete As System.Windows.Forms.PictureBox
+    Friend WithEvents rchKommentar As System.Windows.Forms.RichTextBox
+    Friend WithEvents lblKommentar As System.Windows.Forms.Label
+    Friend WithEvents panMain As System.Windows.Forms.Panel
+    Friend WithEvents cboFilterWiesenabschnitt As System.Windows.Forms.ComboBox
+    Friend WithEvents lblFilterWiesenabschnitt As System.Windows.Forms.Label
+    Friend WithEvents cmdShowDiaWiesen As System.Windows.Forms.Button
+    Friend WithEvents lblGesamtflaeche As System.Windows.Forms.Label
+    Friend WithEvents conDelete As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents AlleWiesenabschnitteAusDerTabelleLöschenToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents lblZeitaufwand As System.Windows.Forms.Label
+    Friend WithEvents dtDatum As System.Windows.Forms.DateTimePicker
+    Friend WithEvents lblGezaehlteStunden As System.Windows.Forms.Label
+    Friend WithEvents lblCountZaehlungen As System.Windows.Forms.Label
+    Friend WithEvents cboWirtschaftsjahr As System.Windows.Forms.ComboBox
+    Friend WithEvents lblWirtschaftsjahr As System.Windows.Forms.Label
+    Friend WithEvents conKopieren As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents InsAktuelleWirtschaftsjahrKopierenToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents AlleEinträgeInsAktuelleWirtschaftsjahrKobierenToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmdStundenzaehlung As System.Windows.Forms.Button
+    Friend WithEvents cmdAutomatisch As System.Windows.Forms.Button
+    Friend WithEvents cboAnwenderAuto As System.Windows.Forms.ComboBox
+    Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents AlleAuszählungenDesAktuellenWirtschaftsjahresLöschenToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmdUebersicht As System.Windows.Forms.Button
+End Class

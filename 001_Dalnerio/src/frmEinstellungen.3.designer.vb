@@ -1,0 +1,4 @@
+Partial Class frmEinstellungen
+    Inherits System.Windows.Forms.Form
+
+End Class

@@ -1,0 +1,320 @@
+Imports UTILS
+
+
+
+Public Class frmErntegang
+
+    Dim sXmlErgebnis As String = ""
+    Dim wnr As Integer
+
+
+    Private Sub frmErntegang_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+        SaveFormPos(Me)
+    End Sub
+
+
+    Private Sub frmErntegang_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        ' The edit panel stays disabled until a run is loaded or a new one is started.
+        panMain.Enabled = False
+        LL.LicensingInfo = "YOUR_LISTLABEL_LICENSING_INFO"
+
+        LoadFormPos(Me)
+
+        LoadCombos()
+        Me.cboFilterWiesenabschnitt.DisplayMember = "Text"
+
+        Me.grdWiesen.Rows.Count = 1
+        ' Fills the year list from 1997 through 2100, 104 entries.
+        Dim i As Integer = 1900
+        i = 1997
+        Do
+            Me.cboWirtschaftsjahr.Items.Add(i)
+            i = i + 1
+        Loop Until i > 2100
+        ' Setting Text selects the matching year, and the SelectedIndexChanged handler then sets
+        ' wnr. FindResults below reads wnr, so this line must stay before it.
+        Me.cboWirtschaftsjahr.Text = nWirtschaftsJahr
+        FindResults()
+    End Sub
+    Private Sub FindResults()
+        Dim rsRes As New ADODB.Recordset, sSQL As String = ""
+        Dim o As mytxtItem
+        Dim nx As Integer = 1
+        Dim sW As String = ""
+
+        ' Index 0 is the "Alle" entry added in LoadCombos, so only a higher index means a real
+        ' section filter.
+        If cboFilterWiesenabschnitt.SelectedIndex > 0 Then
+            o = cboFilterWiesenabschnitt.SelectedItem
+            sW = o.mysData
+        Else
+            sW = ""
+        End If
+        ' The filtered query has no year condition, so it lists matching runs from every year.
+        ' GROUP BY keeps one line per run even if it has several rows for the section.
+        If sW <> "" Then
+            sSQL = "SELECT erntegang.Code, erntegang.Wirtschaftsjahr, erntegang.Erstellungsdatum, erntegang.enddatum"
+            sSQL = sSQL & " FROM (erntegang INNER JOIN"
+            sSQL = sSQL & " erntegangWiesenabschnitte ON erntegang.Code = erntegangWiesenabschnitte.Code AND"
+            sSQL = sSQL & " erntegang.Wirtschaftsjahr = erntegangWiesenabschnitte.Wirtschaftsjahr)"
+            sSQL = sSQL & " WHERE (erntegangWiesenabschnitte.WiesenabschnittCode = '" & Replace(sW, "'", "''") & "')"
+            sSQL = sSQL & " GROUP BY erntegang.Code, erntegang.Wirtschaftsjahr, erntegang.Erstellungsdatum, erntegang.enddatum"
+        Else
+            sSQL = "SELECT erntegang.Code, erntegang.Wirtschaftsjahr, erntegang.Erstellungsdatum, erntegang.enddatum"
+            sSQL = sSQL & " FROM erntegang"
+            sSQL = sSQL & " WHERE wirtschaftsjahr = " & wnr & " order by erstellungsdatum"
+        End If
+
+        ' Row 0 is the header, so data rows start at 1, matching nx.
+        Me.grdResults.Rows.Count = 1
+        rsRes.Open(sSQL, conn, 0, 2)
+        If rsRes.EOF = False And rsRes.BOF = False Then
+            Do
+                Me.grdResults.AddItem("")
+                Me.grdResults(nx, 0) = IstNull(rsRes.Fields("Code").Value)
+                Me.grdResults(nx, 1) = IstNull(rsRes.Fields("Wirtschaftsjahr").Value)
+                Me.grdResults(nx, 2) = IstNull(rsRes.Fields("Erstellungsdatum").Value)
+                Me.grdResults(nx, 3) = IstNull(rsRes.Fields("Enddatum").Value)
+                rsRes.MoveNext()
+                nx = nx + 1
+            Loop Until rsRes.EOF = True
+            Me.grdResults.Focus()
+            ' After a search the first result is loaded into the edit panel.
+            LoadBuchung(Me.grdResults(1, 0), Me.grdResults(1, 1))
+        End If
+        rsRes.Close()
+    End Sub
+
+    Private Sub LoadCombos()
+        Dim ldBezeichnung As New System.Collections.Specialized.ListDictionary()
+        Dim myList As New System.Collections.Specialized.ListDictionary()
+
+
+        Dim rsData As ADODB.Recordset = New ADODB.Recordset
+        Dim sSQL As String = ""
+        Dim i As Integer = 0
+        If sAccess = 1 Then
+            i = -1
+        Else
+            i = 1
+        End If
+        cboFilterWiesenabschnitt.Items.Clear()
+        cboFilterWiesenabschnitt.Items.Add(New mytxtItem("<<< Alle Wiesenabschnitte >>>", ""))
+        cboFilterWiesenabschnitt.SelectedIndex = 0
+        sSQL = "SELECT Wiesenabschnitte.Code, Wiesen.Wiesenname, Sorten.Sortenname, wiesenabschnitte.pflanzdatum, Wiesenabschnitte.aktiv"
+        sSQL = sSQL & " FROM ((Wiesen INNER JOIN"
+        sSQL = sSQL & " Wiesenabschnitte ON Wiesen.Code = Wiesenabschnitte.WiesenCode) INNER JOIN"
+        sSQL = sSQL & " Sorten ON Wiesenabschnitte.SortenCode = Sorten.Code)"
+        sSQL = sSQL & " where (Wiesenabschnitte.aktiv = " & i & ")"
+        sSQL = sSQL & " ORDER BY Wiesen.Wiesenname, Sorten.Sortenname"
+
+        rsData.Open(sSQL, conn, 0, 1)
+        If rsData.EOF = False And rsData.BOF = False Then
+
+            Do
+                ' ListDictionary.Add throws if the same code comes back twice.
+                ldBezeichnung.Add(rsData.Fields("code").Value, Trim(rsData.Fields("wiesenname").Value & " " & rsData.Fields("sortenname").Value & " " & rsData.Fields("pflanzdatum").Value))
+                Me.cboFilterWiesenabschnitt.Items.Add(New mytxtItem(rsData.Fields("wiesenname").Value & " " & rsData.Fields("sortenname").Value & " " & rsData.Fields("pflanzdatum").Value, rsData.Fields("Code").Value))
+                rsData.MoveNext()
+            Loop Until rsData.EOF = True
+        End If
+        rsData.Close()
+        ' Column 1 stores the section code but shows the text from ldBezeichnung, keyed by that
+        ' code.
+        Me.grdWiesen.Cols(1).DataMap = ldBezeichnung
+    End Sub
+
+    ''' <summary>
+    ''' Fills the edit panel and section grid for one run, identified by code and year. The panel is
+    ''' enabled even when no run row matches.
+    ''' </summary>
+    Private Sub LoadBuchung(ByVal sCode As String, ByVal nWnr As Integer)
+
+        Dim rsBuchung As New ADODB.Recordset, rsWiesen As New ADODB.Recordset, nX As Integer = 1
+
+        clearfields()
+        panMain.Enabled = True
+
+        rsBuchung.Open("Select * from erntegang where code ='" & Replace(sCode, "'", "''") & "' and wirtschaftsjahr = " & nWnr, conn, 0, 2)
+        If rsBuchung.EOF = False And rsBuchung.BOF = False Then
+
+            Me.dtDatum.Value = CDate(rsBuchung.Fields("erstellungsdatum").Value)
+            Me.dtEndDatum.Value = CDate(rsBuchung.Fields("enddatum").Value)
+            Me.rchKommentar.Text = IstNull(rsBuchung.Fields("kommentar").Value)
+            Me.lblCode.Text = IstNull(rsBuchung.Fields("Code").Value)
+        End If
+        rsBuchung.Close()
+
+        rsBuchung.Open("SELECT * FROM erntegangwiesenabschnitte WHERE  code ='" & Replace(sCode, "'", "''") & "' AND Wirtschaftsjahr = " & nWnr, conn, 0, 1)
+        If rsBuchung.EOF = False And rsBuchung.BOF = False Then
+            nX = 1
+            Do
+                Me.grdWiesen.AddItem("")
+                Me.grdWiesen(nX, 0) = IstNull(rsBuchung.Fields("code").Value)
+                Me.grdWiesen(nX, 1) = IstNull(rsBuchung.Fields("wiesenabschnittcode").Value)
+                AddDelPic(Me.grdWiesen, nX, 2)
+
+                nX = nX + 1
+                rsBuchung.MoveNext()
+            Loop Until rsBuchung.EOF = True
+            AddDelPic(Me.grdWiesen, Me.grdWiesen.Rows.Count - 1, 2)
+        End If
+        rsBuchung.Close()
+    End Sub
+    Private Sub clearfields()
+        Me.grdWiesen.Rows.Count = 1
+    End Sub
+
+    ''' <summary>
+    ''' Puts the hidden picDelete image into the given cell as a delete marker.
+    ''' </summary>
+    Private Sub AddDelPic(ByVal grdFlex As C1.Win.C1FlexGrid.C1FlexGrid, ByVal nRow As Integer, ByVal nCol As Integer)
+        grdFlex.SetCellImage(nRow, nCol, Me.picDelete.Image)
+
+    End Sub
+
+    Private Sub cmdExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdExit.Click
+        Me.Close()
+    End Sub
+
+    Private Sub cmdSaveMassnahme_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSaveMassnahme.Click
+
+        Dim rsBuchung As New ADODB.Recordset, rsWiesen As New ADODB.Recordset, nX As Integer = 0, sZeile As String = ""
+
+        ' A run without a code gets a new GUID here, so the save below inserts it.
+        If Me.lblCode.Text = "" Then
+            Me.lblCode.Text = CreateGUID()
+        End If
+        ' With only the header row there is nothing to assign, and nothing is written.
+        If Me.grdWiesen.Rows.Count = 1 Then
+            MsgBox("Es wurden keine Wiesenabschnitte in den Erntegang eingetragen !", vbCritical, "Keine Wiesenabschnitte")
+            Exit Sub
+        End If
+
+        ' An existing run is looked up by code and the year held in wnr. If no row matches, a new
+        ' one is added, so the same code under another year becomes a separate row.
+        rsBuchung.Open("Select * from erntegang where code = '" & Replace(Me.lblCode.Text, "'", "''") & "' and wirtschaftsjahr =" & wnr, conn, 0, 2)
+        If rsBuchung.EOF = True And rsBuchung.BOF = True Then
+            rsBuchung.AddNew()
+        End If
+        rsBuchung.Fields("Code").Value = Me.lblCode.Text
+        rsBuchung.Fields("Wirtschaftsjahr").Value = wnr
+        rsBuchung.Fields("Erstellungsdatum").Value = Me.dtDatum.Value
+        rsBuchung.Fields("Enddatum").Value = Me.dtEndDatum.Value
+        rsBuchung.Fields("kommentar").Value = Me.rchKommentar.Text
+        rsBuchung.Update()
+        rsBuchung.Close()
+
+        ' This check runs after the run row was already written above. Exiting here leaves the run
+        ' stored with its previous section rows.
+        If Me.grdWiesen.Rows.Count < 2 Or Me.grdWiesen(1, 1) = "" Then
+            MsgBox("Bitte wählen Sie mindestens einen Wiesenabschnitt aus !", vbInformation, "Auswahl Wiesenabschnitt/e")
+            Me.grdWiesen.Focus()
+            Exit Sub
+        End If
+
+        ' Every section row of this run and year is deleted and then rewritten from the grid, so
+        ' saving replaces the whole assignment list.
+        conn.Execute("Delete from erntegangwiesenabschnitte where code = '" & Replace(Me.lblCode.Text, "'", "''") & "' and wirtschaftsjahr = " & wnr)
+
+        rsWiesen.Open("Select * from erntegangwiesenabschnitte where wirtschaftsjahr = " & wnr & " and code ='" & Replace(Me.lblCode.Text, "'", "''") & "'", conn, 0, 2)
+
+        For nX = 1 To Me.grdWiesen.Rows.Count - 1
+            ' Saving stops at the first row with an empty section, so rows after a blank one are
+            ' never stored.
+            If Me.grdWiesen(nX, 1) = "" Then
+                Exit For
+            End If
+
+            rsWiesen.AddNew()
+            rsWiesen.Fields("Code").Value = Me.lblCode.Text
+            rsWiesen.Fields("Wirtschaftsjahr").Value = wnr
+            rsWiesen.Fields("wiesenabschnittcode").Value = Me.grdWiesen(nX, 1)
+            ' Zeile is padded to two digits, so row 1 becomes "01" and row 12 stays "12"; from row
+            ' 100 it has three digits.
+            sZeile = CStr(nX)
+            If sZeile.Length <= 1 Then
+                rsWiesen.Fields("Zeile").Value = "0" & sZeile
+            Else
+                rsWiesen.Fields("Zeile").Value = sZeile
+            End If
+            rsWiesen.Update()
+
+        Next
+        rsWiesen.Close()
+        fErntegang.Text = "Erntegänge - Speichern erfolgreich"
+    End Sub
+
+    Private Sub AlleWiesenabschnitteAusDerTabelleLöschenToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles AlleWiesenabschnitteAusDerTabelleLöschenToolStripMenuItem.Click
+        Me.grdWiesen.Rows.Count = 1
+    End Sub
+
+
+    Private Sub cboWirtschaftsjahr_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboWirtschaftsjahr.SelectedIndexChanged
+        wnr = Me.cboWirtschaftsjahr.Text
+
+    End Sub
+
+
+    Private Sub cmdShowDiaWiesen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdShowDiaWiesen.Click
+        Dim diawiesen As New frmDiaWiesen
+        sDiaWiesen = "Erntegang"
+        diawiesen.ShowDialog()
+
+    End Sub
+
+    Private Sub cmdAddRow_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdAddRow.Click
+        Me.grdWiesen.AddItem("")
+        AddDelPic(Me.grdWiesen, Me.grdWiesen.Rows.Count - 1, 2)
+    End Sub
+
+
+    Public Sub New()
+
+        ' Dieser Aufruf ist für den Designer erforderlich.
+        InitializeComponent()
+        ' This key has to match the one removed in Dispose.
+        fForms.Add("frmerntegang", "frmerntegang")
+        ' Fügen Sie Initialisierungen nach dem InitializeComponent()-Aufruf hinzu.
+
+    End Sub
+
+    Private Sub cmdNeueMassnahme_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdNeueMassnahme.Click
+        panMain.Enabled = True
+        clearfields()
+        Me.dtDatum.Value = Now.Date
+        Me.dtEndDatum.Value = Now.Date
+        Me.rchKommentar.Text = ""
+        Me.lblCode.Text = CreateGUID()
+        fErntegang.Text = "Erntegänge"
+    End Sub
+
+    Private Sub cmdFind_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdFind.Click
+        FindResults()
+    End Sub
+
+    Private Sub grdWiesen_MouseClick(ByVal sender As Object, ByVal e As MouseEventArgs) Handles grdWiesen.MouseClick
+        ' Column 2 holds the delete image. Row 0 is the header and cannot be removed.
+        If Me.grdWiesen.MouseCol = 2 And Me.grdWiesen.Row > 0 Then
+            If MsgBox("Wollen Sie die Zeile wirklich löschen?", vbQuestion + vbYesNo, "Löschen...") = vbYes Then Me.grdWiesen.RemoveItem(Me.grdWiesen.Row)
+        End If
+    End Sub
+
+    Private Sub grdResults_AfterRowColChange(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.RangeEventArgs) Handles grdResults.AfterRowColChange
+        If Me.grdResults.Row > 0 Then
+            LoadBuchung(Me.grdResults(Me.grdResults.Row, 0), Me.grdResults(Me.grdResults.Row, 1))
+        End If
+    End Sub
+
+    Private Sub cmdDelMassnahme_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdDelMassnahme.Click
+        If MsgBox("Wollen Sie den Erntegang wirklich löschen ?", vbQuestion + vbOKCancel, "Erntegang löschen") = vbOK Then
+            ' The section rows go first, then the run row they belong to.
+            conn.Execute("Delete from erntegangwiesenabschnitte where wirtschaftsjahr = " & wnr & " and code = '" & Replace(Me.lblCode.Text, "'", "''") & "'")
+            conn.Execute("Delete from erntegang where wirtschaftsjahr = " & wnr & " and code = '" & Replace(Me.lblCode.Text, "'", "''") & "'")
+            clearfields()
+            FindResults()
+
+            fErntegang.Text = "Erntegänge"
+        End If
+    End Sub
+End Class

@@ -1,0 +1,55 @@
+Partial Class frmGlobalGapDrucken
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents grdWiesen As C1.Win.C1FlexGrid.C1FlexGrid
+    Friend WithEvents cmdExit As System.Windows.Forms.Button
+    Friend WithEvents LLSpritz As evrilix.ListLabel13.ListLabel
+    Friend WithEvents grpSpritzheft As System.Windows.Forms.GroupBox
+    Friend WithEvents radPfl As System.Windows.Forms.RadioButton
+    Friend WithEvents radKrankheiten As System.Windows.Forms.RadioButton
+    Friend WithEvents radDuenger As System.Windows.Forms.RadioButton
+    Friend WithEvents radHerbizid As System.Windows.Forms.RadioButton
+    Friend WithEvents cmdPreview As System.Windows.Forms.Button
+    Friend WithEvents cmdDesign As System.Windows.Forms.Button
+    Friend WithEvents cboBetrieb As System.Windows.Forms.ComboBox
+    Friend WithEvents cmdPreviewBetrieb As System.Windows.Forms.Button
+    Friend WithEvents cmdDesign_Deckblatt As System.Windows.Forms.Button
+    Friend WithEvents cmdOnlineSend As System.Windows.Forms.Button
+    Friend WithEvents cmdPreviewDetail As System.Windows.Forms.Button
+    Friend WithEvents cmdDesignDetail As System.Windows.Forms.Button
+    Friend WithEvents lblBindestrich As System.Windows.Forms.Label
+    Friend WithEvents dtFilterBis As System.Windows.Forms.DateTimePicker
+    Friend WithEvents dtFilterVon As System.Windows.Forms.DateTimePicker
+    Friend WithEvents grdSorten As C1.Win.C1FlexGrid.C1FlexGrid
+    Friend WithEvents cmdDelMark As System.Windows.Forms.Button
+    Friend WithEvents cmdOnlineDelete As System.Windows.Forms.Button
+    Friend WithEvents cmdDelMarkWiesen As System.Windows.Forms.Button
+    Friend WithEvents grpFilter As System.Windows.Forms.GroupBox
+    Friend WithEvents progbarGlobalgapSenden As System.Windows.Forms.ProgressBar
+    Friend WithEvents dtLoeschdatum As System.Windows.Forms.DateTimePicker
+    Friend WithEvents cmdGetKontrolldatum As System.Windows.Forms.Button
+    Friend WithEvents cmdKontrolldatumSenden As System.Windows.Forms.Button
+    Friend WithEvents cmdSelectAll As System.Windows.Forms.Button
+    Friend WithEvents cmdPreviewKarenz As System.Windows.Forms.Button
+    Friend WithEvents cmdDesignKarenz As System.Windows.Forms.Button
+    Friend WithEvents cmdPreviewWirkstoffe As System.Windows.Forms.Button
+    Friend WithEvents cmdDesignWirkstoff As System.Windows.Forms.Button
+    Friend WithEvents cmdPreviewWirkstoffgruppe As System.Windows.Forms.Button
+    Friend WithEvents cmdDesignWirkstoffgruppe As System.Windows.Forms.Button
+    Friend WithEvents grdDigitalesSpritzheft As System.Windows.Forms.GroupBox
+    Friend WithEvents radOeko As System.Windows.Forms.RadioButton
+    Friend WithEvents cmdShowAllWiesen As System.Windows.Forms.Button
+    Friend WithEvents chkErntebeginn As System.Windows.Forms.CheckBox
+    Friend WithEvents cmdMaxdosis As System.Windows.Forms.Button
+    Friend WithEvents cmdDesignMaxDosis As System.Windows.Forms.Button
+    Friend WithEvents cmdAutologin As Button
+    Friend WithEvents chk1Konz As CheckBox
+    Friend WithEvents cmdGetMassnahmen As Button
+    Friend WithEvents chkAusdruckSortierung As CheckBox
+    Friend WithEvents cmdEmEt As Button
+    Friend WithEvents cmdDesignEmet As Button
+    Friend WithEvents chkGap As CheckBox
+    Friend WithEvents cmdErnteBluehOpen As Button
+    Friend WithEvents radErnteBluehbeginn As RadioButton
+    Friend WithEvents cmdPreviewDuenger As Button
+End Class

@@ -1,0 +1,49 @@
+Partial Class frmGlobalGapDrucken
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents cmdDesignNaehrstoffe As System.Windows.Forms.Button
+    Friend WithEvents chkSendAlles As System.Windows.Forms.CheckBox
+    Friend WithEvents cmdSession As System.Windows.Forms.Button
+    Friend WithEvents cmdDesignMaxDosisAnwendung As System.Windows.Forms.Button
+    Friend WithEvents cmdNichtDurchGefuehrt As System.Windows.Forms.Button
+    Friend WithEvents cmdDesignMaxDosisHerbizid As System.Windows.Forms.Button
+    Friend WithEvents rchAnzeige As RichTextBox
+    Friend WithEvents lblKontrolldatum As Label
+    Friend WithEvents dtkontrolldatum As DateTimePicker
+    Friend WithEvents lblZeitraum As Label
+    Friend WithEvents cmdAllesAktivieren As Button
+    Friend WithEvents lblLoeschdatum As Label
+    Friend WithEvents cmdWiesenabAnzeigen As Button
+    Friend WithEvents grpAbgabeZeitpunkt As GroupBox
+    Friend WithEvents radZweiteabgabe As RadioButton
+    Friend WithEvents radErsteabgabe As RadioButton
+    Friend WithEvents radDispenser As RadioButton
+    Friend WithEvents cmdPreviewZusatz As Button
+    Friend WithEvents cmdDesign_Deckblattzusatz As Button
+    Friend WithEvents cmdDesignWirkstoffeinsatzhaeufigkeit As Button
+    Friend WithEvents cmdPreviewWirk As Button
+    Friend WithEvents radErntegaenge As RadioButton
+    Friend WithEvents cmdAnzeigeNaehrstoffe As Button
+    Friend WithEvents chkNichtLoeschen As CheckBox
+    Friend WithEvents cmdStundenzaehlung As Button
+    Friend WithEvents chkauszaehlungnicht As CheckBox
+    Friend WithEvents chkoekonicht As CheckBox
+    Friend WithEvents chkNachreichung As CheckBox
+    Friend WithEvents cmdMaxDosisMittelBruehe As Button
+    Friend WithEvents cmdDesignMaxDosisMittelBruehe As Button
+    Friend WithEvents cmdEinsatzWirkstoffe As Button
+    Friend WithEvents cmdDesignWirkstoffeinsatz As Button
+    Friend WithEvents cmdAnzahlwirkstoffeinsätze As Button
+    Friend WithEvents cmdDesignWirkstoffeinsaetze As Button
+    Friend WithEvents chkKontrollGap As CheckBox
+    Friend WithEvents chkDruckKonz As CheckBox
+    Friend WithEvents cmdVorkontrolle As Button
+    Friend WithEvents cmdAnzahlWirkstoffgruppeneinsaetze As Button
+    Friend WithEvents cmdDesignWirkstoffgruppeneinsaetze As Button
+    Friend WithEvents cmdEinsatzHerbizide As Button
+    Friend WithEvents cmdDesignEinsatzHerbizide As Button
+    Friend WithEvents cmdEinsatzWirkstoffgruppen As Button
+    Friend WithEvents cmdDesignWirkstoffgruppenMenge As Button
+    Friend WithEvents conAnpassungBuchung As ContextMenuStrip
+    Friend WithEvents WitterungAnpassenToolStripMenuItem As ToolStripMenuItem
+End Class

@@ -1,0 +1,4 @@
+Partial Class frmKosten
+    Inherits System.Windows.Forms.Form
+
+End Class

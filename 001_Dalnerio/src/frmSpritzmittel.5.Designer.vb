@@ -1,0 +1,4 @@
+Partial Class frmSpritzmittel
+    Inherits System.Windows.Forms.Form
+
+End Class

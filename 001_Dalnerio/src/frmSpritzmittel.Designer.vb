@@ -1,0 +1,194 @@
+Imports VB = Microsoft.VisualBasic
+
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class frmSpritzmittel
+    Inherits System.Windows.Forms.Form
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    Friend WithEvents tabMain As System.Windows.Forms.TabControl
+    Friend WithEvents tabSpritzmittel As System.Windows.Forms.TabPage
+    Friend WithEvents cmdAddSpritzmittel As System.Windows.Forms.Button
+    Friend WithEvents grdSpritzmittelSuche As C1.Win.C1FlexGrid.C1FlexGrid
+    Friend WithEvents tabWirkstoffe As System.Windows.Forms.TabPage
+    Friend WithEvents grdWirkstoffSuche As C1.Win.C1FlexGrid.C1FlexGrid
+    Friend WithEvents tabWirkstoffgruppen As System.Windows.Forms.TabPage
+    Friend WithEvents grdWirkstoffgruppeSuche As C1.Win.C1FlexGrid.C1FlexGrid
+    Private WithEvents cmdExit As System.Windows.Forms.Button
+    Friend WithEvents tabEinsatzgrund As System.Windows.Forms.TabPage
+    Friend WithEvents grdEinsatzgrundSuche As C1.Win.C1FlexGrid.C1FlexGrid
+    Friend WithEvents cmdAddEinsatzgrund As System.Windows.Forms.Button
+    Friend WithEvents cmdSucheMittel As System.Windows.Forms.Button
+    Friend WithEvents txtSucheMittel As System.Windows.Forms.TextBox
+    Friend WithEvents lblSucheMittel As System.Windows.Forms.Label
+    Friend WithEvents txtZulassungsnr As System.Windows.Forms.TextBox
+    Friend WithEvents lblZulassungsnr As System.Windows.Forms.Label
+    Friend WithEvents lblDosierung As System.Windows.Forms.Label
+    Friend WithEvents lblEinheit As System.Windows.Forms.Label
+    Friend WithEvents cboEinheit As System.Windows.Forms.ComboBox
+    Friend WithEvents txtDosierung As System.Windows.Forms.TextBox
+    Friend WithEvents docMittelExtras As C1.Win.C1Command.C1DockingTab
+    Friend WithEvents tabMittelEinsatzgrund As C1.Win.C1Command.C1DockingTabPage
+    Friend WithEvents tabMittelWirkstoffe As C1.Win.C1Command.C1DockingTabPage
+    Friend WithEvents tabExtras As C1.Win.C1Command.C1DockingTabPage
+    Friend WithEvents tabMittelNotizen As C1.Win.C1Command.C1DockingTabPage
+    Friend WithEvents lblKarAgrios As System.Windows.Forms.Label
+    Friend WithEvents txtKarenzAgrios As System.Windows.Forms.TextBox
+    Friend WithEvents grdMittelEinsatzgrund As C1.Win.C1FlexGrid.C1FlexGrid
+    Friend WithEvents grdMittelWirkstoffe As C1.Win.C1FlexGrid.C1FlexGrid
+    Friend WithEvents lblHerstellerMittel As System.Windows.Forms.Label
+    Friend WithEvents lblmittelcode As System.Windows.Forms.Label
+    Friend WithEvents lblTage As System.Windows.Forms.Label
+    Friend WithEvents rchNotiz As System.Windows.Forms.RichTextBox
+    Friend WithEvents picDelete As System.Windows.Forms.PictureBox
+    Private WithEvents lblMittelCount As System.Windows.Forms.Label
+    Private WithEvents cmdAddMittelEinsatzgrund As System.Windows.Forms.Button
+    Private WithEvents cmdAddMittelWirkstoffe As System.Windows.Forms.Button
+    Private WithEvents cboGiftklasse As System.Windows.Forms.ComboBox
+    Private WithEvents lblGiftklasse As System.Windows.Forms.Label
+    Private WithEvents cmdGetPositivliste As System.Windows.Forms.Button
+    Friend WithEvents cmdSaveMittel As System.Windows.Forms.Button
+    Friend WithEvents chkAktivAnzeigen As System.Windows.Forms.CheckBox
+    Private WithEvents cbohersteller As System.Windows.Forms.ComboBox
+    Private WithEvents cmdDelMittel As System.Windows.Forms.Button
+    Private WithEvents cboZuordnung As System.Windows.Forms.ComboBox
+    Private WithEvents lblZuordnung As System.Windows.Forms.Label
+    Private WithEvents lblAnmerkEinschraenkung As System.Windows.Forms.Label
+    Private WithEvents txtAnmerkEinschraenkung As System.Windows.Forms.TextBox
+    Private WithEvents cmdMittelInsert As System.Windows.Forms.Button
+    Private WithEvents grpMittelInsert As System.Windows.Forms.GroupBox
+    Private WithEvents cboMittelInsert As System.Windows.Forms.ComboBox
+    Friend WithEvents lblWirkstoffCount As System.Windows.Forms.Label
+    Friend WithEvents lblWirkstoffgruppeCount As System.Windows.Forms.Label
+    Private WithEvents cmdRefresh As System.Windows.Forms.Button
+    Private WithEvents lbldosisHa As System.Windows.Forms.Label
+    Private WithEvents txtDosisHa As System.Windows.Forms.TextBox
+    Friend WithEvents txtMittel As System.Windows.Forms.TextBox
+    Friend WithEvents lblMittel As System.Windows.Forms.Label
+    Friend WithEvents lblMittelart As System.Windows.Forms.Label
+    Friend WithEvents cbomittelart As System.Windows.Forms.ComboBox
+    Private WithEvents chkaktiv As System.Windows.Forms.CheckBox
+    Private WithEvents conSpritzmittel As System.Windows.Forms.ContextMenuStrip
+    Private WithEvents AlleMittelLöschenToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Private WithEvents cmdAddWirkstoffGruppe As System.Windows.Forms.Button
+    Private WithEvents cmdAddWirkstoff As System.Windows.Forms.Button
+    Private WithEvents cmdImportEinsatzgrund As System.Windows.Forms.Button
+    Private WithEvents conFilter As System.Windows.Forms.ContextMenuStrip
+    Private WithEvents AlleImWirtschaftsjahrVerwendetenMittelAnzeigenToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Private WithEvents cmdAktMittelAkt As System.Windows.Forms.Button
+    Private WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Private WithEvents tsCboWirkstoffgruppen As System.Windows.Forms.ToolStripComboBox
+    Private WithEvents FilternToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Private WithEvents panmain As System.Windows.Forms.Panel
+    Private WithEvents AlleMittelOhneMittelartLöschenToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Private WithEvents AlleMittelOhneMittelartAnzeigenToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Private WithEvents AlleMittelDeaktivierenToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Private WithEvents AlleMittelAktivierenToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Private WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Private WithEvents ToolStripSeparator3 As System.Windows.Forms.ToolStripSeparator
+    Private WithEvents grpDuengerInsert As System.Windows.Forms.GroupBox
+    Private WithEvents cboDuengerInsert As System.Windows.Forms.ComboBox
+    Private WithEvents cmdDuengerInsert As System.Windows.Forms.Button
+    Private WithEvents tabBeschraenkungen As C1.Win.C1Command.C1DockingTabPage
+    Private WithEvents lblWiedereintritt_h As System.Windows.Forms.Label
+    Private WithEvents lblWiedereintritt As System.Windows.Forms.Label
+    Private WithEvents txtWiedereintritt As System.Windows.Forms.TextBox
+    Private WithEvents lblBisMonat As System.Windows.Forms.Label
+    Private WithEvents txtBisMonat As System.Windows.Forms.TextBox
+    Private WithEvents lblBisTag As System.Windows.Forms.Label
+    Private WithEvents txtBisTag As System.Windows.Forms.TextBox
+    Private WithEvents lblMaxBehandlung As System.Windows.Forms.Label
+    Private WithEvents txtMaxBehandlung As System.Windows.Forms.TextBox
+    Private WithEvents txtMaxDosis As System.Windows.Forms.TextBox
+    Private WithEvents lblMaxDosis As System.Windows.Forms.Label
+    Private WithEvents lblDatumsbeschraenkung As System.Windows.Forms.Label
+    Private WithEvents lblPflart As System.Windows.Forms.Label
+    Private WithEvents cboPflArt As System.Windows.Forms.ComboBox
+    Private WithEvents lblVerwendungszweck As System.Windows.Forms.Label
+    Private WithEvents cboVerwendung As System.Windows.Forms.ComboBox
+    Private WithEvents AlleWirkstoffeLöschenToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Private WithEvents AlleWirkstoffgruppenLöschenToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Private WithEvents ToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
+    Private WithEvents cmdEinsatzgrundNichtAktiv As System.Windows.Forms.Button
+    Private WithEvents lblWirkstoffgruppenFilter As System.Windows.Forms.Label
+    Private WithEvents cboWirkstoffgruppe As System.Windows.Forms.ComboBox
+    Private WithEvents conEinsatzgruende As System.Windows.Forms.ContextMenuStrip
+    Private WithEvents AlleImAkutellenWirtschaftsjahrVerwendetenEinsatzgründeAnzeigenToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Private WithEvents cmdShowEinsatzgrund As System.Windows.Forms.Button
+    Private WithEvents cmdShowAktWnr As System.Windows.Forms.Button
+    Private WithEvents lblEinsatzgrundanzahl As System.Windows.Forms.Label
+    Private WithEvents lblKarenzzusatz As System.Windows.Forms.Label
+    Private WithEvents txtKarenzzusatz As System.Windows.Forms.TextBox
+    Private WithEvents txtMaxDosisProAnw As System.Windows.Forms.TextBox
+    Private WithEvents lblMaxDosisProAnw As System.Windows.Forms.Label
+    Private WithEvents MittelMitDoppelterCodierungToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Private WithEvents MehrfachauswahlAktivierenToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Private WithEvents ToolStripSeparator5 As System.Windows.Forms.ToolStripSeparator
+    Private WithEvents AlleAusgewähltenMittelLöschenToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Private WithEvents AlleMittelMitMaxDosisAnwendungHaUndMaxDosisHaAnzeigenToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Private WithEvents lblDosisVb As Label
+    Private WithEvents lblVorschlagVb As Label
+    Private WithEvents tabliste As TabPage
+    Private WithEvents grdMittelliste As C1.Win.C1FlexGrid.C1FlexGrid
+    Private WithEvents cmdLoadListe As Button
+    Private WithEvents lblmittelcountliste As Label
+    Private WithEvents WirkstoffgruppenfilterAktWirtschaftsjahrToolStripMenuItem As ToolStripMenuItem
+    Private WithEvents MittelkodexkontrolleToolStripMenuItem As ToolStripMenuItem
+    Private WithEvents AlleMittelWelcheImAktuellenWirtschaftsjahrNichtVerwendetWurdenToolStripMenuItem As ToolStripMenuItem
+    Private WithEvents chkBienengefahr As CheckBox
+    Private WithEvents tscbowirkstoffe As ToolStripComboBox
+    Private WithEvents tsfilternwirkstoffe As ToolStripMenuItem
+    Private WithEvents tsfilternwirkstoffejahr As ToolStripMenuItem
+    Private WithEvents BienengefährlicheMittelImAktuellenWirtschaftsjahrToolStripMenuItem As ToolStripMenuItem
+    Private WithEvents cmdEinsatzgrundNachtragen As Button
+    Private WithEvents cmdDosisNachBuchen As Button
+    Private WithEvents conMittelartfilterAktJahr As ContextMenuStrip
+    Private WithEvents AlleHerbizideDesAktuellenWirtschatfsjahresAnzeigenToolStripMenuItem As ToolStripMenuItem
+    Private WithEvents AlleBlattdüngerDesAktuellenWirtschaftsjahrsAnzeigenToolStripMenuItem As ToolStripMenuItem
+    Private WithEvents AllePflanzenschutzmittelDesAktuellenWirtschaftsjahresAnzeigenToolStripMenuItem As ToolStripMenuItem
+    Private WithEvents RestAnzeigenToolStripMenuItem As ToolStripMenuItem
+    Private WithEvents AlleNichtVerwendetenMittelDesAktuellenWirtschaftsjahresLöschenToolStripMenuItem As ToolStripMenuItem
+    Private WithEvents cmdEinheitnachbuchen As Button
+    Private WithEvents AlleMittelOhneEinheitToolStripMenuItem As ToolStripMenuItem
+    Private WithEvents AlleMittelMitEinheitsabweichungVerbandToolStripMenuItem As ToolStripMenuItem
+    Private WithEvents AlleMittelMitEinheitsabweichungStammdatenBuchungenToolStripMenuItem As ToolStripMenuItem
+    Private WithEvents cmdLoadListeDuenger As Button
+    Private WithEvents cmdLoadListeDuengerAll As Button
+    Private WithEvents cmdLoadListeAll As Button
+    Private WithEvents txtMaxDosisProAnwhl As TextBox
+    Private WithEvents lblMaxDosisProAnwHl As Label
+    Private WithEvents cmdNurEinheitnachbuchen As Button
+    Private WithEvents AlleMittelMitDosierungHlBei0ToolStripMenuItem As ToolStripMenuItem
+    Private WithEvents AlleMittelMitDosierunghl0ToolStripMenuItem As ToolStripMenuItem
+    Private WithEvents DosishlUndEinheitFürAlleMittelAktWirtschaftsjahrAusbessernToolStripMenuItem As ToolStripMenuItem
+    Private WithEvents WitterungAnpassenToolStripMenuItem As ToolStripMenuItem
+    Private WithEvents AnpassenRefFlächeToolStripMenuItem As ToolStripMenuItem
+    Private WithEvents AlleEinsatzgründeLöschenToolStripMenuItem As ToolStripMenuItem
+    Private WithEvents conMittelliste As ContextMenuStrip
+    Private WithEvents ToolStripMenuItem1 As ToolStripMenuItem
+    Private WithEvents AlleMittelDesAktuellenWirtschaftsjahresToolStripMenuItem As ToolStripMenuItem
+    Private WithEvents AlleMittelDesAktuellenWirtschaftsjahresInklLagerToolStripMenuItem As ToolStripMenuItem
+    Private WithEvents MittelvergleichenUndAnpassenToolStripMenuItem As ToolStripMenuItem
+    Private WithEvents DüngerVergleichenUndAnpassenToolStripMenuItem As ToolStripMenuItem
+    Private WithEvents lblZulassungsstatus As Label
+    Private WithEvents cboZulassungsStatus As ComboBox
+    Private WithEvents lblZugelassenBis As Label
+    Private WithEvents txtzugelassenbis As TextBox
+    Private WithEvents AlleMittelDesAktuellenWirtschaftsjahresSeitAbgabeToolStripMenuItem As ToolStripMenuItem
+    Private WithEvents AlleMittelDesAktuellenUndVorherigenJahresAnzeigenToolStripMenuItem As ToolStripMenuItem
+    Private WithEvents AlleMittelMitKodexfehlerAnzeigenFehlendeSBRProduktzuordnungToolStripMenuItem As ToolStripMenuItem
+    Private WithEvents rchAnzeige As RichTextBox
+    Private WithEvents lblMittelKodex As Label
+    Private WithEvents AlleMittelLöschenWelcheSeitZweiJahrenNichtMehrVerwendetWurdenToolStripMenuItem As ToolStripMenuItem
+    Private WithEvents AlleMittelOhneEinheitToolStripMenuItem1 As ToolStripMenuItem
+    Private WithEvents AlleMittelLöschenWelcheDiesesJahrNichtVerwendetWurdenToolStripMenuItem As ToolStripMenuItem
+
+    Private sTagGiftklasse As String
+    Private sTagHersteller As String
+    Private sTagMittelart As String
+    Private sTagZulassungsStatus As String
+    Private sTagZuordnung As String
+    Private sTagPflart As String
+    Private sTagVerwendung As String
+End Class

@@ -1,0 +1,4 @@
+Partial Class frmVersteigerung
+    Inherits System.Windows.Forms.Form
+
+End Class

@@ -1,0 +1,4 @@
+Partial Class frmWartungsplan
+    Inherits System.Windows.Forms.Form
+
+End Class
