@@ -11,7 +11,7 @@ Imports System.Xml
 Partial Module DalnerioMod
     Public SQLConn As String
     Public Reconn As ADODB.Connection
-    Public sLocalPath As String
+    Public sLocalPath As String = "c:\Dalnerio\"
     Public sAzureVersionUrl
 #Region "Mittelkontrolle"
     'Schlage auf Zulässigkeit überprüfen
