@@ -425,4 +425,255 @@ Fehler:
 
     End Sub
 
+    ''' <summary>
+    ''' Code behind the selected combo entry; "" when nothing is selected.
+    ''' </summary>
+    Private Function ComboCode(ByVal cbo As ComboBox) As String
+        If cbo.SelectedIndex > -1 Then Return CType(cbo.SelectedItem, mytxtItem).mysData
+        Return ""
+    End Function
+
+    ''' <summary>
+    ''' Empties the detail panel and its grids. The tags are set to the empty values, so Isedited
+    ''' sees no change afterwards. lblmittelcode keeps its code.
+    ''' </summary>
+    Private Sub clearfields()
+        cbomittelart.SelectedIndex = -1
+        cboZuordnung.SelectedIndex = -1
+        cboEinheit.SelectedIndex = -1
+        cboGiftklasse.SelectedIndex = -1
+        cbohersteller.SelectedIndex = -1
+        cboZulassungsStatus.SelectedIndex = -1
+        cboPflArt.SelectedIndex = -1
+        cboVerwendung.SelectedIndex = -1
+        sTagMittelart = ""
+        sTagZuordnung = ""
+        sTagEinheit = ""
+        sTagGiftklasse = ""
+        sTagHersteller = ""
+        sTagZulassungsStatus = ""
+        sTagPflart = ""
+        sTagVerwendung = ""
+        SetText(txtMittel, "")
+        SetText(txtZulassungsnr, "")
+        SetText(txtDosierung, "")
+        SetText(txtDosisHa, "")
+        SetText(txtKarenzAgrios, "")
+        SetText(txtKarenzzusatz, "")
+        SetText(txtWiedereintritt, "")
+        SetText(txtBisTag, "")
+        SetText(txtBisMonat, "")
+        SetText(txtMaxBehandlung, "")
+        SetText(txtMaxDosis, "")
+        SetText(txtMaxDosisProAnw, "")
+        SetText(txtMaxDosisProAnwhl, "")
+        SetText(txtzugelassenbis, "")
+        SetText(txtAnmerkEinschraenkung, "")
+        SetTextRch(rchNotiz, "")
+        SetTextBoolean(chkaktiv, False)
+        SetTextBoolean(chkBienengefahr, False)
+        lblMittelKodex.Text = "Verbandcode: "
+        lblDosisVb.Text = "0,00"
+        grdMittelEinsatzgrund.Rows.Count = 1
+        grdMittelWirkstoffe.Rows.Count = 1
+        bEdit = False
+    End Sub
+
+    ''' <summary>
+    ''' Shows the product sCode in the detail panel. Blattdünger (Mittelart 5) keep their fertiliser
+    ''' category in wirkungsweise, all other products their protection type in Pflart; cboPflArt
+    ''' holds the matching list once cbomittelart is set.
+    ''' </summary>
+    Private Sub LoadSpritzmittel(ByVal sCode As String)
+        Dim rsData As New ADODB.Recordset
+        Dim cmd As New ADODB.Command
+
+        clearfields()
+        cmd.ActiveConnection = conn
+        cmd.CommandText = "SELECT * FROM Mittel WHERE Code = ?"
+        cmd.Parameters.Append(cmd.CreateParameter("Code", ADODB.DataTypeEnum.adVarWChar, ADODB.ParameterDirectionEnum.adParamInput, Math.Max(1, Len(sCode)), If(sCode, "")))
+        rsData.Open(cmd, , ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
+        If Not rsData.EOF And Not rsData.BOF Then
+            lblmittelcode.Text = sCode
+            ' The type is set first: its SelectedIndexChanged refills cboPflArt and cboZuordnung.
+            ' cboZuordnung in turn writes the register name into txtMittel, so the texts follow.
+            FindInCombo(cbomittelart, IstNull(rsData.Fields("Mittelart").Value))
+            sTagMittelart = ComboCode(cbomittelart)
+            FindInCombo(cboZuordnung, IstNull(rsData.Fields("mittelcodevb").Value))
+            sTagZuordnung = ComboCode(cboZuordnung)
+            If sTagMittelart = "5" Then
+                FindInCombo(cboPflArt, IstNull(rsData.Fields("wirkungsweise").Value))
+            Else
+                FindInCombo(cboPflArt, IstNull(rsData.Fields("Pflart").Value))
+            End If
+            sTagPflart = ComboCode(cboPflArt)
+            FindInCombo(cboEinheit, IstNull(rsData.Fields("Einheitnr").Value))
+            sTagEinheit = ComboCode(cboEinheit)
+            FindInCombo(cboGiftklasse, IstNull(rsData.Fields("Giftklasse").Value))
+            sTagGiftklasse = ComboCode(cboGiftklasse)
+            FindInCombo(cbohersteller, IstNull(rsData.Fields("Hersteller").Value))
+            sTagHersteller = ComboCode(cbohersteller)
+            FindInCombo(cboZulassungsStatus, IstNull(rsData.Fields("Zulassungsstatus").Value))
+            sTagZulassungsStatus = ComboCode(cboZulassungsStatus)
+            FindInCombo(cboVerwendung, IstNull(rsData.Fields("Verwendungszweck").Value))
+            sTagVerwendung = ComboCode(cboVerwendung)
+
+            SetText(txtMittel, IstNull(rsData.Fields("Bezeichnung").Value))
+            SetText(txtZulassungsnr, IstNull(rsData.Fields("Handelsregisternr").Value))
+            SetText(txtDosierung, IstNull(rsData.Fields("Einsatzmenge_hl").Value))
+            SetText(txtDosisHa, IstNull(rsData.Fields("Einsatzmenge_ha").Value))
+            SetText(txtKarenzAgrios, IstNull(rsData.Fields("Karenzzeit").Value))
+            SetText(txtKarenzzusatz, IstNull(rsData.Fields("KarenzBesch").Value))
+            SetText(txtWiedereintritt, IstNull(rsData.Fields("Wiedereintritt").Value))
+            SetText(txtBisTag, IstNull(rsData.Fields("Tag").Value))
+            SetText(txtBisMonat, IstNull(rsData.Fields("Monat").Value))
+            SetText(txtMaxBehandlung, IstNull(rsData.Fields("maxbehandlung").Value))
+            SetText(txtMaxDosis, IstNull(rsData.Fields("maxdosis").Value))
+            SetText(txtMaxDosisProAnw, IstNull(rsData.Fields("maxdosisproanw").Value))
+            SetText(txtMaxDosisProAnwhl, IstNull(rsData.Fields("MaxDosisProAnwBruehe").Value))
+            SetText(txtzugelassenbis, IstNull(rsData.Fields("zugelassenbis").Value))
+            SetText(txtAnmerkEinschraenkung, IstNull(rsData.Fields("AnmerkungEinschraenkung").Value))
+            SetTextRch(rchNotiz, IstNull(rsData.Fields("Hinweise").Value))
+            SetTextBoolean(chkaktiv, IstNullB(rsData.Fields("aktiv").Value))
+            SetTextBoolean(chkBienengefahr, IstNullB(rsData.Fields("bienengefahr").Value))
+            lblMittelKodex.Text = "Verbandcode: " & IstNull(rsData.Fields("mittelcodevb").Value)
+            ' The association's suggestion is the minimum dose per hl of the register.
+            lblDosisVb.Text = Format(CDbl(IstNullN(rsData.Fields("MinDosis").Value)), "0.00")
+        End If
+        rsData.Close()
+        bEdit = False
+    End Sub
+
+    ''' <summary>
+    ''' Lists the legal uses of product sCode (guideline, crop, reason, period) in
+    ''' grdMittelEinsatzgrund; the columns show their names through the DataMaps of LoadCombos.
+    ''' </summary>
+    Private Sub LoadMittelEinsatzgruende(ByVal sCode As String)
+        Dim rs As New ADODB.Recordset
+        Dim cmd As New ADODB.Command
+        Dim z As Integer = 1
+
+        grdMittelEinsatzgrund.Rows.Count = 1
+        cmd.ActiveConnection = conn
+        cmd.CommandText = "SELECT Code, Richtlinie, Kultur, Einsatzgrundnr, Zeitspanne FROM MittelEinsatzgrund WHERE Mittelnr = ? ORDER BY Bezeichnung"
+        cmd.Parameters.Append(cmd.CreateParameter("Mittelnr", ADODB.DataTypeEnum.adVarWChar, ADODB.ParameterDirectionEnum.adParamInput, Math.Max(1, Len(sCode)), If(sCode, "")))
+        rs.Open(cmd, , ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
+        Do Until rs.EOF
+            grdMittelEinsatzgrund.AddItem("")
+            grdMittelEinsatzgrund.Item(z, 0) = IstNull(rs.Fields("Code").Value)
+            grdMittelEinsatzgrund.Item(z, 1) = IstNull(rs.Fields("Richtlinie").Value)
+            grdMittelEinsatzgrund.Item(z, 2) = IstNull(rs.Fields("Kultur").Value)
+            grdMittelEinsatzgrund.Item(z, 3) = IstNull(rs.Fields("Einsatzgrundnr").Value)
+            grdMittelEinsatzgrund.Item(z, 4) = IstNull(rs.Fields("Zeitspanne").Value)
+            rs.MoveNext()
+            z = z + 1
+        Loop
+        rs.Close()
+    End Sub
+
+    ''' <summary>
+    ''' Writes the detail panel to the product in lblmittelcode, inserting it when the code is not
+    ''' stored yet. Without a code nothing is written.
+    ''' </summary>
+    Private Sub SaveSpritzmittel()
+        Dim rsData As New ADODB.Recordset
+        Dim cmd As New ADODB.Command
+
+        If lblmittelcode.Text = "" Then Exit Sub
+        cmd.ActiveConnection = conn
+        cmd.CommandText = "SELECT * FROM Mittel WHERE Code = ?"
+        cmd.Parameters.Append(cmd.CreateParameter("Code", ADODB.DataTypeEnum.adVarWChar, ADODB.ParameterDirectionEnum.adParamInput, Len(lblmittelcode.Text), lblmittelcode.Text))
+        rsData.Open(cmd, , ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
+        If rsData.EOF And rsData.BOF Then
+            rsData.AddNew()
+            rsData.Fields("Code").Value = lblmittelcode.Text
+        End If
+        sTagMittelart = ComboCode(cbomittelart)
+        sTagZuordnung = ComboCode(cboZuordnung)
+        sTagPflart = ComboCode(cboPflArt)
+        sTagEinheit = ComboCode(cboEinheit)
+        sTagGiftklasse = ComboCode(cboGiftklasse)
+        sTagHersteller = ComboCode(cbohersteller)
+        sTagZulassungsStatus = ComboCode(cboZulassungsStatus)
+        sTagVerwendung = ComboCode(cboVerwendung)
+        rsData.Fields("Mittelart").Value = sTagMittelart
+        rsData.Fields("mittelcodevb").Value = sTagZuordnung
+        If sTagMittelart = "5" Then
+            rsData.Fields("wirkungsweise").Value = sTagPflart
+        Else
+            rsData.Fields("Pflart").Value = sTagPflart
+        End If
+        rsData.Fields("Einheitnr").Value = sTagEinheit
+        rsData.Fields("Giftklasse").Value = sTagGiftklasse
+        rsData.Fields("Hersteller").Value = sTagHersteller
+        rsData.Fields("Zulassungsstatus").Value = sTagZulassungsStatus
+        rsData.Fields("Verwendungszweck").Value = sTagVerwendung
+        rsData.Fields("Bezeichnung").Value = txtMittel.Text
+        rsData.Fields("Handelsregisternr").Value = txtZulassungsnr.Text
+        rsData.Fields("Einsatzmenge_hl").Value = IstNullN(txtDosierung.Text)
+        rsData.Fields("Einsatzmenge_ha").Value = IstNullN(txtDosisHa.Text)
+        rsData.Fields("Karenzzeit").Value = IstNullN(txtKarenzAgrios.Text)
+        rsData.Fields("KarenzBesch").Value = txtKarenzzusatz.Text
+        rsData.Fields("Wiedereintritt").Value = txtWiedereintritt.Text
+        rsData.Fields("Tag").Value = txtBisTag.Text
+        rsData.Fields("Monat").Value = txtBisMonat.Text
+        rsData.Fields("maxbehandlung").Value = IstNullN(txtMaxBehandlung.Text)
+        rsData.Fields("maxdosis").Value = IstNullN(txtMaxDosis.Text)
+        rsData.Fields("maxdosisproanw").Value = IstNullN(txtMaxDosisProAnw.Text)
+        rsData.Fields("MaxDosisProAnwBruehe").Value = IstNullN(txtMaxDosisProAnwhl.Text)
+        ' An empty date box clears the approval end date.
+        rsData.Fields("zugelassenbis").Value = If(txtzugelassenbis.Text = "", CObj(DBNull.Value), CObj(CDate(txtzugelassenbis.Text)))
+        rsData.Fields("AnmerkungEinschraenkung").Value = txtAnmerkEinschraenkung.Text
+        rsData.Fields("Hinweise").Value = rchNotiz.Text
+        rsData.Fields("aktiv").Value = chkaktiv.Checked
+        rsData.Fields("bienengefahr").Value = chkBienengefahr.Checked
+        rsData.Update()
+        rsData.Close()
+        ' The tags take the saved values, so the next Isedited compares against them.
+        SetText(txtMittel, txtMittel.Text)
+        SetText(txtZulassungsnr, txtZulassungsnr.Text)
+        SetText(txtDosierung, txtDosierung.Text)
+        SetText(txtDosisHa, txtDosisHa.Text)
+        SetText(txtKarenzAgrios, txtKarenzAgrios.Text)
+        SetText(txtKarenzzusatz, txtKarenzzusatz.Text)
+        SetText(txtWiedereintritt, txtWiedereintritt.Text)
+        SetText(txtBisTag, txtBisTag.Text)
+        SetText(txtBisMonat, txtBisMonat.Text)
+        SetText(txtMaxBehandlung, txtMaxBehandlung.Text)
+        SetText(txtMaxDosis, txtMaxDosis.Text)
+        SetText(txtMaxDosisProAnw, txtMaxDosisProAnw.Text)
+        SetText(txtMaxDosisProAnwhl, txtMaxDosisProAnwhl.Text)
+        SetText(txtzugelassenbis, txtzugelassenbis.Text)
+        SetText(txtAnmerkEinschraenkung, txtAnmerkEinschraenkung.Text)
+        SetTextRch(rchNotiz, rchNotiz.Text)
+        SetTextBoolean(chkaktiv, chkaktiv.Checked)
+        SetTextBoolean(chkBienengefahr, chkBienengefahr.Checked)
+        Me.Text = "Spritzmittel / Wirkstoffe / Wirkstoffgruppen / Einsatzgründe - Speichern erfolgreich"
+        bEdit = False
+    End Sub
+
+    ''' <summary>
+    ''' True when the caller may go on: nothing changed, the user answered No, or the changes were
+    ''' saved. Cancel gives False.
+    ''' </summary>
+    Private Function Isedited() As Boolean
+        If TextChange(txtMittel) Or TextChange(txtZulassungsnr) Or TextChange(txtDosierung) Or TextChange(txtDosisHa) Then bEdit = True
+        If TextChange(txtKarenzAgrios) Or TextChange(txtKarenzzusatz) Or TextChange(txtWiedereintritt) Or TextChange(txtBisTag) Then bEdit = True
+        If TextChange(txtBisMonat) Or TextChange(txtMaxBehandlung) Or TextChange(txtMaxDosis) Or TextChange(txtMaxDosisProAnw) Then bEdit = True
+        If TextChange(txtMaxDosisProAnwhl) Or TextChange(txtzugelassenbis) Or TextChange(txtAnmerkEinschraenkung) Or TextChangeRch(rchNotiz) Then bEdit = True
+        If TextBooleanChange(chkaktiv) Or TextBooleanChange(chkBienengefahr) Then bEdit = True
+        If sTagMittelart <> ComboCode(cbomittelart) Or sTagZuordnung <> ComboCode(cboZuordnung) Or sTagPflart <> ComboCode(cboPflArt) Then bEdit = True
+        If sTagEinheit <> ComboCode(cboEinheit) Or sTagGiftklasse <> ComboCode(cboGiftklasse) Or sTagHersteller <> ComboCode(cbohersteller) Then bEdit = True
+        If sTagZulassungsStatus <> ComboCode(cboZulassungsStatus) Or sTagVerwendung <> ComboCode(cboVerwendung) Then bEdit = True
+        If bEdit = False Then Return True
+        Select Case MsgBox("Wollen Sie die Änderungen speichern?", MsgBoxStyle.YesNoCancel Or MsgBoxStyle.Question, "Speichern....")
+            Case MsgBoxResult.Yes
+                SaveSpritzmittel()
+                Return True
+            Case MsgBoxResult.No
+                Return True
+        End Select
+        Return False
+    End Function
+
 End Class
