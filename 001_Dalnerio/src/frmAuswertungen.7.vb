@@ -35,6 +35,20 @@ Partial Public Class frmAuswertungen
         End If
     End Sub
 
+    ''' <summary>
+    ''' Selects exactly the data rows whose mark in column 2 is -1; the queries read the selection.
+    ''' </summary>
+    Private Sub SelectionSave(ByVal grd As C1.Win.C1FlexGrid.C1FlexGrid)
+        Dim i As Integer
+        For i = 1 To grd.Rows.Count - 1
+            If grd(i, 2) = -1 Then
+                grd.Rows(i).Selected = True
+            Else
+                grd.Rows(i).Selected = False
+            End If
+        Next
+    End Sub
+
 #End Region
     Private Sub cmdPreviewPrintGrafik_Click(sender As System.Object, e As System.EventArgs) Handles cmdPreviewPrintGrafik.Click
         Dim sWiesenabschnittsql As String = "(LieferscheinWiesenabschnitte.WiesenabschnittCode LIKE '%')"

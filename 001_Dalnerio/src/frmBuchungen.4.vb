@@ -175,6 +175,24 @@ Partial Public Class frmBuchungen
         lblGesamtKostennum.Text = Format(total, "C2")
     End Sub
 
+    ''' <summary>
+    ''' Sums the sections' hl (column 5), area (column 2) and herbicide area (column 3) into the
+    ''' total labels.
+    ''' </summary>
+    Private Sub CalcWiesen()
+        Dim i As Integer = 1, hlsum As Double = 0, flaechesum As Double = 0, flaechesumh As Double = 0
+
+        For i = 1 To grdWiesen.Rows.Count - 1
+            hlsum += IstNullN(grdWiesen(i, 5))
+            flaechesum += IstNullN(grdWiesen(i, 2))
+            flaechesumh += IstNullN(grdWiesen(i, 3))
+        Next
+
+        lblGesamthl.Text = Format(hlsum, "N2")
+        lblGesamtFlaeche.Text = Format(flaechesum, "N2")
+        lblGesamtherbizidFlaeche.Text = Format(flaechesumh, "N2")
+    End Sub
+
     Private Sub grdMaterial_AfterEdit(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.RowColEventArgs)
 
         'Einheit besorgen

@@ -82,6 +82,10 @@ Partial Public Class frmBuchungen
         bEdit = True
     End Sub
 
+    Private Sub AddDelPic(ByVal grdFlex As C1.Win.C1FlexGrid.C1FlexGrid, ByVal nRow As Integer, ByVal nCol As Integer)
+        grdFlex.SetCellImage(nRow, nCol, picDelete.Image)
+    End Sub
+
 
 #End Region
 

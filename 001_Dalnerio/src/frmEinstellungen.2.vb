@@ -349,7 +349,7 @@ Partial Public Class frmEinstellungen
 
         rs.Close()
 
-        ChangewirtschaftsJahr(CStr(nWirtschaftsJahr))
+        frmMain.ChangewirtschaftsJahr(CStr(nWirtschaftsJahr))
 
     End Sub
 

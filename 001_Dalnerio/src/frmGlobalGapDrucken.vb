@@ -66,5 +66,16 @@ Partial Public Class frmGlobalGapDrucken
     Dim bDesigner As Boolean
     Dim bEinstellungenNDF As Boolean
 
+    ''' <summary>
+    ''' Filled by FillDicWab and FillDicMittel before sending: area and name of each section (keyed
+    ''' as in massnahmeschicken), maximum amount per ha and name of each product (Zulassungsnr).
+    ''' dictionaryCheck gets one entry per product and section of the bookings sent.
+    ''' </summary>
+    Dim dicWab As New Dictionary(Of String, Single)
+    Dim dicWabExt As New Dictionary(Of String, String)
+    Dim dicMittel As New Dictionary(Of String, Single)
+    Dim dicMittelExt As New Dictionary(Of String, String)
+    Dim dictionaryCheck As New Dictionary(Of String, Single)
+
 
 End Class

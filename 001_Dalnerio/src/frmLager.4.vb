@@ -12,6 +12,8 @@ Partial Public Class frmLager
   Inherits System.Windows.Forms.Form
 
   Dim bLagerstart As Boolean = False
+  Dim nJahr As Integer
+  Dim dEnddate As Date
 
   Private Sub cmdPrint_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdPrint.Click
 

@@ -23,7 +23,7 @@ Public Class frmSelectWirtschaftsjahr
 
     r_itWirtschaftsJahr.Update()
     r_itWirtschaftsJahr.Close()
-    ChangewirtschaftsJahr(CStr(nWirtschaftsJahr))
+    frmMain.ChangewirtschaftsJahr(CStr(nWirtschaftsJahr))
   End Sub
 
   Private Sub frmSelectWirtschaftsjahr_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
