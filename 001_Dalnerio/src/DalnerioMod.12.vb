@@ -1,7 +1,6 @@
 Partial Module DalnerioMod
 
     Public sLiveZENDARA As String
-    Private Property sGARVIVOSoapDaten As garvivo.betriebsheft.XWSNutriExchangeService
     Public sTicketId As String
 
     Public Sub Katasterdaten_abholen(ByVal sSessionid As String, ByVal verband As String, ByVal sStatus As String)

@@ -12,7 +12,7 @@ Imports Newtonsoft.Json
 Partial Module DalnerioMod
     Public fmaschinen As frmMaschinen
 
-    Private WithEvents sGARVIVOSoapDaten As XWSNutriExchangeService
+    Private WithEvents sGARVIVOSoapDaten As New XWSNutriExchangeService
 
 
 #Region "NUTRIERT"

@@ -1,6 +1,6 @@
 Partial Class frmEinstellungen
     Inherits System.Windows.Forms.Form
 
-    Private WithEvents sGARVIVOSoapDaten As garvivo.betriebsheft.XWSNutriExchangeService
+    Private WithEvents sGARVIVOSoapDaten As New garvivo.betriebsheft.XWSNutriExchangeService
 
 End Class

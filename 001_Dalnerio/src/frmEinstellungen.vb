@@ -1,7 +1,6 @@
 Partial Public Class frmEinstellungen
     Inherits System.Windows.Forms.Form
 
-    Dim sGARVIVOSoapDaten As New Dalnerio.garvivo.betriebsheft.XWSNutriExchangeService()
 
     Public Sub New()
         InitializeComponent()

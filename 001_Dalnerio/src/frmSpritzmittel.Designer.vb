@@ -184,11 +184,4 @@ Partial Class frmSpritzmittel
     Private WithEvents AlleMittelOhneEinheitToolStripMenuItem1 As ToolStripMenuItem
     Private WithEvents AlleMittelLöschenWelcheDiesesJahrNichtVerwendetWurdenToolStripMenuItem As ToolStripMenuItem
 
-    Private sTagGiftklasse As String
-    Private sTagHersteller As String
-    Private sTagMittelart As String
-    Private sTagZulassungsStatus As String
-    Private sTagZuordnung As String
-    Private sTagPflart As String
-    Private sTagVerwendung As String
 End Class

@@ -4,7 +4,6 @@ Imports ADODB
 Partial Public Class frmWiesen
     Inherits System.Windows.Forms.Form
 
-    Private WithEvents sGARVIVOSoapDaten As garvivo.betriebsheft.XWSNutriExchangeService
 
     Private Sub frmWiesen_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Call SaveFormPos(Me)
