@@ -40,13 +40,13 @@ Partial Public Class frmAuswertungen
         dEnddate = dtFilterBis.Value
         For Row = 1 To grdErnteWiesenab.Rows.Count - 1
             If grdErnteWiesenab.Rows(Row).Selected = True Then
-                Selw = Selw & "LieferscheiBuchungWiesenabschnitte.WiesenabschnittCode LIKE " & "'" & Replace(Convert.ToString(grdErnteWiesenab(Row, 0)), "'", "''") & "'" & " OR "
+                Selw = Selw & "BuchungWiesenabschnitte.WiesenabschnittCode LIKE " & "'" & Replace(Convert.ToString(grdErnteWiesenab(Row, 0)), "'", "''") & "'" & " OR "
             End If
         Next
         'Abfrager ob Auswahl fuer Wiesenabschnitte leer ist
         If Selw <> "(BuchungWiesenabschnitte.WiesenabschnittCode LIKE '%')" Then
             'Sel aufbereiten Oracle gegen sql
-            Selw = Mid(Selw, 60, Selw.Length - 63)
+            Selw = Mid(Selw, 55, Selw.Length - 58)
             'Variablen abschließende Klammer einfuegen
             Selw = "(" & selw & ")"
         End If
@@ -106,7 +106,7 @@ Partial Public Class frmAuswertungen
         End If
 
         If grdErnteWiesenab.Rows(1).Selected = True Then
-            Selw = "(LieferscheinWiesenabschnitte.WiesenabschnittCode LIKE '%')"
+            Selw = "(BuchungWiesenabschnitte.WiesenabschnittCode LIKE '%')"
         End If
 
         If grdErnteSorten.Rows(1).Selected = True Then
@@ -161,13 +161,13 @@ Partial Public Class frmAuswertungen
         dEnddate = dtFilterBis.Value
         For Row = 1 To grdErnteWiesenab.Rows.Count - 1
             If grdErnteWiesenab.Rows(Row).Selected = True Then
-                Selw = Selw & "LieferscheiBuchungWiesenabschnitte.WiesenabschnittCode LIKE " & "'" & Replace(Convert.ToString(grdErnteWiesenab(Row, 0)), "'", "''") & "'" & " OR "
+                Selw = Selw & "BuchungWiesenabschnitte.WiesenabschnittCode LIKE " & "'" & Replace(Convert.ToString(grdErnteWiesenab(Row, 0)), "'", "''") & "'" & " OR "
             End If
         Next
         'Abfrager ob Auswahl fuer Wiesenabschnitte leer ist
         If Selw <> "(BuchungWiesenabschnitte.WiesenabschnittCode LIKE '%')" Then
             'Sel aufbereiten Oracle gegen sql
-            Selw = Mid(Selw, 60, Selw.Length - 63)
+            Selw = Mid(Selw, 55, Selw.Length - 58)
             'Variablen abschließende Klammer einfuegen
             Selw = "(" & selw & ")"
         End If
@@ -213,7 +213,7 @@ Partial Public Class frmAuswertungen
         End If
 
         If grdErnteWiesenab.Rows(1).Selected = True Then
-            Selw = "(LieferscheinWiesenabschnitte.WiesenabschnittCode LIKE '%')"
+            Selw = "(BuchungWiesenabschnitte.WiesenabschnittCode LIKE '%')"
         End If
 
         If grdErnteSorten.Rows(1).Selected = True Then

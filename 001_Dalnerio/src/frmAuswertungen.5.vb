@@ -135,6 +135,110 @@ Partial Public Class frmAuswertungen
         Return sSql
     End Function
 
+    ''' <summary>
+    ''' Delivery notes of the years Wnr to Wnr2 and the date range, one row per note and section
+    ''' with the section's share of the net weight as Kg. sCode is the grid filter; iSort 1 groups by
+    ''' variety, 2 by field, 0 keeps date order. Wine deliveries (Weinbau) are left out.
+    ''' </summary>
+    Private Function GetSqlStringLieferscheine(ByVal sCode As String, ByVal iSort As Integer) As String
+        Dim sSql As String = ""
+
+        sSql = "SELECT Lieferscheine.Code, Lieferscheine.Lieferscheinnr, Lieferscheine.Lieferscheindatum, Lieferscheine.Wirtschaftsjahr, Lieferscheine.Qualitaet,"
+        sSql &= " Lieferscheine.Vermerk, Lieferscheine.Brutto, Lieferscheine.Netto, Lieferscheine.Gradation, LieferscheinWiesenabschnitte.WiesenabschnittCode,"
+        sSql &= " LieferscheinWiesenabschnitte.Aufteilung, Lieferscheine.Netto * LieferscheinWiesenabschnitte.Aufteilung / 100 AS Kg,"
+        sSql &= " Wiesenabschnitte.WiesenCode, Wiesenabschnitte.SortenCode, Wiesen.Wiesenname, Sorten.Sortenname"
+        sSql &= " FROM ((((Lieferscheine INNER JOIN"
+        sSql &= " LieferscheinWiesenabschnitte ON Lieferscheine.Code = LieferscheinWiesenabschnitte.Code AND Lieferscheine.Wirtschaftsjahr = LieferscheinWiesenabschnitte.Wirtschaftsjahr) INNER JOIN"
+        sSql &= " Wiesenabschnitte ON LieferscheinWiesenabschnitte.WiesenabschnittCode = Wiesenabschnitte.Code) INNER JOIN"
+        sSql &= " Wiesen ON Wiesenabschnitte.WiesenCode = Wiesen.Code) INNER JOIN"
+        sSql &= " Sorten ON Wiesenabschnitte.SortenCode = Sorten.Code)"
+        sSql &= " WHERE " & sCode & " AND (Lieferscheine.Wirtschaftsjahr between " & Wnr & " and " & Wnr2 & ") AND (Lieferscheine.Weinbau = 0)"
+        sSql &= " AND (Lieferscheine.Lieferscheindatum BETWEEN datevalue('" & dStartdate & "') AND datevalue('" & dEnddate & "'))"
+        If iSort = 1 Then
+            sSql &= " ORDER BY Sorten.Sortenname, Lieferscheine.Lieferscheindatum, Lieferscheine.Lieferscheinnr"
+        ElseIf iSort = 2 Then
+            sSql &= " ORDER BY Wiesen.Wiesenname, Sorten.Sortenname, Lieferscheine.Lieferscheindatum, Lieferscheine.Lieferscheinnr"
+        Else
+            sSql &= " ORDER BY Lieferscheine.Lieferscheindatum, Lieferscheine.Lieferscheinnr, Wiesen.Wiesenname"
+        End If
+
+        Return sSql
+    End Function
+
+    ''' <summary>
+    ''' Chart data for the delivery notes: the delivered Kg per year and variety, filtered by the
+    ''' variety, field and quality terms and the date range as GetSqlStringLieferscheine.
+    ''' </summary>
+    Private Function GetSqlGrafikLieferscheine(ByVal sSorten As String, ByVal sWiesen As String, ByVal sQualitaet As String) As String
+        Dim sSql As String = ""
+
+        sSql = "SELECT Lieferscheine.Wirtschaftsjahr, Sorten.Sortenname, SUM(Lieferscheine.Netto * LieferscheinWiesenabschnitte.Aufteilung / 100) AS Kg"
+        sSql &= " FROM ((((Lieferscheine INNER JOIN"
+        sSql &= " LieferscheinWiesenabschnitte ON Lieferscheine.Code = LieferscheinWiesenabschnitte.Code AND Lieferscheine.Wirtschaftsjahr = LieferscheinWiesenabschnitte.Wirtschaftsjahr) INNER JOIN"
+        sSql &= " Wiesenabschnitte ON LieferscheinWiesenabschnitte.WiesenabschnittCode = Wiesenabschnitte.Code) INNER JOIN"
+        sSql &= " Wiesen ON Wiesenabschnitte.WiesenCode = Wiesen.Code) INNER JOIN"
+        sSql &= " Sorten ON Wiesenabschnitte.SortenCode = Sorten.Code)"
+        sSql &= " WHERE " & sSorten & " AND " & sWiesen & " AND " & sQualitaet
+        sSql &= " AND (Lieferscheine.Wirtschaftsjahr between " & Wnr & " and " & Wnr2 & ") AND (Lieferscheine.Weinbau = 0)"
+        sSql &= " AND (Lieferscheine.Lieferscheindatum BETWEEN datevalue('" & dStartdate & "') AND datevalue('" & dEnddate & "'))"
+        sSql &= " GROUP BY Lieferscheine.Wirtschaftsjahr, Sorten.Sortenname"
+        sSql &= " ORDER BY Lieferscheine.Wirtschaftsjahr, Sorten.Sortenname"
+
+        Return sSql
+    End Function
+
+    ''' <summary>
+    ''' Auction delivery notes of the years Wnr to Wnr2 and the date range with their sales rows
+    ''' and sections; the section's share of the net weight is Kg. sFilter is the grid filter.
+    ''' </summary>
+    Private Function GetSqlStringVersteigerung(ByVal sFilter As String) As String
+        Dim sSql As String = ""
+
+        sSql = "SELECT Versteigerung.Code, Versteigerung.Lieferscheinnr, Versteigerung.Lieferscheindatum, Versteigerung.Wirtschaftsjahr, Versteigerung.Qualitaet,"
+        sSql &= " Versteigerung.Vermerk, Versteigerung.Sorte, Versteigerung.Partienr, Versteigerung.Kaeufer, Versteigerung.Netto, Versteigerung.Preis,"
+        sSql &= " VersteigerungErloese.Groesse, VersteigerungErloese.Verpackung, VersteigerungWiesenabschnitte.WiesenabschnittCode, VersteigerungWiesenabschnitte.Aufteilung,"
+        sSql &= " Versteigerung.Netto * VersteigerungWiesenabschnitte.Aufteilung / 100 AS Kg, Wiesenabschnitte.WiesenCode, Wiesenabschnitte.SortenCode,"
+        sSql &= " Wiesen.Wiesenname, Sorten.Sortenname"
+        sSql &= " FROM (((((Versteigerung INNER JOIN"
+        sSql &= " VersteigerungErloese ON Versteigerung.Code = VersteigerungErloese.Code AND Versteigerung.Wirtschaftsjahr = VersteigerungErloese.Wirtschaftsjahr) INNER JOIN"
+        sSql &= " VersteigerungWiesenabschnitte ON Versteigerung.Code = VersteigerungWiesenabschnitte.Code AND Versteigerung.Wirtschaftsjahr = VersteigerungWiesenabschnitte.Wirtschaftsjahr) INNER JOIN"
+        sSql &= " Wiesenabschnitte ON VersteigerungWiesenabschnitte.WiesenabschnittCode = Wiesenabschnitte.Code) INNER JOIN"
+        sSql &= " Wiesen ON Wiesenabschnitte.WiesenCode = Wiesen.Code) INNER JOIN"
+        sSql &= " Sorten ON Wiesenabschnitte.SortenCode = Sorten.Code)"
+        sSql &= " WHERE " & sFilter & " AND (Versteigerung.Wirtschaftsjahr between " & Wnr & " and " & Wnr2 & ")"
+        sSql &= " AND (Versteigerung.Lieferscheindatum BETWEEN datevalue('" & dStartdate & "') AND datevalue('" & dEnddate & "'))"
+        sSql &= " ORDER BY Versteigerung.Lieferscheindatum, Versteigerung.Lieferscheinnr, Wiesen.Wiesenname"
+
+        Return sSql
+    End Function
+
+    ''' <summary>
+    ''' Harvest bookings (Buchungsart 4) of the years Wnr to Wnr2 and the date range with their
+    ''' sections and persons; each person's hours are split over the sections by area as in
+    ''' GetSqlString. sCode is the grid filter; iOption is not used by the harvest report.
+    ''' </summary>
+    Private Function GetSqlStringErnte(ByVal sCode As String, ByVal iOption As Integer) As String
+        Dim sSql As String = ""
+
+        sSql = "SELECT Buchung.Buchungsnr, Buchung.Wirtschaftsjahr, Buchung.Buchungsdatum, Buchung.Gesamtflaeche, BuchungWiesenabschnitte.WiesenabschnittCode,"
+        sSql &= " BuchungWiesenabschnitte.Flaeche, BuchungPersonen.Personencode, Personen.Nachname, Personen.Vorname, BuchungPersonen.Stunden,"
+        sSql &= " BuchungPersonen.Stunden / (Buchung.GesamtFlaeche / BuchungWiesenabschnitte.Flaeche) AS StundenReal,"
+        sSql &= " Wiesenabschnitte.WiesenCode, Wiesenabschnitte.SortenCode, Wiesenabschnitte.Pflanzdatum, Wiesen.Wiesenname, Sorten.Sortenname"
+        sSql &= " FROM (((((BuchungPersonen INNER JOIN"
+        sSql &= " Buchung ON BuchungPersonen.Buchungsnr = Buchung.Buchungsnr AND BuchungPersonen.Wirtschaftsjahr = Buchung.Wirtschaftsjahr) INNER JOIN"
+        sSql &= " BuchungWiesenabschnitte ON Buchung.Buchungsnr = BuchungWiesenabschnitte.Buchungsnr AND"
+        sSql &= " Buchung.Wirtschaftsjahr = BuchungWiesenabschnitte.Wirtschaftsjahr) INNER JOIN"
+        sSql &= " Personen ON BuchungPersonen.Personencode = Personen.Code) INNER JOIN"
+        sSql &= " Wiesenabschnitte ON BuchungWiesenabschnitte.WiesenabschnittCode = Wiesenabschnitte.Code) INNER JOIN"
+        sSql &= " Wiesen ON Wiesenabschnitte.WiesenCode = Wiesen.Code) INNER JOIN"
+        sSql &= " Sorten ON Wiesenabschnitte.SortenCode = Sorten.Code"
+        sSql &= " WHERE " & sCode & " AND (Buchung.Buchungsartcode = '4') AND (Buchung.Wirtschaftsjahr between " & Wnr & " and " & Wnr2 & ")"
+        sSql &= " AND (Buchung.Buchungsdatum BETWEEN datevalue('" & dStartdate & "') AND datevalue('" & dEnddate & "'))"
+        sSql &= " ORDER BY Wiesen.Wiesenname, Sorten.Sortenname, Buchung.Buchungsdatum, Personen.Nachname"
+
+        Return sSql
+    End Function
+
     Private Sub cmdDesign_Click(sender As System.Object, e As System.EventArgs) Handles cmdDesign.Click
         Dim sSql As String
         Dim i As Integer
@@ -299,6 +403,133 @@ Partial Public Class frmAuswertungen
         ' report.
         LoadMaschinenCombos()
         radWiesenabMaschinen.Checked = True
+    End Sub
+
+    ''' <summary>
+    ''' Rebuilds the machine, field section and field lists of the machine tab like
+    ''' LoadKomplettCombos: row 1 is the "all" entry with code 0, data rows start at row 2.
+    ''' </summary>
+    Private Sub LoadMaschinenCombos()
+        Dim rst As New ADODB.Recordset
+        Dim i As Integer
+        Dim iakt As Integer = 1
+
+        If sAccess = 1 Then iakt = -1
+
+        Me.grdMaschinen.Rows.Count = 1
+        Me.grdMaschinen.AddItem("")
+        Me.grdMaschinen(1, 0) = 0
+        Me.grdMaschinen(1, 1) = "-> Alle Maschinen <-"
+        Me.grdMaschinenWiesenabschnitte.Rows.Count = 1
+        Me.grdMaschinenWiesenabschnitte.AddItem("")
+        Me.grdMaschinenWiesenabschnitte(1, 0) = 0
+        Me.grdMaschinenWiesenabschnitte(1, 1) = "-> Alle Wiesenabschnitte <-"
+        Me.grdMaschinenWiesen.Rows.Count = 1
+        Me.grdMaschinenWiesen.AddItem("")
+        Me.grdMaschinenWiesen(1, 0) = 0
+        Me.grdMaschinenWiesen(1, 1) = "-> Alle Wiesen <-"
+
+        i = 2
+        rst.Open("Select code, Bezeichnung as Name from Maschinen where aktiv = " & iakt & " order by Bezeichnung", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
+        Do Until rst.EOF
+            Me.grdMaschinen.AddItem("")
+            Me.grdMaschinen(i, 0) = rst.Fields("Code").Value
+            Me.grdMaschinen(i, 1) = rst.Fields("name").Value
+            i = i + 1
+            rst.MoveNext()
+        Loop
+        rst.Close()
+
+        i = 2
+        rst.Open("SELECT Wiesenabschnitte.Code, Wiesen.Wiesenname, Wiesenabschnitte.Bemerkung, Sorten.Sortenname, Wiesenabschnitte.Pflanzdatum" _
+                 & " FROM ((Wiesenabschnitte INNER JOIN Wiesen ON Wiesenabschnitte.WiesenCode = Wiesen.Code) INNER JOIN Sorten ON Wiesenabschnitte.SortenCode = Sorten.Code)" _
+                 & " where (wiesenabschnitte.aktiv = " & iakt & ")" _
+                 & If(sSort = "", " ORDER BY Wiesen.Wiesenname", " ORDER BY Wiesen.grundstuecksnr") & ", Sorten.Sortenname, Wiesenabschnitte.Pflanzdatum", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
+        Do Until rst.EOF
+            Me.grdMaschinenWiesenabschnitte.AddItem("")
+            Me.grdMaschinenWiesenabschnitte(i, 0) = rst.Fields("code").Value
+            Me.grdMaschinenWiesenabschnitte(i, 1) = rst.Fields("Wiesenname").Value & "/" & rst.Fields("Bemerkung").Value & "/" & rst.Fields("sortenname").Value & "/" & rst.Fields("pflanzdatum").Value
+            i = i + 1
+            rst.MoveNext()
+        Loop
+        rst.Close()
+
+        i = 2
+        rst.Open("Select code, Wiesenname from wiesen where aktiv = " & iakt & If(sSort = "", " order by Wiesenname", " order by grundstuecksnr"), conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
+        Do Until rst.EOF
+            Me.grdMaschinenWiesen.AddItem("")
+            Me.grdMaschinenWiesen(i, 0) = rst.Fields("code").Value
+            Me.grdMaschinenWiesen(i, 1) = rst.Fields("wiesenname").Value
+            i = i + 1
+            rst.MoveNext()
+        Loop
+        rst.Close()
+    End Sub
+
+    ''' <summary>
+    ''' Rebuilds the field, field section and class lists of the final-settlement tab. Row 1 is the
+    ''' "all" entry with code 0; the classes are the Klasse1 values of the current year's
+    ''' settlements, with the row index as code, like the notes of LoadVersteigerungCombos.
+    ''' </summary>
+    Private Sub LoadEndAbCombos()
+        Dim rst As New ADODB.Recordset
+        Dim cmd As New ADODB.Command
+        Dim i As Integer
+        Dim iakt As Integer = 1
+
+        If sAccess = 1 Then iakt = -1
+
+        Me.grdEndAbWiesenab.Rows.Count = 1
+        Me.grdEndAbWiesenab.AddItem("")
+        Me.grdEndAbWiesenab(1, 0) = 0
+        Me.grdEndAbWiesenab(1, 1) = "-> Alle Wiesenabschnitte <-"
+        Me.grdEndAbWiesen.Rows.Count = 1
+        Me.grdEndAbWiesen.AddItem("")
+        Me.grdEndAbWiesen(1, 0) = 0
+        Me.grdEndAbWiesen(1, 1) = "-> Alle Wiesen <-"
+        Me.grdEndAbKlass.Rows.Count = 1
+        Me.grdEndAbKlass.AddItem("")
+        Me.grdEndAbKlass(1, 0) = 0
+        Me.grdEndAbKlass(1, 1) = "-> Alle Klassen <-"
+
+        i = 2
+        rst.Open("SELECT Wiesenabschnitte.Code, Wiesen.Wiesenname, Wiesenabschnitte.Bemerkung, Sorten.Sortenname, Wiesenabschnitte.Pflanzdatum" _
+                 & " FROM ((Wiesenabschnitte INNER JOIN Wiesen ON Wiesenabschnitte.WiesenCode = Wiesen.Code) INNER JOIN Sorten ON Wiesenabschnitte.SortenCode = Sorten.Code)" _
+                 & " where (wiesenabschnitte.aktiv = " & iakt & ")" _
+                 & If(sSort = "", " ORDER BY Wiesen.Wiesenname", " ORDER BY Wiesen.grundstuecksnr") & ", Sorten.Sortenname, Wiesenabschnitte.Pflanzdatum", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
+        Do Until rst.EOF
+            Me.grdEndAbWiesenab.AddItem("")
+            Me.grdEndAbWiesenab(i, 0) = rst.Fields("code").Value
+            Me.grdEndAbWiesenab(i, 1) = rst.Fields("Wiesenname").Value & "/" & rst.Fields("Bemerkung").Value & "/" & rst.Fields("sortenname").Value & "/" & rst.Fields("pflanzdatum").Value
+            i = i + 1
+            rst.MoveNext()
+        Loop
+        rst.Close()
+
+        i = 2
+        rst.Open("Select code, Wiesenname from wiesen where aktiv = " & iakt & If(sSort = "", " order by Wiesenname", " order by grundstuecksnr"), conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
+        Do Until rst.EOF
+            Me.grdEndAbWiesen.AddItem("")
+            Me.grdEndAbWiesen(i, 0) = rst.Fields("code").Value
+            Me.grdEndAbWiesen(i, 1) = rst.Fields("wiesenname").Value
+            i = i + 1
+            rst.MoveNext()
+        Loop
+        rst.Close()
+
+        i = 2
+        cmd.ActiveConnection = conn
+        cmd.CommandText = "SELECT Klasse1 FROM Endabrechnung WHERE (Wirtschaftsjahr = ?) GROUP BY Klasse1 HAVING (Klasse1 <> '') ORDER BY Klasse1"
+        cmd.Parameters.Append(cmd.CreateParameter("Wirtschaftsjahr", ADODB.DataTypeEnum.adInteger, ADODB.ParameterDirectionEnum.adParamInput, 4, nWirtschaftsJahr))
+        rst.Open(cmd, , ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
+        Do Until rst.EOF
+            Me.grdEndAbKlass.AddItem("")
+            Me.grdEndAbKlass(i, 0) = i
+            Me.grdEndAbKlass(i, 1) = rst.Fields("Klasse1").Value
+            i = i + 1
+            rst.MoveNext()
+        Loop
+        rst.Close()
     End Sub
 
 End Class

@@ -316,4 +316,28 @@ Partial Public Class frmGlobalGapDrucken
         End Try
 
     End Sub
+
+    ''' <summary>
+    ''' Counts the uses of the products in smcode (a condition on Mittel) per field section in the
+    ''' current year and the date range, as Mittelcount beside Code and MittelcodeVB. The arguments
+    ''' follow maxdosis_sql; status, swabcode and buchnr are not used by this count.
+    ''' </summary>
+    Private Function extra_sql(status As String, swabcode As String, fvon As Date, fbis As Date, smcode As String, buchnr As Integer, gap As Boolean) As String
+        Dim sql As String
+
+        sql = "SELECT Wiesenabschnitte.Code, Mittel.MittelcodeVB, COUNT(Buchung.Buchungsnr) AS Mittelcount"
+        sql = sql & " FROM ((((Buchung INNER JOIN"
+        sql = sql & " BuchungMittel ON Buchung.Buchungsnr = BuchungMittel.Buchungsnr AND Buchung.Wirtschaftsjahr = BuchungMittel.Wirtschaftsjahr) INNER JOIN"
+        sql = sql & " BuchungWiesenabschnitte ON Buchung.Wirtschaftsjahr = BuchungWiesenabschnitte.Wirtschaftsjahr AND Buchung.Buchungsnr = BuchungWiesenabschnitte.Buchungsnr) INNER JOIN"
+        sql = sql & " Wiesenabschnitte ON BuchungWiesenabschnitte.WiesenabschnittCode = Wiesenabschnitte.Code) INNER JOIN"
+        sql = sql & " Mittel ON BuchungMittel.Mittelcode = Mittel.Code)"
+        If sAccess = 1 Then
+            sql = sql & " WHERE (Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (Buchung.gap = " & IstTrue(gap) & ") and (Buchung.Buchungsdatum BETWEEN datevalue('" & fvon & "') AND datevalue('" & fbis & "')) AND " & smcode
+        Else
+            sql = sql & " WHERE (Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (Buchung.gap = " & IstTrue(gap) & ") and (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & fvon & "', 104) AND CONVERT(DATETIME,'" & fbis & "', 104)) AND " & smcode
+        End If
+        sql = sql & " GROUP BY Wiesenabschnitte.Code, Mittel.MittelcodeVB"
+        Return sql
+    End Function
+
 End Class

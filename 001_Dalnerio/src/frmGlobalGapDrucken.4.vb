@@ -337,5 +337,40 @@ Partial Public Class frmGlobalGapDrucken
         Return SQL
     End Function
 
+    ''' <summary>
+    ''' Earliest possible harvest day of the chosen fields (sCode) and varieties (sScode, empty or
+    ''' starting with " and "): each booking of the current year with a product that has a waiting
+    ''' period gives booking day + Karenzzeit + 1 as Erst_Erntetermin, as in the waiting-period
+    ''' check. Within a section the latest day comes first; bsort orders by field first.
+    ''' </summary>
+    Private Function GetSQLStrErntebeginn(sCode As String, sScode As String, bsort As Boolean) As String
+        Dim SQL As String
+        Dim sTermin As String
+
+        If sAccess = 1 Then
+            sTermin = "dateadd('d', Mittel.Karenzzeit + 1, Buchung.Buchungsdatum)"
+        Else
+            sTermin = "dateadd(day, Mittel.Karenzzeit + 1, Buchung.Buchungsdatum)"
+        End If
+        SQL = "SELECT Buchung.Wirtschaftsjahr, Buchung.Buchungsnr, Buchung.Buchungsdatum, Wiesen.Wiesenname, Sorten.Sortenname, Wiesenabschnitte.Pflanzdatum,"
+        SQL = SQL & " Wiesenabschnitte.WiesenCode, Wiesenabschnitte.SortenCode, BuchungWiesenabschnitte.WiesenabschnittCode, BuchungMittel.Mittelcode,"
+        SQL = SQL & " Mittel.Bezeichnung AS Handelsname, Mittel.Karenzzeit, Mittel.Karenzbesch, " & sTermin & " AS Erst_Erntetermin"
+        SQL = SQL & " FROM ((((((Buchung INNER JOIN"
+        SQL = SQL & " BuchungMittel ON Buchung.Buchungsnr = BuchungMittel.Buchungsnr AND Buchung.Wirtschaftsjahr = BuchungMittel.Wirtschaftsjahr) INNER JOIN"
+        SQL = SQL & " BuchungWiesenabschnitte ON Buchung.Buchungsnr = BuchungWiesenabschnitte.Buchungsnr AND"
+        SQL = SQL & " Buchung.Wirtschaftsjahr = BuchungWiesenabschnitte.Wirtschaftsjahr) INNER JOIN"
+        SQL = SQL & " Wiesenabschnitte ON BuchungWiesenabschnitte.WiesenabschnittCode = Wiesenabschnitte.Code) INNER JOIN"
+        SQL = SQL & " Wiesen ON Wiesenabschnitte.WiesenCode = Wiesen.Code) INNER JOIN"
+        SQL = SQL & " Sorten ON Wiesenabschnitte.SortenCode = Sorten.Code) INNER JOIN"
+        SQL = SQL & " Mittel ON BuchungMittel.Mittelcode = Mittel.Code)"
+        SQL = SQL & " WHERE (Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (Mittel.Karenzzeit > 0) AND " & sCode & sScode
+        If Not bsort Then
+            SQL = SQL & " ORDER BY " & sTermin & " DESC, Wiesen.Wiesenname, Sorten.Sortenname, BuchungWiesenabschnitte.WiesenabschnittCode"
+        Else
+            SQL = SQL & " ORDER BY Wiesen.Wiesenname, Sorten.Sortenname, Wiesenabschnitte.Pflanzdatum, BuchungWiesenabschnitte.WiesenabschnittCode, " & sTermin & " DESC"
+        End If
+        Return SQL
+    End Function
+
 
 End Class
