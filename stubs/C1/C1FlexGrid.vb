@@ -205,8 +205,26 @@ Namespace C1.Win.C1FlexGrid
         End Property
     End Class
 
-    Public Class Row
+    ' What rows and columns share.
+    Public MustInherit Class RowCol
         Friend _grid As C1FlexGrid
+        Private _dataMap As IDictionary
+
+        ' Keys are what the cells hold, values what they show; editing offers the values.
+        ' (Read for columns.)
+        Public Property DataMap As IDictionary
+            Get
+                Return _dataMap
+            End Get
+            Set(ByVal value As IDictionary)
+                _dataMap = value
+                _grid.Invalidate()
+            End Set
+        End Property
+    End Class
+
+    Public Class Row
+        Inherits RowCol
         Friend ReadOnly Data As New List(Of Object)
         Friend Images As Dictionary(Of Integer, Image)
         Friend CellStyles As Dictionary(Of Integer, CellStyle)
@@ -303,13 +321,12 @@ Namespace C1.Win.C1FlexGrid
     End Class
 
     Public Class Column
-        Friend _grid As C1FlexGrid
+        Inherits RowCol
         Private _name As String = ""
         Private _width As Integer = -1
         Private _visible As Boolean = True
         Private _dataType As Type
         Private _format As String = ""
-        Private _dataMap As IDictionary
         Public AllowEditing As Boolean = True
         Public UserData As Object
 
@@ -391,16 +408,6 @@ Namespace C1.Win.C1FlexGrid
             End Set
         End Property
 
-        ' Keys are what the cells hold, values what they show; editing offers the values.
-        Public Property DataMap As IDictionary
-            Get
-                Return _dataMap
-            End Get
-            Set(ByVal value As IDictionary)
-                _dataMap = value
-                _grid.Invalidate()
-            End Set
-        End Property
     End Class
 
     Public Class RowCollection
