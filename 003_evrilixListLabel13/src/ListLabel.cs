@@ -1478,7 +1478,7 @@ namespace evrilix.ListLabel13
         /// <param name="projectType">The type of project you want to create (<see cref="LlProject"/>).</param>
         /// <param name="projectFile">The filename of the project, e.g. "c:\work\Customers.lst"</param>
         /// <param name="showFileSelect">Show File Select Dialog</param>
-        public void Design(Object userData, IntPtr windowHandle, String designerTitle, LlProject projectType, String projectFile, Boolean showFileSelect)
+        public void Design(Object userData, IntPtr windowHandle, String designerTitle, LlProject projectType, String projectFile, Boolean showFileSelect = false)
         {
             // AutoProjectType is swapped temporarily because the auto-define code reads it, and it
             // is restored in finally even if the designer throws.
@@ -1786,7 +1786,7 @@ namespace evrilix.ListLabel13
         public void Print(Object userData, LlProject projectType, string projectFile,
                           bool showFileSelect, LlPrintMode printMode,
                           LlBoxType boxType, IntPtr windowHandle,
-                          string dialogTitle, bool showPrintOptions, string tempPath)
+                          string dialogTitle, bool showPrintOptions = true, string tempPath = "")
         {
             // As in Design, the requested type is stored in AutoProjectType for the auto-define
             // code and restored afterwards.

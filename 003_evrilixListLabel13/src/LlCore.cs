@@ -2644,7 +2644,7 @@ namespace evrilix.ListLabel13
                 if (
                     this.m_Parent.AdvancedDataBinding &&
                     (this.m_Parent.DataSource is System.Data.DataSet || this.m_Parent.DataSource is System.Data.DataViewManager) &&
-                    projectType == LlProject.List && this.m_Parent.AutoMasterMode != AutoMasterMode.NoMaster
+                    projectType == LlProject.List && this.m_Parent.AutoMasterMode != LlAutoMasterMode.None
                  )
                 {
                     // A DataSet or DataViewManager passes its schema only when advanced binding is
