@@ -370,6 +370,170 @@ Partial Public Class frmVersteigerung
     End Sub
 
     ''' <summary>
+    ''' Versteigerung columns and the text boxes that show them; bZahl selects the numeric columns,
+    ''' otherwise the text columns.
+    ''' </summary>
+    Private Function Lieferscheinfelder(ByVal bZahl As Boolean) As Dictionary(Of String, TextBox)
+        If Not bZahl Then
+            Return New Dictionary(Of String, TextBox) From {{"Vermerk", txtVermerk}, {"Partienr", txtPartienr}, {"Sorte", txtSorte}, {"Groesse", txtgroesse}, {"Kaeufer", txtKaeufer}}
+        End If
+        Return New Dictionary(Of String, TextBox) From {
+            {"Lieferscheinnr", txtLieferscheinnr}, {"MinPr", txtMinPr}, {"Preis", txtPreis},
+            {"Eingang", txtEingang}, {"Brutto", txtBrutto}, {"SvGewicht", txtSvGewicht}, {"Fahrzeugtara", txtFahrzeug}, {"Ausgang", txtAusgang}, {"Netto", txtNettogewicht},
+            {"Bins", txtBins}, {"BinsP", txtBinsP}, {"Stg", txtstg}, {"Pal", txtPal}, {"Faller", txtFaller}, {"Karton", txtkarton},
+            {"SvBins", txtsvBins}, {"SvBinsP", txtSvBinsP}, {"SvStg", txtsvStg}, {"SvPal", txtSvPal}, {"SvFaller", txtSvFaller}, {"SvKarton", txtSvKarton},
+            {"EingangBins", txtEingangBins}, {"EingangBinsP", txtEingangBinsP}, {"EingangStg", txtEingangStg}, {"EingangPal", txtEingangPal}, {"EingangFaller", txtEingangFaller}, {"EingangKarton", txtEingangKarton},
+            {"AusgangBins", txtAusgangBins}, {"AusgangBinsP", txtAusgangBinsP}, {"AusgangStg", txtAusgangStg}, {"AusgangPal", txtAusgangPal}, {"AusgangFaller", txtAusgangFaller}, {"AusgangKarton", txtAusgangKarton},
+            {"SaldoBins", txtSaldoBins}, {"SaldoBinsP", txtSaldoBinsP}, {"SaldoStg", txtSaldoStg}, {"SaldoPal", txtSaldoPal}, {"SaldoFaller", txtSaldoFaller}, {"SaldoKarton", txtSaldoKarton}}
+    End Function
+
+    ''' <summary>
+    ''' A command on conn with the note code and, for iJahr other than 0, the year as parameters.
+    ''' </summary>
+    Private Function LieferscheinCommand(ByVal sql As String, ByVal sCode As String, ByVal iJahr As Integer) As ADODB.Command
+        Dim cmd As New ADODB.Command
+        cmd.ActiveConnection = conn
+        cmd.CommandText = sql
+        cmd.Parameters.Append(cmd.CreateParameter("Code", ADODB.DataTypeEnum.adVarWChar, ADODB.ParameterDirectionEnum.adParamInput, Math.Max(1, Len(sCode)), If(sCode, "")))
+        If iJahr <> 0 Then cmd.Parameters.Append(cmd.CreateParameter("Wirtschaftsjahr", ADODB.DataTypeEnum.adInteger, ADODB.ParameterDirectionEnum.adParamInput, 4, iJahr))
+        Return cmd
+    End Function
+
+    ''' <summary>
+    ''' Shows the auction delivery note sCode with its field sections (grdWiesen: code, section,
+    ''' area, share in percent). The sTag baselines take the loaded values, so Isedited sees no
+    ''' change until the user edits.
+    ''' </summary>
+    Private Sub LoadLieferschein(ByVal sCode As String)
+        Dim rs As New ADODB.Recordset
+        Dim feld As KeyValuePair(Of String, TextBox)
+        Dim nJahr As Integer = nWirtschaftsJahr
+        Dim nRow As Integer = 1
+        Dim myItem As mytxtItem
+
+        clearfields()
+        rs.Open(LieferscheinCommand("SELECT * FROM Versteigerung WHERE Code = ?", sCode, 0), , ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
+        If Not rs.EOF And Not rs.BOF Then
+            lbllieferscheincode.Text = sCode
+            nJahr = CInt(IstNullN(rs.Fields("Wirtschaftsjahr").Value))
+            FindInCombo(cboBetrieb, IstNull(rs.Fields("BetriebsCode").Value))
+            If cboBetrieb.SelectedIndex > 0 Then
+                myItem = cboBetrieb.SelectedItem
+                sTagBetrieb = myItem.mysData
+            End If
+            FindInCombo(cboQualitaet, IstNull(rs.Fields("Qualitaet").Value))
+            If cboQualitaet.SelectedIndex > 0 Then
+                myItem = cboQualitaet.SelectedItem
+                sTagQualitaet = myItem.mysData
+            End If
+            dtLieferscheindatum.Value = CDate(IstNullD(rs.Fields("Lieferscheindatum").Value))
+            dtSv.Value = CDate(IstNullD(rs.Fields("SvDatum").Value))
+            dtEingang.Value = CDate(IstNullD(rs.Fields("EingangDatum").Value))
+            dtAusgang.Value = CDate(IstNullD(rs.Fields("AusgangDatum").Value))
+            dtSaldo.Value = CDate(IstNullD(rs.Fields("SaldoDatum").Value))
+            sTagLieferDate = IstNullD(dtLieferscheindatum.Value)
+            sTagSvDate = IstNullD(dtSv.Value)
+            sTagEingangDate = IstNullD(dtEingang.Value)
+            sTagAusgangDate = IstNullD(dtAusgang.Value)
+            sTagSaldoDate = IstNullD(dtSaldo.Value)
+            For Each feld In Lieferscheinfelder(False)
+                SetText(feld.Value, IstNull(rs.Fields(feld.Key).Value))
+            Next
+            For Each feld In Lieferscheinfelder(True)
+                SetText(feld.Value, IstNull(rs.Fields(feld.Key).Value))
+            Next
+        End If
+        rs.Close()
+
+        rs.Open(LieferscheinCommand("SELECT * FROM VersteigerungWiesenabschnitte WHERE Code = ? AND Wirtschaftsjahr = ?", sCode, nJahr), , ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
+        Do Until rs.EOF
+            grdWiesen.AddItem("")
+            grdWiesen(nRow, 0) = IstNull(rs.Fields("Code").Value)
+            grdWiesen(nRow, 1) = IstNull(rs.Fields("WiesenabschnittCode").Value)
+            grdWiesen(nRow, 2) = IstNullN(rs.Fields("Flaeche").Value)
+            grdWiesen(nRow, 3) = IstNullN(rs.Fields("Aufteilung").Value)
+            AddDelPic(grdWiesen, nRow, 4)
+            nRow = nRow + 1
+            rs.MoveNext()
+        Loop
+        rs.Close()
+        bEdit = False
+    End Sub
+
+    ''' <summary>
+    ''' Writes the shown note to Versteigerung, inserting it in the current year when its code is not
+    ''' stored yet, and replaces its field sections by the rows of grdWiesen. Without a code nothing
+    ''' is written.
+    ''' </summary>
+    Private Sub SaveLieferschein()
+        Dim rs As New ADODB.Recordset
+        Dim feld As KeyValuePair(Of String, TextBox)
+        Dim sCode As String = lbllieferscheincode.Text
+        Dim nJahr As Integer
+        Dim nRow As Integer
+        Dim myItem As mytxtItem
+
+        If sCode = "" Then Exit Sub
+        sTagBetrieb = ""
+        If cboBetrieb.SelectedIndex > 0 Then
+            myItem = cboBetrieb.SelectedItem
+            sTagBetrieb = myItem.mysData
+        End If
+        sTagQualitaet = ""
+        If cboQualitaet.SelectedIndex > 0 Then
+            myItem = cboQualitaet.SelectedItem
+            sTagQualitaet = myItem.mysData
+        End If
+
+        rs.Open(LieferscheinCommand("SELECT * FROM Versteigerung WHERE Code = ?", sCode, 0), , ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
+        If rs.EOF And rs.BOF Then
+            rs.AddNew()
+            rs.Fields("Code").Value = sCode
+            rs.Fields("Wirtschaftsjahr").Value = nWirtschaftsJahr
+        End If
+        nJahr = CInt(IstNullN(rs.Fields("Wirtschaftsjahr").Value))
+        rs.Fields("BetriebsCode").Value = sTagBetrieb
+        rs.Fields("Qualitaet").Value = sTagQualitaet
+        rs.Fields("Lieferscheindatum").Value = dtLieferscheindatum.Value.Date
+        rs.Fields("SvDatum").Value = dtSv.Value.Date
+        rs.Fields("EingangDatum").Value = dtEingang.Value.Date
+        rs.Fields("AusgangDatum").Value = dtAusgang.Value.Date
+        rs.Fields("SaldoDatum").Value = dtSaldo.Value.Date
+        For Each feld In Lieferscheinfelder(False)
+            rs.Fields(feld.Key).Value = feld.Value.Text
+            SetText(feld.Value, feld.Value.Text)
+        Next
+        For Each feld In Lieferscheinfelder(True)
+            rs.Fields(feld.Key).Value = IstNullN(feld.Value.Text)
+            SetText(feld.Value, feld.Value.Text)
+        Next
+        rs.Update()
+        rs.Close()
+
+        LieferscheinCommand("DELETE FROM VersteigerungWiesenabschnitte WHERE Code = ? AND Wirtschaftsjahr = ?", sCode, nJahr).Execute()
+        rs.Open(LieferscheinCommand("SELECT * FROM VersteigerungWiesenabschnitte WHERE Code = ? AND Wirtschaftsjahr = ?", sCode, nJahr), , ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
+        For nRow = 1 To grdWiesen.Rows.Count - 1
+            If IstNull(grdWiesen(nRow, 1)) <> "" Then
+                rs.AddNew()
+                rs.Fields("Code").Value = sCode
+                rs.Fields("Wirtschaftsjahr").Value = nJahr
+                rs.Fields("WiesenabschnittCode").Value = grdWiesen(nRow, 1)
+                rs.Fields("Flaeche").Value = IstNullN(grdWiesen(nRow, 2))
+                rs.Fields("Aufteilung").Value = IstNullN(grdWiesen(nRow, 3))
+                rs.Update()
+            End If
+        Next
+        rs.Close()
+
+        sTagLieferDate = IstNullD(dtLieferscheindatum.Value)
+        sTagSvDate = IstNullD(dtSv.Value)
+        sTagEingangDate = IstNullD(dtEingang.Value)
+        sTagAusgangDate = IstNullD(dtAusgang.Value)
+        sTagSaldoDate = IstNullD(dtSaldo.Value)
+        bEdit = False
+    End Sub
+
+    ''' <summary>
     ''' The delete icon marks the cell at nRow/nCol of the given grid.
     ''' </summary>
     Private Sub AddDelPic(ByVal grdFlex As C1.Win.C1FlexGrid.C1FlexGrid, ByVal nRow As Integer, ByVal nCol As Integer)
