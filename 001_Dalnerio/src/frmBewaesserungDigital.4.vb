@@ -401,7 +401,7 @@ Partial Public Class frmBewaesserungDigital
                 sport = "8091"
                 Dom = "vogqdbtest"
             End If
-            get_dwlBewaesserung_zendara(sUsername, sPasswort, "Bewaesserung", sport, betrieboidc)
+            get_dwlBewaesserung_vog(sUsername, sPasswort, "Bewaesserung", sport, betrieboidc)
 
         End If
 

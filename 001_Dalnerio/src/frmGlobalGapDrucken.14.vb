@@ -449,4 +449,161 @@ Partial Public Class frmGlobalGapDrucken
         End If
     End Function
 
+    ''' <summary>
+    ''' Sends each irrigation of the document element to the GARVIVO service (as a measure, or as a
+    ''' late submission when chkNachreichung is set) and shows the counts of the last reply. True
+    ''' when no irrigation was refused.
+    ''' </summary>
+    Private Function SendXMLBewaesserung(ByVal xmlstring As String, ByVal verband As String, ByVal sessionid As String) As Boolean
+        Dim xmlNode1 As XmlNode = Nothing
+        Dim doc As XmlDocument = New XmlDocument()
+        Dim fehler As Integer = 0
+        Dim ok As Integer = 0
+        Dim importok As Integer = 0
+        Dim chSendErrors As String = ""
+        Dim logmessage As String
+        Dim bewertung As XmlNode
+
+        doc.LoadXml(xmlstring)
+        For Each node As XmlNode In doc.DocumentElement.ChildNodes
+            sGARVIVOSoapDaten.Timeout = -1
+            If chkNachreichung.Checked = False Then
+                xmlNode1 = sGARVIVOSoapDaten.insertMassnahme(sessionid, node)
+            Else
+                xmlNode1 = sGARVIVOSoapDaten.insertNachreichung(sessionid, node)
+            End If
+        Next
+        If xmlNode1.ChildNodes(0).Name = "Error" Then
+            MsgBox(xmlNode1.ChildNodes(0).InnerText, MsgBoxStyle.Critical, "Fehler bei Datenübermittelung")
+            Return False
+        End If
+        For Each bewertung In xmlNode1.ChildNodes
+            If bewertung.ChildNodes.Item(2).Name = "LogMessageID" Then
+                logmessage = bewertung.ChildNodes.Item(2).InnerText
+                If logmessage = "100448" Then
+                    importok = importok + 1
+                ElseIf logmessage = "100446" Then
+                    ok = ok + 1
+                ElseIf logmessage = "100447" Then
+                    fehler = fehler + 1
+                    chSendErrors = chSendErrors & " " & bewertung.ChildNodes.Item(5).InnerText & " - " & bewertung.ChildNodes.Item(4).InnerText & vbCrLf
+                End If
+            End If
+        Next
+        If chkSendAlles.Checked = True Then
+            Application.DoEvents()
+            rchAnzeige.Text = "Erfolgreich importierte Bewässerungen: " & importok & vbCrLf & rchAnzeige.Text & vbCrLf
+            rchAnzeige.Text = "Erfolgreich geänderte Bewässerungen: " & ok & vbCrLf & rchAnzeige.Text & vbCrLf
+            rchAnzeige.Text = "Fehlerhafte Bewässerungen: " & fehler & vbCrLf & rchAnzeige.Text & vbCrLf
+            Threading.Thread.Sleep(3000)
+        Else
+            MsgBox("Erfolgreich importierte Bewässerungen: " & importok & vbCrLf & "Erfolgreich geänderte Bewässerungen: " & ok & vbCrLf & "Fehlerhafte Bewässerungen:" & fehler,
+       MsgBoxStyle.Information, "Abgabebericht")
+        End If
+        If fehler = 0 Then Return True
+        MsgBox(chSendErrors, MsgBoxStyle.Critical, "Fehlerauflistung Datenübermittelung")
+        Return False
+    End Function
+
+    ''' <summary>
+    ''' Sends each child of the document element to the GARVIVO service in its own call and shows a
+    ''' summary. Returns True only when the evaluated reply lists no failed entries. Any association
+    ''' other than "GARVIVO" leaves the function at once, which returns False.
+    ''' </summary>
+    Private Function SendXMLErntegang(ByVal xmlstring As String, ByVal verband As String, ByVal sessionid As String) As Boolean
+
+        Dim rootnode, subnode As XmlNode
+        Dim doc As New XmlDocument
+
+        doc.LoadXml(xmlstring)
+
+        For Each Kindknoten As XmlNode In doc.DocumentElement.ChildNodes
+            'Ernteginge übermiteln
+            If verband = "GARVIVO" Then
+                ' -1 disables the client-side timeout, so the UI thread blocks for as long as the
+                ' service takes on each call.
+                sGARVIVOSoapDaten.Timeout = -1
+                If chkNachreichung.Checked = False Then
+                    ' rootnode is overwritten on every pass, so the report below covers only the
+                    ' reply to the last child sent.
+                    rootnode = sGARVIVOSoapDaten.insertErntegang(sessionid, Kindknoten)
+                Else
+                    rootnode = sGARVIVOSoapDaten.insertNachreichungErntegang(sessionid, Kindknoten)
+                End If
+            Else
+                ' Leaves before anything is sent, so the function returns the Boolean default of
+                ' False and no message is shown.
+                Exit Function
+            End If
+        Next
+
+        ' If the document element has no children, rootnode is still Nothing here and this line
+        ' throws.
+        If rootnode.ChildNodes.Item(0).Name = "Error" Then
+            MsgBox(rootnode.ChildNodes.Item(0).InnerText, MsgBoxStyle.Critical, "Fehler bei Datenübermittelung")
+            SendXMLErntegang = False
+        Else
+
+            Dim LogMessageID As String
+            LogMessageID = ""
+            Dim iCounter1, iCounter2, iCounter3 As Integer
+            Dim logMessages As String
+            logMessages = ""
+            iCounter1 = 0 'Counter für fehlerfreie   ID=100448 .4.4.8 IDCODE_VALSUCCESS  Hinzufügen der eintraegeAPI erfolgreich
+            iCounter2 = 0 'Counter für geänderte     ID=100446 .4.4.6 IDCODE_VALCHANGED  Hinzufügen der eintraegeAPI erfolgreich, Eintrag wurde geändert
+            iCounter3 = 0 'Counter für fehlerbehaftete   
+            For Each subnode In rootnode.ChildNodes
+
+                'falls message vom fremdsystem für ein element geliefert wird ..
+                'zb name unterlage aktuell besetzt, flaeche bereits vergeben werden
+                '..dann zeige diese an
+                LogMessageID = subnode.ChildNodes.Item(2).Name
+
+                ' Entries are read by position, so a log entry needs at least three children. The
+                ' error branch also needs index 5 and index 4 to exist.
+                If LogMessageID = "LogMessageID" Then
+
+
+                    LogMessageID = subnode.ChildNodes.Item(2).InnerText
+
+                    If LogMessageID = "100448" Then
+                        'Eintrag fehlerfrei erstellt
+                        iCounter1 = iCounter1 + 1
+
+                    ElseIf LogMessageID = "100446" Then
+                        'Eintrag geändert, da Fehler 
+                        iCounter2 = iCounter2 + 1
+
+                    ElseIf LogMessageID = "100447" Then
+                        'Eintrag nicht erstellt => Fehler
+                        iCounter3 = iCounter3 + 1
+
+                        ' Each failed entry adds one line of the form " <child 5> - <child 4>",
+                        ' which relies on the fixed child order of the reply.
+                        logMessages = logMessages & " " & subnode.ChildNodes.Item(5).InnerText & " - " & subnode.ChildNodes.Item(4).InnerText & vbNewLine
+                        'da die reihenfolge in getlogmessages immer gleich ist , können die ergebnisse direkt verwendet werden
+                        'dieses werden dann an den user zurueckgegeben
+                    End If
+                End If
+
+            Next
+
+            MsgBox("Erfolgreich importierte Erntegänge: " & iCounter1 & vbNewLine _
+                 & "Erfolgreich geänderte Erntegänge: " & iCounter2 & vbNewLine _
+                 & "Fehlerhafte Erntegänge:" & iCounter3, MsgBoxStyle.Information, _
+                 "Abgabebericht")
+
+            ' Changed entries count as success. Only 100447 entries make the result False, and
+            ' they are listed in a second box.
+            If iCounter3 = 0 Then
+                SendXMLErntegang = True
+            Else
+                MsgBox(logMessages, MsgBoxStyle.Critical, "Fehlerauflistung Datenübermittelung")
+                SendXMLErntegang = False
+            End If
+        End If
+
+
+    End Function
+
 End Class

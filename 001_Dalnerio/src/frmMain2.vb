@@ -170,7 +170,7 @@ Partial Public Class frmMain
         ' DownloadStammdaten, which reads the credentials again from Betriebe and so does not see
         ' the override above.
         If sVerband = "VOG" Then
-            Stammdaten_abholen_vog(sUser, sPass, "", sVerband, boolOidc)
+            Stammdaten_abholen_zendara(sUser, sPass, "", sVerband, boolOidc)
         Else
             DownloadStammdaten(sStatus)
         End If
@@ -425,6 +425,60 @@ Partial Public Class frmMain
                     rs.Close()
             End Select
         Next
+    End Sub
+
+    ''' <summary>
+    ''' Appends one row (Code, Text) per element named sElement below node to table sTabelle, with
+    ''' Text in column sSpalte. Shared by the loaders of the plain code lists below.
+    ''' </summary>
+    Private Sub get_dwlCodeText(ByVal node As XmlNode, ByVal sElement As String, ByVal sTabelle As String, ByVal sSpalte As String)
+        Dim subNode As XmlNode
+        Dim code As String
+        Dim bez As String
+        Dim rs As New ADODB.Recordset
+
+        For Each child As XmlNode In node.ChildNodes
+            If child.Name = sElement Then
+                code = ""
+                bez = ""
+                For Each subNode In child.ChildNodes
+                    Select Case subNode.Name
+                        Case "Code" : code = subNode.InnerText
+                        Case "Text" : bez = subNode.InnerText
+                    End Select
+                Next
+                rs.Open("SELECT * FROM " & sTabelle, conn, 0, 2)
+                rs.AddNew()
+                rs.Fields("Code").Value = code
+                rs.Fields(sSpalte).Value = bez
+                rs.Update()
+                rs.Close()
+            End If
+        Next
+    End Sub
+
+    Private Sub get_dwlHersteller(ByVal node As XmlNode)
+        get_dwlCodeText(node, "Hersteller", "dwlHersteller", "Hersteller")
+    End Sub
+
+    Private Sub get_Massnahmetyp(ByVal node As XmlNode)
+        get_dwlCodeText(node, "MassnahmeTyp", "MassnahmeTyp", "Bezeichnung")
+    End Sub
+
+    Private Sub get_dwlauszaehlungsart(ByVal node As XmlNode)
+        get_dwlCodeText(node, "AuszaehlungsArt", "dwlAuszaehlungsart", "Bezeichnung")
+    End Sub
+
+    Private Sub get_dwlzaehlmethode(ByVal node As XmlNode)
+        get_dwlCodeText(node, "ZaehlMethode", "dwlZaehlmethode", "Bezeichnung")
+    End Sub
+
+    Private Sub get_dwlzaehlergebnisart(ByVal node As XmlNode)
+        get_dwlCodeText(node, "ZaehlergebnisArt", "dwlZaehlergebnisart", "Bezeichnung")
+    End Sub
+
+    Private Sub get_dwlzaehlungseinheit(ByVal node As XmlNode)
+        get_dwlCodeText(node, "ZaehlungsEinheit", "dwlZaehlungseinheit", "Bezeichnung")
     End Sub
 #End Region
 
