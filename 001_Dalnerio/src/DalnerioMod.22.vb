@@ -254,5 +254,54 @@ Partial Module DalnerioMod
 
     End Sub
 
+    ''' <summary>
+    ''' Gives the stock rows of product scode in the season nWirtschaftsJahr the product's current
+    ''' unit (Mittel.Einheitnr).
+    ''' </summary>
+    Public Sub AktLagerEinheit(scode As String)
+        Dim rs As New Recordset
+        Dim cmd As New ADODB.Command
+        Dim sEinheit As String = ""
+
+        cmd.ActiveConnection = conn
+        cmd.CommandText = "SELECT Einheitnr FROM Mittel WHERE Code = ?"
+        cmd.Parameters.Append(cmd.CreateParameter("Code", DataTypeEnum.adVarWChar, ParameterDirectionEnum.adParamInput, Math.Max(1, Len(scode)), If(scode, "")))
+        rs.Open(cmd, , 0, 1)
+        If Not rs.EOF And Not rs.BOF Then
+            sEinheit = IstNull(rs.Fields("Einheitnr").Value)
+        End If
+        rs.Close()
+
+        cmd = New ADODB.Command
+        cmd.ActiveConnection = conn
+        cmd.CommandText = "UPDATE Lager SET Einheitcode = ? WHERE (Mittelnr = ?) AND (Wirtschaftsjahr = ?)"
+        cmd.Parameters.Append(cmd.CreateParameter("Einheitcode", DataTypeEnum.adVarWChar, ParameterDirectionEnum.adParamInput, Math.Max(1, Len(sEinheit)), sEinheit))
+        cmd.Parameters.Append(cmd.CreateParameter("Mittelnr", DataTypeEnum.adVarWChar, ParameterDirectionEnum.adParamInput, Math.Max(1, Len(scode)), If(scode, "")))
+        cmd.Parameters.Append(cmd.CreateParameter("Wirtschaftsjahr", DataTypeEnum.adInteger, ParameterDirectionEnum.adParamInput, 4, nWirtschaftsJahr))
+        cmd.Execute()
+    End Sub
+
+    ''' <summary>
+    ''' Runs AktLagerEinheit for every product that has stock rows in the season nWirtschaftsJahr.
+    ''' </summary>
+    Public Sub EinheitenLagerAktualisieren()
+        Dim rs As New Recordset
+        Dim cmd As New ADODB.Command
+        Dim lMittel As New List(Of String)
+
+        cmd.ActiveConnection = conn
+        cmd.CommandText = "SELECT Mittelnr FROM Lager WHERE Wirtschaftsjahr = ? GROUP BY Mittelnr"
+        cmd.Parameters.Append(cmd.CreateParameter("Wirtschaftsjahr", DataTypeEnum.adInteger, ParameterDirectionEnum.adParamInput, 4, nWirtschaftsJahr))
+        rs.Open(cmd, , 0, 1)
+        Do Until rs.EOF
+            lMittel.Add(IstNull(rs.Fields("Mittelnr").Value))
+            rs.MoveNext()
+        Loop
+        rs.Close()
+        For Each sMittel As String In lMittel
+            AktLagerEinheit(sMittel)
+        Next
+    End Sub
+
 
 End Module

@@ -159,6 +159,34 @@ Partial Module DalnerioMod
     End Sub
 
     ''' <summary>
+    ''' Sets the user code of one booking, identified by number and crop year, to the VerbandCode of
+    ''' its first attached person; with no person the code becomes "", as InsertGeraetCode does.
+    ''' </summary>
+    Public Sub InsertAnwenderCode(sCode As Integer, wnr As Integer)
+        Dim rs As Recordset = New Recordset
+        Dim cmd As New ADODB.Command
+        Dim sACode As String = ""
+
+        cmd.ActiveConnection = conn
+        cmd.CommandText = "SELECT Personen.VerbandCode FROM (BuchungPersonen INNER JOIN Personen ON BuchungPersonen.Personencode = Personen.Code) WHERE (BuchungPersonen.Wirtschaftsjahr = ?) AND (BuchungPersonen.Buchungsnr = ?)"
+        cmd.Parameters.Append(cmd.CreateParameter("Wirtschaftsjahr", DataTypeEnum.adInteger, ParameterDirectionEnum.adParamInput, 4, wnr))
+        cmd.Parameters.Append(cmd.CreateParameter("Buchungsnr", DataTypeEnum.adInteger, ParameterDirectionEnum.adParamInput, 4, sCode))
+        rs.Open(cmd, , 0, 1)
+        If Not rs.EOF And Not rs.BOF Then
+            sACode = IstNull(rs.Fields("VerbandCode").Value)
+        End If
+        rs.Close()
+
+        cmd = New ADODB.Command
+        cmd.ActiveConnection = conn
+        cmd.CommandText = "UPDATE Buchung SET AnwenderCode = ? WHERE (Buchungsnr = ?) AND (Wirtschaftsjahr = ?)"
+        cmd.Parameters.Append(cmd.CreateParameter("AnwenderCode", DataTypeEnum.adVarWChar, ParameterDirectionEnum.adParamInput, Math.Max(1, Len(sACode)), sACode))
+        cmd.Parameters.Append(cmd.CreateParameter("Buchungsnr", DataTypeEnum.adInteger, ParameterDirectionEnum.adParamInput, 4, sCode))
+        cmd.Parameters.Append(cmd.CreateParameter("Wirtschaftsjahr", DataTypeEnum.adInteger, ParameterDirectionEnum.adParamInput, 4, wnr))
+        cmd.Execute()
+    End Sub
+
+    ''' <summary>
     ''' Swaps a booking's machines for the default machine of its booking type. Types "2", "6", "5"
     ''' and "8" map to Standardeinsatz 'S', 'H', 'D' and 'Di'.
     ''' </summary>

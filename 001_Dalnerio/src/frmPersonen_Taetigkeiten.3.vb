@@ -291,6 +291,27 @@ leave:
         End If
 
     End Sub
+    ''' <summary>
+    ''' Fills cboGruppe with the active person groups (name, code). The empty first entry allows no
+    ''' group to be chosen.
+    ''' </summary>
+    Private Sub LoadPersonengruppe()
+        Dim rsFind As New ADODB.Recordset
+        Dim iAktiv As Integer = 1
+        If sAccess = 1 Then
+            iAktiv = -1
+        Else
+            iAktiv = 1
+        End If
+        Me.cboGruppe.Items.Clear()
+        Me.cboGruppe.Items.Add(New mytxtItem("", ""))
+        rsFind.Open("SELECT Bezeichnung, Code FROM personengruppe where aktiv = " & iAktiv & " ORDER BY Bezeichnung", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
+        Do While Not rsFind.EOF
+            Me.cboGruppe.Items.Add(New mytxtItem(IstNull(rsFind.Fields("Bezeichnung").Value), IstNull(rsFind.Fields("Code").Value)))
+            rsFind.MoveNext()
+        Loop
+        rsFind.Close()
+    End Sub
     Sub TabRemove()
         ' The Contains check makes a second call do nothing.
         If Me.tabMain.TabPages.Contains(tabOnlineSenden) Then
