@@ -1492,8 +1492,10 @@ Namespace C1.Win.C1FlexGrid
 
         Protected Overrides Function IsInputKey(ByVal keyData As Keys) As Boolean
             Select Case keyData And Keys.KeyCode
-                Case Keys.Up, Keys.Down, Keys.Left, Keys.Right, Keys.Home, Keys.End, Keys.PageUp, Keys.PageDown, Keys.Enter, Keys.Escape
+                Case Keys.Up, Keys.Down, Keys.Left, Keys.Right, Keys.Home, Keys.End, Keys.PageUp, Keys.PageDown
                     Return True
+                Case Keys.Enter
+                    Return KeyActionEnter <> KeyActionEnum.None
                 Case Keys.Tab
                     Return KeyActionTab <> KeyActionEnum.None AndAlso (keyData And (Keys.Control Or Keys.Alt)) = 0
             End Select
@@ -1625,7 +1627,7 @@ Namespace C1.Win.C1FlexGrid
                 AddHandler cb.DropDownClosed, Sub() BeginInvoke(New MethodInvoker(AddressOf FinishEditing))
                 _editor = cb
             Else
-                Dim tb As New TextBox With {.BorderStyle = BorderStyle.None, .Font = Font}
+                Dim tb As New EditorTextBox With {.BorderStyle = BorderStyle.None, .Font = Font}
                 Dim v As Object = Me(r, c)
                 tb.Text = If(v Is Nothing OrElse TypeOf v Is DBNull, "", CStr(v))
                 _editor = tb
@@ -1652,6 +1654,18 @@ Namespace C1.Win.C1FlexGrid
             End If
             Invalidate()
         End Sub
+
+        ' Keeps Enter, Escape and Tab in the cell editor instead of the form's buttons.
+        Private Class EditorTextBox
+            Inherits TextBox
+            Protected Overrides Function IsInputKey(ByVal keyData As Keys) As Boolean
+                Select Case keyData And Keys.KeyCode
+                    Case Keys.Enter, Keys.Escape : Return True
+                    Case Keys.Tab : Return DirectCast(Parent, C1FlexGrid).KeyActionTab <> KeyActionEnum.None
+                End Select
+                Return MyBase.IsInputKey(keyData)
+            End Function
+        End Class
 
         Private Class MapItem
             Public ReadOnly Key As Object

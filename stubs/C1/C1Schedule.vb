@@ -203,7 +203,7 @@ Namespace C1.Win.C1Schedule
                 g.DrawRectangle(Pens.LightGray, rc.X, rc.Y, rc.Width - 1, rc.Height - 1)
                 Dim head As String = d.ToString("ddd ", CultureInfo.CurrentCulture) & d.ToString(CalendarInfo.DateFormatString, CultureInfo.CurrentCulture)
                 Dim gray As Boolean = _viewType = ScheduleViewEnum.MonthView AndAlso d.Month <> _date.Month
-                g.DrawString(head, bold, If(gray, Brushes.Gray, Brushes.Black), rc.X + 3, rc.Y + 2)
+                TextRenderer.DrawText(g, head, bold, New Rectangle(rc.X + 3, rc.Y + 2, rc.Width - 6, lineH), If(gray, SystemColors.GrayText, ForeColor), TextFormatFlags.EndEllipsis Or TextFormatFlags.SingleLine)
                 _hits.Add(New KeyValuePair(Of Rectangle, Object)(rc, d))
                 Dim y As Integer = rc.Y + 4 + lineH
                 For Each a As Global.C1.C1Schedule.Appointment In AppointmentsOf(d)
@@ -299,16 +299,46 @@ Namespace C1.Win.C1Schedule
         End Function
     End Class
 
-    ' The month calendar beside the schedule: picking a day shows it in the schedule, days with
-    ' appointments are bold.
+    ' The month calendar beside the schedule: months one below the other (as many as
+    ' CalendarDimensions asks and the height holds), arrows in the top title page back and forth,
+    ' a click on a day shows it in the schedule; days with appointments are bold.
     Public Class C1Calendar
-        Inherits MonthCalendar
+        Inherits Control
 
         Private _schedule As C1Schedule
         Private ReadOnly _ownInfo As New Global.C1.C1Schedule.CalendarInfo
-        Public Shadows CalendarDimensions As Integer = 1
-        Public BorderStyle As BorderStyle
+        Private _first As New DateTime(DateTime.Today.Year, DateTime.Today.Month, 1)
+        Private _selected As DateTime = DateTime.Today
+        Private _bolded As DateTime() = New DateTime() {}
+        Private _borderStyle As BorderStyle
+        Private ReadOnly _days As New List(Of KeyValuePair(Of Rectangle, DateTime))
+        Public CalendarDimensions As Integer = 1
         Public VisualStyle As Global.C1.Win.C1Schedule.UI.VisualStyle
+
+        Public Sub New()
+            SetStyle(ControlStyles.AllPaintingInWmPaint Or ControlStyles.UserPaint Or ControlStyles.OptimizedDoubleBuffer Or ControlStyles.ResizeRedraw, True)
+            BackColor = SystemColors.Window
+        End Sub
+
+        Public Property BorderStyle As BorderStyle
+            Get
+                Return _borderStyle
+            End Get
+            Set(ByVal value As BorderStyle)
+                _borderStyle = value
+                Invalidate()
+            End Set
+        End Property
+
+        Public Property BoldedDates As DateTime()
+            Get
+                Return _bolded
+            End Get
+            Set(ByVal value As DateTime())
+                _bolded = If(value, New DateTime() {})
+                Invalidate()
+            End Set
+        End Property
 
         Public Property Schedule As C1Schedule
             Get
@@ -328,13 +358,72 @@ Namespace C1.Win.C1Schedule
         End Property
 
         Private Sub MarkDays()
-            If _schedule Is Nothing Then Return
             BoldedDates = _schedule.DataStorage.AppointmentStorage.Appointments.Select(Function(a) a.Start.Date).Distinct().ToArray()
         End Sub
 
-        Protected Overrides Sub OnDateSelected(ByVal e As DateRangeEventArgs)
-            MyBase.OnDateSelected(e)
-            If _schedule IsNot Nothing Then _schedule.GoToDate(e.Start)
+        Private ReadOnly Property CellSize As Size
+            Get
+                Return New Size(Math.Max(1, (ClientSize.Width - 4) \ 7), Font.Height + 4)
+            End Get
+        End Property
+
+        Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
+            Dim g As Graphics = e.Graphics
+            g.Clear(BackColor)
+            _days.Clear()
+            Dim cs As Size = CellSize
+            Dim monthH As Integer = cs.Height * 8 + 6
+            Dim count As Integer = Math.Max(1, Math.Min(CalendarDimensions, Math.Max(1, ClientSize.Height \ monthH)))
+            Dim bold As New Font(Font, FontStyle.Bold)
+            Dim flags As TextFormatFlags = TextFormatFlags.HorizontalCenter Or TextFormatFlags.VerticalCenter Or TextFormatFlags.SingleLine
+            For m As Integer = 0 To count - 1
+                Dim month As DateTime = _first.AddMonths(m)
+                Dim y As Integer = m * monthH
+                Dim title As New Rectangle(2, y, cs.Width * 7, cs.Height)
+                g.FillRectangle(SystemBrushes.Control, title)
+                TextRenderer.DrawText(g, month.ToString("MMMM yyyy", CultureInfo.CurrentCulture), bold, title, ForeColor, flags)
+                If m = 0 Then
+                    TextRenderer.DrawText(g, "<", bold, New Rectangle(2, y, cs.Width, cs.Height), ForeColor, flags)
+                    TextRenderer.DrawText(g, ">", bold, New Rectangle(2 + cs.Width * 6, y, cs.Width, cs.Height), ForeColor, flags)
+                End If
+                y += cs.Height
+                For d As Integer = 0 To 6
+                    Dim dow As DayOfWeek = CType((CalendarInfo.WeekStart + d) Mod 7, DayOfWeek)
+                    TextRenderer.DrawText(g, CultureInfo.CurrentCulture.DateTimeFormat.GetShortestDayName(dow), Font, New Rectangle(2 + d * cs.Width, y, cs.Width, cs.Height), SystemColors.GrayText, flags)
+                Next
+                y += cs.Height
+                Dim start As DateTime = month.AddDays(-((7 + month.DayOfWeek - CalendarInfo.WeekStart) Mod 7))
+                For i As Integer = 0 To 41
+                    Dim day As DateTime = start.AddDays(i)
+                    If day.Month <> month.Month Then Continue For
+                    Dim rc As New Rectangle(2 + (i Mod 7) * cs.Width, y + (i \ 7) * cs.Height, cs.Width, cs.Height)
+                    If day = _selected Then g.FillRectangle(SystemBrushes.Highlight, rc)
+                    If day = DateTime.Today Then g.DrawRectangle(Pens.Red, rc.X, rc.Y, rc.Width - 1, rc.Height - 1)
+                    Dim isBold As Boolean = Array.IndexOf(_bolded, day) >= 0
+                    TextRenderer.DrawText(g, day.Day.ToString(), If(isBold, bold, Font), rc, If(day = _selected, SystemColors.HighlightText, ForeColor), flags)
+                    _days.Add(New KeyValuePair(Of Rectangle, DateTime)(rc, day))
+                Next
+            Next
+            bold.Dispose()
+            If _borderStyle <> BorderStyle.None Then ControlPaint.DrawBorder(g, ClientRectangle, SystemColors.ControlDark, ButtonBorderStyle.Solid)
+            MyBase.OnPaint(e)
+        End Sub
+
+        Protected Overrides Sub OnMouseDown(ByVal e As MouseEventArgs)
+            MyBase.OnMouseDown(e)
+            Dim cs As Size = CellSize
+            If e.Y < cs.Height Then
+                If e.X < 2 + cs.Width Then _first = _first.AddMonths(-1) : Invalidate()
+                If e.X >= 2 + cs.Width * 6 Then _first = _first.AddMonths(1) : Invalidate()
+                Return
+            End If
+            For Each d As KeyValuePair(Of Rectangle, DateTime) In _days
+                If d.Key.Contains(e.Location) Then
+                    _selected = d.Value
+                    Invalidate()
+                    If _schedule IsNot Nothing Then _schedule.GoToDate(d.Value)
+                End If
+            Next
         End Sub
     End Class
 
