@@ -813,7 +813,7 @@ Wirkstoffsonderkontrollen:
         rsTemp.Close()
 
         'Check Datum aller Felder
-        checkDateBluehErnte()
+        ErnteBluehCheck(nWirtschaftsJahr)
 
         'Wirkstoffspezial - Bienenwanderung
         sSqlKontroll = ""
