@@ -221,7 +221,7 @@ Partial Public Class frmBuchungen
             ' year typed into txtWirtschaftsjahr.
             strselection = strselection & " WHERE (Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (Buchung.Buchungsnr = " & nBuchungsNr & ")"
             Try
-                llPFL.SetDataBinding(GetDatenPFL(strselection))
+                llPFL.SetDataBinding(GetDaten(strselection))
                 llPFL.Print(0, LlProject.List, sAppPath & "\reports\Pflanweisung_VOG.lst", False, LlPrintMode.MultipleJobs, LlBoxType.StandardWait, Me.Handle, "Arbeitsauftrag", True, "")
 
             Catch ex As ListLabelException
@@ -260,7 +260,7 @@ Partial Public Class frmBuchungen
 
             strselection = strselection & " WHERE (Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (Buchung.Buchungsnr = " & nBuchungsNr & ")"
             Try
-                llPFL.SetDataBinding(GetDatenPFL(strselection))
+                llPFL.SetDataBinding(GetDaten(strselection))
 
                 ' This designs Pflanweisung_GARVIVO.lst. The print handler uses Pflanweisung_VOG.lst,
                 ' so layout changes made here do not reach that printout.
