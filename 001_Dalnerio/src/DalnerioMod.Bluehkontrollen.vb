@@ -48,7 +48,7 @@ Partial Module DalnerioMod
             " FROM (BluehErnteBeginn INNER JOIN Wiesenabschnitte ON BluehErnteBeginn.WiesenabschnittCode = Wiesenabschnitte.Code)" &
             " WHERE (BluehErnteBeginn.Wirtschaftsjahr = ?) AND (BluehErnteBeginn." & sFeld & " IS NULL OR BluehErnteBeginn." & sFeld & " = '')"
         cmd.Parameters.Append(cmd.CreateParameter("jahr", DataTypeEnum.adInteger, ParameterDirectionEnum.adParamInput, 4, nWirtschaftsJahr))
-        rs.Open(cmd, Type.Missing, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
+        rs.Open(cmd, , CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
         Do While Not rs.EOF
             sZone = bienenzone(CSng(IstNullN(rs.Fields("Meereshoehe").Value)), IstNull(rs.Fields("UUID").Value))
             If dicZonen.ContainsKey(sZone) Then
@@ -148,7 +148,7 @@ Partial Module DalnerioMod
         cmd.ActiveConnection = conn
         cmd.CommandText = sSQL
         cmd.Parameters.Append(cmd.CreateParameter("jahr", DataTypeEnum.adInteger, ParameterDirectionEnum.adParamInput, 4, nWirtschaftsJahr))
-        rs.Open(cmd, Type.Missing, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
+        rs.Open(cmd, , CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
         Do While Not rs.EOF
             dDatum = CDate(rs.Fields("Buchungsdatum").Value).Date
             bBeginn = IsDate(IstNull(rs.Fields("Bluehbeginn").Value))

@@ -58,7 +58,7 @@ Partial Module DalnerioMod
         cmd.CommandText = sSQL
         cmd.Parameters.Append(cmd.CreateParameter("jahr", DataTypeEnum.adInteger, ParameterDirectionEnum.adParamInput, 4, nWirtschaftsJahr))
         If sBuchungsnr <> "" Then cmd.Parameters.Append(cmd.CreateParameter("nr", DataTypeEnum.adInteger, ParameterDirectionEnum.adParamInput, 4, CInt(Val(sBuchungsnr))))
-        rs.Open(cmd, Type.Missing, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
+        rs.Open(cmd, , CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
         Do While Not rs.EOF
             sKey = rs.Fields("Buchungsnr").Value & "|" & IstNull(rs.Fields("WiesenCode").Value) & "|" & IstNull(rs.Fields("SortenCode").Value)
             If dicCodes.ContainsKey(sKey) Then

@@ -35,7 +35,7 @@ Partial Module DalnerioMod
         cmd.ActiveConnection = conn
         cmd.CommandText = sSql
         cmd.Parameters.Append(cmd.CreateParameter("jahr", DataTypeEnum.adInteger, ParameterDirectionEnum.adParamInput, 4, nWirtschaftsJahr))
-        rs.Open(cmd, Type.Missing, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
+        rs.Open(cmd, , CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
         If rs.EOF = True And rs.BOF = True Then
             sFehler = "Es wurden keine Nützlingsauszählungen gefunden !"
         End If
@@ -44,7 +44,7 @@ Partial Module DalnerioMod
             cmd.ActiveConnection = conn
             cmd.CommandText = "SELECT * FROM Wiesenabschnitte WHERE aktiv = " & IstTrue(True) & " AND gap = " & IstTrue(True) & " AND BetriebsCode = ?"
             cmd.Parameters.Append(cmd.CreateParameter("betrieb", DataTypeEnum.adVarWChar, ParameterDirectionEnum.adParamInput, 255, IstNull(rs.Fields("BetriebsCode").Value)))
-            rsWiesenabschnitt.Open(cmd, Type.Missing, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
+            rsWiesenabschnitt.Open(cmd, , CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
             sum = 0
             Do While Not rsWiesenabschnitt.EOF
                 If rsWiesenabschnitt.Fields("markflaeche").Value = True Then
@@ -62,9 +62,9 @@ Partial Module DalnerioMod
                     cmd.ActiveConnection = conn
                     cmd.CommandText = "SELECT Firma FROM Betriebe WHERE Code = ?"
                     cmd.Parameters.Append(cmd.CreateParameter("betrieb", DataTypeEnum.adVarWChar, ParameterDirectionEnum.adParamInput, 255, IstNull(rs.Fields("BetriebsCode").Value)))
-                    rsBetrieb.Open(cmd, Type.Missing, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
+                    rsBetrieb.Open(cmd, , CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
                     If rsBetrieb.EOF = False And rsBetrieb.BOF = False Then
-                        sFehler = sFehler & " " & "Zu wenige Stunden bei den Nützlingsauszählungen bei Betrieb " & rsBetrieb.Fields("Firma").Value & " - Stunden gezählt: " & Format(IstNullN(rs.Fields("Gesamtstunden").Value), "N2") & " bei einer Gesamtfläche von: " & Format(sum, "N2") & " m²" & vbNewLine
+                        sFehler = sFehler & " " & "Zu wenige Stunden bei den Nützlingsauszählungen bei Betrieb " & rsBetrieb.Fields("Firma").Value & " - Stunden gezählt: " & Format(rs.Fields("Gesamtstunden").Value, "N2") & " bei einer Gesamtfläche von: " & Format(sum, "N2") & " m²" & vbNewLine
                     End If
                     rsBetrieb.Close()
                 End If
@@ -95,7 +95,7 @@ Partial Module DalnerioMod
             " WHERE BewaesserungenWiesenabschnitte.WiesenabschnittCode = Wiesenabschnitte.Code AND BewaesserungenWiesenabschnitte.Wirtschaftsjahr = ?)"
         cmd.Parameters.Append(cmd.CreateParameter("code", DataTypeEnum.adVarWChar, ParameterDirectionEnum.adParamInput, 255, If(sCode, "")))
         cmd.Parameters.Append(cmd.CreateParameter("jahr", DataTypeEnum.adInteger, ParameterDirectionEnum.adParamInput, 4, wnr))
-        rs.Open(cmd, Type.Missing, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
+        rs.Open(cmd, , CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
         If rs.EOF = False And rs.BOF = False Then
             sErg = " " & rs.Fields("Wiesenname").Value & " " & rs.Fields("Sortenname").Value & " " & rs.Fields("Pflanzdatum").Value & ";"
         End If

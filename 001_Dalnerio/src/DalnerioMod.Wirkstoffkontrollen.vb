@@ -50,7 +50,7 @@ Partial Module DalnerioMod
         cmd.ActiveConnection = conn
         cmd.CommandText = sSQL
         cmd.Parameters.Append(cmd.CreateParameter("jahr", DataTypeEnum.adInteger, ParameterDirectionEnum.adParamInput, 4, nWirtschaftsJahr))
-        rs.Open(cmd, Type.Missing, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
+        rs.Open(cmd, , CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
         Do While Not rs.EOF
             If bBis Then
                 sTag = IstNull(rs.Fields("erlaubtbistag").Value)
@@ -105,7 +105,7 @@ Partial Module DalnerioMod
         cmd.ActiveConnection = conn
         cmd.CommandText = sSQL
         cmd.Parameters.Append(cmd.CreateParameter("jahr", DataTypeEnum.adInteger, ParameterDirectionEnum.adParamInput, 4, nWirtschaftsJahr))
-        rs.Open(cmd, Type.Missing, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
+        rs.Open(cmd, , CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
         Do While Not rs.EOF
             sFehler = sFehler & " " & "Überschreitung " & rs.Fields("Wirkstoffgruppe").Value & ": " & rs.Fields("wiesenname").Value & " " & rs.Fields("sortenname").Value & " " & rs.Fields("pflanzdatum").Value & " - Einsätze: " & rs.Fields("Einsatz").Value & " - max. zulässige Einsätze: " & rs.Fields("maxbehandlung").Value & vbNewLine
             rs.MoveNext()

@@ -91,7 +91,7 @@ Partial Public Class frmBuchungen
         cmd.ActiveConnection = conn
         cmd.CommandText = "Select Arbeit from standardbuchung where code = ? and typ = 'W'"
         cmd.Parameters.Append(cmd.CreateParameter("code", DataTypeEnum.adVarWChar, ParameterDirectionEnum.adParamInput, 255, If(scode, "")))
-        rs.Open(cmd, Type.Missing, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
+        rs.Open(cmd, , CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
         If rs.EOF = False And rs.BOF = False Then
             If IstNull(rs.Fields("Arbeit").Value) <> "" Then FindInCombo(cboBuchungsart, IstNull(rs.Fields("Arbeit").Value))
         End If
@@ -118,7 +118,7 @@ Partial Public Class frmBuchungen
         cmd.Parameters.Append(cmd.CreateParameter("art", DataTypeEnum.adVarWChar, ParameterDirectionEnum.adParamInput, 255, If(sArt, "")))
 
         grdResults.Rows.Count = 1
-        rs.Open(cmd, Type.Missing, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
+        rs.Open(cmd, , CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
         If Not rs.EOF And Not rs.BOF Then
             Do Until rs.EOF
                 Select Case IstNull(rs.Fields("BuchungsartCode").Value)
@@ -164,7 +164,7 @@ Partial Public Class frmBuchungen
             " WHERE (BuchungMittelEinsatzgrund.Wirtschaftsjahr = ?) AND (MittelEinsatzgrund.MittelNr IS NULL)" &
             " ORDER BY BuchungMittelEinsatzgrund.Buchungsnr"
         cmd.Parameters.Append(cmd.CreateParameter("jahr", DataTypeEnum.adInteger, ParameterDirectionEnum.adParamInput, 4, nWirtschaftsJahr))
-        rs.Open(cmd, Type.Missing, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
+        rs.Open(cmd, , CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
         Do While Not rs.EOF
             sErg = sErg & "Buchung " & rs.Fields("Buchungsnr").Value & "/" & rs.Fields("Wirtschaftsjahr").Value & ": Der Einsatzgrund " & rs.Fields("Einsatzgrund").Value & " ist laut SBR nicht dem Produkt " & rs.Fields("Bezeichnung").Value & " zugewiesen" & vbNewLine
             rs.MoveNext()
@@ -211,7 +211,7 @@ Partial Public Class frmBuchungen
             " WHERE (BuchungMittel.Buchungsnr = ?) AND (BuchungMittel.Wirtschaftsjahr = ?) ORDER BY BuchungMittel.Zeile"
         cmd.Parameters.Append(cmd.CreateParameter("nr", DataTypeEnum.adInteger, ParameterDirectionEnum.adParamInput, 4, CInt(Val(sBuchungsnr))))
         cmd.Parameters.Append(cmd.CreateParameter("jahr", DataTypeEnum.adInteger, ParameterDirectionEnum.adParamInput, 4, CInt(Val(sWirtschaftsjahr))))
-        rs.Open(cmd, Type.Missing, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
+        rs.Open(cmd, , CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
         Do While Not rs.EOF
             If Trim(IstNull(rs.Fields("Hinweise").Value)) <> "" Then
                 sErg = sErg & rs.Fields("Bezeichnung").Value & ": " & rs.Fields("Hinweise").Value & vbNewLine
@@ -317,7 +317,7 @@ Partial Public Class frmBuchungen
         cmd.ActiveConnection = conn
         cmd.CommandText = sSql
         cmd.Parameters.Append(cmd.CreateParameter("suche", DataTypeEnum.adVarWChar, ParameterDirectionEnum.adParamInput, 255, "%" & sSuche & "%"))
-        rs.Open(cmd, Type.Missing, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
+        rs.Open(cmd, , CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
         Do While Not rs.EOF
             lstMittel.Add(rs.Fields("Code").Value, Trim(rs.Fields("Bezeichnung").Value))
             rs.MoveNext()
@@ -348,7 +348,7 @@ Partial Public Class frmBuchungen
             " Wiesenabschnitte.Wassermenge, Wiesenabschnitte.herbizidwassermenge" &
             " FROM (Wiesenabschnitte LEFT OUTER JOIN Kulturen ON Wiesenabschnitte.KulturCode = Kulturen.Code) WHERE (Wiesenabschnitte.Code = ?)"
         cmd.Parameters.Append(cmd.CreateParameter("Code", DataTypeEnum.adVarWChar, ParameterDirectionEnum.adParamInput, 255, If(sCode, "")))
-        rsk.Open(cmd, Type.Missing, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
+        rsk.Open(cmd, , CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
         If Not rsk.EOF And Not rsk.BOF Then
             If rsk.Fields("markflaeche").Value = True Then
                 grdWiesen(nRow, 2) = IstNullN(rsk.Fields("Bruttoflaeche").Value)

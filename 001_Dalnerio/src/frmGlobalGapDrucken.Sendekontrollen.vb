@@ -71,7 +71,7 @@ Partial Public Class frmGlobalGapDrucken
             " WHERE (Wirtschaftsjahr = ?) AND (BuchungsartCode = '5') AND (gap = " & IstTrue(chkKontrollGap.Checked) & ") AND (AusbringungCode IS NULL OR AusbringungCode = '')" &
             " ORDER BY Buchungsnr"
         cmd.Parameters.Append(cmd.CreateParameter("jahr", DataTypeEnum.adInteger, ParameterDirectionEnum.adParamInput, 4, nWirtschaftsJahr))
-        rs.Open(cmd, Type.Missing, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
+        rs.Open(cmd, , CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
         Do While Not rs.EOF
             sFehler = sFehler & " Buchung " & rs.Fields("Buchungsnr").Value & "/" & rs.Fields("Wirtschaftsjahr").Value & " vom " & Format(rs.Fields("Buchungsdatum").Value, "dd.MM.yyyy") & vbNewLine
             rs.MoveNext()
