@@ -13,7 +13,6 @@ Namespace C1.Win.C1Command
         Office2003 = 2
         Office2007Blue = 3
         Office2007Silver = 4
-        Office2007Black = 5
         Office2010Blue = 6
         Office2010Silver = 7
         Office2010Black = 8
@@ -23,10 +22,7 @@ Namespace C1.Win.C1Command
     Public Enum TabStyleEnum
         Classic = 0
         Rounded = 1
-        Sloping = 2
-        Office2003 = 3
         Office2007 = 4
-        Office2010 = 5
         Professional2003 = 6
         Style1 = 7
         VS2012 = 8
@@ -39,8 +35,6 @@ Namespace C1.Win.C1Command
 
     <Flags()> Public Enum ButtonLookFlags
         Text = 1
-        Image = 2
-        TextAndImage = 3
     End Enum
 
     Public Class C1DockingTab

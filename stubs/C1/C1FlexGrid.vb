@@ -19,11 +19,7 @@ Namespace C1.Win.C1FlexGrid
     Public Enum SelectionModeEnum
         [Default] = 0
         Cell = 1
-        CellRange = 2
         Row = 3
-        RowRange = 4
-        Column = 5
-        ColumnRange = 6
         ListBox = 7
     End Enum
 
@@ -36,27 +32,19 @@ Namespace C1.Win.C1FlexGrid
     Public Enum FocusRectEnum
         None = 0
         Light = 1
-        Heavy = 2
-        Solid = 3
     End Enum
 
     Public Enum VisualStyle
-        Custom = 0
         System = 1
     End Enum
 
     Public Enum AllowDraggingEnum
         None = 0
         Columns = 1
-        Rows = 2
-        Both = 3
     End Enum
 
     <Flags()> Public Enum ClearFlags
         Content = 1
-        Style = 2
-        UserData = 4
-        All = 7
     End Enum
 
     Public Enum FileFormatEnum
@@ -67,7 +55,6 @@ Namespace C1.Win.C1FlexGrid
 
     <Flags()> Public Enum FileFlags
         None = 0
-        IncludeFixedCells = 1
         AsDisplayed = 4
     End Enum
 
@@ -96,28 +83,21 @@ Namespace C1.Win.C1FlexGrid
     Public Class RangeEventArgs
         Inherits EventArgs
         Public Cancel As Boolean
-        Public ReadOnly OldRange As CellRange
-        Public ReadOnly NewRange As CellRange
-        Public Sub New(ByVal oldRange As CellRange, ByVal newRange As CellRange)
-            Me.OldRange = oldRange
-            Me.NewRange = newRange
-        End Sub
     End Class
 
     Public Delegate Sub RowColEventHandler(ByVal sender As Object, ByVal e As RowColEventArgs)
     Public Delegate Sub RangeEventHandler(ByVal sender As Object, ByVal e As RangeEventArgs)
 
     Public Class CellBorder
-        Public Color As Color = Color.LightGray
+        Public Color As Color = Color.Empty
         Public Width As Integer = 1
-        Public Style As BorderStyleEnum = BorderStyleEnum.Flat
+        Public Style As BorderStyleEnum = BorderStyleEnum.None
     End Class
 
     Public Class CellStyle
         Public ReadOnly Name As String
         Public BackColor As Color = Color.Empty
         Public ForeColor As Color = Color.Empty
-        Public Font As Font
         Public ReadOnly Border As New CellBorder
         Public Sub New(ByVal name As String)
             Me.Name = name
@@ -148,11 +128,11 @@ Namespace C1.Win.C1FlexGrid
     ' A block of cells, from (r1, c1) to (r2, c2).
     Public Class CellRange
         Private ReadOnly _grid As C1FlexGrid
-        Public r1, c1, r2, c2 As Integer
+        Friend r1, c1, r2, c2 As Integer
         Friend Sub New(ByVal grid As C1FlexGrid, ByVal row1 As Integer, ByVal col1 As Integer, ByVal row2 As Integer, ByVal col2 As Integer)
             _grid = grid : r1 = row1 : c1 = col1 : r2 = row2 : c2 = col2
         End Sub
-        Public ReadOnly Property TopRow As Integer
+        Friend ReadOnly Property TopRow As Integer
             Get
                 Return Math.Min(r1, r2)
             End Get
@@ -162,28 +142,11 @@ Namespace C1.Win.C1FlexGrid
                 Return Math.Max(r1, r2)
             End Get
         End Property
-        Public ReadOnly Property LeftCol As Integer
-            Get
-                Return Math.Min(c1, c2)
-            End Get
-        End Property
-        Public ReadOnly Property RightCol As Integer
-            Get
-                Return Math.Max(c1, c2)
-            End Get
-        End Property
-        ' The value of the first cell; setting it sets every cell of the range.
-        Public Property Data As Object
+        ' The value of the first cell.
+        Public ReadOnly Property Data As Object
             Get
                 Return _grid(r1, c1)
             End Get
-            Set(ByVal value As Object)
-                For r As Integer = TopRow To BottomRow
-                    For c As Integer = LeftCol To RightCol
-                        _grid(r, c) = value
-                    Next
-                Next
-            End Set
         End Property
         Public ReadOnly Property DataDisplay As String
             Get
@@ -196,7 +159,7 @@ Namespace C1.Win.C1FlexGrid
             End Get
             Set(ByVal value As CellStyle)
                 For r As Integer = TopRow To BottomRow
-                    For c As Integer = LeftCol To RightCol
+                    For c As Integer = Math.Min(c1, c2) To Math.Max(c1, c2)
                         _grid.Rows(r).SetStyle(c, value)
                     Next
                 Next
@@ -229,9 +192,6 @@ Namespace C1.Win.C1FlexGrid
         Friend Images As Dictionary(Of Integer, Image)
         Friend CellStyles As Dictionary(Of Integer, CellStyle)
         Private _selected As Boolean
-        Private _visible As Boolean = True
-        Private _height As Integer = -1
-        Public UserData As Object
 
         Friend Sub New(ByVal grid As C1FlexGrid)
             _grid = grid
@@ -240,7 +200,7 @@ Namespace C1.Win.C1FlexGrid
             Next
         End Sub
 
-        Public ReadOnly Property Index As Integer
+        Friend ReadOnly Property Index As Integer
             Get
                 Return _grid.Rows.IndexOf(Me)
             End Get
@@ -271,41 +231,10 @@ Namespace C1.Win.C1FlexGrid
             End Set
         End Property
 
-        Public Property Visible As Boolean
-            Get
-                Return _visible
-            End Get
-            Set(ByVal value As Boolean)
-                _visible = value
-                _grid.LayoutChanged()
-            End Set
-        End Property
-
-        Public Property Height As Integer
-            Get
-                Return _height
-            End Get
-            Set(ByVal value As Integer)
-                _height = value
-                _grid.LayoutChanged()
-            End Set
-        End Property
-
         Friend ReadOnly Property HeightDisplay As Integer
             Get
-                If Not _visible Then Return 0
-                If _height >= 0 Then Return _height
                 Return _grid.Rows.DefaultSize
             End Get
-        End Property
-
-        Default Public Property Item(ByVal col As Integer) As Object
-            Get
-                Return _grid(Index, col)
-            End Get
-            Set(ByVal value As Object)
-                _grid(Index, col) = value
-            End Set
         End Property
 
         Friend Function GetStyle(ByVal col As Integer) As CellStyle
@@ -328,13 +257,12 @@ Namespace C1.Win.C1FlexGrid
         Private _dataType As Type
         Private _format As String = ""
         Public AllowEditing As Boolean = True
-        Public UserData As Object
 
         Friend Sub New(ByVal grid As C1FlexGrid)
             _grid = grid
         End Sub
 
-        Public ReadOnly Property Index As Integer
+        Friend ReadOnly Property Index As Integer
             Get
                 Return _grid.Cols.IndexOf(Me)
             End Get
@@ -415,7 +343,7 @@ Namespace C1.Win.C1FlexGrid
         Private ReadOnly _grid As C1FlexGrid
         Friend ReadOnly List As New List(Of Row)
         Private _defaultSize As Integer = 18
-        Private _fixed As Integer = 1
+        Friend ReadOnly Fixed As Integer = 1
 
         Friend Sub New(ByVal grid As C1FlexGrid)
             _grid = grid
@@ -436,16 +364,6 @@ Namespace C1.Win.C1FlexGrid
             End Set
         End Property
 
-        Public Property Fixed As Integer
-            Get
-                Return _fixed
-            End Get
-            Set(ByVal value As Integer)
-                _fixed = value
-                _grid.LayoutChanged()
-            End Set
-        End Property
-
         Public Property DefaultSize As Integer
             Get
                 Return _defaultSize
@@ -462,28 +380,9 @@ Namespace C1.Win.C1FlexGrid
             End Get
         End Property
 
-        Public Function IndexOf(ByVal r As Row) As Integer
+        Friend Function IndexOf(ByVal r As Row) As Integer
             Return List.IndexOf(r)
         End Function
-
-        Public Function Add() As Row
-            Dim r As New Row(_grid)
-            List.Add(r)
-            _grid.RowsChanged()
-            Return r
-        End Function
-
-        Public Function Insert(ByVal index As Integer) As Row
-            Dim r As New Row(_grid)
-            List.Insert(index, r)
-            _grid.RowsChanged()
-            Return r
-        End Function
-
-        Public Sub Remove(ByVal index As Integer)
-            List.RemoveAt(index)
-            _grid.RowsChanged()
-        End Sub
 
         Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
             Return List.GetEnumerator()
@@ -494,8 +393,8 @@ Namespace C1.Win.C1FlexGrid
         Implements IEnumerable
         Private ReadOnly _grid As C1FlexGrid
         Friend ReadOnly List As New List(Of Column)
-        Private _defaultSize As Integer = 75
-        Private _fixed As Integer = 1
+        Friend ReadOnly DefaultSize As Integer = 75
+        Friend ReadOnly Fixed As Integer = 1
 
         Friend Sub New(ByVal grid As C1FlexGrid)
             _grid = grid
@@ -521,53 +420,14 @@ Namespace C1.Win.C1FlexGrid
             End Set
         End Property
 
-        Public Property Fixed As Integer
-            Get
-                Return _fixed
-            End Get
-            Set(ByVal value As Integer)
-                _fixed = value
-                _grid.LayoutChanged()
-            End Set
-        End Property
-
-        Public Property DefaultSize As Integer
-            Get
-                Return _defaultSize
-            End Get
-            Set(ByVal value As Integer)
-                _defaultSize = value
-                _grid.LayoutChanged()
-            End Set
-        End Property
-
         Default Public ReadOnly Property Item(ByVal index As Integer) As Column
             Get
                 Return List(index)
             End Get
         End Property
 
-        Default Public ReadOnly Property Item(ByVal name As String) As Column
-            Get
-                Dim i As Integer = IndexOf(name)
-                If i < 0 Then Throw New ArgumentException("Column not found: " & name)
-                Return List(i)
-            End Get
-        End Property
-
-        Public Function IndexOf(ByVal c As Column) As Integer
+        Friend Function IndexOf(ByVal c As Column) As Integer
             Return List.IndexOf(c)
-        End Function
-
-        Public Function IndexOf(ByVal name As String) As Integer
-            For i As Integer = 0 To List.Count - 1
-                If String.Equals(List(i).Name, name, StringComparison.OrdinalIgnoreCase) Then Return i
-            Next
-            Return -1
-        End Function
-
-        Public Function Contains(ByVal name As String) As Boolean
-            Return IndexOf(name) >= 0
         End Function
 
         Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
@@ -671,15 +531,6 @@ Namespace C1.Win.C1FlexGrid
             End Set
         End Property
 
-        Default Public Property Item(ByVal row As Integer, ByVal colName As String) As Object
-            Get
-                Return Item(row, _cols.IndexOf(colName))
-            End Get
-            Set(ByVal value As Object)
-                Item(row, _cols.IndexOf(colName)) = value
-            End Set
-        End Property
-
         ' Values put into a typed column are turned into its type; what can't be turned stays as is.
         Private Shared Function ConvertTo(ByVal value As Object, ByVal t As Type) As Object
             If t Is Nothing OrElse value Is Nothing OrElse TypeOf value Is DBNull Then Return value
@@ -695,7 +546,7 @@ Namespace C1.Win.C1FlexGrid
         End Function
 
         ' The text a cell shows: the DataMap's value for its key, else the value in the column's Format.
-        Public Function GetDataDisplay(ByVal row As Integer, ByVal col As Integer) As String
+        Friend Function GetDataDisplay(ByVal row As Integer, ByVal col As Integer) As String
             Dim v As Object = Me(row, col)
             If v Is Nothing OrElse TypeOf v Is DBNull Then Return ""
             If row >= _rows.Fixed Then
@@ -728,7 +579,7 @@ Namespace C1.Win.C1FlexGrid
             If _redraw Then Invalidate()
         End Sub
 
-        Public Function GetCellImage(ByVal row As Integer, ByVal col As Integer) As Image
+        Private Function GetCellImage(ByVal row As Integer, ByVal col As Integer) As Image
             Dim img As Image = Nothing
             Dim r As Row = _rows(row)
             If r.Images IsNot Nothing Then r.Images.TryGetValue(col, img)
@@ -737,10 +588,7 @@ Namespace C1.Win.C1FlexGrid
 
         ' Adds a row at the end whose cells take the tab-separated parts of the text, column 0 first.
         Public Sub AddItem(ByVal item As String)
-            AddItem(item, _rows.Count)
-        End Sub
-
-        Public Sub AddItem(ByVal item As String, ByVal index As Integer)
+            Dim index As Integer = _rows.Count
             Dim parts() As String = If(item, "").Split(ControlChars.Tab)
             _rows.List.Insert(index, New Row(Me))
             For c As Integer = 0 To Math.Min(parts.Length, _cols.Count) - 1
@@ -759,30 +607,9 @@ Namespace C1.Win.C1FlexGrid
             RowsChanged()
         End Sub
 
-        Public Sub Clear()
-            Clear(ClearFlags.All)
-        End Sub
-
-        Public Sub Clear(ByVal flags As ClearFlags)
-            Clear(flags, 0, 0, _rows.Count - 1, _cols.Count - 1)
-        End Sub
-
+        ' Empties one cell (its value; ClearFlags.Content is the only flag used).
         Public Sub Clear(ByVal flags As ClearFlags, ByVal row As Integer, ByVal col As Integer)
-            Clear(flags, row, col, row, col)
-        End Sub
-
-        Public Sub Clear(ByVal flags As ClearFlags, ByVal row1 As Integer, ByVal col1 As Integer, ByVal row2 As Integer, ByVal col2 As Integer)
-            For r As Integer = Math.Min(row1, row2) To Math.Max(row1, row2)
-                Dim rw As Row = _rows(r)
-                For c As Integer = Math.Min(col1, col2) To Math.Max(col1, col2)
-                    If (flags And ClearFlags.Content) <> 0 Then
-                        rw.Data(c) = Nothing
-                        If rw.Images IsNot Nothing Then rw.Images.Remove(c)
-                    End If
-                    If (flags And ClearFlags.Style) <> 0 Then rw.SetStyle(c, Nothing)
-                Next
-                If (flags And ClearFlags.UserData) <> 0 Then rw.UserData = Nothing
-            Next
+            If (flags And ClearFlags.Content) <> 0 Then _rows(row).Data(col) = Nothing
             Invalidate()
         End Sub
 
@@ -807,10 +634,6 @@ Namespace C1.Win.C1FlexGrid
                 End If
             Next
             Return -1
-        End Function
-
-        Public Function FindRow(ByVal data As String, ByVal rowStart As Integer, ByVal col As Integer, ByVal caseSensitive As Boolean, ByVal fullMatch As Boolean, ByVal wrap As Boolean) As Integer
-            Return FindRow(CObj(data), rowStart, col, caseSensitive, fullMatch, wrap)
         End Function
 
         ' Sorts the data rows by the values of one column (numbers and dates as such, else text).
@@ -1014,17 +837,9 @@ Namespace C1.Win.C1FlexGrid
             MoveTo(row, col, row, col, True)
         End Sub
 
-        Public Overloads Sub [Select](ByVal row As Integer, ByVal col As Integer, ByVal show As Boolean)
-            MoveTo(row, col, row, col, show)
-        End Sub
-
         Public Overloads Sub [Select](ByVal row1 As Integer, ByVal col1 As Integer, ByVal row2 As Integer, ByVal col2 As Integer, ByVal show As Boolean)
             MoveTo(row1, col1, row2, col2, show)
             If SelectionMode = SelectionModeEnum.ListBox Then MarkRows(row1, row2, True)
-        End Sub
-
-        Public Overloads Sub [Select](ByVal row1 As Integer, ByVal col1 As Integer, ByVal row2 As Integer, ByVal col2 As Integer)
-            [Select](row1, col1, row2, col2, True)
         End Sub
 
         ' In ListBox mode: marks the data rows from r1 to r2, unmarking the others unless keep.
@@ -1049,15 +864,13 @@ Namespace C1.Win.C1FlexGrid
             If colSel >= _cols.Count Then colSel = _cols.Count - 1
             If row <> _row OrElse col <> _col Then
                 FinishEditing()
-                Dim oldR As CellRange = Selection
-                Dim newR As New CellRange(Me, row, col, rowSel, colSel)
-                Dim e As New RangeEventArgs(oldR, newR)
+                Dim e As New RangeEventArgs
                 RaiseEvent BeforeRowColChange(Me, e)
                 If e.Cancel Then Return False
                 _row = row : _col = col : _rowSel = rowSel : _colSel = colSel
                 If show Then ShowCell(row, col)
                 Invalidate()
-                RaiseEvent AfterRowColChange(Me, New RangeEventArgs(oldR, newR))
+                RaiseEvent AfterRowColChange(Me, New RangeEventArgs)
             Else
                 _rowSel = rowSel : _colSel = colSel
                 If show Then ShowCell(row, col)
@@ -1067,7 +880,7 @@ Namespace C1.Win.C1FlexGrid
         End Function
 
         ' Brings a cell into view by scrolling.
-        Public Sub ShowCell(ByVal row As Integer, ByVal col As Integer)
+        Private Sub ShowCell(ByVal row As Integer, ByVal col As Integer)
             If row >= _rows.Fixed AndAlso row < _rows.Count Then
                 If row < _rows.Fixed + _topRow Then
                     SetTopRow(row - _rows.Fixed)
@@ -1350,7 +1163,6 @@ Namespace C1.Win.C1FlexGrid
             Dim isFixed As Boolean = r < _rows.Fixed OrElse c < _cols.Fixed
             Dim back As Color = BackColor
             Dim fore As Color = ForeColor
-            Dim font As Font = Me.Font
             Dim style As CellStyle = _rows(r).GetStyle(c)
             If isFixed Then
                 back = SystemColors.Control
@@ -1358,9 +1170,13 @@ Namespace C1.Win.C1FlexGrid
                 If style IsNot Nothing AndAlso Not style.BackColor.IsEmpty Then back = style.BackColor
                 If IsHighlighted(r, c) Then back = SystemColors.Highlight : fore = SystemColors.HighlightText
             End If
-            If style IsNot Nothing Then
-                If Not style.ForeColor.IsEmpty AndAlso back <> SystemColors.Highlight Then fore = style.ForeColor
-                If style.Font IsNot Nothing Then font = style.Font
+            If style IsNot Nothing AndAlso Not style.ForeColor.IsEmpty AndAlso back <> SystemColors.Highlight Then fore = style.ForeColor
+            ' The cell with the cursor takes the colours of Styles.Focus where they are set.
+            Dim focusStyle As CellStyle = _styles.Focus
+            Dim isCursor As Boolean = Not isFixed AndAlso r = _row AndAlso c = _col
+            If isCursor Then
+                If Not focusStyle.BackColor.IsEmpty Then back = focusStyle.BackColor
+                If Not focusStyle.ForeColor.IsEmpty Then fore = focusStyle.ForeColor
             End If
             Using b As New SolidBrush(back)
                 g.FillRectangle(b, rc)
@@ -1388,12 +1204,18 @@ Namespace C1.Win.C1FlexGrid
                     Dim v As Object = Me(r, c)
                     fmt.Alignment = If(Not isFixed AndAlso v IsNot Nothing AndAlso Not TypeOf v Is String AndAlso IsNumeric(v) AndAlso _cols(c).DataMap Is Nothing, StringAlignment.Far, StringAlignment.Near)
                     Using b As New SolidBrush(fore)
-                        g.DrawString(txt, font, b, textRc, fmt)
+                        g.DrawString(txt, Font, b, textRc, fmt)
                     End Using
                 End If
             End If
-            If Not isFixed AndAlso r = _row AndAlso c = _col AndAlso Focused AndAlso FocusRect <> FocusRectEnum.None Then
-                ControlPaint.DrawFocusRectangle(g, New Rectangle(rc.X, rc.Y, rc.Width - 1, rc.Height - 1))
+            If isCursor AndAlso Focused AndAlso FocusRect <> FocusRectEnum.None Then
+                If focusStyle.Border.Style <> BorderStyleEnum.None AndAlso Not focusStyle.Border.Color.IsEmpty Then
+                    Using pn As New Pen(focusStyle.Border.Color, Math.Max(1, focusStyle.Border.Width))
+                        g.DrawRectangle(pn, rc.X, rc.Y, rc.Width - 1, rc.Height - 1)
+                    End Using
+                Else
+                    ControlPaint.DrawFocusRectangle(g, New Rectangle(rc.X, rc.Y, rc.Width - 1, rc.Height - 1))
+                End If
             End If
         End Sub
 
@@ -1403,15 +1225,13 @@ Namespace C1.Win.C1FlexGrid
             Select Case SelectionMode
                 Case SelectionModeEnum.ListBox
                     Return _rows(r).Mark
-                Case SelectionModeEnum.Row, SelectionModeEnum.RowRange
+                Case SelectionModeEnum.Row
                     Return r >= sel.TopRow AndAlso r <= sel.BottomRow
-                Case SelectionModeEnum.Column, SelectionModeEnum.ColumnRange
-                    Return c >= sel.LeftCol AndAlso c <= sel.RightCol
                 Case SelectionModeEnum.Cell
                     Return False
                 Case Else
                     If r = _row AndAlso c = _col Then Return False
-                    Return r >= sel.TopRow AndAlso r <= sel.BottomRow AndAlso c >= sel.LeftCol AndAlso c <= sel.RightCol
+                    Return r >= sel.TopRow AndAlso r <= sel.BottomRow AndAlso c >= Math.Min(_col, _colSel) AndAlso c <= Math.Max(_col, _colSel)
             End Select
         End Function
 
@@ -1599,12 +1419,6 @@ Namespace C1.Win.C1FlexGrid
         End Sub
 
         ' Opens the editor on a cell: a drop-down list of the DataMap's values, else a text box.
-        Public Function StartEditing(ByVal row As Integer, ByVal col As Integer) As Boolean
-            If Not CanEdit(row, col) Then Return False
-            StartEditing(row, col, Nothing)
-            Return _inEdit
-        End Function
-
         Private Sub StartEditing(ByVal r As Integer, ByVal c As Integer, ByVal firstChar As String)
             FinishEditing()
             If r <> _row OrElse c <> _col Then
@@ -1649,8 +1463,14 @@ Namespace C1.Win.C1FlexGrid
                 Else
                     tb.SelectAll()
                 End If
-            ElseIf firstChar Is Nothing Then
-                DirectCast(_editor, ComboBox).DroppedDown = True
+            Else
+                ' A typed letter picks the first entry that starts with it.
+                Dim cb As ComboBox = DirectCast(_editor, ComboBox)
+                If firstChar IsNot Nothing Then
+                    Dim i As Integer = cb.FindString(firstChar)
+                    If i >= 0 Then cb.SelectedIndex = i
+                End If
+                cb.DroppedDown = True
             End If
             Invalidate()
         End Sub
@@ -1724,7 +1544,7 @@ Namespace C1.Win.C1FlexGrid
         End Sub
 
         ' Takes the editor's value into the cell and raises AfterEdit.
-        Public Sub FinishEditing()
+        Private Sub FinishEditing()
             FinishEditing(True)
         End Sub
 
@@ -1749,7 +1569,7 @@ Namespace C1.Win.C1FlexGrid
             Invalidate()
         End Sub
 
-        Public Sub CancelEdit()
+        Private Sub CancelEdit()
             If Not _inEdit Then Return
             _inEdit = False
             HideEditor(_editor, True)

@@ -14,7 +14,7 @@ Namespace C1.C1Schedule
         XML = 0
     End Enum
 
-    Public Class Appointment
+    Friend Class Appointment
         Public Start As DateTime
         Public [End] As DateTime
         Public Subject As String = ""
@@ -33,7 +33,7 @@ Namespace C1.C1Schedule
 
     Public Class AppointmentStorage
         Inherits BaseStorage
-        Public ReadOnly Appointments As New List(Of Appointment)
+        Friend ReadOnly Appointments As New List(Of Appointment)
     End Class
 
     Public Class C1ScheduleStorage

@@ -16,12 +16,6 @@ Namespace C1.C1Zip
             _entries = New C1ZipEntryCollection(Me)
         End Sub
 
-        Public ReadOnly Property FileName As String
-            Get
-                Return _fileName
-            End Get
-        End Property
-
         Public ReadOnly Property Entries As C1ZipEntryCollection
             Get
                 Return _entries
@@ -30,45 +24,24 @@ Namespace C1.C1Zip
 
         Public Sub Open(ByVal fileName As String)
             _fileName = fileName
-            If Not File.Exists(fileName) Then Create(fileName)
-        End Sub
-
-        Public Sub Create(ByVal fileName As String)
-            _fileName = fileName
+            If File.Exists(fileName) Then Return
             Using fs As New FileStream(fileName, FileMode.Create)
                 Using z As New ZipArchive(fs, ZipArchiveMode.Create)
                 End Using
             End Using
         End Sub
 
-        Public Sub Close()
-            _fileName = Nothing
-        End Sub
-
         Friend Function OpenArchive(ByVal mode As ZipArchiveMode) As ZipArchive
-            If _fileName Is Nothing Then Throw New InvalidOperationException("No zip file is open.")
             Dim fs As New FileStream(_fileName, If(mode = ZipArchiveMode.Read, FileMode.Open, FileMode.OpenOrCreate), If(mode = ZipArchiveMode.Read, FileAccess.Read, FileAccess.ReadWrite))
             Return New ZipArchive(fs, mode, False)
         End Function
     End Class
 
     Public Class C1ZipEntry
-        Private ReadOnly _zip As C1ZipFile
         Public ReadOnly FileName As String
-        Public ReadOnly SizeUncompressed As Long
-        Public ReadOnly SizeCompressed As Long
-        Public ReadOnly [Date] As DateTime
 
-        Friend Sub New(ByVal zip As C1ZipFile, ByVal e As ZipArchiveEntry)
-            _zip = zip
+        Friend Sub New(ByVal e As ZipArchiveEntry)
             FileName = e.FullName
-            SizeUncompressed = e.Length
-            SizeCompressed = e.CompressedLength
-            [Date] = e.LastWriteTime.LocalDateTime
-        End Sub
-
-        Public Sub Extract(ByVal destFileName As String)
-            _zip.Entries.Extract(FileName, destFileName)
         End Sub
     End Class
 
@@ -84,7 +57,7 @@ Namespace C1.C1Zip
             Dim list As New List(Of C1ZipEntry)
             Using z As ZipArchive = _zip.OpenArchive(ZipArchiveMode.Read)
                 For Each e As ZipArchiveEntry In z.Entries
-                    list.Add(New C1ZipEntry(_zip, e))
+                    list.Add(New C1ZipEntry(e))
                 Next
             End Using
             Return list
@@ -96,26 +69,9 @@ Namespace C1.C1Zip
             End Get
         End Property
 
-        Default Public ReadOnly Property Item(ByVal index As Integer) As C1ZipEntry
-            Get
-                Return ReadEntries()(index)
-            End Get
-        End Property
-
-        Public Function IndexOf(ByVal name As String) As Integer
-            Dim list As List(Of C1ZipEntry) = ReadEntries()
-            For i As Integer = 0 To list.Count - 1
-                If String.Equals(list(i).FileName, name, StringComparison.OrdinalIgnoreCase) Then Return i
-            Next
-            Return -1
-        End Function
-
         ' Adds a file under its own name (without folder); an entry of that name is replaced.
         Public Sub Add(ByVal fileName As String)
-            Add(fileName, NameOnly(fileName))
-        End Sub
-
-        Public Sub Add(ByVal fileName As String, ByVal entryName As String)
+            Dim entryName As String = NameOnly(fileName)
             Dim bytes() As Byte = File.ReadAllBytes(fileName)
             Using z As ZipArchive = _zip.OpenArchive(ZipArchiveMode.Update)
                 Dim old As ZipArchiveEntry = z.Entries.FirstOrDefault(Function(x) String.Equals(x.FullName, entryName, StringComparison.OrdinalIgnoreCase))
@@ -128,18 +84,11 @@ Namespace C1.C1Zip
             End Using
         End Sub
 
-        Public Sub Remove(ByVal name As String)
-            Using z As ZipArchive = _zip.OpenArchive(ZipArchiveMode.Update)
-                Dim e As ZipArchiveEntry = z.Entries.FirstOrDefault(Function(x) String.Equals(x.FullName, name, StringComparison.OrdinalIgnoreCase))
-                If e IsNot Nothing Then e.Delete()
-            End Using
-        End Sub
-
         ' Writes the entry of that name out to destFileName (overwriting it).
         Public Sub Extract(ByVal name As String, ByVal destFileName As String)
             Using z As ZipArchive = _zip.OpenArchive(ZipArchiveMode.Read)
                 Dim e As ZipArchiveEntry = z.Entries.FirstOrDefault(Function(x) String.Equals(x.FullName, name, StringComparison.OrdinalIgnoreCase))
-                If e Is Nothing Then Throw New FileNotFoundException("No entry " & name & " in " & _zip.FileName)
+                If e Is Nothing Then Throw New FileNotFoundException("No entry " & name)
                 Using src As Stream = e.Open(), dst As New FileStream(destFileName, FileMode.Create)
                     src.CopyTo(dst)
                 End Using
