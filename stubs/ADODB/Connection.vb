@@ -115,12 +115,12 @@ Public Class Connection
             If sql Is Nothing Then Return rs
         End If
         Dim text = JetSql.Translate(sql, Jet)
-        Dim table As String = Nothing
+        Dim tables As List(Of String()) = Nothing
         If updatable Then
-            Dim qualifier As String = Nothing
-            table = JetSql.SingleTable(text, qualifier)
-            If table IsNot Nothing Then
-                text = Regex.Replace(text, "^\s*SELECT\s", "SELECT " & qualifier & ".rowid AS " & Recordset.RowIdColumn & ", ", RegexOptions.IgnoreCase)
+            tables = JetSql.FromTables(text)
+            If tables IsNot Nothing Then
+                Dim rowids = String.Join("", tables.Select(Function(t, k) t(1) & ".rowid AS " & Recordset.RowIdColumn & k & ", "))
+                text = Regex.Replace(text, "^\s*SELECT\s", "SELECT " & rowids, RegexOptions.IgnoreCase)
             End If
         End If
         Try
@@ -135,11 +135,12 @@ Public Class Connection
                         affected = reader.RecordsAffected
                         Return rs
                     End If
-                    rs.Load(Me, reader, table)
+                    rs.Load(Me, reader, tables)
                 End Using
             End Using
         Catch ex As SqliteException
-            Throw Fail(ex.Message)
+            ' Mono.Data.Sqlite puts "SQLite error" on a line of its own before the message.
+            Throw Fail(Regex.Replace(ex.Message, "^SQLite error\s*", ""))
         End Try
         Return rs
     End Function

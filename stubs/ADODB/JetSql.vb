@@ -392,12 +392,15 @@ Friend Module JetSql
     End Function
 
     '--------------------------------------------------------------------------------------------
-    ' The one updatable table of a plain single-table SELECT, with the name to qualify its rowid.
+    ' The tables of a SELECT whose rows can be written back (no grouping, DISTINCT or UNION):
+    ' each as {name, name or alias to qualify its rowid}. Nothing for other statements.
     '--------------------------------------------------------------------------------------------
-    Public Function SingleTable(ByVal sqliteSql As String, ByRef qualifier As String) As String
+    Private ReadOnly JoinWords As New HashSet(Of String)(StringComparer.OrdinalIgnoreCase) From {
+        "ON", "INNER", "LEFT", "RIGHT", "OUTER", "FULL", "CROSS", "JOIN", "WHERE", "ORDER", "GROUP", "HAVING"}
+
+    Public Function FromTables(ByVal sqliteSql As String) As List(Of String())
         Dim s = Sig(Tokenize(sqliteSql))
-        If s.Count < 4 OrElse Not s(0).IsWord("SELECT") Then Return Nothing
-        If s(1).IsWord("DISTINCT") Then Return Nothing
+        If s.Count < 4 OrElse Not s(0).IsWord("SELECT") OrElse s(1).IsWord("DISTINCT") Then Return Nothing
         Dim depth As Integer = 0
         Dim from As Integer = -1
         For k = 0 To s.Count - 1
@@ -408,18 +411,36 @@ Friend Module JetSql
                 If from < 0 AndAlso s(k).IsWord("FROM") Then from = k
             End If
         Next
-        If from < 0 OrElse from + 1 >= s.Count OrElse s(from + 1).Kind <> TokKind.Ident Then Return Nothing
-        Dim table = s(from + 1).Text
-        qualifier = table
-        Dim k2 = from + 2
-        If k2 < s.Count AndAlso s(k2).IsWord("AS") Then k2 += 1
-        If k2 < s.Count AndAlso s(k2).Kind = TokKind.Ident AndAlso
-           Not {"WHERE", "ORDER", "HAVING"}.Any(Function(w) s(k2).IsWord(w)) Then
-            qualifier = s(k2).Text
-            k2 += 1
-        End If
-        If k2 < s.Count AndAlso Not {"WHERE", "ORDER", "HAVING"}.Any(Function(w) s(k2).IsWord(w)) AndAlso Not s(k2).IsSym(";") Then Return Nothing
-        Return table
+        If from < 0 Then Return Nothing
+        Dim tables As New List(Of String())
+        Dim expectTable As Boolean = True
+        depth = 0
+        For k = from + 1 To s.Count - 1
+            Dim t = s(k)
+            If t.IsSym("(") Then
+                depth += 1
+            ElseIf t.IsSym(")") Then
+                depth -= 1
+                If depth < 0 Then Exit For
+            ElseIf depth = 0 AndAlso {"WHERE", "ORDER", "HAVING", "LIMIT"}.Any(Function(w) t.IsWord(w)) Then
+                Exit For
+            ElseIf t.IsWord("SELECT") Then
+                Return Nothing
+            ElseIf t.IsWord("JOIN") OrElse t.IsSym(",") Then
+                expectTable = True
+            ElseIf t.IsWord("ON") Then
+                expectTable = False
+            ElseIf expectTable AndAlso t.Kind = TokKind.Ident AndAlso Not JoinWords.Contains(t.Text) Then
+                Dim qualifier = t.Text
+                Dim a = k + 1
+                If a < s.Count AndAlso s(a).IsWord("AS") Then a += 1
+                If a < s.Count AndAlso s(a).Kind = TokKind.Ident AndAlso Not JoinWords.Contains(s(a).Text) Then qualifier = s(a).Text
+                tables.Add({t.Text, qualifier})
+                expectTable = False
+            End If
+        Next
+        If tables.Count = 0 Then Return Nothing
+        Return tables
     End Function
 
     '--------------------------------------------------------------------------------------------

@@ -4,9 +4,10 @@ Option Explicit On
 Imports Mono.Data.Sqlite
 
 ' Stand-in for ADODB.Recordset, ADODB.Fields and ADODB.Field (ActiveX Data Objects, COM) over
-' SQLite. Open reads all rows of the query; on a plain single-table query that is not opened
-' read-only, AddNew/Update write rows back to that table (a new row is INSERTed, an edited row is
-' UPDATEd by its rowid). As in ADO, moving to another row saves the pending edit.
+' SQLite. Open reads all rows of the query. When it is not opened read-only and the query has no
+' grouping, AddNew/Update write rows back: an edited row is UPDATEd in the table of each changed
+' column by that table's rowid (joins too, as Jet does), a new row is INSERTed into the table its
+' columns come from. As in ADO, moving to another row saves the pending edit.
 Public Class Recordset
     Friend Const RowIdColumn As String = "adodb_rowid__"
 
@@ -14,9 +15,10 @@ Public Class Recordset
     Private ReadOnly _names As New List(Of String)
     Private ReadOnly _decls As New List(Of String)
     Private ReadOnly _bases As New List(Of String)
+    Private ReadOnly _fieldTables As New List(Of Integer)
     Private ReadOnly _rows As New List(Of Object())
-    Private ReadOnly _rowids As New List(Of Long)
-    Private _table As String
+    Private ReadOnly _rowids As New List(Of Object())
+    Private ReadOnly _tables As New List(Of String)
     Private _open As Boolean
     Private _pos As Integer
     Private _lock As LockTypeEnum = LockTypeEnum.adLockReadOnly
@@ -47,14 +49,16 @@ Public Class Recordset
         If result._open Then TakeFrom(result)
     End Sub
 
-    ' Reads the rows of a query; the rowid column (first, when present) marks an updatable table.
-    Friend Sub Load(ByVal conn As Connection, ByVal reader As SqliteDataReader, ByVal table As String)
+    ' Reads the rows of a query; its first columns are the rowids of the tables, when given.
+    Friend Sub Load(ByVal conn As Connection, ByVal reader As SqliteDataReader, ByVal tables As List(Of String()))
         _conn = conn
-        _table = table
-        Dim first = If(table IsNot Nothing AndAlso reader.GetName(0) = RowIdColumn, 1, 0)
-        If first = 0 Then _table = Nothing
+        Dim first As Integer = 0
+        If tables IsNot Nothing AndAlso reader.FieldCount > tables.Count AndAlso reader.GetName(0) = RowIdColumn & "0" Then
+            first = tables.Count
+            _tables.AddRange(tables.Select(Function(t) t(0)))
+        End If
         Dim schema As DataTable = Nothing
-        If _table IsNot Nothing Then
+        If first > 0 Then
             Try
                 schema = reader.GetSchemaTable
             Catch ex As Exception
@@ -64,9 +68,14 @@ Public Class Recordset
             _names.Add(reader.GetName(i))
             _decls.Add(reader.GetDataTypeName(i))
             Dim base = reader.GetName(i)
-            If schema IsNot Nothing AndAlso Not IsDBNull(schema.Rows(i)("BaseColumnName")) AndAlso
-               CStr(schema.Rows(i)("BaseColumnName")) <> "" Then base = schema.Rows(i)("BaseColumnName")
+            Dim table As Integer = If(first = 1 AndAlso schema Is Nothing, 0, -1)
+            If schema IsNot Nothing AndAlso Not IsDBNull(schema.Rows(i)("BaseTableName")) AndAlso CStr(schema.Rows(i)("BaseTableName")) <> "" Then
+                base = schema.Rows(i)("BaseColumnName")
+                Dim baseTable As String = schema.Rows(i)("BaseTableName")
+                table = _tables.FindIndex(Function(t) String.Equals(t.Trim("["c, "]"c), baseTable, StringComparison.OrdinalIgnoreCase))
+            End If
             _bases.Add(base)
+            _fieldTables.Add(table)
         Next
         While reader.Read
             Dim row(reader.FieldCount - 1 - first) As Object
@@ -74,7 +83,11 @@ Public Class Recordset
                 row(i - first) = RawValue(reader, i)
             Next
             _rows.Add(row)
-            _rowids.Add(If(first = 1, CLng(reader.GetValue(0)), 0L))
+            Dim ids(first - 1) As Object
+            For k = 0 To first - 1
+                ids(k) = reader.GetValue(k)
+            Next
+            _rowids.Add(ids)
         End While
         _open = True
         _pos = 0
@@ -93,9 +106,10 @@ Public Class Recordset
         _names.AddRange(other._names)
         _decls.AddRange(other._decls)
         _bases.AddRange(other._bases)
+        _fieldTables.AddRange(other._fieldTables)
         _rows.AddRange(other._rows)
         _rowids.AddRange(other._rowids)
-        _table = other._table
+        _tables.AddRange(other._tables)
         _open = True
         _pos = 0
     End Sub
@@ -164,41 +178,49 @@ Public Class Recordset
         CheckOpen()
         If _buffer Is Nothing Then Return
         If _conn IsNot Nothing Then
-            If _table Is Nothing Then Throw Connection.Fail("Insufficient base table information for updating or refreshing.")
-            Dim cols As New List(Of String)
-            Dim vals As New List(Of Object)
-            For i = 0 To _names.Count - 1
-                If _changed(i) Then
-                    cols.Add("[" & _bases(i) & "]")
-                    vals.Add(_buffer(i))
-                End If
-            Next
+            Dim changed = Enumerable.Range(0, _names.Count).Where(Function(i) _changed(i)).ToList
+            If changed.Any(Function(i) _fieldTables(i) < 0) OrElse (_tables.Count = 0 AndAlso Not _adding) Then
+                Throw Connection.Fail("Insufficient base table information for updating or refreshing.")
+            End If
             Dim affected As Integer
             If _adding Then
-                _conn.Run("INSERT INTO " & _table & If(cols.Count = 0, " DEFAULT VALUES",
-                          " (" & String.Join(", ", cols) & ") VALUES (" & String.Join(", ", cols.Select(Function(c) "?")) & ")"),
-                          vals, False, affected)
-                Dim rowid = CLng(_conn.Run("SELECT last_insert_rowid()", Nothing, False, affected)._rows(0)(0))
+                Dim targets = changed.Select(Function(i) _fieldTables(i)).Distinct.ToList
+                If targets.Count = 0 AndAlso _tables.Count = 1 Then targets.Add(0)
+                If targets.Count <> 1 Then Throw Connection.Fail("Insufficient base table information for updating or refreshing.")
+                Dim t = targets(0)
+                _conn.Run("INSERT INTO " & _tables(t) & If(changed.Count = 0, " DEFAULT VALUES",
+                          " (" & String.Join(", ", changed.Select(Function(i) "[" & _bases(i) & "]")) & ") VALUES (" &
+                          String.Join(", ", changed.Select(Function(i) "?")) & ")"),
+                          changed.Select(Function(i) _buffer(i)).ToList, False, affected)
+                Dim rowid = _conn.Run("SELECT last_insert_rowid()", Nothing, False, affected)._rows(0)(0)
                 ' Read the new row back, so that defaults show as the table holds them.
-                Dim back = _conn.Run("SELECT " & String.Join(", ", _bases.Select(Function(b) "[" & b & "]")) &
-                                     " FROM " & _table & " WHERE rowid = ?", New List(Of Object) From {rowid}, False, affected)
+                Dim own = Enumerable.Range(0, _names.Count).Where(Function(i) _fieldTables(i) = t).ToList
+                Dim back = _conn.Run("SELECT " & String.Join(", ", own.Select(Function(i) "[" & _bases(i) & "]")) &
+                                     " FROM " & _tables(t) & " WHERE rowid = ?", New List(Of Object) From {rowid}, False, affected)
                 If back._rows.Count = 1 Then
-                    For i = 0 To _names.Count - 1
-                        If Not _changed(i) Then _buffer(i) = back._rows(0)(i)
+                    For k = 0 To own.Count - 1
+                        _buffer(own(k)) = back._rows(0)(k)
                     Next
                 End If
+                Dim ids = Enumerable.Repeat(Of Object)(DBNull.Value, _tables.Count).ToArray
+                ids(t) = rowid
                 _rows.Add(_buffer)
-                _rowids.Add(rowid)
+                _rowids.Add(ids)
                 _pos = _rows.Count - 1
-            ElseIf cols.Count > 0 Then
-                vals.Add(_rowids(_pos))
-                _conn.Run("UPDATE " & _table & " SET " & String.Join(", ", cols.Select(Function(c) c & " = ?")) &
-                          " WHERE rowid = ?", vals, False, affected)
+            Else
+                For Each group In changed.GroupBy(Function(i) _fieldTables(i))
+                    Dim rowid = _rowids(_pos)(group.Key)
+                    If TypeOf rowid Is DBNull Then Throw Connection.Fail("Insufficient base table information for updating or refreshing.")
+                    Dim vals = group.Select(Function(i) _buffer(i)).ToList
+                    vals.Add(rowid)
+                    _conn.Run("UPDATE " & _tables(group.Key) & " SET " & String.Join(", ", group.Select(Function(i) "[" & _bases(i) & "] = ?")) &
+                              " WHERE rowid = ?", vals, False, affected)
+                Next
                 _rows(_pos) = _buffer
             End If
         ElseIf _adding Then
             _rows.Add(_buffer)
-            _rowids.Add(0)
+            _rowids.Add(New Object() {})
             _pos = _rows.Count - 1
         Else
             _rows(_pos) = _buffer
@@ -214,8 +236,10 @@ Public Class Recordset
         _names.Clear()
         _decls.Clear()
         _bases.Clear()
+        _fieldTables.Clear()
         _rows.Clear()
         _rowids.Clear()
+        _tables.Clear()
     End Sub
 
     ' An edit in progress is saved before the cursor moves, as ADO does.
