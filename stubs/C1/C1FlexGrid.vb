@@ -10,7 +10,8 @@ Option Explicit On
 ' Visible (True/False), DataType (Boolean, String, Int32/Integer, Int64/Long, Double, Single,
 ' Decimal, DateTime/Date), Format (.NET format string such as N2 or dd.MM.yyyy),
 ' AllowEditing (True/False). Keys left out keep their defaults (Width 75, Visible True,
-' AllowEditing True). The number of entries is Cols.Count. Example with three columns:
+' AllowEditing True). A value runs to the next ";" or "|", so captions hold neither. The number
+' of entries is Cols.Count. Example with three columns:
 '   Name=Code;Width=0;Visible=False|Name=Name;Caption=Bezeichnung;Width=180|Name=Aktiv;Caption=Aktiv;Width=50;DataType=Boolean
 ' StyleInfo may be empty; it is kept as given and not read.
 
@@ -471,12 +472,22 @@ Namespace C1.Win.C1FlexGrid
         Public KeyActionEnter As KeyActionEnum = KeyActionEnum.MoveDown
         Public KeyActionTab As KeyActionEnum = KeyActionEnum.None
         Public FocusRect As FocusRectEnum = FocusRectEnum.Light
-        Public SelectionMode As SelectionModeEnum = SelectionModeEnum.Default
         Public VisualStyle As VisualStyle = VisualStyle.System
         Public ClipSeparators As String = vbTab & vbCr
         Public StyleInfo As String = ""
 
         Private _scrollBars As ScrollBars = ScrollBars.Both
+        Private _selectionMode As SelectionModeEnum = SelectionModeEnum.Default
+
+        Public Property SelectionMode As SelectionModeEnum
+            Get
+                Return _selectionMode
+            End Get
+            Set(ByVal value As SelectionModeEnum)
+                _selectionMode = value
+                Invalidate()
+            End Set
+        End Property
 
         Public Sub New()
             _rows = New RowCollection(Me)
@@ -1228,9 +1239,8 @@ Namespace C1.Win.C1FlexGrid
                 Case SelectionModeEnum.Row
                     Return r >= sel.TopRow AndAlso r <= sel.BottomRow
                 Case SelectionModeEnum.Cell
-                    Return False
+                    Return r = _row AndAlso c = _col
                 Case Else
-                    If r = _row AndAlso c = _col Then Return False
                     Return r >= sel.TopRow AndAlso r <= sel.BottomRow AndAlso c >= Math.Min(_col, _colSel) AndAlso c <= Math.Max(_col, _colSel)
             End Select
         End Function
