@@ -107,22 +107,20 @@ Public Class Connection
     ' rowid of its table when the rows are to be written back), any other as a closed one.
     '--------------------------------------------------------------------------------------------
     Friend Function Run(ByVal sql As String, ByVal params As IList(Of Object), ByVal updatable As Boolean,
-                        ByRef affected As Integer) As Recordset
+                        ByRef affected As Integer, Optional ByVal tables As List(Of String()) = Nothing) As Recordset
         If Db Is Nothing Then Throw Fail("Operation is not allowed when the object is closed.")
         Dim rs As New Recordset
-        If Not Jet Then
-            sql = ServerStatement(sql)
-            If sql Is Nothing Then Return rs
-        End If
-        Dim text = JetSql.Translate(sql, Jet)
-        Dim tables As List(Of String()) = Nothing
-        If updatable Then
-            tables = JetSql.FromTables(text)
-            If tables IsNot Nothing Then
-                Dim rowids = String.Join("", tables.Select(Function(t, k) t(1) & ".rowid AS " & Recordset.RowIdColumn & k & ", "))
-                text = Regex.Replace(text, "^\s*SELECT\s", "SELECT " & rowids, RegexOptions.IgnoreCase)
+        Dim text As String = sql
+        If tables Is Nothing Then
+            If Not Jet Then
+                sql = ServerStatement(sql)
+                If sql Is Nothing Then Return rs
             End If
+            text = JetSql.Translate(sql, Jet)
+            If updatable Then tables = JetSql.FromTables(text)
         End If
+        Dim plain = text
+        If tables IsNot Nothing Then text = WithRowIds(plain, tables)
         Try
             Using cmd As New SqliteCommand(text, Db)
                 If params IsNot Nothing Then
@@ -138,11 +136,25 @@ Public Class Connection
                     rs.Load(Me, reader, tables)
                 End Using
             End Using
+        Catch ex As SqliteException When tables IsNot Nothing AndAlso ex.Message.Contains(".rowid")
+            ' A table inside a parenthesised join on the right of another join has no rowid
+            ' outside it: its columns can't be written back, the others can.
+            Dim m = Regex.Match(ex.Message, "no such column: (.+)\.rowid")
+            Dim k = tables.FindIndex(Function(t) String.Equals(t(1), m.Groups(1).Value, StringComparison.OrdinalIgnoreCase))
+            If k < 0 Then Throw Fail(ex.Message)
+            tables.RemoveAt(k)
+            Return Run(plain, params, tables.Count > 0, affected, tables)
         Catch ex As SqliteException
             ' Mono.Data.Sqlite puts "SQLite error" on a line of its own before the message.
             Throw Fail(Regex.Replace(ex.Message, "^SQLite error\s*", ""))
         End Try
         Return rs
+    End Function
+
+    ' The query with the rowid of each of its tables in front, as Recordset.Load expects them.
+    Private Shared Function WithRowIds(ByVal text As String, ByVal tables As List(Of String())) As String
+        Dim rowids = String.Join("", tables.Select(Function(t, k) t(1) & ".rowid AS " & Recordset.RowIdColumn & k & ", "))
+        Return Regex.Replace(text, "^\s*SELECT\s", "SELECT " & rowids, RegexOptions.IgnoreCase)
     End Function
 
     Friend Shared Function Fail(ByVal message As String) As COMException
@@ -218,6 +230,10 @@ Public Class Connection
         If Regex.IsMatch(sql, "^\s*EXEC", RegexOptions.IgnoreCase) Then
             Throw Fail("Could not find stored procedure '" & Regex.Match(sql, "^\s*EXEC\w*\s+(\S+)", RegexOptions.IgnoreCase).Groups(1).Value & "'.")
         End If
+        ' <this database>.dbo.<table> and dbo.<table> name a table of the current database.
+        sql = Regex.Replace(sql, NamePattern & "\s*\.\s*(?:\[dbo\]|dbo)\s*\.",
+                            Function(n) If(String.Equals(Unquote(n.Groups(1).Value), _catalog, StringComparison.OrdinalIgnoreCase), "", n.Value), RegexOptions.IgnoreCase)
+        sql = Regex.Replace(sql, "(?<![\w\].])(?:\[dbo\]|dbo)\s*\.", "", RegexOptions.IgnoreCase)
         ' sys.databases: the system databases, then one row per file.
         If Regex.IsMatch(sql, "\bsys\s*\.\s*databases\b", RegexOptions.IgnoreCase) Then
             Dim rows As New List(Of String) From {"SELECT 'master' AS name, 1 AS database_id", "SELECT 'tempdb', 2", "SELECT 'model', 3", "SELECT 'msdb', 4"}

@@ -150,8 +150,10 @@ Friend Module JetSql
             ElseIf t.IsSym("&") Then
                 outp.Add(New Tok(TokKind.Sym, "||"))
             ElseIf t.Kind = TokKind.DateLit Then
+                ' Access #date#: month first (#12/31/2020#), else day first (#31/12/2020#).
                 Dim d As Date
-                If TryParseDate(t.Text.Trim("#"c), d, CultureInfo.InvariantCulture) Then
+                If DateTime.TryParseExact(t.Text.Trim("#"c), {"M/d/yyyy", "M/d/yyyy H:mm:ss", "d/M/yyyy", "d/M/yyyy H:mm:ss", "yyyy-M-d", "yyyy-M-d H:mm:ss"},
+                                          CultureInfo.InvariantCulture, DateTimeStyles.None, d) Then
                     outp.Add(New Tok(TokKind.Str, "'" & d.ToString(DateFormat, CultureInfo.InvariantCulture) & "'"))
                 Else
                     outp.Add(t)
