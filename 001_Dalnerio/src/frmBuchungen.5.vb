@@ -420,6 +420,37 @@ Partial Public Class frmBuchungen
         End If
     End Sub
 
+    ''' <summary>
+    ''' True when the caller may go on: no booking is shown, nothing changed since it was loaded or
+    ''' saved (header fields against their sTag values, grid edits through bEdit), the user answered
+    ''' No, or the changes were saved. Cancel gives False.
+    ''' </summary>
+    Private Function Isedited() As Boolean
+        If lblCode.Text = "" Then Return True
+        If TextChange(txtVermerk) Or TextChange(txtSpritzVermerk) Or TextBooleanChange(chkGap) Then bEdit = True
+        If sTagWitterung <> TagCode(cboWitterung) Or sTagAusbringung <> TagCode(cboAusbringung) Then bEdit = True
+        If sTagVegetation <> TagCode(cboVegetation) Or sTagBuchungsart <> TagCode(cboBuchungsart) Then bEdit = True
+        If sTagDate <> "" And (sTagDate <> IstNullD(dtBuchungsDatum.Value) Or sTagUhrzeit <> IstNullD(dtBuchungsUhrzeit.Value)) Then bEdit = True
+        If bEdit = False Then Return True
+        Select Case MsgBox("Wollen Sie die Änderungen speichern?", MsgBoxStyle.YesNoCancel Or MsgBoxStyle.Question, "Speichern....")
+            Case MsgBoxResult.Yes
+                SaveBuchung()
+                Return True
+            Case MsgBoxResult.No
+                Return True
+        End Select
+        Return False
+    End Function
+
+    ''' <summary>
+    ''' Code of the selected entry as SaveBuchung stores it in the sTag fields: "" for the blank
+    ''' entry 0 or no selection.
+    ''' </summary>
+    Private Function TagCode(ByVal cbo As ComboBox) As String
+        If cbo.SelectedIndex > 0 Then Return CType(cbo.SelectedItem, mytxtItem).mysData
+        Return ""
+    End Function
+
     Private Sub cmdShowDiapersMasch_Click(sender As Object, e As EventArgs)
         If docPersonen.SelectedIndex = 0 Then
             'Personen
