@@ -2346,9 +2346,9 @@ Partial Class frmWiesen
         '
         'cboDruckenKulturfilter
         '
-        Me.cboDruckenKulturfilter.Location = New System.Drawing.Point(100, 14)
+        Me.cboDruckenKulturfilter.Location = New System.Drawing.Point(8, 14)
         Me.cboDruckenKulturfilter.Name = "cboDruckenKulturfilter"
-        Me.cboDruckenKulturfilter.Size = New System.Drawing.Size(220, 21)
+        Me.cboDruckenKulturfilter.Size = New System.Drawing.Size(312, 21)
         Me.cboDruckenKulturfilter.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.cboDruckenKulturfilter.FormattingEnabled = True
         Me.cboDruckenKulturfilter.TabIndex = 200
