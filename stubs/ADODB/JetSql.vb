@@ -135,8 +135,8 @@ Friend Module JetSql
     Public Function Translate(ByVal sql As String, ByVal jet As Boolean) As String
         Dim toks = Tokenize(sql)
         Dim s = Sig(toks)
-        If s.Count >= 2 AndAlso s(0).IsWord("CREATE") AndAlso s(1).IsWord("TABLE") Then Return TranslateCreate(toks)
-        If s.Count >= 4 AndAlso s(0).IsWord("ALTER") AndAlso s(1).IsWord("TABLE") Then Return TranslateAlter(toks)
+        If s.Count >= 2 AndAlso s(0).IsWord("CREATE") AndAlso s(1).IsWord("TABLE") Then Return TranslateCreate(toks, jet)
+        If s.Count >= 4 AndAlso s(0).IsWord("ALTER") AndAlso s(1).IsWord("TABLE") Then Return TranslateAlter(toks, jet)
 
         Dim outp As New List(Of Tok)
         Dim i As Integer = 0
@@ -302,7 +302,7 @@ Friend Module JetSql
     ' DDL: columns keep their declared Access / SQL Server type name (so values come back with
     ' the right type); a second word gives SQLite the storage affinity that fits.
     '--------------------------------------------------------------------------------------------
-    Private Function TranslateCreate(ByVal toks As List(Of Tok)) As String
+    Private Function TranslateCreate(ByVal toks As List(Of Tok), ByVal jet As Boolean) As String
         Dim open = toks.FindIndex(Function(t) t.IsSym("("))
         If open < 0 Then Return Join(toks)
         Dim sb As New StringBuilder(Join(toks.GetRange(0, open + 1)))
@@ -317,27 +317,27 @@ Friend Module JetSql
                 depth -= 1
             End If
             If depth = 0 AndAlso t.IsSym(",") Then
-                sb.Append(ColumnDef(part)).Append(",")
+                sb.Append(ColumnDef(part, jet)).Append(",")
                 part.Clear()
             Else
                 part.Add(t)
             End If
         Next
-        sb.Append(ColumnDef(part))
+        sb.Append(ColumnDef(part, jet))
         If k < toks.Count Then sb.Append(Join(toks.GetRange(k, toks.Count - k)))
         Return sb.ToString
     End Function
 
-    Private Function TranslateAlter(ByVal toks As List(Of Tok)) As String
+    Private Function TranslateAlter(ByVal toks As List(Of Tok), ByVal jet As Boolean) As String
         Dim add = toks.FindIndex(Function(t) t.IsWord("ADD"))
         If add < 0 Then Return Join(toks)
         Dim start = add + 1
         Dim nx = NextSig(toks, start)
         If nx > 0 AndAlso toks(nx).IsWord("COLUMN") Then start = nx + 1
-        Return Join(toks.GetRange(0, start)) & ColumnDef(toks.GetRange(start, toks.Count - start))
+        Return Join(toks.GetRange(0, start)) & ColumnDef(toks.GetRange(start, toks.Count - start), jet)
     End Function
 
-    Private Function ColumnDef(ByVal part As List(Of Tok)) As String
+    Private Function ColumnDef(ByVal part As List(Of Tok), ByVal jet As Boolean) As String
         Dim nm = NextSig(part, 0)
         If nm < 0 Then Return Join(part)
         If {"CONSTRAINT", "PRIMARY", "UNIQUE", "FOREIGN", "CHECK"}.Any(Function(w) part(nm).IsWord(w)) Then Return Join(part)
@@ -359,7 +359,10 @@ Friend Module JetSql
             Case "string"
                 If args = "" AndAlso Not name.Equals("memo", StringComparison.OrdinalIgnoreCase) Then args = "(255)"
                 decl = name & If(name.Equals("memo", StringComparison.OrdinalIgnoreCase), " text", "") & args & " COLLATE NOCASE"
-            Case "bool", "int32"
+            Case "bool"
+                ' A Jet Yes/No column holds No where nothing was written.
+                decl = name & args & " integer" & If(jet, " DEFAULT 0", "")
+            Case "int32"
                 decl = name & args & If(name.ToLowerInvariant.Contains("int"), "", " integer")
             Case "date"
                 decl = name & args & " text"
