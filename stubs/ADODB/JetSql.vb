@@ -147,8 +147,9 @@ Friend Module JetSql
                 outp.Add(New Tok(TokKind.Num, If(jet, "-1", "1")))
             ElseIf t.IsWord("FALSE") Then
                 outp.Add(New Tok(TokKind.Num, "0"))
-            ElseIf t.IsSym("&") Then
-                outp.Add(New Tok(TokKind.Sym, "||"))
+            ElseIf jet AndAlso t.IsSym("/") Then
+                ' Jet divides as floating point; SQLite divides integers as integers.
+                outp.Add(New Tok(TokKind.Sym, "* 1.0 /"))
             ElseIf t.Kind = TokKind.DateLit Then
                 ' Access #date#: month first (#12/31/2020#), else day first (#31/12/2020#).
                 Dim d As Date
@@ -268,7 +269,28 @@ Friend Module JetSql
         Return False
     End Function
 
+    ' Access "&" joins texts (Null as ""), below "+" and "-": a & b + c is jconcat(a, jplus(b, c)).
     Private Function Chain(ByVal seg As List(Of Tok)) As List(Of Tok)
+        If Not seg.Any(Function(t) t.IsSym("&")) Then Return AddChain(seg)
+        Dim parts As New List(Of List(Of Tok)) From {New List(Of Tok)}
+        For Each t In seg
+            If t.IsSym("&") Then
+                parts.Add(New List(Of Tok))
+            Else
+                parts(parts.Count - 1).Add(t)
+            End If
+        Next
+        Dim text = Join(seg)
+        Dim lead = text.Substring(0, text.Length - text.TrimStart.Length)
+        Dim trail = text.Substring(text.TrimEnd.Length)
+        Dim acc = Join(AddChain(parts(0))).Trim
+        For k = 1 To parts.Count - 1
+            acc = "jconcat(" & acc & ", " & Join(AddChain(parts(k))).Trim & ")"
+        Next
+        Return New List(Of Tok) From {New Tok(TokKind.Group, lead & acc & trail)}
+    End Function
+
+    Private Function AddChain(ByVal seg As List(Of Tok)) As List(Of Tok)
         Dim terms As New List(Of List(Of Tok)) From {New List(Of Tok)}
         Dim ops As New List(Of String)
         Dim prev As Tok = Nothing
@@ -556,7 +578,7 @@ Friend Module JetSql
         If registered Then Return
         registered = True
         For Each t In {GetType(FnDateValue), GetType(FnVal), GetType(FnCDbl), GetType(FnCDate), GetType(FnConvert),
-                       GetType(FnDateAdd), GetType(FnIsNull), GetType(FnFirst), GetType(FnPlus)}
+                       GetType(FnDateAdd), GetType(FnIsNull), GetType(FnFirst), GetType(FnPlus), GetType(FnConcat)}
             SqliteFunction.RegisterFunction(t)
         Next
     End Sub
@@ -696,5 +718,14 @@ Friend Class FnPlus
             If Double.TryParse(s, NumberStyles.Float, CultureInfo.InvariantCulture, x) Then Return x + CDbl(num)
         End If
         Return CStr(a) & CStr(b)
+    End Function
+End Class
+
+' Access a & b: the texts joined, Null taken as "".
+<SqliteFunction(Name:="jconcat", Arguments:=2, FuncType:=FunctionType.Scalar)>
+Friend Class FnConcat
+    Inherits SqliteFunction
+    Public Overrides Function Invoke(ByVal args() As Object) As Object
+        Return If(TypeOf args(0) Is DBNull, "", CStr(args(0))) & If(TypeOf args(1) Is DBNull, "", CStr(args(1)))
     End Function
 End Class
