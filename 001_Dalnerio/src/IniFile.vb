@@ -12,8 +12,11 @@ Public Class IniFile
     Public FileName As String = ""
 
     Private Function ReadLines() As List(Of String)
-        If File.Exists(FileName) Then Return New List(Of String)(File.ReadAllLines(FileName))
-        Return New List(Of String)
+        Try
+            Return New List(Of String)(File.ReadAllLines(FileName))
+        Catch ex As IOException
+            Return New List(Of String)
+        End Try
     End Function
 
     Private Shared Function SectionOf(ByVal sLine As String) As String
