@@ -410,7 +410,7 @@ Partial Module DalnerioMod
 
 
         If Now.Month > 9 Then
-            dNeuVog = DateAdd(DateInterval.Day, 1, AufzeichnungenBis)
+            dNeuVog = DateAdd(DateInterval.Day, 1, CDate(AufzeichnungenBis))
             '*** Fenster Cockpit umstellen !!! , hier kein Zugriff natürlich
             If fForms.Contains("frmGlobalGapDrucken") Then
                 fGlobalGapDrucken.dtFilterVon.Value = dNeuVog

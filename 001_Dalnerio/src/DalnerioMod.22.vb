@@ -4,7 +4,6 @@ Option Explicit On
 Imports System.Data.OleDb
 Imports System.Data.SqlClient
 Imports ADODB
-Imports System.String
 Imports C1.Win.C1FlexGrid
 Imports System.Runtime.CompilerServices
 Imports Microsoft.Win32

@@ -5,7 +5,7 @@ Partial Module DalnerioMod
     ''' nWirtschaftsJahr and the gap flag. The herbizid, wirkstoffmaxdosis and mittelmaxdosisbruehe
     ''' branches also run an update through conn before returning.
     ''' </summary>
-    Public Function maxdosis_sql(status As String, swabcode As String, fvon As Date, fbis As Date, smcode As String, buchnr As Integer, gap As Boolean) As String
+    Public Function maxdosis_sql(status As String, Optional swabcode As String = "", Optional fvon As Date = Nothing, Optional fbis As Date = Nothing, Optional smcode As String = "", Optional buchnr As Integer = 0, Optional gap As Boolean = False) As String
         Dim rsb As ADODB.Recordset
         Dim sql As String
         rsb = New ADODB.RecordsetClass

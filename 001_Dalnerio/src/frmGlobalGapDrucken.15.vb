@@ -449,8 +449,8 @@ Partial Public Class frmGlobalGapDrucken
             ' Both pickers move to the day after the last submission, so a submission on day D
             ' gives D + 1. An empty list leaves LogMessageID empty, so the conversion fails and
             ' control goes to z.
-            dtFilterVon.Value = DateAdd(DateInterval.Day, 1, LogMessageID)   'ist die Alte abgabe das andere wird ehh wieder gesetzt
-            dtLoeschdatum.Value = DateAdd(DateInterval.Day, 1, LogMessageID)
+            dtFilterVon.Value = DateAdd(DateInterval.Day, 1, CDate(LogMessageID))   'ist die Alte abgabe das andere wird ehh wieder gesetzt
+            dtLoeschdatum.Value = DateAdd(DateInterval.Day, 1, CDate(LogMessageID))
 
 
             If quelle = "Button" Then

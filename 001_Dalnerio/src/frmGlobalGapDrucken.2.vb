@@ -66,7 +66,7 @@ Partial Public Class frmGlobalGapDrucken
 
         ' The date is built as day.month.year text and converted implicitly, so it parses
         ' correctly only under a culture that reads that order.
-        Me.dtFilterBis.Value = Day(Now) & "." & Month(Now) & "." & Year(Now)
+        Me.dtFilterBis.Value = DateAndTime.Day(Now) & "." & Month(Now) & "." & Year(Now)
         ' AddYears keeps day and month, so 29 February becomes 28 February a year back.
         Me.dtFilterVon.Value = Today.AddYears(-1)
 

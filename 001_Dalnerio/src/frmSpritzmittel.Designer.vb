@@ -178,7 +178,7 @@ Partial Class frmSpritzmittel
     Private WithEvents AlleMittelDesAktuellenWirtschaftsjahresSeitAbgabeToolStripMenuItem As ToolStripMenuItem
     Private WithEvents AlleMittelDesAktuellenUndVorherigenJahresAnzeigenToolStripMenuItem As ToolStripMenuItem
     Private WithEvents AlleMittelMitKodexfehlerAnzeigenFehlendeSBRProduktzuordnungToolStripMenuItem As ToolStripMenuItem
-    Private WithEvents rchAnzeige As RichTextBox
+    Friend WithEvents rchAnzeige As RichTextBox
     Private WithEvents lblMittelKodex As Label
     Private WithEvents AlleMittelLöschenWelcheSeitZweiJahrenNichtMehrVerwendetWurdenToolStripMenuItem As ToolStripMenuItem
     Private WithEvents AlleMittelOhneEinheitToolStripMenuItem1 As ToolStripMenuItem
