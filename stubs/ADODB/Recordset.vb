@@ -31,7 +31,8 @@ Public Class Recordset
                     Optional ByVal LockType As LockTypeEnum = LockTypeEnum.adLockUnspecified,
                     Optional ByVal Options As Integer = -1)
         If _open Then Throw Connection.Fail("Operation is not allowed when the object is open.")
-        Dim conn As Connection = ActiveConnection
+        ' A missing connection (Type.Missing) is none: a Command then brings its own, as in ADO.
+        Dim conn As Connection = TryCast(ActiveConnection, Connection)
         Dim sql As String
         Dim params As List(Of Object) = Nothing
         If TypeOf Source Is Command Then
