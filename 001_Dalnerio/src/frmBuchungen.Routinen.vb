@@ -372,4 +372,39 @@ Partial Public Class frmBuchungen
         rsk.Close()
     End Sub
 
+    ''' <summary>
+    ''' Takes the materials chosen in frmDiaMaterial (codes separated by line feeds) into the
+    ''' material grid, each with the quantity dMenge, its unit and this year's price, as
+    ''' grdMaterial_AfterEdit fills a typed row.
+    ''' </summary>
+    Sub SetMaterial(ByVal sMaterialCode As String, ByVal dMenge As Decimal)
+        Dim i As Integer = 0
+        Dim aa() As String
+        Dim rs As New ADODB.Recordset
+        Dim cmd As ADODB.Command
+
+        ' leere erste zeile löschen
+        If grdMaterial.Rows.Count > 1 Then
+            If grdMaterial.Item(grdMaterial.Row, 1) = "" Then grdMaterial.Rows.Count = 1
+        End If
+
+        aa = Split(sMaterialCode.Trim(), vbLf)
+        For i = 0 To UBound(aa)
+            grdMaterial.AddItem("")
+            grdMaterial.Item(grdMaterial.Rows.Count - 1, 1) = aa(i)
+            cmd = New ADODB.Command
+            cmd.ActiveConnection = conn
+            cmd.CommandText = "SELECT Einheiten.Bezeichnung FROM (Einheiten INNER JOIN material ON Einheiten.Code = material.Einheitcode) WHERE (material.code = ?)"
+            cmd.Parameters.Append(cmd.CreateParameter("code", DataTypeEnum.adVarWChar, ParameterDirectionEnum.adParamInput, 255, aa(i)))
+            rs.Open(cmd, , CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
+            If Not rs.EOF And Not rs.BOF Then grdMaterial.Item(grdMaterial.Rows.Count - 1, 2) = IstNull(rs.Fields("Bezeichnung").Value)
+            rs.Close()
+            grdMaterial.Item(grdMaterial.Rows.Count - 1, 3) = dMenge
+            grdMaterial.Item(grdMaterial.Rows.Count - 1, 4) = getMaterialKosten(aa(i))
+            AddDelPic(grdMaterial, grdMaterial.Rows.Count - 1, 6)
+        Next
+        CalcMaterial()
+        bEdit = True
+    End Sub
+
 End Class
