@@ -407,4 +407,41 @@ Partial Public Class frmBuchungen
         bEdit = True
     End Sub
 
+    ''' <summary>
+    ''' Stores the use reasons that frmMitteleinsatzgrund lists for the product sMittelcode in the
+    ''' booking shown. ldd holds each reason's code (Einsatzgrund.Code) under its line in that list,
+    ''' kept as Zeile; its name and association code come from Einsatzgrund, as
+    ''' ausbessernbuchungeinsatzgrund stores them. With nModus 1 the list replaces the reasons stored
+    ''' for the product. Empty lines store nothing.
+    ''' </summary>
+    Public Sub SaveBuchungMittelEinsatzgrund(ByVal sMittelcode As String, ByVal nModus As Integer, ByVal ldd As Dictionary(Of String, String))
+        Dim cmd As ADODB.Command
+        Dim nBuchungsnr As Integer = Val(txtBuchungsNr.Text)
+        Dim nJahr As Integer = Val(txtWirtschaftsjahr.Text)
+
+        If nModus = 1 Then
+            cmd = New ADODB.Command
+            cmd.ActiveConnection = conn
+            cmd.CommandText = "DELETE FROM BuchungMittelEinsatzgrund WHERE (Buchungsnr = ?) AND (Wirtschaftsjahr = ?) AND (Mittelcode = ?)"
+            cmd.Parameters.Append(cmd.CreateParameter("nr", DataTypeEnum.adInteger, ParameterDirectionEnum.adParamInput, 4, nBuchungsnr))
+            cmd.Parameters.Append(cmd.CreateParameter("jahr", DataTypeEnum.adInteger, ParameterDirectionEnum.adParamInput, 4, nJahr))
+            cmd.Parameters.Append(cmd.CreateParameter("mittel", DataTypeEnum.adVarWChar, ParameterDirectionEnum.adParamInput, 50, If(sMittelcode, "")))
+            cmd.Execute()
+        End If
+        For Each sZeile As String In ldd.Keys
+            If IstNull(ldd(sZeile)) = "" Then Continue For
+            cmd = New ADODB.Command
+            cmd.ActiveConnection = conn
+            cmd.CommandText = "INSERT INTO BuchungMittelEinsatzgrund (Code, Buchungsnr, Wirtschaftsjahr, Mittelcode, Einsatzgrundcode, Einsatzgrund, EinsatzgrundVerbandCode, Zeile)" &
+                " SELECT ?, ?, ?, ?, Code, Einsatzgrund, VerbandCode, ? FROM Einsatzgrund WHERE (Code = ?)"
+            cmd.Parameters.Append(cmd.CreateParameter("code", DataTypeEnum.adVarWChar, ParameterDirectionEnum.adParamInput, 50, CreateGUID()))
+            cmd.Parameters.Append(cmd.CreateParameter("nr", DataTypeEnum.adInteger, ParameterDirectionEnum.adParamInput, 4, nBuchungsnr))
+            cmd.Parameters.Append(cmd.CreateParameter("jahr", DataTypeEnum.adInteger, ParameterDirectionEnum.adParamInput, 4, nJahr))
+            cmd.Parameters.Append(cmd.CreateParameter("mittel", DataTypeEnum.adVarWChar, ParameterDirectionEnum.adParamInput, 50, If(sMittelcode, "")))
+            cmd.Parameters.Append(cmd.CreateParameter("zeile", DataTypeEnum.adVarWChar, ParameterDirectionEnum.adParamInput, 50, sZeile))
+            cmd.Parameters.Append(cmd.CreateParameter("grund", DataTypeEnum.adVarWChar, ParameterDirectionEnum.adParamInput, 50, ldd(sZeile)))
+            cmd.Execute()
+        Next
+    End Sub
+
 End Class
