@@ -39,6 +39,7 @@ Namespace C1.Win.C1Command
 
     Public Class C1DockingTab
         Inherits TabControl
+        Implements ISupportInitialize
 
         Public TabsSpacing As Integer
         Public TabStyle As TabStyleEnum
@@ -47,6 +48,12 @@ Namespace C1.Win.C1Command
         Public TabLook As ButtonLookFlags = ButtonLookFlags.Text
 
         Public TabSizeMode As TabSizeModeEnum
+
+        Public Sub BeginInit() Implements ISupportInitialize.BeginInit
+        End Sub
+
+        Public Sub EndInit() Implements ISupportInitialize.EndInit
+        End Sub
 
         Public Shadows Property SelectedTab As C1DockingTabPage
             Get
