@@ -1117,7 +1117,6 @@ Namespace C1.Win.C1FlexGrid
         Private Sub HitTest(ByVal p As Point, ByRef row As Integer, ByRef col As Integer)
             row = -1 : col = -1
             If p.X >= DataWidth() OrElse p.Y >= DataHeight() Then Return
-            Dim lastRow As Integer = Math.Min(_rows.Fixed, _rows.Count) - 1
             For i As Integer = 0 To _rows.Count - 1
                 If i >= _rows.Fixed AndAlso i < _rows.Fixed + _topRow Then Continue For
                 Dim t As Integer = RowTop(i)
@@ -1301,10 +1300,6 @@ Namespace C1.Win.C1FlexGrid
                 End If
             End If
             MyBase.OnMouseDown(e)
-        End Sub
-
-        Protected Overrides Sub OnMouseLeave(ByVal e As EventArgs)
-            MyBase.OnMouseLeave(e)
         End Sub
 
         Protected Overrides Sub OnDoubleClick(ByVal e As EventArgs)
