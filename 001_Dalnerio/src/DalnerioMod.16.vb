@@ -17,7 +17,7 @@ Imports Newtonsoft.Json
 Imports System.Data.SqlClient
 
 Partial Module DalnerioMod
-    Public fForms As Collection
+    Public fForms As New Collection
     ' Dient der Unterscheidung ob Zugriff auf MSAccess oder  Dalnerio erfolgen soll: 0=Mdb,1=Dalnerio,-1=Backup
     ' Variablen, die bestimmen ob multidatabase verwendet wird
     Public bMultidb As Boolean

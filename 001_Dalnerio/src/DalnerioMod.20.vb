@@ -5,7 +5,7 @@ Module DalnerioMod
     ''' <summary>
     ''' Shared by every call in this module. They must be set before either routine runs.
     ''' </summary>
-    Public conn As ADODB.Connection
+    Public conn As New ADODB.Connection
     Public sAccess As String
 
     ''' <summary>
