@@ -1,0 +1,84 @@
+Option Strict Off
+Option Explicit On
+
+''' <summary>
+''' A run folder as a user has it: c:/Dalnerio/daten.ini (Access mode) and a Dalnerio.mdb that
+''' CreateDB built from LVW.CDB and LVW.fill. Open makes a fresh copy the working folder and opens
+''' it behind the licence check, with the program's own Connection_Open("Backup").
+''' </summary>
+Public Module TestRun
+    Private sTemplate As String
+
+    Public Function Open(Optional ByVal nJahr As Integer = 2026) As String
+        If sTemplate Is Nothing Then sTemplate = MakeFolder(True)
+        Dim sRun As String = MakeFolder(False)
+        File.Copy(Path.Combine(sTemplate, "Dalnerio.mdb"), Path.Combine(sRun, "Dalnerio.mdb"), True)
+        Directory.SetCurrentDirectory(sRun)
+        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+            f.Dispose()
+        Next
+        If conn.State <> 0 Then conn.Close()
+        sAppPath = sRun
+        Connection_Open("Backup")
+        conn.Execute("INSERT INTO Einstellungen (Wirtschaftsjahr, showassistent) VALUES (" & nJahr & ", -1)")
+        nWirtschaftsJahr = nJahr
+        Return sRun
+    End Function
+
+    Private Function MakeFolder(ByVal bCreateDB As Boolean) As String
+        Dim sRun As String = Path.Combine(Path.GetTempPath(), "dalnerio-" & Guid.NewGuid.ToString("N"))
+        Directory.CreateDirectory(Path.Combine(sRun, "c:", "Dalnerio"))
+        Directory.CreateDirectory(Path.Combine(sRun, "reports"))
+        File.WriteAllText(Path.Combine(sRun, "c:", "Dalnerio", "daten.ini"), "[Server]" & vbLf & "Access: 1" & vbLf & "Dbpath: " & sRun & vbLf)
+        If bCreateDB Then
+            File.WriteAllBytes(Path.Combine(sRun, "Dalnerio.mdb"), New Byte() {})
+            Dim psi As New ProcessStartInfo("mono", """" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "CreateDB.exe") & """")
+            psi.WorkingDirectory = sRun
+            psi.UseShellExecute = False
+            psi.EnvironmentVariables("MONO_IOMAP") = "all"
+            Process.Start(psi).WaitForExit(120000)
+        End If
+        Return sRun
+    End Function
+
+    ''' <summary>Runs a SELECT and gives its first column of the first row, or Nothing.</summary>
+    Public Function Scalar(ByVal sSql As String) As Object
+        Dim rs As New Recordset
+        rs.Open(sSql, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
+        Scalar = If(rs.EOF, Nothing, rs.Fields(0).Value)
+        rs.Close()
+    End Function
+End Module
+
+''' <summary>
+''' Answers the message boxes and input boxes a job shows, as a user would, and keeps their
+''' captions and texts; the program's own dialog forms are left to the test. Shown dialogs are
+''' modal, so their own message loop runs this timer.
+''' </summary>
+Public Class Dialogs
+    Implements IDisposable
+    Public ReadOnly Seen As New List(Of String)
+    Public Answer As DialogResult = DialogResult.Yes
+    Public Input As String = ""
+    Private WithEvents tmr As New Timer With {.Interval = 100}
+
+    Public Sub New()
+        tmr.Start()
+    End Sub
+
+    Private Sub tmr_Tick(sender As Object, e As EventArgs) Handles tmr.Tick
+        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+            If Not f.Modal Or f.GetType.Assembly Is GetType(frmMain).Assembly Then Continue For
+            Dim fText = f.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+            Seen.Add(f.Text & ": " & If(fText Is Nothing, "", fText.GetValue(f)))
+            For Each t As TextBox In f.Controls.OfType(Of TextBox)()
+                t.Text = Input
+            Next
+            f.DialogResult = If(fText Is Nothing And Answer = DialogResult.Yes, DialogResult.OK, Answer)
+        Next
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        tmr.Dispose()
+    End Sub
+End Class
