@@ -70,7 +70,7 @@ Partial Class frmWareneinkauf
         Me.grdEinkauf.Font = New System.Drawing.Font("Microsoft Sans Serif", 11.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.grdEinkauf.Location = New System.Drawing.Point(6, 6)
         Me.grdEinkauf.Name = "grdEinkauf"
-        Me.grdEinkauf.Size = New System.Drawing.Size(710, 455)
+        Me.grdEinkauf.Size = New System.Drawing.Size(850, 410)
         Me.grdEinkauf.TabIndex = 0
         Me.grdEinkauf.Rows.Count = 1
         Me.grdEinkauf.Rows.DefaultSize = 23
@@ -79,7 +79,7 @@ Partial Class frmWareneinkauf
         'cmdAddEinkauf
         '
         Me.cmdAddEinkauf.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.cmdAddEinkauf.Location = New System.Drawing.Point(722, 6)
+        Me.cmdAddEinkauf.Location = New System.Drawing.Point(6, 424)
         Me.cmdAddEinkauf.Name = "cmdAddEinkauf"
         Me.cmdAddEinkauf.Size = New System.Drawing.Size(128, 39)
         Me.cmdAddEinkauf.TabIndex = 1
@@ -89,7 +89,7 @@ Partial Class frmWareneinkauf
         'cmdDelEinkauf
         '
         Me.cmdDelEinkauf.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.cmdDelEinkauf.Location = New System.Drawing.Point(722, 51)
+        Me.cmdDelEinkauf.Location = New System.Drawing.Point(140, 424)
         Me.cmdDelEinkauf.Name = "cmdDelEinkauf"
         Me.cmdDelEinkauf.Size = New System.Drawing.Size(128, 39)
         Me.cmdDelEinkauf.TabIndex = 2
@@ -115,7 +115,7 @@ Partial Class frmWareneinkauf
         Me.grdEinkaufMaterial.Font = New System.Drawing.Font("Microsoft Sans Serif", 11.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.grdEinkaufMaterial.Location = New System.Drawing.Point(6, 6)
         Me.grdEinkaufMaterial.Name = "grdEinkaufMaterial"
-        Me.grdEinkaufMaterial.Size = New System.Drawing.Size(710, 455)
+        Me.grdEinkaufMaterial.Size = New System.Drawing.Size(850, 410)
         Me.grdEinkaufMaterial.TabIndex = 0
         Me.grdEinkaufMaterial.Rows.Count = 1
         Me.grdEinkaufMaterial.Rows.DefaultSize = 23
@@ -124,7 +124,7 @@ Partial Class frmWareneinkauf
         'cmdAddEinkaufMaterial
         '
         Me.cmdAddEinkaufMaterial.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.cmdAddEinkaufMaterial.Location = New System.Drawing.Point(722, 6)
+        Me.cmdAddEinkaufMaterial.Location = New System.Drawing.Point(6, 424)
         Me.cmdAddEinkaufMaterial.Name = "cmdAddEinkaufMaterial"
         Me.cmdAddEinkaufMaterial.Size = New System.Drawing.Size(128, 39)
         Me.cmdAddEinkaufMaterial.TabIndex = 1
@@ -134,7 +134,7 @@ Partial Class frmWareneinkauf
         'cmdDelEinkaufMaterial
         '
         Me.cmdDelEinkaufMaterial.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.cmdDelEinkaufMaterial.Location = New System.Drawing.Point(722, 51)
+        Me.cmdDelEinkaufMaterial.Location = New System.Drawing.Point(140, 424)
         Me.cmdDelEinkaufMaterial.Name = "cmdDelEinkaufMaterial"
         Me.cmdDelEinkaufMaterial.Size = New System.Drawing.Size(128, 39)
         Me.cmdDelEinkaufMaterial.TabIndex = 2
