@@ -12,7 +12,7 @@ Partial Module DalnerioMod
     Public SQLConn As String
     Public Reconn As ADODB.Connection
     Public sLocalPath As String = "c:\Dalnerio\"
-    Public sAzureVersionUrl
+    Public sAzureVersionUrl = My.Settings.sAzureVersionUrl
 #Region "Mittelkontrolle"
     'Schlage auf Zulässigkeit überprüfen
     Function Mittelkontrolle(mcode As String, wcode As String, sWiese As String, bkontrolle As Boolean) As String

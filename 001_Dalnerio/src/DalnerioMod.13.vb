@@ -8,13 +8,13 @@ Imports System.Web
 Partial Module DalnerioMod
 
     Public sLiveVOG As String
-    Public sAwsUrl As Object
-    Public sAwsUrlBetriebsdaten As Object
-    Public sAwsUrlGet As Object
-    Public sAzureGetKatasterdatenUrl As Object
-    Public sAzurePostGeraetVog As Object
-    Public sAzurePostBetriebsheft As Object
-    Public sAzureHostKeyAll As Object
+    Public sAwsUrl As Object = My.Settings.sAwsUrl
+    Public sAwsUrlBetriebsdaten As Object = My.Settings.sAwsUrlBetriebsdaten
+    Public sAwsUrlGet As Object = My.Settings.sAwsUrlGet
+    Public sAzureGetKatasterdatenUrl As Object = My.Settings.sAzureGetKatasterdatenUrl
+    Public sAzurePostGeraetVog As Object = My.Settings.sAzurePostGeraetVog
+    Public sAzurePostBetriebsheft As Object = My.Settings.sAzurePostBetriebsheft
+    Public sAzureHostKeyAll As Object = My.Settings.sAzureHostKeyAll
 
 
     ''' <summary>

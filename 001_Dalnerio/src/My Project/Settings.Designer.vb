@@ -51,6 +51,78 @@ Namespace My
                 Return CType(Me("Dalnerio_garvivo_betriebsheft_XWSNutriExchangeService"), String)
             End Get
         End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("http://127.0.0.1:8731/vog/stammdaten?")>  _
+        Public ReadOnly Property sAwsUrl() As String
+            Get
+                Return CType(Me("sAwsUrl"), String)
+            End Get
+        End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("http://127.0.0.1:8731/vog/betriebsdaten?")>  _
+        Public ReadOnly Property sAwsUrlBetriebsdaten() As String
+            Get
+                Return CType(Me("sAwsUrlBetriebsdaten"), String)
+            End Get
+        End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("http://127.0.0.1:8731/vog/mongo?")>  _
+        Public ReadOnly Property sAwsUrlGet() As String
+            Get
+                Return CType(Me("sAwsUrlGet"), String)
+            End Get
+        End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("http://127.0.0.1:8731/vog/daten?")>  _
+        Public ReadOnly Property sAzureGetKatasterdatenUrl() As String
+            Get
+                Return CType(Me("sAzureGetKatasterdatenUrl"), String)
+            End Get
+        End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("http://127.0.0.1:8731/vog/geraet")>  _
+        Public ReadOnly Property sAzurePostGeraetVog() As String
+            Get
+                Return CType(Me("sAzurePostGeraetVog"), String)
+            End Get
+        End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("http://127.0.0.1:8731/vog/betriebsheft")>  _
+        Public ReadOnly Property sAzurePostBetriebsheft() As String
+            Get
+                Return CType(Me("sAzurePostBetriebsheft"), String)
+            End Get
+        End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("local-functions-key-1")>  _
+        Public ReadOnly Property sAzureHostKeyAll() As String
+            Get
+                Return CType(Me("sAzureHostKeyAll"), String)
+            End Get
+        End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("http://127.0.0.1:8731/vog/version")>  _
+        Public ReadOnly Property sAzureVersionUrl() As String
+            Get
+                Return CType(Me("sAzureVersionUrl"), String)
+            End Get
+        End Property
     End Class
 End Namespace
 
