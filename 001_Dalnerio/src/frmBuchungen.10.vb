@@ -12,7 +12,7 @@ Partial Public Class frmBuchungen
     ''' Fetches the last submission date from the logbook of the business's association, GARVIVO or VOG,
     ''' then lists the current year's bookings from that date up to the Bis filter.
     ''' </summary>
-    Private Sub LetzteAbgabe_Click(sender As Object, e As EventArgs)
+    Private Sub LetzteAbgabe_Click(sender As Object, e As EventArgs) Handles LetzteAbgabe.Click
         Dim sDwlUser As String = ""
         Dim sDwlPwd As String = ""
         Dim dAbgabedatum As Date
@@ -188,10 +188,10 @@ Partial Public Class frmBuchungen
     End Sub
 
     ''' <summary>
-    ''' Prints the work order for the booking in the text boxes, but only once that booking has been
-    ''' saved.
+    ''' Prints the plant-protection instruction (VOG or GARVIVO layout, by the menu item) for the
+    ''' booking in the text boxes, but only once that booking has been saved.
     ''' </summary>
-    Private Sub ToolStripMenuItem6_Click(sender As Object, e As EventArgs)
+    Private Sub ToolStripMenuItem6_Click(sender As Object, e As EventArgs) Handles ToolStripMenuItem6.Click, PflanzenschutzanweisungDruckenToolStripMenuItem.Click
         Dim strselection As String = ""
         Dim strSort As String = ""
         Dim Recordset0 As ADODB.Recordset = New ADODB.Recordset
@@ -222,7 +222,7 @@ Partial Public Class frmBuchungen
             strselection = strselection & " WHERE (Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (Buchung.Buchungsnr = " & nBuchungsNr & ")"
             Try
                 llPFL.SetDataBinding(GetDaten(strselection))
-                llPFL.Print(0, LlProject.List, sAppPath & "\reports\Pflanweisung_VOG.lst", False, LlPrintMode.MultipleJobs, LlBoxType.StandardWait, Me.Handle, "Arbeitsauftrag", True, "")
+                llPFL.Print(0, LlProject.List, sAppPath & "\reports\Pflanweisung_" & If(sender Is PflanzenschutzanweisungDruckenToolStripMenuItem, "GARVIVO", "VOG") & ".lst", False, LlPrintMode.MultipleJobs, LlBoxType.StandardWait, Me.Handle, "Arbeitsauftrag", True, "")
 
             Catch ex As ListLabelException
             End Try
@@ -234,7 +234,7 @@ Partial Public Class frmBuchungen
     ''' <summary>
     ''' Opens the report designer for the work order, bound to the same data as the printout.
     ''' </summary>
-    Private Sub cmddesignpflvip_Click(sender As Object, e As EventArgs)
+    Private Sub cmddesignpflvip_Click(sender As Object, e As EventArgs) Handles cmddesignpflvip.Click
         Dim strselection As String = ""
         Dim strSort As String = ""
         Dim Recordset0 As ADODB.Recordset = New ADODB.Recordset
@@ -262,8 +262,8 @@ Partial Public Class frmBuchungen
             Try
                 llPFL.SetDataBinding(GetDaten(strselection))
 
-                ' This designs Pflanweisung_GARVIVO.lst. The print handler uses Pflanweisung_VOG.lst,
-                ' so layout changes made here do not reach that printout.
+                ' This designs Pflanweisung_GARVIVO.lst, the GARVIVO printout. The VOG printout uses
+                ' Pflanweisung_VOG.lst, so layout changes made here do not reach that one.
                 llPFL.Design(0, Me.Handle, "", LlProject.List, sAppPath & "\reports\Pflanweisung_GARVIVO.lst", False)
 
 
@@ -276,7 +276,7 @@ Partial Public Class frmBuchungen
     ''' <summary>
     ''' Lists the current year's bookings that have a product with zero or missing quantity.
     ''' </summary>
-    Private Sub NurBuchungenMit0MittelmengeInBuchungToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub NurBuchungenMit0MittelmengeInBuchungToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles NurBuchungenMit0MittelmengeInBuchungToolStripMenuItem.Click
         'Nur Buchungen mit Menge 0 in der Buchung anzeigen und damit auch korrigieren oder löschen
         Dim sAbgabe As String
 
@@ -361,7 +361,7 @@ Partial Public Class frmBuchungen
     ''' Checks treatments in the Von–Bis range against maximum doses and previews the report when
     ''' any dose is exceeded.
     ''' </summary>
-    Private Sub OptionenToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub OptionenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles OptionenToolStripMenuItem.Click
 
         Dim rs As ADODB.Recordset
         Dim strSqlString As String = ""

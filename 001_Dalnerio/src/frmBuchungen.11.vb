@@ -5,7 +5,7 @@ Partial Public Class frmBuchungen
     ''' Lists bookings whose waiting period ends after the recorded harvest start of the same
     ''' section in the current business year.
     ''' </summary>
-    Private Sub KarenzzeitenToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub KarenzzeitenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles KarenzzeitenToolStripMenuItem.Click
         Dim sqlstring As String
         Dim RSmittel As ADODB.Recordset
         sqlstring = ""
@@ -87,7 +87,7 @@ Partial Public Class frmBuchungen
     ''' Lists, per section and product, the bookings that exceed the product's maximum number of
     ''' treatments.
     ''' </summary>
-    Private Sub MitteleinsatzhäufigkeitToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub MitteleinsatzhäufigkeitToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles MitteleinsatzhäufigkeitToolStripMenuItem.Click
         'Kontrolle der maximalen, wdh. Mittelanwendung wieviel jedes Mittel pro Wiesenabschnitt eingesetzt wurde.
         Dim sSQL_Mittel As String
         Dim RSmittel As ADODB.Recordset
@@ -132,7 +132,7 @@ Partial Public Class frmBuchungen
         End If
     End Sub
 
-    Private Sub ZugelasseneMittelToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub ZugelasseneMittelToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ZugelasseneMittelToolStripMenuItem.Click
         Dim sSQL_Mittel As String
         ' An empty result shows nothing at all, not even an all-clear message.
         sSQL_Mittel = CStr(checkMittelzulassung(True, ""))
@@ -150,7 +150,7 @@ Partial Public Class frmBuchungen
     ''' <summary>
     ''' Shows the result of the active-ingredient-group check, or an all-clear message.
     ''' </summary>
-    Private Sub WirkstoffgruppeToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub WirkstoffgruppeToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles WirkstoffgruppeToolStripMenuItem.Click
         Dim sSQL_Mittel_Wirkstoffkontrolle, sSQL_Globalgap, sAusgabetext As String
         Dim RSmittel As ADODB.Recordset
         sSQL_Mittel_Wirkstoffkontrolle = ""
@@ -168,7 +168,7 @@ Partial Public Class frmBuchungen
         End If
     End Sub
 
-    Private Sub NährstoffmengeToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub NährstoffmengeToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles NährstoffmengeToolStripMenuItem.Click
         Dim sSQL_Duengerkontrolle As String
         ' The report preview opens even when the query returns no rows, because there is no empty
         ' check here.
@@ -186,7 +186,7 @@ Partial Public Class frmBuchungen
     ''' Unlike the other items, this opens the report designer on mittelzulassungskontrolle.lst,
     ''' bound to products with Zulassungsstatus '8', '9' or '10'.
     ''' </summary>
-    Private Sub TestToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub TestToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles TestToolStripMenuItem.Click
         Dim sSQL_Mittel As String
         sSQL_Mittel = ""
 
@@ -216,7 +216,7 @@ Partial Public Class frmBuchungen
         End Try
     End Sub
 
-    Private Sub LLSpritz_AutoDefineNewPage(sender As Object, e As evrilix.ListLabel13.AutoDefineNewPageEventArgs)
+    Private Sub LLSpritz_AutoDefineNewPage(sender As Object, e As evrilix.ListLabel13.AutoDefineNewPageEventArgs) Handles LLSpritz.AutoDefineNewPage
         ' This adds the business year to each report as a text variable, so the layouts can print
         ' it.
         LLSpritz.Variables.Add("Wirtschaftsjahr", CStr(nWirtschaftsJahr), evrilix.ListLabel13.LlFieldType.Text)
@@ -226,7 +226,7 @@ Partial Public Class frmBuchungen
     ''' Runs several active-ingredient checks in a fixed order, each reporting in its own message
     ''' box. Checks that return empty text stay silent unless they have their own all-clear message.
     ''' </summary>
-    Private Sub WirkstoffeinsatzhäufigkeitToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub WirkstoffeinsatzhäufigkeitToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles WirkstoffeinsatzhäufigkeitToolStripMenuItem.Click
         'Kontrolle der maximalen, wdh. Mittelanwendung wieviel jedes Mittel pro Wiesenabschnitt eingesetzt wurde.
         Dim sSQL_Wirkstoffkontrolle, sSQL_Globalgap, sAusgabetext As String
         Dim RSmittel As ADODB.Recordset
@@ -355,7 +355,7 @@ Partial Public Class frmBuchungen
         End If
     End Sub
 
-    Private Sub NurDispenserAnzeigenToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub NurDispenserAnzeigenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles NurDispenserAnzeigenToolStripMenuItem.Click
         ' Booking type '8' is not among the types '2', '5', '6' and '7' that the frequency checks
         ' count.
         FilterBuchungsart("8")
@@ -365,7 +365,7 @@ Partial Public Class frmBuchungen
     ''' Checks the maximum dose per application and hectare for the date range and booking number in
     ''' the filter controls. The report preview opens only when rows are found.
     ''' </summary>
-    Private Sub MaxDosisHerbizdHaToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub MaxDosisHerbizdHaToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles MaxDosisHerbizdHaToolStripMenuItem.Click
         Dim sSQL_Mittel, sMaxDosis As String
         Dim RSmittel As ADODB.Recordset
         sSQL_Mittel = ""

@@ -2,7 +2,7 @@ Imports evrilix.ListLabel13
 Partial Public Class frmBuchungen
     Inherits System.Windows.Forms.Form
 
-    Private Sub MaxDosisPflProAnwendungToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MaxDosisPflProAnwendungToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MaxDosisPflProAnwendungToolStripMenuItem.Click
 
 
         Dim rs As ADODB.Recordset
@@ -44,7 +44,7 @@ Partial Public Class frmBuchungen
     End Sub
 
 
-    Private Sub ArbeitsauftragKleinDruckenToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ArbeitsauftragKleinDruckenToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ArbeitsauftragKleinDruckenToolStripMenuItem.Click
 
 
 
@@ -74,7 +74,7 @@ Partial Public Class frmBuchungen
 
     End Sub
 
-    Private Sub cmdDesignklein_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdDesignklein_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdDesignklein.Click
 
         Dim rs As ADODB.Recordset
         Dim sleistung As String
@@ -100,7 +100,7 @@ Partial Public Class frmBuchungen
         End Try
     End Sub
 
-    Private Sub BuchungaktualisierenToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub BuchungaktualisierenToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BuchungaktualisierenToolStripMenuItem1.Click
         BuchungAkt()
     End Sub
 
@@ -108,7 +108,7 @@ Partial Public Class frmBuchungen
     ''' Index 0 of each filter list is its first entry; for the substance list that is the "all"
     ''' item. Every list must hold at least one item, or setting index 0 throws.
     ''' </summary>
-    Private Sub FilterZurücksetzenToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub FilterZurücksetzenToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FilterZurücksetzenToolStripMenuItem1.Click
         cboFilterWiesenab.SelectedIndex = 0
         cboFilterTaetigkeit.SelectedIndex = 0
         cboFilterPerson.SelectedIndex = 0
@@ -149,7 +149,7 @@ Partial Public Class frmBuchungen
         End If
         rs.Close()
     End Sub
-    Private Sub NachWirkstoffeFilToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub NachWirkstoffeFilToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NachWirkstoffeFilToolStripMenuItem.Click
         Dim i As Integer
         Dim rs As New ADODB.Recordset
         Dim mdata As mytxtItem
@@ -299,7 +299,7 @@ Partial Public Class frmBuchungen
         docPersonen.SelectedIndex = 0
         docMaterial.SelectedIndex = 0
     End Sub
-    Private Sub BuchungenNachWirkstoffgruppenFilternToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub BuchungenNachWirkstoffgruppenFilternToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BuchungenNachWirkstoffgruppenFilternToolStripMenuItem.Click
         Dim i As Integer
         Dim rs As New ADODB.Recordset
         Dim mdata As mytxtItem
@@ -426,22 +426,22 @@ Partial Public Class frmBuchungen
         docMaterial.SelectedIndex = 0
     End Sub
 
-    Private Sub PflanzenschutzToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub PflanzenschutzToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PflanzenschutzToolStripMenuItem.Click
         NeueBuchung(True, 2)
     End Sub
 
-    Private Sub DüngungToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub DüngungToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DüngungToolStripMenuItem.Click
         NeueBuchung(True, 5)
     End Sub
 
-    Private Sub BlattdüngungToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub BlattdüngungToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BlattdüngungToolStripMenuItem.Click
         NeueBuchung(True, 2)
     End Sub
 
-    Private Sub HerbizidToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub HerbizidToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HerbizidToolStripMenuItem.Click
         NeueBuchung(True, 6)
     End Sub
-    Private Sub VorlageLadenToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub VorlageLadenToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles VorlageLadenToolStripMenuItem.Click
         Dim scode As String = ""
         Dim mdata As mytxtItem
         ' Index 0 counts as no template chosen, so the user gets a message instead of an insert.

@@ -3,7 +3,7 @@ Imports evrilix.ListLabel13
 Partial Public Class frmBuchungen
     Inherits System.Windows.Forms.Form
 
-    Private Sub MaxDosisWirkstoffeHaToolStripMenuItem_Click(sender As Object, e As System.EventArgs)
+    Private Sub MaxDosisWirkstoffeHaToolStripMenuItem_Click(sender As Object, e As System.EventArgs) Handles MaxDosisWirkstoffeHaToolStripMenuItem.Click
         Dim rstKontrolle As New ADODB.Recordset
         Dim rstResult As New ADODB.Recordset
         Dim sMengen As String = ""
@@ -97,7 +97,7 @@ Partial Public Class frmBuchungen
         If sResult <> "" Then MsgBox(sResult, MsgBoxStyle.Information, "Kontrolle Wirkstoffmaximaldosierung/Ha")
     End Sub
 
-    Private Sub MaxDosisMittelhlToolStripMenuItem_Click(sender As Object, e As System.EventArgs)
+    Private Sub MaxDosisMittelhlToolStripMenuItem_Click(sender As Object, e As System.EventArgs) Handles MaxDosisMittelhlToolStripMenuItem.Click
         Dim rstKontrolle As New ADODB.Recordset
         Dim rstResult As New ADODB.Recordset
         Dim sMengen As String = ""
@@ -159,7 +159,7 @@ Partial Public Class frmBuchungen
     End Sub
 
 
-    Private Sub GlobalgapAktivierenToolStripMenuItem_Click(sender As Object, e As System.EventArgs)
+    Private Sub GlobalgapAktivierenToolStripMenuItem_Click(sender As Object, e As System.EventArgs) Handles GlobalgapAktivierenToolStripMenuItem.Click
         Dim rstGAP As New ADODB.Recordset
 
         ' Sets the flag on every booking of the current season with type codes 2, 5, 6, 7 or 8,
@@ -178,7 +178,7 @@ Partial Public Class frmBuchungen
         MsgBox("Globalgap bei allen Buchungen aktiviert", MsgBoxStyle.Information, "Aktivieren Globalgap")
     End Sub
 
-    Private Sub cmdStandardhlha_Click(sender As Object, e As System.EventArgs)
+    Private Sub cmdStandardhlha_Click(sender As Object, e As System.EventArgs) Handles cmdStandardhlha.Click
         Dim i As Integer = 0
         Dim sHlha As String
         Dim nNeueMenge As Double = 0
@@ -225,7 +225,7 @@ Partial Public Class frmBuchungen
         NeuberechnungMittelHl()
     End Sub
 
-    Private Sub ImportBuchungenToolStripMenuItem_Click(sender As Object, e As System.EventArgs)
+    Private Sub ImportBuchungenToolStripMenuItem_Click(sender As Object, e As System.EventArgs) Handles ImportBuchungenToolStripMenuItem.Click
         importErntebeginnBuchungen("", "GAP")
     End Sub
 End Class

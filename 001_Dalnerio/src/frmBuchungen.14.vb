@@ -293,7 +293,7 @@ Partial Public Class frmBuchungen
         End If
     End Sub
 
-    Private Sub KontrolleEinsatzgrundToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub KontrolleEinsatzgrundToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles KontrolleEinsatzgrundToolStripMenuItem.Click
         Dim Ergebnis As String = ""
         Ergebnis = CheckWirkungBuchungMittel()
         ' An empty result means no product was booked with the wrong purpose.
@@ -304,7 +304,7 @@ Partial Public Class frmBuchungen
         End If
     End Sub
 
-    Private Sub lblHl_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub lblHl_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles lblHl.DoubleClick
         Dim iZeile As Integer = 0
         Dim dXtyp As Double = 0
         For iZeile = 1 To grdWiesen.Rows.Count - 1

@@ -8,7 +8,7 @@ Imports C1.C1Zip
 Partial Public Class frmBuchungen
     Inherits System.Windows.Forms.Form
 
-    Private Sub MehrAls2MaschinenProGAPBuchungToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub MehrAls2MaschinenProGAPBuchungToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles MehrAls2MaschinenProGAPBuchungToolStripMenuItem.Click
         Dim rsFind As New Recordset
         Dim sSql As String = ""
         Dim sTempVar As String
@@ -85,17 +85,17 @@ Partial Public Class frmBuchungen
 
     End Sub
 
-    Private Sub ImportBuchungenToolStripMenuItemVonDatum_Click(sender As Object, e As EventArgs)
+    Private Sub ImportBuchungenToolStripMenuItemVonDatum_Click(sender As Object, e As EventArgs) Handles ImportBuchungenToolStripMenuItemVonDatum.Click
         ' Uses the From date of the filter as the start. The other import passes "GAP" instead of
         ' "ALL".
         importErntebeginnBuchungen(dtFilterVon.Value, "ALL")
     End Sub
 
-    Private Sub ImportBuchungenAbgabeDatumVon_Click(sender As Object, e As EventArgs)
+    Private Sub ImportBuchungenAbgabeDatumVon_Click(sender As Object, e As EventArgs) Handles ImportBuchungenAbgabeDatumVon.Click
         importErntebeginnBuchungen(dtFilterVon.Value, "GAP")
     End Sub
 
-    Private Sub AuszählungFürDieAktuelleBuchungErstellenToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub AuszählungFürDieAktuelleBuchungErstellenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles AuszählungFürDieAktuelleBuchungErstellenToolStripMenuItem.Click
         Dim PersCode As String
         Dim PersName As String
         Dim sSql As String
@@ -236,7 +236,7 @@ Partial Public Class frmBuchungen
     End Sub
 
 
-    Private Sub BuchungenNachAusbringungsmethodeFilternToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub BuchungenNachAusbringungsmethodeFilternToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles BuchungenNachAusbringungsmethodeFilternToolStripMenuItem.Click
         Dim smyfiltercode As String
         smyfiltercode = ""
         ' Index 0 passes an empty code. The query still compares Ausbringungcode with it instead

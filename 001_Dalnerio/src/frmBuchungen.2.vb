@@ -60,7 +60,11 @@ Partial Public Class frmBuchungen
 
             FindInCombo(cboWitterung, IstNull(recBuchung.Fields("Witterungcode").Value))
             FindInCombo(cboAusbringung, IstNull(recBuchung.Fields("Ausbringungcode").Value))
+            ' A stored booking keeps its own persons and machines: no standard entries here.
+            Dim bKeineStandard As Boolean = bStandardPer_Mas
+            bStandardPer_Mas = True
             FindInCombo(cboBuchungsart, IstNull(recBuchung.Fields("buchungsartcode").Value))
+            bStandardPer_Mas = bKeineStandard
             FindInCombo(cboVegetation, IstNull(recBuchung.Fields("vegetation").Value))
 
             ' Grid mit Infos füllen
@@ -117,7 +121,7 @@ Partial Public Class frmBuchungen
                     grdPersonen.AddItem("")
                     grdPersonen(nCount, 0) = IstNull(recParent.Fields("Code").Value)
                     grdPersonen(nCount, 1) = IstNull(recParent.Fields("Personencode").Value)
-                    grdPersonen(nCount, 2) = IstNull(recParent.Fields("EinzelPreis").Value)
+                    grdPersonen(nCount, 2) = IstNullN(recParent.Fields("EinzelPreis").Value)
                     grdPersonen(nCount, 3) = IstNullN(recParent.Fields("Stunden").Value)
                     grdPersonen(nCount, 4) = IstNull(recParent.Fields("Taetigkeitscode").Value)
                     grdPersonen(nCount, 5) = IstNullN(recParent.Fields("Lohnkosten").Value)

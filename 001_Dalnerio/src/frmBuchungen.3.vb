@@ -5,7 +5,6 @@ Imports C1.Win.C1Schedule
 Imports C1.C1Zip
 Imports System.Math
 Imports System.Convert
-Imports System.String
 Imports System.Text.RegularExpressions
 Imports VB = Microsoft.VisualBasic
 
@@ -737,7 +736,7 @@ Schleife4:
                             rsTemp.Close()
                         End If
                         sSqlKontroll = ""
-                        sSqlKontroll = datesStickstoff()
+                        datesStickstoff()
                         If sGesamt <> "" Then
                             'GRober bzw. NWU ueberschritten
                             ' wird schon in der fkt. datesStickstoff() ausgegeben

@@ -4,7 +4,7 @@ Imports ADODB
 Partial Public Class frmBuchungen
     Inherits System.Windows.Forms.Form
 
-    Private Sub grdPersonen_AfterEdit(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.RowColEventArgs)
+    Private Sub grdPersonen_AfterEdit(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.RowColEventArgs) Handles grdPersonen.AfterEdit
 
         ' The hourly rate in column 2 is reloaded from column 1's code only when column 3 is
         ' edited.
@@ -43,7 +43,7 @@ Partial Public Class frmBuchungen
 
     End Sub
 
-    Private Sub grdMaschinen_AfterEdit(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.RowColEventArgs)
+    Private Sub grdMaschinen_AfterEdit(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.RowColEventArgs) Handles grdMaschinen.AfterEdit
         Dim bCalc As Boolean
 
         bCalc = e.Col = 3
@@ -84,7 +84,7 @@ Partial Public Class frmBuchungen
 
     End Sub
 
-    Private Sub grdMittel_AfterEdit(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.RowColEventArgs)
+    Private Sub grdMittel_AfterEdit(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.RowColEventArgs) Handles grdMittel.AfterEdit
         Dim s As String = ""
         Dim company As mytxtItem
 
@@ -193,7 +193,7 @@ Partial Public Class frmBuchungen
         lblGesamtherbizidFlaeche.Text = Format(flaechesumh, "N2")
     End Sub
 
-    Private Sub grdMaterial_AfterEdit(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.RowColEventArgs)
+    Private Sub grdMaterial_AfterEdit(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.RowColEventArgs) Handles grdMaterial.AfterEdit
 
         'Einheit besorgen
         If e.Col = 1 Then

@@ -110,7 +110,7 @@ Partial Public Class frmBuchungen
     End Function
 
 
-    Private Sub cmdSave_Click(sender As Object, e As EventArgs)
+    Private Sub cmdSave_Click(sender As Object, e As EventArgs) Handles cmdSave.Click, SpeichernToolStripMenuItem.Click
         SaveBuchung()
     End Sub
 
@@ -397,11 +397,11 @@ Partial Public Class frmBuchungen
     End Sub
 
 
-    Private Sub cmdFind_Click(sender As Object, e As EventArgs)
+    Private Sub cmdFind_Click(sender As Object, e As EventArgs) Handles cmdFind.Click
         FindBuchungen("", "")
     End Sub
 
-    Private Sub grdResults_AfterRowColChange(sender As Object, e As RangeEventArgs)
+    Private Sub grdResults_AfterRowColChange(sender As Object, e As RangeEventArgs) Handles grdResults.AfterRowColChange
         If grdResults.Row > 0 Then
             LoadBuchung(grdResults(grdResults.Row, 1), grdResults(grdResults.Row, 4))
         End If
@@ -410,7 +410,7 @@ Partial Public Class frmBuchungen
         fBuchungen.Text = "Buchungen"
     End Sub
 
-    Private Sub grdResults_BeforeRowColChange(sender As Object, e As RangeEventArgs)
+    Private Sub grdResults_BeforeRowColChange(sender As Object, e As RangeEventArgs) Handles grdResults.BeforeRowColChange
         Dim bIsedited As Boolean
         bIsedited = Isedited()
         If bIsedited = False Then
@@ -451,7 +451,7 @@ Partial Public Class frmBuchungen
         Return ""
     End Function
 
-    Private Sub cmdShowDiapersMasch_Click(sender As Object, e As EventArgs)
+    Private Sub cmdShowDiapersMasch_Click(sender As Object, e As EventArgs) Handles cmdShowDiapersMasch.Click
         If docPersonen.SelectedIndex = 0 Then
             'Personen
             Dim fD As New frmDiaPersonal
@@ -463,7 +463,7 @@ Partial Public Class frmBuchungen
         End If
     End Sub
 
-    Private Sub cmdShowDiaMittelMaterial_Click(sender As Object, e As EventArgs)
+    Private Sub cmdShowDiaMittelMaterial_Click(sender As Object, e As EventArgs) Handles cmdShowDiaMittelMaterial.Click
         ' Dispatch goes by the exact tab caption text. Any caption not listed here opens
         ' frmDiaMaterial.
         If docMaterial.SelectedTab.CaptionText = "Mittel/Dünger" Or docMaterial.SelectedTab.CaptionText = "Herbizide" Or docMaterial.SelectedTab.CaptionText = "Dispenser" Then
@@ -480,7 +480,7 @@ Partial Public Class frmBuchungen
 
     End Sub
 
-    Private Sub cmdShowDiaWiesen_Click(sender As Object, e As EventArgs)
+    Private Sub cmdShowDiaWiesen_Click(sender As Object, e As EventArgs) Handles cmdShowDiaWiesen.Click
         Dim fD As New frmDiaWiesen
         ' Set before ShowDialog, so the value is already in place while the dialog is open.
         sDiaWiesen = "Buchung"

@@ -8,7 +8,7 @@ Partial Public Class frmBuchungen
     ''' Deletes the selected booking and its machine, agent, material, meadow-section and person
     ''' rows after a yes/no prompt. Number and year come from grid columns 1 and 4.
     ''' </summary>
-    Private Sub contIndexDel_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub contIndexDel_Click(sender As System.Object, e As System.EventArgs) Handles contIndexDel.Click
         Dim iBuchungsNr As Integer
         Dim iWirtschaftsjahr As Integer
         ' Row 0 is the header, so nothing happens unless a data row is selected.
@@ -40,7 +40,7 @@ Partial Public Class frmBuchungen
     ''' then gets row 1 and a column that differs per grid: 7 meadows, 6 people, 5 machines, 12
     ''' agents, 6 material.
     ''' </summary>
-    Private Sub TabelleLeerenToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub TabelleLeerenToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles DelTableWiesen.Click
         ' Setting Count to 1 drops every data row at once but keeps the header.
         grdWiesen.Rows.Count = 1
         grdWiesen.AddItem("")
@@ -48,21 +48,21 @@ Partial Public Class frmBuchungen
         bEdit = True
     End Sub
 
-    Private Sub TabelleLeerenToolStripMenuItem2_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub TabelleLeerenToolStripMenuItem2_Click(sender As System.Object, e As System.EventArgs) Handles DelTablePersonen.Click
         grdPersonen.Rows.Count = 1
         grdPersonen.AddItem("")
         AddDelPic(grdPersonen, 1, 6)
         bEdit = True
     End Sub
 
-    Private Sub TabelleLeerenToolStripMenuItem3_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub TabelleLeerenToolStripMenuItem3_Click(sender As System.Object, e As System.EventArgs) Handles DelTableMaschinen.Click
         grdMaschinen.Rows.Count = 1
         grdMaschinen.AddItem("")
         AddDelPic(grdMaschinen, 1, 5)
         bEdit = True
     End Sub
 
-    Private Sub TabelleLeerenToolStripMenuItem4_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub TabelleLeerenToolStripMenuItem4_Click(sender As System.Object, e As System.EventArgs) Handles DelTabelMittel.Click
         grdMittel.Rows.Count = 1
         grdMittel.AddItem("")
         AddDelPic(grdMittel, 1, 12)
@@ -75,7 +75,7 @@ Partial Public Class frmBuchungen
     End Sub
 
 
-    Private Sub TabelleLeerenToolStripMenuItem5_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub TabelleLeerenToolStripMenuItem5_Click(sender As System.Object, e As System.EventArgs) Handles DelTableMaterial.Click
         grdMaterial.Rows.Count = 1
         grdMaterial.AddItem("")
         AddDelPic(grdMaterial, 1, 6)
@@ -95,7 +95,7 @@ Partial Public Class frmBuchungen
     ''' shows fertiliser, 6 shows herbicides and 8 shows dispensers. Index 0 and any other index
     ''' leave the current layout unchanged.
     ''' </summary>
-    Private Sub cboBuchungsart_SelectedIndexChanged(sender As System.Object, e As System.EventArgs)
+    Private Sub cboBuchungsart_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles cboBuchungsart.SelectedIndexChanged
 
         If cboBuchungsart.SelectedIndex = 3 Or cboBuchungsart.SelectedIndex = 4 Then
             If Me.grdWiesen.Cols(5).Visible = True Then Me.grdWiesen.Cols(5).Visible = False 'Ausgangsprodukt

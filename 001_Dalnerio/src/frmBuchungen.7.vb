@@ -6,7 +6,7 @@ Imports C1.Win.C1Command
 Partial Public Class frmBuchungen
     Inherits System.Windows.Forms.Form
 
-    Private Sub lblGesamthl_DoubleClick(sender As Object, e As EventArgs)
+    Private Sub lblGesamthl_DoubleClick(sender As Object, e As EventArgs) Handles lblGesamthl.DoubleClick
 
         Dim gesamthl As Single = 0
 
@@ -67,7 +67,7 @@ Partial Public Class frmBuchungen
     End Function
 
 
-    Private Sub cmdDelBuchung_Click(sender As Object, e As EventArgs)
+    Private Sub cmdDelBuchung_Click(sender As Object, e As EventArgs) Handles cmdDelBuchung.Click, BuchungLöschenToolStripMenuItem.Click
 
         Dim sBuchungsnr As Integer
         Dim sWirtschaftsjahr As Integer
@@ -100,7 +100,7 @@ Partial Public Class frmBuchungen
         End If
     End Sub
 
-    Private Sub cmdStandardPEMA_Click(sender As Object, e As EventArgs)
+    Private Sub cmdStandardPEMA_Click(sender As Object, e As EventArgs) Handles cmdStandardPEMA.Click
         standardclick()
     End Sub
     Private Sub standardclick()
@@ -216,7 +216,7 @@ Partial Public Class frmBuchungen
         End If
     End Sub
 
-    Private Sub cmdAddMittelMaterial_Click(sender As Object, e As EventArgs)
+    Private Sub cmdAddMittelMaterial_Click(sender As Object, e As EventArgs) Handles cmdAddMittelMaterial.Click
         ' The tab caption decides which grid gets the new row. Agent rows get "L." in column 9,
         ' "+" in column 11 and the delete picture in column 12.
         If docMaterial.SelectedTab.CaptionText = "Mittel/Dünger" Or docMaterial.SelectedTab.CaptionText = "Dünger" Or docMaterial.SelectedTab.CaptionText = "Herbizide" Or docMaterial.SelectedTab.CaptionText = "Dispenser" Then
@@ -235,7 +235,7 @@ Partial Public Class frmBuchungen
         End If
     End Sub
 
-    Private Sub LeereZeileEinfügenToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub LeereZeileEinfügenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles AddRowMittel.Click
         grdMittel.AddItem("")
         AddDelPic(grdMittel, grdMittel.Rows.Count - 1, 12)
         ' Only column 9 is preset here; column 11 stays empty.
@@ -243,34 +243,34 @@ Partial Public Class frmBuchungen
 
     End Sub
 
-    Private Sub LeereZeileEinfügenToolStripMenuItem1_Click(sender As Object, e As EventArgs)
+    Private Sub LeereZeileEinfügenToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles AddRowMaterial.Click
         grdMaterial.AddItem("")
         AddDelPic(grdMaterial, grdMaterial.Rows.Count - 1, 6)
     End Sub
 
-    Private Sub LeereZeileEinfügenToolStripMenuItem2_Click(sender As Object, e As EventArgs)
+    Private Sub LeereZeileEinfügenToolStripMenuItem2_Click(sender As Object, e As EventArgs) Handles AddRowMaschinen.Click
         grdMaschinen.AddItem("")
         AddDelPic(grdMaschinen, grdMaschinen.Rows.Count - 1, 5)
     End Sub
 
-    Private Sub LeereZeileEinfügenToolStripMenuItem3_Click(sender As Object, e As EventArgs)
+    Private Sub LeereZeileEinfügenToolStripMenuItem3_Click(sender As Object, e As EventArgs) Handles AddrowPersonen.Click
         grdPersonen.AddItem("")
         AddDelPic(grdPersonen, grdPersonen.Rows.Count - 1, 6)
     End Sub
 
-    Private Sub ToolStripMenuItem3_Click(sender As Object, e As EventArgs)
+    Private Sub ToolStripMenuItem3_Click(sender As Object, e As EventArgs) Handles AddRowWiesen.Click
         grdWiesen.AddItem("")
         AddDelPic(grdWiesen, grdWiesen.Rows.Count - 1, 7)
     End Sub
 
-    Private Sub cboVermerk_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub cboVermerk_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cboVermerk.SelectedIndexChanged
         Dim vm As mytxtItem
         vm = cboVermerk.ComboBox.SelectedItem
 
         txtVermerk.Text = IstNull(vm.mysData)
     End Sub
 
-    Private Sub dtBuchungsDatum_KeyDown(sender As Object, e As KeyEventArgs)
+    Private Sub dtBuchungsDatum_KeyDown(sender As Object, e As KeyEventArgs) Handles dtBuchungsDatum.KeyDown
 
 
         ' The date is read before the key is handled, so M and G step one day from the shown date.
@@ -286,7 +286,7 @@ Partial Public Class frmBuchungen
         End If
     End Sub
 
-    Private Sub tsNeuberechnungHl_Click(sender As Object, e As EventArgs)
+    Private Sub tsNeuberechnungHl_Click(sender As Object, e As EventArgs) Handles tsNeuberechnungHl.Click, cmdNeuberechnungHl.Click
         NeuberechnungMittelHl()
     End Sub
     Private Sub NeuberechnungMittelHl()
@@ -335,13 +335,13 @@ Partial Public Class frmBuchungen
         Next
         bEdit = True
     End Sub
-    Private Sub tsNeuberechnungMenge_Click(sender As Object, e As EventArgs)
+    Private Sub tsNeuberechnungMenge_Click(sender As Object, e As EventArgs) Handles tsNeuberechnungMenge.Click
         NeuberechnungMittelHa()
 
     End Sub
 
 
-    Private Sub StandardSpeichernToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub StandardSpeichernToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles SaveStandardWiesen.Click
         Dim strSpeicher As String = ""
         Dim sGUID As String
         sGUID = CreateGUID()

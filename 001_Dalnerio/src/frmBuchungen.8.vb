@@ -51,12 +51,12 @@ Partial Public Class frmBuchungen
     ''' The list is reloaded each time the menu opens, so templates saved or deleted since then show
     ''' up. Index 0 resets the choice to the blank entry.
     ''' </summary>
-    Private Sub ctxWiesen_Opening(sender As Object, e As CancelEventArgs)
+    Private Sub ctxWiesen_Opening(sender As Object, e As CancelEventArgs) Handles ctxWiesen.Opening
         ConLoadStandardWiesen()
         conCboStandard.ComboBox.SelectedIndex = 0
     End Sub
 
-    Private Sub StandardLadenWiesen_Click(sender As Object, e As EventArgs)
+    Private Sub StandardLadenWiesen_Click(sender As Object, e As EventArgs) Handles StandardLadenWiesen.Click
         'ausgewählte Standardbuchung laden
         Dim sCode As String = ""
 
@@ -174,7 +174,7 @@ Partial Public Class frmBuchungen
         Dim sQuery As String = ""
         sQuery = "SELECT standardbuchung.Code, Standardbuchung.Bezeichnung"
         sQuery = sQuery & " FROM standardbuchung"
-        sQuery = sQuery & " where (standardbuchung.typ ='M')"
+        sQuery = sQuery & " where (standardbuchung.typ ='MA')"
         sQuery = sQuery & " GROUP BY standardbuchung.bezeichnung, standardbuchung.code"
         sQuery = sQuery & " ORDER BY standardbuchung.bezeichnung"
 
@@ -256,7 +256,7 @@ Partial Public Class frmBuchungen
         rs.Close()
     End Sub
 
-    Private Sub StandardLöschenToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub StandardLöschenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles DelStandardWiesen.Click
         'ausgewählte Standardbuchung löschen
         Dim sCode As String = ""
         Dim myt As mytxtItem
@@ -287,12 +287,12 @@ Partial Public Class frmBuchungen
 
 #Region "Buchungen - Personen"
 
-    Private Sub ctxPersonen_Opening(sender As Object, e As CancelEventArgs)
+    Private Sub ctxPersonen_Opening(sender As Object, e As CancelEventArgs) Handles ctxPersonen.Opening
         ConLoadStandardPersonen()
         conCboPersonenStandard.ComboBox.SelectedIndex = 0
     End Sub
 
-    Private Sub LoadStandardPersonen_Click(sender As Object, e As EventArgs)
+    Private Sub LoadStandardPersonen_Click(sender As Object, e As EventArgs) Handles LoadStandardPersonen.Click
         Dim sCode As String = ""
 
         If conCboPersonenStandard.ComboBox.SelectedIndex > 0 Then
@@ -345,7 +345,7 @@ Partial Public Class frmBuchungen
         rs.Close()
     End Sub
 
-    Private Sub SaveStandardPersonen_Click(sender As Object, e As EventArgs)
+    Private Sub SaveStandardPersonen_Click(sender As Object, e As EventArgs) Handles SaveStandardPersonen.Click
         Dim sBezeichnung As String = ""
         'nur speichern wenn es zeilen gibt
         Dim sid As String
@@ -391,7 +391,7 @@ Partial Public Class frmBuchungen
         rs.Close()
     End Sub
 
-    Private Sub DelStandardPersonen_Click(sender As Object, e As EventArgs)
+    Private Sub DelStandardPersonen_Click(sender As Object, e As EventArgs) Handles DelStandardPersonen.Click
         'ausgewählte Standardbuchung löschen
         Dim sCode As String = ""
         Dim myt As mytxtItem
@@ -422,12 +422,12 @@ Partial Public Class frmBuchungen
     ''' <summary>
     ''' Reloads the list when the menu opens and resets the choice to the blank entry.
     ''' </summary>
-    Private Sub ctxMaschinen_Opening(sender As Object, e As CancelEventArgs)
+    Private Sub ctxMaschinen_Opening(sender As Object, e As CancelEventArgs) Handles ctxMaschinen.Opening
         ConLoadStandardMaschinen()
         conCboMaschinenStandard.ComboBox.SelectedIndex = 0
     End Sub
 
-    Private Sub SaveStandardMaschinen_Click(sender As Object, e As EventArgs)
+    Private Sub SaveStandardMaschinen_Click(sender As Object, e As EventArgs) Handles SaveStandardMaschinen.Click
         Dim sBezeichnung As String = ""
         'nur speichern wenn es zeilen gibt
         Dim sid As String
@@ -468,7 +468,7 @@ Partial Public Class frmBuchungen
         rs.Close()
     End Sub
 
-    Private Sub LoadStandardMaschinen_Click(sender As Object, e As EventArgs)
+    Private Sub LoadStandardMaschinen_Click(sender As Object, e As EventArgs) Handles LoadStandardMaschinen.Click
         Dim sCode As String = ""
 
         If conCboMaschinenStandard.ComboBox.SelectedIndex > 0 Then
@@ -516,7 +516,7 @@ Partial Public Class frmBuchungen
         rs.Close()
     End Sub
 
-    Private Sub DelStandardMaschinen_Click(sender As Object, e As EventArgs)
+    Private Sub DelStandardMaschinen_Click(sender As Object, e As EventArgs) Handles DelStandardMaschinen.Click
         'ausgewählte Standardbuchung löschen
         Dim sCode As String = ""
         Dim myt As mytxtItem
@@ -546,7 +546,7 @@ Partial Public Class frmBuchungen
     ''' <summary>
     ''' Reloads the list when the menu opens and resets the choice to the blank entry.
     ''' </summary>
-    Private Sub ctxMittel_Opening(sender As Object, e As CancelEventArgs)
+    Private Sub ctxMittel_Opening(sender As Object, e As CancelEventArgs) Handles ctxMittel.Opening
         ConLoadStandardMittel()
         conCboMittelStandard.ComboBox.SelectedIndex = 0
     End Sub

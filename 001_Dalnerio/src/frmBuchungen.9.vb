@@ -9,7 +9,7 @@ Partial Public Class frmBuchungen
     ''' Lists the current business year's bookings with at least one meadow section whose herbicide
     ''' area is NULL or 0, then loads the first listed booking.
     ''' </summary>
-    Private Sub NurBuchungenMit0MHerbizidflächeAnzeigenToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub NurBuchungenMit0MHerbizidflächeAnzeigenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles NurBuchungenMit0MHerbizidflächeAnzeigenToolStripMenuItem.Click
         ' Zeigt alle Buchungen an, die eine Herbizidfläche von 0m2(0 Quadratmeter) haben
         Dim rstBuchungen As Recordset = New Recordset
         Dim strBuchungsTyp As String
@@ -90,7 +90,7 @@ Partial Public Class frmBuchungen
     ''' application reasons than agents. Only when none of them has an agent does it list those with
     ''' an empty or NULL reason instead.
     ''' </summary>
-    Private Sub MehrereEinsatzgründeProMittelBlattdüngerToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub MehrereEinsatzgründeProMittelBlattdüngerToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles MehrereEinsatzgründeProMittelBlattdüngerToolStripMenuItem.Click
         ' nur mehrere Einsatzgründe bei Blattdünger und Co anzeigen.
         Dim rstBuchungen As Recordset = New Recordset
         Dim rstBuchungEinsatzgrund As Recordset = New Recordset
@@ -277,28 +277,28 @@ Partial Public Class frmBuchungen
     ''' Enter in the combo box acts like clicking the default-load item, then closes the context
     ''' menu.
     ''' </summary>
-    Private Sub conCboStandard_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs)
+    Private Sub conCboStandard_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles conCboStandard.KeyDown
         If e.KeyCode = Keys.Enter Then
             StandardLadenWiesen.PerformClick()
             ctxWiesen.Close()
         End If
     End Sub
 
-    Private Sub ZuMittelSpringenToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub ZuMittelSpringenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ZuMittelSpringenToolStripMenuItem.Click
         ' Selects column 1 of the last row. With only the header row this is row 0.
         grdMittel.Select(grdMittel.Rows.Count - 1, 1)
         grdMittel.Focus()
     End Sub
 
-    Private Sub ZuDatumSpringenToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub ZuDatumSpringenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ZuDatumSpringenToolStripMenuItem.Click
         dtBuchungsDatum.Focus()
     End Sub
 
-    Private Sub ZuKonzentrationSpringenToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub ZuKonzentrationSpringenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ZuKonzentrationSpringenToolStripMenuItem.Click
         cboKonzentration.Focus()
     End Sub
 
-    Private Sub BuchunslisteAktualisierenSortDatToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub BuchunslisteAktualisierenSortDatToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles BuchunslisteAktualisierenSortDatToolStripMenuItem.Click
         FindBuchungen("", "Nr")
     End Sub
 End Class

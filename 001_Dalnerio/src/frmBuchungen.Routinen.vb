@@ -50,7 +50,8 @@ Partial Public Class frmBuchungen
     ''' <summary>
     ''' Starts a new booking of the type at index nBuchungsart of cboBuchungsart, with the next
     ''' free number of nWirtschaftsJahr, today's date and the normal concentration 1. With
-    ''' bStandard the type change enters the standard persons and machines (standardclick).
+    ''' bStandard the type change enters the standard persons and machines (standardclick), unless
+    ''' the setting bStandardPer_Mas (no standard persons/machines) is on.
     ''' </summary>
     Private Sub NeueBuchung(ByVal bStandard As Boolean, ByVal nBuchungsart As Integer)
         If Not Isedited() Then Exit Sub
@@ -65,9 +66,10 @@ Partial Public Class frmBuchungen
         sKonz = 1
         FindInCombo(cboKonzentration, sKonz)
 
-        bStandardPer_Mas = Not bStandard
+        Dim bKeineStandard As Boolean = bStandardPer_Mas
+        bStandardPer_Mas = bKeineStandard Or Not bStandard
         cboBuchungsart.SelectedIndex = nBuchungsart
-        bStandardPer_Mas = False
+        bStandardPer_Mas = bKeineStandard
         If cboBuchungsart.SelectedIndex > 0 Then
             Dim tmp As mytxtItem = cboBuchungsart.SelectedItem
             sStatus = tmp.mysData
