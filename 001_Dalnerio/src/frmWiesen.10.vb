@@ -2,7 +2,7 @@ Imports ADODB
 Partial Public Class frmWiesen
     Inherits System.Windows.Forms.Form
 
-    Private Sub cmdCalcWassermenge_Click(sender As Object, e As EventArgs)
+    Private Sub cmdCalcWassermenge_Click(sender As Object, e As EventArgs) Handles cmdCalcWassermenge.Click
         Dim rsHilf As New ADODB.Recordset
         Dim strHl As String
         Dim sngHLFaktor As Single = 0
@@ -59,7 +59,7 @@ Partial Public Class frmWiesen
         End If
         rsHilf.Close()
     End Sub
-    Private Sub cmdCalcAllWassermenge_Click(sender As Object, e As EventArgs)
+    Private Sub cmdCalcAllWassermenge_Click(sender As Object, e As EventArgs) Handles cmdCalcAllWassermenge.Click
         Dim rsHilf As New ADODB.Recordset
         Dim strHl As String
         Dim sngHLFaktor As Single = 0
@@ -121,7 +121,7 @@ Partial Public Class frmWiesen
         ' Reloads the search grid so the new volumes show.
         FindWiesenabschnitt("")
     End Sub
-    Private Sub cmdCalcAllHerbizidwassermenge_Click(sender As Object, e As EventArgs)
+    Private Sub cmdCalcAllHerbizidwassermenge_Click(sender As Object, e As EventArgs) Handles cmdCalcAllHerbizidwassermenge.Click
         Dim rsHilf As New ADODB.Recordset
         Dim strHl As String
         Dim sngHLFaktor As Single = 0
@@ -175,7 +175,7 @@ Partial Public Class frmWiesen
         MsgBox("Berechnung abgeschlossen", MsgBoxStyle.Information, "Berechnung Herbizidwassermenge")
         FindWiesenabschnitt("")
     End Sub
-    Private Sub cmdErmittelteflaeche_Click(sender As Object, e As EventArgs)
+    Private Sub cmdErmittelteflaeche_Click(sender As Object, e As EventArgs) Handles cmdErmittelteflaeche.Click
         ' Net area is plants × plant spacing × row spacing. For example, 400 × 2.5 × 3.2 gives
         ' 3200.00. The result reaches the net-area box only on Yes, and nothing is saved here.
         txtermittelteflaeche.Text = Format((CDbl(IstNullN(txtAnzahlPflanzen.Text)) * CDbl(IstNullN(txtPflanzabstand.Text)) * CDbl(IstNullN(txtReihenabstand.Text))), "N2")
@@ -183,7 +183,7 @@ Partial Public Class frmWiesen
             txtnettoflaeche.Text = txtermittelteflaeche.Text
         End If
     End Sub
-    Private Sub cmdBerechnungBaumhoehe_Click(sender As Object, e As EventArgs)
+    Private Sub cmdBerechnungBaumhoehe_Click(sender As Object, e As EventArgs) Handles cmdBerechnungBaumhoehe.Click
         Dim sngErmittelteFlaechen As Single
         Dim strHl As String
         Dim nBaumHoehe As Single
@@ -214,7 +214,7 @@ Partial Public Class frmWiesen
             saveWiesenabschnitt()
         End If
     End Sub
-    Private Sub cmdCodeWiesenabAltNeu_Click(sender As Object, e As EventArgs)
+    Private Sub cmdCodeWiesenabAltNeu_Click(sender As Object, e As EventArgs) Handles cmdCodeWiesenabAltNeu.Click
         Dim rsHilf As New ADODB.Recordset, strAltCode As String = "", strNeuCode As String = ""
         If cboWiesenabAlt.SelectedIndex > -1 Then
             Dim myItem As mytxtItem

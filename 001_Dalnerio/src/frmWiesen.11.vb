@@ -9,7 +9,7 @@ Imports C1.Win.C1Schedule
 Partial Public Class frmWiesen
     Inherits System.Windows.Forms.Form
 
-    Private Sub grdUploadWiesenabschnitte_AfterEdit(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.RowColEventArgs)
+    Private Sub grdUploadWiesenabschnitte_AfterEdit(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.RowColEventArgs) Handles grdUploadWiesenabschnitte.AfterEdit
         Dim rsAdo As New ADODB.Recordset
         'Wenn Row größer als 0 ist nur ausführen, also nicht auf den Header.
         If e.Row < 1 Then Exit Sub
@@ -92,7 +92,7 @@ Partial Public Class frmWiesen
 
     End Sub
 
-    Private Sub grdUploadWiesenabschnitte_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub grdUploadWiesenabschnitte_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles grdUploadWiesenabschnitte.Click
 
         ' Column 12 is the upload mark, where -1 means marked and 0 means unmarked. A click on any
         ' cell toggles the mark of the current row.
@@ -126,7 +126,7 @@ Partial Public Class frmWiesen
     ''' <summary>
     ''' This marks every data row for upload and selects it, keeping mark and selection in step.
     ''' </summary>
-    Private Sub cmdMarkierenSenden_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdMarkierenSenden_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdMarkierenSenden.Click
         Dim i1 As Integer = 1, i2 As Integer = 1
 
         For i1 = 1 To grdUploadWiesenabschnitte.Rows.Count - 1
@@ -139,7 +139,7 @@ Partial Public Class frmWiesen
     ''' <summary>
     ''' This clears the upload mark and selection of every data row.
     ''' </summary>
-    Private Sub cmdDelMarkierenSenden_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdDelMarkierenSenden_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdDelMarkierenSenden.Click
         Dim i1 As Integer = 1, i2 As Integer = 1
 
         For i1 = 1 To grdUploadWiesenabschnitte.Rows.Count - 1
@@ -148,7 +148,7 @@ Partial Public Class frmWiesen
         Next
     End Sub
 
-    Private Sub NurGlobalGapWiesenabschnitteAnzeigenToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub NurGlobalGapWiesenabschnitteAnzeigenToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles NurGlobalGapWiesenabschnitteAnzeigenToolStripMenuItem.Click
         'Für die globalgap Daten, die gefilterten Wiesenabschnitte anzeigen.
         FindWiesenabschnitt("Gap")
 
@@ -156,7 +156,7 @@ Partial Public Class frmWiesen
         conFilterWiesenab.Close()
     End Sub
 
-    Private Sub tcboBetriebsfilter_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub tcboBetriebsfilter_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tcboBetriebsfilter.SelectedIndexChanged
         FindWiesenabschnitt("Betrieb")
         'das context menu strip schließen
         conFilterWiesenab.Close()
@@ -166,7 +166,7 @@ Partial Public Class frmWiesen
     ''' This copies the section chosen in the assignment box from the downloaded sections
     ''' (dwlwiesenabschnitte) into the local records.
     ''' </summary>
-    Private Sub cmdWiesenabAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdWiesenabAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdWiesenabAdd.Click
 
         Dim rsAdo As New Recordset
         Dim cboOinhalt As mytxtItem

@@ -260,7 +260,7 @@ Partial Public Class frmWiesen
         End If
     End Sub
 
-    Private Sub tabVergleich_Enter(sender As Object, e As System.EventArgs)
+    Private Sub tabVergleich_Enter(sender As Object, e As System.EventArgs) Handles tabVergleich.Enter
         ' The real grid is filled first because the download comparison reads grdVergleichReal as
         ' it currently stands. The download refresh button compares against whatever real data is
         ' already loaded.
@@ -268,11 +268,11 @@ Partial Public Class frmWiesen
         ShowDwnWiesenabDaten("")
     End Sub
 
-    Private Sub cmdRealTabRefresh_Click(sender As Object, e As System.EventArgs)
+    Private Sub cmdRealTabRefresh_Click(sender As Object, e As System.EventArgs) Handles cmdRealTabRefresh.Click
         ShowRealWiesenabDaten("")
     End Sub
 
-    Private Sub cmdDwnStandRefresh_Click(sender As Object, e As System.EventArgs)
+    Private Sub cmdDwnStandRefresh_Click(sender As Object, e As System.EventArgs) Handles cmdDwnStandRefresh.Click
         ShowDwnWiesenabDaten("")
     End Sub
 
@@ -297,7 +297,7 @@ Partial Public Class frmWiesen
 
             dwlrec.Open("Select * from betriebe where code ='" & Replace(bcode, "'", "''") & "'", conn, 0, 3)
             If Not dwlrec.EOF And Not dwlrec.BOF Then
-                betriebsnr = CStr(dwlrec.Fields("mitgliednr").Value)
+                betriebsnr = IstNull(dwlrec.Fields("mitgliednr").Value)
             End If
             dwlrec.Close()
 

@@ -253,7 +253,7 @@ Partial Public Class frmWiesen
             lblRealWiesenabAnzahl.Text = "Anzahl Wiesenabschitte: " & CStr(grdVergleichReal.Rows.Count - 1)
         End If
     End Sub
-    Private Sub cmdWiesenAdd_Click(sender As Object, e As EventArgs)
+    Private Sub cmdWiesenAdd_Click(sender As Object, e As EventArgs) Handles cmdWiesenAdd.Click
         wiesenhinzufuegen("")
     End Sub
 End Class

@@ -93,7 +93,7 @@ Partial Public Class frmWiesen
 
     End Function
 
-    Private Sub LL_AutoDefineNewPage(sender As Object, e As evrilix.ListLabel13.AutoDefineNewPageEventArgs)
+    Private Sub LL_AutoDefineNewPage(sender As Object, e As evrilix.ListLabel13.AutoDefineNewPageEventArgs) Handles LL.AutoDefineNewPage
 
         Dim myItem As mytxtItem
         Dim swzname As String = ""
@@ -111,7 +111,7 @@ Partial Public Class frmWiesen
 
     End Sub
 
-    Private Sub cmdAustauschWA_Click(sender As Object, e As EventArgs)
+    Private Sub cmdAustauschWA_Click(sender As Object, e As EventArgs) Handles cmdAustauschWA.Click
         Dim item As mytxtItem
         Dim neuwa As String = ""
         Dim bisherigewa As String = ""
@@ -324,7 +324,7 @@ Partial Public Class frmWiesen
         rsbr.Close()
     End Sub
 
-    Private Sub cmdCalcHfl_Click(sender As Object, e As EventArgs)
+    Private Sub cmdCalcHfl_Click(sender As Object, e As EventArgs) Handles cmdCalcHfl.Click
 
         Dim rswiesenabschnitt As New ADODB.Recordset
         Dim sProzentWert As String
@@ -376,7 +376,7 @@ Partial Public Class frmWiesen
 
     End Sub
 
-    Private Sub grdVergleichDownload_Click(sender As Object, e As EventArgs)
+    Private Sub grdVergleichDownload_Click(sender As Object, e As EventArgs) Handles grdVergleichDownload.Click
         ' Column 5 holds the selection flag, -1 for selected and 0 for not. A click toggles it,
         ' and the selection is saved after every change.
         If grdVergleichDownload(grdVergleichDownload.Row, 5) = -1 Then
@@ -388,7 +388,7 @@ Partial Public Class frmWiesen
         End If
     End Sub
 
-    Private Sub grdVergleichDownload_KeyDown(sender As Object, e As KeyEventArgs)
+    Private Sub grdVergleichDownload_KeyDown(sender As Object, e As KeyEventArgs) Handles grdVergleichDownload.KeyDown
         ' Space only selects and never clears a selection, unlike a click.
         If e.KeyCode = Keys.Space Then
             grdVergleichDownload(grdVergleichDownload.Row, 5) = -1

@@ -23,7 +23,7 @@ Partial Public Class frmWiesen
     ''' Column 1 maps to verbandcode, 4 to pflanzdatum and 5 to flaeche. Edits to other columns are
     ''' not saved, and if no stored row has the code, the edit stays only in the grid.
     ''' </summary>
-    Private Sub grdVergleichReal_AfterEdit(sender As Object, e As RowColEventArgs)
+    Private Sub grdVergleichReal_AfterEdit(sender As Object, e As RowColEventArgs) Handles grdVergleichReal.AfterEdit
         Dim rs As New ADODB.Recordset
 
         ' Row 0 is the header row.
@@ -55,14 +55,14 @@ Partial Public Class frmWiesen
         End If
     End Sub
 
-    Private Sub grdVergleichReal_Click(sender As Object, e As EventArgs)
+    Private Sub grdVergleichReal_Click(sender As Object, e As EventArgs) Handles grdVergleichReal.Click
 
     End Sub
 
-    Private Sub grdVergleichReal_KeyDown(sender As Object, e As KeyEventArgs)
+    Private Sub grdVergleichReal_KeyDown(sender As Object, e As KeyEventArgs) Handles grdVergleichReal.KeyDown
     End Sub
 
-    Private Sub cmdWiesenabschnitteAkt_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub cmdWiesenabschnitteAkt_Click(sender As System.Object, e As System.EventArgs) Handles cmdWiesenabschnitteAkt.Click
 
         Dim bcode As String = ""
 
@@ -94,7 +94,7 @@ Partial Public Class frmWiesen
     End Sub
 
 
-    Private Sub mnuWiesenabAdd_Click(sender As Object, e As EventArgs)
+    Private Sub mnuWiesenabAdd_Click(sender As Object, e As EventArgs) Handles mnuWiesenabAdd.Click
         Dim bcode As String = ""
 
         If Me.cboDwlBetrieb.SelectedIndex > -1 Then
@@ -198,7 +198,7 @@ Partial Public Class frmWiesen
 
     End Sub
 
-    Private Sub cmdVergleichSelectAll_Click(sender As Object, e As EventArgs)
+    Private Sub cmdVergleichSelectAll_Click(sender As Object, e As EventArgs) Handles cmdVergleichSelectAll.Click
         markall()
     End Sub
 
@@ -212,23 +212,23 @@ Partial Public Class frmWiesen
     End Sub
 
 
-    Private Sub menu1_Click(sender As Object, e As EventArgs)
+    Private Sub menu1_Click(sender As Object, e As EventArgs) Handles menu1.Click
         grdVergleichReal.Cols(1).AllowEditing = True
         grdVergleichReal.Select(grdVergleichReal.Row, 1)
         grdVergleichReal.Focus()
     End Sub
 
-    Private Sub AlleWiesenabschnitteAnzeigenToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub AlleWiesenabschnitteAnzeigenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles AlleWiesenabschnitteAnzeigenToolStripMenuItem.Click
         FindWiesenabschnitt("Alle")
         conFilterWiesenab.Close()
     End Sub
 
-    Private Sub tcboWiesen_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub tcboWiesen_SelectedIndexChanged(sender As Object, e As EventArgs) Handles tcboWiesen.SelectedIndexChanged
         FindWiesenabschnitt("Wiese")
         conFilterWiesenab.Close()
     End Sub
 
-    Private Sub MehrfachauswahlAktivierenToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub MehrfachauswahlAktivierenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles MehrfachauswahlAktivierenToolStripMenuItem.Click
         ' ListBox mode lets several rows be selected at once. The menu text always names the
         ' action the next click will perform.
         If grdWiesenabschnittSuche.SelectionMode = SelectionModeEnum.Row Then
@@ -241,7 +241,7 @@ Partial Public Class frmWiesen
 
     End Sub
 
-    Private Sub cmdAddWiesenabschnitte_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub cmdAddWiesenabschnitte_Click(sender As System.Object, e As System.EventArgs) Handles cmdAddWiesenabschnitte.Click
         Dim bcode As String = ""
 
         If Me.cboDwlBetrieb.SelectedIndex > -1 Then
@@ -256,7 +256,7 @@ Partial Public Class frmWiesen
         AddWiesenabschnitt(Me.grdVergleichDownload, bcode)
     End Sub
 
-    Private Sub FilterNachBetriebToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub FilterNachBetriebToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles FilterNachBetriebToolStripMenuItem.Click
         Dim rs As New ADODB.Recordset
         Dim s As String = ""
         Dim j As Integer = 1
@@ -290,7 +290,7 @@ Partial Public Class frmWiesen
     ''' Sets both aktiv and gap to 0 for each selected stored section. The message lists every
     ''' selected row, even one whose code was not found.
     ''' </summary>
-    Private Sub cmdDeactivate_Click(sender As Object, e As EventArgs)
+    Private Sub cmdDeactivate_Click(sender As Object, e As EventArgs) Handles cmdDeactivate.Click
         Dim rs As New ADODB.Recordset
         Dim wcode As String = "" : Dim a1 As String = ""
         Dim zu As Integer = 1
@@ -315,11 +315,11 @@ Partial Public Class frmWiesen
         If meldung <> "" Then MsgBox(meldung, MsgBoxStyle.Information, "Deaktivieren Wiesenabschnitte")
     End Sub
 
-    Private Sub FestlegenReferenzflächeWiesenabschnitteToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub FestlegenReferenzflächeWiesenabschnitteToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles FestlegenReferenzflächeWiesenabschnitteToolStripMenuItem.Click
         ReferenzflaecheWABFestlegen(True)
     End Sub
 
-    Private Sub cmdClacHlnachBaumhoehe_Click(sender As Object, e As EventArgs)
+    Private Sub cmdClacHlnachBaumhoehe_Click(sender As Object, e As EventArgs) Handles cmdClacHlnachBaumhoehe.Click
         Dim hlm2 As Single = 0.0 : Dim sHlm2 As String = ""
         Dim baumhoehe1 As Single = 0 : Dim zaehler As Integer = 0
 
@@ -367,7 +367,7 @@ Partial Public Class frmWiesen
     Private Sub cmdReferenzFLFestlegen_Click(sender As Object, e As EventArgs)
     End Sub
 
-    Private Sub cmdChangeFLBuchung_Click(sender As Object, e As EventArgs)
+    Private Sub cmdChangeFLBuchung_Click(sender As Object, e As EventArgs) Handles cmdChangeFLBuchung.Click
         Dim rs As New ADODB.Recordset
         Dim res As Integer = 0
         Dim awahr As Integer = 1

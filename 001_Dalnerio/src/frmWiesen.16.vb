@@ -11,7 +11,7 @@ Partial Public Class frmWiesen
     ''' Lists plots with zero or missing altitude in grdWiesenabschnittSuche and selects the first
     ''' one found.
     ''' </summary>
-    Private Sub WiesenabschnitteMit0MMeereshöheToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub WiesenabschnitteMit0MMeereshöheToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles WiesenabschnitteMit0MMeereshöheToolStripMenuItem.Click
 
 
         Dim nZeile, nAktiv As Integer
@@ -90,7 +90,7 @@ Partial Public Class frmWiesen
     ''' <summary>
     ''' Needs a selected farm; its code from mysData filters the online plots.
     ''' </summary>
-    Private Sub cmdFilterUploadWABBetrieb_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub cmdFilterUploadWABBetrieb_Click(sender As System.Object, e As System.EventArgs) Handles cmdFilterUploadWABBetrieb.Click
         Dim sBetrieb As String = ""
         Dim cbo As mytxtItem
 
@@ -111,11 +111,11 @@ Partial Public Class frmWiesen
 
     End Sub
 
-    Private Sub NurNeuanlagenAnzeigenToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub NurNeuanlagenAnzeigenToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles NurNeuanlagenAnzeigenToolStripMenuItem.Click
         FindWiesenabschnitt("Neuanlage")
     End Sub
 
-    Private Sub WiesenabschnitteMitKeineErnteMarkierenToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub WiesenabschnitteMitKeineErnteMarkierenToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles WiesenabschnitteMitKeineErnteMarkierenToolStripMenuItem.Click
         Dim nRow, i As Integer
 
         i = 1
@@ -284,7 +284,7 @@ Partial Public Class frmWiesen
         ShowRealWiesenabDaten("download")
     End Sub
 
-    Private Sub cboDwlBetrieb_SelectedIndexChanged(sender As System.Object, e As System.EventArgs)
+    Private Sub cboDwlBetrieb_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles cboDwlBetrieb.SelectedIndexChanged
         Dim cbo As mytxtItem
         Dim sBetrieb As String = ""
 
@@ -313,7 +313,7 @@ Partial Public Class frmWiesen
     ''' <summary>
     ''' Sends the vegetation data for all selected plots with the selected farm's credentials.
     ''' </summary>
-    Private Sub SendenVegetationsdatenAbSeptemberkeinErntegangToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles SendenVegetationsdatenAbSeptemberkeinErntegangToolStripMenuItem.Click
+    Private Sub SendenVegetationsdatenAbSeptemberkeinErntegangToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles SendenVegetationsdatenAbSeptemberkeinErntegangToolStripMenuItem.Click, cmdSendWiesenabschnitt.Click
         Dim nRow, nMarkCnt, i As Integer
         Dim cbo As mytxtItem
         Dim benutzername, passwort, Betrieb As String

@@ -196,10 +196,10 @@ Partial Public Class frmWiesen
         txtmeter_ueber_meer.Text = ""
     End Sub
 
-    Private Sub cmdFindWiese_Click(sender As Object, e As EventArgs)
+    Private Sub cmdFindWiese_Click(sender As Object, e As EventArgs) Handles cmdFindWiese.Click
         FindWiese()
     End Sub
-    Private Sub txtSucheWiese_KeyUp(sender As Object, e As KeyEventArgs)
+    Private Sub txtSucheWiese_KeyUp(sender As Object, e As KeyEventArgs) Handles txtSucheWiese.KeyUp
         ' Enter or F3 runs the search.
         If e.KeyCode = Keys.Enter Or e.KeyCode = Keys.F3 Then FindWiese()
     End Sub

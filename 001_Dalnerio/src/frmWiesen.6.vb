@@ -135,7 +135,7 @@ Partial Public Class frmWiesen
         lblWiesencode.Text = CreateGUID()
     End Sub
 
-    Private Sub cmdSaveWiese_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub cmdSaveWiese_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdSaveWiese.Click
         '------------------------------------------------------------------------------------
         'Formular: Stammdaten
         'Speichert Stammdaten der Wiesen
@@ -160,7 +160,7 @@ Partial Public Class frmWiesen
 
     End Sub
 
-    Private Sub cmdSucheWiesenabschnitt_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub cmdSucheWiesenabschnitt_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdSucheWiesenabschnitt.Click
         '------------------------------------------------------------------------------------
         'Formular: Stammdaten
         'Prozedur zur Suche von Wiesenabschnitten
@@ -168,7 +168,7 @@ Partial Public Class frmWiesen
         Call FindWiesenabschnitt("")
     End Sub
 
-    Private Sub txtSucheWiesenabschnitt_KeyUp(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+    Private Sub txtSucheWiesenabschnitt_KeyUp(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles txtSucheWiesenabschnitt.KeyUp
         '------------------------------------------------------------------------------------
         'Formular: Stammdaten
         'Prozedur zur Suche eines Wiesenabschnitts
@@ -190,7 +190,7 @@ Partial Public Class frmWiesen
         Me.Text = "Grundparzellen - Wiesen - Wiesenabschnitte/Sortenquartiere"
     End Sub
 
-    Private Sub cmdSaveWiesenabschnitt_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub cmdSaveWiesenabschnitt_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdSaveWiesenabschnitt.Click
         '------------------------------------------------------------------------------------
         'Formular: Stammdaten
         'Commandbutton zum Anlegen der Wiesenabschnittsstammdaten
@@ -373,7 +373,7 @@ Partial Public Class frmWiesen
         rstWiesenabschnitt.Close()
     End Sub
 
-    Private Sub cmbDelWiesen_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub cmbDelWiesen_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmbDelWiesen.Click
         '------------------------------------------------------------------------------------
         'Formular: Stammdaten
         'Command-Button zur Löschung einer bestimmten Wiese 

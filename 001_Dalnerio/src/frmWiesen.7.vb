@@ -48,7 +48,7 @@ Partial Public Class frmWiesen
         Me.grdVegetation.Rows.Count = 1
     End Sub
 
-    Private Sub cmbDelWiesenabschnitt_Click(sender As Object, e As EventArgs)
+    Private Sub cmbDelWiesenabschnitt_Click(sender As Object, e As EventArgs) Handles cmbDelWiesenabschnitt.Click
         ' The confirmation text shows column 1 of the selected grid row, while the delete below
         ' uses the code held in lblWiesenabschnittCode.
         If MsgBox("Wollen Sie den Wiesenabschnitt " & Me.grdWiesenabschnittSuche(Me.grdWiesenabschnittSuche.Row, 1) & " wirklich löschen?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Wiesenabschnitt löschen...") = MsgBoxResult.Yes Then
@@ -81,7 +81,7 @@ Partial Public Class frmWiesen
         tabWiesen_parzellen.SelectedIndex = 0
     End Sub
 
-    Private Sub cmdGetKatasterdaten_Click(sender As Object, e As EventArgs)
+    Private Sub cmdGetKatasterdaten_Click(sender As Object, e As EventArgs) Handles cmdGetKatasterdaten.Click
         Dim dwlUsername = ""
         Dim dwlPassword = ""
         Dim rst As New ADODB.Recordset
@@ -190,7 +190,7 @@ Partial Public Class frmWiesen
         End If
     End Sub
 
-    Private Sub cmdImportGrundparzellen_Click(sender As Object, e As EventArgs)
+    Private Sub cmdImportGrundparzellen_Click(sender As Object, e As EventArgs) Handles cmdImportGrundparzellen.Click
         GrundparzellenImport("")
     End Sub
 
@@ -240,7 +240,7 @@ Partial Public Class frmWiesen
         rst.Close()
     End Sub
 
-    Private Sub cmdWiesenImport_Click(sender As Object, e As EventArgs)
+    Private Sub cmdWiesenImport_Click(sender As Object, e As EventArgs) Handles cmdWiesenImport.Click
         WiesenImport("")
     End Sub
 
@@ -306,7 +306,7 @@ Partial Public Class frmWiesen
         End If
     End Sub
 
-    Private Sub cmdWiesenabschnitteImport_Click(sender As Object, e As EventArgs)
+    Private Sub cmdWiesenabschnitteImport_Click(sender As Object, e As EventArgs) Handles cmdWiesenabschnitteImport.Click
         WiesenabschnitteImport("")
     End Sub
 

@@ -195,7 +195,7 @@ Partial Public Class frmWiesen
         End If
 
     End Sub
-    Private Sub cmdDelAll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdDelAll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdDelAll.Click
 
         ' Sections are deleted before meadows, so no section is left pointing at a deleted meadow.
         ' The combos and fields are then reloaded from the empty tables.
@@ -211,7 +211,7 @@ Partial Public Class frmWiesen
         MsgBox("Löschen erfolgreich abgeschlossen !")
     End Sub
 
-    Private Sub cmdWieseAkt_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdWieseAkt_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdWieseAkt.Click
         Dim myrs As New ADODB.Recordset
         Dim strParz As String = ""
         Dim strKG As String = ""
@@ -255,7 +255,7 @@ Partial Public Class frmWiesen
         Return strKG
     End Function
 
-    Private Sub cboWiesenzuordnung_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cboWiesenzuordnung_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboWiesenzuordnung.SelectedIndexChanged
         Dim myItem As mytxtItem
 
         ' Index 0 is skipped, so choosing the first entry leaves the text box unchanged.
@@ -267,7 +267,7 @@ Partial Public Class frmWiesen
 
     End Sub
 
-    Private Sub lblWiesenzuordnung_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub lblWiesenzuordnung_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles lblWiesenzuordnung.DoubleClick
         ' The import and update buttons are always shown or hidden together.
         If Not cmdWiesenImport.Visible Then
             cmdWiesenImport.Visible = True
@@ -310,7 +310,7 @@ Partial Public Class frmWiesen
 
     End Sub
 
-    Private Sub cboWiesenabZuordnung_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cboWiesenabZuordnung_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboWiesenabZuordnung.SelectedIndexChanged
         Dim myItem As mytxtItem
 
         If cboWiesenabZuordnung.SelectedIndex > 0 Then
@@ -320,7 +320,7 @@ Partial Public Class frmWiesen
 
     End Sub
 
-    Private Sub cmdRefresh_Click(sender As Object, e As EventArgs)
+    Private Sub cmdRefresh_Click(sender As Object, e As EventArgs) Handles cmdRefresh.Click
         Call findOnlineGesendeteWiesenabschnitte()
     End Sub
 End Class

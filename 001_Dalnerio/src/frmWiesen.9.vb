@@ -8,7 +8,7 @@ Partial Public Class frmWiesen
     ''' Prints the "Katasterdaten" list report for active plots, optionally filtered by business and
     ''' crop.
     ''' </summary>
-    Private Sub cmdDruck_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdDruck_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdDruck.Click
 
 
         Dim wiesenabshnitte As New System.Text.StringBuilder
@@ -92,7 +92,7 @@ Partial Public Class frmWiesen
     ''' <summary>
     ''' Opens the report designer on the same .lst file as the print button.
     ''' </summary>
-    Private Sub tsDesign_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub tsDesign_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsDesign.Click
         Dim strSQL As String = ""
         Dim Aktiv As Integer
         Dim iGap As Integer
@@ -130,7 +130,7 @@ Partial Public Class frmWiesen
 
     End Sub
 
-    Private Sub cmdRefreshWiesenabschnitte_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdRefreshWiesenabschnitte_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdRefreshWiesenabschnitte.Click
 
         findOnlineWiesenabschnitte("")
 
@@ -140,7 +140,7 @@ Partial Public Class frmWiesen
     ''' Reloads the vegetation-year data for the selected business from the GARVIVO service, using the
     ''' business's stored credentials.
     ''' </summary>
-    Private Sub cmdGetWiesenabschnitte_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdGetWiesenabschnitte_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdGetWiesenabschnitte.Click
         Dim rootnode As XmlNode
         Dim strVerband As String
         Dim dwlBetriebeobj As mytxtItem
@@ -306,7 +306,7 @@ Partial Public Class frmWiesen
     ''' Shows or hides the three maintenance buttons together. cmdDelAll's visibility decides the
     ''' direction.
     ''' </summary>
-    Private Sub lblWiesenabZuordnung_DoubleClick(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub lblWiesenabZuordnung_DoubleClick(ByVal sender As Object, ByVal e As EventArgs) Handles lblWiesenabZuordnung.DoubleClick
         If cmdDelAll.Visible = False Then
             cmdDelAll.Visible = True
             cmdWiesenabschnitteImport.Visible = True
@@ -318,7 +318,7 @@ Partial Public Class frmWiesen
         End If
     End Sub
 
-    Private Sub cmdRefreshWiesenabCbo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdRefreshWiesenabCbo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdRefreshWiesenabCbo.Click
         LoadCombos()
     End Sub
 
@@ -326,7 +326,7 @@ Partial Public Class frmWiesen
     ''' Computes the herbicide water for the current plot from an hl/ha rate and stores it on every
     ''' wiesenabschnitte row with that code.
     ''' </summary>
-    Private Sub cmdCalcHebizidwassermenge_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdCalcHebizidwassermenge_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCalcHebizidwassermenge.Click
         Dim rswiesenabschnitte As New ADODB.Recordset
 
         Dim sBetrag As String
@@ -389,7 +389,7 @@ Partial Public Class frmWiesen
     ''' Computes the herbicide area either from tree count, spacing and strip width, or as a
     ''' percentage of the net area.
     ''' </summary>
-    Private Sub cmdCalcHerbizidflaeche_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdCalcHerbizidflaeche_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCalcHerbizidflaeche.Click
         Dim decNettoFlaeche As Decimal = 0
         Dim decHerbizidflaeche As Decimal = 0
         Dim strProzent As String = ""
