@@ -7,9 +7,10 @@ Option Explicit On
 ' ticket that every other operation must bring. Master and cadastral data and the positive list are
 ' the files data/stammdaten.xml, data/katasterdaten.xml and data/positivliste.xml; devices, users,
 ' measures, harvest passes, vegetation years and submission dates that a user sends are kept in his
-' store folder (<Name>.xml) and come back from there. Answers that report on sent items are
-' LogEntry lists: Zeitpunkt, LogLevel, LogMessageID (100448 new, 100446 changed, 100447 refused),
-' Aktion, Comment, Referenz.
+' store folder (<Name>.xml) and come back from there. A node answer is one element in the
+' operation's Result (<Stammdaten>, <Katasterdaten>, ...; <Protokoll> for what was sent) that holds
+' the items; reports on sent items are LogEntry lists: Zeitpunkt, LogLevel, LogMessageID (100448
+' new, 100446 changed, 100447 refused), Aktion, Comment, Referenz.
 Module Soap
     Private Const Ns As String = "http://localhost/nutriWebServices/v0003"
     Private Const SoapNs As String = "http://schemas.xmlsoap.org/soap/envelope/"
@@ -44,8 +45,13 @@ Module Soap
                     If Not Tickets.TryGetValue(Arg(op, "ticketID"), user) Then Throw New SoapFault("Ungültige oder abgelaufene TicketID")
                     If op.LocalName = "logOut" Then Tickets.Remove(Arg(op, "ticketID"))
                 End SyncLock
+                ' Operations that answer a node answer one element, which holds the items.
+                Dim answer As XmlElement = result
+                If Not {"logOut", "getR3GisUrl"}.Contains(op.LocalName) Then
+                    answer = result.AppendChild(resp.CreateElement(If(op.LocalName.StartsWith("get"), op.LocalName.Substring(3), "Protokoll"), Ns))
+                End If
                 SyncLock Server.StoreLock
-                    Run(op, user, result)
+                    Run(op, user, answer)
                 End SyncLock
             End If
         Catch f As SoapFault

@@ -1,0 +1,60 @@
+Option Strict Off
+Option Explicit On
+
+''' <summary>
+''' Jobs that send to or fetch from the outside servers, against their stand-ins on this machine
+''' (stubs/server: started by its setup when nothing answers on 127.0.0.1:8731). The farm is a
+''' member of the cooperative with the logbook login of stubs/server/data/accounts.txt.
+''' </summary>
+Public Class ServerTests
+    Shared Sub New()
+        Try
+            Using c As New Net.Sockets.TcpClient("127.0.0.1", 8731)
+            End Using
+        Catch
+            Dim setup = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "..", "stubs", "server", "setup")
+            Process.Start(New ProcessStartInfo("bash", """" & Path.GetFullPath(setup) & """") With {.UseShellExecute = False}).WaitForExit(600000)
+        End Try
+    End Sub
+
+    ' The standard farm, with the digital logbook switched on (as frmMain_Load reads it).
+    Private Shared Sub Farm(Optional ByVal sVerband As String = "GARVIVO")
+        bDigitalesSpritzheft = True
+        conn.Execute("INSERT INTO dwlVermarktungsbetriebe (Code, OG, Verband) VALUES ('OG67', '67', '" & sVerband & "')")
+        conn.Execute("INSERT INTO Betriebe (Code, Aktiv, Standard, Firma, MitgliedNr, Vermarktungsbetrieb, dwlUsername, dwlpassword) " &
+                     "VALUES ('B1', -1, -1, 'Obsthof Sonnleiten', '67-175', 'OG67', 'mitglied-67-175', 'Apfelbaum1')")
+    End Sub
+
+    Private Shared Sub Pick(ByVal cbo As ComboBox, ByVal sData As String)
+        cbo.SelectedIndex = cbo.Items.Cast(Of mytxtItem).ToList.FindIndex(Function(i) i.mysData = sData)
+    End Sub
+
+    <Fact>
+    Public Sub IrrigationTypesAreFetchedWhenNoneAreThere()
+        TestRun.Open()
+        Farm()
+        Using d As New Dialogs, f As New frmBewaesserungDigital
+            f.Show()
+            Application.DoEvents()
+        End Using
+        Assert.Equal("Tropfbewässerung", Scalar("SELECT BewaesserungArt FROM dwlBewaesserung WHERE BewaesserungCode = 'T'"))
+    End Sub
+
+    <Fact>
+    Public Sub DeviceSentComesBackFromTheLogbook()
+        TestRun.Open()
+        Farm()
+        Dim sCode As String = "G-" & Guid.NewGuid.ToString("N").Substring(0, 8)
+        conn.Execute("INSERT INTO Maschinen (Code, Aktiv, Bezeichnung, Geraeteartcode, VerbandCode, Kaufjahr, Kennzeichen) VALUES ('M1', -1, 'Sprüher Lipco', '4', '" & sCode & "', 2020, 'BZ 1')")
+        Using d As New Dialogs, f As New frmMaschinen
+            f.Show()
+            f.tabMain.SelectedTab = f.tabOnlineSenden
+            Pick(f.cboBetrieb, "B1")
+            Pick(f.cboGeraetAuswahl, "M1")
+            f.cmdSendGeraet.PerformClick()
+            Assert.Contains(d.Seen, Function(s) s.Contains("Sprüher Lipco wurde erfolgreich übertragen"))
+            f.cmdDownloadGeraete.PerformClick()
+        End Using
+        Assert.Equal("Sprüher Lipco", Scalar("SELECT Bezeichnung FROM dwlGeraete WHERE Code = '" & sCode & "'"))
+    End Sub
+End Class
