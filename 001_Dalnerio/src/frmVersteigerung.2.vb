@@ -137,13 +137,23 @@ Partial Public Class frmVersteigerung
         ' HAVING filters the grouped rows to the current fiscal year. nWirtschaftsJahr is
         ' concatenated straight into the SQL text.
         sSQL = sSQL & " HAVING(Wirtschaftsjahr = " & nWirtschaftsJahr & ")"
+        ' The date range and the search text (note number or remark) narrow the list.
+        sSQL = sSQL & " AND (Lieferscheindatum BETWEEN ? AND ?) AND (Lieferscheinnr LIKE ? OR Vermerk LIKE ?)"
 
         ' Newest first, so row 1, which is loaded below, is the latest delivery note.
         sSQL = sSQL & " ORDER BY Lieferscheindatum DESC"
 
         grdWiesen.Rows.Count = 1
 
-        rsdLieferscheine.Open(sSQL, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
+        Dim cmd As New ADODB.Command
+        Dim sSuche As String = "%" & txtSucheLf.Text & "%"
+        cmd.ActiveConnection = conn
+        cmd.CommandText = sSQL
+        cmd.Parameters.Append(cmd.CreateParameter("Von", ADODB.DataTypeEnum.adDate, ADODB.ParameterDirectionEnum.adParamInput, 8, dtFilterVon.Value.Date))
+        cmd.Parameters.Append(cmd.CreateParameter("Bis", ADODB.DataTypeEnum.adDate, ADODB.ParameterDirectionEnum.adParamInput, 8, dtFilterBis.Value.Date))
+        cmd.Parameters.Append(cmd.CreateParameter("Lieferscheinnr", ADODB.DataTypeEnum.adVarWChar, ADODB.ParameterDirectionEnum.adParamInput, Len(sSuche), sSuche))
+        cmd.Parameters.Append(cmd.CreateParameter("Vermerk", ADODB.DataTypeEnum.adVarWChar, ADODB.ParameterDirectionEnum.adParamInput, Len(sSuche), sSuche))
+        rsdLieferscheine.Open(cmd, , ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
         If Not rsdLieferscheine.EOF And Not rsdLieferscheine.BOF Then
             Do Until rsdLieferscheine.EOF
                 grdResults.AddItem("")

@@ -11,9 +11,9 @@ Partial Public Class frmVersteigerung
     Private sTagSaldoDate As String
 
     ''' <summary>
-    ''' Class-level Dim means Private; bEdit starts False, dFixDate at Date.MinValue.
+    ''' Class-level Dim means Private; bEdit starts False, dFixDate at today (no fixed date yet).
     ''' </summary>
     Dim bEdit As Boolean
-    Dim dFixDate As Date
+    Dim dFixDate As Date = Now.Date
 
 End Class
