@@ -57,4 +57,20 @@ Public Class ServerTests
         End Using
         Assert.Equal("Sprüher Lipco", Scalar("SELECT Bezeichnung FROM dwlGeraete WHERE Code = '" & sCode & "'"))
     End Sub
+
+    <Fact>
+    Public Sub DatabaseUploadedForInspectionIsRestored()
+        Dim sRun As String = TestRun.Open()
+        Farm()
+        fForms.Clear()
+        Using d As New Dialogs
+            DatenUploadKontrolle("Kontrolle")
+            Assert.Contains(d.Seen, Function(s) s.Contains("Upload Datenbank für Kontrolle erfolgreich abgeschlossen"))
+            conn.Execute("DELETE FROM Betriebe")
+            DatenDownloadKontrolle()
+            Assert.Contains(d.Seen, Function(s) s.Contains("Download Datenbank für Kontrolle erfolgreich abgeschlossen"))
+        End Using
+        Assert.Equal("67-175", Scalar("SELECT MitgliedNr FROM Betriebe WHERE Code = 'B1'"))
+        Assert.True(File.Exists(Path.Combine(sRun, "Dalnerio_old.mdb")))
+    End Sub
 End Class
