@@ -73,4 +73,19 @@ Public Class ServerTests
         Assert.Equal("67-175", Scalar("SELECT MitgliedNr FROM Betriebe WHERE Code = 'B1'"))
         Assert.True(File.Exists(Path.Combine(sRun, "Dalnerio_old.mdb")))
     End Sub
+
+    <Fact>
+    Public Sub CadastralDataIsDownloaded()
+        TestRun.Open()
+        Farm()
+        Using d As New Dialogs With {.Answer = DialogResult.No}, f As New frmWiesen
+            f.Show()
+            Pick(f.cboDwlBetrieb, "B1")
+            f.cmdGetKatasterdaten.PerformClick()
+            Assert.Contains(d.Seen, Function(s) s.Contains("Herunterladen der Katasterdaten erfolgreich abgeschlossen"))
+        End Using
+        Assert.Equal("GS", Scalar("SELECT Sortecode FROM dwlWiesenabschnitte WHERE Code = 'WA-1012' AND Wiesencode = 'W-101'"))
+        Assert.Equal("Tisens", Scalar("SELECT kgbez FROM dwlGrundparzellen WHERE parzellennr = '1201/3'"))
+        Assert.Equal("Leitenacker", Scalar("SELECT Wiesenname FROM dwlWiesen WHERE Code = 'W-101'"))
+    End Sub
 End Class
