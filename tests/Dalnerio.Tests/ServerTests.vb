@@ -17,8 +17,10 @@ Public Class ServerTests
         End Try
     End Sub
 
-    ' The standard farm, with the digital logbook switched on (as frmMain_Load reads it).
+    ' The standard farm, with the digital logbook switched on in the settings (and read as
+    ' frmMain_Load reads it).
     Private Shared Sub Farm(Optional ByVal sVerband As String = "GARVIVO")
+        conn.Execute("UPDATE Einstellungen SET digitalesspritzheft = -1")
         bDigitalesSpritzheft = True
         conn.Execute("INSERT INTO dwlVermarktungsbetriebe (Code, OG, Verband) VALUES ('OG67', '67', '" & sVerband & "')")
         conn.Execute("INSERT INTO Betriebe (Code, Aktiv, Standard, Firma, MitgliedNr, Vermarktungsbetrieb, dwlUsername, dwlpassword) " &
@@ -87,5 +89,21 @@ Public Class ServerTests
         Assert.Equal("GS", Scalar("SELECT Sortecode FROM dwlWiesenabschnitte WHERE Code = 'WA-1012' AND Wiesencode = 'W-101'"))
         Assert.Equal("Tisens", Scalar("SELECT kgbez FROM dwlGrundparzellen WHERE parzellennr = '1201/3'"))
         Assert.Equal("Leitenacker", Scalar("SELECT Wiesenname FROM dwlWiesen WHERE Code = 'W-101'"))
+    End Sub
+
+    <Fact>
+    Public Sub FinalSubmissionIsTheControlDateFetchedBack()
+        TestRun.Open()
+        Farm()
+        Using d As New Dialogs, f As New frmGlobalGapDrucken
+            f.Show()
+            Pick(f.cboBetrieb, "B1")
+            f.dtkontrolldatum.Value = Now.Date
+            f.cmdKontrolldatumSenden.PerformClick()
+            Assert.Contains(d.Seen, Function(s) s.Contains("Abgabe des Betriebsheftes eingetragen: " & Now.Date))
+            f.cmdGetKontrolldatum.PerformClick()
+            Assert.Contains(d.Seen, Function(s) s.Contains("Die Betriebsheftabgabe wurde am " & Now.Date & " durchgeführt"))
+            Assert.Equal(Now.Date.AddDays(1), f.dtFilterVon.Value.Date)
+        End Using
     End Sub
 End Class
