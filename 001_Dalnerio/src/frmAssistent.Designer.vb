@@ -116,13 +116,13 @@ Partial Class frmAssistent
         Me.lblBetriebInfo.Font = New System.Drawing.Font("Microsoft Sans Serif", 11.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.lblBetriebInfo.Location = New System.Drawing.Point(0, 0)
         Me.lblBetriebInfo.Name = "lblBetriebInfo"
-        Me.lblBetriebInfo.Size = New System.Drawing.Size(460, 45)
+        Me.lblBetriebInfo.Size = New System.Drawing.Size(460, 60)
         Me.lblBetriebInfo.Text = "Geben Sie Ihren Betrieb ein. Benutzer und Kennwort sind die Zugangsdaten" & Global.Microsoft.VisualBasic.ChrW(13) & Global.Microsoft.VisualBasic.ChrW(10) & "des Digitalen Betriebsheftes Ihres Vermarktungsbetriebes."
         '
         'lblFirma
         '
         Me.lblFirma.Font = New System.Drawing.Font("Microsoft Sans Serif", 11.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.lblFirma.Location = New System.Drawing.Point(0, 58)
+        Me.lblFirma.Location = New System.Drawing.Point(0, 73)
         Me.lblFirma.Name = "lblFirma"
         Me.lblFirma.Size = New System.Drawing.Size(150, 18)
         Me.lblFirma.Text = "Betrieb (Firma):"
@@ -130,7 +130,7 @@ Partial Class frmAssistent
         'txtFirma
         '
         Me.txtFirma.Font = New System.Drawing.Font("Microsoft Sans Serif", 11.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.txtFirma.Location = New System.Drawing.Point(170, 55)
+        Me.txtFirma.Location = New System.Drawing.Point(170, 70)
         Me.txtFirma.Name = "txtFirma"
         Me.txtFirma.Size = New System.Drawing.Size(270, 24)
         Me.txtFirma.TabIndex = 0
@@ -138,7 +138,7 @@ Partial Class frmAssistent
         'lblMitgliedsnr
         '
         Me.lblMitgliedsnr.Font = New System.Drawing.Font("Microsoft Sans Serif", 11.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.lblMitgliedsnr.Location = New System.Drawing.Point(0, 93)
+        Me.lblMitgliedsnr.Location = New System.Drawing.Point(0, 108)
         Me.lblMitgliedsnr.Name = "lblMitgliedsnr"
         Me.lblMitgliedsnr.Size = New System.Drawing.Size(150, 18)
         Me.lblMitgliedsnr.Text = "Mitgliedsnummer:"
@@ -146,7 +146,7 @@ Partial Class frmAssistent
         'txtMitgliedsnr
         '
         Me.txtMitgliedsnr.Font = New System.Drawing.Font("Microsoft Sans Serif", 11.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.txtMitgliedsnr.Location = New System.Drawing.Point(170, 90)
+        Me.txtMitgliedsnr.Location = New System.Drawing.Point(170, 105)
         Me.txtMitgliedsnr.Name = "txtMitgliedsnr"
         Me.txtMitgliedsnr.Size = New System.Drawing.Size(270, 24)
         Me.txtMitgliedsnr.TabIndex = 1
@@ -154,7 +154,7 @@ Partial Class frmAssistent
         'lblOg
         '
         Me.lblOg.Font = New System.Drawing.Font("Microsoft Sans Serif", 11.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.lblOg.Location = New System.Drawing.Point(0, 128)
+        Me.lblOg.Location = New System.Drawing.Point(0, 143)
         Me.lblOg.Name = "lblOg"
         Me.lblOg.Size = New System.Drawing.Size(150, 18)
         Me.lblOg.Text = "Vermarktungsbetrieb:"
@@ -164,7 +164,7 @@ Partial Class frmAssistent
         Me.cboOg.Font = New System.Drawing.Font("Microsoft Sans Serif", 11.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.cboOg.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.cboOg.FormattingEnabled = True
-        Me.cboOg.Location = New System.Drawing.Point(170, 125)
+        Me.cboOg.Location = New System.Drawing.Point(170, 140)
         Me.cboOg.Name = "cboOg"
         Me.cboOg.Size = New System.Drawing.Size(270, 26)
         Me.cboOg.TabIndex = 2
@@ -172,7 +172,7 @@ Partial Class frmAssistent
         'lblBenutzer
         '
         Me.lblBenutzer.Font = New System.Drawing.Font("Microsoft Sans Serif", 11.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.lblBenutzer.Location = New System.Drawing.Point(0, 163)
+        Me.lblBenutzer.Location = New System.Drawing.Point(0, 178)
         Me.lblBenutzer.Name = "lblBenutzer"
         Me.lblBenutzer.Size = New System.Drawing.Size(150, 18)
         Me.lblBenutzer.Text = "Benutzer:"
@@ -180,7 +180,7 @@ Partial Class frmAssistent
         'txtBenutzer
         '
         Me.txtBenutzer.Font = New System.Drawing.Font("Microsoft Sans Serif", 11.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.txtBenutzer.Location = New System.Drawing.Point(170, 160)
+        Me.txtBenutzer.Location = New System.Drawing.Point(170, 175)
         Me.txtBenutzer.Name = "txtBenutzer"
         Me.txtBenutzer.Size = New System.Drawing.Size(270, 24)
         Me.txtBenutzer.TabIndex = 3
@@ -188,7 +188,7 @@ Partial Class frmAssistent
         'lblKennwort
         '
         Me.lblKennwort.Font = New System.Drawing.Font("Microsoft Sans Serif", 11.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.lblKennwort.Location = New System.Drawing.Point(0, 198)
+        Me.lblKennwort.Location = New System.Drawing.Point(0, 213)
         Me.lblKennwort.Name = "lblKennwort"
         Me.lblKennwort.Size = New System.Drawing.Size(150, 18)
         Me.lblKennwort.Text = "Kennwort:"
@@ -196,7 +196,7 @@ Partial Class frmAssistent
         'txtKennwort
         '
         Me.txtKennwort.Font = New System.Drawing.Font("Microsoft Sans Serif", 11.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.txtKennwort.Location = New System.Drawing.Point(170, 195)
+        Me.txtKennwort.Location = New System.Drawing.Point(170, 210)
         Me.txtKennwort.Name = "txtKennwort"
         Me.txtKennwort.Size = New System.Drawing.Size(270, 24)
         Me.txtKennwort.TabIndex = 4
