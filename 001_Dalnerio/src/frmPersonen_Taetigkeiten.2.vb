@@ -13,7 +13,7 @@ Imports Dalnerio.garvivo.betriebsheft
 Partial Public Class frmPersonen_Taetigkeiten
     Inherits System.Windows.Forms.Form
 
-    Private WithEvents sGARVIVOSoapDaten As XWSNutriExchangeService
+    Private WithEvents sGARVIVOSoapDaten As New XWSNutriExchangeService
 
 
     Private Sub cmdExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdExit.Click
