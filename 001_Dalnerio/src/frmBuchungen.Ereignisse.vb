@@ -11,6 +11,22 @@ Partial Public Class frmBuchungen
     ' Defaults of a new booking from Einstellungen: booking type, application method, weather.
     Dim sStdBuchungsart, sStdAusbringung, sStdWitterung As String
 
+    ' Registered in fForms while open, as the other windows are, so that FindForms keeps it to one
+    ' instance.
+    Public Sub New()
+        InitializeComponent()
+        fForms.Add("frmBuchungen", "frmBuchungen", Nothing, Nothing)
+    End Sub
+
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing AndAlso components IsNot Nothing Then
+            components.Dispose()
+        End If
+        MyBase.Dispose(disposing)
+        ' Mono closes an MDI child with a second Dispose.
+        If DalnerioMod.fForms.Contains("frmBuchungen") Then DalnerioMod.fForms.Remove("frmBuchungen")
+    End Sub
+
     ''' <summary>
     ''' Reads the booking settings, fills the lists and lists the bookings of the last year up to
     ''' today, as "Filter zurücksetzen" sets the range.

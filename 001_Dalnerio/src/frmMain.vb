@@ -114,7 +114,7 @@ Partial Public Class frmMain
         End If
     End Sub
 
-    Private Sub tsBeenden_Click(sender As System.Object, e As System.EventArgs) Handles tsBeenden.Click
+    Private Sub tsBeenden_Click(sender As System.Object, e As System.EventArgs) Handles tsBeenden.Click, Dalnerio20BeendenToolStripMenuItem.Click
         If MsgBox("Wollen Sie Dalnerio wirklich beenden?", vbYesNo + vbQuestion, "Dalnerio") = vbYes Then
             ' From here on every error is ignored, including a failed backup copy, and End still
             ' runs.
