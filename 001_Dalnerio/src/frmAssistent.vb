@@ -1,7 +1,6 @@
 Option Strict Off
 Option Explicit On
 
-Imports ADODB
 ''' <summary>
 ''' Start wizard: leads through the first settings in three steps, the business year, the standard
 ''' farm with its marketing organisation and the login for the association's digital logbook, and
@@ -22,7 +21,7 @@ Public Class frmAssistent
     End Sub
 
     Private Sub frmAssistent_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim rs As New Recordset
+        Dim rs As New ADODB.Recordset
         Dim n As Integer
         LoadFormPos(Me)
 
@@ -33,7 +32,7 @@ Public Class frmAssistent
 
         cboOg.Items.Clear()
         cboOg.Items.Add(New mytxtItem("", ""))
-        rs.Open("SELECT OG, Code FROM dwlVermarktungsbetriebe ORDER BY OG", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
+        rs.Open("SELECT OG, Code FROM dwlVermarktungsbetriebe ORDER BY OG", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
         Do While Not rs.EOF
             cboOg.Items.Add(New mytxtItem(IstNull(rs.Fields("OG").Value) & "", IstNull(rs.Fields("Code").Value) & ""))
             rs.MoveNext()
@@ -42,7 +41,7 @@ Public Class frmAssistent
         cboOg.SelectedIndex = 0
 
         ' A standard farm that is already there is shown for checking.
-        rs.Open("SELECT * FROM Betriebe", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
+        rs.Open("SELECT * FROM Betriebe", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
         Do While Not rs.EOF
             If CBool(IstNullB(rs.Fields("Standard").Value)) Then
                 sBetriebCode = IstNull(rs.Fields("Code").Value)
@@ -104,11 +103,11 @@ Public Class frmAssistent
     End Sub
 
     Private Sub Fertigstellen()
-        Dim rs As New Recordset
+        Dim rs As New ADODB.Recordset
         Dim nJahr As Integer = CInt(cboWirtschaftsjahr.Text)
         Dim myitem As mytxtItem = cboOg.SelectedItem
 
-        rs.Open("SELECT * FROM Einstellungen", conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
+        rs.Open("SELECT * FROM Einstellungen", conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
         If rs.EOF And rs.BOF Then
             rs.AddNew()
         End If
@@ -124,7 +123,7 @@ Public Class frmAssistent
         ' The farm is stored as the active standard farm, whose login the data exchange uses.
         If txtFirma.Text <> "" Then
             If sBetriebCode = "" Then sBetriebCode = CreateGUID()
-            rs.Open(CodeAbfrage("SELECT * FROM Betriebe WHERE Code = ?", sBetriebCode), , CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
+            rs.Open(CodeAbfrage("SELECT * FROM Betriebe WHERE Code = ?", sBetriebCode), , ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
             If rs.EOF And rs.BOF Then
                 rs.AddNew()
                 rs.Fields("Code").Value = sBetriebCode
@@ -143,7 +142,7 @@ Public Class frmAssistent
 
         ' The login with its marketing organisation, which the downloads look up by user and password.
         If txtBenutzer.Text <> "" Then
-            rs.Open(CodeAbfrage("SELECT * FROM Startassistent WHERE Username = ?", txtBenutzer.Text), , CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
+            rs.Open(CodeAbfrage("SELECT * FROM Startassistent WHERE Username = ?", txtBenutzer.Text), , ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
             If rs.EOF And rs.BOF Then
                 rs.AddNew()
                 rs.Fields("Username").Value = txtBenutzer.Text
@@ -159,7 +158,7 @@ Public Class frmAssistent
         Dim cmd As New ADODB.Command
         cmd.ActiveConnection = conn
         cmd.CommandText = sSql
-        cmd.Parameters.Append(cmd.CreateParameter("wert", DataTypeEnum.adVarWChar, ParameterDirectionEnum.adParamInput, 255, sWert))
+        cmd.Parameters.Append(cmd.CreateParameter("wert", ADODB.DataTypeEnum.adVarWChar, ADODB.ParameterDirectionEnum.adParamInput, 255, sWert))
         Return cmd
     End Function
 

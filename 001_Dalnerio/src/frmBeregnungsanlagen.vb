@@ -1,7 +1,6 @@
 Option Strict Off
 Option Explicit On
 
-Imports ADODB
 ''' <summary>
 ''' Irrigation systems (Beregnungsanlagen), edited in the grid and saved at once. Grid columns: 0
 ''' system ID, 1 name, 2 meadow (AnlageUUID), 3 valid from harvest year, 4 irrigation type, 5 to 7
@@ -29,13 +28,13 @@ Public Class frmBeregnungsanlagen
     End Sub
 
     Private Sub LoadCombos()
-        Dim rs As New Recordset
+        Dim rs As New ADODB.Recordset
         Dim mWiesen As New System.Collections.Specialized.ListDictionary
         Dim mTyp As New System.Collections.Specialized.ListDictionary
 
         ' Column 2 stores the meadow's code and shows its name.
         mWiesen.Add("", "")
-        rs.Open("SELECT Code, Wiesenname FROM Wiesen ORDER BY Wiesenname", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
+        rs.Open("SELECT Code, Wiesenname FROM Wiesen ORDER BY Wiesenname", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
         Do While Not rs.EOF
             If Not mWiesen.Contains(IstNull(rs.Fields("Code").Value) & "") Then
                 mWiesen.Add(IstNull(rs.Fields("Code").Value) & "", IstNull(rs.Fields("Wiesenname").Value))
@@ -52,12 +51,12 @@ Public Class frmBeregnungsanlagen
     End Sub
 
     Private Sub LoadAnlagen()
-        Dim rs As New Recordset
+        Dim rs As New ADODB.Recordset
         Dim nRow As Integer = 1
         Dim i As Integer
 
         grdAnlagen.Rows.Count = 1
-        rs.Open("SELECT * FROM Beregnungsanlagen ORDER BY Name", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
+        rs.Open("SELECT * FROM Beregnungsanlagen ORDER BY Name", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
         Do While Not rs.EOF
             grdAnlagen.AddItem("")
             For i = 0 To UBound(sFelder)
@@ -87,13 +86,13 @@ Public Class frmBeregnungsanlagen
     ''' written; a row without an ID gets a new one.
     ''' </summary>
     Private Sub grdAnlagen_AfterEdit(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.RowColEventArgs) Handles grdAnlagen.AfterEdit
-        Dim rs As New Recordset
+        Dim rs As New ADODB.Recordset
         Dim i As Integer
 
         If grdAnlagen(e.Row, 1) & "" = "" Then Exit Sub
         If grdAnlagen(e.Row, 0) & "" = "" Then grdAnlagen(e.Row, 0) = CreateGUID()
 
-        rs.Open(CodeAbfrage("SELECT * FROM Beregnungsanlagen WHERE BewaesserungsanlageID = ?", grdAnlagen(e.Row, 0) & ""), , CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
+        rs.Open(CodeAbfrage("SELECT * FROM Beregnungsanlagen WHERE BewaesserungsanlageID = ?", grdAnlagen(e.Row, 0) & ""), , ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         If rs.EOF And rs.BOF Then
             rs.AddNew()
         End If
@@ -137,7 +136,7 @@ Public Class frmBeregnungsanlagen
         Dim cmd As New ADODB.Command
         cmd.ActiveConnection = conn
         cmd.CommandText = sSql
-        cmd.Parameters.Append(cmd.CreateParameter("wert", DataTypeEnum.adVarWChar, ParameterDirectionEnum.adParamInput, 255, sWert))
+        cmd.Parameters.Append(cmd.CreateParameter("wert", ADODB.DataTypeEnum.adVarWChar, ADODB.ParameterDirectionEnum.adParamInput, 255, sWert))
         Return cmd
     End Function
 

@@ -1,7 +1,6 @@
 Option Strict Off
 Option Explicit On
 
-Imports ADODB
 ''' <summary>
 ''' Templates for the note (Vermerk) of a booking: a short name and the note text. Rows are edited
 ''' in the grid and saved at once. Grid columns: 0 code, 1 name, 2 note text.
@@ -22,11 +21,11 @@ Public Class frmBuchungVermerkVorlage
     End Sub
 
     Private Sub LoadVorlagen()
-        Dim rs As New Recordset
+        Dim rs As New ADODB.Recordset
         Dim nRow As Integer = 1
 
         grdVorlagen.Rows.Count = 1
-        rs.Open("SELECT * FROM BuchungVermerkVorlage ORDER BY Bezeichnung", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
+        rs.Open("SELECT * FROM BuchungVermerkVorlage ORDER BY Bezeichnung", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
         If Not rs.EOF And Not rs.BOF Then
             Do While Not rs.EOF
                 grdVorlagen.AddItem("")
@@ -47,7 +46,7 @@ Public Class frmBuchungVermerkVorlage
     End Sub
 
     Private Sub grdVorlagen_AfterEdit(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.RowColEventArgs) Handles grdVorlagen.AfterEdit
-        Dim rs As New Recordset
+        Dim rs As New ADODB.Recordset
         ' A row is written only once it has a name; until then it stays in the grid alone.
         If IstNull(grdVorlagen(e.Row, 1)) = "" Then Exit Sub
         ' The first save gives the row its code, which later edits and the delete use.
@@ -56,8 +55,8 @@ Public Class frmBuchungVermerkVorlage
         Dim cmd As New ADODB.Command
         cmd.ActiveConnection = conn
         cmd.CommandText = "SELECT * FROM BuchungVermerkVorlage WHERE Code = ?"
-        cmd.Parameters.Append(cmd.CreateParameter("Code", DataTypeEnum.adVarWChar, ParameterDirectionEnum.adParamInput, 255, grdVorlagen(e.Row, 0) & ""))
-        rs.Open(cmd, , CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
+        cmd.Parameters.Append(cmd.CreateParameter("Code", ADODB.DataTypeEnum.adVarWChar, ADODB.ParameterDirectionEnum.adParamInput, 255, grdVorlagen(e.Row, 0) & ""))
+        rs.Open(cmd, , ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         If rs.EOF And rs.BOF Then
             rs.AddNew()
             rs.Fields("Code").Value = IstNull(grdVorlagen(e.Row, 0))
@@ -74,7 +73,7 @@ Public Class frmBuchungVermerkVorlage
             Dim cmd As New ADODB.Command
             cmd.ActiveConnection = conn
             cmd.CommandText = "DELETE FROM BuchungVermerkVorlage WHERE Code = ?"
-            cmd.Parameters.Append(cmd.CreateParameter("Code", DataTypeEnum.adVarWChar, ParameterDirectionEnum.adParamInput, 255, grdVorlagen(grdVorlagen.Row, 0) & ""))
+            cmd.Parameters.Append(cmd.CreateParameter("Code", ADODB.DataTypeEnum.adVarWChar, ADODB.ParameterDirectionEnum.adParamInput, 255, grdVorlagen(grdVorlagen.Row, 0) & ""))
             cmd.Execute()
             grdVorlagen.RemoveItem(grdVorlagen.Row)
         End If

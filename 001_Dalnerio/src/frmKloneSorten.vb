@@ -1,8 +1,6 @@
 Option Strict Off
 Option Explicit On
 
-Imports ADODB
-Imports C1.Win.C1FlexGrid
 ''' <summary>
 ''' Crops (Kulturen), varieties (Sorten) and clones (Klone), one tab each. Rows are edited in the
 ''' grid and saved at once. Grid columns: 0 code, 1 name, then the parent code where there is one
@@ -45,11 +43,11 @@ Public Class frmKloneSorten
     End Sub
 
     Private Function NamenListe(ByVal sSql As String) As System.Collections.Specialized.ListDictionary
-        Dim rs As New Recordset
+        Dim rs As New ADODB.Recordset
         Dim mColl As New System.Collections.Specialized.ListDictionary
         ' The blank entry lets a row have no parent.
         mColl.Add("", "")
-        rs.Open(sSql, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
+        rs.Open(sSql, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
         Do While Not rs.EOF
             If Not mColl.Contains(IstNull(rs.Fields("Code").Value) & "") Then
                 mColl.Add(IstNull(rs.Fields("Code").Value) & "", IstNull(rs.Fields("Name").Value))
@@ -60,13 +58,13 @@ Public Class frmKloneSorten
         Return mColl
     End Function
 
-    Private Sub LoadGrid(ByVal grd As C1FlexGrid, ByVal sSql As String, ByVal sFelder() As String)
-        Dim rs As New Recordset
+    Private Sub LoadGrid(ByVal grd As C1.Win.C1FlexGrid.C1FlexGrid, ByVal sSql As String, ByVal sFelder() As String)
+        Dim rs As New ADODB.Recordset
         Dim nRow As Integer = 1
         Dim i As Integer
 
         grd.Rows.Count = 1
-        rs.Open(sSql, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
+        rs.Open(sSql, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
         Do While Not rs.EOF
             grd.AddItem("")
             For i = 0 To UBound(sFelder)
@@ -83,14 +81,14 @@ Public Class frmKloneSorten
     ''' Writes one grid row to its table, keyed on the code in column 0. A row without a name is
     ''' not written; a row without a code gets a new one.
     ''' </summary>
-    Private Sub SaveZeile(ByVal grd As C1FlexGrid, ByVal nRow As Integer, ByVal sTabelle As String, ByVal sFelder() As String)
-        Dim rs As New Recordset
+    Private Sub SaveZeile(ByVal grd As C1.Win.C1FlexGrid.C1FlexGrid, ByVal nRow As Integer, ByVal sTabelle As String, ByVal sFelder() As String)
+        Dim rs As New ADODB.Recordset
         Dim i As Integer
 
         If grd(nRow, 1) & "" = "" Then Exit Sub
         If grd(nRow, 0) & "" = "" Then grd(nRow, 0) = CreateGUID()
 
-        rs.Open(CodeAbfrage("SELECT * FROM " & sTabelle & " WHERE Code = ?", grd(nRow, 0) & ""), , CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
+        rs.Open(CodeAbfrage("SELECT * FROM " & sTabelle & " WHERE Code = ?", grd(nRow, 0) & ""), , ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         If rs.EOF And rs.BOF Then
             rs.AddNew()
         End If
@@ -102,7 +100,7 @@ Public Class frmKloneSorten
         rs.Close()
     End Sub
 
-    Private Sub DeleteZeile(ByVal grd As C1FlexGrid, ByVal sTabelle As String)
+    Private Sub DeleteZeile(ByVal grd As C1.Win.C1FlexGrid.C1FlexGrid, ByVal sTabelle As String)
         If grd.Row < 1 Then Exit Sub
         If MsgBox("Wollen Sie die Zeile wirklich löschen?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Löschen...") = MsgBoxResult.Yes Then
             If grd(grd.Row, 0) & "" <> "" Then
@@ -112,7 +110,7 @@ Public Class frmKloneSorten
         End If
     End Sub
 
-    Private Sub NeueZeile(ByVal grd As C1FlexGrid)
+    Private Sub NeueZeile(ByVal grd As C1.Win.C1FlexGrid.C1FlexGrid)
         grd.AddItem("")
         ' A new row is active; the cursor goes to the name, which must be filled before it is saved.
         grd(grd.Rows.Count - 1, grd.Cols.Count - 1) = True
@@ -124,7 +122,7 @@ Public Class frmKloneSorten
         Dim cmd As New ADODB.Command
         cmd.ActiveConnection = conn
         cmd.CommandText = sSql
-        cmd.Parameters.Append(cmd.CreateParameter("wert", DataTypeEnum.adVarWChar, ParameterDirectionEnum.adParamInput, 255, sWert))
+        cmd.Parameters.Append(cmd.CreateParameter("wert", ADODB.DataTypeEnum.adVarWChar, ADODB.ParameterDirectionEnum.adParamInput, 255, sWert))
         Return cmd
     End Function
 
@@ -180,16 +178,16 @@ Public Class frmKloneSorten
     ''' reload.
     ''' </summary>
     Public Sub KloneImport(ByVal sCode As String, ByVal sVerband As String)
-        Dim rsDwl As New Recordset
-        Dim rs As Recordset
+        Dim rsDwl As New ADODB.Recordset
+        Dim rs As ADODB.Recordset
         Dim sParent As String
 
         ' Code 0 is the "Alle" entry of dwlfrucht, a filter value and no crop.
-        rsDwl.Open("SELECT * FROM dwlfrucht WHERE Code <> '0'", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
+        rsDwl.Open("SELECT * FROM dwlfrucht WHERE Code <> '0'", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
         Do While Not rsDwl.EOF
             If LokalerCode("Kulturen", IstNull(rsDwl.Fields("Code").Value) & "") = "" Then
-                rs = New Recordset
-                rs.Open("SELECT * FROM Kulturen", conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
+                rs = New ADODB.Recordset
+                rs.Open("SELECT * FROM Kulturen", conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
                 rs.AddNew()
                 rs.Fields("Code").Value = CreateGUID()
                 rs.Fields("Verbandcode").Value = IstNull(rsDwl.Fields("Code").Value)
@@ -202,13 +200,13 @@ Public Class frmKloneSorten
         Loop
         rsDwl.Close()
 
-        rsDwl.Open("SELECT * FROM dwlsorte", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
+        rsDwl.Open("SELECT * FROM dwlsorte", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
         Do While Not rsDwl.EOF
             If sVerband = "" Or IstNull(rsDwl.Fields("Verband").Value) = sVerband Then
                 sParent = LokalerCode("Kulturen", IstNull(rsDwl.Fields("fruchtcode").Value) & "")
                 If sParent <> "" And LokalerCode("Sorten", IstNull(rsDwl.Fields("Code").Value) & "") = "" Then
-                    rs = New Recordset
-                    rs.Open("SELECT * FROM Sorten", conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
+                    rs = New ADODB.Recordset
+                    rs.Open("SELECT * FROM Sorten", conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
                     rs.AddNew()
                     rs.Fields("Code").Value = CreateGUID()
                     rs.Fields("Verbandcode").Value = IstNull(rsDwl.Fields("Code").Value)
@@ -228,12 +226,12 @@ Public Class frmKloneSorten
         Loop
         rsDwl.Close()
 
-        rsDwl.Open("SELECT * FROM dwlklone", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
+        rsDwl.Open("SELECT * FROM dwlklone", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
         Do While Not rsDwl.EOF
             sParent = LokalerCode("Sorten", IstNull(rsDwl.Fields("sortecode").Value) & "")
             If sParent <> "" And LokalerCode("Klone", IstNull(rsDwl.Fields("Code").Value) & "") = "" Then
-                rs = New Recordset
-                rs.Open("SELECT * FROM Klone", conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
+                rs = New ADODB.Recordset
+                rs.Open("SELECT * FROM Klone", conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
                 rs.AddNew()
                 rs.Fields("Code").Value = CreateGUID()
                 rs.Fields("Verbandcode").Value = IstNull(rsDwl.Fields("Code").Value)
@@ -257,10 +255,10 @@ Public Class frmKloneSorten
     ''' The own code of the row whose association code is sVerbandcode, or "" when there is none.
     ''' </summary>
     Private Function LokalerCode(ByVal sTabelle As String, ByVal sVerbandcode As String) As String
-        Dim rs As New Recordset
+        Dim rs As New ADODB.Recordset
         LokalerCode = ""
         If sVerbandcode = "" Then Exit Function
-        rs.Open(CodeAbfrage("SELECT Code FROM " & sTabelle & " WHERE Verbandcode = ?", sVerbandcode), , CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
+        rs.Open(CodeAbfrage("SELECT Code FROM " & sTabelle & " WHERE Verbandcode = ?", sVerbandcode), , ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
         If Not rs.EOF And Not rs.BOF Then
             LokalerCode = IstNull(rs.Fields("Code").Value)
         End If

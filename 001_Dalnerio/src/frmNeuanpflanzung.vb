@@ -1,7 +1,6 @@
 Option Strict Off
 Option Explicit On
 
-Imports ADODB
 ''' <summary>
 ''' New planting and grubbing of meadow sections. Grubbing a section stores its grubbing date and
 ''' makes it inactive. A new planting adds a section on the land of the chosen one (meadow, farm,
@@ -24,14 +23,14 @@ Public Class frmNeuanpflanzung
     End Sub
 
     Private Sub frmNeuanpflanzung_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim rs As New Recordset
+        Dim rs As New ADODB.Recordset
         LoadFormPos(Me)
         dtRodung.Value = Today
         txtPflanzjahr.Text = CStr(Year(Now))
 
         cboKultur.Items.Clear()
         cboKultur.Items.Add(New mytxtItem("", ""))
-        rs.Open("SELECT Code, Kulturname FROM Kulturen ORDER BY Kulturname", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
+        rs.Open("SELECT Code, Kulturname FROM Kulturen ORDER BY Kulturname", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
         Do While Not rs.EOF
             cboKultur.Items.Add(New mytxtItem(IstNull(rs.Fields("Kulturname").Value), IstNull(rs.Fields("Code").Value)))
             rs.MoveNext()
@@ -43,7 +42,7 @@ Public Class frmNeuanpflanzung
     End Sub
 
     Private Sub LoadWiesenabschnitte()
-        Dim rs As New Recordset
+        Dim rs As New ADODB.Recordset
         Dim sSql As String
         Dim nRow As Integer = 1
 
@@ -54,7 +53,7 @@ Public Class frmNeuanpflanzung
         sSql = sSql & " ORDER BY Wiesen.Wiesenname, Wiesenabschnitte.Pflanzdatum"
 
         grdWiesenabschnitte.Rows.Count = 1
-        rs.Open(sSql, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
+        rs.Open(sSql, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
         Do While Not rs.EOF
             grdWiesenabschnitte.AddItem("")
             grdWiesenabschnitte(nRow, 0) = IstNull(rs.Fields("Code").Value)
@@ -80,11 +79,11 @@ Public Class frmNeuanpflanzung
     End Sub
 
     Private Sub LoadCombo(ByVal cbo As ComboBox, ByVal sSql As String, ByVal cboParent As ComboBox)
-        Dim rs As New Recordset
+        Dim rs As New ADODB.Recordset
         cbo.Items.Clear()
         cbo.Items.Add(New mytxtItem("", ""))
         If ComboCode(cboParent) <> "" Then
-            rs.Open(CodeAbfrage(sSql, ComboCode(cboParent)), , CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
+            rs.Open(CodeAbfrage(sSql, ComboCode(cboParent)), , ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
             Do While Not rs.EOF
                 cbo.Items.Add(New mytxtItem(IstNull(rs.Fields("Name").Value), IstNull(rs.Fields("Code").Value)))
                 rs.MoveNext()
@@ -104,7 +103,7 @@ Public Class frmNeuanpflanzung
     End Function
 
     Private Sub cmdRodung_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdRodung.Click
-        Dim rs As New Recordset
+        Dim rs As New ADODB.Recordset
         If grdWiesenabschnitte.Row < 1 Then
             MsgBox("Bitte wählen Sie zuerst einen Wiesenabschnitt aus !", MsgBoxStyle.Information, "Rodung")
             Exit Sub
@@ -113,7 +112,7 @@ Public Class frmNeuanpflanzung
             Exit Sub
         End If
 
-        rs.Open(CodeAbfrage("SELECT * FROM Wiesenabschnitte WHERE Code = ?", grdWiesenabschnitte(grdWiesenabschnitte.Row, 0) & ""), , CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
+        rs.Open(CodeAbfrage("SELECT * FROM Wiesenabschnitte WHERE Code = ?", grdWiesenabschnitte(grdWiesenabschnitte.Row, 0) & ""), , ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         If Not rs.EOF And Not rs.BOF Then
             rs.Fields("rodedatum").Value = dtRodung.Value.Date
             rs.Fields("aktiv").Value = False
@@ -124,8 +123,8 @@ Public Class frmNeuanpflanzung
     End Sub
 
     Private Sub cmdNeuanpflanzung_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdNeuanpflanzung.Click
-        Dim rsAlt As New Recordset
-        Dim rsNeu As New Recordset
+        Dim rsAlt As New ADODB.Recordset
+        Dim rsNeu As New ADODB.Recordset
         Dim sFeld As String
 
         If grdWiesenabschnitte.Row < 1 Then
@@ -142,9 +141,9 @@ Public Class frmNeuanpflanzung
             Exit Sub
         End If
 
-        rsAlt.Open(CodeAbfrage("SELECT * FROM Wiesenabschnitte WHERE Code = ?", grdWiesenabschnitte(grdWiesenabschnitte.Row, 0) & ""), , CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
+        rsAlt.Open(CodeAbfrage("SELECT * FROM Wiesenabschnitte WHERE Code = ?", grdWiesenabschnitte(grdWiesenabschnitte.Row, 0) & ""), , ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
         If Not rsAlt.EOF And Not rsAlt.BOF Then
-            rsNeu.Open("SELECT * FROM Wiesenabschnitte", conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
+            rsNeu.Open("SELECT * FROM Wiesenabschnitte", conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
             rsNeu.AddNew()
             rsNeu.Fields("code").Value = CreateGUID()
             For Each sFeld In sFlaechenFelder
@@ -170,7 +169,7 @@ Public Class frmNeuanpflanzung
         Dim cmd As New ADODB.Command
         cmd.ActiveConnection = conn
         cmd.CommandText = sSql
-        cmd.Parameters.Append(cmd.CreateParameter("wert", DataTypeEnum.adVarWChar, ParameterDirectionEnum.adParamInput, 255, sWert))
+        cmd.Parameters.Append(cmd.CreateParameter("wert", ADODB.DataTypeEnum.adVarWChar, ADODB.ParameterDirectionEnum.adParamInput, 255, sWert))
         Return cmd
     End Function
 

@@ -1,8 +1,6 @@
 Option Strict Off
 Option Explicit On
 
-Imports ADODB
-Imports C1.Win.C1FlexGrid
 ''' <summary>
 ''' Booking templates (Buchungsvorlagen): the templates of group "B" in standardbuchung, which the
 ''' booking window loads with "Vorlage laden". A template holds a booking type (Arbeit, kept on its
@@ -14,7 +12,7 @@ Public Class frmVorlagen
     ' Code of the template shown on the right; "" for a new one that is not saved yet.
     Private sVorlageCode As String = ""
     ' The detail grid that had the focus last, for "Zeile löschen".
-    Private grdAktiv As C1FlexGrid
+    Private grdAktiv As C1.Win.C1FlexGrid.C1FlexGrid
 
     Private Sub cmdExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdExit.Click
         Me.Close()
@@ -36,7 +34,7 @@ Public Class frmVorlagen
     End Sub
 
     Private Sub LoadCombos()
-        Dim rs As New Recordset
+        Dim rs As New ADODB.Recordset
         Dim mWiesen As New System.Collections.Specialized.ListDictionary
         Dim x As Integer = 1
 
@@ -55,7 +53,7 @@ Public Class frmVorlagen
         mWiesen.Add("", "")
         rs.Open("SELECT Wiesen.Wiesenname, Wiesenabschnitte.Code, Sorten.Sortenname, Wiesenabschnitte.Pflanzdatum FROM Wiesen, Wiesenabschnitte, Sorten" &
                 " WHERE Wiesen.Code = Wiesenabschnitte.WiesenCode AND Wiesenabschnitte.SortenCode = Sorten.Code ORDER BY Wiesen.Wiesenname, Sorten.Sortenname, Wiesenabschnitte.Pflanzdatum",
-                conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
+                conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
         Do While Not rs.EOF
             If Not mWiesen.Contains(IstNull(rs.Fields("Code").Value) & "") Then
                 mWiesen.Add(IstNull(rs.Fields("Code").Value) & "", IstNull(rs.Fields("Wiesenname").Value) & "/" & IstNull(rs.Fields("Sortenname").Value) & "/" & IstNull(rs.Fields("Pflanzdatum").Value) & "-" & x)
@@ -72,11 +70,11 @@ Public Class frmVorlagen
     End Sub
 
     Private Function NamenListe(ByVal sSql As String, ByVal sFeld1 As String, ByVal sFeld2 As String) As System.Collections.Specialized.ListDictionary
-        Dim rs As New Recordset
+        Dim rs As New ADODB.Recordset
         Dim mColl As New System.Collections.Specialized.ListDictionary
         Dim sName As String
         mColl.Add("", "")
-        rs.Open(sSql, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
+        rs.Open(sSql, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
         Do While Not rs.EOF
             sName = IstNull(rs.Fields(sFeld1).Value)
             If sFeld2 <> "" Then sName = sName & " " & IstNull(rs.Fields(sFeld2).Value)
@@ -93,10 +91,10 @@ Public Class frmVorlagen
     ''' One line per template: its rows share code and name, so grouping gives one line each.
     ''' </summary>
     Private Sub LoadVorlagen()
-        Dim rs As New Recordset
+        Dim rs As New ADODB.Recordset
         Dim z As Integer = 1
         grdVorlagen.Rows.Count = 1
-        rs.Open("SELECT Code, Bezeichnung FROM standardbuchung WHERE (Gruppe = 'B') GROUP BY Bezeichnung, Code ORDER BY Bezeichnung", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
+        rs.Open("SELECT Code, Bezeichnung FROM standardbuchung WHERE (Gruppe = 'B') GROUP BY Bezeichnung, Code ORDER BY Bezeichnung", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
         Do While Not rs.EOF
             grdVorlagen.AddItem("")
             grdVorlagen(z, 0) = IstNull(rs.Fields("Code").Value)
@@ -120,7 +118,7 @@ Public Class frmVorlagen
     End Sub
 
     Private Sub LoadVorlage(ByVal sCode As String)
-        Dim rs As New Recordset
+        Dim rs As New ADODB.Recordset
         Dim nRow As Integer
 
         LeereVorlage()
@@ -129,7 +127,7 @@ Public Class frmVorlagen
         grdPersonen.Rows.Count = 1
         grdMaschinen.Rows.Count = 1
 
-        rs.Open(CodeAbfrage("SELECT * FROM standardbuchung WHERE Code = ?", sCode), , CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
+        rs.Open(CodeAbfrage("SELECT * FROM standardbuchung WHERE Code = ?", sCode), , ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
         Do While Not rs.EOF
             lblVorlage.Text = IstNull(rs.Fields("Bezeichnung").Value)
             Select Case IstNull(rs.Fields("Typ").Value)
@@ -175,10 +173,10 @@ Public Class frmVorlagen
     ''' area, crop and water amount, as in the section groups.
     ''' </summary>
     Private Sub grdWiesen_AfterEdit(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.RowColEventArgs) Handles grdWiesen.AfterEdit
-        Dim rs As New Recordset
+        Dim rs As New ADODB.Recordset
         If e.Col = 1 And grdWiesen(e.Row, 1) & "" <> "" Then
             rs.Open(CodeAbfrage("SELECT Wiesenabschnitte.flaeche, Wiesenabschnitte.bruttoflaeche, Wiesenabschnitte.markflaeche, Wiesenabschnitte.herbizidflaeche, Wiesenabschnitte.Wassermenge, Kulturen.Kulturname" &
-                                " FROM (Wiesenabschnitte LEFT OUTER JOIN Kulturen ON Wiesenabschnitte.KulturCode = Kulturen.Code) WHERE Wiesenabschnitte.Code = ?", grdWiesen(e.Row, 1) & ""), , CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
+                                " FROM (Wiesenabschnitte LEFT OUTER JOIN Kulturen ON Wiesenabschnitte.KulturCode = Kulturen.Code) WHERE Wiesenabschnitte.Code = ?", grdWiesen(e.Row, 1) & ""), , ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
             If Not rs.EOF And Not rs.BOF Then
                 If CBool(IstNullB(rs.Fields("markflaeche").Value)) Then
                     grdWiesen(e.Row, 2) = IstNullN(rs.Fields("bruttoflaeche").Value)
@@ -202,7 +200,7 @@ Public Class frmVorlagen
         NeueLeerzeile(grdMaschinen, e.Row)
     End Sub
 
-    Private Sub NeueLeerzeile(ByVal grd As C1FlexGrid, ByVal nRow As Integer)
+    Private Sub NeueLeerzeile(ByVal grd As C1.Win.C1FlexGrid.C1FlexGrid, ByVal nRow As Integer)
         If nRow = grd.Rows.Count - 1 And grd(nRow, 1) & "" <> "" Then grd.AddItem("")
     End Sub
 
@@ -232,7 +230,7 @@ Public Class frmVorlagen
     ''' name first. Rows without a section, person or machine are left out.
     ''' </summary>
     Private Sub cmdSpeichern_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSpeichern.Click
-        Dim rs As New Recordset
+        Dim rs As New ADODB.Recordset
         Dim sBez As String
         Dim sArbeit As String = ""
         Dim myt As mytxtItem
@@ -251,7 +249,7 @@ Public Class frmVorlagen
             sArbeit = myt.mysData
         End If
 
-        rs.Open("SELECT * FROM standardbuchung", conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
+        rs.Open("SELECT * FROM standardbuchung", conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
         For i = 1 To grdWiesen.Rows.Count - 1
             If grdWiesen(i, 1) & "" <> "" Then
                 NeueVorlagenzeile(rs, sBez, "W", grdWiesen(i, 1) & "", grdWiesen(i, 5))
@@ -282,7 +280,7 @@ Public Class frmVorlagen
         MsgBox("Vorlage " & sBez & " gespeichert !", MsgBoxStyle.Information, "Vorlage speichern")
     End Sub
 
-    Private Sub NeueVorlagenzeile(ByVal rs As Recordset, ByVal sBez As String, ByVal sTyp As String, ByVal sStcode As String, ByVal vAnzahl As Object)
+    Private Sub NeueVorlagenzeile(ByVal rs As ADODB.Recordset, ByVal sBez As String, ByVal sTyp As String, ByVal sStcode As String, ByVal vAnzahl As Object)
         rs.AddNew()
         rs.Fields("Code").Value = sVorlageCode
         rs.Fields("Bezeichnung").Value = sBez
@@ -305,7 +303,7 @@ Public Class frmVorlagen
         Dim cmd As New ADODB.Command
         cmd.ActiveConnection = conn
         cmd.CommandText = sSql
-        cmd.Parameters.Append(cmd.CreateParameter("wert", DataTypeEnum.adVarWChar, ParameterDirectionEnum.adParamInput, 255, sWert))
+        cmd.Parameters.Append(cmd.CreateParameter("wert", ADODB.DataTypeEnum.adVarWChar, ADODB.ParameterDirectionEnum.adParamInput, 255, sWert))
         Return cmd
     End Function
 

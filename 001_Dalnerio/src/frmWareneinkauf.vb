@@ -1,8 +1,6 @@
 Option Strict Off
 Option Explicit On
 
-Imports ADODB
-Imports C1.Win.C1FlexGrid
 ''' <summary>
 ''' Purchases of the current business year: products (plant protection, fertiliser) in Wareneinkauf
 ''' and material in WareneinkaufMaterial, one tab each. Rows are edited in the grid and saved at
@@ -49,10 +47,10 @@ Public Class frmWareneinkauf
     End Sub
 
     Private Function NamenListe(ByVal sSql As String) As System.Collections.Specialized.ListDictionary
-        Dim rs As New Recordset
+        Dim rs As New ADODB.Recordset
         Dim mColl As New System.Collections.Specialized.ListDictionary
         mColl.Add("", "")
-        rs.Open(sSql, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
+        rs.Open(sSql, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
         Do While Not rs.EOF
             If Not mColl.Contains(IstNull(rs.Fields("Code").Value) & "") Then
                 mColl.Add(IstNull(rs.Fields("Code").Value) & "", IstNull(rs.Fields("Name").Value))
@@ -63,13 +61,13 @@ Public Class frmWareneinkauf
         Return mColl
     End Function
 
-    Private Sub LoadEinkauf(ByVal grd As C1FlexGrid, ByVal sTabelle As String, ByVal sFelder() As String)
-        Dim rs As New Recordset
+    Private Sub LoadEinkauf(ByVal grd As C1.Win.C1FlexGrid.C1FlexGrid, ByVal sTabelle As String, ByVal sFelder() As String)
+        Dim rs As New ADODB.Recordset
         Dim nRow As Integer = 1
         Dim i As Integer
 
         grd.Rows.Count = 1
-        rs.Open(JahrAbfrage("SELECT * FROM " & sTabelle & " WHERE Wirtschaftsjahr = ? ORDER BY Lieferscheindatum"), , CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
+        rs.Open(JahrAbfrage("SELECT * FROM " & sTabelle & " WHERE Wirtschaftsjahr = ? ORDER BY Lieferscheindatum"), , ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
         Do While Not rs.EOF
             grd.AddItem("")
             For i = 0 To UBound(sFelder)
@@ -81,15 +79,15 @@ Public Class frmWareneinkauf
         rs.Close()
     End Sub
 
-    Private Sub NeueZeile(ByVal grd As C1FlexGrid)
-        Dim rs As New Recordset
+    Private Sub NeueZeile(ByVal grd As C1.Win.C1FlexGrid.C1FlexGrid)
+        Dim rs As New ADODB.Recordset
         Dim nRow As Integer
 
         grd.AddItem("")
         nRow = grd.Rows.Count - 1
         ' A new purchase is dated today and belongs to the standard farm.
         grd(nRow, 1) = Today
-        rs.Open("SELECT Code, Standard FROM Betriebe", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
+        rs.Open("SELECT Code, Standard FROM Betriebe", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
         Do While Not rs.EOF
             If CBool(IstNullB(rs.Fields("Standard").Value)) Then
                 grd(nRow, 3) = IstNull(rs.Fields("Code").Value)
@@ -106,15 +104,15 @@ Public Class frmWareneinkauf
     ''' Writes one grid row, keyed on the code in column 0. A row is written once it has a product
     ''' or material; a row without a code gets a new one and the current business year.
     ''' </summary>
-    Private Sub SaveZeile(ByVal grd As C1FlexGrid, ByVal nRow As Integer, ByVal sTabelle As String, ByVal sFelder() As String)
-        Dim rs As New Recordset
+    Private Sub SaveZeile(ByVal grd As C1.Win.C1FlexGrid.C1FlexGrid, ByVal nRow As Integer, ByVal sTabelle As String, ByVal sFelder() As String)
+        Dim rs As New ADODB.Recordset
         Dim i As Integer
         Dim sFeld As String
 
         If grd(nRow, 5) & "" = "" Then Exit Sub
         If grd(nRow, 0) & "" = "" Then grd(nRow, 0) = CreateGUID()
 
-        rs.Open(CodeAbfrage("SELECT * FROM " & sTabelle & " WHERE Code = ?", grd(nRow, 0) & ""), , CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
+        rs.Open(CodeAbfrage("SELECT * FROM " & sTabelle & " WHERE Code = ?", grd(nRow, 0) & ""), , ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         If rs.EOF And rs.BOF Then
             rs.AddNew()
             rs.Fields("Wirtschaftsjahr").Value = nWirtschaftsJahr
@@ -138,16 +136,16 @@ Public Class frmWareneinkauf
     ''' The unit of a product purchase is the unit of the product (Mittel.Einheitnr).
     ''' </summary>
     Private Function MittelEinheit(ByVal sMittelnr As String) As String
-        Dim rs As New Recordset
+        Dim rs As New ADODB.Recordset
         MittelEinheit = ""
-        rs.Open(CodeAbfrage("SELECT Einheiten.Bezeichnung FROM (Mittel INNER JOIN Einheiten ON Mittel.Einheitnr = Einheiten.Code) WHERE Mittel.Code = ?", sMittelnr), , CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
+        rs.Open(CodeAbfrage("SELECT Einheiten.Bezeichnung FROM (Mittel INNER JOIN Einheiten ON Mittel.Einheitnr = Einheiten.Code) WHERE Mittel.Code = ?", sMittelnr), , ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
         If Not rs.EOF And Not rs.BOF Then
             MittelEinheit = IstNull(rs.Fields("Bezeichnung").Value)
         End If
         rs.Close()
     End Function
 
-    Private Sub DeleteZeile(ByVal grd As C1FlexGrid, ByVal sTabelle As String)
+    Private Sub DeleteZeile(ByVal grd As C1.Win.C1FlexGrid.C1FlexGrid, ByVal sTabelle As String)
         If grd.Row < 1 Then Exit Sub
         If MsgBox("Wollen Sie die Zeile wirklich löschen?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Löschen...") = MsgBoxResult.Yes Then
             If grd(grd.Row, 0) & "" <> "" Then
@@ -161,7 +159,7 @@ Public Class frmWareneinkauf
         Dim cmd As New ADODB.Command
         cmd.ActiveConnection = conn
         cmd.CommandText = sSql
-        cmd.Parameters.Append(cmd.CreateParameter("wert", DataTypeEnum.adVarWChar, ParameterDirectionEnum.adParamInput, 255, sWert))
+        cmd.Parameters.Append(cmd.CreateParameter("wert", ADODB.DataTypeEnum.adVarWChar, ADODB.ParameterDirectionEnum.adParamInput, 255, sWert))
         Return cmd
     End Function
 
@@ -169,7 +167,7 @@ Public Class frmWareneinkauf
         Dim cmd As New ADODB.Command
         cmd.ActiveConnection = conn
         cmd.CommandText = sSql
-        cmd.Parameters.Append(cmd.CreateParameter("jahr", DataTypeEnum.adInteger, ParameterDirectionEnum.adParamInput, 4, nWirtschaftsJahr))
+        cmd.Parameters.Append(cmd.CreateParameter("jahr", ADODB.DataTypeEnum.adInteger, ADODB.ParameterDirectionEnum.adParamInput, 4, nWirtschaftsJahr))
         Return cmd
     End Function
 
