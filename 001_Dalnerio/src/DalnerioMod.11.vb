@@ -10,7 +10,7 @@ Imports System.Xml
 
 Partial Module DalnerioMod
     Public SQLConn As String
-    Public Reconn As ADODB.Connection
+    Public Reconn As New ADODB.Connection
     Public sLocalPath As String = "c:\Dalnerio\"
     Public sAzureVersionUrl = My.Settings.sAzureVersionUrl
 #Region "Mittelkontrolle"

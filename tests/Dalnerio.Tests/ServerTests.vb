@@ -106,4 +106,32 @@ Public Class ServerTests
             Assert.Equal(Now.Date.AddDays(1), f.dtFilterVon.Value.Date)
         End Using
     End Sub
+
+    ' The ordering server (stubs/server/setup: its database for the SQLOLEDB stand-in) takes the
+    ' order unpaid; the licence stays as it was.
+    <Fact>
+    Public Sub OrderIsTakenUnpaidAndActivatesNothing()
+        Dim sRun As String = TestRun.Open()
+        Environment.SetEnvironmentVariable("DALNERIO_SQLSERVER_DIR", "/var/lib/dalnerio-server/sqlserver")
+        Try
+            Using d As New Dialogs, f As New frmProgrammbestellung
+                f.Show()
+                f.docMain.SelectedTab = f.tabBestellung
+                f.txtVorname.Text = "Anna"
+                f.txtNachname.Text = "Gruber"
+                f.txtFirma.Text = "Obsthof Sonnleiten"
+                f.cmdBestellungSenden.PerformClick()
+                Assert.Contains(d.Seen, Function(s) s.Contains("Bestellung"))
+            End Using
+            Dim order As New Connection
+            order.Open("Provider=SQLOLEDB;Data Source=bestellserver.example;Initial Catalog=serverDALNERIO")
+            Dim rs As Recordset = order.Execute("SELECT Bezahlt FROM bestellungen WHERE Hdkey = '" & GetHDDSerial(0) & "'")
+            Assert.False(rs.EOF)
+            Assert.Equal(0, CInt(rs.Fields("Bezahlt").Value))
+            order.Close()
+        Finally
+            Environment.SetEnvironmentVariable("DALNERIO_SQLSERVER_DIR", Nothing)
+        End Try
+        Assert.DoesNotContain("Activationkey", File.ReadAllText(Path.Combine(sRun, "c:", "Dalnerio", "daten.ini")))
+    End Sub
 End Class
