@@ -23,8 +23,8 @@ Public Class ServerTests
         conn.Execute("UPDATE Einstellungen SET digitalesspritzheft = -1")
         bDigitalesSpritzheft = True
         conn.Execute("INSERT INTO dwlVermarktungsbetriebe (Code, OG, Verband) VALUES ('OG67', '67', '" & sVerband & "')")
-        conn.Execute("INSERT INTO Betriebe (Code, Aktiv, Standard, Firma, MitgliedNr, Vermarktungsbetrieb, dwlUsername, dwlpassword) " &
-                     "VALUES ('B1', -1, -1, 'Obsthof Sonnleiten', '67-175', 'OG67', 'mitglied-67-175', 'Apfelbaum1')")
+        conn.Execute("INSERT INTO Betriebe (Code, Aktiv, Standard, Firma, MitgliedNr, UUID, Vermarktungsbetrieb, dwlUsername, dwlpassword) " &
+                     "VALUES ('B1', -1, -1, 'Obsthof Sonnleiten', '67-175', 'c0ffee00-0067-0175-0000-000000000001', 'OG67', 'mitglied-67-175', 'Apfelbaum1')")
     End Sub
 
     Private Shared Sub Pick(ByVal cbo As ComboBox, ByVal sData As String)
@@ -133,5 +133,23 @@ Public Class ServerTests
             Environment.SetEnvironmentVariable("DALNERIO_SQLSERVER_DIR", Nothing)
         End Try
         Assert.DoesNotContain("Activationkey", File.ReadAllText(Path.Combine(sRun, "c:", "Dalnerio", "daten.ini")))
+    End Sub
+
+    <Fact>
+    Public Sub DeviceReportedToTheAssociationComesBack()
+        TestRun.Open()
+        Farm("VOG")
+        Dim sCode As String = "V-" & Guid.NewGuid.ToString("N").Substring(0, 8)
+        conn.Execute("INSERT INTO Maschinen (Code, Aktiv, Bezeichnung, Geraeteartcode, VerbandCode, Kennzeichen, Fahrgestellnummer) VALUES ('M1', -1, 'Sprüher Lipco', '4', '" & sCode & "', 'BZ 1', 'R-77')")
+        Using d As New Dialogs, f As New frmMaschinen
+            f.Show()
+            f.tabMain.SelectedTab = f.tabOnlineSenden
+            Pick(f.cboBetrieb, "B1")
+            Pick(f.cboGeraetAuswahl, "M1")
+            f.cmdSendGeraet.PerformClick()
+            Assert.Contains(d.Seen, Function(s) s.Contains(sCode & " gemeldet"))
+            f.cmdDownloadGeraete.PerformClick()
+        End Using
+        Assert.Equal("R-77", Scalar("SELECT Fahrgestellnummer FROM dwlGeraete WHERE Code = '" & sCode & "'"))
     End Sub
 End Class
