@@ -1,8 +1,9 @@
 Option Strict Off
 Option Explicit On
 
-''' <summary>Edits grid cells as a user does: F2 opens the cell's editor, Enter takes the value (AfterEdit).</summary>
-Friend Module GridTyping
+''' <summary>Steps of a user: editing grid cells, acting in a modal dialog of the program.</summary>
+Friend Module UserSteps
+    ''' <summary>F2 opens the cell's editor (a list where the column has a DataMap), Enter takes the value (AfterEdit).</summary>
     Sub TypeCell(ByVal g As C1.Win.C1FlexGrid.C1FlexGrid, ByVal nRow As Integer, ByVal nCol As Integer, ByVal sText As String)
         g.Select(nRow, nCol)
         Raise(g, "OnKeyDown", New KeyEventArgs(Keys.F2))
@@ -13,6 +14,18 @@ Friend Module GridTyping
             g.Editor.Text = sText
         End If
         Raise(g.Editor, "OnKeyDown", New KeyEventArgs(Keys.Enter))
+    End Sub
+
+    ''' <summary>Runs act on the dialog of type T as soon as it is shown (modal dialogs block the caller).</summary>
+    Sub WhenShown(Of T As Form)(ByVal act As Action(Of T))
+        Dim tmr As New Timer With {.Interval = 50}
+        AddHandler tmr.Tick, Sub()
+                                 Dim f As T = Application.OpenForms.OfType(Of T).FirstOrDefault
+                                 If f Is Nothing OrElse Not f.Visible Then Return
+                                 tmr.Dispose()
+                                 act(f)
+                             End Sub
+        tmr.Start()
     End Sub
 End Module
 
