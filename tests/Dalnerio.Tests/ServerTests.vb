@@ -7,6 +7,8 @@ Option Explicit On
 ''' member of the cooperative with the logbook login of stubs/server/data/accounts.txt.
 ''' </summary>
 Public Class ServerTests
+    Implements IDisposable
+
     Shared Sub New()
         Try
             Using c As New Net.Sockets.TcpClient("127.0.0.1", 8731)
@@ -15,6 +17,10 @@ Public Class ServerTests
             Dim setup = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "..", "stubs", "server", "setup")
             Process.Start(New ProcessStartInfo("bash", """" & Path.GetFullPath(setup) & """") With {.UseShellExecute = False}).WaitForExit(600000)
         End Try
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        bDigitalesSpritzheft = False
     End Sub
 
     ' The standard farm, with the digital logbook switched on in the settings (and read as
