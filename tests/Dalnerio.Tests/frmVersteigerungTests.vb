@@ -13,6 +13,17 @@ Friend Module UserInput
         Raise(c, "OnKeyUp", New KeyEventArgs(k))
     End Sub
 
+    ''' <summary>A control or menu item the form keeps Private (its WithEvents property).</summary>
+    Function Member(ByVal frm As Form, ByVal sName As String) As Object
+        Return frm.GetType.GetProperty(sName, F).GetValue(frm)
+    End Function
+
+    ''' <summary>Raises a grid event the stand-in raises itself when a cell edit ends (AfterEdit).</summary>
+    Sub RaiseGrid(ByVal g As C1.Win.C1FlexGrid.C1FlexGrid, ByVal sEvent As String, ByVal e As EventArgs)
+        Dim d As [Delegate] = GetType(C1.Win.C1FlexGrid.C1FlexGrid).GetField(sEvent & "Event", F).GetValue(g)
+        d.DynamicInvoke(g, e)
+    End Sub
+
     ''' <summary>Moves the mouse onto a grid cell, presses and releases it (Click, MouseClick).</summary>
     Sub ClickCell(ByVal g As C1.Win.C1FlexGrid.C1FlexGrid, ByVal nRow As Integer, ByVal nCol As Integer)
         Dim t As Type = GetType(C1.Win.C1FlexGrid.C1FlexGrid)
