@@ -55,6 +55,17 @@ Namespace C1.Win.C1Command
         Public Sub EndInit() Implements ISupportInitialize.EndInit
         End Sub
 
+        ' An index past the pages (a designer may still name a page no longer there) is ignored,
+        ' as Windows does; Mono's TabControl would keep it and fail when it lays out the tabs.
+        Public Shadows Property SelectedIndex As Integer
+            Get
+                Return MyBase.SelectedIndex
+            End Get
+            Set(ByVal value As Integer)
+                If value < TabCount Then MyBase.SelectedIndex = value
+            End Set
+        End Property
+
         Public Shadows Property SelectedTab As C1DockingTabPage
             Get
                 Return TryCast(MyBase.SelectedTab, C1DockingTabPage)
