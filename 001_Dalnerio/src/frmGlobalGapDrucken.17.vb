@@ -263,7 +263,7 @@ Partial Public Class frmGlobalGapDrucken
         End If
     End Sub
 
-    Private Sub lblKontrolldatum_Click(sender As Object, e As EventArgs)
+    Private Sub lblKontrolldatum_Click(sender As Object, e As EventArgs) Handles lblKontrolldatum.Click
         ' Now.Date drops the time of day, so the picker is set to midnight today.
         dtLoeschdatum.Value = Now.Date
     End Sub

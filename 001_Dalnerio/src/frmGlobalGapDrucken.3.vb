@@ -234,7 +234,7 @@ Partial Public Class frmGlobalGapDrucken
         " Wiesenabschnitte ON Sorten.Code = Wiesenabschnitte.SortenCode)" & _
         "WHERE wiesenabschnitte.aktiv =" & sAktiv & " GROUP BY Sorten.Code, Sorten.Sortenname ORDER BY Sorten.Sortenname"
 
-        grdWiesen.Rows.Count = 1
+        grdSorten.Rows.Count = 1
         crs.Open(sqlStr, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
 
         If Not crs.EOF And Not crs.BOF Then
@@ -303,8 +303,8 @@ Partial Public Class frmGlobalGapDrucken
         ' If no farm row matches, both manager names stay empty strings.
         If crsVariable.EOF = False And crsVariable.BOF = False Then
 
-            sBetriebsLeiterVor = crsVariable.Fields("Betriebsleiter_vorname").Value
-            sBetriebsLeiterNach = crsVariable.Fields("Betriebsleiter_nachname").Value
+            sBetriebsLeiterVor = IstNull(crsVariable.Fields("Betriebsleiter_vorname").Value)
+            sBetriebsLeiterNach = IstNull(crsVariable.Fields("Betriebsleiter_nachname").Value)
 
         End If
 
