@@ -317,4 +317,37 @@ Public Class frmErntegang
             fErntegang.Text = "Erntegänge"
         End If
     End Sub
+
+    Private Sub InsAktuelleWirtschaftsjahrKopierenToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles InsAktuelleWirtschaftsjahrKopierenToolStripMenuItem.Click
+        If Me.grdResults.Row < 1 Then Exit Sub
+        CopyErntegang(IstNull(Me.grdResults(Me.grdResults.Row, 0)), Me.grdResults(Me.grdResults.Row, 1))
+        MsgBox("Kopiervorgang erfolgreich angeschlossen !", MsgBoxStyle.Information, "Kopiervorgang")
+    End Sub
+
+    Private Sub AlleEinträgeInsAktuelleWirtschaftsjahrKobierenToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AlleEinträgeInsAktuelleWirtschaftsjahrKobierenToolStripMenuItem.Click
+        For nRes As Integer = 1 To Me.grdResults.Rows.Count - 1
+            CopyErntegang(IstNull(Me.grdResults(nRes, 0)), Me.grdResults(nRes, 1))
+        Next
+        MsgBox("Kopiervorgang erfolgreich angeschlossen !", MsgBoxStyle.Information, "Kopiervorgang")
+    End Sub
+
+    ''' <summary>
+    ''' Copies the harvest run sCode of year nJahr with its sections into nWirtschaftsJahr under a
+    ''' new code, as the fertilising plans are copied.
+    ''' </summary>
+    Private Sub CopyErntegang(ByVal sCode As String, ByVal nJahr As Integer)
+        Dim sNeu As String = CreateGUID()
+        Dim cmd As ADODB.Command
+        For Each sSql As String In {"INSERT INTO Erntegang (Code, Wirtschaftsjahr, Erstellungsdatum, Enddatum, Kommentar) SELECT ?, ?, Erstellungsdatum, Enddatum, Kommentar FROM Erntegang WHERE (Code = ?) AND (Wirtschaftsjahr = ?)",
+                                    "INSERT INTO ErntegangWiesenabschnitte (Code, Wirtschaftsjahr, WiesenabschnittCode, Zeile) SELECT ?, ?, WiesenabschnittCode, Zeile FROM ErntegangWiesenabschnitte WHERE (Code = ?) AND (Wirtschaftsjahr = ?)"}
+            cmd = New ADODB.Command
+            cmd.ActiveConnection = conn
+            cmd.CommandText = sSql
+            cmd.Parameters.Append(cmd.CreateParameter("neu", ADODB.DataTypeEnum.adVarWChar, ADODB.ParameterDirectionEnum.adParamInput, 50, sNeu))
+            cmd.Parameters.Append(cmd.CreateParameter("wj", ADODB.DataTypeEnum.adInteger, ADODB.ParameterDirectionEnum.adParamInput, 4, nWirtschaftsJahr))
+            cmd.Parameters.Append(cmd.CreateParameter("code", ADODB.DataTypeEnum.adVarWChar, ADODB.ParameterDirectionEnum.adParamInput, 50, sCode))
+            cmd.Parameters.Append(cmd.CreateParameter("jahr", ADODB.DataTypeEnum.adInteger, ADODB.ParameterDirectionEnum.adParamInput, 4, nJahr))
+            cmd.Execute()
+        Next
+    End Sub
 End Class

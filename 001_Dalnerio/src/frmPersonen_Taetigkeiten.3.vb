@@ -213,7 +213,7 @@ leave:
             Isedited = True
         End If
     End Function
-    Private Sub frmPersonen_Taetigkeiten_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs)
+    Private Sub frmPersonen_Taetigkeiten_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' The form position is saved before the edit check, so it is stored even when closing is
         ' cancelled.
         SaveFormPos(Me)
@@ -222,7 +222,7 @@ leave:
         End If
     End Sub
 
-    Private Sub frmPersonen_Taetigkeiten_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub frmPersonen_Taetigkeiten_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Boolean columns are compared with -1 when sAccess is 1, otherwise with 1.
         Dim iAktiv As Integer = 1
         If sAccess = 1 Then
