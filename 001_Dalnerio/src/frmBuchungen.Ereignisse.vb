@@ -546,4 +546,53 @@ Partial Public Class frmBuchungen
 
 #End Region
 
+#Region "Drucken"
+
+    ''' <summary>
+    ''' "Arbeitsauftrag Drucken": the work order of the saved booking on the full layout, with the
+    ''' data of the small one ("Planung Drucken").
+    ''' </summary>
+    Private Sub DruckenToolStripMenuItem1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles DruckenToolStripMenuItem1.Click
+        Dim rs As New ADODB.Recordset
+        Dim cmd As New ADODB.Command
+        cmd.ActiveConnection = conn
+        cmd.CommandText = "SELECT Code FROM Buchung WHERE (Wirtschaftsjahr = ?) AND (Buchungsnr = ?)"
+        cmd.Parameters.Append(cmd.CreateParameter("jahr", DataTypeEnum.adInteger, ParameterDirectionEnum.adParamInput, 4, CInt(Val(txtWirtschaftsjahr.Text))))
+        cmd.Parameters.Append(cmd.CreateParameter("nr", DataTypeEnum.adInteger, ParameterDirectionEnum.adParamInput, 4, CInt(Val(txtBuchungsNr.Text))))
+        rs.Open(cmd, , CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
+        If rs.EOF And rs.BOF Then
+            rs.Close()
+            MsgBox("Bitte speichern Sie zuerst die Buchung", MsgBoxStyle.Information, "Buchung speichern")
+            Exit Sub
+        End If
+        rs.Close()
+        Try
+            LL.DataSource = getdatenaauftrag()
+            LL.Print(0, evrilix.ListLabel13.LlProject.List, sAppPath & "\reports\Arbeitsauftrag.lst", 0, CType(4096, evrilix.ListLabel13.LlPrintMode), evrilix.ListLabel13.LlBoxType.StandardWait, Me.Handle, "Arbeitsauftrag", 1)
+        Catch ex As evrilix.ListLabel13.ListLabelException
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' "Auflistung Buchungen ausdrucken": the bookings of the list as it is shown (number, date,
+    ''' type, year, note).
+    ''' </summary>
+    Private Sub AuflistungBuchungenAusdruckenToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles AuflistungBuchungenAusdruckenToolStripMenuItem.Click
+        Dim ds As New DataSet
+        Dim dt As DataTable = ds.Tables.Add("Buchungen")
+        For Each sSpalte As String In {"Buchungsnr", "Buchungsdatum", "Buchungsart", "Wirtschaftsjahr", "Vermerk"}
+            dt.Columns.Add(sSpalte)
+        Next
+        For i As Integer = 1 To grdResults.Rows.Count - 1
+            dt.Rows.Add(grdResults(i, 1), grdResults(i, 2), grdResults(i, 3), grdResults(i, 4), grdResults(i, 5))
+        Next
+        Try
+            LL.DataSource = ds
+            LL.Print(0, evrilix.ListLabel13.LlProject.List, sAppPath & "\reports\AuflistungBuchungen.lst", 0, CType(4096, evrilix.ListLabel13.LlPrintMode), evrilix.ListLabel13.LlBoxType.StandardWait, Me.Handle, Me.Text, 1)
+        Catch ex As evrilix.ListLabel13.ListLabelException
+        End Try
+    End Sub
+
+#End Region
+
 End Class
