@@ -151,10 +151,11 @@ Public Class frmDuengerTests
     End Sub
 
     <Fact>
-    Public Sub FertiliserFromThePositiveListIsRefusedWhenItIsThere()
+    Public Sub PositiveListEntryIsRefusedWhenThereAndGivesTheApprovalNumber()
         TestRun.Open()
         conn.Execute("INSERT INTO Mittel (Code, Bezeichnung, Mittelart, Aktiv, Handelsregisternr) VALUES ('D1', 'Kali 60', '6', -1, '4711')")
         conn.Execute("INSERT INTO duengemittel (id, Handelsname, GruppenText) VALUES (4711, 'Kali 60', 'Bodendünger')")
+        conn.Execute("INSERT INTO duengemittel (id, Handelsname, GruppenText) VALUES (4712, 'Kali 40', 'Bodendünger')")
         Using d As New Dialogs, f As frmDuenger = Open()
             f.cmdDuengerInsert.PerformClick()
             Pick(f.cboDuengerInsert, "Kali 60")
@@ -162,6 +163,9 @@ Public Class frmDuengerTests
             Assert.Equal(2, d.Seen.Count)
             Assert.Contains("Zulassungsnr. 4711 ist bereits vorhanden", d.Seen(1))
             Assert.Equal(1L, TestRun.Scalar("SELECT COUNT(*) FROM Mittel"))
+            Pick(f.cboZuordnung, "Kali 40")
+            f.cmdSaveDuenger.PerformClick()
+            Assert.Equal("4712", TestRun.Scalar("SELECT Handelsregisternr FROM Mittel WHERE Code = 'D1'"))
         End Using
     End Sub
 
