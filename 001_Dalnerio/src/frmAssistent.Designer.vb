@@ -12,7 +12,7 @@ Partial Class frmAssistent
             components.Dispose()
         End If
         MyBase.Dispose(disposing)
-        fForms.Remove("frmassistent")
+        If fForms.Contains("frmassistent") Then fForms.Remove("frmassistent")
     End Sub
 
     'Wird vom Windows Form-Designer benötigt.

@@ -40,7 +40,7 @@ Partial Public Class frmAuswertungen
         MyBase.Dispose(disposing)
         ' Runs on every call, including when disposing is False, and only after the base class has
         ' disposed.
-        DalnerioMod.fForms.Remove("frmAuswertungen")
+        If DalnerioMod.fForms.Contains("frmAuswertungen") Then DalnerioMod.fForms.Remove("frmAuswertungen")
     End Sub
 
 End Class

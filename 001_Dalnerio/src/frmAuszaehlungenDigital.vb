@@ -18,7 +18,7 @@ Partial Public Class frmAuszaehlungenDigital
         ' This runs whether disposing is True or False, so the entry is also removed on the
         ' finalizer path. The key string must match the one this form is stored under in fForms,
         ' or the entry outlives the form.
-        fForms.Remove("frmAuszaehlungenDigital")
+        If fForms.Contains("frmAuszaehlungenDigital") Then fForms.Remove("frmAuszaehlungenDigital")
     End Sub
 
     'Required by the Windows Form Designer

@@ -12,7 +12,7 @@ Partial Class frmBeregnungsanlagen
             components.Dispose()
         End If
         MyBase.Dispose(disposing)
-        fForms.Remove("frmBeregnungsanlagen")
+        If fForms.Contains("frmBeregnungsanlagen") Then fForms.Remove("frmBeregnungsanlagen")
     End Sub
 
     'Wird vom Windows Form-Designer benötigt.

@@ -9,7 +9,7 @@ Partial Class frmBewaesserung
             components.Dispose()
         End If
         MyBase.Dispose(disposing)
-        fForms.Remove("frmbewaesserung")
+        If fForms.Contains("frmbewaesserung") Then fForms.Remove("frmbewaesserung")
     End Sub
 
     'Wird vom Windows Form-Designer benötigt.

@@ -17,7 +17,7 @@ Partial Public Class frmBewaesserungDigital
         MyBase.Dispose(disposing)
         ' This runs after the base dispose and on both paths, including a call from the finalizer.
         ' The key is a literal string and does not follow a rename of the class.
-        fForms.Remove("frmBewaesserungDigital")
+        If fForms.Contains("frmBewaesserungDigital") Then fForms.Remove("frmBewaesserungDigital")
     End Sub
 
     'Required by the Windows Form Designer

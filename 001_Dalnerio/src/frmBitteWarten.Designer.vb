@@ -11,7 +11,7 @@ Partial Class frmBitteWarten
         End If
         MyBase.Dispose(disposing)
 
-        fForms.Remove("frmBitteWarten")
+        If fForms.Contains("frmBitteWarten") Then fForms.Remove("frmBitteWarten")
 
     End Sub
 

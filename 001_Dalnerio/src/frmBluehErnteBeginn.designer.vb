@@ -9,7 +9,7 @@ Partial Class frmBluehErnteBeginn
             components.Dispose()
         End If
         MyBase.Dispose(disposing)
-        fForms.Remove("frmBluehErntebeginn")
+        If fForms.Contains("frmBluehErntebeginn") Then fForms.Remove("frmBluehErntebeginn")
     End Sub
 
     'Wird vom Windows Form-Designer benötigt.

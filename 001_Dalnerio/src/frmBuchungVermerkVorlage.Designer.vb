@@ -12,7 +12,7 @@ Partial Class frmBuchungVermerkVorlage
             components.Dispose()
         End If
         MyBase.Dispose(disposing)
-        fForms.Remove("frmBuchungvermerkvorlage")
+        If fForms.Contains("frmBuchungvermerkvorlage") Then fForms.Remove("frmBuchungvermerkvorlage")
     End Sub
 
     'Wird vom Windows Form-Designer benötigt.

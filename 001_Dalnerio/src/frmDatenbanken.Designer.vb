@@ -9,7 +9,7 @@ Partial Class frmDatenbanken
             components.Dispose()
         End If
         MyBase.Dispose(disposing)
-        DalnerioMod.fForms.Remove("frmDatenbanken")
+        If DalnerioMod.fForms.Contains("frmDatenbanken") Then DalnerioMod.fForms.Remove("frmDatenbanken")
     End Sub
 
     'Wird vom Windows Form-Designer benötigt.

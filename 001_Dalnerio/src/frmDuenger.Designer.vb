@@ -9,7 +9,7 @@ Partial Class frmDuenger
             components.Dispose()
         End If
         MyBase.Dispose(disposing)
-        fForms.Remove("frmduenger")
+        If fForms.Contains("frmduenger") Then fForms.Remove("frmduenger")
     End Sub
 
     'Wird vom Windows Form-Designer benötigt.

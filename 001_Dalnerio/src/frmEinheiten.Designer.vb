@@ -9,7 +9,7 @@ Partial Class frmEinheiten
             components.Dispose()
         End If
         MyBase.Dispose(disposing)
-        fForms.Remove("frmEinheiten")
+        If fForms.Contains("frmEinheiten") Then fForms.Remove("frmEinheiten")
     End Sub
     Friend WithEvents grdEinheiten As C1.Win.C1FlexGrid.C1FlexGrid
 

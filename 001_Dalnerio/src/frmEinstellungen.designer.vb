@@ -9,7 +9,7 @@ Partial Class frmEinstellungen
             components.Dispose()
         End If
         MyBase.Dispose(disposing)
-        fForms.Remove("frmeinstellungen")
+        If fForms.Contains("frmeinstellungen") Then fForms.Remove("frmeinstellungen")
     End Sub
 
     'Required by the Windows Form Designer

@@ -10,7 +10,7 @@ Partial Class frmErloese
         End If
         MyBase.Dispose(disposing)
 
-        DalnerioMod.fForms.Remove("frmErloese")
+        If DalnerioMod.fForms.Contains("frmErloese") Then DalnerioMod.fForms.Remove("frmErloese")
     End Sub
 
     'Wird vom Windows Form-Designer benötigt.

@@ -9,7 +9,7 @@ Partial Class frmErntegang
             components.Dispose()
         End If
         MyBase.Dispose(disposing)
-        Dalnerio.DalnerioMod.fForms.Remove("frmerntegang")
+        If Dalnerio.DalnerioMod.fForms.Contains("frmerntegang") Then Dalnerio.DalnerioMod.fForms.Remove("frmerntegang")
     End Sub
 
     'Required by the Windows Form Designer

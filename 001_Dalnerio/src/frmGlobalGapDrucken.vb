@@ -16,7 +16,7 @@ Partial Public Class frmGlobalGapDrucken
         ' This runs after the base disposal and outside the disposing check, so the entry is
         ' removed even when Dispose is reached with disposing False. The string must stay equal to
         ' the key under which this form is held in fForms.
-        fForms.Remove("frmGlobalGapDrucken")
+        If fForms.Contains("frmGlobalGapDrucken") Then fForms.Remove("frmGlobalGapDrucken")
     End Sub
 
     'Wird vom Windows Form-Designer benötigt.

@@ -12,7 +12,7 @@ Partial Class frmImportAccess
         Finally
             MyBase.Dispose(disposing)
         End Try
-        fForms.Remove("frmImport")
+        If fForms.Contains("frmImport") Then fForms.Remove("frmImport")
     End Sub
 
     'Required by the Windows Form Designer

@@ -9,7 +9,7 @@ Partial Class frmKalender
             components.Dispose()
         End If
         MyBase.Dispose(disposing)
-        fForms.Remove("frmKalender")
+        If fForms.Contains("frmKalender") Then fForms.Remove("frmKalender")
     End Sub
 
     'Wird vom Windows Form-Designer benötigt.

@@ -9,7 +9,7 @@ Partial Class frmKosten
             components.Dispose()
         End If
         MyBase.Dispose(disposing)
-        DalnerioMod.fForms.Remove("frmKosten")
+        If DalnerioMod.fForms.Contains("frmKosten") Then DalnerioMod.fForms.Remove("frmKosten")
     End Sub
 
     'Required by the Windows Form Designer

@@ -16,7 +16,7 @@ Partial Public Class frmLager
         ' This runs whether disposing is True or False, so the entry under the literal key
         ' "frmLager" is removed on every dispose path. The key is a fixed string and does not
         ' follow a rename of the class.
-        fForms.Remove("frmLager")
+        If fForms.Contains("frmLager") Then fForms.Remove("frmLager")
     End Sub
 
     'Wird vom Windows Form-Designer benötigt.

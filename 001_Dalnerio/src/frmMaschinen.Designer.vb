@@ -9,7 +9,7 @@ Partial Class frmMaschinen
             components.Dispose()
         End If
         MyBase.Dispose(disposing)
-        fForms.Remove("frmMaschinen")
+        If fForms.Contains("frmMaschinen") Then fForms.Remove("frmMaschinen")
     End Sub
 
     'Required by the Windows Form Designer

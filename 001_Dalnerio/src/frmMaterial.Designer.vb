@@ -9,7 +9,7 @@ Partial Class frmMaterial
             components.Dispose()
         End If
         MyBase.Dispose(disposing)
-        fForms.Remove("frmMaterial")
+        If fForms.Contains("frmMaterial") Then fForms.Remove("frmMaterial")
     End Sub
 
     'Wird vom Windows Form-Designer benötigt.

@@ -9,7 +9,7 @@ Partial Class frmMateriallager
             components.Dispose()
         End If
         MyBase.Dispose(disposing)
-        fForms.Remove("frmMaterialLager")
+        If fForms.Contains("frmMaterialLager") Then fForms.Remove("frmMaterialLager")
     End Sub
 
     'Wird vom Windows Form-Designer benötigt.

@@ -12,7 +12,7 @@ Partial Class frmNeuanpflanzung
             components.Dispose()
         End If
         MyBase.Dispose(disposing)
-        fForms.Remove("frmNeuanpflanzung")
+        If fForms.Contains("frmNeuanpflanzung") Then fForms.Remove("frmNeuanpflanzung")
     End Sub
 
     'Wird vom Windows Form-Designer benötigt.

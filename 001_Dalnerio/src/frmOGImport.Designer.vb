@@ -9,7 +9,7 @@ Partial Class frmOGImport
             components.Dispose()
         End If
         MyBase.Dispose(disposing)
-        fForms.Remove("frmOgImport")
+        If fForms.Contains("frmOgImport") Then fForms.Remove("frmOgImport")
     End Sub
 
     'Required by the Windows Form Designer

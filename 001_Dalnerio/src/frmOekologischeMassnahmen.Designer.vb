@@ -9,7 +9,7 @@ Partial Class frmOekologischeMassnahmen
             components.Dispose()
         End If
         MyBase.Dispose(disposing)
-        fForms.Remove("frmoekologischemassnahmen")
+        If fForms.Contains("frmoekologischemassnahmen") Then fForms.Remove("frmoekologischemassnahmen")
     End Sub
 
     'Wird vom Windows Form-Designer benötigt.

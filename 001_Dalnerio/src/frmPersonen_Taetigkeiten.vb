@@ -18,7 +18,7 @@ Partial Public Class frmPersonen_Taetigkeiten
         ' explicit and the finalizer path. The key is "frmPersonen", not the class name, so it
         ' must stay equal to the key the form is stored under in fForms, or a stale entry stays
         ' behind.
-        fForms.Remove("frmPersonen")
+        If fForms.Contains("frmPersonen") Then fForms.Remove("frmPersonen")
     End Sub
 
     'Wird vom Windows Form-Designer benötigt.

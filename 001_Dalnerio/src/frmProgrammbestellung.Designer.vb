@@ -9,7 +9,7 @@ Partial Class frmProgrammbestellung
             components.Dispose()
         End If
         MyBase.Dispose(disposing)
-        fForms.Remove("frmKeyeingabe")
+        If fForms.Contains("frmKeyeingabe") Then fForms.Remove("frmKeyeingabe")
     End Sub
 
     'Required by the Windows Form Designer

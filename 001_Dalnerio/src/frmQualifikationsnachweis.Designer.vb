@@ -9,7 +9,7 @@ Partial Class frmQualifikationsnachweis
             components.Dispose()
         End If
         MyBase.Dispose(disposing)
-        DalnerioMod.fForms.Remove("frmqualifikationsnachweis")
+        If DalnerioMod.fForms.Contains("frmqualifikationsnachweis") Then DalnerioMod.fForms.Remove("frmqualifikationsnachweis")
     End Sub
 
     'Required by the Windows Form Designer

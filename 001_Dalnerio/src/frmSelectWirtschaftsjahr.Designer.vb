@@ -12,7 +12,7 @@ Partial Class frmSelectWirtschaftsjahr
     Finally
       MyBase.Dispose(disposing)
     End Try
-    fForms.Remove("frmWirtschaftsjahr")
+    If fForms.Contains("frmWirtschaftsjahr") Then fForms.Remove("frmWirtschaftsjahr")
   End Sub
 
   'Required by the Windows Form Designer

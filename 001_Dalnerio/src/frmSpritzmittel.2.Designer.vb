@@ -10,7 +10,7 @@ Partial Class frmSpritzmittel
             components.Dispose()
         End If
         MyBase.Dispose(disposing)
-        DalnerioMod.fForms.Remove("frmSpritzmittel")
+        If DalnerioMod.fForms.Contains("frmSpritzmittel") Then DalnerioMod.fForms.Remove("frmSpritzmittel")
     End Sub
 
     'Wird vom Windows Form-Designer benötigt.

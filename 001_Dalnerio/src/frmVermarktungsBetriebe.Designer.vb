@@ -8,7 +8,7 @@ Partial Class frmVermarktungsBetriebe
         If disposing AndAlso components IsNot Nothing Then
             components.Dispose()
         End If
-        fForms.Remove("frmVerMark")
+        If fForms.Contains("frmVerMark") Then fForms.Remove("frmVerMark")
         MyBase.Dispose(disposing)
     End Sub
 

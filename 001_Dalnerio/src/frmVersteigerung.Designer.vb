@@ -10,7 +10,7 @@ Partial Class frmVersteigerung
         End If
         MyBase.Dispose(disposing)
 
-        DalnerioMod.fForms.Remove("frmVersteigerung")
+        If DalnerioMod.fForms.Contains("frmVersteigerung") Then DalnerioMod.fForms.Remove("frmVersteigerung")
     End Sub
 
     'Required by the Windows Form Designer

@@ -12,7 +12,7 @@ Partial Class frmVorlagen
             components.Dispose()
         End If
         MyBase.Dispose(disposing)
-        fForms.Remove("frmvorlagen")
+        If fForms.Contains("frmvorlagen") Then fForms.Remove("frmvorlagen")
     End Sub
 
     'Wird vom Windows Form-Designer benötigt.

@@ -12,7 +12,7 @@ Partial Class frmWareneinkauf
             components.Dispose()
         End If
         MyBase.Dispose(disposing)
-        fForms.Remove("frmWareneinkauf")
+        If fForms.Contains("frmWareneinkauf") Then fForms.Remove("frmWareneinkauf")
     End Sub
 
     'Wird vom Windows Form-Designer benötigt.

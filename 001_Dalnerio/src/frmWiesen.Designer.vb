@@ -9,7 +9,7 @@ Partial Class frmWiesen
             components.Dispose()
         End If
         MyBase.Dispose(disposing)
-        DalnerioMod.fForms.Remove("frmWiesen")
+        If DalnerioMod.fForms.Contains("frmWiesen") Then DalnerioMod.fForms.Remove("frmWiesen")
     End Sub
 
     <System.Diagnostics.DebuggerStepThrough()> _

@@ -9,7 +9,7 @@ Partial Class frmWiesenabschnittgruppen
             components.Dispose()
         End If
         MyBase.Dispose(disposing)
-        fForms.Remove("frmWiesenabschnittgruppen")
+        If fForms.Contains("frmWiesenabschnittgruppen") Then fForms.Remove("frmWiesenabschnittgruppen")
     End Sub
 
     'Wird vom Windows Form-Designer benötigt.

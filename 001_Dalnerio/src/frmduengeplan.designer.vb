@@ -9,7 +9,7 @@ Partial Class frmduengeplan
             components.Dispose()
         End If
         MyBase.Dispose(disposing)
-        fForms.Remove("frmDuengeplan")
+        If fForms.Contains("frmDuengeplan") Then fForms.Remove("frmDuengeplan")
     End Sub
 
     'Wird vom Windows Form-Designer benötigt.

@@ -9,7 +9,7 @@ Partial Class frmWartungsplan
             components.Dispose()
         End If
         MyBase.Dispose(disposing)
-        fForms.Remove("frmwartungsplan")
+        If fForms.Contains("frmwartungsplan") Then fForms.Remove("frmwartungsplan")
     End Sub
 
     'Wird vom Windows Form-Designer benötigt.
