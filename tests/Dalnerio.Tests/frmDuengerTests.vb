@@ -184,4 +184,14 @@ Public Class frmDuengerTests
             Assert.Equal(0L, TestRun.Scalar("SELECT COUNT(*) FROM Naehrstoffe"))
         End Using
     End Sub
+
+    <Fact>
+    Public Sub UpdateFromThePositiveListNeedsFertilisersWithApprovalNumber()
+        TestRun.Open()
+        Fertiliser("D1", "Kali 60")
+        Using d As New Dialogs, f As frmDuenger = Open()
+            f.cmdDuengerAkt.PerformClick()
+            Assert.Contains(d.Seen, Function(s) s.Contains("keine Dünger zum Aktualisieren"))
+        End Using
+    End Sub
 End Class
