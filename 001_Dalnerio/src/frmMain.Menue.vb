@@ -48,7 +48,7 @@ Partial Public Class frmMain
         End If
     End Sub
 
-    Private Sub VersteigerungslieferscheineToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles VersteigerungslieferscheineToolStripMenuItem.Click
+    Private Sub VersteigerungslieferscheineToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles VersteigerungslieferscheineToolStripMenuItem.Click, ErntelieferscheineToolStripMenuItem.Click
         If Not FindForms("frmVersteigerung") Then
             fVersteigerung = New frmVersteigerung
             fVersteigerung.MdiParent = Me
