@@ -296,14 +296,14 @@ Partial Module DalnerioMod
     End Function
 
     ''' <summary>
-    ''' Sums hl over all section rows of booking sCode in the year nWirtschaftsJahr. The result is 0
+    ''' Sums hl over all section rows of booking sCode in year wnr. The result is 0
     ''' when the booking has no sections.
     ''' </summary>
     Public Function CalcGesamthl(sCode As Integer, ByVal wnr As Integer) As Single
         Dim r As New Recordset
         Dim gesamthl As Single = 0
 
-        r.Open("SELECT hl FROM buchungwiesenabschnitte where buchungsnr =" & sCode & " and wirtschaftsjahr = " & nWirtschaftsJahr, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
+        r.Open("SELECT hl FROM buchungwiesenabschnitte where buchungsnr =" & sCode & " and wirtschaftsjahr = " & wnr, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
         If Not r.EOF And Not r.BOF Then
             Do While Not r.EOF
                 ' IstNullN is applied to every hl value before it is added.
