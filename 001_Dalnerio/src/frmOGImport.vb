@@ -31,6 +31,10 @@ Public Class frmOGImport
                     SaveDaten("neu")
                 ElseIf importtyp = 3 Then
                     saveprodata()
+                ElseIf importtyp = 4 Then
+                    saveprodatafruitconsult()
+                ElseIf importtyp = 5 Then
+                    SaveDaten("2014")
                 End If
 
             End If
@@ -102,7 +106,7 @@ Public Class frmOGImport
 
         ' aktiv = -1 is the Access value for True. The final -1 leaves the command type
         ' unspecified.
-        rs.Open("SELECT Code, Firma + ' ' + nachname + ' ' + Vorname AS Name FROM Betriebe WHERE aktiv = -1 ORDER BY (Firma + Nachname + Vorname)  ", conn, , , -1)
+        rs.Open("SELECT Code, Firma & ' ' & nachname & ' ' & Vorname AS Name FROM Betriebe WHERE aktiv = -1 ORDER BY (Firma & Nachname & Vorname)  ", conn, , , -1)
 
         If Not rs.EOF And Not rs.BOF Then
             Do
@@ -987,16 +991,19 @@ Public Class frmOGImport
     End Sub
 
     Private Sub cmdSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSave.Click
-        ' importtyp chooses the save routine, both here and in the close prompt. The 2014 and 2015
-        ' imports set 2, so a later save uses the "neu" columns. Type 4 (Prodata 2014) has no
-        ' branch, so nothing is saved for it. Saving reads what the grid holds at that moment, and
-        ' after any import that is the layout filled by LoadDaten.
+        ' importtyp chooses the save routine, both here and in the close prompt: the one its import
+        ' used (the 2014 and 2015 imports set 5). Saving reads what the grid holds at that moment,
+        ' and after any import that is the layout filled by LoadDaten.
         If importtyp = 1 Then
             SaveDaten("alt")
         ElseIf importtyp = 2 Then
             SaveDaten("neu")
         ElseIf importtyp = 3 Then
             saveprodata()
+        ElseIf importtyp = 4 Then
+            saveprodatafruitconsult()
+        ElseIf importtyp = 5 Then
+            SaveDaten("2014")
         End If
     End Sub
 
@@ -1145,7 +1152,7 @@ Public Class frmOGImport
         bedit = True
 
         SaveDaten("2014")
-        importtyp = 2
+        importtyp = 5
 
         LoadDaten()
     End Sub
@@ -1178,7 +1185,7 @@ Public Class frmOGImport
         bedit = True
 
         SaveDaten("2014")
-        importtyp = 2
+        importtyp = 5
 
         LoadDaten()
     End Sub
