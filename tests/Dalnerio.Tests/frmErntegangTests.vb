@@ -114,4 +114,21 @@ Public Class frmErntegangTests
             Assert.Equal(2, f.grdResults.Rows.Count)
         End Using
     End Sub
+
+    <Fact>
+    Public Sub RunsOfAnEarlierYearAreCopiedIntoTheCurrentYear()
+        TestRun.Open()
+        Run("E0", 2025, "2025-09-01 00:00:00", "WAB1", "WAB2")
+        Run("E9", 2025, "2025-09-10 00:00:00", "WAB3")
+        Using d As New Dialogs, f As frmErntegang = Open()
+            f.cboWirtschaftsjahr.Text = "2025"
+            f.cmdFind.PerformClick()
+            f.InsAktuelleWirtschaftsjahrKopierenToolStripMenuItem.PerformClick()
+            Assert.Equal("Pflücke E0", TestRun.Scalar("SELECT Kommentar FROM Erntegang WHERE Wirtschaftsjahr = 2026"))
+            Assert.Equal("01 WAB1|02 WAB2", TestRun.Scalar("SELECT group_concat(w.Zeile || ' ' || w.WiesenabschnittCode, '|') FROM (SELECT * FROM ErntegangWiesenabschnitte ORDER BY Zeile) w, Erntegang e WHERE w.Code = e.Code AND w.Wirtschaftsjahr = 2026 AND e.Wirtschaftsjahr = 2026"))
+            f.AlleEinträgeInsAktuelleWirtschaftsjahrKobierenToolStripMenuItem.PerformClick()
+            Assert.Equal(3L, TestRun.Scalar("SELECT COUNT(*) FROM Erntegang WHERE Wirtschaftsjahr = 2026"))
+            Assert.Equal(2L, TestRun.Scalar("SELECT COUNT(*) FROM Erntegang WHERE Wirtschaftsjahr = 2025"))
+        End Using
+    End Sub
 End Class
