@@ -118,7 +118,7 @@ Public Class frmAssistent
         rs.Close()
         nWirtschaftsJahr = nJahr
         ' The year shows in the main window's toolbar.
-        If Me.MdiParent IsNot Nothing Then CType(Me.MdiParent, frmMain).ChangewirtschaftsJahr(CStr(nJahr))
+        frmMain.ChangewirtschaftsJahr(CStr(nJahr))
 
         ' The farm is stored as the active standard farm, whose login the data exchange uses.
         If txtFirma.Text <> "" Then

@@ -1,0 +1,66 @@
+Option Strict Off
+Option Explicit On
+
+Public Class frmAssistentTests
+    ''' <summary>
+    ''' Goes through the wizard as a user does, with a main window whose year button shows the year
+    ''' (frmMain's default instance without its constructor, which would run the licence check).
+    ''' Gives the main window's year text.
+    ''' </summary>
+    Private Function Finish(ByVal act As Action(Of frmAssistent)) As String
+        Dim fMain As frmMain = Runtime.Serialization.FormatterServices.GetUninitializedObject(GetType(frmMain))
+        fMain.tbWJahr = New ToolStripButton
+        Global.Dalnerio.My.MyProject.Forms.m_frmMain = fMain
+        Try
+            Using d As New Dialogs
+                fAssistent = New frmAssistent
+                fAssistent.Show()
+                Application.DoEvents()
+                act(fAssistent)
+            End Using
+            Assert.True(fAssistent.IsDisposed)
+            Return fMain.tbWJahr.Text
+        Finally
+            Global.Dalnerio.My.MyProject.Forms.m_frmMain = Nothing
+        End Try
+    End Function
+
+    <Fact>
+    Public Sub FinishingStoresYearStandardFarmAndLogin()
+        TestRun.Open()
+        conn.Execute("UPDATE Einstellungen SET showassistent = 0")
+        conn.Execute("INSERT INTO dwlVermarktungsbetriebe (Code, OG) VALUES ('100', 'OG Etschtal')")
+        Dim sJahr As String = Finish(Sub(f)
+                                         f.cboWirtschaftsjahr.SelectedItem = 2027
+                                         f.cmdWeiter.PerformClick()
+                                         f.txtFirma.Text = "Obsthof Gruber"
+                                         f.txtMitgliedsnr.Text = "67-175"
+                                         f.cboOg.SelectedIndex = 1
+                                         f.txtBenutzer.Text = "sepp"
+                                         f.txtKennwort.Text = "geheim"
+                                         f.cmdWeiter.PerformClick()
+                                         f.cmdWeiter.PerformClick()
+                                     End Sub)
+        Assert.Equal("2027", sJahr)
+        Assert.Equal(2027, nWirtschaftsJahr)
+        Assert.Equal("2027 -1", TestRun.Scalar("SELECT group_concat(Wirtschaftsjahr || ' ' || showassistent) FROM Einstellungen"))
+        Assert.Equal("Obsthof Gruber 67-175 100 OG Etschtal sepp geheim -1 -1", TestRun.Scalar("SELECT Firma || ' ' || MitgliedNr || ' ' || Vermarktungsbetrieb || ' ' || OG || ' ' || dwlUsername || ' ' || dwlpassword || ' ' || Aktiv || ' ' || Standard FROM Betriebe"))
+        Assert.Equal("sepp geheim 100", TestRun.Scalar("SELECT group_concat(Username || ' ' || kennwort || ' ' || og) FROM Startassistent"))
+    End Sub
+
+    <Fact>
+    Public Sub TheStandardFarmThereIsShownAndChanged()
+        TestRun.Open()
+        conn.Execute("INSERT INTO Betriebe (Code, Firma, MitgliedNr, Aktiv, Standard) VALUES ('B1', 'Obsthof', '67-175', -1, -1)")
+        conn.Execute("INSERT INTO Betriebe (Code, Firma, Aktiv, Standard) VALUES ('B2', 'Pachthof', -1, 0)")
+        Finish(Sub(f)
+                   f.cmdWeiter.PerformClick()
+                   Assert.Equal("Obsthof", f.txtFirma.Text)
+                   f.txtFirma.Text = "Obsthof Gruber"
+                   f.cmdWeiter.PerformClick()
+                   f.cmdWeiter.PerformClick()
+               End Sub)
+        Assert.Equal("B1 Obsthof Gruber 67-175|B2 Pachthof ", TestRun.Scalar("SELECT group_concat(Code || ' ' || Firma || ' ' || ifnull(MitgliedNr, ''), '|') FROM (SELECT * FROM Betriebe ORDER BY Code)"))
+        Assert.Equal(0L, TestRun.Scalar("SELECT COUNT(*) FROM Startassistent"))
+    End Sub
+End Class
