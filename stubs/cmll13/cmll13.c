@@ -183,6 +183,16 @@ static void close_out(Job *j)
     }
 }
 
+/* a print or design job has ended: what it was handed goes with it, so the next job on the same
+   handle starts as empty as a newly opened one */
+static void end_job(Job *j)
+{
+    close_out(j);
+    list_clear(&j->vars);
+    list_clear(&j->fields);
+    list_clear(&j->chartfields);
+}
+
 /* opens <project without extension>.txt; '\' in the name is taken as '/' */
 static int open_out(Job *j, const char *project)
 {
@@ -625,7 +635,7 @@ EXPORT int32_t ll_PrintEnd(int32_t h, int32_t pages)
     Job *j = printing_job(h);
     if (j) {
         fprintf(j->out, "End %d page(s), %d record(s)\n", j->pages, j->records);
-        close_out(j);
+        end_job(j);
     }
     pthread_mutex_unlock(&lock);
     return j ? 0 : fail(E_PARAMETER, "no print job", NULL);
@@ -661,7 +671,7 @@ EXPORT int32_t ll_DefineLayoutA(int32_t h, void *hwnd, const char *title, int32_
         write_list(j->out, "Variable", &j->vars);
         write_list(j->out, "Field", &j->fields);
         fputs("End design\n", j->out);
-        close_out(j);
+        end_job(j);
     }
     pthread_mutex_unlock(&lock);
     return r;
