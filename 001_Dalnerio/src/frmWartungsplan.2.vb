@@ -36,8 +36,7 @@ Partial Public Class frmWartungsplan
             txtKaufjahr.Text = IstNull(rsset3.Fields("kaufjahr").Value)
             txtErgebnis.Text = IstNullD(rsset3.Fields("ergebnis").Value)
             txtSpruehertest.Text = IstNullD(rsset3.Fields("spruehertest").Value)
-            ' lblverband is shared by the sprayer, fertiliser and finishing/irrigation loaders.
-            ' The herbicide loader does not set it.
+            ' lblverband is shared by the four loaders; the last plan loaded decides the layout.
             lblverband.Text = IstNull(rsset3.Fields("Verband").Value)
 
             FindInCombo(Me.cboBetrieb, IstNull(rsset3.Fields("betrieb").Value))
@@ -97,7 +96,7 @@ Partial Public Class frmWartungsplan
 
 
     ''' <summary>
-    ''' Herbicide version of LoadBuchung. It has no sprayer test field and does not set lblverband.
+    ''' Herbicide version of LoadBuchung. It has no sprayer test field.
     ''' </summary>
     Private Sub LoadBuchungHerbizid(ByVal sCode As String, ByVal nWirtschaftsjahr As Integer)
 
@@ -117,6 +116,7 @@ Partial Public Class frmWartungsplan
             Me.txtBaujahrHerbizid.Text = IstNull(rsset3.Fields("baujahr").Value)
             Me.txtKaufjahrHerbizid.Text = IstNull(rsset3.Fields("kaufjahr").Value)
             Me.txtErgebnisHerbizid.Text = IstNullD(rsset3.Fields("ergebnis").Value)
+            lblverband.Text = IstNull(rsset3.Fields("Verband").Value)
 
             FindInCombo(Me.cboBetriebHerbizid, IstNull(rsset3.Fields("betrieb").Value))
             FindInCombo(Me.cboMaschineHerbizid, IstNull(rsset3.Fields("bezeichnung").Value))

@@ -139,21 +139,22 @@ Public Class frmWartungsplanTests
     End Sub
 
     <Fact>
-    Public Sub HerbicideSprayerPlanIsPrinted()
+    Public Sub HerbicideSprayerPlanIsPrintedInTheLayoutOfItsAssociation()
         Dim sRun As String = TestRun.Open()
         Farms()
-        Plan("H1", "HE", "B1", "M2", "GARVIVO")
+        Plan("H1", "HE", "B2", "M2", "VOG")
+        Plan("H2", "HE", "B1", "M2", "GARVIVO")
         Using d As New Dialogs, f As frmWartungsplan = Open(1)
-            f.grdResultsHerbizidgeraet.Row = 1
+            f.grdResultsHerbizidgeraet.Row = 2
             f.cmdPreviewHerbizid.PerformClick()
-            Dim sOut As String = Report(sRun, "WartungsplanHerbizidgeraet_vog")
-            Assert.Contains("Düsen H1", sOut)
+            Dim sOut As String = Report(sRun, "WartungsplanHerbizidgeraet_garvivo")
+            Assert.Contains("Düsen H2", sOut)
             Assert.Contains("Herbizidbalken", sOut)
             f.cmdPrintHerbizid.PerformClick()
-            Assert.Contains("Mode Normal", Report(sRun, "WartungsplanHerbizidgeraet_vog"))
+            Assert.Contains("Mode Normal", Report(sRun, "WartungsplanHerbizidgeraet_garvivo"))
             Raise(f.lblErgebnisHerbizid, "OnDoubleClick", EventArgs.Empty)
             f.cmdDesignHerbizid.PerformClick()
-            Assert.Contains("Mode Design", Report(sRun, "wartungsplanHerbizidgeraet_vog"))
+            Assert.Contains("Mode Design", Report(sRun, "wartungsplanHerbizidgeraet_garvivo"))
         End Using
     End Sub
 
