@@ -33,6 +33,8 @@ Public Class frmBluehErnteBeginnTests
         Sections()
         conn.Execute("UPDATE Wiesenabschnitte SET Pflanzdatum = " & Now.Year & ", BetriebsCode = 'B2' WHERE Code = 'WAB3'")
         conn.Execute("INSERT INTO Betriebe (Code, Firma, Aktiv) VALUES ('B2', 'Hof Zwei', -1)")
+        conn.Execute("INSERT INTO Sorten (Code, Sortenname) VALUES ('S2', 'Fuji')")
+        conn.Execute("UPDATE Wiesenabschnitte SET SortenCode = 'S2' WHERE Code = 'WAB2'")
         Entry("E1", "WAB1")
         Entry("E2", "WAB2")
         Entry("E3", "WAB3")
@@ -48,8 +50,8 @@ Public Class frmBluehErnteBeginnTests
             Assert.Equal("WAB1|WAB2|WAB3", Shown(f))
             f.tcboBetriebsfilter.SelectedIndex = f.tcboBetriebsfilter.ComboBox.FindStringExact("Hof Egger")
             Assert.Equal("WAB1|WAB2", Shown(f))
-            f.tcboSortenfilter.SelectedIndex = 1
-            Assert.Equal("WAB1|WAB2|WAB3", Shown(f))
+            f.tcboSortenfilter.SelectedIndex = f.tcboSortenfilter.ComboBox.FindStringExact("Fuji")
+            Assert.Equal("WAB2", Shown(f))
             f.AnzeigenNeuanlagenToolStripMenuItem.PerformClick()
             Assert.Equal("WAB3", Shown(f))
         End Using
