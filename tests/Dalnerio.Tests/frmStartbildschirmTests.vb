@@ -1,0 +1,20 @@
+Option Strict Off
+Option Explicit On
+
+Public Class frmStartbildschirmTests
+    ''' <summary>
+    ''' The start shows the default instance (My.Application's splash); Connection_Open closes it
+    ''' only on its licence paths, which a test does not take. Reachable: the splash as shown is
+    ''' the one its check (FormIsLoaded by name) finds and its default-instance Close ends.
+    ''' </summary>
+    <Fact>
+    Public Sub ShownSplashIsFoundAndClosedAsConnectionOpenDoes()
+        TestRun.Open()
+        Global.Dalnerio.My.MyProject.Forms.frmStartbildschirm.Show()
+        Application.DoEvents()
+        Assert.True(FormIsLoaded("frmStartbildschirm"))
+        Global.Dalnerio.My.MyProject.Forms.frmStartbildschirm.Close()
+        Application.DoEvents()
+        Assert.False(FormIsLoaded("frmStartbildschirm"))
+    End Sub
+End Class
