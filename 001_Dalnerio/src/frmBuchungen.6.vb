@@ -5,8 +5,8 @@ Partial Public Class frmBuchungen
 
 #Region "Tabellen leeren, Sortieren, Löschen"
     ''' <summary>
-    ''' Deletes the selected booking and its machine, agent, material, meadow-section and person
-    ''' rows after a yes/no prompt. Number and year come from grid columns 1 and 4.
+    ''' Deletes the selected booking and its machine, agent, use-reason, material, meadow-section
+    ''' and person rows after a yes/no prompt. Number and year come from grid columns 1 and 4.
     ''' </summary>
     Private Sub contIndexDel_Click(sender As System.Object, e As System.EventArgs) Handles contIndexDel.Click
         Dim iBuchungsNr As Integer
@@ -20,6 +20,12 @@ Partial Public Class frmBuchungen
                 ' own can recur in another year.
                 conn.Execute("DELETE FROM buchungmaschinen WHERE Buchungsnr = " & iBuchungsNr & " and wirtschaftsjahr =" & iWirtschaftsjahr)
                 conn.Execute("DELETE FROM buchungmittel WHERE Buchungsnr = " & iBuchungsNr & " and wirtschaftsjahr =" & iWirtschaftsjahr)
+                Dim cmd As New ADODB.Command
+                cmd.ActiveConnection = conn
+                cmd.CommandText = "DELETE FROM BuchungMittelEinsatzgrund WHERE (Buchungsnr = ?) AND (Wirtschaftsjahr = ?)"
+                cmd.Parameters.Append(cmd.CreateParameter("nr", ADODB.DataTypeEnum.adInteger, ADODB.ParameterDirectionEnum.adParamInput, 4, iBuchungsNr))
+                cmd.Parameters.Append(cmd.CreateParameter("jahr", ADODB.DataTypeEnum.adInteger, ADODB.ParameterDirectionEnum.adParamInput, 4, iWirtschaftsjahr))
+                cmd.Execute()
                 conn.Execute("DELETE FROM buchungmaterial WHERE Buchungsnr = " & iBuchungsNr & " and wirtschaftsjahr =" & iWirtschaftsjahr)
                 conn.Execute("DELETE FROM buchungwiesenabschnitte WHERE Buchungsnr = " & iBuchungsNr & " and wirtschaftsjahr =" & iWirtschaftsjahr)
                 conn.Execute("DELETE FROM buchungpersonen WHERE Buchungsnr = " & iBuchungsNr & " and wirtschaftsjahr =" & iWirtschaftsjahr)
