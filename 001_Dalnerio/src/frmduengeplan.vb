@@ -430,9 +430,10 @@ Public Class frmduengeplan
         stagmagnesium = ""
         stagbor = ""
         stagkarbonat = ""
+        dtDatum.Value = Now.Date
         sTagDate = Now.Date
-        txtNr.Text = ""
-        txtBetriebsleiter.Text = ""
+        DalnerioMod.SetText(txtNr, "")
+        DalnerioMod.SetText(txtBetriebsleiter, "")
         txtflaeche.Text = ""
         cboBetrieb.SelectedIndex = -1
         cboAnlage.SelectedIndex = -1
