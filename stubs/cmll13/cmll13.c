@@ -35,7 +35,7 @@
 #define PO_DESTINATION 4
 #define PO_COPIES_SUPPORTED 5
 
-#define MAXJOBS 64
+#define MAXJOBS 4096
 #define MAXOPTS 128
 #define MAXTABLES 64
 
