@@ -37,7 +37,7 @@ Partial Public Class frmAuswertungen
             Next
         End With
     End Sub
-    Private Sub cmdKomplettPrint_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdKomplettPrint.Click
+    Private Sub cmdKomplettPrint_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdKomplettPrint.Click, cmdKomplettPreview.Click
         Dim x As Integer
         Dim sabquery As String = "(Buchungwiesenabschnitte.WiesenabschnittCode LIKE '%')"
         Dim swiesenquery As String = "(Wiesenabschnitte.WiesenCode LIKE '%')"
@@ -154,9 +154,9 @@ Partial Public Class frmAuswertungen
             LL.SetDataBinding(getdatendataset(radWiesenabKomplett.Checked, radWiesenKomplett.Checked, sQuerry, smaschinquery, sMquery, smittelquery, smaterialquery, IstNullB(radKomplettTaetigkeit.Checked)))
             ' If neither radio button is checked, data is bound but no report is printed.
             If radWiesenabKomplett.Checked = True Then
-                LL.Print(0, LlProject.List, sAppPath & "\reports\AuswertungenKomplett.lst", False, LlPrintMode.Normal, LlBoxType.StandardWait, Me.Handle, "Komplettauswertungen", True, "")
+                LL.Print(0, LlProject.List, sAppPath & "\reports\AuswertungenKomplett.lst", False, If(sender Is cmdKomplettPreview, LlPrintMode.Preview, LlPrintMode.Normal), LlBoxType.StandardWait, Me.Handle, "Komplettauswertungen", True, "")
             ElseIf radWiesenKomplett.Checked Then
-                LL.Print(0, LlProject.List, sAppPath & "\reports\AuswertungenKomplettWiesen.lst", False, LlPrintMode.Normal, LlBoxType.StandardWait, Me.Handle, "Komplettauswertungen Wiesen", True, "")
+                LL.Print(0, LlProject.List, sAppPath & "\reports\AuswertungenKomplettWiesen.lst", False, If(sender Is cmdKomplettPreview, LlPrintMode.Preview, LlPrintMode.Normal), LlBoxType.StandardWait, Me.Handle, "Komplettauswertungen Wiesen", True, "")
             End If
         Catch ex As ListLabelException
             MessageBox.Show("Information: " & ex.Message & ControlChars.CrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -277,7 +277,7 @@ Partial Public Class frmAuswertungen
 
     End Sub
 
-    Private Sub cmdKostenPreview_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdKostenPreview.Click
+    Private Sub cmdKostenPreview_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdKostenPreview.Click, cmdKostenDesign.Click
         Dim x As Integer
         Dim sSelectedhl As String
         Dim sabquery As String = "(Wiesenabschnitte.Code LIKE '%')"
@@ -359,6 +359,8 @@ Partial Public Class frmAuswertungen
         frmBitteWarten.ShowDialog()
         Try
             LL.SetDataBinding(GetDaten(sSelectedhl))
+            ' The design button opens the same report in the designer.
+            If sender Is cmdKostenDesign Then LL.Design(0, Me.Handle, "Kostenrechnung Wiesenabschnitte", LlProject.List, sAppPath & "\reports\AuswertungenKostenWiesenab.lst", False) : Exit Try
             ' Unlike the booking report, this opens in preview mode.
             LL.Print(0, LlProject.List, sAppPath & "\reports\AuswertungenKostenWiesenab.lst", False, LlPrintMode.Preview, LlBoxType.StandardWait, Me.Handle, "Kostenrechnung Wiesenabschnitte", False, "")
         Catch ex As ListLabelException

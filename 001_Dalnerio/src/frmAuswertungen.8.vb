@@ -213,7 +213,7 @@ Partial Public Class frmAuswertungen
         End If
     End Sub
 
-    Private Sub cmdPreviewVersteigerung_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdPreviewVersteigerung.Click
+    Private Sub cmdPreviewVersteigerung_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdPreviewVersteigerung.Click, cmdVersteigerungPrint.Click, cmdVersteigerungDesign.Click, cmdVersteigerungGrafik.Click, cmdVersteigerungDesignGrafik.Click
         ' Each filter starts as a match-all LIKE '%' clause, which in SQL still excludes rows
         ' where the column is NULL. Selected rows are appended as "<clause> OR ".
         Dim substring As String = "(VersteigerungWiesenabschnitte.WiesenabschnittCode LIKE '%')"
@@ -345,6 +345,11 @@ Partial Public Class frmAuswertungen
         ' empty selection in one list does not narrow the result.
         sFilter = substring & " and " & WiesenabschnittCode & " and " & SortenCode & " and " & sQualitaet & " and " & sGroesse & " and " & sVerpackung & " and " & sVermerk
         ResultString = GetSqlStringVersteigerung(sFilter)
+        ' Print, design and the chart buttons show the same data (the chart in its own layout).
+        If sender IsNot cmdPreviewVersteigerung Then
+            Auswertung(sender, ResultString, If(CType(sender, Control).Name.Contains("Grafik"), "AuswertungenVersteigerungGrafik", "AuswertungenVersteigerung"), "Auswertungen Versteigerung")
+            Exit Sub
+        End If
 
         ' Only List & Label errors are caught and shown as information. Errors from GetDaten or
         ' from building the SQL propagate to the caller.

@@ -1,0 +1,154 @@
+Option Strict Off
+Option Explicit On
+
+Public Class frmAuswertungenTests
+    Private sRun As String
+
+    ' One meadow section (Leitenacker, Gala), one booking of today on it with two persons, two
+    ' machines and a product; an auction note for the section.
+    Private Function Open() As frmAuswertungen
+        sRun = TestRun.Open()
+        For Each sSql As String In {
+            "INSERT INTO Kulturen (Code, Kulturname, aktiv) VALUES ('K1', 'Apfel', -1)",
+            "INSERT INTO Kulturen (Code, Kulturname, aktiv) VALUES ('K2', 'Birne', -1)",
+            "INSERT INTO Sorten (Code, Sortenname, kulturcode) VALUES ('S1', 'Gala', 'K1')",
+            "INSERT INTO Sorten (Code, Sortenname, kulturcode) VALUES ('S2', 'Kaiser Alexander', 'K2')",
+            "INSERT INTO Wiesen (Code, Wiesenname, Aktiv) VALUES ('W1', 'Leitenacker', -1)",
+            "INSERT INTO Wiesenabschnitte (Code, WiesenCode, SortenCode, Flaeche, Aktiv, Pflanzdatum) VALUES ('WAB1', 'W1', 'S1', 1, -1, 2015)",
+            "INSERT INTO Personen (Code, Nachname, Vorname, Aktiv) VALUES ('P1', 'Gruber', 'Sepp', -1)",
+            "INSERT INTO Personen (Code, Nachname, Vorname, Aktiv) VALUES ('P2', 'Huber', 'Toni', -1)",
+            "INSERT INTO Maschinen (Code, Bezeichnung, Aktiv) VALUES ('M1', 'Traktor', -1)",
+            "INSERT INTO Maschinen (Code, Bezeichnung, Aktiv) VALUES ('M2', 'Sprueher', -1)",
+            "INSERT INTO Mittel (Code, Bezeichnung, Aktiv, Mittelart) VALUES ('X1', 'Score', -1, '2')",
+            "INSERT INTO Buchung (Code, Buchungsnr, Wirtschaftsjahr, Buchungsdatum, BuchungsartCode, GesamtFlaeche) VALUES ('B1', 1, 2026, '" & Format(Now.Date, "yyyy-MM-dd 00:00:00") & "', '2', 1)",
+            "INSERT INTO BuchungWiesenabschnitte (Code, Buchungsnr, Wirtschaftsjahr, WiesenabschnittCode, Flaeche, hl) VALUES ('BW1', 1, 2026, 'WAB1', 1, 10)",
+            "INSERT INTO BuchungPersonen (Code, Buchungsnr, Wirtschaftsjahr, Personencode, Stunden, Taetigkeitscode) VALUES ('BP1', 1, 2026, 'P1', 3, 'T1')",
+            "INSERT INTO BuchungPersonen (Code, Buchungsnr, Wirtschaftsjahr, Personencode, Stunden, Taetigkeitscode) VALUES ('BP2', 1, 2026, 'P2', 5, 'T1')",
+            "INSERT INTO BuchungMaschinen (Code, Buchungsnr, Wirtschaftsjahr, Maschinencode, Stunden) VALUES ('BM1', 1, 2026, 'M1', 2)",
+            "INSERT INTO BuchungMaschinen (Code, Buchungsnr, Wirtschaftsjahr, Maschinencode, Stunden) VALUES ('BM2', 1, 2026, 'M2', 4)",
+            "INSERT INTO BuchungMittel (Code, Buchungsnr, Wirtschaftsjahr, Mittelcode, Menge) VALUES ('BX1', 1, 2026, 'X1', 2.5)",
+            "INSERT INTO Versteigerung (Code, Lieferscheinnr, Vermerk, Lieferscheindatum, Wirtschaftsjahr, Netto, Preis, Qualitaet) VALUES ('V1', '7', 'A', '" & Format(Now.Date, "yyyy-MM-dd 00:00:00") & "', 2026, 1000, 0.5, '1')",
+            "INSERT INTO VersteigerungErloese (Code, Groesse, Verpackung, Wirtschaftsjahr) VALUES ('V1', '70-75', 'Bins', 2026)",
+            "INSERT INTO VersteigerungWiesenabschnitte (Code, WiesenabschnittCode, Aufteilung, Wirtschaftsjahr) VALUES ('V1', 'WAB1', 100, 2026)"}
+            conn.Execute(sSql)
+        Next
+        Dim f As New frmAuswertungen
+        f.Show()
+        Application.DoEvents()
+        Return f
+    End Function
+
+    ''' <summary>Opens a tab and puts the focus in it, as a user's click into the page does.</summary>
+    Private Sub Reiter(ByVal f As frmAuswertungen, ByVal page As C1.Win.C1Command.C1DockingTabPage)
+        f.tabMain.SelectedTab = page
+        page.Controls.OfType(Of C1.Win.C1FlexGrid.C1FlexGrid).Last.Focus()
+    End Sub
+
+    Private Function Bericht(ByVal sName As String) As String
+        Return File.ReadAllText(Path.Combine(sRun, "reports", sName & ".txt"))
+    End Function
+
+    <Fact>
+    Public Sub PersonsReportOfTheMarkedPersonForBothYears()
+        Using d As New Dialogs, f As frmAuswertungen = Open()
+            ClickCell(f.grdPersonen, 2, 1)
+            f.cmdPreview.PerformClick()
+            Dim s As String = Bericht("AuswertungenPersonen")
+            Assert.Contains("Gruber", s)
+            Assert.DoesNotContain("Huber", s)
+            Assert.Contains("Variable Wirtschaftsjahr2 = 2026", s)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub MachinesReportGroupedByMachineOfTheMarkedMachine()
+        Using d As New Dialogs, f As frmAuswertungen = Open()
+            Reiter(f, f.docMaschinen)
+            ClickCell(f.grdMaschinen, f.grdMaschinen.FindRow("M2", 1, 0, True, True, False), 1)
+            f.radMaschinenMaschinen.Checked = True
+            f.cmdMaschinenPreview.PerformClick()
+            Dim s As String = Bericht("AuswertungenMaschinenGRPMaschinen")
+            Assert.Contains("Sprueher", s)
+            Assert.DoesNotContain("Traktor", s)
+            Raise(f.lblMaschinenWiesen, "OnDoubleClick", EventArgs.Empty)
+            Assert.True(f.cmdMaschinenDesign.Visible)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ProductsTabListsAndPrintsTheProductsUsed()
+        Using d As New Dialogs, f As frmAuswertungen = Open()
+            Reiter(f, f.docMittel)
+            Assert.Equal("Score", f.grdMittel(2, 1))
+            ClickCell(f.grdMittel, 2, 1)
+            f.cmdMittelPrint.PerformClick()
+            Dim s As String = Bericht("AuswertungenMittel")
+            Assert.Contains("Mode Normal", s)
+            Assert.Contains("MengeReal = 2.5", s)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CropFilterListsItsVarietiesToMarkAndUnmark()
+        Using d As New Dialogs, f As frmAuswertungen = Open()
+            Reiter(f, f.docLieferscheine)
+            f.cboLFFilterKultur.SelectedIndex = 1
+            Assert.Equal(3, f.grdLieferscheineSorten.Rows.Count)
+            Assert.Equal("Gala", f.grdLieferscheineSorten(2, 1))
+            f.cmdSelectAllSorten.PerformClick()
+            Assert.True(f.grdLieferscheineSorten.Rows(2).Selected)
+            f.cmdDelMarkSorten.PerformClick()
+            Assert.False(f.grdLieferscheineSorten.Rows(2).Selected)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AuctionChartOfTheMarkedVariety()
+        Using d As New Dialogs, f As frmAuswertungen = Open()
+            Reiter(f, f.docVersteigerung)
+            ClickCell(f.grdVersteigerungSorten, f.grdVersteigerungSorten.FindRow("S1", 1, 0, True, True, False), 1)
+            f.cmdVersteigerungGrafik.PerformClick()
+            Assert.Contains("Field Kg = 1000", Bericht("AuswertungenVersteigerungGrafik"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CompleteEvaluationIsPreviewed()
+        Using d As New Dialogs, f As frmAuswertungen = Open()
+            Reiter(f, f.docKomplett)
+            f.cmdKomplettPreview.PerformClick()
+            Assert.Contains("Mode Preview", Bericht("AuswertungenKomplett"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CostsByFarmTakeOnlyTheFarmListAndAreDesigned()
+        Using d As New Dialogs, f As frmAuswertungen = Open()
+            conn.Execute("INSERT INTO Betriebe (Code, Aktiv, Firma) VALUES ('B1', -1, 'Obsthof')")
+            conn.Execute("UPDATE Wiesenabschnitte SET BetriebsCode = 'B1'")
+            Reiter(f, f.docKostenrechnung)
+            f.radKostenBetriebe.Checked = True
+            Assert.True(f.grdKostenBetriebe.Enabled)
+            Assert.False(f.grdKostenWiesenab.Enabled)
+            Raise(f.lblKostenBetriebe, "OnDoubleClick", EventArgs.Empty)
+            f.cmdKostenDesign.PerformClick()
+            Assert.Contains("Mode Design", Bericht("AuswertungenKostenWiesenab"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub FinalSettlementOfTheMarkedMeadow()
+        Using d As New Dialogs, f As frmAuswertungen = Open()
+            conn.Execute("INSERT INTO Lieferscheine (Code, Lieferscheinnr, Lieferscheindatum, Wirtschaftsjahr, Weinbau) VALUES ('L1', '12', '" & Format(Now.Date, "yyyy-MM-dd 00:00:00") & "', 2026, 0)")
+            conn.Execute("INSERT INTO LieferscheinWiesenabschnitte (Code, WiesenabschnittCode, Aufteilung, Wirtschaftsjahr) VALUES ('L1', 'WAB1', 100, 2026)")
+            conn.Execute("INSERT INTO Endabrechnung (Lieferschein, Wirtschaftsjahr, Kg, Preis, Klasse1) VALUES ('12', 2026, 800, 0.6, 'I')")
+            Reiter(f, f.docEndabrechnung)
+            f.radEndAbWiesen.Checked = True
+            ClickCell(f.grdEndAbWiesen, 2, 1)
+            f.cmdEndAbPreview.PerformClick()
+            Dim s As String = Bericht("AuswertungenEndabrechnungWiesen")
+            Assert.Contains("Leitenacker", s)
+            Assert.Contains("Field Kg = 800", s)
+        End Using
+    End Sub
+End Class
