@@ -79,6 +79,22 @@ Namespace C1.Win.C1Command
     Public Class C1DockingTabPage
         Inherits TabPage
 
+        ' Mono raises Enter on a page at every focus change among its controls (Leave only when
+        ' the focus goes out); Windows raises it once as the focus comes in. The forms reload their
+        ' lists on Enter, so only the first Enter of each visit goes through.
+        Private _entered As Boolean
+
+        Protected Overrides Sub OnEnter(ByVal e As EventArgs)
+            If _entered Then Return
+            _entered = True
+            MyBase.OnEnter(e)
+        End Sub
+
+        Protected Overrides Sub OnLeave(ByVal e As EventArgs)
+            _entered = False
+            MyBase.OnLeave(e)
+        End Sub
+
         ' The text on the page's tab.
         Public Property CaptionText As String
             Get
