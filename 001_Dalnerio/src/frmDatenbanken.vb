@@ -73,12 +73,12 @@ Public Class frmDatenbanken
             End If
         Next
         ' File.Copy will not overwrite an existing target, so the old snapshot is removed first.
-        If System.IO.File.Exists(Application.StartupPath & "\backup\Dalneriobackup.mdb") = True Then
-            System.IO.File.Delete(Application.StartupPath & "\backup\Dalneriobackup.mdb")
+        If System.IO.File.Exists(sAppPath & "\backup\Dalneriobackup.mdb") = True Then
+            System.IO.File.Delete(sAppPath & "\backup\Dalneriobackup.mdb")
         End If
         ' The snapshot is taken on every click, even when the chosen name later turns out to be
         ' taken.
-        System.IO.File.Copy(Application.StartupPath & "\Dalnerio.mdb", Application.StartupPath & "\backup\Dalneriobackup.mdb")
+        System.IO.File.Copy(sAppPath & "\Dalnerio.mdb", sAppPath & "\backup\Dalneriobackup.mdb")
         If strSelectGUID = "" Then
             MsgBox("Da keine bestehende Datenbank markiert wurde, wird die Standarddatenbank als Quelle genommen!", MsgBoxStyle.Information, "Datenbankauswahl")
             ' This points at the snapshot made just above, so with no selection the source is
@@ -86,7 +86,7 @@ Public Class frmDatenbanken
             sQuellDb = "\backup\Dalnerio.mdb"
         Else
             ' The text in column 1 is the ini section name, which is also the file base name. A
-            ' section "Hof" therefore maps to StartupPath\Hof.mdb.
+            ' section "Hof" therefore maps to sAppPath\Hof.mdb.
             sQuellDb = "\" & strSelectGUID & ".mdb"
         End If
         If strDBName = "" Then
@@ -96,14 +96,14 @@ Public Class frmDatenbanken
 
         ' If the source file is missing, nothing further happens and no message is shown. The ini
         ' entry is only written inside this branch.
-        If System.IO.File.Exists(Application.StartupPath & sQuellDb) = True Then
+        If System.IO.File.Exists(sAppPath & sQuellDb) = True Then
             ' File.Copy throws when the target exists. This check turns that case into a message
             ' before anything is written.
-            If System.IO.File.Exists(Application.StartupPath & "\" & strDBName & ".mdb") = True Then
+            If System.IO.File.Exists(sAppPath & "\" & strDBName & ".mdb") = True Then
                 MsgBox("Betriebsname schon vorhanden, bitte wählen Sie einen anderen Namen !", MsgBoxStyle.Critical)
                 Exit Sub
             End If
-            System.IO.File.Copy(Application.StartupPath & sQuellDb, Application.StartupPath & "\" & strDBName & ".mdb")
+            System.IO.File.Copy(sAppPath & sQuellDb, sAppPath & "\" & strDBName & ".mdb")
             ' The section name is what FindDatenbanken lists and what the delete and load handlers
             ' use as file name, so it must equal the .mdb base name used in the copy above.
             ini.WriteString(strDBName, "Datenbank", strDBName)
@@ -728,8 +728,8 @@ Public Class frmDatenbanken
                         newconn.Close()
                     Catch ex
                     End Try
-                    ' The section name is used as the file base name under StartupPath.
-                    System.IO.File.Delete(Application.StartupPath & "\" & strDBName & ".mdb")
+                    ' The section name is used as the file base name under sAppPath.
+                    System.IO.File.Delete(sAppPath & "\" & strDBName & ".mdb")
                 End If
             End If
         End If
@@ -786,7 +786,7 @@ Public Class frmDatenbanken
                 ' open.
                 conn.Close()
                 Try
-                    conn.Open("Provider = Microsoft.Jet.OLEDB.4.0;Data Source = " & System.Windows.Forms.Application.StartupPath & "\" & sdb & ".mdb")
+                    conn.Open("Provider = Microsoft.Jet.OLEDB.4.0;Data Source = " & sAppPath & "\" & sdb & ".mdb")
                 Catch
                     MsgBox(Err.Description)
                 End Try

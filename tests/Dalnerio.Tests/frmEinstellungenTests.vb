@@ -32,7 +32,7 @@ Friend Module FileSteps
     End Sub
 
     ''' <summary>Brings the button's tab to the front, as a user does before clicking it.</summary>
-    Sub Press(ByVal b As Button)
+    Sub ClickOnTab(ByVal b As Button)
         Dim c As Control = b
         While c IsNot Nothing
             If TypeOf c Is TabPage Then CType(c.Parent, TabControl).SelectedTab = c
@@ -46,6 +46,16 @@ Friend Module FileSteps
     Sub WithoutClosingStep(ByVal frm As Form, ByVal sHandler As String)
         Dim m = frm.GetType.GetMethod(sHandler, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
         GetType(Form).GetEvent("FormClosing").RemoveEventHandler(frm, [Delegate].CreateDelegate(GetType(FormClosingEventHandler), frm, m))
+    End Sub
+
+    ''' <summary>Puts the files the build ships beside the program (LVW.CDB, LVW.fill) beside the
+    ''' program this test runs in, where the jobs read them (Application.StartupPath).</summary>
+    Sub SchemaBesideTheProgram()
+        For Each s As String In {"LVW.CDB", "LVW.fill"}
+            Dim sFrom = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, s)
+            Dim sTo = Path.Combine(Application.StartupPath, s)
+            If Not File.Exists(sTo) OrElse File.ReadAllText(sTo) <> File.ReadAllText(sFrom) Then File.Copy(sFrom, sTo, True)
+        Next
     End Sub
 End Module
 
@@ -76,7 +86,7 @@ Public Class frmEinstellungenTests
             Next
             f.cboBuchungsart.SelectedIndex = 5
             f.cboAusbringung.SelectedIndex = 1
-            Press(f.cmdSaveBuchungsart)
+            ClickOnTab(f.cmdSaveBuchungsart)
         End Using
         Assert.Equal("5|2", TestRun.Scalar("SELECT buchungsartcode || '|' || ausbringungcode FROM Einstellungen"))
         Using d As New Dialogs, f As frmEinstellungen = Open()
@@ -91,7 +101,7 @@ Public Class frmEinstellungenTests
     Public Sub BookingNoteTemplatesOpen()
         TestRun.Open()
         Using d As New Dialogs, f As frmEinstellungen = Open()
-            Press(f.cmdOpenBuchungVermerkvorlage)
+            ClickOnTab(f.cmdOpenBuchungVermerkvorlage)
             Application.DoEvents()
             Assert.True(fBuchungvermerkvorlage.Visible)
             fBuchungvermerkvorlage.Dispose()
@@ -123,7 +133,7 @@ Public Class frmEinstellungenTests
         Using d As New Dialogs, f As frmEinstellungen = Open()
             WithoutClosingStep(f, "frmEinstellungen_FormClosing")
             PickFile(f.OpenFile, sOld)
-            Press(f.cmdImportBuchungen)
+            ClickOnTab(f.cmdImportBuchungen)
             Assert.Contains("Importvorgang wurde abgeschlossen!", String.Join("|", d.Seen))
         End Using
         Assert.Equal("3|2026|Huber Anna|Traktor", TestRun.Scalar("SELECT Buchungsnr || '|' || Wirtschaftsjahr || '|' || Person || '|' || Maschine FROM Buchung WHERE Code = '7'"))
@@ -147,7 +157,7 @@ Public Class frmEinstellungenTests
             "INSERT INTO tblBuchung VALUES (3, 4, 25, #1/1/2025#)")
         Using d As New Dialogs, f As frmEinstellungen = Open()
             PickFile(f.OpenFile, sOld)
-            Press(f.cmdNormalisieren)
+            ClickOnTab(f.cmdNormalisieren)
             Assert.Contains("That's it ;-)", String.Join("|", d.Seen))
         End Using
         Dim c As New Connection
@@ -168,7 +178,7 @@ Public Class frmEinstellungenTests
         For i = 1 To 2
             Using d As New Dialogs, f As frmEinstellungen = Open()
                 PickFile(f.OpenFile, sOld)
-                Press(f.cmdImportErnteBlueh)
+                ClickOnTab(f.cmdImportErnteBlueh)
                 Assert.Contains("Importvorgang wurde abgeschlossen!", String.Join("|", d.Seen))
             End Using
         Next
@@ -188,7 +198,7 @@ Public Class frmEinstellungenTests
         Using d As New Dialogs, f As frmEinstellungen = Open()
             WithoutClosingStep(f, "frmEinstellungen_FormClosing")
             PickFile(f.OpenFile, sOld)
-            Press(f.cmdImportLF)
+            ClickOnTab(f.cmdImportLF)
             Assert.Contains("Importvorgang wurde abgeschlossen!", String.Join("|", d.Seen))
         End Using
         Assert.Equal("2026|118|980", TestRun.Scalar("SELECT Wirtschaftsjahr || '|' || Lieferscheinnr || '|' || CAST(Netto AS int) FROM Lieferscheine WHERE Code = '31'"))
@@ -203,7 +213,7 @@ Public Class frmEinstellungenTests
         conn.Execute("INSERT INTO BuchungMittel (Buchungsnr, Wirtschaftsjahr, Mittelcode) VALUES (1, 2026, '12')")
         conn.Execute("INSERT INTO BuchungWiesenabschnitte (Buchungsnr, Wirtschaftsjahr, WiesenabschnittCode) VALUES (1, 2026, 'W1')")
         Using d As New Dialogs, f As frmEinstellungen = Open()
-            Press(f.cmdChangeWNRNeu)
+            ClickOnTab(f.cmdChangeWNRNeu)
             Assert.Contains("Fertig", String.Join("|", d.Seen))
         End Using
         Assert.Equal(#3/15/2027#, CDate(TestRun.Scalar("SELECT Buchungsdatum FROM Buchung WHERE Buchungsnr = 1 AND Wirtschaftsjahr = 2027")))
@@ -218,7 +228,7 @@ Public Class frmEinstellungenTests
         Booking(2, 2026, "#1/20/2027#")
         conn.Execute("INSERT INTO BuchungPersonen (Buchungsnr, Wirtschaftsjahr, Personencode) VALUES (2, 2026, 'P1')")
         Using d As New Dialogs, f As frmEinstellungen = Open()
-            Press(f.cmdChangeWirtschaftsjahr)
+            ClickOnTab(f.cmdChangeWirtschaftsjahr)
         End Using
         Assert.Equal("1:2026,2:2027", TestRun.Scalar("SELECT group_concat(Buchungsnr || ':' || Wirtschaftsjahr, ',') FROM (SELECT * FROM Buchung ORDER BY Buchungsnr)"))
         Assert.Equal(2027L, TestRun.Scalar("SELECT Wirtschaftsjahr FROM BuchungPersonen"))
@@ -233,8 +243,8 @@ Public Class frmEinstellungenTests
         conn.Execute("INSERT INTO BuchungWiesenabschnitte (Buchungsnr, Wirtschaftsjahr, WiesenabschnittCode, Flaeche, hl) VALUES (1, 2026, 'W2', 2500, 4)")
         conn.Execute("INSERT INTO BuchungWiesenabschnitte (Buchungsnr, Wirtschaftsjahr, WiesenabschnittCode, Flaeche, hl) VALUES (1, 2025, 'W1', 800, 10)")
         Using d As New Dialogs, f As frmEinstellungen = Open()
-            Press(f.cmdSaveGesamtflaeche)
-            Press(f.cmdSaveGesamthl)
+            ClickOnTab(f.cmdSaveGesamtflaeche)
+            ClickOnTab(f.cmdSaveGesamthl)
         End Using
         Assert.Equal("3500|7", TestRun.Scalar("SELECT CAST(GesamtFlaeche AS int) || '|' || CAST(Gesamthl AS int) FROM Buchung WHERE Wirtschaftsjahr = 2026"))
         Assert.Equal(10.0, TestRun.Scalar("SELECT Gesamthl FROM Buchung WHERE Wirtschaftsjahr = 2025"))
@@ -250,7 +260,7 @@ Public Class frmEinstellungenTests
         conn.Execute("INSERT INTO BuchungPersonen (Buchungsnr, Wirtschaftsjahr, Personencode) VALUES (1, 2026, 'P1')")
         conn.Execute("INSERT INTO BuchungMaschinen (Buchungsnr, Wirtschaftsjahr, Maschinencode) VALUES (1, 2026, 'M1')")
         Using d As New Dialogs, f As frmEinstellungen = Open()
-            Press(f.cmdSaveMaschinePerson)
+            ClickOnTab(f.cmdSaveMaschinePerson)
         End Using
         Assert.Equal("Huber Anna|Traktor", TestRun.Scalar("SELECT trim(Person) || '|' || trim(Maschine) FROM Buchung"))
     End Sub
@@ -261,7 +271,7 @@ Public Class frmEinstellungenTests
         conn.Execute("INSERT INTO BuchungMittel (Buchungsnr, Wirtschaftsjahr, Mittelcode, Einsatzgrund, EinsatzgrundCode) VALUES (1, 2026, '12', 'E4', 'Schorf')")
         For i = 1 To 2
             Using d As New Dialogs, f As frmEinstellungen = Open()
-                Press(f.cmdCopyUmEinsatzgrund)
+                ClickOnTab(f.cmdCopyUmEinsatzgrund)
             End Using
         Next
         Assert.Equal("1|E4|Schorf", TestRun.Scalar("SELECT COUNT(*) || '|' || Einsatzgrundcode || '|' || Einsatzgrund FROM BuchungMittelEinsatzgrund WHERE Buchungsnr = 1 AND Mittelcode = '12'"))
@@ -277,8 +287,8 @@ Public Class frmEinstellungenTests
         conn.Execute("INSERT INTO ZaehlungenWiesenabschnitte (Code, Wirtschaftsjahr, WiesenabschnittCode) VALUES ('Z1', 2026, 'W2')")
         conn.Execute("INSERT INTO ZaehlungenPunkte (Code, Wirtschaftsjahr, Zeile) VALUES ('Z1', 2026, '1')")
         Using d As New Dialogs, f As frmEinstellungen = Open()
-            Press(f.cmdSaveFlAuszaehlung)
-            Press(f.cmdCopyDateZaehlungen)
+            ClickOnTab(f.cmdSaveFlAuszaehlung)
+            ClickOnTab(f.cmdCopyDateZaehlungen)
         End Using
         Assert.Equal(2000.0, TestRun.Scalar("SELECT Gesamtflaeche FROM Zaehlungen"))
         Assert.Equal(#5/4/2026#, CDate(TestRun.Scalar("SELECT Datum FROM ZaehlungenPunkte")))
@@ -294,7 +304,7 @@ Public Class frmEinstellungenTests
         conn.Execute("INSERT INTO BuchungWiesenabschnitte (Buchungsnr, Wirtschaftsjahr, WiesenabschnittCode, Flaeche, hl) VALUES (1, 2026, 'W1', 1000, 3)")
         conn.Execute("INSERT INTO BuchungWiesenabschnitte (Buchungsnr, Wirtschaftsjahr, WiesenabschnittCode, Flaeche, hl) VALUES (1, 2026, 'W2', 2500, 4)")
         Using d As New Dialogs, f As frmEinstellungen = Open()
-            Press(f.cmdDelDeaktivWAB)
+            ClickOnTab(f.cmdDelDeaktivWAB)
         End Using
         Assert.Equal("W2", TestRun.Scalar("SELECT group_concat(WiesenabschnittCode) FROM BuchungWiesenabschnitte"))
         Assert.Equal("2500|4", TestRun.Scalar("SELECT CAST(GesamtFlaeche AS int) || '|' || CAST(Gesamthl AS int) FROM Buchung"))
@@ -309,7 +319,7 @@ Public Class frmEinstellungenTests
         conn.Execute("INSERT INTO BuchungMittel (Buchungsnr, Wirtschaftsjahr, Mittelcode) VALUES (1, 2025, '12')")
         Using d As New Dialogs With {.Answer = DialogResult.OK}, f As frmEinstellungen = Open()
             f.cboWirtschaftsjahr.Text = "2026"
-            Press(f.cmdDelete)
+            ClickOnTab(f.cmdDelete)
             Assert.Contains("Löschen der Buchungen erfolgreich abgeschlossen !", String.Join("|", d.Seen))
         End Using
         Assert.Equal("2025|2025", TestRun.Scalar("SELECT group_concat(Wirtschaftsjahr) || '|' || (SELECT group_concat(Wirtschaftsjahr) FROM BuchungMittel) FROM Buchung"))
@@ -320,7 +330,7 @@ Public Class frmEinstellungenTests
         TestRun.Open()
         Using d As New Dialogs, f As frmEinstellungen = Open()
             f.txtSql.Text = "UPDATE Einstellungen SET wert = 12"
-            Press(f.cmdSendSql)
+            ClickOnTab(f.cmdSendSql)
             Assert.Contains("SQL: SQL-Befehl erfolgreich ausgeführt !", d.Seen)
         End Using
         Assert.Equal(12.0, TestRun.Scalar("SELECT wert FROM Einstellungen"))
@@ -333,7 +343,7 @@ Public Class frmEinstellungenTests
             Assert.False(f.cmdConnectionClose.Visible)
             Raise(f.lblBuchungsarteinstellen, "OnDoubleClick", EventArgs.Empty)
             Assert.True(f.cmdConnectionOpen.Visible)
-            Press(f.cmdConnectionClose)
+            ClickOnTab(f.cmdConnectionClose)
             Assert.Equal(0, conn.State)
         End Using
     End Sub
@@ -342,7 +352,7 @@ Public Class frmEinstellungenTests
     Public Sub TheSystemVersionIsShown()
         TestRun.Open()
         Using d As New Dialogs, f As frmEinstellungen = Open()
-            Press(f.cmdGetOS)
+            ClickOnTab(f.cmdGetOS)
             Assert.Equal(4, d.Seen.Count)
             Assert.Contains(Environment.OSVersion.ToString, d.Seen(1))
         End Using

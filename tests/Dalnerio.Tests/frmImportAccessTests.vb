@@ -28,7 +28,7 @@ Public Class frmImportAccessTests
         fImportAccess.Show()
         Application.DoEvents()
         PickFile(fImportAccess.OpenFile, sOld)
-        Press(fImportAccess.cmdImport)
+        ClickOnTab(fImportAccess.cmdImport)
     End Sub
 
     <Fact>
