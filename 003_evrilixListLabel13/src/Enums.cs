@@ -116,7 +116,7 @@ namespace evrilix.ListLabel13
 
     // The low four bits hold the project type, the bits above are flags.
     [Flags]
-    public enum LlProject { List = 1, Label = 2, Card = 3, FileAlsoNew = 0x100, NoNameInTitle = 0x200 }
+    public enum LlProject { Label = 1, List = 2, Card = 3, FileAlsoNew = 0x100, NoNameInTitle = 0x200 }
 
     public enum LlProjectParameterFlag { }
 

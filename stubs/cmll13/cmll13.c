@@ -217,8 +217,8 @@ static int open_out(Job *j, const char *project)
 static const char *project_type(int objtype)
 {
     switch (objtype & 0x0f) {
-    case 1: return "List";
-    case 2: return "Label";
+    case 1: return "Label";
+    case 2: return "List";
     case 3: return "Card";
     }
     return "?";
