@@ -136,8 +136,7 @@ Partial Public Class frmBuchungen
                         blueherntebegin.AddNew()
 
                         blueherntebegin.Fields("Code").Value = CreateGUID()
-                        ' The year in the file is two-digit: 24 is stored as 2024.
-                        blueherntebegin.Fields("wirtschaftsjahr").Value = CDbl(IstNull(rs2.Fields("wirtschaftsjahr").Value)) + 2000
+                        blueherntebegin.Fields("wirtschaftsjahr").Value = CDbl(IstNull(rs2.Fields("wirtschaftsjahr").Value))
                         blueherntebegin.Fields("wiesenabschnittcode").Value = IstNullB(rs2.Fields("wiesenabschnittcode").Value)
                         blueherntebegin.Fields("bluehbeginn").Value = IstNullD(rs2.Fields("bluehbeginn").Value)
                         blueherntebegin.Fields("bluehende").Value = IstNullD(rs2.Fields("bluehende").Value)

@@ -15,6 +15,11 @@ Public Class frmBuchungenTests
     ''' </summary>
     Private Sub Stammdaten()
         sRun = TestRun.Open()
+        ' Each booking window holds three report engine jobs, which are closed when their
+        ' ListLabel is finalized: the windows of earlier tests give theirs back here.
+        fBuchungen = Nothing
+        GC.Collect()
+        GC.WaitForPendingFinalizers()
         For Each s As String In {
             "UPDATE Einstellungen SET buchungsartcode = '2', ausbringungcode = 'A1', witterungscode = 'W1'",
             "INSERT INTO dwlWitterung (Code, Bezeichnung) VALUES ('W1', 'sonnig')",
@@ -57,7 +62,7 @@ Public Class frmBuchungenTests
     Private Sub Buchung(ByVal nNr As Integer, ByVal sArt As String, ByVal dDatum As Date, Optional ByVal sWab As String = "", Optional ByVal sMittel As String = "")
         conn.Execute("INSERT INTO Buchung (Code, Buchungsnr, Wirtschaftsjahr, Buchungsdatum, BuchungsartCode, Konzentration, Vermerk, Ausbringungcode, Gap) VALUES ('B" & nNr & "', " & nNr & ", 2026, '" & Format(dDatum, "yyyy-MM-dd 00:00:00") & "', '" & sArt & "', 1, 'Vermerk " & nNr & "', 'A1', 0)")
         If sWab <> "" Then conn.Execute("INSERT INTO BuchungWiesenabschnitte (Code, Buchungsnr, Wirtschaftsjahr, WiesenabschnittCode, Flaeche, Herbizidflaeche, hl, Zeile) VALUES ('BW" & nNr & "', " & nNr & ", 2026, '" & sWab & "', 5000, 1000, 8, 1)")
-        If sMittel <> "" Then conn.Execute("INSERT INTO BuchungMittel (Code, Buchungsnr, Wirtschaftsjahr, Mittelcode, Menge, Menge_hl, EinsatzgrundCode, Zeile) VALUES ('BM" & nNr & "', " & nNr & ", 2026, '" & sMittel & "', 0.4, 0.05, 'Schorf', 1)")
+        If sMittel <> "" Then conn.Execute("INSERT INTO BuchungMittel (Code, Buchungsnr, Wirtschaftsjahr, Mittelcode, Menge, Menge_hl, Einheit, EinsatzgrundCode, Zeile) VALUES ('BM" & nNr & "', " & nNr & ", 2026, '" & sMittel & "', 0.4, 0.05, 'kg', 'Schorf', 1)")
     End Sub
 
     Private Function Liste(ByVal b As frmBuchungen) As String
@@ -313,6 +318,492 @@ Public Class frmBuchungenTests
             Assert.Equal({"2", "2", "2", "2", "2", "2", "2", "2", "2", "2", "2", "2", "3", "3", "1,2", "1,2,3"}, ergebnis.ToArray)
             Assert.Equal("3 Buchungen vorhanden", b.lblGesamtSuche.Text)
             Assert.Equal("1", b.txtBuchungsNr.Text)
+        End Using
+    End Sub
+
+#End Region
+
+#Region "Standards, Vorlagen, Neuberechnung"
+
+    <Fact>
+    Public Sub SectionsSavedAsStandardAreLoadedBackAndTheStandardDeleted()
+        Stammdaten()
+        Using d As New Dialogs With {.Input = "Obstanlage"}, b As frmBuchungen = NeueBuchung()
+            b.SetWiesen("WA2" & vbLf, 0, 4, "4" & vbLf)
+            b.SaveStandardWiesen.PerformClick()
+            b.DelTableWiesen.PerformClick()
+            Assert.Null(b.grdWiesen(1, 1))
+            b.ctxWiesen.Show(b.grdWiesen, Drawing.Point.Empty)
+            b.conCboStandard.SelectedIndex = 1
+            b.StandardLadenWiesen.PerformClick()
+            Assert.Equal("WA1 8|WA2 4", String.Join("|", From r In Enumerable.Range(1, b.grdWiesen.Rows.Count - 1) Select b.grdWiesen(r, 1) & " " & b.grdWiesen(r, 5)))
+            Assert.Equal("12,00", b.lblGesamthl.Text)
+            b.DelStandardWiesen.PerformClick()
+            b.ctxWiesen.Close()
+            Assert.Equal(0L, CLng(TestRun.Scalar("SELECT COUNT(*) FROM standardbuchung")))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ProductsSavedAsStandardAreEnteredAgainWithTheirQuantities()
+        Stammdaten()
+        Using d As New Dialogs With {.Input = "Schorf früh"}, b As frmBuchungen = NeueBuchung()
+            b.SaveStandardMittel.PerformClick()
+            b.DelTabelMittel.PerformClick()
+            b.ctxMittel.Show(b.grdMittel, Drawing.Point.Empty)
+            b.conCboMittelStandard.SelectedIndex = 1
+            b.LoadStandardMittel.PerformClick()
+            b.ctxMittel.Close()
+            Assert.Equal("M1", b.grdMittel(1, 1))
+            Assert.Equal(0.4, Math.Round(CDbl(b.grdMittel(1, 7)), 3))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ClearingTheProductsDeletesTheirReasonsAtOnce()
+        Stammdaten()
+        Using d As New Dialogs, b As frmBuchungen = NeueBuchung()
+            Assert.Equal(1L, CLng(TestRun.Scalar("SELECT COUNT(*) FROM BuchungMittelEinsatzgrund")))
+            b.DelTabelMittel.PerformClick()
+            Assert.Equal(2, b.grdMittel.Rows.Count)
+            Assert.Null(b.grdMittel(1, 1))
+            Assert.Equal(0L, CLng(TestRun.Scalar("SELECT COUNT(*) FROM BuchungMittelEinsatzgrund")))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub HlPerHectareSetsTheSectionsHlAndRecalculatesTheProductQuantities()
+        Stammdaten()
+        Using d As New Dialogs With {.Input = "10"}, b As frmBuchungen = NeueBuchung()
+            b.cmdStandardhlha.PerformClick()
+            Assert.Equal(5.0, CDbl(b.grdWiesen(1, 5)))
+            Assert.Equal("5,00", b.lblGesamthl.Text)
+            Assert.Equal("0,25", CStr(b.grdMittel(1, 7)))
+            b.grdMittel(1, 7) = 0.5
+            b.tsNeuberechnungMenge.PerformClick()
+            Assert.Equal("0,10", CStr(b.grdMittel(1, 3)))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TemplateCreatedFromABookingGivesBackItsTypeSectionsPersonsAndMachines()
+        Stammdaten()
+        Using d As New Dialogs With {.Input = "Spritzung Oberfeld"}, b As frmBuchungen = NeueBuchung()
+            b.VorlageErstellenToolStripMenuItem.PerformClick()
+            b.DüngungToolStripMenuItem.PerformClick()
+            Assert.Null(b.grdWiesen(1, 1))
+            b.BuchungsvorlagenToolStripMenuItem.ShowDropDown()
+            b.tconcbobuchungstandard.SelectedIndex = 1
+            b.VorlageLadenToolStripMenuItem.PerformClick()
+            Assert.Equal("Behandlung", b.cboBuchungsart.Text)
+            Assert.Equal({"WA1", "P1", "MA1"}, {b.grdWiesen(1, 1), b.grdPersonen(1, 1), b.grdMaschinen(1, 1)})
+            Assert.Equal(8.0, CDbl(b.grdWiesen(1, 5)))
+            Assert.Equal(2.0, CDbl(b.grdPersonen(1, 3)))
+            b.VorlageLöschenToolStripMenuItem.PerformClick()
+            Assert.Equal(0L, CLng(TestRun.Scalar("SELECT COUNT(*) FROM standardbuchung")))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ANoteTemplateGivesTheBookingItsNote()
+        Stammdaten()
+        conn.Execute("INSERT INTO BuchungVermerkVorlage (Code, Bezeichnung, Vermerk) VALUES ('V1', 'Regen', 'Nach Regen wiederholen')")
+        Using d As New Dialogs, b As frmBuchungen = Open()
+            b.cmdNew.PerformClick()
+            b.cboVermerk.SelectedIndex = 1
+            Assert.Equal("Nach Regen wiederholen", b.txtVermerk.Text)
+        End Using
+    End Sub
+
+#End Region
+
+#Region "Drucken"
+
+    <Fact>
+    Public Sub WorkOrderIsPrintedForTheSavedBookingOnly()
+        Stammdaten()
+        Using d As New Dialogs, b As frmBuchungen = NeueBuchung()
+            b.DruckenToolStripMenuItem1.PerformClick()
+            Assert.Contains("Buchung speichern: Bitte speichern Sie zuerst die Buchung", d.Seen)
+            Assert.Equal("", Report("Arbeitsauftrag"))
+            b.cmdSave.PerformClick()
+            b.DruckenToolStripMenuItem1.PerformClick()
+            Dim s As String = Report("Arbeitsauftrag")
+            Assert.Contains("Table Haupt" & vbLf & "Record 1" & vbLf & "  Field Buchungsnr = 1 (Numeric)", s)
+            Assert.Contains("Field Wiesenname = Oberfeld (Text)", s)
+            Assert.Contains("Field Bezeichnung = Delan (Text)", s)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub PlanningIsPrintedAndItsLayoutDesigned()
+        Stammdaten()
+        Using d As New Dialogs, b As frmBuchungen = NeueBuchung()
+            b.cmdSave.PerformClick()
+            b.ArbeitsauftragKleinDruckenToolStripMenuItem.PerformClick()
+            Assert.Contains("Mode Preview" & vbLf & "Title Arbeitsauftrag" & vbLf & "Page 1" & vbLf & "Table Haupt", Report("Arbeitsauftragklein"))
+            ' The designer hides the design buttons ("D."), and no code shows them.
+            b.cmdDesignklein.Visible = True
+            b.cmdDesignklein.PerformClick()
+            Assert.Contains("Mode Design", Report("Arbeitsauftragklein"))
+            Assert.Contains("Table Wiesenabschnitte", Report("Arbeitsauftragklein"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub PlantProtectionInstructionIsPrintedOnTheVogAndGarvivoLayoutsAndDesigned()
+        Stammdaten()
+        Using d As New Dialogs, b As frmBuchungen = NeueBuchung()
+            b.cmdSave.PerformClick()
+            b.ToolStripMenuItem6.PerformClick()
+            b.PflanzenschutzanweisungDruckenToolStripMenuItem.PerformClick()
+            For Each s As String In {Report("Pflanweisung_VOG"), Report("Pflanweisung_GARVIVO")}
+                Assert.Contains("Field Wiesenname = Oberfeld (Text)", s)
+                Assert.Contains("Field Bezeichnung = Delan (Text)", s)
+                Assert.Contains("End 1 page(s), 1 record(s)", s)
+            Next
+            b.cmddesignpflvip.Visible = True
+            b.cmddesignpflvip.PerformClick()
+            Assert.Contains("Mode Design", Report("Pflanweisung_GARVIVO"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub BookingListPrintsTheListedBookingsWithTheirFieldsOnly()
+        Stammdaten()
+        Using d As New Dialogs, b As frmBuchungen = NeueBuchung()
+            b.txtVermerk.Text = "Schorf"
+            b.cmdSave.PerformClick()
+            b.DruckenToolStripMenuItem1.PerformClick()
+            b.cmdFind.PerformClick()
+            b.AuflistungBuchungenAusdruckenToolStripMenuItem.PerformClick()
+            Dim s As String = Report("AuflistungBuchungen")
+            Assert.Contains("Table Buchungen" & vbLf & "Record 1" & vbLf & "  Field Buchungsnr = 1 (Text)" & vbLf & "  Field Buchungsdatum = " & Format(Now.Date, "dd.MM.yyyy") & " 00:00:00 (Text)" & vbLf &
+                            "  Field Buchungsart = B (Text)" & vbLf & "  Field Wirtschaftsjahr = 2026 (Text)" & vbLf & "  Field Vermerk = Schorf (Text)" & vbLf & "End 1 page(s), 1 record(s)", s)
+        End Using
+    End Sub
+
+#End Region
+
+#Region "Kontrollen"
+
+    ''' <summary>Booking 1 (treatment) and 2 (herbicide) each put 0,8 of Delan per hectare on WA1.</summary>
+    Private Function Kontrollbuchungen() As frmBuchungen
+        Buchung(1, "2", Now.Date.AddDays(-2), "WA1", "M1")
+        Buchung(2, "6", Now.Date.AddDays(-1), "WA1", "M1")
+        Return Open()
+    End Function
+
+    <Fact>
+    Public Sub MaxDoseChecksPrintTheOverdosedSections()
+        Stammdaten()
+        conn.Execute("UPDATE Mittel SET MaxDosis = 0.5, MaxDosisProAnw = 0.5")
+        Using d As New Dialogs, b As frmBuchungen = Kontrollbuchungen()
+            b.OptionenToolStripMenuItem.PerformClick()
+            b.MaxDosisHerbizdHaToolStripMenuItem.PerformClick()
+            b.MaxDosisPflProAnwendungToolStripMenuItem.PerformClick()
+            For Each s As String In {"maxdosiskontrolle", "maxdosiskontrolleanwendung", "maxdosiskontrolleherbizid"}
+                Assert.Contains("Field Handelsname = Delan (Text)", Report(s))
+                Assert.Contains("Field Referenz = 0.8 (Numeric)", Report(s))
+            Next
+            Assert.Contains("Field Buchungsnr = 2 (Numeric)", Report("maxdosiskontrolleanwendung"))
+            conn.Execute("UPDATE Mittel SET MaxDosis = 1")
+            b.OptionenToolStripMenuItem.PerformClick()
+            Assert.Contains("Kontrolle Maximaldosierung: Keine Überschreitungen der Maximaldosis bei den Behandlungen vorhanden !" & vbCrLf, d.Seen)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub MaxDoseOfActiveSubstancePerHectareAndOfProductPerHlArePrinted()
+        Stammdaten()
+        conn.Execute("INSERT INTO Wirkstoffe (Code, Bezeichnung, MaxDosis) VALUES ('WS1', 'Dithianon', 0.3)")
+        conn.Execute("INSERT INTO MittelWirkstoffe (Code, MittelNr, WirkstoffNr, Bezeichnung, Menge_Einheit) VALUES ('MW1', 'M1', 'WS1', 'Dithianon', 700)")
+        conn.Execute("UPDATE Mittel SET MaxDosisProAnwBruehe = 0.01")
+        Using d As New Dialogs, b As frmBuchungen = Kontrollbuchungen()
+            b.MaxDosisWirkstoffeHaToolStripMenuItem.PerformClick()
+            Assert.Contains("Field Wirkstoff = Dithianon (Text)", Report("maxdosiskontrollewirkstoff"))
+            Assert.Contains("Field Wirkreferenz = 1.12 (Numeric)", Report("maxdosiskontrollewirkstoff"))
+            b.MaxDosisMittelhlToolStripMenuItem.PerformClick()
+            Assert.Contains("Field Handelsname = Delan (Text)", Report("maxdosiskontrollemittelbruehe"))
+            Assert.Contains("Field Buchungsnr = 2 (Numeric)", Report("maxdosiskontrollemittelbruehe"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub PreHarvestIntervalCheckPrintsTheSectionsHarvestedTooEarly()
+        Stammdaten()
+        conn.Execute("UPDATE Mittel SET Karenzzeit = 30")
+        conn.Execute("INSERT INTO BluehErnteBeginn (Code, Wirtschaftsjahr, WiesenabschnittCode, Bluehbeginn, Bluehende, Erntebeginn, KeineErnte) VALUES ('BE1', 2026, 'WA1', '01.04.2026', '20.04.2026', '" & Format(Now.Date.AddDays(5), "dd.MM.yyyy") & "', 0)")
+        Using d As New Dialogs, b As frmBuchungen = Kontrollbuchungen()
+            b.KarenzzeitenToolStripMenuItem.PerformClick()
+            Assert.Contains("Field Wiesenname = Oberfeld (Text)", Report("karenzzeitkontrolle"))
+            Assert.Contains("End 1 page(s), 2 record(s)", Report("karenzzeitkontrolle"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ApprovalCheckPrintsProductsUsedAfterTheirApprovalAndItsLayoutIsDesigned()
+        Stammdaten()
+        conn.Execute("UPDATE Mittel SET zugelassenbis = '2020-06-30 00:00:00', Zulassungsstatus = '9'")
+        Using d As New Dialogs, b As frmBuchungen = Kontrollbuchungen()
+            b.ZugelasseneMittelToolStripMenuItem.PerformClick()
+            Assert.Contains("Mittelzulassung: Alle verwendeten Produkte sind zugelassen !", d.Seen)
+            conn.Execute("UPDATE Buchung SET Gap = -1")
+            b.ZugelasseneMittelToolStripMenuItem.PerformClick()
+            Assert.Contains("Field Bezeichnung = Delan (Text)", Report("mittelzulassungskontrolle"))
+            Assert.Contains("Mode Preview", Report("mittelzulassungskontrolle"))
+            b.TestToolStripMenuItem.PerformClick()
+            Assert.Contains("Mode Design", Report("mittelzulassungskontrolle"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub UseFrequencyCheckPrintsProductsUsedMoreOftenThanAllowed()
+        Stammdaten()
+        conn.Execute("UPDATE Mittel SET maxbehandlung = 1")
+        Using d As New Dialogs, b As frmBuchungen = Kontrollbuchungen()
+            b.MitteleinsatzhäufigkeitToolStripMenuItem.PerformClick()
+            Assert.Contains("Field Einsatz = 2 (Numeric)", Report("wirkstoffkontrolle"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub NutrientCheckPrintsTheNitrogenOfTheFertilisings()
+        Stammdaten()
+        conn.Execute("INSERT INTO Mittel (Code, Bezeichnung, Aktiv, Mittelart, Einheitnr) VALUES ('D1', 'Kalkammonsalpeter', -1, '6', 'E1')")
+        conn.Execute("INSERT INTO MittelNaehrstoffe (Code, MittelNr, Bezeichnung, Kontrollelement, Menge_Einheit) VALUES ('MN1', 'D1', 'Stickstoff', 'N', 27)")
+        Buchung(1, "5", Now.Date.AddDays(-1), "WA1", "D1")
+        conn.Execute("UPDATE Buchung SET GesamtFlaeche = 5000")
+        conn.Execute("UPDATE BuchungMittel SET Menge = 100")
+        Using d As New Dialogs, b As frmBuchungen = Open()
+            b.NährstoffmengeToolStripMenuItem.PerformClick()
+            Assert.Contains("Field Bezeichnung = Kalkammonsalpeter (Text)", Report("SpritzheftDuengerKontrolle"))
+            Assert.Contains("Field Menge_Ha = 54 (Numeric)", Report("SpritzheftDuengerKontrolle"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ReasonAndSubstanceGroupChecksNameTheirOverruns()
+        Stammdaten()
+        conn.Execute("INSERT INTO Wirkstoffe (Code, Bezeichnung, WirkstoffgruppeCode) VALUES ('WS1', 'Dithianon', 'WG1')")
+        conn.Execute("INSERT INTO Wirkstoffgruppe (Code, Bezeichnung, Einsatzbeschr) VALUES ('WG1', 'Chinone', 1)")
+        conn.Execute("INSERT INTO MittelWirkstoffe (Code, MittelNr, WirkstoffNr) VALUES ('MW1', 'M1', 'WS1')")
+        conn.Execute("INSERT INTO BuchungMittelEinsatzgrund (Code, Buchungsnr, Wirtschaftsjahr, Mittelcode, Einsatzgrundcode, Einsatzgrund) VALUES ('BG1', 1, 2026, 'M1', 'G1', 'Schorf')")
+        Using d As New Dialogs, b As frmBuchungen = Kontrollbuchungen()
+            b.KontrolleEinsatzgrundToolStripMenuItem.PerformClick()
+            b.WirkstoffgruppeToolStripMenuItem.PerformClick()
+            Assert.Equal({"Wirkung: Buchung 1/2026: Der Einsatzgrund Schorf ist laut SBR nicht dem Produkt Delan zugewiesen" & vbCrLf,
+                          "Überschreitung Einsatzhäufigkeit von Wirkstoffengruppen:  Überschreitung Chinone: Oberfeld Gala 2015 - Einsätze: 2 - max. zulässige Einsätze: 1" & vbCrLf}, d.Seen.ToArray)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub GapIsSetOnTheTreatmentsOfTheYearOnly()
+        Stammdaten()
+        Buchung(1, "2", Now.Date.AddDays(-2))
+        Buchung(2, "3", Now.Date.AddDays(-1))
+        Using d As New Dialogs, b As frmBuchungen = Open()
+            b.GlobalgapAktivierenToolStripMenuItem.PerformClick()
+            Assert.Equal("1:-1|2:0", TestRun.Scalar("SELECT group_concat(Buchungsnr || ':' || Gap, '|') FROM (SELECT * FROM Buchung ORDER BY Buchungsnr)"))
+            Assert.Contains("Aktivieren Globalgap: Globalgap bei allen Buchungen aktiviert", d.Seen)
+        End Using
+    End Sub
+
+
+    <Fact>
+    Public Sub CountIsCreatedForTheSectionsAndReasonsOfTheBooking()
+        Stammdaten()
+        conn.Execute("UPDATE Einsatzgrund SET VerbandCode = '113'")
+        conn.Execute("UPDATE Personen SET Standard = -1")
+        Using d As New Dialogs, b As frmBuchungen = NeueBuchung()
+            b.cmdSave.PerformClick()
+            b.AuszählungFürDieAktuelleBuchungErstellenToolStripMenuItem.PerformClick()
+            Assert.Contains("Auszählung erstellt: Auszählung wurde erfolgreich erstellt", d.Seen)
+            Assert.Equal("P1 Gruber Sepp 5000", TestRun.Scalar("SELECT Anwender || ' ' || Anwendername || ' ' || printf('%g', Gesamtflaeche) FROM Zaehlungen"))
+            Assert.Equal("WA1 01", TestRun.Scalar("SELECT WiesenabschnittCode || ' ' || Zeile FROM ZaehlungenWiesenabschnitte"))
+            Assert.NotEqual(0L, CLng(TestRun.Scalar("SELECT COUNT(*) FROM ZaehlungenPunkte")))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ImportTakesTheBookingsAndHarvestBeginsOfAnotherDatabase()
+        Stammdaten()
+        conn.Execute("INSERT INTO dwlVermarktungsbetriebe (Code, Verband) VALUES ('VB1', 'VOG')")
+        conn.Execute("UPDATE Betriebe SET Standard = -1, dwlUsername = 'gruber', dwlpassword = 'geheim', Vermarktungsbetrieb = 'VB1'")
+        Buchung(7, "2", Now.Date.AddDays(-1), "WA1", "M1")
+        conn.Execute("INSERT INTO BluehErnteBeginn (Code, Wirtschaftsjahr, WiesenabschnittCode, Erntebeginn) VALUES ('BE1', 2026, 'WA1', '01.09.2026')")
+        Directory.CreateDirectory(Path.Combine(sRun, "c:", "Programme", "Alvara", "Import"))
+        conn.Close()
+        File.Copy(Path.Combine(sRun, "Dalnerio.mdb"), Path.Combine(sRun, "c:", "Programme", "Alvara", "Import", "dalnerio.mdb"))
+        Connection_Open("Backup")
+        For Each t As String In {"Buchung", "BuchungWiesenabschnitte", "BuchungMittel", "BluehErnteBeginn"}
+            conn.Execute("DELETE FROM " & t)
+        Next
+        Using d As New Dialogs, b As frmBuchungen = Open()
+            b.dtFilterVon.Value = Now.Date.AddDays(-10)
+            b.ImportBuchungenAbgabeDatumVon.PerformClick()
+            Assert.Equal("7", Liste(b))
+            Assert.Equal("WA1", b.grdWiesen(1, 1))
+            Assert.Equal("M1", b.grdMittel(1, 1))
+            Assert.Equal("2026 WA1", TestRun.Scalar("SELECT Wirtschaftsjahr || ' ' || WiesenabschnittCode FROM BluehErnteBeginn"))
+        End Using
+    End Sub
+
+#End Region
+
+#Region "Auswahlfenster"
+
+    <Fact>
+    Public Sub ProductsFoundInTheDialogEnterTheBookingWithTheChosenReason()
+        Stammdaten()
+        conn.Execute("INSERT INTO Mittel (Code, Bezeichnung, Aktiv, Mittelart, Einheitnr, Einsatzmenge_hl) VALUES ('M2', 'Captan', -1, '1', 'E1', 0.1)")
+        Using d As New Dialogs, b As frmBuchungen = Open()
+            b.cmdNew.PerformClick()
+            b.SetWiesen("WA1" & vbLf, 0, 8, "8" & vbLf)
+            Dim nGefunden As String = ""
+            WhenShown(Of frmDiaMittel)(Sub(f)
+                                          f.txtSucheMittel.Text = "Del"
+                                          f.cmdSucheMittel.PerformClick()
+                                          nGefunden = f.lblMittelCount.Text
+                                          ClickCell(f.grdMittel, 1, 1)
+                                          f.cboEinsatz.SelectedIndex = 1
+                                          f.cmdSetData.PerformClick()
+                                      End Sub)
+            b.cmdShowDiaMittelMaterial.PerformClick()
+            Assert.Equal("1 Mittel/Dünger vorhanden", nGefunden)
+            Assert.Equal({"M1", "Schorf"}, {b.grdMittel(1, 1), b.grdMittel(1, 10)})
+            Assert.Equal(0.4, Math.Round(CDbl(b.grdMittel(1, 7)), 3))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub MaterialOfTheChosenTypeEntersTheBookingWithQuantityAndPrice()
+        Stammdaten()
+        For Each s As String In {
+            "INSERT INTO Materialart (Code, Bezeichnung, Aktiv) VALUES ('MAT1', 'Zubehör', -1)",
+            "INSERT INTO Materialart (Code, Bezeichnung, Aktiv) VALUES ('MAT2', 'Holz', -1)",
+            "INSERT INTO Material (Code, Bezeichnung, Aktiv, Einheitcode, Materialartcode) VALUES ('MT1', 'Draht', -1, 'E1', 'MAT1')",
+            "INSERT INTO Material (Code, Bezeichnung, Aktiv, Einheitcode, Materialartcode) VALUES ('MT2', 'Pfahl', -1, 'E1', 'MAT2')",
+            "INSERT INTO JahrMaterialKosten (Code, Materialcode, Wirtschaftsjahr, Preis) VALUES ('JK1', 'MT1', 2026, 2.5)"}
+            conn.Execute(s)
+        Next
+        Using d As New Dialogs, b As frmBuchungen = Open()
+            b.cmdNew.PerformClick()
+            b.cboBuchungsart.SelectedIndex = 3
+            Dim nZeilen As Integer
+            WhenShown(Of frmDiaMaterial)(Sub(f)
+                                            f.cboMaterialArt.SelectedIndex = 2
+                                            nZeilen = f.grdMaterial.Rows.Count - 1
+                                            ClickCell(f.grdMaterial, 1, 1)
+                                            f.txtMenge.Text = "3"
+                                            f.cmdSetData.PerformClick()
+                                        End Sub)
+            b.cmdShowDiaMittelMaterial.PerformClick()
+            Assert.Equal(1, nZeilen)
+            Assert.Equal({"MT1", "kg"}, {b.grdMaterial(1, 1), b.grdMaterial(1, 2)})
+            Assert.Equal({3.0, 2.5, 7.5}, {CDbl(b.grdMaterial(1, 3)), CDbl(b.grdMaterial(1, 4)), CDbl(b.grdMaterial(1, 5))})
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub PersonsOfTheChosenGroupEnterTheBookingWithActivityHoursAndWage()
+        Stammdaten()
+        For Each s As String In {
+            "INSERT INTO PersonenGruppe (Code, Bezeichnung, Aktiv) VALUES ('PG1', 'Familie', -1)",
+            "UPDATE Personen SET gruppe = 'PG1'",
+            "INSERT INTO Personen (Code, Nachname, Vorname, Aktiv) VALUES ('P2', 'Huber', 'Anna', -1)",
+            "INSERT INTO Tatigkeiten (Code, Beschreibung, Aktiv) VALUES ('T1', 'Mähen', -1)",
+            "INSERT INTO JahrPersonenKosten (Code, PersonenCode, Wirtschaftsjahr, NormalLohn) VALUES ('JP1', 'P1', 2026, 15)"}
+            conn.Execute(s)
+        Next
+        Using d As New Dialogs, b As frmBuchungen = Open()
+            b.cmdNew.PerformClick()
+            Dim nZeilen As Integer
+            WhenShown(Of frmDiaPersonal)(Sub(f)
+                                            f.cboGruppe.SelectedIndex = 1
+                                            nZeilen = f.grdPersonen.Rows.Count - 1
+                                            ClickCell(f.grdPersonen, 1, 1)
+                                            f.cboTat.SelectedIndex = 1
+                                            f.txtDauer.Text = "3"
+                                            f.cmdGet.PerformClick()
+                                        End Sub)
+            b.cmdShowDiapersMasch.PerformClick()
+            Assert.Equal(1, nZeilen)
+            Assert.Equal({"P1", "T1"}, {b.grdPersonen(1, 1), b.grdPersonen(1, 4)})
+            Assert.Equal({15.0, 3.0, 45.0}, {CDbl(b.grdPersonen(1, 2)), CDbl(b.grdPersonen(1, 3)), CDbl(b.grdPersonen(1, 5))})
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub MachinesEnterTheBookingWithThePersonsHoursAndTheirCost()
+        Stammdaten()
+        conn.Execute("INSERT INTO Maschinen (Code, Bezeichnung, Aktiv) VALUES ('MA2', 'Traktor', -1)")
+        conn.Execute("INSERT INTO JahrMaschinenKosten (Code, MaschinenCode, Wirtschaftsjahr, Kosten_Fix) VALUES ('JM1', 'MA1', 2026, 20)")
+        Using d As New Dialogs, b As frmBuchungen = Open()
+            b.cmdNew.PerformClick()
+            b.SetPersonal("P1" & vbLf, "", 2)
+            b.docPersonen.SelectedIndex = 1
+            Dim sDauer As String = ""
+            WhenShown(Of frmDiaMaschinen)(Sub(f)
+                                             sDauer = f.txtDauer.Text
+                                             ClickCell(f.grdMaschinen, 1, 1)
+                                             f.cmdSetData.PerformClick()
+                                         End Sub)
+            b.cmdShowDiapersMasch.PerformClick()
+            Assert.Equal("2", sDauer)
+            Assert.Equal("MA1", b.grdMaschinen(1, 1))
+            Assert.Equal({20.0, 2.0, 40.0}, {CDbl(b.grdMaschinen(1, 2)), CDbl(b.grdMaschinen(1, 3)), CDbl(b.grdMaschinen(1, 4))})
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SectionsPickedInTheDialogEnterTheBookingWithTheirAreaAndHl()
+        Stammdaten()
+        Using d As New Dialogs, b As frmBuchungen = Open()
+            b.cmdNew.PerformClick()
+            WhenShown(Of frmDiaWiesen)(Sub(f)
+                                          Dim r As Integer = f.grdWiesen.FindRow("WA2", 1, 0, False, True, False)
+                                          ClickCell(f.grdWiesen, r, 1)
+                                          f.cmdGet.PerformClick()
+                                      End Sub)
+            b.cmdShowDiaWiesen.PerformClick()
+            Assert.Equal("WA2", b.grdWiesen(1, 1))
+            Assert.Equal({2500.0, 4.0, 16.0}, {CDbl(b.grdWiesen(1, 2)), CDbl(b.grdWiesen(1, 5)), CDbl(b.grdWiesen(1, 6))})
+            Assert.Equal("Apfel", b.grdWiesen(1, 4))
+            Assert.Equal("4,00", b.lblGesamthl.Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AMeadowPickedInTheDialogSpreadsItsHlOverItsSections()
+        Stammdaten()
+        conn.Execute("INSERT INTO Wiesenabschnitte (Code, WiesenCode, SortenCode, KulturCode, Flaeche, Wassermenge, Pflanzdatum, Aktiv) VALUES ('WA3', 'WI1', 'S1', 'K1', 2500, 2, 2019, -1)")
+        Using d As New Dialogs, b As frmBuchungen = Open()
+            b.cmdNew.PerformClick()
+            WhenShown(Of frmDiaWiesen)(Sub(f)
+                                          f.cmdWiesengruppierung.PerformClick()
+                                          Dim r As Integer = f.grdWiesen.FindRow("WI1", 1, 0, False, True, False)
+                                          f.grdWiesen(r, 4) = 5
+                                          ClickCell(f.grdWiesen, r, 1)
+                                          f.cmdGet.PerformClick()
+                                      End Sub)
+            b.cmdShowDiaWiesen.PerformClick()
+            Assert.Equal("WA1 4|WA3 1", String.Join("|", From r In Enumerable.Range(1, b.grdWiesen.Rows.Count - 1) Select b.grdWiesen(r, 1) & " " & b.grdWiesen(r, 5)))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ASectionGroupAppliedInTheDialogReplacesTheBookingsSections()
+        Stammdaten()
+        conn.Execute("INSERT INTO standardbuchung (Code, Bezeichnung, Typ, Gruppe, stcode, flaeche, herbizidflaeche, Kultur, anzahl) VALUES ('SB1', 'Unten', 'W', '', 'WA2', 2500, 500, 'Apfel', 6)")
+        Using d As New Dialogs, b As frmBuchungen = NeueBuchung()
+            WhenShown(Of frmDiaWiesen)(Sub(f)
+                                          f.docMain.SelectedIndex = 1
+                                          f.cmdVorlageAnwenden.PerformClick()
+                                      End Sub)
+            b.cmdShowDiaWiesen.PerformClick()
+            Assert.Equal(2, b.grdWiesen.Rows.Count)
+            Assert.Equal({"WA2", "6"}, {b.grdWiesen(1, 1), CStr(b.grdWiesen(1, 5))})
         End Using
     End Sub
 
