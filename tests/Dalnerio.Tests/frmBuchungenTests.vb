@@ -195,6 +195,22 @@ Public Class frmBuchungenTests
     End Sub
 
     <Fact>
+    Public Sub TheDeletePictureRemovesAProductRowWithItsReasons()
+        Stammdaten()
+        Using d As New Dialogs, b As frmBuchungen = NeueBuchung()
+            b.SetMittel("M1" & vbLf, 1, "")
+            ClickCell(b.grdMittel, 1, 12)
+            Assert.Contains("Löschen...: Wollen Sie die Zeile wirklich löschen?", d.Seen)
+            Assert.Equal(2, b.grdMittel.Rows.Count)
+            Assert.Equal("M1", b.grdMittel(1, 1))
+            Assert.Equal(0L, CLng(TestRun.Scalar("SELECT COUNT(*) FROM BuchungMittelEinsatzgrund")))
+            ClickCell(b.grdWiesen, 1, 7)
+            Assert.Equal(1, b.grdWiesen.Rows.Count)
+            Assert.Equal("0,00", b.lblGesamthl.Text)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub DeleteRemovesTheBookingWithAllItsRows()
         Stammdaten()
         Using d As New Dialogs, b As frmBuchungen = NeueBuchung()
@@ -240,6 +256,9 @@ Public Class frmBuchungenTests
             b.cmdFind.PerformClick()
             Assert.Equal("1", Liste(b))
             Assert.Equal("Buchungen - Filterung nach: Gruber Sepp", b.Text)
+            b.txtVermerk.Text = "geändert"
+            b.BuchungaktualisierenToolStripMenuItem1.PerformClick()
+            Assert.Equal("Vermerk 1", b.txtVermerk.Text)
             b.FilterZurücksetzenToolStripMenuItem1.PerformClick()
             b.BuchunslisteAktualisierenSortDatToolStripMenuItem.PerformClick()
             Assert.Equal("2,1", Liste(b))
@@ -598,6 +617,33 @@ Public Class frmBuchungenTests
     End Sub
 
     <Fact>
+    Public Sub SubstanceCheckNamesASubstanceUsedTooOftenThenGivesTheAllClearOfThePeriodChecks()
+        Stammdaten()
+        conn.Execute("INSERT INTO Wirkstoffe (Code, Bezeichnung, maxbehandlung) VALUES ('WS1', 'Dithianon', 1)")
+        conn.Execute("INSERT INTO MittelWirkstoffe (Code, MittelNr, WirkstoffNr) VALUES ('MW1', 'M1', 'WS1')")
+        Using d As New Dialogs, b As frmBuchungen = Kontrollbuchungen()
+            b.WirkstoffeinsatzhäufigkeitToolStripMenuItem.PerformClick()
+            Assert.Equal("Überschreitung Einsatzhäufigkeit von Wirkstoffen/Mittel:  Überschreitung Dithianon: Oberfeld Gala 2015 - Einsätze: 2 - max. zulässige Einsätze: 1" & vbCrLf, d.Seen.First)
+            Assert.Contains("Zeiträume Wirkstoffe: Alle Wirkstoffe in zulässigen Zeiträumen eingesetzt !", d.Seen)
+            Assert.Equal("Zeitraumprobleme (Bienenwanderung, Vorblüte, Blüte, Nachblüte): Keine Zeitraumprobleme bei den Wirkstoffen vorhanden !", d.Seen.Last)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub NitrogenCheckNamesASectionFertilisedAgainWithinThreeWeeks()
+        Stammdaten()
+        conn.Execute("INSERT INTO Mittel (Code, Bezeichnung, Aktiv, Mittelart) VALUES ('D1', 'Kalkammonsalpeter', -1, '6')")
+        conn.Execute("INSERT INTO MittelNaehrstoffe (Code, MittelNr, Kontrollelement, Menge_Einheit) VALUES ('MN1', 'D1', 'N', 27)")
+        Buchung(1, "5", Now.Date.AddDays(-15), "WA1", "D1")
+        Buchung(2, "5", Now.Date.AddDays(-5), "WA1", "D1")
+        conn.Execute("UPDATE Buchung SET Gap = -1")
+        Using d As New Dialogs, b As frmBuchungen = Open()
+            b.StickstoffeinsatzToolStripMenuItem.PerformClick()
+            Assert.Equal({"3 Wochenabstand für Stickstoffgabe nicht eingehalten:  Oberfeld Gala 2015 - 3 Wochenabstand nicht eingehalten: " & Now.Date.AddDays(-15) & " - " & Now.Date.AddDays(-5) & vbCrLf}, d.Seen.ToArray)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub GapIsSetOnTheTreatmentsOfTheYearOnly()
         Stammdaten()
         Buchung(1, "2", Now.Date.AddDays(-2))
@@ -731,6 +777,9 @@ Public Class frmBuchungenTests
             Assert.Equal(1, nZeilen)
             Assert.Equal({"P1", "T1"}, {b.grdPersonen(1, 1), b.grdPersonen(1, 4)})
             Assert.Equal({15.0, 3.0, 45.0}, {CDbl(b.grdPersonen(1, 2)), CDbl(b.grdPersonen(1, 3)), CDbl(b.grdPersonen(1, 5))})
+            TypeCell(b.grdPersonen, 1, 3, "4")
+            Assert.Equal(60.0, CDbl(b.grdPersonen(1, 5)))
+            Assert.Equal("60,00", b.lblSumPersonennr.Text)
         End Using
     End Sub
 
