@@ -59,7 +59,7 @@ Partial Module DalnerioMod
             FillTables()
 
             If bMultidb = True Then
-                inipfad = "C:\Dalnerio\dbDaten.ini"
+                inipfad = sLocalPath & "dbDaten.ini"
                 m_inidaten = New IniFile()
                 arrList = New ArrayList
                 m_inidaten.FileName = inipfad ' "C:\Dalnerio\dbDaten.ini"

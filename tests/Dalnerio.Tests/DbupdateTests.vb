@@ -1,0 +1,64 @@
+Option Strict Off
+Option Explicit On
+
+''' <summary>The database update (frmMain's Datenbankupdate and start-up update, frmEinstellungen's
+''' Update Datenbank): LVW.CDB and LVW.fill beside the program run on the databases. The download
+''' of new files before it needs the update server and is left out.</summary>
+Public Class DbupdateTests
+    Private Shared Function HasTable(ByVal c As Connection, ByVal sTable As String) As Boolean
+        Dim rs As New Recordset
+        rs.Open("SELECT COUNT(*) FROM sqlite_master WHERE type = 'table' AND name = '" & sTable & "'", c, 0, 1)
+        HasTable = rs.Fields(0).Value = 1
+        rs.Close()
+    End Function
+
+    <Fact>
+    Public Sub UpdateDatenbankMendsTheStandardAndEveryFarmDatabase()
+        Dim sRun = TestRun.Open()
+        SchemaBesideTheProgram()
+        File.Copy(Path.Combine(sRun, "Dalnerio.mdb"), Path.Combine(sRun, "Hof.mdb"))
+        File.WriteAllText(Path.Combine(sRun, "c:", "Dalnerio", "dbDaten.ini"), "[Hof]" & vbLf & "Datenbank=Hof" & vbLf)
+        Dim c As New Connection
+        c.Open("Provider = Microsoft.Jet.OLEDB.4.0;Data Source = " & Path.Combine(sRun, "Hof.mdb"))
+        c.Execute("DROP TABLE Lieferanten")
+        c.Close()
+        conn.Execute("DROP TABLE Lieferanten")
+        conn.Execute("UPDATE Einstellungen SET multidb = -1")
+        Using d As New Dialogs, f As New frmEinstellungen
+            f.Show()
+            ClickOnTab(f.cmdDbupdate)
+            Assert.Equal("Datenbank Update: Update der Datenbankstruktur erfolgreich abgeschlossen !", d.Seen.Last)
+        End Using
+        c.Open("Provider = Microsoft.Jet.OLEDB.4.0;Data Source = " & Path.Combine(sRun, "Hof.mdb"))
+        Assert.True(HasTable(c, "Lieferanten"))
+        c.Close()
+        Assert.True(HasTable(conn, "Lieferanten"))
+        Assert.EndsWith(Path.Combine(sRun, "Dalnerio.mdb"), conn.ConnectionString.Replace("\", "/"))
+    End Sub
+
+    <Fact>
+    Public Sub TheStartUpdateMendsTheDatabaseBeforeItIsOpened()
+        Dim sRun = TestRun.Open()
+        SchemaBesideTheProgram()
+        conn.Execute("DROP TABLE Lieferanten")
+        conn.Close()
+        Using d As New Dialogs
+            dbupdate("")
+            Assert.Empty(d.Seen)
+        End Using
+        Assert.Equal(0, conn.State)
+        Connection_Open("Backup")
+        Assert.True(HasTable(conn, "Lieferanten"))
+    End Sub
+
+    <Fact>
+    Public Sub TheServerSetupRefillsTheRowsTheProgramLooksFor()
+        TestRun.Open()
+        SchemaBesideTheProgram()
+        conn.Execute("DELETE FROM MittelArt")
+        dbfill("")
+        Dim n = File.ReadAllLines(Path.Combine(Application.StartupPath, "LVW.fill")).Count(Function(l) l.StartsWith("INSERT INTO MittelArt"))
+        Assert.True(n > 0)
+        Assert.Equal(CLng(n), TestRun.Scalar("SELECT COUNT(*) FROM MittelArt"))
+    End Sub
+End Class

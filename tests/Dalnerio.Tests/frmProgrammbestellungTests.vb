@@ -1,0 +1,41 @@
+Option Strict Off
+Option Explicit On
+
+Public Class frmProgrammbestellungTests
+    Private Shared Function Open() As frmProgrammbestellung
+        fProgrammbestellung = New frmProgrammbestellung
+        fProgrammbestellung.Show()
+        Application.DoEvents()
+        Return fProgrammbestellung
+    End Function
+
+    <Fact>
+    Public Sub AnOrderWithoutNameOrFirmIsNotSent()
+        TestRun.Open()
+        Using d As New Dialogs, f As frmProgrammbestellung = Open()
+            f.txtNachname.Text = "Huber"
+            f.txtVorname.Text = "Anna"
+            ClickOnTab(f.cmdBestellungSenden)
+            Assert.Equal({"Adressfelder: Bitte kontrollieren Sie die Adressfelder !"}, d.Seen)
+            Assert.Equal("", Reconn.ConnectionString)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheEnteredKeyAndUserAreKeptInTheIniForTheNextStart()
+        Dim sRun = TestRun.Open()
+        Dim sIni = Path.Combine(sRun, "c:", "Dalnerio", "daten.ini")
+        File.AppendAllText(sIni, "[Keys]" & vbLf & "Username: Anna" & vbLf)
+        Using d As New Dialogs, f As frmProgrammbestellung = Open()
+            Assert.Equal("Anna", f.txtBenutzername.Text)
+            Assert.Equal(GetHDDSerial(0), f.txtHdSerialnumber.Text)
+            f.txtKey.Text = "kein-schluessel"
+            ClickOnTab(f.cmdSaveKey)
+            Assert.Equal({"Dalnerio: Bitte starten Sie Dalnerio neu, damit die Änderungen übernommen werden !"}, d.Seen)
+            Assert.True(f.IsDisposed Or Not f.Visible)
+        End Using
+        Dim ini As New IniFile With {.FileName = sIni}
+        Assert.Equal("kein-schluessel", ini.ReadString("Keys", "Activationkey:"))
+        Assert.Equal("Anna", ini.ReadString("Keys", "Username:"))
+    End Sub
+End Class
