@@ -140,6 +140,8 @@ Public Class frmBuchungenTests
             Assert.Equal("MA1 2", TestRun.Scalar("SELECT Maschinencode || ' ' || printf('%g', Stunden) FROM BuchungMaschinen WHERE Buchungsnr = 1"))
             Assert.Equal("M1 kg 0.4 Schorf", TestRun.Scalar("SELECT Mittelcode || ' ' || Einheit || ' ' || printf('%g', round(Menge, 3)) || ' ' || EinsatzgrundCode FROM BuchungMittel WHERE Buchungsnr = 1"))
             Assert.False(d.Seen.Any(Function(s) s.StartsWith("Einsatzgrund eintragen")))
+            b.cmdFind.PerformClick()
+            Assert.Equal({"WA1", "P1", "MA1", "M1", "Schorf"}, {b.grdWiesen(1, 1), b.grdPersonen(1, 1), b.grdMaschinen(1, 1), b.grdMittel(1, 1), b.grdMittel(1, 10)})
         End Using
     End Sub
 
@@ -262,6 +264,25 @@ Public Class frmBuchungenTests
             b.FilterZurücksetzenToolStripMenuItem1.PerformClick()
             b.BuchunslisteAktualisierenSortDatToolStripMenuItem.PerformClick()
             Assert.Equal("2,1", Liste(b))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AChangedBookingIsSavedWhenAnotherIsChosenOrKeptOnCancel()
+        Stammdaten()
+        Buchung(1, "3", Now.Date.AddDays(-2), "WA1")
+        Buchung(2, "3", Now.Date.AddDays(-1), "WA2")
+        Using d As New Dialogs, b As frmBuchungen = Open()
+            Assert.Equal("2", b.txtBuchungsNr.Text)
+            b.txtVermerk.Text = "Mulchen"
+            d.Answer = DialogResult.Cancel
+            ClickCell(b.grdResults, 2, 1)
+            Assert.Equal("2", b.txtBuchungsNr.Text)
+            d.Answer = DialogResult.Yes
+            ClickCell(b.grdResults, 2, 1)
+            Assert.Equal("1", b.txtBuchungsNr.Text)
+            Assert.Equal("Mulchen", TestRun.Scalar("SELECT Vermerk FROM Buchung WHERE Buchungsnr = 2"))
+            Assert.Equal(2, d.Seen.FindAll(Function(s) s = "Speichern....: Wollen Sie die Änderungen speichern?").Count)
         End Using
     End Sub
 
