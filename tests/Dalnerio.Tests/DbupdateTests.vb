@@ -15,7 +15,6 @@ Public Class DbupdateTests
     <Fact>
     Public Sub UpdateDatenbankMendsTheStandardAndEveryFarmDatabase()
         Dim sRun = TestRun.Open()
-        SchemaBesideTheProgram()
         File.Copy(Path.Combine(sRun, "Dalnerio.mdb"), Path.Combine(sRun, "Hof.mdb"))
         File.WriteAllText(Path.Combine(sRun, "c:", "Dalnerio", "dbDaten.ini"), "[Hof]" & vbLf & "Datenbank=Hof" & vbLf)
         Dim c As New Connection
@@ -39,7 +38,6 @@ Public Class DbupdateTests
     <Fact>
     Public Sub TheStartUpdateMendsTheDatabaseBeforeItIsOpened()
         Dim sRun = TestRun.Open()
-        SchemaBesideTheProgram()
         conn.Execute("DROP TABLE Lieferanten")
         conn.Close()
         Using d As New Dialogs
@@ -54,7 +52,6 @@ Public Class DbupdateTests
     <Fact>
     Public Sub TheServerSetupRefillsTheRowsTheProgramLooksFor()
         TestRun.Open()
-        SchemaBesideTheProgram()
         conn.Execute("DELETE FROM MittelArt")
         dbfill("")
         Dim n = File.ReadAllLines(Path.Combine(Application.StartupPath, "LVW.fill")).Count(Function(l) l.StartsWith("INSERT INTO MittelArt"))

@@ -29,7 +29,6 @@ Public Class frmDatenbankenTests
     <Fact>
     Public Sub ANewFarmDatabaseGetsTheSettingsActivitiesAndCheckedData()
         Dim sRun = TestRun.Open()
-        SchemaBesideTheProgram()
         ' The empty database the new farms start from.
         Directory.CreateDirectory(Path.Combine(sRun, "backup"))
         Dim sTemplate = Path.Combine(sRun, "backup", "Dalnerio.mdb")

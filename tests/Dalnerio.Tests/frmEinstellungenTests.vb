@@ -47,16 +47,6 @@ Friend Module FileSteps
         Dim m = frm.GetType.GetMethod(sHandler, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
         GetType(Form).GetEvent("FormClosing").RemoveEventHandler(frm, [Delegate].CreateDelegate(GetType(FormClosingEventHandler), frm, m))
     End Sub
-
-    ''' <summary>Puts the files the build ships beside the program (LVW.CDB, LVW.fill) beside the
-    ''' program this test runs in, where the jobs read them (Application.StartupPath).</summary>
-    Sub SchemaBesideTheProgram()
-        For Each s As String In {"LVW.CDB", "LVW.fill"}
-            Dim sFrom = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, s)
-            Dim sTo = Path.Combine(Application.StartupPath, s)
-            If Not File.Exists(sTo) OrElse File.ReadAllText(sTo) <> File.ReadAllText(sFrom) Then File.Copy(sFrom, sTo, True)
-        Next
-    End Sub
 End Module
 
 Public Class frmEinstellungenTests
