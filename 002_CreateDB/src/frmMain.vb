@@ -148,6 +148,8 @@ Public Class frmMain
     ' Drop oder Detach abhängig von der Übergabe in sCode
     Private Sub DropDetachDatabase(ByVal sCode As String)
         Try
+            ' Out of the database that CreateTables/FillTables left the connection in, which is in use.
+            conn.Execute("USE master")
             If sCode = "2" Then
                 ' The second argument True makes sp_detach_db skip UPDATE STATISTICS before
                 ' detaching.
@@ -440,6 +442,7 @@ Public Class frmMain
         Dim sNamEr As String = ""
         Dim sHome As String = ""
         Dim sAppdata As String = ""
+        Dim sDbname As String = ""
 
         ' Errors are ignored line by line, so a statement that fails because its object already
         ' exists is skipped and the rest still runs. This lets the same script run again over an
@@ -449,8 +452,8 @@ Public Class frmMain
         If sAccess <> "1" Then
 
             ' database_id > 4 leaves out the four system databases, so every user database on the
-            ' server is updated, not only one. sDbname is overwritten with each name and keeps the
-            ' last one afterwards.
+            ' server is updated, not only one. The local sDbname takes each name, so the form's
+            ' sDbname still names the database of dbconfig.ini for Drop and Detach.
             rstimp.Open("Select * from Sys.Databases where database_id > 4 ", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockOptimistic)
             If rstimp.EOF = False And rstimp.BOF = False Then
                 Do
@@ -517,6 +520,7 @@ Public Class frmMain
         Dim ini As New IniFile
         Dim sHome As String = ""
         Dim sAppdata As String = ""
+        Dim sDbname As String = ""
 
         On Error Resume Next
 
