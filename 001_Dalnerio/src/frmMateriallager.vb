@@ -483,7 +483,7 @@ Public Class frmMateriallager
 
         If scode = "" Then
             'Verbrauch 
-            conn.Execute("Update MaterialLager set verbrauchsmenge = 0")
+            conn.Execute("Update MaterialLager set verbrauchsmenge = 0 where wirtschaftsjahr =" & nWirtschaftsJahr)
             sSQl = "SELECT BuchungMaterial.Wirtschaftsjahr, BuchungMaterial.Materialcode, SUM(BuchungMaterial.Menge) AS Gesamtmenge"
             sSQl = sSQl & " FROM (BuchungMaterial INNER JOIN Buchung ON BuchungMaterial.Buchungsnr = Buchung.Buchungsnr AND BuchungMaterial.Wirtschaftsjahr = Buchung.Wirtschaftsjahr)"
             If sAccess = 1 Then
@@ -495,7 +495,7 @@ Public Class frmMateriallager
             sSQl = sSQl & " HAVING (BuchungMaterial.Wirtschaftsjahr = " & nWirtschaftsJahr & ")"
         Else
             'Verbrauch 
-            conn.Execute("Update MaterialLager set verbrauchsmenge = 0 WHERE betriebscode ='" & SqlStr(scode) & "'")
+            conn.Execute("Update MaterialLager set verbrauchsmenge = 0 WHERE betriebscode ='" & SqlStr(scode) & "' and wirtschaftsjahr =" & nWirtschaftsJahr)
             sSQl = "SELECT BuchungMaterial.Wirtschaftsjahr, BuchungMaterial.Materialcode,"
             ' This is the same area-proportional split as the multi-farm summary. For example, 100
             ' units over a total area of 10, with this farm's sections covering 4, count as 40 for
@@ -522,9 +522,9 @@ Public Class frmMateriallager
         'Zukauf 
         Dim sSQl As String = ""
         If scode = "" Then
-            ' This resets purchases on every MaterialLager row, for the same reason as the
-            ' consumption reset: materials with no delivery in the range end at 0.
-            conn.Execute("UPDATE Materiallager SET zukauf = 0")
+            ' This resets purchases on every MaterialLager row of the year, for the same reason as
+            ' the consumption reset: materials with no delivery in the range end at 0.
+            conn.Execute("UPDATE Materiallager SET zukauf = 0 where wirtschaftsjahr =" & nWirtschaftsJahr)
             sSQl = "SELECT WareneinkaufMaterial.Materialnr, WareneinkaufMaterial.Wirtschaftsjahr, SUM(WareneinkaufMaterial.Menge) AS Gesamtmenge, Material.Bezeichnung AS Material"
             sSQl = sSQl & " FROM (WareneinkaufMaterial INNER JOIN"
             sSQl = sSQl & " Material ON WareneinkaufMaterial.Materialnr = Material.Code)"
@@ -537,7 +537,7 @@ Public Class frmMateriallager
             sSQl = sSQl & " GROUP BY WareneinkaufMaterial.Materialnr, WareneinkaufMaterial.Wirtschaftsjahr, Material.Bezeichnung"
             sSQl = sSQl & " HAVING (WareneinkaufMaterial.Wirtschaftsjahr = " & nWirtschaftsJahr & ")"
         Else
-            conn.Execute("UPDATE Materiallager SET zukauf = 0 where betriebscode ='" & SqlStr(scode) & "'")
+            conn.Execute("UPDATE Materiallager SET zukauf = 0 where betriebscode ='" & SqlStr(scode) & "' and wirtschaftsjahr =" & nWirtschaftsJahr)
             sSQl = "SELECT WareneinkaufMaterial.Materialnr, WareneinkaufMaterial.Wirtschaftsjahr, sum(WareneinkaufMaterial.Menge) AS Gesamtmenge, "
             sSQl = sSQl & " Material.Bezeichnung AS Material, WareneinkaufMaterial.BetriebsCode"
             sSQl = sSQl & " FROM (WareneinkaufMaterial INNER JOIN"

@@ -480,8 +480,13 @@ Friend Module JetSql
     Public Function TryParseDate(ByVal s As String, ByRef d As Date, ParamArray cultures As CultureInfo()) As Boolean
         s = s.Trim
         If DateTime.TryParseExact(s, {DateFormat, "yyyy-MM-dd"}, CultureInfo.InvariantCulture, DateTimeStyles.None, d) Then Return True
+        ' A text with a time alone (VB writes the zero date so: CStr(Date.MinValue) is "00:00:00")
+        ' lies on Jet's day 0, 30.12.1899, not on today.
         For Each c In cultures
-            If DateTime.TryParse(s, c, DateTimeStyles.None, d) Then Return True
+            If DateTime.TryParse(s, c, DateTimeStyles.NoCurrentDateDefault, d) Then
+                If d.Date = Date.MinValue Then d = Date.FromOADate(0).Add(d.TimeOfDay)
+                Return True
+            End If
         Next
         Return False
     End Function
