@@ -27,12 +27,6 @@ Public Class CreateDBServerTests
         Environment.SetEnvironmentVariable("HOMEDRIVE", "C:")
         Environment.SetEnvironmentVariable("HOMEPATH", "\Users\bauer")
         Environment.SetEnvironmentVariable("DALNERIO_SQLSERVER_DIR", sServer)
-        ' The scripts are read beside the program that runs (Application.StartupPath).
-        For Each s As String In {"LVW.CDB", "LVW.fill"}
-            Dim sFrom = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, s)
-            Dim sTo = Path.Combine(Application.StartupPath, s)
-            If Not File.Exists(sTo) OrElse File.ReadAllText(sTo) <> File.ReadAllText(sFrom) Then File.Copy(sFrom, sTo, True)
-        Next
         Dim f As New Global.CreateDB.frmMain
         f.Show()
         Application.DoEvents()
