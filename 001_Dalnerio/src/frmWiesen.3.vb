@@ -218,6 +218,9 @@ Partial Public Class frmWiesen
         cboWiesenzuordnung.Items.Clear()
         tcboBetriebsfilter.ComboBox.Items.Clear()
         tscboWiesenvergleich.ComboBox.Items.Clear()
+        tcboWiesen.ComboBox.Items.Clear()
+        tcbokulturen.ComboBox.Items.Clear()
+        tcbosorten.ComboBox.Items.Clear()
 
 
         'Wiesen

@@ -244,7 +244,7 @@ Partial Public Class frmWiesen
             txtWiesenname.Text = IstNull(rsWork.Fields("Wiesenname").Value)
             ' N2 gives two decimals with the current culture's separators. For example, 1234.5
             ' shows as 1,234.50 under an English culture.
-            txtFlaechewiesen.Text = IstNullN(Format(rsWork.Fields("Gesamtflaeche").Value, "N2"))
+            txtFlaechewiesen.Text = Format(CDbl(IstNullN(rsWork.Fields("Gesamtflaeche").Value)), "N2")
             txtParzellen.Text = IstNull(rsWork.Fields("Parzellen").Value)
 
             chkAktivwiesen.Checked = IstNullB(rsWork.Fields("aktiv").Value)

@@ -27,9 +27,9 @@ Partial Public Class frmWiesen
         If Not rst.EOF And Not rst.BOF Then
             lblWiesenabschnittCode.Text = IstNull(rst.Fields("Code").Value)
             txtCode.Text = IstNull(rst.Fields("Verbandcode").Value)
-            txtnettoflaeche.Text = IstNullN(Format(rst.Fields("flaeche").Value, "N2"))
-            txtBruttoflaeche.Text = IstNullN(Format(rst.Fields("bruttoflaeche").Value, "N2"))
-            txtHerbizidflaeche.Text = IstNullN(Format(rst.Fields("herbizidflaeche").Value, "N2"))
+            txtnettoflaeche.Text = Format(CDbl(IstNullN(rst.Fields("flaeche").Value)), "N2")
+            txtBruttoflaeche.Text = Format(CDbl(IstNullN(rst.Fields("bruttoflaeche").Value)), "N2")
+            txtHerbizidflaeche.Text = Format(CDbl(IstNullN(rst.Fields("herbizidflaeche").Value)), "N2")
             txtpflanzdatum.Text = IstNullN(rst.Fields("Pflanzdatum").Value)
             chkMarkflaeche.Checked = IstNullB(rst.Fields("markflaeche").Value)
             nDensity = IstNullN(rst.Fields("wassermenge").Value)
