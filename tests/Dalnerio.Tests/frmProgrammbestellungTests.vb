@@ -12,6 +12,7 @@ Public Class frmProgrammbestellungTests
     <Fact>
     Public Sub AnOrderWithoutNameOrFirmIsNotSent()
         TestRun.Open()
+        Reconn.ConnectionString = ""
         Using d As New Dialogs, f As frmProgrammbestellung = Open()
             f.txtNachname.Text = "Huber"
             f.txtVorname.Text = "Anna"
