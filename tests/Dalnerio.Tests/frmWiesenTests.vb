@@ -190,8 +190,10 @@ Public Class frmWiesenTests
             f.txtSucheWiesenabschnitt.Text = ""
             PressOnItsTab(f.cmdSucheWiesenabschnitt)
             Assert.Equal("WAB4", Codes())
+            ChooseCode(f.tcboWiesen.ComboBox, "W2")
             PressOnItsTab(f.cmdAddAbschnitte)
             Assert.Equal(2, f.tcboWiesen.ComboBox.Items.Count)
+            Assert.StartsWith("{", f.lblWiesenabschnittCode.Text)
         End Using
     End Sub
 
@@ -301,6 +303,19 @@ Public Class frmWiesenTests
             d.Input = "5"
             PressOnItsTab(f.cmdClacHlnachBaumhoehe)
             Assert.Equal("3.0 6.0", TestRun.Scalar("SELECT group_concat(round(Wassermenge, 4), ' ') FROM (SELECT * FROM Wiesenabschnitte WHERE Aktiv = -1 ORDER BY Code)"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SprayWaterIsCalculatedForTheChosenSectionsOnlyWithMultipleChoice()
+        TestRun.Open()
+        CadastralFarm()
+        Using d As Dialogs = Answers("10"), f As frmWiesen = Open()
+            f.tabMain.SelectedTab = f.tabAbschnitte
+            f.MehrfachauswahlAktivierenToolStripMenuItem.PerformClick()
+            ClickCell(f.grdWiesenabschnittSuche, 2, 1)
+            PressOnItsTab(f.cmdCalcAllWassermenge)
+            Assert.Equal("WAB1 3.0|WAB2 3.3", TestRun.Scalar("SELECT group_concat(Code || ' ' || round(Wassermenge, 4), '|') FROM (SELECT * FROM Wiesenabschnitte ORDER BY Code)"))
         End Using
     End Sub
 
