@@ -151,4 +151,151 @@ Public Class frmAuswertungenTests
             Assert.Contains("Field Kg = 800", s)
         End Using
     End Sub
+    ''' <summary>A booking of the given year and date on the section with one person's hours.</summary>
+    Private Sub Buchung(ByVal nNr As Integer, ByVal nJahr As Integer, ByVal dDatum As Date, ByVal sPerson As String, ByVal nStunden As Double)
+        conn.Execute("INSERT INTO Buchung (Code, Buchungsnr, Wirtschaftsjahr, Buchungsdatum, BuchungsartCode, GesamtFlaeche) VALUES ('B" & nNr & "', " & nNr & ", " & nJahr & ", '" & Format(dDatum, "yyyy-MM-dd 00:00:00") & "', '2', 1)")
+        conn.Execute("INSERT INTO BuchungWiesenabschnitte (Code, Buchungsnr, Wirtschaftsjahr, WiesenabschnittCode, Flaeche, hl) VALUES ('BWN" & nNr & "', " & nNr & ", " & nJahr & ", 'WAB1', 1, 10)")
+        conn.Execute("INSERT INTO BuchungPersonen (Code, Buchungsnr, Wirtschaftsjahr, Personencode, Stunden, Taetigkeitscode) VALUES ('BPN" & nNr & "', " & nNr & ", " & nJahr & ", '" & sPerson & "', " & Str(nStunden) & ", 'T1')")
+    End Sub
+
+    ''' <summary>A delivery note of today: 1000 kg net, 40 % of it from the section.</summary>
+    Private Sub Lieferschein()
+        conn.Execute("INSERT INTO Lieferscheine (Code, Lieferscheinnr, Lieferscheindatum, Wirtschaftsjahr, Netto, Qualitaet, Weinbau) VALUES ('L1', '12', '" & Format(Now.Date, "yyyy-MM-dd 00:00:00") & "', 2026, 1000, '1', 0)")
+        conn.Execute("INSERT INTO LieferscheinWiesenabschnitte (Code, WiesenabschnittCode, Aufteilung, Wirtschaftsjahr) VALUES ('L1', 'WAB1', 40, 2026)")
+    End Sub
+
+    <Fact>
+    Public Sub LoadSumsTheActiveSectionsOfEachMeadowAndVarietyWithoutTheHarvestTab()
+        Using d As New Dialogs, f As frmAuswertungen = Open()
+            Assert.False(f.tabMain.TabPages.Contains(f.docErnte))
+            conn.Execute("INSERT INTO Wiesenabschnitte (Code, WiesenCode, SortenCode, Flaeche, Pflanzmenge, Aktiv) VALUES ('WAB2', 'W1', 'S1', 0.5, 800, -1)")
+            conn.Execute("INSERT INTO Wiesenabschnitte (Code, WiesenCode, SortenCode, Flaeche, Aktiv) VALUES ('WAB3', 'W1', 'S1', 2, 0)")
+            f.Close()
+            Using g As New frmAuswertungen
+                g.Show()
+                Application.DoEvents()
+            End Using
+            Assert.Equal(1, CInt(TestRun.Scalar("SELECT COUNT(*) FROM AuswertungWiesenSortenFlaeche")))
+            Assert.Equal(1.5, CDbl(TestRun.Scalar("SELECT Sortenflaeche FROM AuswertungWiesenSortenFlaeche WHERE Wiese = 'Leitenacker' AND Sorte = 'Gala'")))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub PersonsReportTakesTheBookingsOfTheChosenPeriod()
+        Using d As New Dialogs, f As frmAuswertungen = Open()
+            Buchung(2, 2026, Now.Date.AddDays(-10), "P1", 4)
+            f.radWoche.Checked = True
+            f.cmdPrint.PerformClick()
+            Assert.DoesNotContain("Field Stunden = 4 ", Bericht("AuswertungenPersonen"))
+            f.rad2Wochen.Checked = True
+            f.cmdPrint.PerformClick()
+            Assert.Contains("Field Stunden = 4 ", Bericht("AuswertungenPersonen"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub PersonsChartSumsHoursAndWagesPerPersonOfTheYear()
+        Using d As New Dialogs, f As frmAuswertungen = Open()
+            Buchung(2, 2026, Now.Date.AddDays(-10), "P1", 4)
+            Buchung(3, 2025, Now.Date.AddYears(-1), "P1", 100)
+            conn.Execute("INSERT INTO JahrPersonenKosten (Code, PersonenCode, Wirtschaftsjahr, NormalLohn) VALUES ('J1', 'P1', 2026, 15)")
+            f.cmdPersonGrafik.PerformClick()
+            Dim s As String = Bericht("AuswertungenPersonenGrafik")
+            Assert.Contains("Field Gesamtstunden = 7 ", s)
+            Assert.Contains("Field Gesamtlohn = 105 ", s)
+            Assert.Contains("Field Gesamtstunden = 5 ", s)
+            Assert.DoesNotContain("= 100 ", s)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub MachinesChartPricesTheHoursOfEachMachine()
+        Using d As New Dialogs, f As frmAuswertungen = Open()
+            conn.Execute("INSERT INTO JahrMaschinenKosten (Code, MaschinenCode, Wirtschaftsjahr, Kosten_Fix) VALUES ('J1', 'M2', 2026, 40)")
+            Reiter(f, f.docMaschinen)
+            f.cmdMaschinenGrafik.PerformClick()
+            Assert.Contains("Field Gesamtlohn = 160 ", Bericht("AuswertungenMaschinenGrafik"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ProductsChartPricesTheQuantityOfEachProduct()
+        Using d As New Dialogs, f As frmAuswertungen = Open()
+            conn.Execute("INSERT INTO JahrMittelKosten (Code, Mittelcode, Wirtschaftsjahr, Preis) VALUES ('J1', 'X1', 2026, 10)")
+            Reiter(f, f.docMittel)
+            f.cmdMittelGrafik.PerformClick()
+            Assert.Contains("Field Gesamtkosten = 25 ", Bericht("AuswertungenMittelGrafik"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub DeliveryNotesGroupedByVarietyGiveTheSectionsShareOfTheWeight()
+        Using d As New Dialogs, f As frmAuswertungen = Open()
+            Lieferschein()
+            Reiter(f, f.docLieferscheine)
+            f.radLFSorten.Checked = True
+            f.cmdLieferscheinPreview.PerformClick()
+            Dim s As String = Bericht("AuswertungenLieferscheineGruppSorten")
+            Assert.Contains("Field Kg = 400 ", s)
+            Assert.Contains("Field Sortenname = Gala ", s)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub DeliveryNoteChartSumsTheKgOfEachVariety()
+        Using d As New Dialogs, f As frmAuswertungen = Open()
+            Lieferschein()
+            conn.Execute("INSERT INTO LieferscheinWiesenabschnitte (Code, WiesenabschnittCode, Aufteilung, Wirtschaftsjahr) VALUES ('L1', 'WAB1', 10, 2026)")
+            Reiter(f, f.docLieferscheine)
+            f.cmdPreviewPrintGrafik.PerformClick()
+            Assert.Contains("Field Kg = 500 ", Bericht("AuswertungenLieferscheineGrafik"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AuctionNotesArePreviewedWithTheSectionsShare()
+        Using d As New Dialogs, f As frmAuswertungen = Open()
+            Reiter(f, f.docVersteigerung)
+            f.cmdPreviewVersteigerung.PerformClick()
+            Dim s As String = Bericht("AuswertungenVersteigerung")
+            Assert.Contains("Mode Preview", s)
+            Assert.Contains("Field Groesse = 70-75 ", s)
+            Assert.Contains("Field Kg = 1000 ", s)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CompleteEvaluationOfTheMarkedMeadowIsPrinted()
+        Using d As New Dialogs, f As frmAuswertungen = Open()
+            Reiter(f, f.docKomplett)
+            f.radWiesenKomplett.Checked = True
+            ClickCell(f.grdKomplettWiesen, 2, 1)
+            f.cmdKomplettPrint.PerformClick()
+            Dim s As String = Bericht("AuswertungenKomplettWiesen")
+            Assert.Contains("Mode Normal", s)
+            Assert.Contains("Field Wiesenname = Leitenacker ", s)
+            Assert.Contains("Field Mittelcode = X1 ", s)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CostAccountingWritesTheSectionsCostsAndPreviewsThem()
+        Using d As New Dialogs, f As frmAuswertungen = Open()
+            conn.Execute("INSERT INTO Betriebe (Code, Aktiv, Firma) VALUES ('B1', -1, 'Obsthof')")
+            conn.Execute("UPDATE Wiesenabschnitte SET BetriebsCode = 'B1'")
+            conn.Execute("UPDATE Buchung SET Gesamthl = 10")
+            conn.Execute("INSERT INTO JahrPersonenKosten (Code, PersonenCode, Wirtschaftsjahr, NormalLohn) VALUES ('J1', 'P1', 2026, 15)")
+            conn.Execute("INSERT INTO JahrPersonenKosten (Code, PersonenCode, Wirtschaftsjahr, NormalLohn) VALUES ('J2', 'P2', 2026, 20)")
+            conn.Execute("INSERT INTO JahrMaschinenKosten (Code, MaschinenCode, Wirtschaftsjahr, Kosten_Fix) VALUES ('J1', 'M1', 2026, 40)")
+            conn.Execute("INSERT INTO JahrMittelKosten (Code, Mittelcode, Wirtschaftsjahr, Preis) VALUES ('J1', 'X1', 2026, 10)")
+            Reiter(f, f.docKostenrechnung)
+            f.cmdKostenPreview.PerformClick()
+            Assert.Equal(145.0, CDbl(TestRun.Scalar("SELECT Betrag FROM Kostenrechnung WHERE wiesenabcode = 'WAB1' AND jahr = 2026")))
+            Assert.Equal(80.0, CDbl(TestRun.Scalar("SELECT MaschinenBetrag FROM Kostenrechnung WHERE wiesenabcode = 'WAB1'")))
+            Assert.Equal(25.0, CDbl(TestRun.Scalar("SELECT MittelBetrag FROM Kostenrechnung WHERE wiesenabcode = 'WAB1'")))
+            Dim s As String = Bericht("AuswertungenKostenWiesenab")
+            Assert.Contains("Mode Preview", s)
+            Assert.Contains("Field Firma = Obsthof ", s)
+        End Using
+    End Sub
 End Class
