@@ -8,15 +8,23 @@ Imports Newtonsoft.Json.Linq
 ' sAzurePostBetriebsheft and sAzureVersionUrl (My.Settings, under http://127.0.0.1:8731/vog/),
 ' for the QDB links of sent logbooks (qdb*.example, qdb.vog.it) and for the product API
 ' (api.contentful.com). Every /vog/ call must bring the key of data/functions.key in x-functions-key
-' and a login of data/accounts.txt. Lists answer in the API's XML (List/Data/Object/Fields/Field
-' Name="..."): master data from data/vog/<method or url>.xml, as they are; devices and logbooks
-' that a user posts are kept in his store folder and come back from there.
+' and, but for the farm-data lookup sAwsUrlGet (/vog/mongo), a login of data/accounts.txt. Lists
+' answer in the API's XML (List/Data/Object/Fields/Field Name="..."), an addressed object as
+' Object/Fields with its Collections/Collection Name="..."/Data/Object/...: master data from
+' data/vog/<method or url>.xml, as they are; devices and logbooks that a user posts are kept in his
+' store folder and come back from there.
 Module Rest
     Public Sub Handle(ByVal ctx As HttpListenerContext)
         Dim q = ctx.Request.QueryString
         Dim h = ctx.Request.Headers
         If h("x-functions-key") <> File.ReadAllText(Path.Combine(Server.DataDir, "functions.key")).Trim Then
             Server.Reply(ctx, 401, "text/plain", "401 Unauthorized")
+            Return
+        End If
+        If ctx.Request.Url.AbsolutePath.ToLowerInvariant = "/vog/mongo" Then
+            SyncLock Server.StoreLock
+                Mongo(ctx, q("method"), q("betrieb"))
+            End SyncLock
             Return
         End If
         ' The master-data calls log in by headers, the others by the query string.
@@ -29,14 +37,20 @@ Module Rest
         SyncLock Server.StoreLock
             Select Case ctx.Request.Url.AbsolutePath.ToLowerInvariant
                 Case "/vog/stammdaten"
-                    ' Product "/<Field>~<value>..." picks the objects whose field has that value.
-                    Dim product As String = h("Product")
+                    ' Product "/<field>~<value>?...&colls=a(...),b(...)&xml" addresses the one
+                    ' object whose field has that value; colls names the collections that come with
+                    ' the objects ("Leer": the list, without collections).
+                    Dim product As String = "" & h("Product")
                     Dim doc = DataList(kind)
-                    If doc IsNot Nothing AndAlso product IsNot Nothing AndAlso product.StartsWith("/") AndAlso product.Contains("~") Then
-                        Dim sel = product.Substring(1).Split("?"c, "/"c)(0).Split("~"c)
-                        For Each o In doc.SelectNodes("List/Data/Object").OfType(Of XmlElement).ToList
-                            If Field(o, sel(0)) <> sel(1) Then o.ParentNode.RemoveChild(o)
+                    If doc IsNot Nothing Then
+                        Dim wanted = Colls(product)
+                        For Each c In doc.SelectNodes("List/Data/Object/Collections/Collection").OfType(Of XmlElement).ToList
+                            If Not wanted.Contains(c.GetAttribute("Name").ToLowerInvariant) Then c.ParentNode.RemoveChild(c)
                         Next
+                        If product.StartsWith("/") AndAlso product.Contains("~") Then
+                            Dim sel = product.Substring(1).Split("?"c, "/"c)(0).Split("~"c)
+                            doc = One(doc, sel(0), sel(1))
+                        End If
                     End If
                     ReplyXml(ctx, doc)
                 Case "/vog/betriebsdaten"
@@ -53,7 +67,10 @@ Module Rest
                             Dim t = Transfers(user).FirstOrDefault(Function(x) Field(x, "ID") = h("datenid"))
                             If t Is Nothing Then Server.Reply(ctx, 200, "text/plain", "404 Not Found") Else ReplyXml(ctx, t)
                         Case Else
-                            ReplyXml(ctx, DataList(kind))
+                            ' blcode addresses one object of the list by its code.
+                            Dim doc = DataList(kind)
+                            If doc IsNot Nothing AndAlso q("blcode") IsNot Nothing Then doc = One(doc, "Code", q("blcode"))
+                            ReplyXml(ctx, doc)
                     End Select
                 Case "/vog/geraet"
                     ' {"Fields": {...}} of one device, kept under its code; "change" must find it.
@@ -70,14 +87,15 @@ Module Rest
                     ListOf(kept).Save(Path.Combine(Server.UserStore(user), "VogGeraete.xml"))
                     Server.Reply(ctx, 200, "text/plain", "Gerät " & h("code") & If(old Is Nothing, " gemeldet", " geändert"))
                 Case "/vog/betriebsheft"
-                    ' A logbook transfer: kept as sent; recorded up to its latest "Datum".
+                    ' A logbook transfer: kept as sent; recorded for its farm up to its latest "Datum".
                     Dim body As String = Server.ReadBody(ctx)
                     Dim dates = JToken.Parse(body).SelectTokens("..Datum").Select(Function(t) t.ToString).Where(Function(s) s <> "").ToList
                     Dim id As String = Guid.NewGuid.ToString("N")
                     Dim kept = Transfers(user)
                     File.WriteAllText(Path.Combine(Server.UserStore(user), "Uebertragung-" & id & ".json"), body)
                     kept.Add(NewObject({Pair("ID", id), Pair("DisplayName", "Datenübertragung " & Now.ToString("dd.MM.yyyy HH:mm")),
-                                        Pair("Agrarbetrieb", user), Pair("Status", "Eingegangen"), Pair("Typ", "Betriebsheft"),
+                                        Pair("Agrarbetrieb", user), Pair("AgrarbetriebUUID", CStr(JToken.Parse(body).SelectToken("Fields.AgrarbetriebUUID"))),
+                                        Pair("Status", "Eingegangen"), Pair("Typ", "Betriebsheft"),
                                         Pair("AufzeichnungenBis", If(dates.Count = 0, "", dates.Max))}))
                     ListOf(kept).Save(Path.Combine(Server.UserStore(user), "Uebertragungen.xml"))
                     Server.Reply(ctx, 200, "text/plain", "/rest/avant/vogqdb/betriebsleiterdatenuebertragung/" & id)
@@ -87,6 +105,29 @@ Module Rest
                     Server.Reply(ctx, 404, "text/plain", "404 Not Found")
             End Select
         End SyncLock
+    End Sub
+
+    ' What the association holds of a farm's logbook (sAwsUrlGet, method=<kind>&betrieb=<member
+    ' number>): the collection of that kind from the farm's latest transfer that holds one, as
+    ' {"<collection>": {"Data": [...]}}. The farm is the one of data/vog/Betrieb.xml with that code,
+    ' its transfers those sent for its UUID.
+    Private Sub Mongo(ByVal ctx As HttpListenerContext, ByVal kind As String, ByVal betrieb As String)
+        Dim names As New Dictionary(Of String, String) From {{"veg", "Vegetationsjahr"}, {"pfl", "Pflanzenschutz"}, {"her", "Herbizideinsatz"},
+            {"due", "Duengung"}, {"and", "AndereMassnahme"}, {"zah", "Auszaehlung"}, {"bew", "Bewaesserung"}}
+        Dim farm = DataList("Betrieb")?.SelectNodes("List/Data/Object").OfType(Of XmlElement).FirstOrDefault(Function(o) Field(o, "Code") = betrieb)
+        If farm Is Nothing OrElse Not names.ContainsKey("" & kind) Then
+            Server.Reply(ctx, 404, "text/plain", "404 Not Found")
+            Return
+        End If
+        Dim found As JToken = Nothing
+        For Each sDir As String In Directory.GetDirectories(Server.StoreDir)
+            For Each t In Transfers(Path.GetFileName(sDir)).Where(Function(x) Field(x, "AgrarbetriebUUID") = Field(farm, "UUID"))
+                Dim c = JObject.Parse(File.ReadAllText(Path.Combine(sDir, "Uebertragung-" & Field(t, "ID") & ".json"))).SelectToken("Collections." & names(kind))
+                If c IsNot Nothing Then found = c
+            Next
+        Next
+        If found Is Nothing Then found = New JObject From {{"Data", New JArray}}
+        Server.Reply(ctx, 200, "application/json", New JObject From {{names(kind), found}}.ToString(Newtonsoft.Json.Formatting.None))
     End Sub
 
     ' The QDB page of a sent logbook (the link that the program keeps in abgaben.abgabelink).
@@ -116,6 +157,39 @@ Module Rest
         Dim answer As New JObject From {{"sys", New JObject From {{"type", "Array"}}}, {"total", items.Count}, {"skip", 0}, {"limit", 100}, {"items", New JArray(items)}}
         Server.Reply(ctx, 200, "application/json", answer.ToString)
     End Sub
+
+    ' The names in colls=a(...),b(...) of a product, in lower case (those in the brackets belong to a).
+    Private Function Colls(ByVal product As String) As List(Of String)
+        Dim names As New List(Of String)
+        Dim k As Integer = product.IndexOf("colls=")
+        If k < 0 Then Return names
+        Dim depth As Integer = 0
+        Dim name As New StringBuilder
+        For Each ch As Char In product.Substring(k + 6)
+            If ch = "("c Then depth += 1
+            If ch = ")"c Then depth -= 1
+            If depth = 0 And (ch = ","c Or ch = "&"c) Then
+                names.Add(name.ToString.ToLowerInvariant)
+                name.Clear()
+                If ch = "&"c Then Exit For
+            ElseIf depth = 0 And ch <> ")"c Then
+                name.Append(ch)
+            End If
+        Next
+        If name.Length > 0 Then names.Add(name.ToString.ToLowerInvariant)
+        Return names
+    End Function
+
+    ' The object of a list whose field (by name, in any case) has the value, as a document of its
+    ' own; Nothing when there is none.
+    Private Function One(ByVal list As XmlDocument, ByVal name As String, ByVal value As String) As XmlDocument
+        Dim o = list.SelectNodes("List/Data/Object").OfType(Of XmlElement).FirstOrDefault(
+            Function(x) x.SelectNodes("Fields/Field").OfType(Of XmlElement).Any(Function(f) String.Equals(f.GetAttribute("Name"), name, StringComparison.OrdinalIgnoreCase) And f.InnerText = value))
+        If o Is Nothing Then Return Nothing
+        Dim doc As New XmlDocument
+        doc.AppendChild(doc.ImportNode(o, True))
+        Return doc
+    End Function
 
     Private Function DataList(ByVal name As String) As XmlDocument
         Dim file As String = Path.Combine(Server.DataDir, "vog", Path.GetFileName("" & name) & ".xml")

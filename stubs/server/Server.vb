@@ -8,7 +8,8 @@ Option Explicit On
 '   My.Settings, http://127.0.0.1:8731/nutriWebServices/v0003/XWSNutriExchangeService.asmx;
 ' - the association's REST web API behind the sAzure*/sAwsUrl* addresses, the QDB links and the
 '   product API (Rest.vb);
-' - the HTTP downloads of downloads.example and files.example: LVW.CDB and LVW.fill of this repo.
+' - the HTTP downloads of downloads.example and files.example: LVW.CDB and LVW.fill of this repo,
+'   and a placeholder for the program update.
 ' Logins are checked against data/accounts.txt (user, tab, password); what is sent is kept in
 ' files under the store folder (first argument, else store/ beside Server.exe), one folder per
 ' user. The FTP server and the ordering server are not here: see setup.
@@ -84,8 +85,9 @@ Module Server
         End Try
     End Sub
 
-    ' The program's downloads of the schema files (dbupdate, dbfill) log in with the download
-    ' account; the files are those of this repo (002_CreateDB/src), copied beside Server.exe.
+    ' The program's downloads log in with the download account: the schema files (dbupdate,
+    ' dbfill) under /download/Dalnerio/ are those of this repo (002_CreateDB/src), copied beside
+    ' Server.exe; the program update under /download/app/ is data/app/Update.exe, a placeholder.
     Private Sub Download(ByVal ctx As HttpListenerContext)
         If Not BasicLogin(ctx) Then
             ctx.Response.AddHeader("WWW-Authenticate", "Basic realm=""download""")
@@ -93,8 +95,9 @@ Module Server
             Return
         End If
         Dim name As String = Path.GetFileName(ctx.Request.Url.AbsolutePath)
-        Dim file As String = Directory.GetFiles(FilesDir).FirstOrDefault(Function(f) String.Equals(Path.GetFileName(f), name, StringComparison.OrdinalIgnoreCase))
-        If file Is Nothing Or Not ctx.Request.Url.AbsolutePath.StartsWith("/download/Dalnerio/") Then
+        Dim dir As String = If(ctx.Request.Url.AbsolutePath.StartsWith("/download/app/"), Path.Combine(DataDir, "app"), FilesDir)
+        Dim file As String = Directory.GetFiles(dir).FirstOrDefault(Function(f) String.Equals(Path.GetFileName(f), name, StringComparison.OrdinalIgnoreCase))
+        If file Is Nothing Or Not (ctx.Request.Url.AbsolutePath.StartsWith("/download/Dalnerio/") Or ctx.Request.Url.AbsolutePath.StartsWith("/download/app/")) Then
             Reply(ctx, 404, "text/plain", "404 Not Found")
             Return
         End If

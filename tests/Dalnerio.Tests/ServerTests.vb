@@ -113,6 +113,23 @@ Public Class ServerTests
         End Using
     End Sub
 
+    ' WI-13, VOG branch: the association's lists, split-coded values and farm lookups land in the dwl tables.
+    <Fact>
+    Public Sub CadastralDataIsDownloadedFromTheAssociation()
+        TestRun.Open()
+        Farm("VOG")
+        Using d As New Dialogs With {.Answer = DialogResult.No}, f As New frmWiesen
+            f.Show()
+            Pick(f.cboDwlBetrieb, "B1")
+            f.cmdGetKatasterdaten.PerformClick()
+            Assert.Contains(d.Seen, Function(s) s.Contains("Herunterladen der Katasterdaten erfolgreich abgeschlossen"))
+        End Using
+        Assert.Equal("GSG1", Scalar("SELECT Kloncode FROM dwlWiesenabschnitte WHERE Code = '67-175-1-2' AND Wiesencode = '67-175-1' AND Sortecode = 'GS'"))
+        Assert.Equal("Tisens", Scalar("SELECT kgbez FROM dwlGrundparzellen WHERE parzellennr = '1201/3' AND wiesencode = '67-175-1'"))
+        Assert.Equal("Dorfweg 4 39010 Tisens", Scalar("SELECT Betriebsleiteradresse FROM dwlBetriebe WHERE Code = '67-175'"))
+        Assert.Equal("Tropfbewässerung", Scalar("SELECT BewaesserungArt FROM dwlBewaesserung WHERE BewaesserungCode = 'T'"))
+    End Sub
+
     ' The ordering server (stubs/server/setup: its database for the SQLOLEDB stand-in) takes the
     ' order unpaid; the licence stays as it was.
     <Fact>
@@ -157,5 +174,44 @@ Public Class ServerTests
             f.cmdDownloadGeraete.PerformClick()
         End Using
         Assert.Equal("R-77", Scalar("SELECT Fahrgestellnummer FROM dwlGeraete WHERE Code = '" & sCode & "'"))
+    End Sub
+    ' A booked plant-protection treatment of the marked meadow, with its sprayer and user.
+    Private Shared Sub Behandlung()
+        conn.Execute("INSERT INTO Einheiten (Code, Bezeichnung, Aktiv, VerbandCode) VALUES ('E1', 'kg', -1, 'KG')")
+        conn.Execute("INSERT INTO Mittel (Code, Bezeichnung, Mittelart, Einheitnr, Handelsregisternr, MittelcodeVB, Aktiv) VALUES ('M1', 'Score', '1', 'E1', '710', '710', -1)")
+        conn.Execute("INSERT INTO Sorten (Code, Sortenname) VALUES ('S1', 'Gala')")
+        conn.Execute("INSERT INTO Wiesen (Code, Wiesenname) VALUES ('W1', 'Leitenacker')")
+        conn.Execute("INSERT INTO Wiesenabschnitte (Code, WiesenCode, SortenCode, BetriebsCode, Gap, Aktiv, Pflanzdatum, Flaeche, VerbandCode) VALUES ('WAB1', 'W1', 'S1', 'B1', -1, -1, 2015, 5000, 'WA-1012')")
+        conn.Execute("INSERT INTO Maschinen (Code, Aktiv, Bezeichnung, Geraeteartcode, VerbandCode) VALUES ('MA1', -1, 'Sprüher Lipco', '4', 'G-1')")
+        conn.Execute("INSERT INTO Personen (Code, Aktiv, Vorname, Nachname) VALUES ('P1', -1, 'Anna', 'Gruber')")
+        conn.Execute("INSERT INTO Buchung (Code, Buchungsnr, Wirtschaftsjahr, Buchungsdatum, BuchungsartCode, Gap, Gesamthl, GesamtFlaeche, Spritzvermerk) VALUES ('BU1', 1, 2026, '" & Format(Now.Date, "yyyy-MM-dd 00:00:00") & "', '2', -1, 5, 5000, '')")
+        conn.Execute("INSERT INTO BuchungMittel (Code, Buchungsnr, Wirtschaftsjahr, Mittelcode, Einheit, Menge_hl, Menge) VALUES ('BM1', 1, 2026, 'M1', 'kg', 0.2, 1)")
+        conn.Execute("INSERT INTO BuchungMittelEinsatzgrund (Code, Buchungsnr, Wirtschaftsjahr, Mittelcode, Einsatzgrund) VALUES ('BE1', 1, 2026, 'M1', '101')")
+        conn.Execute("INSERT INTO BuchungWiesenabschnitte (Code, Buchungsnr, Wirtschaftsjahr, WiesenabschnittCode, Flaeche, hl) VALUES ('BW1', 1, 2026, 'WAB1', 5000, 5)")
+        conn.Execute("INSERT INTO BuchungMaschinen (Code, Buchungsnr, Wirtschaftsjahr, Maschinencode) VALUES ('BMA1', 1, 2026, 'MA1')")
+        conn.Execute("INSERT INTO BuchungPersonen (Code, Buchungsnr, Wirtschaftsjahr, Personencode) VALUES ('BP1', 1, 2026, 'P1')")
+    End Sub
+
+    ' GG-04 and GG-09: the treatment sent with the logbook comes back among the measures fetched.
+    <Fact>
+    Public Sub LogbookSentComesBackAsTheMeasuresSent()
+        TestRun.Open()
+        Farm()
+        Behandlung()
+        fGlobalGapDrucken = New frmGlobalGapDrucken
+        Using d As New Dialogs, f As frmGlobalGapDrucken = fGlobalGapDrucken
+            f.Show()
+            Pick(f.cboBetrieb, "B1")
+            f.radErsteabgabe.Checked = True
+            f.dtFilterBis.Value = Now.Date
+            f.chkSendAlles.Checked = False
+            f.radPfl.Checked = True
+            ClickCell(f.grdWiesen, 1, 1)
+            f.cmdOnlineSend.PerformClick()
+            Assert.Contains(d.Seen, Function(s) s.Contains("Abgabe der Pflanzenschutzdaten des digitalen Betriebsheftes erfolgreich abgeschlossen"))
+            Raise(f.cmdGetMassnahmen, "OnClick", EventArgs.Empty)
+        End Using
+        Assert.Equal("G-1", Scalar("SELECT geraet FROM getmassnahme WHERE code = '12026'"))
+        Assert.Equal(5.0, Scalar("SELECT bruehmenge FROM getmassnahme WHERE code = '12026'"))
     End Sub
 End Class
