@@ -76,4 +76,274 @@ Public Class frmGlobalGapDruckenTests
             Assert.Contains(d.Seen, Function(s) s.Contains("Massnahmen ab " & Format(Now.Date, "dd.MM.yyyy") & " gelöscht"))
         End Using
     End Sub
+
+    ' --- The checks and prints before sending (GG-03, GG-11..GG-31) ---
+
+    ''' <summary>Farm B1 (GARVIVO member) with Gap section WAB1 (Leitenacker/Gala 2015, 5000 m², 400 m) and two
+    ''' products: Score (substance 2444 Difenoconazol, group 3 Triazole, max. one use) and Cuprozin (2486 copper,
+    ''' group 5). Bookings 1 (30 days ago: Score 0,2 and Cuprozin 0,5 per hl) and 2 (10 days ago: Score 0,2 per hl),
+    ''' each on WAB1 with 10 hl, so Score comes to 4 kg/ha a treatment.</summary>
+    Private Function Spritzungen() As String
+        Dim sRun As String = TestRun.Open()
+        conn.Execute("INSERT INTO dwlVermarktungsbetriebe (Code, OG, Verband) VALUES ('OG67', '67', 'GARVIVO')")
+        conn.Execute("INSERT INTO Betriebe (Code, Aktiv, Standard, Firma, Vorname, Nachname, Vermarktungsbetrieb) VALUES ('B1', -1, -1, 'Obsthof Sonnleiten', 'Anna', 'Gruber', 'OG67')")
+        conn.Execute("INSERT INTO Wiesen (Code, Wiesenname) VALUES ('W1', 'Leitenacker')")
+        conn.Execute("INSERT INTO Sorten (Code, Sortenname) VALUES ('S1', 'Gala')")
+        conn.Execute("INSERT INTO Wiesenabschnitte (Code, WiesenCode, SortenCode, BetriebsCode, Gap, Aktiv, Pflanzdatum, Flaeche, Bruttoflaeche, Meereshoehe) VALUES ('WAB1', 'W1', 'S1', 'B1', -1, -1, 2015, 5000, 5000, 400)")
+        conn.Execute("INSERT INTO Einheiten (Code, Bezeichnung, aktiv, VerbandCode) VALUES ('E1', 'kg', -1, '1')")
+        conn.Execute("INSERT INTO Mittel (Code, Bezeichnung, Aktiv, Mittelart, Einheitnr, MittelcodeVB, Handelsregisternr, Karenzzeit, MaxDosis, MaxDosisProAnw, MaxDosisProAnwBruehe, maxbehandlung) VALUES ('M1', 'Score', -1, '1', 'E1', '710', '710', 14, 1, 1, 0.1, 1)")
+        conn.Execute("INSERT INTO Mittel (Code, Bezeichnung, Aktiv, Mittelart, Einheitnr, MittelcodeVB, Handelsregisternr) VALUES ('M2', 'Cuprozin', -1, '1', 'E1', '720', '720')")
+        conn.Execute("INSERT INTO Wirkstoffgruppe (Code, Bezeichnung, Einsatzbeschr) VALUES ('3', 'Triazole', 1)")
+        conn.Execute("INSERT INTO Wirkstoffgruppe (Code, Bezeichnung, Einsatzbeschr) VALUES ('5', 'Kupfer', 0)")
+        conn.Execute("INSERT INTO Wirkstoffe (Code, Bezeichnung, WirkstoffgruppeCode, MaxDosis, MaxDosisProAnw, maxbehandlung) VALUES ('2444', 'Difenoconazol', '3', 0.5, 0.1, 1)")
+        conn.Execute("INSERT INTO Wirkstoffe (Code, Bezeichnung, WirkstoffgruppeCode, MaxDosis, MaxDosisProAnw) VALUES ('2486', 'Kupferhydroxid', '5', 3, 1)")
+        conn.Execute("INSERT INTO MittelWirkstoffe (Code, MittelNr, WirkstoffNr, Bezeichnung, Menge_Einheit) VALUES ('MW1', 'M1', '2444', 'Difenoconazol', 250)")
+        conn.Execute("INSERT INTO MittelWirkstoffe (Code, MittelNr, WirkstoffNr, Bezeichnung, Menge_Einheit) VALUES ('MW2', 'M2', '2486', 'Kupferhydroxid', 300)")
+        For Each b In {"1,-30,M1:0.2 M2:0.5", "2,-10,M1:0.2"}
+            Dim v() As String = b.Split(","c)
+            conn.Execute("INSERT INTO Buchung (Code, Buchungsnr, Wirtschaftsjahr, Buchungsdatum, BuchungsartCode, Gap, Konzentration) VALUES ('BU" & v(0) & "', " & v(0) & ", 2026, '" & Format(Now.Date.AddDays(CInt(v(1))), "yyyy-MM-dd 00:00:00") & "', '2', -1, 1)")
+            conn.Execute("INSERT INTO BuchungWiesenabschnitte (Code, Buchungsnr, Wirtschaftsjahr, WiesenabschnittCode, Flaeche, hl) VALUES ('BW" & v(0) & "', " & v(0) & ", 2026, 'WAB1', 5000, 10)")
+            For Each m In v(2).Split(" "c)
+                conn.Execute("INSERT INTO BuchungMittel (Code, Buchungsnr, Wirtschaftsjahr, Mittelcode, Einheit, Menge_hl) VALUES ('BM" & v(0) & m.Substring(0, 2) & "', " & v(0) & ", 2026, '" & m.Substring(0, 2) & "', 'kg', " & m.Substring(3) & ")")
+            Next
+        Next
+        Return sRun
+    End Function
+
+    Private Function Report(ByVal sName As String) As String
+        Dim sFile As String = Path.Combine(sAppPath, "reports", sName & ".txt")
+        Return If(File.Exists(sFile), File.ReadAllText(sFile), "")
+    End Function
+
+    ''' <summary>A hidden design button, clicked as its handler is wired (no code shows it).</summary>
+    Private Sub Design(ByVal b As Button)
+        Raise(b, "OnClick", EventArgs.Empty)
+    End Sub
+
+    <Fact>
+    Public Sub SupplementarySheetOfTheChosenFarmIsPrintedAndDesigned()
+        Spritzungen()
+        Using d As New Dialogs, f As frmGlobalGapDrucken = Open()
+            f.cboBetrieb.SelectedIndex = 0
+            f.cmdPreviewZusatz.PerformClick()
+            Assert.Contains("Betriebsauswahl: Es wurde kein Betrieb ausgewählt !", d.Seen)
+            ChooseCode(f.cboBetrieb, "B1")
+            f.cmdPreviewZusatz.PerformClick()
+            Assert.Contains("Field Firma = Obsthof Sonnleiten (Text)", Report("Spritzheft_Zusatz"))
+            Raise(f.grpSpritzheft, "OnDoubleClick", EventArgs.Empty)
+            f.cmdDesign_Deckblattzusatz.PerformClick()
+            Assert.Contains("Mode Design", Report("Spritzheft_Zusatz"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub PreHarvestIntervalCheckPrintsTheTreatmentsTooCloseToHarvest()
+        Spritzungen()
+        conn.Execute("INSERT INTO BluehErnteBeginn (Code, Wirtschaftsjahr, WiesenabschnittCode, Erntebeginn, KeineErnte) VALUES ('E1', 2026, 'WAB1', '" & Format(Now.Date.AddDays(-5), "dd.MM.yyyy") & "', 0)")
+        Using d As New Dialogs, f As frmGlobalGapDrucken = Open()
+            f.cmdPreviewKarenz.PerformClick()
+            Dim s As String = Report("karenzzeitkontrolle")
+            Assert.Contains("Field Buchungsdatum = " & Now.Date.AddDays(-10).ToOADate & " (Date)", s)
+            Assert.Contains("End 1 page(s), 1 record(s)", s)
+            Design(f.cmdDesignKarenz)
+            Assert.Contains("Mode Design", Report("Karenzzeitkontrolle"))
+            conn.Execute("UPDATE Mittel SET Karenzzeit = 1")
+            f.cmdPreviewKarenz.PerformClick()
+            Assert.Contains("Karenzzeitkontrolle: Alle voraussichtlichen Erntetermine sind zulässig !", d.Seen)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ApprovalCheckNamesDifferingTradeNamesAndPrintsExpiredProducts()
+        Spritzungen()
+        conn.Execute("INSERT INTO dwlpositivliste (Code, MittelCode, Handelsname) VALUES ('P1', '710', 'Score 250 EC')")
+        conn.Execute("INSERT INTO dwlpositivliste (Code, MittelCode, Handelsname) VALUES ('P2', '720', 'Cuprozin')")
+        conn.Execute("UPDATE Mittel SET zugelassenbis = '" & Format(Now.Date.AddDays(-20), "yyyy-MM-dd 00:00:00") & "' WHERE Code = 'M1'")
+        Using d As New Dialogs, f As frmGlobalGapDrucken = Open()
+            f.cmdPreviewWirkstoffe.PerformClick()
+            Dim sName As String = d.Seen.Single(Function(x) x.StartsWith("Handelsnamenvergleich"))
+            Assert.Contains("Handelsname Dalnerio: 'Score' - Handelsname Verbandsdatenbank: 'Score 250 EC'", sName)
+            Assert.DoesNotContain("Cuprozin", sName)
+            Dim s As String = Report("mittelzulassungskontrolle")
+            Assert.Contains("Field Bezeichnung = Score (Text)", s)
+            Assert.Contains("Record 1", s)
+            Assert.DoesNotContain("Record 2", s)
+            Design(f.cmdDesignMittelzulassung)
+            Assert.Contains("Mode Design", Report("mittelzulassungskontrolle"))
+            Design(f.cmdDesignWirkstoff)
+            Assert.Contains("Mode Design", Report("wirkstoffkontrolle"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ActiveSubstanceGroupUsesAboveTheirLimitAreNamed()
+        Spritzungen()
+        Using d As New Dialogs, f As frmGlobalGapDrucken = Open()
+            f.cmdPreviewWirkstoffgruppe.PerformClick()
+            Assert.Contains(d.Seen, Function(x) x.StartsWith("Überschreitung Einsatzhäufigkeit von Wirkstoffengruppen:") And x.Contains("Überschreitung Triazole: Leitenacker Gala 2015 - Einsätze: 2 - max. zulässige Einsätze: 1"))
+            Assert.Contains("Überschreitung der Maximalmenge Jahr/Ha: Keine Überschreitungen der Maximalmenge Jahr/Ha der Wirkstoffgruppen vorhanden !", d.Seen)
+            Design(f.cmdDesignWirkstoffgruppe)
+            Assert.Contains("Mode Design", Report("wirkstoffgruppenkontrolle"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub MaxDoseCheckPrintsTheTreatmentsAboveTheDosePerApplication()
+        Spritzungen()
+        Using d As New Dialogs, f As frmGlobalGapDrucken = Open()
+            f.cmdMaxdosis.PerformClick()
+            Dim s As String = Report("maxdosiskontrolleanwendung")
+            Assert.Contains("Field Handelsname = Score (Text)", s)
+            Assert.Contains("Field Referenz = 4 (Numeric)", s)
+            Assert.Contains("Record 2", s)
+            Assert.Equal("", Report("maxdosiskontrolle"))
+            For Each b In {f.cmdDesignMaxDosis, f.cmdDesignMaxDosisAnwendung, f.cmdDesignMaxDosisHerbizid}
+                Design(b)
+            Next
+            For Each sName In {"maxdosiskontrolle", "maxdosiskontrolleanwendung", "maxdosiskontrolleherbizid"}
+                Assert.Contains("Mode Design", Report(sName))
+            Next
+        End Using
+    End Sub
+
+    ' Below the dose per application, the season's sum is checked next.
+    <Fact>
+    Public Sub MaxDoseCheckGoesOnToTheSeasonDose()
+        Spritzungen()
+        conn.Execute("UPDATE Mittel SET MaxDosisProAnw = 5, MaxDosis = 6 WHERE Code = 'M1'")
+        Using d As New Dialogs, f As frmGlobalGapDrucken = Open()
+            f.cmdMaxdosis.PerformClick()
+            Assert.Contains("Field Referenz = 8 (Numeric)", Report("maxdosiskontrolle"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub MaxDosePerHlCheckPrintsTheTreatmentsAboveIt()
+        Spritzungen()
+        Using d As New Dialogs, f As frmGlobalGapDrucken = Open()
+            f.cmdMaxDosisMittelBruehe.PerformClick()
+            Dim s As String = Report("maxdosiskontrollemittelbruehe")
+            Assert.Contains("Field Handelsname = Score (Text)", s)
+            Assert.Contains("Field Buchungsnr = 2 (Numeric)", s)
+            Assert.DoesNotContain("Cuprozin", s)
+            Design(f.cmdDesignMaxDosisMittelBruehe)
+            Assert.Contains("Mode Design", Report("maxdosiskontrollemittelbruehe"))
+            conn.Execute("UPDATE Mittel SET MaxDosisProAnwBruehe = 0.2 WHERE Code = 'M1'")
+            f.cmdMaxDosisMittelBruehe.PerformClick()
+            Assert.Contains("Kontrolle Maximaldosierung Mittel/Hl: Keine Überschreitungen der Mittelmaximaldosis/Hl vorhanden !", d.Seen)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub NitrogenCheckNamesWinterFertilisingAndTheDosesAboveTheLimits()
+        Spritzungen()
+        conn.Execute("INSERT INTO Mittel (Code, Bezeichnung, Aktiv, Mittelart, Einheitnr) VALUES ('M3', 'Kalkammonsalpeter', -1, '6', 'E1')")
+        conn.Execute("INSERT INTO MittelNaehrstoffe (Code, MittelNr, Kontrollelement, Menge_Einheit) VALUES ('MN1', 'M3', 'N', 27)")
+        conn.Execute("INSERT INTO Buchung (Code, Buchungsnr, Wirtschaftsjahr, Buchungsdatum, BuchungsartCode, Gap, GesamtFlaeche) VALUES ('BU3', 3, 2026, '" & Format(Now.Date.AddDays(-5), "yyyy-MM-dd 00:00:00") & "', '5', -1, 5000)")
+        conn.Execute("INSERT INTO BuchungWiesenabschnitte (Code, Buchungsnr, Wirtschaftsjahr, WiesenabschnittCode, Flaeche, hl) VALUES ('BW3', 3, 2026, 'WAB1', 5000, 0)")
+        conn.Execute("INSERT INTO BuchungMittel (Code, Buchungsnr, Wirtschaftsjahr, Mittelcode, Einheit, Menge) VALUES ('BM3', 3, 2026, 'M3', 'kg', 250)")
+        Using d As New Dialogs, f As frmGlobalGapDrucken = Open()
+            f.cmdPreviewDuenger.PerformClick()
+            Dim bWinter As Boolean = Now.Date.AddDays(-5).Month = 12 Or Now.Date.AddDays(-5).Month < 3
+            Assert.Equal(bWinter, d.Seen.Contains("Düngemassnahme im falschen Zeitraum: Düngemassnahmen sind vom 1. Dezember bis Ende Februar untersagt ! Kontrollieren Sie die Buchung Nr. 3/ Buchungsdatum " & Now.Date.AddDays(-5)))
+            Dim sN As String = d.Seen.Single(Function(x) x.StartsWith("Stickstoffüberschreitung:"))
+            Assert.Contains("Überschreitungen Stickstoffgabe pro Gabe von 60 KG / HA" & vbCrLf & " Leitenacker Gala 2015 - Stickstoff/Ha: 135 Kg", sN)
+            Assert.Contains("Überschreitungen Stickstoffgabe pro Jahr von 110 KG / HA" & vbCrLf & " Leitenacker Gala 2015 - Stickstoff/Ha: 135 Kg", sN)
+            Assert.Contains("Kaliumeinsätze: Es liegen keine Überschreitungen bei den Kaliumeinsätzen vor !", d.Seen)
+            f.cmdAnzeigeNaehrstoffe.PerformClick()
+            Assert.Contains("Field Bezeichnung = Kalkammonsalpeter (Text)", Report("SpritzheftDuengerKontrolle"))
+            Assert.Contains("Field Menge_Ha = 135 (Numeric)", Report("SpritzheftDuengerKontrolle"))
+            Design(f.cmdDesignNaehrstoffe)
+            Assert.Contains("Mode Design", Report("SpritzheftDuengerKontrolle"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ActiveSubstanceChecksNameOveruseAndUsesInForbiddenPeriods()
+        Spritzungen()
+        conn.Execute("UPDATE Wirkstoffe SET BisBluehbeginn = -1 WHERE Code = '2444'")
+        conn.Execute("UPDATE Wirkstoffe SET erlaubtabtag = '" & Now.Date.AddDays(-20).Day & "', erlaubtabmonat = '" & Now.Date.AddDays(-20).Month & "' WHERE Code = '2486'")
+        conn.Execute("INSERT INTO BluehErnteBeginn (Code, Wirtschaftsjahr, WiesenabschnittCode, Bluehbeginn, Bluehende, KeineErnte) VALUES ('E1', 2026, 'WAB1', '" & Format(Now.Date.AddDays(-20), "dd.MM.yyyy") & "', '" & Format(Now.Date.AddDays(-15), "dd.MM.yyyy") & "', 0)")
+        Using d As New Dialogs, f As frmGlobalGapDrucken = Open()
+            f.cmdPreviewWirk.PerformClick()
+            Assert.Contains(d.Seen, Function(x) x.StartsWith("Überschreitung Einsatzhäufigkeit von Wirkstoffen/Mittel:") And x.Contains("Überschreitung Difenoconazol: Leitenacker Gala 2015 - Einsätze: 2 - max. zulässige Einsätze: 1"))
+            Assert.Contains(d.Seen, Function(x) x.StartsWith("Einsatz Wirkstoff in nicht zulässigen Zeitraum:") And x.Contains("Falscher Zeitraum Kupferhydroxid: Leitenacker Gala 2015 - Cuprozin - Einsatz am " & Format(Now.Date.AddDays(-30), "dd.MM.yyyy")))
+            Assert.Contains(d.Seen, Function(x) x.StartsWith("Einsatz nicht erlaubter Zeitraum von Wirkstoffen bis Blühbeginn:") And x.Contains("Einsatz am " & Format(Now.Date.AddDays(-10), "dd.MM.yyyy") & " - Score - Difenoconazol") And Not x.Contains(Format(Now.Date.AddDays(-30), "dd.MM.yyyy")))
+            Design(f.cmdDesignWirkstoffeinsatzhaeufigkeit)
+            Assert.Contains("Field wirkstoff = Difenoconazol (Text)", Report("wirkstoffeinsatzkontrolle"))
+            ' A Gap section without altitude stops the blossom checks.
+            conn.Execute("UPDATE Wiesenabschnitte SET Meereshoehe = 0")
+            d.Seen.Clear()
+            f.cmdPreviewWirk.PerformClick()
+            Assert.Contains(d.Seen, Function(x) x.StartsWith("Keine Meereshöhe bei den Wiesenabschnitten:"))
+            Assert.DoesNotContain(d.Seen, Function(x) x.Contains("Blühbeginn"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub UsesOfTheCountedActiveSubstancesArePrinted()
+        Spritzungen()
+        Using d As New Dialogs, f As frmGlobalGapDrucken = Open()
+            f.cmdEinsatzWirkstoffe.PerformClick()
+            Assert.Contains("Field wirkstoffeinsatz = 1 (Numeric)", Report("wirkstoffeeinsatz"))
+            Design(f.cmdDesignWirkstoffeinsatz)
+            Assert.Contains("Mode Design", Report("wirkstoffeeinsatz"))
+            f.cmdAnzahlwirkstoffeinsätze.PerformClick()
+            Dim s As String = Report("wirkstoffeeinsatzalles")
+            Assert.Contains("  Field wirkstoffeinsatz = 2 (Numeric)" & vbLf & "  Field Wirkstoff = Difenoconazol (Text)", s)
+            Assert.Contains("  Field wirkstoffeinsatz = 1 (Numeric)" & vbLf & "  Field Wirkstoff = Kupferhydroxid (Text)", s)
+            Design(f.cmdDesignWirkstoffeinsaetze)
+            Assert.Contains("Mode Design", Report("wirkstoffeeinsatzalles"))
+            f.cmdSterol.PerformClick()
+            Assert.Contains("  Field Wirkstoff = Difenoconazol (Text)" & vbLf & "  Field wirkstoffeinsatz = 2 (Numeric)" & vbLf & "End 1 page(s), 1 record(s)", Report("steroleinsatz"))
+            Design(f.cmdDesignSterol)
+            Assert.Contains("Mode Design", Report("steroleinsatz"))
+            conn.Execute("DELETE FROM MittelWirkstoffe")
+            f.cmdEinsatzWirkstoffe.PerformClick()
+            f.cmdSterol.PerformClick()
+            f.cmdAnzahlwirkstoffeinsätze.PerformClick()
+            Assert.Equal({"Kontrolle Wirkstoffeinsätze: Keine Überschreitungen der Wirkstoffeinsätze !", "Kontrolle SSH: Keine Überschreitungen der Wirkstoffeinsätze !", "Wirkstoffeinsätze: Es wurden keine Wirkstoffeinsätze gefunden !"}, d.Seen)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ActiveSubstanceGroupUsesAndCopperPerHectareArePrinted()
+        Spritzungen()
+        Using d As New Dialogs, f As frmGlobalGapDrucken = Open()
+            f.cmdAnzahlWirkstoffgruppeneinsaetze.PerformClick()
+            Dim s As String = Report("wirkstoffgruppeneinsatzalles")
+            Assert.Contains("  Field wirkstoffeinsatz = 2 (Numeric)" & vbLf & "  Field Wirkstoff = Triazole (Text)", s)
+            Assert.Contains("  Field wirkstoffeinsatz = 1 (Numeric)" & vbLf & "  Field Wirkstoff = Kupfer (Text)", s)
+            Design(f.cmdDesignWirkstoffgruppeneinsaetze)
+            Assert.Contains("Mode Design", Report("wirkstoffgruppeneinsatzalles"))
+            f.cmdEinsatzWirkstoffgruppen.PerformClick()
+            Assert.Contains("Field wirkreferenz = 3 (Numeric)", Report("wirkstoffgruppeeinsatz"))
+            Design(f.cmdDesignWirkstoffgruppenMenge)
+            Assert.Contains("Mode Design", Report("wirkstoffgruppeeinsatz"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub HerbicideEthrelAndChosenProductUsesArePrinted()
+        Spritzungen()
+        conn.Execute("UPDATE Mittel SET MittelcodeVB = '116' WHERE Code = 'M2'")
+        Using d As New Dialogs, f As frmGlobalGapDrucken = Open()
+            f.cmdEinsatzHerbizide.PerformClick()
+            Dim s As String = Report("einsatzherbizide")
+            Assert.Contains("  Field Wirkstoff = Difenoconazol (Text)" & vbLf & "  Field Wirkreferenz = 20 (Numeric)" & vbLf & "  Field Gesamtmenge = 4 (Numeric)", s)
+            Assert.Contains("  Field Wirkstoff = Kupferhydroxid (Text)" & vbLf & "  Field Wirkreferenz = 30 (Numeric)", s)
+            Design(f.cmdDesignEinsatzHerbizide)
+            Assert.Contains("Mode Design", Report("einsatzherbizide"))
+            f.cmdEthrel.PerformClick()
+            s = Report("ethreleinsatz")
+            Assert.Contains("Field Handelsname = Cuprozin (Text)", s)
+            Assert.Contains("  Field konzentration = 1 (Numeric)" & vbLf & "  Field wirkstoffeinsatz = 1 (Numeric)" & vbLf & "End 1 page(s), 1 record(s)", s)
+            Design(f.cmdDesignEthrel)
+            Assert.Contains("Mode Design", Report("ethreleinsatz"))
+            ChooseCode(f.cboMittelWirkstoffAnzeige, "M2")
+            f.cmdAnzahlwirkstoffeinsätze.PerformClick()
+            Assert.Contains("Mode Preview", Report("ethreleinsatz"))
+            Assert.Contains("Field Handelsname = Cuprozin (Text)", Report("ethreleinsatz"))
+        End Using
+    End Sub
 End Class
