@@ -61,7 +61,7 @@ Partial Module DalnerioMod
 
           ' Every child element needs a Name attribute. Without one, Item returns Nothing and
           ' .Value throws.
-          Select Case element.Attributes.Item("Name").Value
+          Select Case element.Attributes("Name").Value
             Case "Code"
               code = element.InnerText
 
@@ -212,7 +212,7 @@ Partial Module DalnerioMod
 
       For Each parent In child.ChildNodes
         For Each element As XmlNode In parent.ChildNodes
-          Select Case element.Attributes.Item("Name").Value
+          Select Case element.Attributes("Name").Value
             Case "ID"
               code = element.InnerText
 

@@ -130,6 +130,45 @@ Public Class ServerTests
         Assert.Equal("Tropfbewässerung", Scalar("SELECT BewaesserungArt FROM dwlBewaesserung WHERE BewaesserungCode = 'T'"))
     End Sub
 
+    ' SM-11: products, fertilisers and their master data downloaded with the standard farm's login.
+    <Fact>
+    Public Sub ProductsAndFertilisersAreDownloaded()
+        TestRun.Open()
+        Farm("VOG")
+        fMittel = New frmSpritzmittel
+        Using d As New Dialogs, f As frmSpritzmittel = fMittel
+            f.Show()
+            CType(Member(f, "cmdGetPositivliste"), Button).PerformClick()
+        End Using
+        Assert.Equal("1", Scalar("SELECT Pflart FROM dwlpositivliste WHERE Handelsname = 'Cupro Blau'"))
+        Assert.Equal("2", Scalar("SELECT DuengerArtCode FROM dwlpositivlisteDuenger WHERE Handelsname = 'Kali 60'"))
+        Assert.Equal(185.0, Scalar("SELECT maxmenge FROM Naehrstoffe WHERE Bezeichnung = 'K2O - Kaliumoxid'"))
+        Assert.Equal(8.0, Scalar("SELECT Einsatzbeschr FROM Wirkstoffgruppe WHERE Code = 'M1'"))
+        Assert.Equal("Landhandel Süd", Scalar("SELECT name FROM sd_vertrieb WHERE uid = 'V1'"))
+    End Sub
+
+    ' DU-06 and DU-07: a soil fertiliser of the positive list takes its nutrients from the
+    ' association's addressed object (collections Naehrstoff, Hersteller), inserted and updated.
+    <Fact>
+    Public Sub FertiliserOfThePositiveListGetsItsNutrients()
+        TestRun.Open()
+        Farm("VOG")
+        conn.Execute("INSERT INTO duengemittel (id, Handelsname, GruppenText, last_change) VALUES (4711, 'Kali 60', 'Bodendünger', '10.01.2026')")
+        conn.Execute("INSERT INTO dwlpositivlisteDuenger (Code, Zulassungsnr, Handelsname, DuengerArtCode, MengenEH, herstellercode) VALUES ('4711', '4711', 'Kali 60', '2', '9', 'H')")
+        conn.Execute("INSERT INTO Naehrstoffe (Code, Bezeichnung) VALUES ('3', 'K2O - Kaliumoxid')")
+        fDuenger = New frmDuenger
+        Using d As New Dialogs, f As frmDuenger = fDuenger
+            f.Show()
+            f.cboDuengerInsert.SelectedIndex = f.cboDuengerInsert.FindStringExact("Kali 60")
+            f.cmdDuengerInsert.PerformClick()
+            Assert.Equal("H1", Scalar("SELECT Hersteller FROM Mittel WHERE Handelsregisternr = '4711' AND Mittelart = '6'"))
+            Assert.Equal(60.0, Scalar("SELECT Menge_Einheit FROM MittelNaehrstoffe WHERE NaehrstoffNr = '3' AND Kontrollelement = 'K2O'"))
+            conn.Execute("DELETE FROM MittelNaehrstoffe")
+            f.cmdDuengerAkt.PerformClick()
+        End Using
+        Assert.Equal(60.0, Scalar("SELECT Menge_Einheit FROM MittelNaehrstoffe WHERE NaehrstoffNr = '3'"))
+    End Sub
+
     ' The ordering server (stubs/server/setup: its database for the SQLOLEDB stand-in) takes the
     ' order unpaid; the licence stays as it was.
     <Fact>
