@@ -8,7 +8,8 @@ Imports Newtonsoft.Json.Linq
 ' sAzurePostBetriebsheft and sAzureVersionUrl (My.Settings, under http://127.0.0.1:8731/vog/),
 ' for the QDB links of sent logbooks (qdb*.example, qdb.vog.it) and for the product API
 ' (api.contentful.com). Every /vog/ call must bring the key of data/functions.key in x-functions-key
-' and, but for the farm-data lookup sAwsUrlGet (/vog/mongo), a login of data/accounts.txt. Lists
+' and, but for the farm-data lookup sAwsUrlGet (/vog/mongo) and the version check
+' (sAzureVersionUrl), a login of data/accounts.txt. Lists
 ' answer in the API's XML (List/Data/Object/Fields/Field Name="..."), an addressed object as
 ' Object/Fields with its Collections/Collection Name="..."/Data/Object/...: master data from
 ' data/vog/<method or url>.xml, as they are; devices and logbooks that a user posts are kept in his
@@ -21,10 +22,14 @@ Module Rest
             Server.Reply(ctx, 401, "text/plain", "401 Unauthorized")
             Return
         End If
+        ' The farm-data lookup and the version check bring the key alone.
         If ctx.Request.Url.AbsolutePath.ToLowerInvariant = "/vog/mongo" Then
             SyncLock Server.StoreLock
                 Mongo(ctx, q("method"), q("betrieb"))
             End SyncLock
+            Return
+        ElseIf ctx.Request.Url.AbsolutePath.ToLowerInvariant = "/vog/version" Then
+            ReplyXml(ctx, DataList("version"))
             Return
         End If
         ' The master-data calls log in by headers, the others by the query string.
@@ -99,8 +104,6 @@ Module Rest
                                         Pair("AufzeichnungenBis", If(dates.Count = 0, "", dates.Max))}))
                     ListOf(kept).Save(Path.Combine(Server.UserStore(user), "Uebertragungen.xml"))
                     Server.Reply(ctx, 200, "text/plain", "/rest/avant/vogqdb/betriebsleiterdatenuebertragung/" & id)
-                Case "/vog/version"
-                    ReplyXml(ctx, DataList("version"))
                 Case Else
                     Server.Reply(ctx, 404, "text/plain", "404 Not Found")
             End Select

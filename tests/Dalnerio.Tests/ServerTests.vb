@@ -217,7 +217,7 @@ Public Class ServerTests
     ' A booked plant-protection treatment of the marked meadow, with its sprayer and user.
     Private Shared Sub Behandlung()
         conn.Execute("INSERT INTO Einheiten (Code, Bezeichnung, Aktiv, VerbandCode) VALUES ('E1', 'kg', -1, 'KG')")
-        conn.Execute("INSERT INTO Mittel (Code, Bezeichnung, Mittelart, Einheitnr, Handelsregisternr, MittelcodeVB, Aktiv) VALUES ('M1', 'Score', '1', 'E1', '710', '710', -1)")
+        conn.Execute("INSERT INTO Mittel (Code, Bezeichnung, Mittelart, Einheitnr, Handelsregisternr, MittelcodeVB, Aktiv, lastchange) VALUES ('M1', 'Score', '1', 'E1', '710', '710', -1, '10.01.2026')")
         conn.Execute("INSERT INTO Sorten (Code, Sortenname) VALUES ('S1', 'Gala')")
         conn.Execute("INSERT INTO Wiesen (Code, Wiesenname) VALUES ('W1', 'Leitenacker')")
         conn.Execute("INSERT INTO Wiesenabschnitte (Code, WiesenCode, SortenCode, BetriebsCode, Gap, Aktiv, Pflanzdatum, Flaeche, VerbandCode) VALUES ('WAB1', 'W1', 'S1', 'B1', -1, -1, 2015, 5000, 'WA-1012')")
@@ -252,5 +252,43 @@ Public Class ServerTests
         End Using
         Assert.Equal("G-1", Scalar("SELECT geraet FROM getmassnahme WHERE code = '12026'"))
         Assert.Equal(5.0, Scalar("SELECT bruehmenge FROM getmassnahme WHERE code = '12026'"))
+    End Sub
+
+    ' The VOG farm's section with its planting UUID and its blossom and harvest dates.
+    Private Shared Sub BluehErnte()
+        conn.Execute("INSERT INTO Kulturen (Code, Kulturname) VALUES ('K1', 'Apfel')")
+        conn.Execute("UPDATE Wiesenabschnitte SET UUID = 'b0000000-0067-0175-0001-000000000002', KulturCode = 'K1'")
+        conn.Execute("INSERT INTO BluehErnteBeginn (Code, Wirtschaftsjahr, WiesenabschnittCode, Bluehbeginn, Bluehende, Erntebeginn, SchaetzungEff, KeineErnte) VALUES ('" & CreateGUID() & "', 2026, 'WAB1', '10.04.2026', '25.04.2026', '01.09.2026', '30', 0)")
+    End Sub
+
+    ' GG-04 for VOG: a prepared logbook file sent first (chkJsonImport), then the second submission
+    ' sends what the association holds of it (sAwsUrlGet) together with the treatment since.
+    <Fact>
+    Public Sub SecondSubmissionTakesWhatTheAssociationHolds()
+        Dim sRun As String = TestRun.Open()
+        Farm("VOG")
+        Behandlung()
+        BluehErnte()
+        File.WriteAllText(Path.Combine(sRun, "importprodata.json"), "{""Fields"": {""Erntejahr"": 2026, ""AgrarbetriebUUID"": ""c0ffee00-0067-0175-0000-000000000001"", ""Typ"": ""Abgabe"", ""AufzeichnungenBis"": ""2026-05-02""}, " &
+                          """Collections"": {""Pflanzenschutz"": {""Data"": [{""Fields"": {""AnwendungID"": ""7_67-175"", ""Datum"": ""2026-05-02""}}]}}}")
+        fGlobalGapDrucken = New frmGlobalGapDrucken
+        Using d As New Dialogs, f As frmGlobalGapDrucken = fGlobalGapDrucken
+            f.Show()
+            Pick(f.cboBetrieb, "B1")
+            f.radErsteabgabe.Checked = True
+            f.chkJsonImport.Checked = True
+            f.cmdOnlineSend.PerformClick()
+            Assert.Contains(d.Seen, Function(s) s.Contains("Versenden der Spritzdaten an die Vog erfolgreich abgeschlossen"))
+            f.chkJsonImport.Checked = False
+            f.radZweiteabgabe.Checked = True
+            f.dtFilterBis.Value = Now.Date
+            f.chkSendAlles.Checked = False
+            f.radPfl.Checked = True
+            ClickCell(f.grdWiesen, 1, 1)
+            f.cmdOnlineSend.PerformClick()
+        End Using
+        Dim sHeld As String = getDataAwsgetMongo("pfl", "67-175")
+        Assert.Contains("7_67-175", sHeld)
+        Assert.Contains("1_67-175", sHeld)
     End Sub
 End Class
