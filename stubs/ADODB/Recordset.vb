@@ -66,7 +66,9 @@ Public Class Recordset
             End Try
         End If
         For i = first To reader.FieldCount - 1
-            _names.Add(reader.GetName(i))
+            ' SQLite names a column of a table inside a parenthesised join (read as a subquery)
+            ' "Code:1" where another table there has one of that name; ADO names it Code.
+            _names.Add(Text.RegularExpressions.Regex.Replace(reader.GetName(i), ":\d+$", ""))
             _decls.Add(reader.GetDataTypeName(i))
             Dim base = reader.GetName(i)
             Dim table As Integer = If(first = 1 AndAlso schema Is Nothing, 0, -1)

@@ -9,9 +9,29 @@ Public Class frmSpritzmittelTests
         Return fMittel
     End Function
 
-    Private Sub Mittel(ByVal sCode As String, ByVal sName As String, ByVal sMittelart As String)
-        conn.Execute("INSERT INTO Mittel (Code, Bezeichnung, Mittelart, aktiv, Karenzzeit) VALUES ('" & sCode & "', '" & sName & "', '" & sMittelart & "', -1, 14)")
+    Private Sub Mittel(ByVal sCode As String, ByVal sName As String, ByVal sMittelart As String, Optional ByVal sEinheit As String = "", Optional ByVal sVB As String = "")
+        conn.Execute("INSERT INTO Mittel (Code, Bezeichnung, Mittelart, aktiv, Karenzzeit, Einheitnr, MittelcodeVB) VALUES ('" & sCode & "', '" & sName & "', '" & sMittelart & "', -1, 14, '" & sEinheit & "', '" & sVB & "')")
     End Sub
+
+    ''' <summary>A spraying with the product in year nJahr (booking nNr).</summary>
+    Private Sub Gebucht(ByVal sMittel As String, Optional ByVal nJahr As Integer = 2026, Optional ByVal nNr As Integer = 1)
+        conn.Execute("INSERT INTO Buchung (Code, Buchungsnr, Wirtschaftsjahr, BuchungsartCode, Gap, Buchungsdatum) VALUES ('B" & nJahr & nNr & sMittel & "', " & nNr & ", " & nJahr & ", '1', -1, '" & nJahr & "-05-02 00:00:00')")
+        conn.Execute("INSERT INTO BuchungMittel (Code, Buchungsnr, Wirtschaftsjahr, Mittelcode, Menge, Einheit, Zeile) VALUES ('BM" & sMittel & nJahr & nNr & "', " & nNr & ", " & nJahr & ", '" & sMittel & "', 2, 'kg', 1)")
+    End Sub
+
+    ''' <summary>The product names the list shows, in its order.</summary>
+    Private Function Listed(ByVal f As frmSpritzmittel) As String
+        Return Listed(f.grdSpritzmittelSuche)
+    End Function
+
+    Private Function Listed(ByVal g As C1.Win.C1FlexGrid.C1FlexGrid) As String
+        Return String.Join(",", Enumerable.Range(1, g.Rows.Count - 1).Select(Function(r) CStr(g(r, 1))))
+    End Function
+
+    Private Function Menu(ByVal f As frmSpritzmittel, ByVal sItem As String) As String
+        DirectCast(Member(f, sItem & "ToolStripMenuItem"), ToolStripItem).PerformClick()
+        Return Listed(f)
+    End Function
 
     <Fact>
     Public Sub NewProductIsSavedAndListed()
@@ -86,6 +106,115 @@ Public Class frmSpritzmittelTests
             d.Seen.Clear()
             Member(f, "MittelkodexkontrolleToolStripMenuItem").PerformClick()
             Assert.Contains(d.Seen, Function(s) s.Contains("gleiche Codierung") And s.Contains("Score alt"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub YearFiltersListTheProductsBookedInTheYear()
+        TestRun.Open()
+        Mittel("M1", "Score", "1")
+        Mittel("M2", "Roundup", "2")
+        Mittel("M3", "Blattfit", "5")
+        Mittel("M4", "Delan", "1")
+        Gebucht("M1")
+        Gebucht("M2")
+        Gebucht("M3")
+        Gebucht("M4", 2025)
+        conn.Execute("INSERT INTO Lager (Code, Mittelnr, Wirtschaftsjahr, Anfangsmenge) VALUES ('L1', 'M1', 2026, 5)")
+        Using d As New Dialogs, f As frmSpritzmittel = Open()
+            Assert.Equal("Blattfit,Roundup,Score", Menu(f, "AlleMittelDesAktuellenWirtschaftsjahres"))
+            Assert.Equal("Roundup", Menu(f, "AlleHerbizideDesAktuellenWirtschatfsjahresAnzeigen"))
+            Assert.Equal("Score", Menu(f, "AllePflanzenschutzmittelDesAktuellenWirtschaftsjahresAnzeigen"))
+            Assert.Equal("Blattfit", Menu(f, "AlleBlattdüngerDesAktuellenWirtschaftsjahrsAnzeigen"))
+            Assert.Equal("Blattfit,Delan,Roundup,Score", Menu(f, "AlleMittelDesAktuellenUndVorherigenJahresAnzeigen"))
+            Assert.Equal("Blattfit,Delan,Roundup", Menu(f, "AlleMittelWelcheImAktuellenWirtschaftsjahrNichtVerwendetWurden"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SubstanceFiltersListTheProductsHoldingThem()
+        TestRun.Open()
+        Mittel("M1", "Score", "1")
+        Mittel("M2", "Roundup", "2")
+        Mittel("M3", "Score alt", "1")
+        Gebucht("M1")
+        Gebucht("M2")
+        conn.Execute("INSERT INTO Wirkstoffgruppe (Code, Bezeichnung) VALUES ('G1', 'Triazole')")
+        conn.Execute("INSERT INTO Wirkstoffe (Code, Bezeichnung, WirkstoffgruppeCode) VALUES ('W1', 'Difenoconazol', 'G1')")
+        conn.Execute("INSERT INTO MittelWirkstoffe (Code, MittelNr, WirkstoffNr, Menge_Einheit) VALUES ('MW1', 'M1', 'W1', 250)")
+        conn.Execute("INSERT INTO MittelWirkstoffe (Code, MittelNr, WirkstoffNr, Menge_Einheit) VALUES ('MW3', 'M3', 'W1', 250)")
+        Using d As New Dialogs, f As frmSpritzmittel = Open()
+            Raise(Member(f, "conFilter"), "OnOpening", New System.ComponentModel.CancelEventArgs)
+            Member(f, "tsCboWirkstoffgruppen").ComboBox.SelectedIndex = 1
+            Member(f, "tscbowirkstoffe").ComboBox.SelectedIndex = 1
+            Assert.Equal("Score,Score alt", Menu(f, "Filtern"))
+            Assert.Equal("Score", Menu(f, "WirkstoffgruppenfilterAktWirtschaftsjahr"))
+            Member(f, "tsfilternwirkstoffe").PerformClick()
+            Assert.Equal("Score,Score alt", Listed(f))
+            Member(f, "tsfilternwirkstoffejahr").PerformClick()
+            Assert.Equal("Score", Listed(f))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ChecksListProductsWithoutTypeOrUnit()
+        TestRun.Open()
+        conn.Execute("INSERT INTO Einheiten (Code, aktiv, Bezeichnung) VALUES ('E1', -1, 'kg')")
+        Mittel("M1", "Score", "1", "E1")
+        Mittel("M2", "Roundup", "2")
+        Mittel("M3", "Ohneart", "", "E1")
+        Gebucht("M1")
+        Gebucht("M2")
+        Using d As New Dialogs, f As frmSpritzmittel = Open()
+            Assert.Equal("Ohneart", Menu(f, "AlleMittelOhneMittelartAnzeigen"))
+            Member(f, "AlleMittelOhneEinheitToolStripMenuItem1").PerformClick()
+            Assert.Equal("Roundup", Listed(f))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub UseReasonsAreImportedAndListedByStateAndUse()
+        TestRun.Open()
+        conn.Execute("INSERT INTO dwleinsatzgrund (Code, Bezeichnung) VALUES ('EG1', 'Schorf')")
+        conn.Execute("INSERT INTO dwleinsatzgrund (Code, Bezeichnung) VALUES ('EG2', 'Mehltau')")
+        Mittel("M1", "Score", "1")
+        Gebucht("M1")
+        Using d As New Dialogs, f As frmSpritzmittel = Open()
+            ClickOnTab(Member(f, "cmdImportEinsatzgrund"))
+            Assert.Equal("Mehltau,Schorf", Listed(f.grdEinsatzgrundSuche))
+            Assert.Equal("EG1", TestRun.Scalar("SELECT VerbandCode FROM Einsatzgrund WHERE Einsatzgrund = 'Schorf' AND Aktiv = -1"))
+            conn.Execute("INSERT INTO Einsatzgrund (Code, Einsatzgrund, Aktiv) VALUES ('E8', 'Hagel', -1)")
+            conn.Execute("INSERT INTO Einsatzgrund (Code, Einsatzgrund, Aktiv) VALUES ('E9', 'Frost', 0)")
+            conn.Execute("INSERT INTO BuchungMittelEinsatzgrund (Code, Buchungsnr, Wirtschaftsjahr, Mittelcode, Einsatzgrundcode) VALUES ('BE', 1, 2026, 'M1', 'E8')")
+            ClickOnTab(Member(f, "cmdEinsatzgrundNichtAktiv"))
+            Assert.Equal("Frost", Listed(f.grdEinsatzgrundSuche))
+            ClickOnTab(Member(f, "cmdShowAktWnr"))
+            Assert.Equal("Hagel", Listed(f.grdEinsatzgrundSuche))
+            ClickOnTab(Member(f, "cmdShowEinsatzgrund"))
+            Assert.Equal("Hagel,Mehltau,Schorf", Listed(f.grdEinsatzgrundSuche))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SubstancesAndGroupsAreAddedFilteredAndDeleted()
+        TestRun.Open()
+        conn.Execute("INSERT INTO Wirkstoffgruppe (Code, Bezeichnung) VALUES ('G1', 'Triazole')")
+        conn.Execute("INSERT INTO Wirkstoffe (Code, Bezeichnung, WirkstoffgruppeCode) VALUES ('W1', 'Difenoconazol', 'G1')")
+        Using d As New Dialogs, f As frmSpritzmittel = Open()
+            ClickOnTab(Member(f, "cmdAddWirkstoff"))
+            TypeCell(f.grdWirkstoffSuche, 2, 1, "Captan")
+            TypeCell(f.grdWirkstoffSuche, 2, 3, "4")
+            Assert.Equal(4.0, TestRun.Scalar("SELECT maxbehandlung FROM Wirkstoffe WHERE Bezeichnung = 'Captan'"))
+            Dim cbo As ComboBox = Member(f, "cboWirkstoffgruppe")
+            cbo.SelectedIndex = cbo.FindStringExact("Triazole")
+            Assert.Equal("Difenoconazol", Listed(f.grdWirkstoffSuche))
+            ClickCell(f.grdWirkstoffSuche, 1, 14)
+            Assert.Equal(0L, TestRun.Scalar("SELECT COUNT(*) FROM Wirkstoffe WHERE Code = 'W1'"))
+            ClickOnTab(Member(f, "cmdAddWirkstoffGruppe"))
+            TypeCell(f.grdWirkstoffgruppeSuche, 2, 1, "Strobilurine")
+            Assert.Equal(1L, TestRun.Scalar("SELECT COUNT(*) FROM Wirkstoffgruppe WHERE Bezeichnung = 'Strobilurine'"))
+            ClickCell(f.grdWirkstoffgruppeSuche, 1, 8)
+            Assert.Equal("Strobilurine", TestRun.Scalar("SELECT Bezeichnung FROM Wirkstoffgruppe"))
         End Using
     End Sub
 End Class
