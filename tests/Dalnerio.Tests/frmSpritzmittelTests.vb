@@ -217,4 +217,134 @@ Public Class frmSpritzmittelTests
             Assert.Equal("Strobilurine", TestRun.Scalar("SELECT Bezeichnung FROM Wirkstoffgruppe"))
         End Using
     End Sub
+
+    <Fact>
+    Public Sub SavedProductKeepsTypeUnitAndDateAndShowsItsSubstancesAndReasons()
+        TestRun.Open()
+        conn.Execute("INSERT INTO Einheiten (Code, aktiv, Bezeichnung) VALUES ('E1', -1, 'kg')")
+        conn.Execute("INSERT INTO Wirkstoffe (Code, Bezeichnung) VALUES ('W1', 'Glyphosat')")
+        Mittel("M1", "Roundup", "1")
+        conn.Execute("INSERT INTO MittelWirkstoffe (Code, MittelNr, WirkstoffNr, Menge_Einheit) VALUES ('MW1', 'M1', 'W1', 360)")
+        conn.Execute("INSERT INTO Mitteleinsatzgrund (Code, Mittelnr, Einsatzgrundnr, Bezeichnung) VALUES ('ME1', 'M1', 'E7', 'Unkraut')")
+        Using d As New Dialogs, f As frmSpritzmittel = Open()
+            f.cbomittelart.SelectedIndex = f.cbomittelart.FindStringExact("Herbizid")
+            f.cboEinheit.SelectedIndex = f.cboEinheit.FindStringExact("kg")
+            Member(f, "txtzugelassenbis").Text = "31.12.2027"
+            f.cmdSaveMittel.PerformClick()
+            Assert.Equal(1L, TestRun.Scalar("SELECT COUNT(*) FROM Mittel WHERE Mittelart = '2' AND Einheitnr = 'E1' AND zugelassenbis = '2027-12-31 00:00:00'"))
+            f.cmdSucheMittel.PerformClick()
+            Assert.Equal("Herbizid", f.grdSpritzmittelSuche(1, 2))
+            Assert.Equal("Glyphosat", f.grdMittelWirkstoffe.GetCellRange(1, 1).DataDisplay)
+            Assert.Equal("ME1", f.grdMittelEinsatzgrund(1, 0))
+            Assert.Empty(d.Seen.Where(Function(s) s.Contains("speichern?")))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ShownAndMarkedProductsAreDeletedWithTheirRows()
+        TestRun.Open()
+        Mittel("M1", "Score", "1")
+        Mittel("M2", "Roundup", "2")
+        Mittel("M3", "Delan", "1")
+        conn.Execute("INSERT INTO MittelWirkstoffe (Code, MittelNr, WirkstoffNr) VALUES ('MW1', 'M1', 'W1')")
+        conn.Execute("INSERT INTO Mitteleinsatzgrund (Code, Mittelnr, Einsatzgrundnr) VALUES ('ME1', 'M1', 'E7')")
+        Using d As New Dialogs, f As frmSpritzmittel = Open()
+            f.grdSpritzmittelSuche.Row = 3
+            ClickOnTab(Member(f, "cmdDelMittel"))
+            Assert.Contains(d.Seen, Function(s) s.Contains("Wollen Sie das Mittel Score löschen ?"))
+            Assert.Equal("Delan,Roundup", Listed(f))
+            Assert.Equal(0L, TestRun.Scalar("SELECT (SELECT COUNT(*) FROM MittelWirkstoffe) + (SELECT COUNT(*) FROM Mitteleinsatzgrund)"))
+            Menu(f, "MehrfachauswahlAktivieren")
+            f.grdSpritzmittelSuche(1, 4) = True
+            Assert.Equal("Roundup", Menu(f, "AlleAusgewähltenMittelLöschen"))
+            Assert.Equal("M2", TestRun.Scalar("SELECT Code FROM Mittel"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ProductsAreDeactivatedActivatedAndTheUnusedDeleted()
+        TestRun.Open()
+        Mittel("M1", "Score", "1")
+        Mittel("M2", "Roundup", "2")
+        Mittel("M3", "Blattfit", "5")
+        Mittel("M4", "Delan", "1")
+        Mittel("M5", "Ohneart", "")
+        Gebucht("M1")
+        Gebucht("M2", 2025)
+        conn.Execute("INSERT INTO Lager (Code, Mittelnr, Wirtschaftsjahr, Betriebscode) VALUES ('L1', 'M4', 2026, '')")
+        Using d As New Dialogs, f As frmSpritzmittel = Open()
+            Assert.Equal("Blattfit,Ohneart", Menu(f, "AlleMittelDeaktivieren"))
+            Assert.Equal("Blattfit,Delan,Ohneart,Roundup,Score", Menu(f, "AlleMittelAktivieren"))
+            Assert.Equal("Delan,Roundup,Score", Menu(f, "AlleMittelLöschenWelcheSeitZweiJahrenNichtMehrVerwendetWurden"))
+            Assert.Equal("Delan,Score", Menu(f, "AlleMittelLöschenWelcheDiesesJahrNichtVerwendetWurden"))
+            Assert.Equal("Score", Menu(f, "AlleNichtVerwendetenMittelDesAktuellenWirtschaftsjahresLöschen"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub BulkDeletesEmptyTheirMasterData()
+        TestRun.Open()
+        Mittel("M1", "Score", "1")
+        Mittel("M2", "Ohneart", "")
+        conn.Execute("INSERT INTO Wirkstoffgruppe (Code, Bezeichnung) VALUES ('G1', 'Triazole')")
+        conn.Execute("INSERT INTO Wirkstoffe (Code, Bezeichnung) VALUES ('W1', 'Captan')")
+        conn.Execute("INSERT INTO Einsatzgrund (Code, Einsatzgrund, Aktiv) VALUES ('E1', 'Schorf', -1)")
+        conn.Execute("INSERT INTO Naehrstoffe (Code, Bezeichnung) VALUES ('N1', 'Stickstoff')")
+        Using d As New Dialogs, f As frmSpritzmittel = Open()
+            Menu(f, "AlleMittelOhneMittelartLöschen")
+            Assert.Equal("M1", TestRun.Scalar("SELECT Code FROM Mittel"))
+            Menu(f, "AlleWirkstoffeLöschen")
+            Assert.Equal(1, f.grdWirkstoffSuche.Rows.Count)
+            Menu(f, "AlleWirkstoffgruppenLöschen")
+            Assert.Equal(1, f.grdWirkstoffgruppeSuche.Rows.Count)
+            Menu(f, "AlleEinsatzgründeLöschen")
+            Assert.Equal(0L, TestRun.Scalar("SELECT (SELECT COUNT(*) FROM Wirkstoffe) + (SELECT COUNT(*) FROM Wirkstoffgruppe) + (SELECT COUNT(*) FROM Einsatzgrund)"))
+            Assert.Equal("", Menu(f, "AlleMittelLöschen"))
+            Assert.Equal(0L, TestRun.Scalar("SELECT (SELECT COUNT(*) FROM Mittel) + (SELECT COUNT(*) FROM Naehrstoffe)"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub UnitDoseAndReasonOfTheShownProductAreCorrectedInTheBookings()
+        TestRun.Open()
+        conn.Execute("INSERT INTO Einheiten (Code, aktiv, Bezeichnung) VALUES ('E2', -1, 'l')")
+        Mittel("M1", "Score", "1", "E2")
+        conn.Execute("UPDATE Mittel SET Einsatzmenge_hl = 0.25")
+        Gebucht("M1")
+        conn.Execute("UPDATE BuchungMittel SET Einheit = 'ml', Menge_hl = 250")
+        conn.Execute("INSERT INTO Mitteleinsatzgrund (Code, Mittelnr, Einsatzgrundnr, Bezeichnung, Wirkung, Verbandcode) VALUES ('ME1', 'M1', 'E1', 'Schorf', 'H', 'EG1')")
+        Using d As New Dialogs, f As frmSpritzmittel = Open()
+            ClickOnTab(Member(f, "cmdEinheitnachbuchen"))
+            Assert.Equal("l|0,25", TestRun.Scalar("SELECT Einheit || '|' || Menge_hl FROM BuchungMittel").Replace(".", ","))
+            conn.Execute("UPDATE BuchungMittel SET Einheit = 'x', Menge_hl = 1")
+            ClickOnTab(Member(f, "cmdNurEinheitnachbuchen"))
+            Assert.Equal("l", TestRun.Scalar("SELECT Einheit FROM BuchungMittel WHERE Menge_hl = 1"))
+            ClickOnTab(Member(f, "cmdDosisNachBuchen"))
+            Assert.Equal(0.25, CDbl(TestRun.Scalar("SELECT Menge_hl FROM BuchungMittel")), 5)
+            ClickOnTab(Member(f, "cmdEinsatzgrundNachtragen"))
+            Assert.Equal("EG1", TestRun.Scalar("SELECT EinsatzgrundVerbandCode FROM BuchungMittelEinsatzgrund WHERE Buchungsnr = 1 AND Mittelcode = 'M1'"))
+            Assert.Equal("Schorf", TestRun.Scalar("SELECT EinsatzgrundCode FROM BuchungMittel"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub YearMenusCorrectDoseWeatherAndReferenceAreaOfAllBookings()
+        TestRun.Open()
+        conn.Execute("INSERT INTO Einheiten (Code, aktiv, Bezeichnung) VALUES ('E2', -1, 'l')")
+        Mittel("M1", "Score", "1", "E2")
+        conn.Execute("UPDATE Mittel SET Einsatzmenge_hl = 0.25")
+        Gebucht("M1")
+        conn.Execute("UPDATE Buchung SET BuchungsartCode = '2'")
+        conn.Execute("INSERT INTO Wiesenabschnitte (Code, Flaeche, Bruttoflaeche, Aktiv) VALUES ('WAB1', 2000, 2200, -1)")
+        conn.Execute("INSERT INTO BuchungWiesenabschnitte (Code, Buchungsnr, Wirtschaftsjahr, WiesenabschnittCode, Flaeche) VALUES ('BW1', 1, 2026, 'WAB1', 1500)")
+        Using d As New Dialogs, f As frmSpritzmittel = Open()
+            Menu(f, "DosishlUndEinheitFürAlleMittelAktWirtschaftsjahrAusbessern")
+            Assert.Equal("l|0,25", TestRun.Scalar("SELECT Einheit || '|' || Menge_hl FROM BuchungMittel").Replace(".", ","))
+            Menu(f, "WitterungAnpassen")
+            Assert.Contains(TestRun.Scalar("SELECT Witterungcode FROM Buchung"), {"101", "102", "104"})
+            Menu(f, "AnpassenRefFläche")
+            Assert.Equal(2200.0, TestRun.Scalar("SELECT Flaeche FROM BuchungWiesenabschnitte"))
+            Assert.Equal(1.0, TestRun.Scalar("SELECT Konzentration FROM Buchung"))
+        End Using
+    End Sub
 End Class
