@@ -553,7 +553,7 @@ Partial Public Class frmGlobalGapDrucken
                 End If
 
                 If checkeinheitduenger(nWirtschaftsJahr) = False Then
-                    If FindForms("frmDuenger") = False Then
+                    If FindForms("frmduenger") = False Then
                         fDuenger = New frmDuenger
                         fDuenger.MdiParent = frmMain
                         fDuenger.Show()

@@ -768,7 +768,7 @@ Partial Public Class frmGlobalGapDrucken
         End If
 
         If checkeinheitduenger(nWirtschaftsJahr) = False Then
-            If Not FindForms("frmDuenger") Then
+            If Not FindForms("frmduenger") Then
                 fDuenger = New frmDuenger()
                 fDuenger.MdiParent = frmMain
                 fDuenger.Show()

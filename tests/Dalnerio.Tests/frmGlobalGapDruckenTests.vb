@@ -346,4 +346,214 @@ Public Class frmGlobalGapDruckenTests
             Assert.Contains("Field Handelsname = Cuprozin (Text)", Report("ethreleinsatz"))
         End Using
     End Sub
+
+    <Fact>
+    Public Sub EarliestHarvestDateOfTheMarkedMeadowIsPrinted()
+        Spritzungen()
+        Using d As New Dialogs, f As frmGlobalGapDrucken = Open()
+            f.cmdEmEt.PerformClick()
+            Assert.Contains("Wiesenauswahl: Bitte wählen Sie eine Wiese aus !", d.Seen)
+            ClickCell(f.grdWiesen, 1, 1)
+            f.cmdEmEt.PerformClick()
+            Dim s As String = Report("ErstmoeglicherErntebeginn")
+            ' The latest date first: booking 2 (10 days ago) + 14 + 1 days.
+            Assert.Contains("  Field Buchungsnr = 2 (Numeric)", s.Split({"Record 2"}, StringSplitOptions.None)(0))
+            Assert.Contains("Field Erst_Erntetermin = " & Now.Date.AddDays(5).ToOADate & " (Date)", s)
+            Assert.Contains("End 1 page(s), 2 record(s)", s)
+            Design(f.cmdDesignEmet)
+            Assert.Contains("Mode Design", Report("ErstmoeglicherErntebeginn"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CountHoursBelowTheMinimumPerHectareAreNamed()
+        Spritzungen()
+        conn.Execute("INSERT INTO Zaehlungen (Code, Wirtschaftsjahr, Anwender, ZaehlungsArt, ZaehlMethode) VALUES ('Z1', 2026, 'P1', '1', '1')")
+        conn.Execute("INSERT INTO ZaehlungenWiesenabschnitte (Code, Wirtschaftsjahr, WiesenabschnittCode) VALUES ('Z1', 2026, 'WAB1')")
+        conn.Execute("INSERT INTO ZaehlungenPunkte (Code, Wirtschaftsjahr, Stunden, Zaehlergebnisart) VALUES ('Z1', 2026, 2, '1')")
+        Using d As New Dialogs, f As frmGlobalGapDrucken = Open()
+            f.cmdStundenzaehlung.PerformClick()
+            Assert.Equal(5000.0, Scalar("SELECT Gesamtflaeche FROM Zaehlungen WHERE Code = 'Z1'"))
+            Assert.Contains("Auszählungen mind. 8 h / Ha:  Zu wenige Stunden ausgezählt bei Betrieb Obsthof Sonnleiten - Stunden gezählt: 2,00 bei einer Gesamtfläche von: 5.000,00 m²" & vbCrLf, d.Seen)
+            Assert.Contains(d.Seen, Function(x) x.StartsWith("Auszählungen Nützlinge mind. 4,5 h / Ha:  Zu wenige Stunden bei den Nützlingsauszählungen bei Betrieb Obsthof Sonnleiten"))
+            conn.Execute("UPDATE ZaehlungenPunkte SET Stunden = 4")
+            d.Seen.Clear()
+            f.cmdStundenzaehlung.PerformClick()
+            Assert.Equal({"Auszählungen mind. 8 h / Ha: Keine fehlenden Stunden bei den Auszählungen !", "Auszählungen Nützlinge mind. 4,5 h / Ha: Keine fehlenden Stunden bei den Nützlingsauszählungen !"}, d.Seen)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub MeadowsAndNewSectionsAreListedMarkedAndUnmarked()
+        Spritzungen()
+        conn.Execute("INSERT INTO Betriebe (Code, Aktiv, Standard, Firma) VALUES ('B2', -1, 0, 'Hof Nachbar')")
+        conn.Execute("INSERT INTO Wiesen (Code, Wiesenname) VALUES ('W2', 'Moosfeld')")
+        conn.Execute("INSERT INTO Wiesenabschnitte (Code, WiesenCode, SortenCode, BetriebsCode, Gap, Aktiv, Pflanzdatum) VALUES ('WAB2', 'W2', 'S1', 'B2', -1, -1, " & Now.Year & ")")
+        conn.Execute("INSERT INTO Wiesenabschnitte (Code, WiesenCode, SortenCode, BetriebsCode, Gap, Aktiv, Pflanzdatum) VALUES ('WAB3', 'W1', 'S1', 'B1', -1, -1, " & Now.Year & ")")
+        Using d As New Dialogs, f As frmGlobalGapDrucken = Open()
+            Assert.Equal(2, f.grdWiesen.Rows.Count)
+            f.cmdShowAllWiesen.PerformClick()
+            Assert.Equal({"Leitenacker", "Moosfeld"}, {f.grdWiesen(1, 1), f.grdWiesen(2, 1)})
+            f.cmdSelectAll.PerformClick()
+            Assert.True(f.grdWiesen.Rows(1).Selected And f.grdWiesen.Rows(2).Selected)
+            f.cmdDelMarkWiesen.PerformClick()
+            Assert.False(f.grdWiesen.Rows(1).Selected Or f.grdWiesen.Rows(2).Selected)
+            f.cmdWiesenabAnzeigen.PerformClick()
+            Assert.Equal(2, f.grdWiesen.Rows.Count)
+            Assert.Equal("WAB3", f.grdWiesen(1, 0))
+            Assert.Equal("Leitenacker / Gala / " & Now.Year, f.grdWiesen(1, 1))
+            f.dtFilterVon.Value = #1/1/2020#
+            Raise(f.lblBindestrich, "OnClick", EventArgs.Empty)
+            Assert.Equal(Now.Date.AddYears(-1), f.dtFilterVon.Value.Date)
+            Assert.Equal(Now.Date, f.dtFilterBis.Value.Date)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub BookingCorrectionsRewriteWeatherAreasWaterAndDevices()
+        Spritzungen()
+        conn.Execute("UPDATE Wiesenabschnitte SET Bruttoflaeche = 5500")
+        conn.Execute("INSERT INTO dwlGeraeteart (Code, Geraeteart) VALUES ('4', 'Sprühgerät')")
+        conn.Execute("INSERT INTO Maschinen (Code, Aktiv, Bezeichnung, Geraeteartcode, VerbandCode) VALUES ('MA1', -1, 'Sprüher alt', '4', 'G-1')")
+        conn.Execute("INSERT INTO Maschinen (Code, Aktiv, Bezeichnung, Geraeteartcode, VerbandCode, Standardeinsatz, betriebcode) VALUES ('MA2', -1, 'Lipco', '4', 'G-2', 'S', 'B1')")
+        conn.Execute("INSERT INTO BuchungMaschinen (Code, Buchungsnr, Wirtschaftsjahr, Maschinencode) VALUES ('BMA1', 1, 2026, 'MA1')")
+        Using d As New Dialogs, f As frmGlobalGapDrucken = Open()
+            f.WitterungAnpassenToolStripMenuItem.PerformClick()
+            Assert.Contains("Speichern Witterung: Speichern der Witterung erfolgreich abgeschlossen !", d.Seen)
+            Assert.Contains(Scalar("SELECT Witterungcode FROM Buchung WHERE Buchungsnr = 2"), {"101", "102", "104"})
+            ' Reference area (the larger gross area), into the bookings, water 15 l/m² x 0,97 for it, into the bookings.
+            f.AnpassenRefFlächeToolStripMenuItem.PerformClick()
+            Assert.Contains(d.Seen, Function(x) x.StartsWith("Durchgeführte Änderungen:"))
+            Assert.Equal(-1, CInt(Scalar("SELECT Markflaeche FROM Wiesenabschnitte WHERE Code = 'WAB1'")))
+            Assert.Equal(5500.0, Scalar("SELECT Flaeche FROM BuchungWiesenabschnitte WHERE Code = 'BW1'"))
+            Assert.Equal(8.0025, CDbl(Scalar("SELECT Wassermenge FROM Wiesenabschnitte WHERE Code = 'WAB1'")), 4)
+            Assert.Equal(8.0025, CDbl(Scalar("SELECT hl FROM BuchungWiesenabschnitte WHERE Code = 'BW1'")), 4)
+            f.VerbandcodeGeräteInBuchungAnpassenToolStripMenuItem.PerformClick()
+            Assert.Equal("G-1", Scalar("SELECT GeraeteCode FROM Buchung WHERE Buchungsnr = 1"))
+            ' Each Gap booking of the chosen farm gets the farm's standard machine.
+            f.AustauschMaschinenInBuchungStandardwertVorherInMaschinenFestlegenToolStripMenuItem.PerformClick()
+            Assert.Equal("MA2", Scalar("SELECT Maschinencode FROM BuchungMaschinen WHERE Buchungsnr = 1"))
+            Assert.Equal("Lipco", Scalar("SELECT Maschine FROM Buchung WHERE Buchungsnr = 2"))
+            conn.Execute("UPDATE Maschinen SET betriebcode = 'B9'")
+            conn.Execute("DELETE FROM BuchungMaschinen")
+            f.AustauschMaschinenInBuchungToolStripMenuItem.PerformClick()
+            Assert.Equal("MA2", Scalar("SELECT Maschinencode FROM BuchungMaschinen WHERE Buchungsnr = 2"))
+            Assert.Equal(2, d.Seen.Where(Function(x) x = "Speichern: Austausch Geräte erfolgreich abgeschlossen !").Count)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AllButtonsAreEnabledAndHiddenOptionsShown()
+        Spritzungen()
+        conn.Execute("UPDATE Einstellungen SET digitalesspritzheft = -1")
+        Using d As New Dialogs, f As frmGlobalGapDrucken = Open()
+            Assert.False(f.cmdPreview.Enabled Or f.cmdEmEt.Enabled Or f.grpSpritzheft.Enabled)
+            f.cmdAllesAktivieren.PerformClick()
+            Assert.True(f.cmdPreview.Enabled And f.cmdEmEt.Enabled And f.cmdPreviewZusatz.Enabled And f.dtLoeschdatum.Enabled)
+            Assert.Equal("Alle Schaltflächen deaktivieren", f.cmdAllesAktivieren.Text)
+            f.cmdAllesAktivieren.PerformClick()
+            Assert.False(f.cmdPreview.Enabled)
+            f.chkNachreichung.Checked = True
+            Assert.True(f.cmdPreview.Enabled And Not f.chkSendAlles.Checked)
+            ' Shown from the start with several farm databases (bMultidb).
+            Dim bShown As Boolean = f.chkNichtLoeschen.Visible
+            Raise(f.lblKontrolldatum, "OnDoubleClick", EventArgs.Empty)
+            Assert.NotEqual(bShown, f.chkNichtLoeschen.Visible)
+            Raise(f.lblKontrolldatum, "OnDoubleClick", EventArgs.Empty)
+            Assert.Equal(bShown, f.chkNichtLoeschen.Visible)
+            f.dtErsteAbgabe.Value = #3/15/2026#
+            Raise(f.lblersteabgabe, "OnDoubleClick", EventArgs.Empty)
+            Assert.Equal(#3/15/2026#, f.dtFilterBis.Value.Date)
+            Assert.Equal(#3/15/2026#, f.dtkontrolldatum.Value.Date)
+            f.AnzeigenButtonFürAbholenVOGAbgabeToolStripMenuItem.PerformClick()
+            Assert.True(f.cmdGetAbgabe.Visible)
+        End Using
+    End Sub
+
+    ' With the Katasterdaten already open, as the step-1 button finds them; opening them anew sets frmMain as their parent.
+    <Fact>
+    Public Sub BlossomAndHarvestStepShowsTheFarmsSectionsForUpload()
+        Spritzungen()
+        conn.Execute("UPDATE Einstellungen SET digitalesspritzheft = -1")
+        conn.Execute("INSERT INTO Wiesenabschnitte (Code, WiesenCode, SortenCode, BetriebsCode, Gap, Aktiv, Pflanzdatum) VALUES ('WAB2', 'W1', 'S1', 'B2', -1, -1, 2020)")
+        bDigitalesSpritzheft = True
+        Using d As New Dialogs, f As frmGlobalGapDrucken = Open()
+            fWiesen = New frmWiesen
+            fWiesen.Show()
+            Application.DoEvents()
+            Assert.Equal(3, fWiesen.grdUploadWiesenabschnitte.Rows.Count)
+            f.cmdErnteBluehOpen.PerformClick()
+            Assert.Same(fWiesen.tabOnlineSenden, fWiesen.tabMain.SelectedTab)
+            Assert.Equal("B1", CType(fWiesen.cboDwlBetrieb.SelectedItem, mytxtItem).mysData)
+            Assert.Equal(2, fWiesen.grdUploadWiesenabschnitte.Rows.Count)
+            Assert.Equal("WAB1", fWiesen.grdUploadWiesenabschnitte(1, 0))
+        End Using
+        bDigitalesSpritzheft = False
+    End Sub
+
+    <Fact>
+    Public Sub PreCheckWritesTheAreasAndPassesOnceEveryUseHasItsReason()
+        Spritzungen()
+        Using d As New Dialogs, f As frmGlobalGapDrucken = Open()
+            f.cmdVorkontrolle.PerformClick()
+            Assert.Contains("Wiesenabschnitte auswählen: Sie haben keine Wiesenabschnitte ausgewählt !", d.Seen)
+            Assert.IsType(Of DBNull)(Scalar("SELECT GesamtFlaeche FROM Buchung WHERE Buchungsnr = 1"))
+            ClickCell(f.grdWiesen, 1, 1)
+            f.cmdVorkontrolle.PerformClick()
+            Assert.Equal(5000.0, Scalar("SELECT GesamtFlaeche FROM Buchung WHERE Buchungsnr = 1"))
+            Assert.Contains(d.Seen, Function(x) x.StartsWith("Kontrolle Einsatzgrund:") And x.Contains("Buchung Nr. 1/2026 - Mittel: Cuprozin" & vbCrLf & "Buchung Nr. 2/2026 - Mittel: Score"))
+            For Each m In {"1,M1", "1,M2", "2,M1"}
+                conn.Execute("INSERT INTO BuchungMittelEinsatzgrund (Code, Buchungsnr, Wirtschaftsjahr, Mittelcode, Einsatzgrund) VALUES ('E" & m & "', " & m.Split(","c)(0) & ", 2026, '" & m.Split(","c)(1) & "', '101')")
+            Next
+            d.Seen.Clear()
+            f.cmdVorkontrolle.PerformClick()
+            Assert.Contains("Vorkontrolle: Vorkontrolle ohne Fehler abgeschlossen !", d.Seen)
+        End Using
+    End Sub
+
+    ' The blocking checks show their bookings or master data in the window the user has open.
+    <Fact>
+    Public Sub PreCheckShowsTheFaultyBookingsAndFertilisersInTheOpenWindows()
+        Spritzungen()
+        conn.Execute("UPDATE BuchungWiesenabschnitte SET hl = 0 WHERE Buchungsnr = 2")
+        conn.Execute("INSERT INTO Mittel (Code, Bezeichnung, Aktiv, Mittelart) VALUES ('M3', 'Kalkammonsalpeter', -1, '6')")
+        conn.Execute("INSERT INTO Buchung (Code, Buchungsnr, Wirtschaftsjahr, Buchungsdatum, BuchungsartCode, Gap) VALUES ('BU3', 3, 2026, '" & Format(Now.Date.AddDays(-5), "yyyy-MM-dd 00:00:00") & "', '5', -1)")
+        conn.Execute("INSERT INTO BuchungWiesenabschnitte (Code, Buchungsnr, Wirtschaftsjahr, WiesenabschnittCode, Flaeche, hl) VALUES ('BW3', 3, 2026, 'WAB1', 5000, 1)")
+        conn.Execute("INSERT INTO BuchungMittel (Code, Buchungsnr, Wirtschaftsjahr, Mittelcode, Einheit, Menge) VALUES ('BM3', 3, 2026, 'M3', 'kg', 250)")
+        Using d As New Dialogs, f As frmGlobalGapDrucken = Open()
+            fBuchungen = New frmBuchungen
+            fBuchungen.Show()
+            fDuenger = New frmDuenger
+            fDuenger.Show()
+            Dim dng As frmDuenger = fDuenger
+            ClickCell(f.grdWiesen, 1, 1)
+            f.cmdVorkontrolle.PerformClick()
+            Assert.Contains("Folgende Buchungen haben 0 hl Wassermenge bei den Wiesenabschnitten, bitte kontrollieren !:  2-" & Now.Date.AddDays(-10) & vbCrLf, d.Seen)
+            Assert.Equal(2, fBuchungen.grdResults.Rows.Count)
+            Assert.Equal("2", CStr(fBuchungen.grdResults(1, 1)))
+            conn.Execute("UPDATE BuchungWiesenabschnitte SET hl = 10")
+            f.cmdVorkontrolle.PerformClick()
+            Assert.Contains("Fehlende Einheit bei eingesetzten Düngern: Kalkammonsalpeter - Bodenduenger" & vbCrLf, d.Seen)
+            Assert.Same(dng, fDuenger)
+        End Using
+    End Sub
+
+    ' GG-04, GG-10: what the send and the portal login check before they reach the association.
+    <Fact>
+    Public Sub SendAndPortalLoginWantTheSubmissionTimeAndTheFarmsLogbookUser()
+        Spritzungen()
+        conn.Execute("UPDATE Einstellungen SET digitalesspritzheft = -1")
+        Using d As New Dialogs, f As frmGlobalGapDrucken = Open()
+            f.cmdOnlineSend.PerformClick()
+            Assert.Contains("Abgabezeitpunkt auswählen: Bitte wählen Sie zuerst den Abgabezeitpunkt aus, damit Dalnerio die Datumseinstellungen für Sie vornehmen kann !", d.Seen)
+            ' The first submission starts at the year's first booking.
+            f.radErsteabgabe.Checked = True
+            Assert.Equal(Now.Date.AddDays(-30), f.dtFilterVon.Value.Date)
+            Assert.Equal(Now.Date.AddDays(-30), f.dtLoeschdatum.Value.Date)
+            f.cmdOnlineSend.PerformClick()
+            f.cmdAutologin.PerformClick()
+            Raise(f.cmdSession, "OnClick", EventArgs.Empty)
+            Assert.Equal(3, d.Seen.Where(Function(x) x = "Benutzerdaten: Die Benutzerdaten des Digitalen Betriebsheftes sind unvollständig oder nicht vorhanden !").Count)
+        End Using
+    End Sub
 End Class
