@@ -121,7 +121,7 @@ Public Class frmGlobalGapDruckenTests
     End Sub
 
     <Fact>
-    Public Sub SupplementarySheetOfTheChosenFarmIsPrintedAndDesigned()
+    Public Sub SupplementarySheetOfTheChosenFarmIsPrintedAndBothSheetsDesigned()
         Spritzungen()
         Using d As New Dialogs, f As frmGlobalGapDrucken = Open()
             f.cboBetrieb.SelectedIndex = 0
@@ -133,6 +133,8 @@ Public Class frmGlobalGapDruckenTests
             Raise(f.grpSpritzheft, "OnDoubleClick", EventArgs.Empty)
             f.cmdDesign_Deckblattzusatz.PerformClick()
             Assert.Contains("Mode Design", Report("Spritzheft_Zusatz"))
+            f.cmdDesign_Deckblatt.PerformClick()
+            Assert.Contains("Mode Design", Report("Spritzheft_Deckblatt"))
         End Using
     End Sub
 
@@ -228,7 +230,10 @@ Public Class frmGlobalGapDruckenTests
             Assert.DoesNotContain("Cuprozin", s)
             Design(f.cmdDesignMaxDosisMittelBruehe)
             Assert.Contains("Mode Design", Report("maxdosiskontrollemittelbruehe"))
-            conn.Execute("UPDATE Mittel SET MaxDosisProAnwBruehe = 0.2 WHERE Code = 'M1'")
+            ' Printed for the concentration, the dose per hl of the double-concentrated spraying is halved.
+            f.chkDruckKonz.Checked = True
+            Assert.False(f.chk1Konz.Checked)
+            conn.Execute("UPDATE Buchung SET Konzentration = 2")
             f.cmdMaxDosisMittelBruehe.PerformClick()
             Assert.Contains("Kontrolle Maximaldosierung Mittel/Hl: Keine Überschreitungen der Mittelmaximaldosis/Hl vorhanden !", d.Seen)
         End Using
