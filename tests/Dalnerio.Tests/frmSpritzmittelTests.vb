@@ -347,4 +347,93 @@ Public Class frmSpritzmittelTests
             Assert.Equal(1.0, TestRun.Scalar("SELECT Konzentration FROM Buchung"))
         End Using
     End Sub
+
+    ''' <summary>A product of the association's register and its positive-list row (no logbook login: no substances fetched).</summary>
+    Private Sub Register(ByVal nId As Integer, ByVal sName As String)
+        conn.Execute("INSERT INTO spritzmittel (id, Handelsname, reg_nr, last_change) VALUES (" & nId & ", '" & sName & "', 'Z-" & nId & "', '2026-01-10')")
+        conn.Execute("INSERT INTO dwlpositivliste (Code, Handelsname, MittelCode, Zulassungsnr, Pflart, Dosierung, DosierungEinheitCode, Wiedereintritt, ZulassungStatusCode) VALUES ('P" & nId & "', '" & sName & "', '" & nId & "', 'Z-" & nId & "', '2', '0,2', 'L', '48', '9')")
+    End Sub
+
+    <Fact>
+    Public Sub ProductOfThePositiveListIsInsertedOnce()
+        TestRun.Open()
+        conn.Execute("INSERT INTO Einheiten (Code, aktiv, Bezeichnung, VerbandCode) VALUES ('E2', -1, 'l', 'L')")
+        Register(4711, "Score")
+        Using d As New Dialogs, f As frmSpritzmittel = Open()
+            Dim cbo As ComboBox = Member(f, "cboMittelInsert")
+            cbo.SelectedIndex = cbo.FindStringExact("Score")
+            ClickOnTab(Member(f, "cmdMittelInsert"))
+            Assert.Equal("1|Z-4711|E2|48|99", TestRun.Scalar("SELECT Mittelart || '|' || Handelsregisternr || '|' || Einheitnr || '|' || Wiedereintritt || '|' || CAST(maxbehandlung AS INTEGER) FROM Mittel WHERE Code = 'M_P4711' AND MittelcodeVB = '4711' AND aktiv = -1"))
+            Assert.Equal("Score", f.txtMittel.Text)
+            PressKey(cbo, Keys.Enter)
+            Assert.Contains(d.Seen, Function(s) s.Contains("Das Mittel Score mit dem Mittelkodex. 4711 ist bereits vorhanden !"))
+            Assert.Equal(1L, TestRun.Scalar("SELECT COUNT(*) FROM Mittel"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub FoliarFertiliserIsNotInsertedTwiceNorWithoutItsNutrients()
+        TestRun.Open()
+        conn.Execute("INSERT INTO duengemittel (id, Handelsname, GruppenText, last_change) VALUES (815, 'Folicin', 'Blattdünger', '10.01.2026')")
+        conn.Execute("INSERT INTO dwlpositivlisteDuenger (Code, Zulassungsnr, Handelsname, DuengerArtCode) VALUES ('815', '815', 'Folicin', '1')")
+        Mittel("M1", "Score", "1")
+        Using d As New Dialogs, f As frmSpritzmittel = Open()
+            Dim cbo As ComboBox = Member(f, "cboDuengerInsert")
+            cbo.SelectedIndex = cbo.FindStringExact("Folicin")
+            ClickOnTab(Member(f, "cmdDuengerInsert"))
+            Assert.Contains(d.Seen, Function(s) s.Contains("Benutzerdaten des Digitalen Betriebsheftes sind unvollständig"))
+            Assert.Equal(1L, TestRun.Scalar("SELECT COUNT(*) FROM Mittel"))
+            Mittel("M2", "Folicin", "5")
+            conn.Execute("UPDATE Mittel SET Handelsregisternr = '815' WHERE Code = 'M2'")
+            PressKey(cbo, Keys.Enter)
+            Assert.Contains(d.Seen, Function(s) s.Contains("Der Dünger Folicin mit der Zulassungsnr. 815 ist bereits vorhanden !"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ProductsAreUpdatedFromThePositiveListAndCompared()
+        TestRun.Open()
+        Register(4711, "Score")
+        Register(4712, "Roundup Max")
+        Mittel("M1", "Score alt", "1", "", "4711")
+        Mittel("M2", "roundup max", "1")
+        Gebucht("M1")
+        Gebucht("M2", 2026, 2)
+        Using d As New Dialogs, f As frmSpritzmittel = Open()
+            f.grdSpritzmittelSuche.Row = 2
+            ClickOnTab(Member(f, "cmdAktMittelAkt"))
+            Assert.Equal("Score|48|9", TestRun.Scalar("SELECT Bezeichnung || '|' || Wiedereintritt || '|' || Zulassungsstatus FROM Mittel WHERE Code = 'M1'"))
+            Assert.Equal("Score", f.txtMittel.Text)
+            Dim g As C1.Win.C1FlexGrid.C1FlexGrid = Member(f, "grdMittelliste")
+            Menu(f, "MittelvergleichenUndAnpassen")
+            Assert.Equal("Roundup Max|4712|Z-4712", TestRun.Scalar("SELECT Bezeichnung || '|' || MittelcodeVB || '|' || Handelsregisternr FROM Mittel WHERE Code = 'M2'"))
+            Assert.Equal("Roundup Max,Score", Listed(g))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ProductListShowsWrongCodesWhichAreSetOrDeletedThere()
+        TestRun.Open()
+        Register(4711, "Score")
+        Register(4712, "Roundup Max")
+        Mittel("M1", "score", "1")
+        Mittel("M2", "Delan", "1")
+        Mittel("M3", "Ohnebuchung", "1")
+        Gebucht("M1")
+        Gebucht("M2", 2026, 2)
+        Using d As New Dialogs, f As frmSpritzmittel = Open()
+            Dim g As C1.Win.C1FlexGrid.C1FlexGrid = Member(f, "grdMittelliste")
+            ClickOnTab(Member(f, "cmdLoadListe"))
+            Assert.Equal("Delan", Listed(g))
+            Assert.Equal("Score|4711", TestRun.Scalar("SELECT Bezeichnung || '|' || MittelcodeVB FROM Mittel WHERE Code = 'M1'"))
+            g.Row = 1
+            g(1, 9) = "4712"
+            RaiseGrid(g, "AfterEdit", New C1.Win.C1FlexGrid.RowColEventArgs(1, 9))
+            Assert.Equal("4712|Z-4712", TestRun.Scalar("SELECT MittelcodeVB || '|' || Handelsregisternr FROM Mittel WHERE Code = 'M2'"))
+            Member(f, "ToolStripMenuItem1").PerformClick()
+            Assert.Equal(0L, TestRun.Scalar("SELECT COUNT(*) FROM Mittel WHERE Code = 'M2'"))
+            ClickOnTab(Member(f, "cmdLoadListeAll"))
+            Assert.Equal("Ohnebuchung,Score", Listed(g))
+        End Using
+    End Sub
 End Class
