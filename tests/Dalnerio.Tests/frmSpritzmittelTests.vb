@@ -436,4 +436,36 @@ Public Class frmSpritzmittelTests
             Assert.Equal("Ohnebuchung,Score", Listed(g))
         End Using
     End Sub
+
+    <Fact>
+    Public Sub ChecksOfTheYearListTheProductsConcerned()
+        TestRun.Open()
+        conn.Execute("INSERT INTO Einheiten (Code, aktiv, Bezeichnung, VerbandCode) VALUES ('E1', -1, 'kg', 'KG')")
+        conn.Execute("INSERT INTO dwlEinheit (Code, Bezeichnung) VALUES ('L', 'Liter')")
+        Register(4711, "Score")
+        Mittel("M1", "Score", "1", "E1", "4711")
+        Mittel("M2", "Roundup", "2", "E1")
+        Mittel("M3", "Delan", "8")
+        conn.Execute("UPDATE Mittel SET maxbehandlung = 1, Bienengefahr = -1, Einsatzmenge_hl = 0 WHERE Code = 'M1'")
+        conn.Execute("UPDATE Mittel SET maxbehandlung = 2, Einsatzmenge_hl = 0.5, MaxDosis = 5 WHERE Code = 'M2'")
+        Gebucht("M1")
+        Gebucht("M2", 2026, 2)
+        Gebucht("M3", 2026, 3)
+        conn.Execute("UPDATE BuchungMittel SET Einheit = 'l' WHERE Mittelcode = 'M2'")
+        conn.Execute("INSERT INTO Lager (Code, Mittelnr, Wirtschaftsjahr, Betriebscode) VALUES ('L1', 'M3', 2026, '')")
+        Using d As New Dialogs, f As frmSpritzmittel = Open()
+            Assert.Equal("Score", Menu(f, "AlleImWirtschaftsjahrVerwendetenMittelAnzeigen"))
+            Assert.Equal("Score", Menu(f, "BienengefährlicheMittelImAktuellenWirtschaftsjahr"))
+            Assert.Equal("Delan,Score", Menu(f, "AlleMittelMitDosierungHlBei0"))
+            Assert.Equal("Roundup", Menu(f, "AlleMittelMitDosierunghl0"))
+            Assert.Equal("Roundup", Menu(f, "AlleMittelMitMaxDosisAnwendungHaUndMaxDosisHaAnzeigen"))
+            Assert.Equal("Delan", Menu(f, "RestAnzeigen"))
+            Assert.Equal("Roundup", Menu(f, "AlleMittelMitEinheitsabweichungStammdatenBuchungen"))
+            Assert.Equal("Score - Liter", Menu(f, "AlleMittelMitEinheitsabweichungVerband"))
+            Assert.Equal("Delan,Roundup", Menu(f, "AlleMittelMitKodexfehlerAnzeigenFehlendeSBRProduktzuordnung"))
+            Assert.Equal("Delan", Menu(f, "AlleMittelDesAktuellenWirtschaftsjahresInklLager"))
+            Mittel("M3", "Delan alt", "8")
+            Assert.Equal("Delan,Delan alt", Menu(f, "MittelMitDoppelterCodierung"))
+        End Using
+    End Sub
 End Class
