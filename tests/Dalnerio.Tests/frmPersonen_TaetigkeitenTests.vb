@@ -131,4 +131,40 @@ Public Class frmPersonen_TaetigkeitenTests
             Assert.Equal(-1, f.grdPersonenSenden.FindRow(sVCode, 1, 1, True, True, False))
         End Using
     End Sub
+
+    <Fact>
+    Public Sub NewPersonIsSavedWithGroupAndBirthDateButNotAsSecondStandard()
+        TestRun.Open()
+        Person("P1", "Gruber")
+        conn.Execute("UPDATE personen SET Standard = -1")
+        conn.Execute("INSERT INTO personengruppe (Code, Bezeichnung, Aktiv) VALUES ('G1', 'Erntehelfer', -1)")
+        Using d As New Dialogs, f As frmPersonen_Taetigkeiten = Open()
+            f.cmdAddPersonen.PerformClick()
+            f.txtNachname.Text = "Moser"
+            f.cmdSavePersonen.PerformClick()
+            Assert.Contains(d.Seen, Function(s) s.Contains("Bitte geben Sie vor dem Speichern den Nachnamen und Vornamen der Person ein !"))
+            Assert.Equal(1L, TestRun.Scalar("SELECT COUNT(*) FROM personen"))
+            f.txtVorname.Text = "Anna"
+            f.txtKuerzel.Text = "AM"
+            f.txtGeburtsdatum.Text = "02.03.1990"
+            f.cboGruppe.SelectedIndex = f.cboGruppe.FindStringExact("Erntehelfer")
+            f.chkPersonenStd.Checked = True
+            f.cmdSavePersonen.PerformClick()
+            Assert.Contains(d.Seen, Function(s) s.Contains("Sie haben bereits eine Person, als Standardperson deklariert !"))
+            Assert.Equal("Anna|AM|G1|1990-03-02 00:00:00|0|-1", TestRun.Scalar("SELECT Vorname || '|' || kuerzel || '|' || gruppe || '|' || GeburtsDatum || '|' || Standard || '|' || Aktiv FROM personen WHERE Nachname = 'Moser' AND Code = '" & f.lblpersonencode.Text & "'"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ShownPersonIsDeleted()
+        TestRun.Open()
+        Person("P1", "Gruber")
+        Person("P2", "Huber")
+        Using d As New Dialogs, f As frmPersonen_Taetigkeiten = Open()
+            f.grdPersonenSuche.Row = 2
+            f.cmbDelPersonen.PerformClick()
+            Assert.Equal("P1", TestRun.Scalar("SELECT Code FROM personen"))
+            Assert.Equal(2, f.grdPersonenSuche.Rows.Count)
+        End Using
+    End Sub
 End Class

@@ -112,4 +112,23 @@ Public Class frmVersteigerungTests
             Assert.Equal(0L, TestRun.Scalar("SELECT COUNT(*) FROM VersteigerungWiesenabschnitte"))
         End Using
     End Sub
+
+    <Fact>
+    Public Sub SectionsPickedInTheDialogAreSavedWithTheirShareOfTheArea()
+        TestRun.Open()
+        Sections()
+        Using d As New Dialogs With {.Answer = DialogResult.No}, f As frmVersteigerung = Open()
+            f.cmdAddLieferschein.PerformClick()
+            f.txtLieferscheinnr.Text = "18"
+            f.cmdAuswahl.PerformClick()
+            Dim dia As frmDiaWiesen = Application.OpenForms.OfType(Of frmDiaWiesen).Single
+            For r = 1 To dia.grdWiesen.Rows.Count - 1
+                dia.grdWiesen.Rows(r).Selected = {"WAB1", "WAB2"}.Contains(CStr(dia.grdWiesen(r, 0)))
+            Next
+            dia.cmdGet.PerformClick()
+            Assert.Equal("WAB1|2000|40;WAB2|3000|60", String.Join(";", Enumerable.Range(1, f.grdWiesen.Rows.Count - 1).Select(Function(r) f.grdWiesen(r, 1) & "|" & f.grdWiesen(r, 2) & "|" & f.grdWiesen(r, 3))))
+            f.cmdSave.PerformClick()
+            Assert.Equal("40|60", TestRun.Scalar("SELECT GROUP_CONCAT(CAST(Aufteilung AS INTEGER), '|') FROM (SELECT Aufteilung FROM VersteigerungWiesenabschnitte ORDER BY WiesenabschnittCode)"))
+        End Using
+    End Sub
 End Class
