@@ -468,4 +468,24 @@ Public Class frmSpritzmittelTests
             Assert.Equal("Delan,Delan alt", Menu(f, "MittelMitDoppelterCodierung"))
         End Using
     End Sub
+
+    <Fact>
+    Public Sub FertilisersAreMatchedToThePositiveListAndCompared()
+        TestRun.Open()
+        conn.Execute("INSERT INTO dwlpositivlisteDuenger (Code, Zulassungsnr, Handelsname) VALUES ('815', '815', 'Folicin')")
+        Mittel("M1", "folicin", "5")
+        Mittel("M2", "Kali", "6")
+        Gebucht("M1")
+        Using d As New Dialogs, f As frmSpritzmittel = Open()
+            Dim g As C1.Win.C1FlexGrid.C1FlexGrid = Member(f, "grdMittelliste")
+            Menu(f, "DüngerVergleichenUndAnpassen")
+            Assert.Equal("Folicin|815", TestRun.Scalar("SELECT Bezeichnung || '|' || MittelcodeVB FROM Mittel WHERE Code = 'M1'"))
+            Assert.Equal("Folicin|Folicin", g(1, 1) & "|" & g(1, 8))
+            ClickOnTab(Member(f, "cmdLoadListeDuengerAll"))
+            Assert.Equal("Folicin,Kali", Listed(g))
+            conn.Execute("UPDATE Mittel SET MittelcodeVB = '9' WHERE Code = 'M1'")
+            ClickOnTab(Member(f, "cmdLoadListeDuenger"))
+            Assert.Equal("Folicin|815", g(1, 1) & "|" & g(1, 7))
+        End Using
+    End Sub
 End Class
