@@ -173,9 +173,8 @@ Public Class frmKloneSorten
     ''' <summary>
     ''' Takes the association's crops (dwlfrucht), varieties (dwlsorte) and clones (dwlklone) into
     ''' Kulturen, Sorten and Klone. A row whose association code is already there is left as it is.
-    ''' A variety whose crop, or a clone whose variety, is not there is skipped. sVerband limits the
-    ''' varieties to that association ("" takes all). A non-empty sCode skips the message and the
-    ''' reload.
+    ''' A variety whose crop, or a clone whose variety, is not there is skipped. Both callers pass ""
+    ''' for sCode and sVerband, which are not read.
     ''' </summary>
     Public Sub KloneImport(ByVal sCode As String, ByVal sVerband As String)
         Dim rsDwl As New ADODB.Recordset
@@ -202,25 +201,23 @@ Public Class frmKloneSorten
 
         rsDwl.Open("SELECT * FROM dwlsorte", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
         Do While Not rsDwl.EOF
-            If sVerband = "" Or IstNull(rsDwl.Fields("Verband").Value) = sVerband Then
-                sParent = LokalerCode("Kulturen", IstNull(rsDwl.Fields("fruchtcode").Value) & "")
-                If sParent <> "" And LokalerCode("Sorten", IstNull(rsDwl.Fields("Code").Value) & "") = "" Then
-                    rs = New ADODB.Recordset
-                    rs.Open("SELECT * FROM Sorten", conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
-                    rs.AddNew()
-                    rs.Fields("Code").Value = CreateGUID()
-                    rs.Fields("Verbandcode").Value = IstNull(rsDwl.Fields("Code").Value)
-                    rs.Fields("Sortenname").Value = IstNull(rsDwl.Fields("Bezeichnung").Value)
-                    rs.Fields("Kulturcode").Value = sParent
-                    rs.Fields("Verband").Value = IstNull(rsDwl.Fields("Verband").Value)
-                    ' The cadastral sections of VOG name their variety by this code (frmWiesen).
-                    If IstNull(rsDwl.Fields("Verband").Value) = "VOG" Then
-                        rs.Fields("vogcode").Value = IstNull(rsDwl.Fields("Code").Value)
-                    End If
-                    rs.Fields("aktiv").Value = True
-                    rs.Update()
-                    rs.Close()
+            sParent = LokalerCode("Kulturen", IstNull(rsDwl.Fields("fruchtcode").Value) & "")
+            If sParent <> "" And LokalerCode("Sorten", IstNull(rsDwl.Fields("Code").Value) & "") = "" Then
+                rs = New ADODB.Recordset
+                rs.Open("SELECT * FROM Sorten", conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
+                rs.AddNew()
+                rs.Fields("Code").Value = CreateGUID()
+                rs.Fields("Verbandcode").Value = IstNull(rsDwl.Fields("Code").Value)
+                rs.Fields("Sortenname").Value = IstNull(rsDwl.Fields("Bezeichnung").Value)
+                rs.Fields("Kulturcode").Value = sParent
+                rs.Fields("Verband").Value = IstNull(rsDwl.Fields("Verband").Value)
+                ' The cadastral sections of VOG name their variety by this code (frmWiesen).
+                If IstNull(rsDwl.Fields("Verband").Value) = "VOG" Then
+                    rs.Fields("vogcode").Value = IstNull(rsDwl.Fields("Code").Value)
                 End If
+                rs.Fields("aktiv").Value = True
+                rs.Update()
+                rs.Close()
             End If
             rsDwl.MoveNext()
         Loop
@@ -245,10 +242,8 @@ Public Class frmKloneSorten
         Loop
         rsDwl.Close()
 
-        If sCode = "" Then
-            MsgBox("Import Kulturen / Sorten / Klone fertig")
-            LoadListen()
-        End If
+        MsgBox("Import Kulturen / Sorten / Klone fertig")
+        LoadListen()
     End Sub
 
     ''' <summary>
