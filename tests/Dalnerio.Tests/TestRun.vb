@@ -48,6 +48,28 @@ Public Module TestRun
         Scalar = If(rs.EOF, Nothing, rs.Fields(0).Value)
         rs.Close()
     End Function
+
+    ''' <summary>What the report engine stand-in wrote for report sName in the run folder, or "" when it wrote nothing.</summary>
+    Public Function Report(ByVal sName As String) As String
+        Dim sFile As String = Path.Combine(sAppPath, "reports", sName & ".txt")
+        Return If(File.Exists(sFile), File.ReadAllText(sFile), "")
+    End Function
+
+    ''' <summary>Picks the entry whose text is sText, as a user does in the list.</summary>
+    Public Sub Pick(ByVal cbo As ComboBox, ByVal sText As String)
+        cbo.SelectedIndex = cbo.FindStringExact(sText)
+    End Sub
+
+    ''' <summary>Brings the tab pages holding the button to the front, as a user does, and clicks it.</summary>
+    Public Sub ClickOnTab(ByVal b As Button)
+        Dim c As Control = b.Parent
+        Do While c IsNot Nothing
+            If TypeOf c Is TabPage Then CType(c.Parent, TabControl).SelectedTab = c
+            c = c.Parent
+        Loop
+        Application.DoEvents()
+        b.PerformClick()
+    End Sub
 End Module
 
 ''' <summary>

@@ -27,10 +27,6 @@ Public Class frmBewaesserungDigitalTests
         Next
     End Sub
 
-    Private Sub Pick(ByVal cbo As ComboBox, ByVal sText As String)
-        cbo.SelectedIndex = cbo.FindStringExact(sText)
-    End Sub
-
     <Fact>
     Public Sub SearchListsTheYearFiltersBySectionAndLoadsTheChosenEntry()
         TestRun.Open()

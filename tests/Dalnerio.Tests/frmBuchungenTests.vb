@@ -73,11 +73,6 @@ Public Class frmBuchungenTests
         Return String.Join(",", s)
     End Function
 
-    Private Function Report(ByVal sName As String) As String
-        Dim sFile As String = Path.Combine(sRun, "reports", sName & ".txt")
-        Return If(File.Exists(sFile), File.ReadAllText(sFile), "")
-    End Function
-
 #Region "Laden, Neu, Speichern, Löschen"
 
     <Fact>

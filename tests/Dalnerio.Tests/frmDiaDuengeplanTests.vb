@@ -18,7 +18,7 @@ Public Class frmDiaDuengeplanTests
                                                dia.radKalium.Checked = True
                                                dia.lblBerechnung.PerformClick()
                                                sBedarf = dia.txtBedarfDuengerKalium.Text
-                                               PickItem(dia.cbozeitpunkt, "Herbst")
+                                               Pick(dia.cbozeitpunkt, "Herbst")
                                                dia.cmdSetData.PerformClick()
                                            End Sub, Sub() f.cmdVorschlag.PerformClick())
             Assert.Equal("1 Dünger vorhanden", sCount)

@@ -13,10 +13,6 @@ Public Class frmDuengerTests
         conn.Execute("INSERT INTO Mittel (Code, Bezeichnung, Mittelart, Aktiv) VALUES ('" & sCode & "', '" & sName & "', '" & sArt & "', " & nAktiv & ")")
     End Sub
 
-    Private Sub Pick(ByVal cbo As ComboBox, ByVal sText As String)
-        cbo.SelectedIndex = cbo.FindStringExact(sText)
-    End Sub
-
     <Fact>
     Public Sub ListShowsActiveSoilFertilisersBySearchAndLoadsTheChosenOne()
         TestRun.Open()

@@ -31,17 +31,6 @@ Friend Module FileSteps
         AddHandler frm.VisibleChanged, shown
     End Sub
 
-    ''' <summary>Brings the button's tab to the front, as a user does before clicking it.</summary>
-    Sub ClickOnTab(ByVal b As Button)
-        Dim c As Control = b
-        While c IsNot Nothing
-            If TypeOf c Is TabPage Then CType(c.Parent, TabControl).SelectedTab = c
-            c = c.Parent
-        End While
-        Application.DoEvents()
-        b.PerformClick()
-    End Sub
-
     ''' <summary>Takes out the form's own closing step (it reaches frmMain, i.e. the licence check).</summary>
     Sub WithoutClosingStep(ByVal frm As Form, ByVal sHandler As String)
         Dim m = frm.GetType.GetMethod(sHandler, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)

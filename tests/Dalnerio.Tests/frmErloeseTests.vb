@@ -18,7 +18,7 @@ Public Class frmErloeseTests
         TestRun.Open()
         conn.Execute("INSERT INTO Betriebe (Code, Firma, Nachname, Vorname, Aktiv) VALUES ('B1', 'Hof Egger', 'Egger', 'Anna', -1)")
         Using d As New Dialogs, f As frmErloese = Open()
-            ClickThroughTabs(f.cmdAddBetrieb)
+            ClickOnTab(f.cmdAddBetrieb)
             TypeCell(f.grdBetriebe, 1, 1, "Egger Anna")
             TypeCell(f.grdBetriebe, 1, 3, "1500")
             Assert.Equal("B1 1500.0", TestRun.Scalar("SELECT Betriebscode || ' ' || Erloes FROM JahrBetriebserloese WHERE Wirtschaftsjahr = 2026"))
@@ -37,7 +37,7 @@ Public Class frmErloeseTests
         Revenue("JahrWiesenErloese", "Wiesencode", "W2", 2025, 300)
         Revenue("JahrWiesenErloese", "Wiesencode", "W2", 2026, 350)
         Using d As New Dialogs, f As frmErloese = Open()
-            ClickThroughTabs(f.cmdCopyWiesen)
+            ClickOnTab(f.cmdCopyWiesen)
             Assert.Equal("W1 Ernte 2025 700.0|W2 Ernte 2026 350.0", TestRun.Scalar("SELECT group_concat(Wiesencode || ' ' || Beschreibung || ' ' || Erloes, '|') FROM (SELECT * FROM JahrWiesenErloese WHERE Wirtschaftsjahr = 2026 ORDER BY Wiesencode)"))
             Assert.Equal(3, f.grdWiesen.Rows.Count)
         End Using
@@ -51,7 +51,7 @@ Public Class frmErloeseTests
         Revenue("JahrWiesenabschnitterloese", "Wiesenabschnittcode", "WAB1", 2025, 90)
         Using d As New Dialogs, f As frmErloese = Open()
             Assert.Equal("Obere/Gala/2015-1", f.grdWiesenabschnitte.GetCellRange(1, 1).DataDisplay)
-            ClickThroughTabs(f.cmdDelWiesenab)
+            ClickOnTab(f.cmdDelWiesenab)
             Assert.Equal("WAB12025", TestRun.Scalar("SELECT group_concat(Code) FROM JahrWiesenabschnitterloese"))
             Assert.Equal(1, f.grdWiesenabschnitte.Rows.Count)
         End Using

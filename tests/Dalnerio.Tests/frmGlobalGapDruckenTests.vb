@@ -110,11 +110,6 @@ Public Class frmGlobalGapDruckenTests
         Return sRun
     End Function
 
-    Private Function Report(ByVal sName As String) As String
-        Dim sFile As String = Path.Combine(sAppPath, "reports", sName & ".txt")
-        Return If(File.Exists(sFile), File.ReadAllText(sFile), "")
-    End Function
-
     ''' <summary>A hidden design button, clicked as its handler is wired (no code shows it).</summary>
     Private Sub Design(ByVal b As Button)
         Raise(b, "OnClick", EventArgs.Empty)

@@ -1,19 +1,6 @@
 Option Strict Off
 Option Explicit On
 
-Friend Module TabSteps
-    ''' <summary>Brings the tab pages holding the button to the front, as a user does, and clicks it.</summary>
-    Sub ClickThroughTabs(ByVal b As Button)
-        Dim c As Control = b.Parent
-        Do While c IsNot Nothing
-            If TypeOf c Is TabPage Then CType(c.Parent, TabControl).SelectedTab = c
-            c = c.Parent
-        Loop
-        Application.DoEvents()
-        b.PerformClick()
-    End Sub
-End Module
-
 Public Class frmKostenTests
     Private Function Open() As frmKosten
         Dim f As New frmKosten
@@ -35,7 +22,7 @@ Public Class frmKostenTests
         TestRun.Open()
         Person("P1", "Gruber")
         Using d As New Dialogs, f As frmKosten = Open()
-            ClickThroughTabs(f.cmdAddPersonen)
+            ClickOnTab(f.cmdAddPersonen)
             TypeCell(f.grdPersonenkosten, 1, 1, "Gruber Sepp")
             TypeCell(f.grdPersonenkosten, 1, 2, "12,5")
             Assert.Equal("P1 12.5 0.0", TestRun.Scalar("SELECT PersonenCode || ' ' || NormalLohn || ' ' || AlternativLohn FROM JahrPersonenKosten WHERE Wirtschaftsjahr = 2026"))
@@ -51,7 +38,7 @@ Public Class frmKostenTests
         Person("P1", "Gruber")
         PersonCost("P1", 2026, 12, 0)
         Using d As New Dialogs, f As frmKosten = Open()
-            ClickThroughTabs(f.cmdAddPersonen)
+            ClickOnTab(f.cmdAddPersonen)
             TypeCell(f.grdPersonenkosten, 2, 1, "Gruber Sepp")
             Assert.Contains("schon vorhanden", d.Seen.Single)
             Assert.Equal(1L, TestRun.Scalar("SELECT COUNT(*) FROM JahrPersonenKosten"))
@@ -64,9 +51,9 @@ Public Class frmKostenTests
         TestRun.Open()
         conn.Execute("INSERT INTO Betriebe (Code, Firma, Aktiv) VALUES ('B1', 'Hof Egger', -1)")
         Using d As New Dialogs, f As frmKosten = Open()
-            ClickThroughTabs(f.cmdAddKategorie)
+            ClickOnTab(f.cmdAddKategorie)
             TypeCell(f.grdKategorie, 1, 1, "Pacht")
-            ClickThroughTabs(f.cmdAddBetrieb)
+            ClickOnTab(f.cmdAddBetrieb)
             TypeCell(f.grdBetriebskosten, 1, 1, "Hof Egger")
             TypeCell(f.grdBetriebskosten, 1, 2, "Pacht")
             TypeCell(f.grdBetriebskosten, 1, 4, "800")
@@ -83,7 +70,7 @@ Public Class frmKostenTests
         PersonCost("P2", 2025, 10, 8)
         PersonCost("P2", 2026, 13, 0)
         Using d As New Dialogs, f As frmKosten = Open()
-            ClickThroughTabs(f.cmdCopyPersonen)
+            ClickOnTab(f.cmdCopyPersonen)
             Assert.Equal("P1 11.0 9.0|P2 13.0 0.0", TestRun.Scalar("SELECT group_concat(PersonenCode || ' ' || NormalLohn || ' ' || AlternativLohn, '|') FROM (SELECT * FROM JahrPersonenKosten WHERE Wirtschaftsjahr = 2026 ORDER BY PersonenCode)"))
             Assert.Equal(3, f.grdPersonenkosten.Rows.Count)
         End Using
@@ -96,7 +83,7 @@ Public Class frmKostenTests
         conn.Execute("INSERT INTO Mittel (Code, Bezeichnung, Einheitnr, Mittelart, Aktiv) VALUES ('M1', 'Kali 60', 'E1', '6', -1)")
         conn.Execute("INSERT INTO Mittel (Code, Bezeichnung, Einheitnr, Mittelart, Aktiv) VALUES ('M2', 'Alt', 'E1', '6', 0)")
         Using d As New Dialogs, f As frmKosten = Open()
-            ClickThroughTabs(f.cmdStammdatenMittel)
+            ClickOnTab(f.cmdStammdatenMittel)
             Assert.Equal("M1 kg Bodenduenger 0.0", TestRun.Scalar("SELECT group_concat(Mittelcode || ' ' || Einheit || ' ' || Mittelart || ' ' || Preis) FROM JahrMittelKosten WHERE Wirtschaftsjahr = 2026"))
             Assert.Equal("kg", f.grdMittelkosten(1, 2))
         End Using
@@ -110,7 +97,7 @@ Public Class frmKostenTests
         conn.Execute("INSERT INTO JahrMaschinenKosten (Code, Wirtschaftsjahr, MaschinenCode, Kosten_Fix) VALUES ('K0', 2025, 'M1', 4)")
         Using d As New Dialogs, f As frmKosten = Open()
             Assert.Equal(2, f.grdMaschinenkosten.Rows.Count)
-            ClickThroughTabs(f.cmdDelMaschinen)
+            ClickOnTab(f.cmdDelMaschinen)
             Assert.Equal("K0", TestRun.Scalar("SELECT group_concat(Code) FROM JahrMaschinenKosten"))
             Assert.Equal(1, f.grdMaschinenkosten.Rows.Count)
         End Using
@@ -124,7 +111,7 @@ Public Class frmKostenTests
         conn.Execute("INSERT INTO Wareneinkauf (Code, Mittelnr, Wirtschaftsjahr, Menge, Preis, Mwst) VALUES ('W2', 'M1', 2026, 10, 100, 10)")
         conn.Execute("INSERT INTO Wareneinkauf (Code, Mittelnr, Wirtschaftsjahr, Menge, Preis, Mwst) VALUES ('W0', 'M1', 2025, 10, 900, 10)")
         Using d As New Dialogs, f As frmKosten = Open()
-            ClickThroughTabs(f.cmdInsertKosten)
+            ClickOnTab(f.cmdInsertKosten)
             Assert.Equal(16.5, CDbl(TestRun.Scalar("SELECT Preis FROM JahrMittelKosten WHERE Wirtschaftsjahr = 2026 AND Mittelcode = 'M1'")), 3)
             Assert.Equal(2, f.grdMittelkosten.Rows.Count)
         End Using
@@ -140,7 +127,7 @@ Public Class frmKostenTests
         PersonCost("P2", 2025, 10, 0)
         Using d As New Dialogs, f As frmKosten = Open()
             f.txtAlternativlohn.Text = "9,5"
-            ClickThroughTabs(f.cmdAlternativlohn)
+            ClickOnTab(f.cmdAlternativlohn)
             Assert.Equal("9.5,9.5,0.0", TestRun.Scalar("SELECT group_concat(AlternativLohn) FROM (SELECT * FROM JahrPersonenKosten ORDER BY Wirtschaftsjahr DESC, PersonenCode)"))
             Assert.Equal(9.5, CDbl(f.grdPersonenkosten(2, 3)))
         End Using

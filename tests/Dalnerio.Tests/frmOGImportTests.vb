@@ -15,10 +15,6 @@ Public Class frmOGImportTests
         conn.Execute("INSERT INTO Betriebe (Code, Firma, Nachname, Aktiv) VALUES ('B2', 'Obsthof', 'Huber', -1)")
     End Sub
 
-    Private Shared Sub Pick(ByVal cbo As ComboBox, ByVal sText As String)
-        cbo.SelectedIndex = cbo.FindStringExact(sText)
-    End Sub
-
     Private Shared Sub Row(ByVal sFarm As String, ByVal nJahr As Integer, ByVal sLieferschein As String, ByVal sWiese As String, ByVal sSorte As String, ByVal nKg As Integer, ByVal sPreis As String)
         conn.Execute("INSERT INTO Endabrechnung (Betriebscode, Wirtschaftsjahr, Lieferschein, Datum, Wiese, Sortebez, Kg, Preis, Prodata) VALUES ('" & sFarm & "', " & nJahr & ", '" & sLieferschein & "', '15.09." & nJahr & "', '" & sWiese & "', '" & sSorte & "', " & nKg & ", " & sPreis & ", 0)")
     End Sub

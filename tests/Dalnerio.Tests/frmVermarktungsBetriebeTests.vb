@@ -13,10 +13,6 @@ Public Class frmVermarktungsBetriebeTests
         conn.Execute("INSERT INTO Betriebe (Code, Aktiv, Standard, Firma, Nachname) VALUES ('" & sCode & "', -1, " & If(bStandard, -1, 0) & ", '" & sFirma & "', 'Mair')")
     End Sub
 
-    Private Sub Pick(ByVal cbo As ComboBox, ByVal sText As String)
-        cbo.SelectedIndex = cbo.FindStringExact(sText)
-    End Sub
-
     <Fact>
     Public Sub SearchListsFarmsAndLoadsTheChosenOne()
         TestRun.Open()

@@ -28,10 +28,6 @@ Public Class frmWartungsplanTests
         conn.Execute("INSERT INTO WartungsplanReparaturen (Code, Wirtschaftsjahr, Reparatur, Werkstatt, zeile) VALUES ('" & sCode & "', 2026, 'Düsen " & sCode & "', 'Werkstatt Gruber', '1')")
     End Sub
 
-    Private Function Report(ByVal sRun As String, ByVal sName As String) As String
-        Return File.ReadAllText(Path.Combine(sRun, "reports", sName & ".txt"))
-    End Function
-
     <Fact>
     Public Sub NewSprayerPlanIsFilledAndSavedWithItsChecksAndRepairs()
         TestRun.Open()
@@ -85,23 +81,23 @@ Public Class frmWartungsplanTests
 
     <Fact>
     Public Sub SprayerPlanIsPrintedInTheLayoutOfItsAssociation()
-        Dim sRun As String = TestRun.Open()
+        TestRun.Open()
         Farms()
         Plan("S1", "SP", "B1", "M4", "GARVIVO")
         Plan("S2", "SP", "B2", "M4", "VOG")
         Using d As New Dialogs, f As frmWartungsplan = Open(0)
             f.grdResultSpruehgeraet.Row = 1
             f.cmdPreviewSpruehgeraet.PerformClick()
-            Dim sOut As String = Report(sRun, "WartungsplanSpruehgeraet_garvivo")
+            Dim sOut As String = Report("WartungsplanSpruehgeraet_garvivo")
             Assert.Contains("Düsen S1", sOut)
             Assert.Contains("Hof Egger", sOut)
             Assert.Contains("02.03.2026", sOut)
             f.grdResultSpruehgeraet.Row = 2
             f.cmdPrintSpruehgeraet.PerformClick()
-            Assert.Contains("Düsen S2", Report(sRun, "WartungsplanSpruehgeraet_vog"))
+            Assert.Contains("Düsen S2", Report("WartungsplanSpruehgeraet_vog"))
             Raise(f.lblErgebnis, "OnDoubleClick", EventArgs.Empty)
             f.cmdDesign.PerformClick()
-            Assert.Contains("Mode Design", Report(sRun, "wartungsplanspruehgeraet_vog"))
+            Assert.Contains("Mode Design", Report("wartungsplanspruehgeraet_vog"))
         End Using
     End Sub
 
@@ -140,21 +136,21 @@ Public Class frmWartungsplanTests
 
     <Fact>
     Public Sub HerbicideSprayerPlanIsPrintedInTheLayoutOfItsAssociation()
-        Dim sRun As String = TestRun.Open()
+        TestRun.Open()
         Farms()
         Plan("H1", "HE", "B2", "M2", "VOG")
         Plan("H2", "HE", "B1", "M2", "GARVIVO")
         Using d As New Dialogs, f As frmWartungsplan = Open(1)
             f.grdResultsHerbizidgeraet.Row = 2
             f.cmdPreviewHerbizid.PerformClick()
-            Dim sOut As String = Report(sRun, "WartungsplanHerbizidgeraet_garvivo")
+            Dim sOut As String = Report("WartungsplanHerbizidgeraet_garvivo")
             Assert.Contains("Düsen H2", sOut)
             Assert.Contains("Herbizidbalken", sOut)
             f.cmdPrintHerbizid.PerformClick()
-            Assert.Contains("Mode Normal", Report(sRun, "WartungsplanHerbizidgeraet_garvivo"))
+            Assert.Contains("Mode Normal", Report("WartungsplanHerbizidgeraet_garvivo"))
             Raise(f.lblErgebnisHerbizid, "OnDoubleClick", EventArgs.Empty)
             f.cmdDesignHerbizid.PerformClick()
-            Assert.Contains("Mode Design", Report(sRun, "wartungsplanHerbizidgeraet_garvivo"))
+            Assert.Contains("Mode Design", Report("wartungsplanHerbizidgeraet_garvivo"))
         End Using
     End Sub
 
@@ -194,20 +190,20 @@ Public Class frmWartungsplanTests
 
     <Fact>
     Public Sub SpreaderPlanIsPrinted()
-        Dim sRun As String = TestRun.Open()
+        TestRun.Open()
         Farms()
         Plan("D1", "DU", "B2", "M1", "VOG")
         Using d As New Dialogs, f As frmWartungsplan = Open(2)
             f.grdResultsDuengerstreuer.Row = 1
             f.cmdPreviewDuenger.PerformClick()
-            Dim sOut As String = Report(sRun, "WartungsplanDuengerstreuer_vog")
+            Dim sOut As String = Report("WartungsplanDuengerstreuer_vog")
             Assert.Contains("Düsen D1", sOut)
             Assert.Contains("Streuer", sOut)
             f.cmdPrintDuenger.PerformClick()
-            Assert.Contains("Mode Normal", Report(sRun, "WartungsplanDuengerstreuer_vog"))
+            Assert.Contains("Mode Normal", Report("WartungsplanDuengerstreuer_vog"))
             Raise(f.lblErgebnisDuenger, "OnDoubleClick", EventArgs.Empty)
             f.cmdDesignDuenger.PerformClick()
-            Assert.Contains("Mode Design", Report(sRun, "wartungsplanDuengerstreuer_vog"))
+            Assert.Contains("Mode Design", Report("wartungsplanDuengerstreuer_vog"))
         End Using
     End Sub
 
@@ -248,22 +244,22 @@ Public Class frmWartungsplanTests
 
     <Fact>
     Public Sub IrrigationAndFertigationPlansArePrintedInTheirLayouts()
-        Dim sRun As String = TestRun.Open()
+        TestRun.Open()
         Farms()
         Plan("F1", "BE", "B1", "Beregnung", "GARVIVO")
         Using d As New Dialogs, f As frmWartungsplan = Open(3)
             f.grdResultsFertigBeregnung.Row = 1
             Assert.True(f.radBeregnung.Checked)
             f.cmdPreviewFertigBeregnung.PerformClick()
-            Dim sOut As String = Report(sRun, "WartungsplanBeregnung")
+            Dim sOut As String = Report("WartungsplanBeregnung")
             Assert.Contains("Düsen F1", sOut)
             Assert.Contains("Regner (Düsen, Filter)", sOut)
             f.radFertig.Checked = True
             f.cmdPrintFertigBeregnung.PerformClick()
-            Assert.Contains("Düsen F1", Report(sRun, "wartungsplanFertigation"))
+            Assert.Contains("Düsen F1", Report("wartungsplanFertigation"))
             Raise(f.lblBaujahrFertigBeregnung, "OnDoubleClick", EventArgs.Empty)
             f.cmdDesignFertigBeregnung.PerformClick()
-            Assert.Contains("Mode Design", Report(sRun, "wartungsplanFertigation"))
+            Assert.Contains("Mode Design", Report("wartungsplanFertigation"))
         End Using
     End Sub
 End Class

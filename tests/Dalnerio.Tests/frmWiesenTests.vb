@@ -17,16 +17,6 @@ Friend Module Kataster
         conn.Execute("INSERT INTO Wiesenabschnitte (Code, VerbandCode, WiesenCode, SortenCode, KulturCode, BetriebsCode, Flaeche, Bruttoflaeche, Markflaeche, Herbizidflaeche, Wassermenge, Herbizidwassermenge, Pflanzdatum, Meereshoehe, Aktiv, Gap) VALUES ('WAB2', '67-175-2', 'W2', 'S2', 'K1', 'B1', 3000, 3300, -1, 450, 4.95, 0.5, " & Now.Year & ", 0, -1, 0)")
     End Sub
 
-    ''' <summary>Opens the tab pages that hold the button, as a user goes there, and clicks it.</summary>
-    Sub PressOnItsTab(ByVal b As Button)
-        Dim p As Control = b.Parent
-        Do While p IsNot Nothing
-            If TypeOf p Is TabPage Then CType(p.Parent, TabControl).SelectedTab = p
-            p = p.Parent
-        Loop
-        b.PerformClick()
-    End Sub
-
     ''' <summary>Booking nNr of 2026 (type sArt, on sDatum) on the sections, each with 0 m² and 0 hl.</summary>
     Sub SectionBooking(ByVal nNr As Integer, ByVal sArt As String, ByVal sDatum As String, ByVal ParamArray sSections() As String)
         conn.Execute("INSERT INTO Buchung (Code, Buchungsnr, Wirtschaftsjahr, BuchungsartCode, Buchungsdatum) VALUES ('B" & nNr & "', " & nNr & ", 2026, '" & sArt & "', '" & sDatum & "')")
@@ -82,7 +72,7 @@ Public Class frmWiesenTests
         TestRun.Open()
         conn.Execute("INSERT INTO Grundparzellen (Code, Parzellnr, kgbez, aktiv, parzellflaeche, wiesencode) VALUES ('P1', '1201/3', 'Tisens', -1, 800, 'G-101')")
         Using d As New Dialogs, f As frmWiesen = Open()
-            PressOnItsTab(f.cmdAddParzellen)
+            ClickOnTab(f.cmdAddParzellen)
             TypeCell(f.grdParzellen, 2, 1, "1202")
             TypeCell(f.grdParzellen, 2, 4, "1500")
             Assert.Equal("1500 -1", TestRun.Scalar("SELECT CAST(parzellflaeche AS INTEGER) || ' ' || aktiv FROM Grundparzellen WHERE Parzellnr = '1202'"))
@@ -100,7 +90,7 @@ Public Class frmWiesenTests
         Using d As New Dialogs, f As frmWiesen = Open()
             f.tabMain.SelectedTab = f.tabWiesen
             f.txtSucheWiese.Text = "Sonn"
-            PressOnItsTab(f.cmdFindWiese)
+            ClickOnTab(f.cmdFindWiese)
             Assert.Equal(2, f.grdWiesenSuche.Rows.Count)
             Assert.Equal("G-102 Sonnhang 3.000,00", f.txtWiesenCode.Text & " " & f.txtWiesenname.Text & " " & f.txtFlaechewiesen.Text)
             f.txtSucheWiese.Text = ""
@@ -130,15 +120,15 @@ Public Class frmWiesenTests
         CadastralFarm()
         Using d As New Dialogs, f As frmWiesen = Open()
             f.tabMain.SelectedTab = f.tabWiesen
-            PressOnItsTab(f.cmdAddWiesen)
+            ClickOnTab(f.cmdAddWiesen)
             f.txtWiesenname.Text = "Neuacker"
             f.txtWiesenCode.Text = "G-103"
             f.txtFlaechewiesen.Text = "1234,5"
             f.txtKatasterGemeinde.Text = "Tisens"
-            PressOnItsTab(f.cmdSaveWiese)
+            ClickOnTab(f.cmdSaveWiese)
             Assert.Equal("G-103 1234.5 -1 Tisens", TestRun.Scalar("SELECT Grundstuecksnr || ' ' || Gesamtflaeche || ' ' || aktiv || ' ' || KG FROM Wiesen WHERE Wiesenname = 'Neuacker'"))
             f.txtWiesenname.Text = "Neuacker Süd"
-            PressOnItsTab(f.cmdSaveWiese)
+            ClickOnTab(f.cmdSaveWiese)
             Assert.Equal(3L, TestRun.Scalar("SELECT COUNT(*) FROM Wiesen"))
             Assert.Equal("G-103", TestRun.Scalar("SELECT Grundstuecksnr FROM Wiesen WHERE Wiesenname = 'Neuacker Süd'"))
         End Using
@@ -151,7 +141,7 @@ Public Class frmWiesenTests
         Using d As New Dialogs, f As frmWiesen = Open()
             f.tabMain.SelectedTab = f.tabWiesen
             f.grdWiesenSuche.Row = 2
-            PressOnItsTab(f.cmbDelWiesen)
+            ClickOnTab(f.cmbDelWiesen)
             Assert.Equal("W1", TestRun.Scalar("SELECT group_concat(Code) FROM Wiesen"))
             Assert.Equal(2, f.grdWiesenSuche.Rows.Count)
             Assert.Equal("Leitenacker", f.txtWiesenname.Text)
@@ -171,7 +161,7 @@ Public Class frmWiesenTests
             Assert.Equal("Leitenacker/Gala/2015", f.grdWiesenabschnittSuche(1, 1))
             Assert.Equal(3300.0, CDbl(f.grdWiesenabschnittSuche(3, 2)))
             f.txtSucheWiesenabschnitt.Text = "Sonn"
-            PressOnItsTab(f.cmdSucheWiesenabschnitt)
+            ClickOnTab(f.cmdSucheWiesenabschnitt)
             Assert.Equal("WAB3,WAB2", Codes())
             Assert.Equal("Sonnhang", f.cboWiese.Text)
             f.NurGlobalGapWiesenabschnitteAnzeigenToolStripMenuItem.PerformClick()
@@ -188,10 +178,10 @@ Public Class frmWiesenTests
             Assert.Equal("WAB3,WAB2", Codes())
             f.chkAktivAnzeigen.Checked = False
             f.txtSucheWiesenabschnitt.Text = ""
-            PressOnItsTab(f.cmdSucheWiesenabschnitt)
+            ClickOnTab(f.cmdSucheWiesenabschnitt)
             Assert.Equal("WAB4", Codes())
             ChooseCode(f.tcboWiesen.ComboBox, "W2")
-            PressOnItsTab(f.cmdAddAbschnitte)
+            ClickOnTab(f.cmdAddAbschnitte)
             Assert.Equal(2, f.tcboWiesen.ComboBox.Items.Count)
             Assert.StartsWith("{", f.lblWiesenabschnittCode.Text)
         End Using
@@ -203,7 +193,7 @@ Public Class frmWiesenTests
         CadastralFarm()
         Using d As New Dialogs, f As frmWiesen = Open()
             f.tabMain.SelectedTab = f.tabAbschnitte
-            PressOnItsTab(f.cmdAddAbschnitte)
+            ClickOnTab(f.cmdAddAbschnitte)
             ChooseCode(f.cboWiese, "W2")
             ChooseCode(f.cboSorte, "S1")
             ChooseCode(f.cboKultur, "K1")
@@ -219,11 +209,11 @@ Public Class frmWiesenTests
             f.txtDuesenart.Text = "Albuz"
             f.txtAnzahlDuesen.Text = "8"
             f.rchNotizenWiesenAb.Text = "Hagelnetz"
-            PressOnItsTab(f.cmdSaveWiesenabschnitt)
+            ClickOnTab(f.cmdSaveWiesenabschnitt)
             Assert.Equal("W2 S1 KL1 B1 2020 1000 1.5 400 0.8 3,2 Albuz 8 Hagelnetz", TestRun.Scalar("SELECT WiesenCode || ' ' || SortenCode || ' ' || Klon || ' ' || BetriebsCode || ' ' || Pflanzdatum || ' ' || CAST(Flaeche AS INTEGER) || ' ' || Wassermenge || ' ' || CAST(Pflanzmenge AS INTEGER) || ' ' || Pflanzabstand || ' ' || Baumhoehe || ' ' || Duesenart || ' ' || AnzahlDuesen || ' ' || Bemerkung FROM Wiesenabschnitte WHERE Flaeche = 1000"))
             Assert.Equal("Leitenacker/Gala/2000|Sonnhang/Gala/1000", TestRun.Scalar("SELECT group_concat(Wiese || '/' || Sorte || '/' || CAST(Sortenflaeche AS INTEGER), '|') FROM (SELECT * FROM AuswertungWiesenSortenFlaeche ORDER BY Wiese)"))
             Assert.Equal("Gala/3000|Pinova/3000", TestRun.Scalar("SELECT group_concat(sorte || '/' || CAST(sortenflaeche AS INTEGER), '|') FROM (SELECT * FROM auswertunglieferscheinegrafik ORDER BY sorte)"))
-            PressOnItsTab(f.cmdSucheWiesenabschnitt)
+            ClickOnTab(f.cmdSucheWiesenabschnitt)
             f.grdWiesenabschnittSuche.Row = 2
             Assert.Equal("Galaxy 400 Albuz Hagelnetz 15,000", f.cboSorteKlon.Text & " " & f.txtAnzahlPflanzen.Text & " " & f.txtDuesenart.Text & " " & f.rchNotizenWiesenAb.Text & " " & f.txtbrueheHa.Text)
         End Using
@@ -235,9 +225,9 @@ Public Class frmWiesenTests
         CadastralFarm()
         Using d As New Dialogs, f As frmWiesen = Open()
             f.tabMain.SelectedTab = f.tabAbschnitte
-            PressOnItsTab(f.cmdAddAbschnitte)
+            ClickOnTab(f.cmdAddAbschnitte)
             ChooseCode(f.cboWiese, "W2")
-            PressOnItsTab(f.cmdSaveWiesenabschnitt)
+            ClickOnTab(f.cmdSaveWiesenabschnitt)
             Assert.Contains(d.Seen, Function(s) s.Contains("Wiese, Sorte, Betrieb, Pflanzjahr"))
             Assert.Equal(2L, TestRun.Scalar("SELECT COUNT(*) FROM Wiesenabschnitte"))
         End Using
@@ -250,7 +240,7 @@ Public Class frmWiesenTests
         Using d As New Dialogs, f As frmWiesen = Open()
             f.tabMain.SelectedTab = f.tabAbschnitte
             f.grdWiesenabschnittSuche.Row = 2
-            PressOnItsTab(f.cmbDelWiesenabschnitt)
+            ClickOnTab(f.cmbDelWiesenabschnitt)
             Assert.Equal("WAB1", TestRun.Scalar("SELECT group_concat(Code) FROM Wiesenabschnitte"))
             Assert.Equal("WAB1", f.lblWiesenabschnittCode.Text)
         End Using
@@ -263,7 +253,7 @@ Public Class frmWiesenTests
         conn.Execute("INSERT INTO Grundparzellen (Code, Parzellnr, aktiv) VALUES ('P1', '1201/3', -1)")
         Using d As New Dialogs, f As frmWiesen = Open()
             Raise(f.lblWiesenabZuordnung, "OnDoubleClick", EventArgs.Empty)
-            PressOnItsTab(f.cmdDelAll)
+            ClickOnTab(f.cmdDelAll)
             Assert.Equal(0L, TestRun.Scalar("SELECT (SELECT COUNT(*) FROM Wiesenabschnitte) + (SELECT COUNT(*) FROM Wiesen) + (SELECT COUNT(*) FROM Grundparzellen)"))
             Assert.Equal("1 1 1", f.grdWiesenabschnittSuche.Rows.Count & " " & f.grdWiesenSuche.Rows.Count & " " & f.grdParzellen.Rows.Count)
         End Using
@@ -276,14 +266,14 @@ Public Class frmWiesenTests
         Using d As Dialogs = Answers("15"), f As frmWiesen = Open()
             f.tabMain.SelectedTab = f.tabAbschnitte
             f.grdWiesenabschnittSuche.Row = 2
-            PressOnItsTab(f.cmdCalcWassermenge)
+            ClickOnTab(f.cmdCalcWassermenge)
             Assert.Equal("4,9500", f.txtwassermenge.Text)
             d.Input = "2"
-            PressOnItsTab(f.cmdCalcHebizidwassermenge)
+            ClickOnTab(f.cmdCalcHebizidwassermenge)
             Assert.Equal("4.95 0.66", TestRun.Scalar("SELECT round(Wassermenge, 4) || ' ' || round(Herbizidwassermenge, 4) FROM Wiesenabschnitte WHERE Code = 'WAB2'"))
             d.Input = "5"
             f.txtBaumhoehe.Text = "3"
-            PressOnItsTab(f.cmdBerechnungBaumhoehe)
+            ClickOnTab(f.cmdBerechnungBaumhoehe)
             Assert.Equal("4.5 3", TestRun.Scalar("SELECT round(Wassermenge, 4) || ' ' || Baumhoehe FROM Wiesenabschnitte WHERE Code = 'WAB2'"))
         End Using
     End Sub
@@ -296,12 +286,12 @@ Public Class frmWiesenTests
         conn.Execute("INSERT INTO Wiesenabschnitte (Code, WiesenCode, SortenCode, Flaeche, Wassermenge, Herbizidflaeche, Aktiv, Gap) VALUES ('WAB3', 'W2', 'S1', 700, 1, 70, 0, -1)")
         Using d As Dialogs = Answers("10"), f As frmWiesen = Open()
             f.tabMain.SelectedTab = f.tabAbschnitte
-            PressOnItsTab(f.cmdCalcAllWassermenge)
-            PressOnItsTab(f.cmdCalcAllHerbizidwassermenge)
-            PressOnItsTab(f.cmdCalcHfl)
+            ClickOnTab(f.cmdCalcAllWassermenge)
+            ClickOnTab(f.cmdCalcAllHerbizidwassermenge)
+            ClickOnTab(f.cmdCalcHfl)
             Assert.Equal("WAB1 2.0 2.0 200|WAB2 3.3 3.3 300|WAB3 1.0  70", TestRun.Scalar("SELECT group_concat(Code || ' ' || round(Wassermenge, 4) || ' ' || ifnull(round(Herbizidwassermenge, 4), '') || ' ' || CAST(Herbizidflaeche AS INTEGER), '|') FROM (SELECT * FROM Wiesenabschnitte ORDER BY Code)"))
             d.Input = "5"
-            PressOnItsTab(f.cmdClacHlnachBaumhoehe)
+            ClickOnTab(f.cmdClacHlnachBaumhoehe)
             Assert.Equal("3.0 6.0", TestRun.Scalar("SELECT group_concat(round(Wassermenge, 4), ' ') FROM (SELECT * FROM Wiesenabschnitte WHERE Aktiv = -1 ORDER BY Code)"))
         End Using
     End Sub
@@ -314,7 +304,7 @@ Public Class frmWiesenTests
             f.tabMain.SelectedTab = f.tabAbschnitte
             f.MehrfachauswahlAktivierenToolStripMenuItem.PerformClick()
             ClickCell(f.grdWiesenabschnittSuche, 2, 1)
-            PressOnItsTab(f.cmdCalcAllWassermenge)
+            ClickOnTab(f.cmdCalcAllWassermenge)
             Assert.Equal("WAB1 3.0|WAB2 3.3", TestRun.Scalar("SELECT group_concat(Code || ' ' || round(Wassermenge, 4), '|') FROM (SELECT * FROM Wiesenabschnitte ORDER BY Code)"))
         End Using
     End Sub
@@ -329,13 +319,13 @@ Public Class frmWiesenTests
             f.txtPflanzabstand.Text = "2,5"
             f.txtReihenabstand.Text = "3,2"
             f.txtHerbizidstreifen.Text = "0,5"
-            PressOnItsTab(f.cmdCalcHerbizidflaeche)
+            ClickOnTab(f.cmdCalcHerbizidflaeche)
             Assert.Equal("500", f.txtHerbizidflaeche.Text)
-            PressOnItsTab(f.cmdErmittelteflaeche)
+            ClickOnTab(f.cmdErmittelteflaeche)
             Assert.Equal("3.200,00", f.txtnettoflaeche.Text)
             d.Answer = DialogResult.No
             f.txtHerbizidProzent.Text = "30"
-            PressOnItsTab(f.cmdCalcHerbizidflaeche)
+            ClickOnTab(f.cmdCalcHerbizidflaeche)
             Assert.Equal("960,00", f.txtHerbizidflaeche.Text)
         End Using
     End Sub
@@ -350,7 +340,7 @@ Public Class frmWiesenTests
         Using d As New Dialogs, f As frmWiesen = Open()
             f.FestlegenReferenzflächeWiesenabschnitteToolStripMenuItem.PerformClick()
             Assert.Equal("WAB1 -1|WAB2 0", TestRun.Scalar("SELECT group_concat(Code || ' ' || Markflaeche, '|') FROM (SELECT * FROM Wiesenabschnitte ORDER BY Code)"))
-            PressOnItsTab(f.cmdChangeFLBuchung)
+            ClickOnTab(f.cmdChangeFLBuchung)
             Assert.Equal("WAB1 2200|WAB2 3000|WAB1 7", TestRun.Scalar("SELECT group_concat(WiesenabschnittCode || ' ' || CAST(Flaeche AS INTEGER), '|') FROM (SELECT * FROM BuchungWiesenabschnitte ORDER BY Wirtschaftsjahr DESC, Zeile)"))
             Assert.Equal(5200.0, TestRun.Scalar("SELECT gesamtflaeche FROM Buchung"))
         End Using
@@ -365,7 +355,7 @@ Public Class frmWiesenTests
         conn.Execute("INSERT INTO BuchungMittel (Code, Buchungsnr, Wirtschaftsjahr, Mittelcode, menge_hl, menge) VALUES ('BM', 1, 2026, 'M1', 0.25, 0)")
         Using d As New Dialogs, f As frmWiesen = Open()
             Raise(f.lblWiesenabZuordnung, "OnDoubleClick", EventArgs.Empty)
-            PressOnItsTab(f.cmdHlAustauschBuchung)
+            ClickOnTab(f.cmdHlAustauschBuchung)
             Assert.Contains(d.Seen, Function(s) s.Contains("Leitenacker / Gala / 2015"))
             Assert.Equal("1 3.0|2 0.3", TestRun.Scalar("SELECT group_concat(Buchungsnr || ' ' || round(hl, 4), '|') FROM (SELECT * FROM BuchungWiesenabschnitte WHERE WiesenabschnittCode = 'WAB1' ORDER BY Buchungsnr)"))
             Assert.Equal("3.0 0.75", TestRun.Scalar("SELECT round(gesamthl, 4) || ' ' || (SELECT round(menge, 4) FROM BuchungMittel) FROM Buchung WHERE Buchungsnr = 1"))
@@ -382,7 +372,7 @@ Public Class frmWiesenTests
             f.tabMain.SelectedTab = f.tabDrucken
             ChooseCode(f.cboWiesenabAlt, "WAB1")
             ChooseCode(f.cboWiesenabNeu, "WAB2")
-            PressOnItsTab(f.cmdCodeWiesenabAltNeu)
+            ClickOnTab(f.cmdCodeWiesenabAltNeu)
             Assert.Equal("WAB2|WAB1", TestRun.Scalar("SELECT group_concat(WiesenabschnittCode, '|') FROM (SELECT * FROM BuchungWiesenabschnitte ORDER BY Wirtschaftsjahr DESC)"))
             Assert.Contains(d.Seen, Function(s) s.Contains("Codeaustausch erfolgreich"))
         End Using
@@ -401,7 +391,7 @@ Public Class frmWiesenTests
             f.dtEnddatum.Value = #5/31/2026#
             ChooseCode(f.cboWiesenabAlt, "WAB1")
             ChooseCode(f.cboWiesenabNeu, "WAB2")
-            PressOnItsTab(f.cmdAustauschWA)
+            ClickOnTab(f.cmdAustauschWA)
             Assert.Equal("1 2 3300 450 Apfel 4.95", TestRun.Scalar("SELECT group_concat(Buchungsnr || ' ' || Zeile || ' ' || CAST(Flaeche AS INTEGER) || ' ' || CAST(Herbizidflaeche AS INTEGER) || ' ' || KulturSorte || ' ' || round(hl, 4), '|') FROM BuchungWiesenabschnitte WHERE WiesenabschnittCode = 'WAB2'"))
             Assert.Equal("1 3300 4.95 2.475|2 0  ", TestRun.Scalar("SELECT group_concat(Buchungsnr || ' ' || CAST(ifnull(gesamtflaeche, 0) AS INTEGER) || ' ' || ifnull(round(gesamthl, 4), '') || ' ' || ifnull((SELECT round(menge, 4) FROM BuchungMittel WHERE BuchungMittel.Buchungsnr = Buchung.Buchungsnr), ''), '|') FROM Buchung"))
         End Using
@@ -416,7 +406,7 @@ Public Class frmWiesenTests
         Using d As New Dialogs, f As frmWiesen = Open()
             f.tabMain.SelectedTab = f.tabDrucken
             ChooseCode(f.cboDruckenKulturfilter, "K2")
-            PressOnItsTab(f.cmdDruck)
+            ClickOnTab(f.cmdDruck)
             Dim sOut = File.ReadAllText(Path.Combine(sRun, "reports", "Katasterdaten.txt"))
             Assert.Contains("Variable Kultur = Birne", sOut)
             Assert.Contains("VerbandCode = 67-175-2", sOut)
@@ -431,7 +421,7 @@ Public Class frmWiesenTests
         Dim sRun = TestRun.Open()
         CadastralFarm()
         Using d As New Dialogs, f As frmWiesen = Open()
-            PressOnItsTab(f.cmdDruckWassermengen)
+            ClickOnTab(f.cmdDruckWassermengen)
             Dim sOut = File.ReadAllText(Path.Combine(sRun, "reports", "KatasterdatenBruehe.txt"))
             Assert.Contains("Wassermenge = 4.95", sOut)
             Assert.Contains("Wassermenge = 3 ", sOut)
@@ -458,19 +448,19 @@ Public Class frmWiesenTests
         CadastralDownload()
         conn.Execute("INSERT INTO Grundparzellen (Code, Parzellnr, aktiv, parzellflaeche, wiesencode) VALUES ('P1', '1202', 0, 1400, 'G-101')")
         Using d As New Dialogs, f As frmWiesen = Open()
-            PressOnItsTab(f.cmdImportGrundparzellen)
+            ClickOnTab(f.cmdImportGrundparzellen)
             Assert.Equal("1201/3 800 -1|1202 1500 -1|1300 600 -1", TestRun.Scalar("SELECT group_concat(Parzellnr || ' ' || CAST(parzellflaeche AS INTEGER) || ' ' || aktiv, '|') FROM (SELECT * FROM Grundparzellen ORDER BY Parzellnr)"))
             Assert.Equal(4, f.grdParzellen.Rows.Count)
             f.tabMain.SelectedTab = f.tabWiesen
             Raise(f.lblWiesenzuordnung, "OnDoubleClick", EventArgs.Empty)
-            PressOnItsTab(f.cmdWieseAkt)
+            ClickOnTab(f.cmdWieseAkt)
             Assert.Equal("W1 Leitenacker Nord 5100 1202; 1201/3 Tisens|W2 Sonnhang 3000  ", TestRun.Scalar("SELECT group_concat(Code || ' ' || Wiesenname || ' ' || CAST(Gesamtflaeche AS INTEGER) || ' ' || ifnull(Parzellen, '') || ' ' || ifnull(KG, ''), '|') FROM (SELECT * FROM Wiesen ORDER BY Code)"))
             ChooseCode(f.cboWiesenzuordnung, "G-105")
-            PressOnItsTab(f.cmdWiesenAdd)
+            ClickOnTab(f.cmdWiesenAdd)
             Assert.Equal("Bichl 2600 1300 Lana", TestRun.Scalar("SELECT Wiesenname || ' ' || CAST(Gesamtflaeche AS INTEGER) || ' ' || Parzellen || ' ' || KG FROM Wiesen WHERE Code = 'W5'"))
-            PressOnItsTab(f.cmdWiesenAdd)
+            ClickOnTab(f.cmdWiesenAdd)
             Assert.Contains(d.Seen, Function(s) s.Contains("Bichl schon vorhanden"))
-            PressOnItsTab(f.cmdWiesenImport)
+            ClickOnTab(f.cmdWiesenImport)
             Assert.Equal(3L, TestRun.Scalar("SELECT COUNT(*) FROM Wiesen"))
             Assert.Contains(d.Seen, Function(s) s.Contains("Wiesenimport fertig"))
         End Using
@@ -484,11 +474,11 @@ Public Class frmWiesenTests
         Using d As New Dialogs, f As frmWiesen = Open()
             f.tabMain.SelectedTab = f.tabAbschnitte
             ChooseCode(f.cboWiesenabZuordnung, "67-175-3")
-            PressOnItsTab(f.cmdWiesenabAdd)
+            ClickOnTab(f.cmdWiesenabAdd)
             Assert.Equal("B1 Bichl Braeburn Apfel 2021 1800 -1 -1", TestRun.Scalar("SELECT w.BetriebsCode || ' ' || Wiesenname || ' ' || Sortenname || ' ' || Kulturname || ' ' || Pflanzdatum || ' ' || CAST(Flaeche AS INTEGER) || ' ' || w.Aktiv || ' ' || w.Gap FROM Wiesenabschnitte w JOIN Wiesen ON Wiesen.Code = w.WiesenCode JOIN Sorten ON Sorten.Code = w.SortenCode JOIN Kulturen ON Kulturen.Code = w.KulturCode WHERE w.VerbandCode = '67-175-3'"))
             Assert.Contains(d.Seen, Function(s) s.Contains("erfolgreich hinzugefügt"))
             Assert.Equal(4, f.grdWiesenabschnittSuche.Rows.Count)
-            PressOnItsTab(f.cmdWiesenabAdd)
+            ClickOnTab(f.cmdWiesenabAdd)
             Assert.Contains(d.Seen, Function(s) s.Contains("bereits ein Wiesenabschnitt mit diesem Verbandscode"))
             Assert.Equal(3L, TestRun.Scalar("SELECT COUNT(*) FROM Wiesenabschnitte"))
         End Using
@@ -503,7 +493,7 @@ Public Class frmWiesenTests
         conn.Execute("INSERT INTO Sorten (Code, Sortenname, Verbandcode, kulturcode, Aktiv) VALUES ('S3', 'Braeburn', 'BO', 'K1', -1)")
         Using d As New Dialogs, f As frmWiesen = Open()
             Raise(f.lblWiesenabZuordnung, "OnDoubleClick", EventArgs.Empty)
-            PressOnItsTab(f.cmdWiesenabschnitteImport)
+            ClickOnTab(f.cmdWiesenabschnitteImport)
             Assert.Equal("67-175-1 B1 W1 S1 2100 2300 -1 3.45|67-175-2 B1 W2 S2 3000 3300 -1 4.95|67-175-3 B1 W5 S3 1800 1800 0 2.7", TestRun.Scalar("SELECT group_concat(VerbandCode || ' ' || BetriebsCode || ' ' || WiesenCode || ' ' || SortenCode || ' ' || CAST(Flaeche AS INTEGER) || ' ' || CAST(Bruttoflaeche AS INTEGER) || ' ' || Markflaeche || ' ' || round(Wassermenge, 4), '|') FROM (SELECT * FROM Wiesenabschnitte ORDER BY VerbandCode)"))
             Assert.Contains(d.Seen, Function(s) s.Contains("Wiesenabschnittimport fertig"))
         End Using
@@ -532,15 +522,15 @@ Public Class frmWiesenTests
             Assert.Equal("67-175-3 True|67-175-1 False", String.Join("|", Enumerable.Range(1, f.grdVergleichDownload.Rows.Count - 1).Select(Function(r) f.grdVergleichDownload(r, 0) & " " & Red(f.grdVergleichDownload, r))))
             Assert.Equal("Anzahl Wiesenabschitte: 2", f.lblDwnWiesenabAnzahl.Text)
             Assert.Equal("3.800,00 m² / 4.000,00 m²", f.lblVergleichDownloadFl.Text)
-            PressOnItsTab(f.cmdVergleichRevers)
+            ClickOnTab(f.cmdVergleichRevers)
             Assert.Equal("False True", Red(f.grdVergleichReal, 1) & " " & Red(f.grdVergleichReal, 2))
             conn.Execute("UPDATE dwlwiesen SET Wiesenname = 'Leitenacker Nord' WHERE Code = 'G-101'")
-            PressOnItsTab(f.cmdDwnStandohneWiese)
+            ClickOnTab(f.cmdDwnStandohneWiese)
             Assert.False(Red(f.grdVergleichDownload, 2))
-            PressOnItsTab(f.cmdDwnStandRefresh)
+            ClickOnTab(f.cmdDwnStandRefresh)
             Assert.True(Red(f.grdVergleichDownload, 2))
             conn.Execute("UPDATE Wiesenabschnitte SET BetriebsCode = 'B2' WHERE Code = 'WAB3'")
-            PressOnItsTab(f.cmdRealTabRefreshBetriebsleiter)
+            ClickOnTab(f.cmdRealTabRefreshBetriebsleiter)
             Assert.Equal("67-175-1", f.grdVergleichReal(1, 1))
             ChooseCode(f.tscboWiesenvergleich.ComboBox, "B2")
             f.FilterNachBetriebToolStripMenuItem.PerformClick()
@@ -572,7 +562,7 @@ Public Class frmWiesenTests
         bDigitalesSpritzheft = True
         Using d As New Dialogs, f As frmWiesen = Open()
             f.docMainDigital.SelectedTab = f.tabVergleich
-            PressOnItsTab(f.cmdWiesenabschnitteAkt)
+            ClickOnTab(f.cmdWiesenabschnitteAkt)
             Assert.Equal("Hillwell Braeburn", TestRun.Scalar("SELECT Klon || ' ' || Sortenname FROM Klone JOIN Sorten ON Sorten.Code = Klone.SorteCode WHERE Klone.Verbandcode = 'BO-H'"))
             Assert.Equal("Braeburn Hillwell 2100 2300 -1 420", TestRun.Scalar("SELECT Sortenname || ' ' || Klone.Klon || ' ' || CAST(w.Flaeche AS INTEGER) || ' ' || CAST(w.Bruttoflaeche AS INTEGER) || ' ' || w.Markflaeche || ' ' || CAST(w.Meereshoehe AS INTEGER) FROM Wiesenabschnitte w JOIN Sorten ON Sorten.Code = w.SortenCode JOIN Klone ON Klone.Code = w.Klon WHERE w.Code = 'WAB1'"))
             Assert.Equal(2L, TestRun.Scalar("SELECT COUNT(*) FROM Wiesenabschnitte"))
@@ -589,16 +579,16 @@ Public Class frmWiesenTests
         Using d As New Dialogs, f As frmWiesen = Open()
             f.tabMain.SelectedTab = f.tabOnlineSenden
             f.docMainDigital.SelectedTab = f.tabVergleich
-            PressOnItsTab(f.cmdAddWiesenabschnitte)
+            ClickOnTab(f.cmdAddWiesenabschnitte)
             Assert.Contains(d.Seen, Function(s) s.Contains("keine Wiesenabschnitte zum Hinzufügen markiert"))
             ClickCell(f.grdVergleichDownload, 1, 1)
             Assert.Equal("67-175-3", f.grdVergleichDownload(1, 0))
-            PressOnItsTab(f.cmdAddWiesenabschnitte)
+            ClickOnTab(f.cmdAddWiesenabschnitte)
             Assert.Equal("B1 W5 -1", TestRun.Scalar("SELECT BetriebsCode || ' ' || WiesenCode || ' ' || Aktiv FROM Wiesenabschnitte WHERE VerbandCode = '67-175-3'"))
             Assert.Contains(d.Seen, Function(s) s.Contains("Bichl Braeburn 2021 wurde erfolgreich hinzugefügt"))
             Assert.Equal(2, f.grdVergleichReal.Rows.Count - 1)
             ClickCell(f.grdVergleichReal, 2, 2)
-            PressOnItsTab(f.cmdDeactivate)
+            ClickOnTab(f.cmdDeactivate)
             Assert.Equal("67-175-1 0 0", TestRun.Scalar("SELECT group_concat(VerbandCode || ' ' || Aktiv || ' ' || Gap) FROM Wiesenabschnitte WHERE Aktiv = 0"))
         End Using
     End Sub
@@ -627,7 +617,7 @@ Public Class frmWiesenTests
         bDigitalesSpritzheft = True
         Using d As New Dialogs, f As frmWiesen = Open()
             f.docMainDigital.SelectedTab = f.tabEmpfangen
-            PressOnItsTab(f.cmdRefresh)
+            ClickOnTab(f.cmdRefresh)
             Assert.Equal("67-175-1 12.04.2026 3.5", f.grdWiesenabschnitteSenden(1, 0) & " " & f.grdWiesenabschnitteSenden(1, 1) & " " & CDbl(f.grdWiesenabschnitteSenden(1, 4)).ToString(Globalization.CultureInfo.InvariantCulture))
             Assert.Equal("Gesendete Wiesenab.: 1", f.lblCountGesendete.Text)
         End Using
@@ -643,7 +633,7 @@ Public Class frmWiesenTests
         Using d As New Dialogs, f As frmWiesen = Open()
             Dim g = f.grdUploadWiesenabschnitte
             f.tabMain.SelectedTab = f.tabOnlineSenden
-            PressOnItsTab(f.cmdRefreshWiesenabschnitte)
+            ClickOnTab(f.cmdRefreshWiesenabschnitte)
             Assert.Equal("WAB1 WAB2 10.04.2026", g(1, 0) & " " & g(2, 0) & " " & g(2, 4))
             Assert.Contains("12 t auf 5.300,00 m²", f.lblErntemenge.Text)
             TypeCell(g, 1, 4, "15.04.2026")
@@ -657,12 +647,12 @@ Public Class frmWiesenTests
             Assert.Equal("False True", g.Rows(1).Selected & " " & g.Rows(2).Selected)
             f.WiesenabschnitteMitErnteMarkierenToolStripMenuItem.PerformClick()
             Assert.Equal("True False", g.Rows(1).Selected & " " & g.Rows(2).Selected)
-            PressOnItsTab(f.cmdMarkierenSenden)
+            ClickOnTab(f.cmdMarkierenSenden)
             Assert.Equal("True True", g.Rows(1).Selected & " " & g.Rows(2).Selected)
-            PressOnItsTab(f.cmdDelMarkierenSenden)
+            ClickOnTab(f.cmdDelMarkierenSenden)
             Assert.Equal("False False", g.Rows(1).Selected & " " & g.Rows(2).Selected)
             conn.Execute("UPDATE Wiesenabschnitte SET BetriebsCode = 'B2' WHERE Code = 'WAB2'")
-            PressOnItsTab(f.cmdFilterUploadWABBetrieb)
+            ClickOnTab(f.cmdFilterUploadWABBetrieb)
             Assert.Equal("1 Wiesenabschnitte vorhanden", f.lblUploadWab.Text)
         End Using
     End Sub

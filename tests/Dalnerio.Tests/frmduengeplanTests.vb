@@ -33,10 +33,6 @@ Friend Module SoilPlan
         Return fDuengeplan
     End Function
 
-    Sub PickItem(ByVal cbo As ComboBox, ByVal sText As String)
-        cbo.SelectedIndex = cbo.FindStringExact(sText)
-    End Sub
-
     ''' <summary>Runs act on the program's dialog T once the step opens it, and disposes the dialog after
     ''' the step: the program leaves it to the finalizer, which under Mono fails once its owner is gone.</summary>
     Sub InDialog(Of T As Form)(ByVal act As Action(Of T), ByVal stepThatOpens As Action)
@@ -63,11 +59,11 @@ Public Class frmduengeplanTests
             Assert.Equal("1", f.txtNr.Text)
             Assert.Equal("Obere", f.cboAnlage.Text)
             Assert.Equal("Kali 60", f.grdduenger.GetCellRange(1, 3).DataDisplay)
-            PickItem(f.cboFilterAnlagen, "Untere")
+            Pick(f.cboFilterAnlagen, "Untere")
             f.cmdFind.PerformClick()
             Assert.Equal("P2", f.grdresults(1, 0))
             Assert.Equal(2, f.grdresults.Rows.Count)
-            PickItem(f.cboFilterAnlagen, "<<< Alle Anlagen >>>")
+            Pick(f.cboFilterAnlagen, "<<< Alle Anlagen >>>")
             f.cboWirtschaftsjahr.Text = "2025"
             f.cmdFind.PerformClick()
             Assert.Equal("P0", f.grdresults(1, 0))
@@ -82,11 +78,11 @@ Public Class frmduengeplanTests
         SoilData()
         Using d As New Dialogs, f As frmduengeplan = OpenPlan()
             f.cmdNew.PerformClick()
-            PickItem(f.cboBetrieb, "Hof Egger")
+            Pick(f.cboBetrieb, "Hof Egger")
             Assert.Equal("Anna Egger", f.txtBetriebsleiter.Text)
-            PickItem(f.cboAnlage, "Obere")
+            Pick(f.cboAnlage, "Obere")
             Assert.Equal("5.000,00", f.txtflaeche.Text)
-            PickItem(f.cboKalium, "B")
+            Pick(f.cboKalium, "B")
             TypeCell(f.grdduenger, 1, 3, "Kali 60")
             Assert.Equal(" K2O - 60 %", f.grdduenger(1, 11))
             TypeCell(f.grdduenger, 1, 5, "300")
@@ -159,7 +155,7 @@ Public Class frmduengeplanTests
             Raise(f.lblFilterAnlagen, "OnDoubleClick", EventArgs.Empty)
             f.cmdDesign.PerformClick()
             Assert.Contains("Mode Design", File.ReadAllText(Path.Combine(sRun, "reports", "Duengeplan_VOG.txt")))
-            PickItem(f.cboBetrieb, "")
+            Pick(f.cboBetrieb, "")
             f.cmdPrint.PerformClick()
             Assert.Contains("keinen Betrieb", d.Seen.Single)
         End Using
