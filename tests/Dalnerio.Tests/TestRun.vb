@@ -70,6 +70,23 @@ Public Module TestRun
         Application.DoEvents()
         b.PerformClick()
     End Sub
+
+    ''' <summary>
+    ''' Runs act with a stand-in for the main window that stands behind the licence check: frmMain's
+    ''' default instance made without its constructor (which opens the database through
+    ''' Connection_Open and its licence check; that check is neither run nor passed here). It has only
+    ''' the year button. The default instance is taken away again afterwards.
+    ''' </summary>
+    Public Sub WithMainWindow(ByVal act As Action(Of frmMain))
+        Dim fMain As frmMain = Runtime.Serialization.FormatterServices.GetUninitializedObject(GetType(frmMain))
+        fMain.tbWJahr = New ToolStripButton
+        Global.Dalnerio.My.MyProject.Forms.m_frmMain = fMain
+        Try
+            act(fMain)
+        Finally
+            Global.Dalnerio.My.MyProject.Forms.m_frmMain = Nothing
+        End Try
+    End Sub
 End Module
 
 ''' <summary>

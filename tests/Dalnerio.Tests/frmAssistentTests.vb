@@ -4,25 +4,21 @@ Option Explicit On
 Public Class frmAssistentTests
     ''' <summary>
     ''' Goes through the wizard as a user does, with a main window whose year button shows the year
-    ''' (frmMain's default instance without its constructor, which would run the licence check).
-    ''' Gives the main window's year text.
+    ''' (TestRun.WithMainWindow). Gives the main window's year text.
     ''' </summary>
     Private Function Finish(ByVal act As Action(Of frmAssistent)) As String
-        Dim fMain As frmMain = Runtime.Serialization.FormatterServices.GetUninitializedObject(GetType(frmMain))
-        fMain.tbWJahr = New ToolStripButton
-        Global.Dalnerio.My.MyProject.Forms.m_frmMain = fMain
-        Try
-            Using d As New Dialogs
-                fAssistent = New frmAssistent
-                fAssistent.Show()
-                Application.DoEvents()
-                act(fAssistent)
-            End Using
-            Assert.True(fAssistent.IsDisposed)
-            Return fMain.tbWJahr.Text
-        Finally
-            Global.Dalnerio.My.MyProject.Forms.m_frmMain = Nothing
-        End Try
+        Dim sJahr As String = Nothing
+        TestRun.WithMainWindow(Sub(fMain)
+                                   Using d As New Dialogs
+                                       fAssistent = New frmAssistent
+                                       fAssistent.Show()
+                                       Application.DoEvents()
+                                       act(fAssistent)
+                                   End Using
+                                   Assert.True(fAssistent.IsDisposed)
+                                   sJahr = fMain.tbWJahr.Text
+                               End Sub)
+        Return sJahr
     End Function
 
     <Fact>
