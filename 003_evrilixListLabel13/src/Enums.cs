@@ -7,7 +7,7 @@ using System;
 
 namespace evrilix.ListLabel13
 {
-    public enum LlActionState { Disabled = 0, Enabled = 1 }
+    public enum LlActionState { Enabled = 1 }
 
     public enum LlAutoMasterMode { None = 0, AsFields = 1, AsVariables = 2 }
 

@@ -3,8 +3,10 @@ using System.Drawing;
 using System.Runtime.InteropServices;
 using System.Windows.Forms;
 
-// Event arguments of the ListLabel component. Arguments built from a callback structure keep it
-// in CallbackData, which the component writes back to the engine after the handler ran.
+// Event arguments of the ListLabel component, with the members the component and the program
+// read (the constructors take what the component passes). Arguments built from a callback
+// structure keep it in CallbackData, which the component writes back to the engine after the
+// handler ran.
 
 namespace evrilix.ListLabel13
 {
@@ -31,18 +33,14 @@ namespace evrilix.ListLabel13
 
     public class AutoDefineElementEventArgs : EventArgs
     {
-        private bool m_IsDesignMode;
-
         public AutoDefineElementEventArgs(bool isDesignMode, string name, object value, int progressPercent)
         {
-            m_IsDesignMode = isDesignMode;
             Name = name;
             Value = value;
             ProgressPercent = progressPercent;
             FieldType = LlFieldType.Unknown;
         }
 
-        public bool IsDesignMode { get { return m_IsDesignMode; } }
         public string Name { get; set; }
         public object Value { get; set; }
         public LlFieldType FieldType { get; set; }
@@ -52,53 +50,28 @@ namespace evrilix.ListLabel13
 
     public class AutoDefineDataItemEventArgs : EventArgs
     {
-        private string m_TableName;
-
         public AutoDefineDataItemEventArgs(string tableName, string name)
         {
-            m_TableName = tableName;
             Name = name;
         }
 
-        public string TableName { get { return m_TableName; } }
         public string Name { get; set; }
         public bool Suppress { get; set; }
     }
 
     public class AutoDefineNewLineEventArgs : EventArgs
     {
-        private bool m_IsDesignMode;
-
-        public AutoDefineNewLineEventArgs(bool isDesignMode)
-        {
-            m_IsDesignMode = isDesignMode;
-        }
-
-        public bool IsDesignMode { get { return m_IsDesignMode; } }
+        public AutoDefineNewLineEventArgs(bool isDesignMode) { }
     }
 
     public class AutoDefineNewPageEventArgs : EventArgs
     {
-        private bool m_IsDesignMode;
-
-        public AutoDefineNewPageEventArgs(bool isDesignMode)
-        {
-            m_IsDesignMode = isDesignMode;
-        }
-
-        public bool IsDesignMode { get { return m_IsDesignMode; } }
+        public AutoDefineNewPageEventArgs(bool isDesignMode) { }
     }
 
     public class NotifyProgressEventArgs : EventArgs
     {
-        public NotifyProgressEventArgs(ref string printInfo, int percent)
-        {
-            PrintInfo = printInfo;
-            Percent = percent;
-        }
-
-        public string PrintInfo { get; set; }
-        public int Percent { get; set; }
+        public NotifyProgressEventArgs(ref string printInfo, int percent) { }
     }
 
     public class DesignerPrintJobEventArgs : EventArgs
@@ -129,7 +102,6 @@ namespace evrilix.ListLabel13
         }
 
         public string Name { get { return Marshal.PtrToStringAnsi(m_Data.Name); } }
-        public string Contents { get { return Marshal.PtrToStringAnsi(m_Data.Contents); } }
         public Graphics Graphics { get { return m_Graphics; } }
         public LlDrawUserObj CallbackData { get { return m_Data; } }
         public void Dispose() { m_Graphics.Dispose(); }
@@ -138,77 +110,43 @@ namespace evrilix.ListLabel13
     public class DrawObjectEventArgs : EventArgs, IDisposable
     {
         private LlObject m_Data;
-        private Graphics m_Graphics;
 
         public DrawObjectEventArgs(LlObject data)
         {
             m_Data = data;
-            m_Graphics = GDIPlusHelper.GetGraphicsFromhDC(data.PaintDC, data.RefDC, (Rectangle)data.PaintRect);
         }
 
-        public string Name { get { return Marshal.PtrToStringAnsi(m_Data.Name); } }
-        public Graphics Graphics { get { return m_Graphics; } }
         public bool HideObject { get; set; }
         public LlObject CallbackData { get { return m_Data; } }
-        public void Dispose() { m_Graphics.Dispose(); }
+        public void Dispose() { }
     }
 
     public class DrawPageEventArgs : EventArgs, IDisposable
     {
-        private Graphics m_Graphics;
+        public DrawPageEventArgs(LlPage data) { }
 
-        public DrawPageEventArgs(LlPage data)
-        {
-            m_Graphics = GDIPlusHelper.GetGraphicsFromhDC(data.PaintDC, data.RefDC, (Rectangle)data.PaintRect);
-        }
-
-        public Graphics Graphics { get { return m_Graphics; } }
-        public void Dispose() { m_Graphics.Dispose(); }
+        public void Dispose() { }
     }
 
     public class DrawProjectEventArgs : EventArgs, IDisposable
     {
-        private Graphics m_Graphics;
+        public DrawProjectEventArgs(LlProjectStruct data) { }
 
-        public DrawProjectEventArgs(LlProjectStruct data)
-        {
-            m_Graphics = GDIPlusHelper.GetGraphicsFromhDC(data.PaintDC, data.RefDC, (Rectangle)data.PaintRect);
-        }
-
-        public Graphics Graphics { get { return m_Graphics; } }
-        public void Dispose() { m_Graphics.Dispose(); }
+        public void Dispose() { }
     }
 
     public class DrawTableFieldEventArgs : EventArgs, IDisposable
     {
-        private LlTableField m_Data;
-        private Graphics m_Graphics;
+        public DrawTableFieldEventArgs(LlTableField data) { }
 
-        public DrawTableFieldEventArgs(LlTableField data)
-        {
-            m_Data = data;
-            m_Graphics = GDIPlusHelper.GetGraphicsFromhDC(data.PaintDC, data.RefDC, (Rectangle)data.PaintRect);
-        }
-
-        public int LineType { get { return m_Data.LineType; } }
-        public Graphics Graphics { get { return m_Graphics; } }
-        public void Dispose() { m_Graphics.Dispose(); }
+        public void Dispose() { }
     }
 
     public class DrawTableLineEventArgs : EventArgs, IDisposable
     {
-        private LlTableLine m_Data;
-        private Graphics m_Graphics;
+        public DrawTableLineEventArgs(LlTableLine data) { }
 
-        public DrawTableLineEventArgs(LlTableLine data)
-        {
-            m_Data = data;
-            m_Graphics = GDIPlusHelper.GetGraphicsFromhDC(data.PaintDC, data.RefDC, (Rectangle)data.PaintRect);
-        }
-
-        public int LineType { get { return m_Data.LineType; } }
-        public Graphics Graphics { get { return m_Graphics; } }
-        public void Dispose() { m_Graphics.Dispose(); }
+        public void Dispose() { }
     }
 
     public class EditUserObjectEventArgs : EventArgs
@@ -221,7 +159,6 @@ namespace evrilix.ListLabel13
         }
 
         public string Name { get { return Marshal.PtrToStringAnsi(m_Data.Name); } }
-        public IWin32Window DesignerWindow { get { return new DesignerWindow(m_Data.ParentWindow); } }
         public LlEditUserObj CallbackData { get { return m_Data; } }
     }
 
@@ -234,7 +171,6 @@ namespace evrilix.ListLabel13
             m_Data = data;
         }
 
-        public string Contents { get { return Marshal.PtrToStringAnsi(m_Data.Contents); } }
         public LlExtFct CallbackData { get { return m_Data; } }
     }
 
@@ -280,151 +216,72 @@ namespace evrilix.ListLabel13
 
     public class InfoMeterEventArgs : EventArgs
     {
-        private LlMeterInfo m_Data;
-
-        public InfoMeterEventArgs(LlMeterInfo data) { m_Data = data; }
-
-        public int Total { get { return m_Data.Total; } }
-        public int Current { get { return m_Data.Current; } }
+        public InfoMeterEventArgs(LlMeterInfo data) { }
     }
 
     public class PrintJobInfoEventArgs : EventArgs
     {
-        private LlPrintJobInfo m_Data;
-
-        public PrintJobInfoEventArgs(LlPrintJobInfo data) { m_Data = data; }
-
-        public int JobId { get { return m_Data.JobId; } }
-        public int Status { get { return m_Data.Status; } }
+        public PrintJobInfoEventArgs(LlPrintJobInfo data) { }
     }
 
     public class ExpressionErrorEventArgs : EventArgs
     {
-        private string m_Error;
-
-        public ExpressionErrorEventArgs(string error) { m_Error = error; }
-
-        public string Error { get { return m_Error; } }
+        public ExpressionErrorEventArgs(string error) { }
     }
 
     public class SaveFilenameEventArgs : EventArgs
     {
-        private string m_FileName;
-
-        public SaveFilenameEventArgs(string fileName) { m_FileName = fileName; }
-
-        public string FileName { get { return m_FileName; } }
+        public SaveFilenameEventArgs(string fileName) { }
     }
 
     public class VariableHelpTextEventArgs : EventArgs
     {
-        private string m_VariableName;
-
         public VariableHelpTextEventArgs(string variableName)
         {
-            m_VariableName = variableName;
             HelpText = string.Empty;
         }
 
-        public string VariableName { get { return m_VariableName; } }
         public string HelpText { get; set; }
     }
 
     public class EnableMenuEventArgs : EventArgs
     {
-        private IntPtr m_MenuHandle;
-        private IWin32Window m_DesignerWindow;
-
-        public EnableMenuEventArgs(IntPtr menuHandle, IWin32Window designerWindow)
-        {
-            m_MenuHandle = menuHandle;
-            m_DesignerWindow = designerWindow;
-        }
-
-        public IntPtr MenuHandle { get { return m_MenuHandle; } }
-        public IWin32Window DesignerWindow { get { return m_DesignerWindow; } }
+        public EnableMenuEventArgs(IntPtr menuHandle, IWin32Window designerWindow) { }
     }
 
     public class ModifyMenuEventArgs : EventArgs
     {
-        private IntPtr m_MenuHandle;
-        private IWin32Window m_DesignerWindow;
-
-        public ModifyMenuEventArgs(IntPtr menuHandle, IWin32Window designerWindow)
-        {
-            m_MenuHandle = menuHandle;
-            m_DesignerWindow = designerWindow;
-        }
-
-        public IntPtr MenuHandle { get { return m_MenuHandle; } }
-        public IWin32Window DesignerWindow { get { return m_DesignerWindow; } }
+        public ModifyMenuEventArgs(IntPtr menuHandle, IWin32Window designerWindow) { }
     }
 
     public class SelectMenuEventArgs : EventArgs
     {
-        private int m_MenuId;
-        private IWin32Window m_DesignerWindow;
+        public SelectMenuEventArgs(int menuId, IWin32Window designerWindow) { }
 
-        public SelectMenuEventArgs(int menuId, IWin32Window designerWindow)
-        {
-            m_MenuId = menuId;
-            m_DesignerWindow = designerWindow;
-        }
-
-        public int MenuId { get { return m_MenuId; } }
-        public IWin32Window DesignerWindow { get { return m_DesignerWindow; } }
         public bool IsProcessed { get; set; }
     }
 
     public class ShowHelpEventArgs : EventArgs
     {
-        private LlHelpType m_HelpType;
-        private int m_HelpId;
-        private IWin32Window m_DesignerWindow;
+        public ShowHelpEventArgs(LlHelpType helpType, int helpId, IWin32Window designerWindow) { }
 
-        public ShowHelpEventArgs(LlHelpType helpType, int helpId, IWin32Window designerWindow)
-        {
-            m_HelpType = helpType;
-            m_HelpId = helpId;
-            m_DesignerWindow = designerWindow;
-        }
-
-        public LlHelpType HelpType { get { return m_HelpType; } }
-        public int HelpId { get { return m_HelpId; } }
-        public IWin32Window DesignerWindow { get { return m_DesignerWindow; } }
         public bool IsProcessed { get; set; }
     }
 
     public class ViewerButtonClickedEventArgs : EventArgs
     {
-        private int m_ButtonId;
-        private IWin32Window m_ViewerWindow;
+        public ViewerButtonClickedEventArgs(int buttonId, IWin32Window viewerWindow) { }
 
-        public ViewerButtonClickedEventArgs(int buttonId, IWin32Window viewerWindow)
-        {
-            m_ButtonId = buttonId;
-            m_ViewerWindow = viewerWindow;
-        }
-
-        public int ButtonId { get { return m_ButtonId; } }
-        public IWin32Window ViewerWindow { get { return m_ViewerWindow; } }
         public bool IsProcessed { get; set; }
     }
 
     public class ViewerButtonStateEventArgs : EventArgs
     {
-        private int m_ButtonId;
-        private IWin32Window m_ViewerWindow;
-
         public ViewerButtonStateEventArgs(int buttonId, LlViewerButtonState state, IWin32Window viewerWindow)
         {
-            m_ButtonId = buttonId;
             State = state;
-            m_ViewerWindow = viewerWindow;
         }
 
-        public int ButtonId { get { return m_ButtonId; } }
-        public IWin32Window ViewerWindow { get { return m_ViewerWindow; } }
         public LlViewerButtonState State { get; set; }
     }
 }
