@@ -42,14 +42,12 @@
 typedef struct { char *name, *contents; int type; } Elem;
 typedef struct { Elem *v; int n, cap; } ElemList;
 typedef struct { int key, value; } Opt;
-typedef struct { int key; char *value; } StrOpt;
 
 typedef struct {
     int used;
     Opt opts[MAXOPTS]; int nopts;
-    StrOpt sopts[16]; int nsopts;
     Opt popts[32]; int npopts;
-    ElemList vars, fields, chartfields;
+    ElemList vars, fields;
     char *tables[MAXTABLES]; int ntables;
     char *children[MAXTABLES]; int nchildren;
     void *callback;
@@ -190,7 +188,6 @@ static void end_job(Job *j)
     close_out(j);
     list_clear(&j->vars);
     list_clear(&j->fields);
-    list_clear(&j->chartfields);
 }
 
 /* opens <project without extension>.txt; '\' in the name is taken as '/' */
@@ -274,8 +271,6 @@ EXPORT void ll_JobClose(int32_t h)
         close_out(j);
         list_clear(&j->vars); free(j->vars.v);
         list_clear(&j->fields); free(j->fields.v);
-        list_clear(&j->chartfields); free(j->chartfields.v);
-        for (int i = 0; i < j->nsopts; i++) free(j->sopts[i].value);
         for (int i = 0; i < j->ntables; i++) free(j->tables[i]);
         for (int i = 0; i < j->nchildren; i++) free(j->children[i]);
         memset(j, 0, sizeof *j);
@@ -321,38 +316,11 @@ EXPORT int32_t ll_GetOption(int32_t h, int32_t option)
     return value;
 }
 
+/* the text options (licensing information, project password, log file) are read by nothing */
 EXPORT int32_t ll_SetOptionStringA(int32_t h, int32_t option, const char *value)
 {
-    pthread_mutex_lock(&lock);
-    Job *j = job_of(h);
-    int r = j ? 0 : fail(E_PARAMETER, "no such job", NULL);
-    if (j) {
-        int i;
-        for (i = 0; i < j->nsopts && j->sopts[i].key != option; i++)
-            ;
-        if (i < 16) {
-            if (i == j->nsopts)
-                j->sopts[j->nsopts++].key = option;
-            else
-                free(j->sopts[i].value);
-            j->sopts[i].value = dup(value);
-        }
-    }
-    pthread_mutex_unlock(&lock);
-    return r;
-}
-
-EXPORT int32_t ll_GetOptionStringA(int32_t h, int32_t option, char *buf, int32_t size)
-{
-    pthread_mutex_lock(&lock);
-    Job *j = job_of(h);
-    const char *value = "";
-    for (int i = 0; j && i < j->nsopts; i++)
-        if (j->sopts[i].key == option)
-            value = j->sopts[i].value;
-    copy_out(buf, size, value);
-    pthread_mutex_unlock(&lock);
-    return j ? 0 : fail(E_PARAMETER, "no such job", NULL);
+    (void)option; (void)value;
+    return job_of(h) ? 0 : fail(E_PARAMETER, "no such job", NULL);
 }
 
 EXPORT int32_t ll_GetErrortextA(int32_t code, char *buf, int32_t size)
@@ -384,7 +352,7 @@ static int define(int32_t h, int which, const char *name, const char *contents, 
     if (!j || h == -1)
         r = fail(E_PARAMETER, "no such job", NULL);
     else
-        r = list_set(which == 0 ? &j->vars : which == 1 ? &j->fields : &j->chartfields, name, contents, type);
+        r = list_set(which == 0 ? &j->vars : &j->fields, name, contents, type);
     pthread_mutex_unlock(&lock);
     return r;
 }
@@ -394,31 +362,20 @@ static void start(int32_t h, int which)
     pthread_mutex_lock(&lock);
     Job *j = h == -1 ? NULL : job_of(h);
     if (j)
-        list_clear(which == 0 ? &j->vars : which == 1 ? &j->fields : &j->chartfields);
+        list_clear(which == 0 ? &j->vars : &j->fields);
     pthread_mutex_unlock(&lock);
 }
 
-static const char *handle_text(void *handle, char *buf)
-{
-    sprintf(buf, "<handle %p>", handle);
-    return buf;
-}
-
-EXPORT int32_t ll_DefineVariableA(int32_t h, const char *name, const char *contents) { return define(h, 0, name, contents, 1); }
 EXPORT int32_t ll_DefineVariableExtA(int32_t h, const char *name, const char *contents, int32_t type, int32_t reserved) { (void)reserved; return define(h, 0, name, contents, type); }
-EXPORT int32_t ll_DefineVariableExtHandleA(int32_t h, const char *name, void *handle, int32_t type, int32_t reserved) { char b[40]; (void)reserved; return define(h, 0, name, handle_text(handle, b), type); }
 EXPORT void ll_DefineVariableStart(int32_t h) { start(h, 0); }
-EXPORT int32_t ll_DefineFieldA(int32_t h, const char *name, const char *contents) { return define(h, 1, name, contents, 1); }
 EXPORT int32_t ll_DefineFieldExtA(int32_t h, const char *name, const char *contents, int32_t type, int32_t reserved) { (void)reserved; return define(h, 1, name, contents, type); }
-EXPORT int32_t ll_DefineFieldExtHandleA(int32_t h, const char *name, void *handle, int32_t type, int32_t reserved) { char b[40]; (void)reserved; return define(h, 1, name, handle_text(handle, b), type); }
 EXPORT void ll_DefineFieldStart(int32_t h) { start(h, 1); }
-EXPORT void ll_DefineChartFieldStart(int32_t h) { start(h, 2); }
-EXPORT int32_t ll_DefineChartFieldExtA(int32_t h, const char *name, const char *contents, int32_t type, int32_t reserved) { (void)reserved; return define(h, 2, name, contents, type); }
+/* no chart field is ever defined, so there is nothing to clear */
+EXPORT void ll_DefineChartFieldStart(int32_t h) { (void)h; }
 
 /* without a layout every name counts as used */
 EXPORT int32_t ll_PrintIsVariableUsedA(int32_t h, const char *name) { (void)name; return job_of(h) ? 1 : E_PARAMETER; }
 EXPORT int32_t ll_PrintIsFieldUsedA(int32_t h, const char *name) { (void)name; return job_of(h) ? 1 : E_PARAMETER; }
-EXPORT int32_t ll_PrintIsChartFieldUsedA(int32_t h, const char *name) { (void)name; return job_of(h) ? 1 : E_PARAMETER; }
 
 /* no layout is read, so a project names no identifiers (an empty list) */
 EXPORT int32_t ll_GetUsedIdentifiersA(int32_t h, const char *project, char *buf, int32_t size)
