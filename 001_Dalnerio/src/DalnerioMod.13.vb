@@ -545,7 +545,7 @@ Partial Module DalnerioMod
     ''' Builds a command with exactly one "?" placeholder bound to wert as a Unicode string. The
     ''' command carries conn, so callers pass Missing as the connection when opening it.
     ''' </summary>
-    Private Function ParameterAbfrage(sql As String, wert As String) As ADODB.Command
+    Friend Function ParameterAbfrage(sql As String, wert As String) As ADODB.Command
 
         Dim cmd As New ADODB.Command
         cmd.ActiveConnection = conn

@@ -123,7 +123,7 @@ Public Class frmAssistent
         ' The farm is stored as the active standard farm, whose login the data exchange uses.
         If txtFirma.Text <> "" Then
             If sBetriebCode = "" Then sBetriebCode = CreateGUID()
-            rs.Open(CodeAbfrage("SELECT * FROM Betriebe WHERE Code = ?", sBetriebCode), , ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
+            rs.Open(ParameterAbfrage("SELECT * FROM Betriebe WHERE Code = ?", sBetriebCode), , ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
             If rs.EOF And rs.BOF Then
                 rs.AddNew()
                 rs.Fields("Code").Value = sBetriebCode
@@ -142,7 +142,7 @@ Public Class frmAssistent
 
         ' The login with its marketing organisation, which the downloads look up by user and password.
         If txtBenutzer.Text <> "" Then
-            rs.Open(CodeAbfrage("SELECT * FROM Startassistent WHERE Username = ?", txtBenutzer.Text), , ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
+            rs.Open(ParameterAbfrage("SELECT * FROM Startassistent WHERE Username = ?", txtBenutzer.Text), , ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
             If rs.EOF And rs.BOF Then
                 rs.AddNew()
                 rs.Fields("Username").Value = txtBenutzer.Text
@@ -153,14 +153,6 @@ Public Class frmAssistent
             rs.Close()
         End If
     End Sub
-
-    Private Function CodeAbfrage(ByVal sSql As String, ByVal sWert As String) As ADODB.Command
-        Dim cmd As New ADODB.Command
-        cmd.ActiveConnection = conn
-        cmd.CommandText = sSql
-        cmd.Parameters.Append(cmd.CreateParameter("wert", ADODB.DataTypeEnum.adVarWChar, ADODB.ParameterDirectionEnum.adParamInput, 255, sWert))
-        Return cmd
-    End Function
 
     Public Sub New()
         ' Dieser Aufruf ist für den Designer erforderlich.

@@ -92,7 +92,7 @@ Public Class frmBeregnungsanlagen
         If grdAnlagen(e.Row, 1) & "" = "" Then Exit Sub
         If grdAnlagen(e.Row, 0) & "" = "" Then grdAnlagen(e.Row, 0) = CreateGUID()
 
-        rs.Open(CodeAbfrage("SELECT * FROM Beregnungsanlagen WHERE BewaesserungsanlageID = ?", grdAnlagen(e.Row, 0) & ""), , ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
+        rs.Open(ParameterAbfrage("SELECT * FROM Beregnungsanlagen WHERE BewaesserungsanlageID = ?", grdAnlagen(e.Row, 0) & ""), , ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         If rs.EOF And rs.BOF Then
             rs.AddNew()
         End If
@@ -114,8 +114,8 @@ Public Class frmBeregnungsanlagen
         If MsgBox("Wollen Sie die Beregnungsanlage " & grdAnlagen(grdAnlagen.Row, 1) & " wirklich löschen?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Löschen...") = MsgBoxResult.Yes Then
             If grdAnlagen(grdAnlagen.Row, 0) & "" <> "" Then
                 ' Its section assignments go with it.
-                CodeAbfrage("DELETE FROM BeregnungsanlagenWiesenabschnitte WHERE Code = ?", grdAnlagen(grdAnlagen.Row, 0) & "").Execute()
-                CodeAbfrage("DELETE FROM Beregnungsanlagen WHERE BewaesserungsanlageID = ?", grdAnlagen(grdAnlagen.Row, 0) & "").Execute()
+                ParameterAbfrage("DELETE FROM BeregnungsanlagenWiesenabschnitte WHERE Code = ?", grdAnlagen(grdAnlagen.Row, 0) & "").Execute()
+                ParameterAbfrage("DELETE FROM Beregnungsanlagen WHERE BewaesserungsanlageID = ?", grdAnlagen(grdAnlagen.Row, 0) & "").Execute()
             End If
             grdAnlagen.RemoveItem(grdAnlagen.Row)
         End If
@@ -131,14 +131,6 @@ Public Class frmBeregnungsanlagen
         Dim frmDialog As New frmBeregnungsanlagenBepflanzungen
         frmDialog.ShowDialog()
     End Sub
-
-    Private Function CodeAbfrage(ByVal sSql As String, ByVal sWert As String) As ADODB.Command
-        Dim cmd As New ADODB.Command
-        cmd.ActiveConnection = conn
-        cmd.CommandText = sSql
-        cmd.Parameters.Append(cmd.CreateParameter("wert", ADODB.DataTypeEnum.adVarWChar, ADODB.ParameterDirectionEnum.adParamInput, 255, sWert))
-        Return cmd
-    End Function
 
     Public Sub New()
         ' Dieser Aufruf ist für den Designer erforderlich.

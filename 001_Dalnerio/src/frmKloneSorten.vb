@@ -88,7 +88,7 @@ Public Class frmKloneSorten
         If grd(nRow, 1) & "" = "" Then Exit Sub
         If grd(nRow, 0) & "" = "" Then grd(nRow, 0) = CreateGUID()
 
-        rs.Open(CodeAbfrage("SELECT * FROM " & sTabelle & " WHERE Code = ?", grd(nRow, 0) & ""), , ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
+        rs.Open(ParameterAbfrage("SELECT * FROM " & sTabelle & " WHERE Code = ?", grd(nRow, 0) & ""), , ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         If rs.EOF And rs.BOF Then
             rs.AddNew()
         End If
@@ -104,7 +104,7 @@ Public Class frmKloneSorten
         If grd.Row < 1 Then Exit Sub
         If MsgBox("Wollen Sie die Zeile wirklich löschen?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Löschen...") = MsgBoxResult.Yes Then
             If grd(grd.Row, 0) & "" <> "" Then
-                CodeAbfrage("DELETE FROM " & sTabelle & " WHERE Code = ?", grd(grd.Row, 0) & "").Execute()
+                ParameterAbfrage("DELETE FROM " & sTabelle & " WHERE Code = ?", grd(grd.Row, 0) & "").Execute()
             End If
             grd.RemoveItem(grd.Row)
         End If
@@ -117,14 +117,6 @@ Public Class frmKloneSorten
         grd.Select(grd.Rows.Count - 1, 1)
         grd.Focus()
     End Sub
-
-    Private Function CodeAbfrage(ByVal sSql As String, ByVal sWert As String) As ADODB.Command
-        Dim cmd As New ADODB.Command
-        cmd.ActiveConnection = conn
-        cmd.CommandText = sSql
-        cmd.Parameters.Append(cmd.CreateParameter("wert", ADODB.DataTypeEnum.adVarWChar, ADODB.ParameterDirectionEnum.adParamInput, 255, sWert))
-        Return cmd
-    End Function
 
     Private Sub grdKulturen_AfterEdit(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.RowColEventArgs) Handles grdKulturen.AfterEdit
         SaveZeile(grdKulturen, e.Row, "Kulturen", sKulturFelder)
@@ -253,7 +245,7 @@ Public Class frmKloneSorten
         Dim rs As New ADODB.Recordset
         LokalerCode = ""
         If sVerbandcode = "" Then Exit Function
-        rs.Open(CodeAbfrage("SELECT Code FROM " & sTabelle & " WHERE Verbandcode = ?", sVerbandcode), , ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
+        rs.Open(ParameterAbfrage("SELECT Code FROM " & sTabelle & " WHERE Verbandcode = ?", sVerbandcode), , ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
         If Not rs.EOF And Not rs.BOF Then
             LokalerCode = IstNull(rs.Fields("Code").Value)
         End If

@@ -83,7 +83,7 @@ Public Class frmNeuanpflanzung
         cbo.Items.Clear()
         cbo.Items.Add(New mytxtItem("", ""))
         If ComboCode(cboParent) <> "" Then
-            rs.Open(CodeAbfrage(sSql, ComboCode(cboParent)), , ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
+            rs.Open(ParameterAbfrage(sSql, ComboCode(cboParent)), , ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
             Do While Not rs.EOF
                 cbo.Items.Add(New mytxtItem(IstNull(rs.Fields("Name").Value), IstNull(rs.Fields("Code").Value)))
                 rs.MoveNext()
@@ -112,7 +112,7 @@ Public Class frmNeuanpflanzung
             Exit Sub
         End If
 
-        rs.Open(CodeAbfrage("SELECT * FROM Wiesenabschnitte WHERE Code = ?", grdWiesenabschnitte(grdWiesenabschnitte.Row, 0) & ""), , ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
+        rs.Open(ParameterAbfrage("SELECT * FROM Wiesenabschnitte WHERE Code = ?", grdWiesenabschnitte(grdWiesenabschnitte.Row, 0) & ""), , ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         If Not rs.EOF And Not rs.BOF Then
             rs.Fields("rodedatum").Value = dtRodung.Value.Date
             rs.Fields("aktiv").Value = False
@@ -141,7 +141,7 @@ Public Class frmNeuanpflanzung
             Exit Sub
         End If
 
-        rsAlt.Open(CodeAbfrage("SELECT * FROM Wiesenabschnitte WHERE Code = ?", grdWiesenabschnitte(grdWiesenabschnitte.Row, 0) & ""), , ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
+        rsAlt.Open(ParameterAbfrage("SELECT * FROM Wiesenabschnitte WHERE Code = ?", grdWiesenabschnitte(grdWiesenabschnitte.Row, 0) & ""), , ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
         If Not rsAlt.EOF And Not rsAlt.BOF Then
             rsNeu.Open("SELECT * FROM Wiesenabschnitte", conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
             rsNeu.AddNew()
@@ -164,14 +164,6 @@ Public Class frmNeuanpflanzung
         LoadWiesenabschnitte()
         MsgBox("Neuanpflanzung eingetragen !", MsgBoxStyle.Information, "Neuanpflanzung")
     End Sub
-
-    Private Function CodeAbfrage(ByVal sSql As String, ByVal sWert As String) As ADODB.Command
-        Dim cmd As New ADODB.Command
-        cmd.ActiveConnection = conn
-        cmd.CommandText = sSql
-        cmd.Parameters.Append(cmd.CreateParameter("wert", ADODB.DataTypeEnum.adVarWChar, ADODB.ParameterDirectionEnum.adParamInput, 255, sWert))
-        Return cmd
-    End Function
 
     Public Sub New()
         ' Dieser Aufruf ist für den Designer erforderlich.

@@ -127,7 +127,7 @@ Public Class frmVorlagen
         grdPersonen.Rows.Count = 1
         grdMaschinen.Rows.Count = 1
 
-        rs.Open(CodeAbfrage("SELECT * FROM standardbuchung WHERE Code = ?", sCode), , ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
+        rs.Open(ParameterAbfrage("SELECT * FROM standardbuchung WHERE Code = ?", sCode), , ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
         Do While Not rs.EOF
             lblVorlage.Text = IstNull(rs.Fields("Bezeichnung").Value)
             Select Case IstNull(rs.Fields("Typ").Value)
@@ -175,7 +175,7 @@ Public Class frmVorlagen
     Private Sub grdWiesen_AfterEdit(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.RowColEventArgs) Handles grdWiesen.AfterEdit
         Dim rs As New ADODB.Recordset
         If e.Col = 1 And grdWiesen(e.Row, 1) & "" <> "" Then
-            rs.Open(CodeAbfrage("SELECT Wiesenabschnitte.flaeche, Wiesenabschnitte.bruttoflaeche, Wiesenabschnitte.markflaeche, Wiesenabschnitte.herbizidflaeche, Wiesenabschnitte.Wassermenge, Kulturen.Kulturname" &
+            rs.Open(ParameterAbfrage("SELECT Wiesenabschnitte.flaeche, Wiesenabschnitte.bruttoflaeche, Wiesenabschnitte.markflaeche, Wiesenabschnitte.herbizidflaeche, Wiesenabschnitte.Wassermenge, Kulturen.Kulturname" &
                                 " FROM (Wiesenabschnitte LEFT OUTER JOIN Kulturen ON Wiesenabschnitte.KulturCode = Kulturen.Code) WHERE Wiesenabschnitte.Code = ?", grdWiesen(e.Row, 1) & ""), , ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
             If Not rs.EOF And Not rs.BOF Then
                 If CBool(IstNullB(rs.Fields("markflaeche").Value)) Then
@@ -242,7 +242,7 @@ Public Class frmVorlagen
             sVorlageCode = CreateGUID()
         Else
             sBez = lblVorlage.Text
-            CodeAbfrage("DELETE FROM standardbuchung WHERE Code = ?", sVorlageCode).Execute()
+            ParameterAbfrage("DELETE FROM standardbuchung WHERE Code = ?", sVorlageCode).Execute()
         End If
         If cboBuchungsart.SelectedIndex > 0 Then
             myt = CType(cboBuchungsart.SelectedItem, mytxtItem)
@@ -293,19 +293,11 @@ Public Class frmVorlagen
     Private Sub cmdLoeschen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdLoeschen.Click
         If sVorlageCode = "" Then Exit Sub
         If MsgBox("Wollen Sie die Vorlage " & lblVorlage.Text & " wirklich löschen?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Vorlage löschen") = MsgBoxResult.Yes Then
-            CodeAbfrage("DELETE FROM standardbuchung WHERE Code = ?", sVorlageCode).Execute()
+            ParameterAbfrage("DELETE FROM standardbuchung WHERE Code = ?", sVorlageCode).Execute()
             LoadVorlagen()
             LeereVorlage()
         End If
     End Sub
-
-    Private Function CodeAbfrage(ByVal sSql As String, ByVal sWert As String) As ADODB.Command
-        Dim cmd As New ADODB.Command
-        cmd.ActiveConnection = conn
-        cmd.CommandText = sSql
-        cmd.Parameters.Append(cmd.CreateParameter("wert", ADODB.DataTypeEnum.adVarWChar, ADODB.ParameterDirectionEnum.adParamInput, 255, sWert))
-        Return cmd
-    End Function
 
     Public Sub New()
         ' Dieser Aufruf ist für den Designer erforderlich.

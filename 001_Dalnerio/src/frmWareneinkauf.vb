@@ -112,7 +112,7 @@ Public Class frmWareneinkauf
         If grd(nRow, 5) & "" = "" Then Exit Sub
         If grd(nRow, 0) & "" = "" Then grd(nRow, 0) = CreateGUID()
 
-        rs.Open(CodeAbfrage("SELECT * FROM " & sTabelle & " WHERE Code = ?", grd(nRow, 0) & ""), , ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
+        rs.Open(ParameterAbfrage("SELECT * FROM " & sTabelle & " WHERE Code = ?", grd(nRow, 0) & ""), , ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         If rs.EOF And rs.BOF Then
             rs.AddNew()
             rs.Fields("Wirtschaftsjahr").Value = nWirtschaftsJahr
@@ -138,7 +138,7 @@ Public Class frmWareneinkauf
     Private Function MittelEinheit(ByVal sMittelnr As String) As String
         Dim rs As New ADODB.Recordset
         MittelEinheit = ""
-        rs.Open(CodeAbfrage("SELECT Einheiten.Bezeichnung FROM (Mittel INNER JOIN Einheiten ON Mittel.Einheitnr = Einheiten.Code) WHERE Mittel.Code = ?", sMittelnr), , ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
+        rs.Open(ParameterAbfrage("SELECT Einheiten.Bezeichnung FROM (Mittel INNER JOIN Einheiten ON Mittel.Einheitnr = Einheiten.Code) WHERE Mittel.Code = ?", sMittelnr), , ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
         If Not rs.EOF And Not rs.BOF Then
             MittelEinheit = IstNull(rs.Fields("Bezeichnung").Value)
         End If
@@ -149,19 +149,11 @@ Public Class frmWareneinkauf
         If grd.Row < 1 Then Exit Sub
         If MsgBox("Wollen Sie die Zeile wirklich löschen?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Löschen...") = MsgBoxResult.Yes Then
             If grd(grd.Row, 0) & "" <> "" Then
-                CodeAbfrage("DELETE FROM " & sTabelle & " WHERE Code = ?", grd(grd.Row, 0) & "").Execute()
+                ParameterAbfrage("DELETE FROM " & sTabelle & " WHERE Code = ?", grd(grd.Row, 0) & "").Execute()
             End If
             grd.RemoveItem(grd.Row)
         End If
     End Sub
-
-    Private Function CodeAbfrage(ByVal sSql As String, ByVal sWert As String) As ADODB.Command
-        Dim cmd As New ADODB.Command
-        cmd.ActiveConnection = conn
-        cmd.CommandText = sSql
-        cmd.Parameters.Append(cmd.CreateParameter("wert", ADODB.DataTypeEnum.adVarWChar, ADODB.ParameterDirectionEnum.adParamInput, 255, sWert))
-        Return cmd
-    End Function
 
     Private Function JahrAbfrage(ByVal sSql As String) As ADODB.Command
         Dim cmd As New ADODB.Command
