@@ -18,7 +18,7 @@ Public Class Command
     Public Function CreateParameter(Optional ByVal Name As String = "", Optional ByVal Type As DataTypeEnum = DataTypeEnum.adVariant,
                                     Optional ByVal Direction As ParameterDirectionEnum = ParameterDirectionEnum.adParamInput,
                                     Optional ByVal Size As Integer = 0, Optional ByVal Value As Object = Nothing) As Parameter
-        Return New Parameter With {.Name = Name, .Type = Type, .Direction = Direction, .Size = Size, .Value = Value}
+        Return New Parameter With {.Type = Type, .Value = Value}
     End Function
 
     Public Function Execute(Optional ByRef RecordsAffected As Object = Nothing, Optional ByRef Parameters As Object = Nothing,
@@ -44,11 +44,10 @@ Public Class Parameters
     End Function
 End Class
 
+' CreateParameter's name, direction and size are not kept: the programs pass input values only,
+' bound by position.
 Public Class Parameter
-    Public Property Name() As String
     Public Property Type() As DataTypeEnum
-    Public Property Direction() As ParameterDirectionEnum
-    Public Property Size() As Integer
     Public Property Value() As Object
 
     Friend Function StorageValue(ByVal jet As Boolean) As Object
