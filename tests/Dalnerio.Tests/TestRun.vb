@@ -55,6 +55,14 @@ Public Module TestRun
         Return If(File.Exists(sFile), File.ReadAllText(sFile), "")
     End Function
 
+    ''' <summary>The stock grid's columns 3 to 6 (opening, purchases, use, stock) of the row named sName, joined
+    ''' by "|"; Nothing when no row has that name.</summary>
+    Public Function StockRow(ByVal g As C1.Win.C1FlexGrid.C1FlexGrid, ByVal sName As String) As String
+        Dim r As Integer = g.FindRow(sName, 1, 1, False, True, False)
+        If r < 0 Then Return Nothing
+        Return String.Join("|", Enumerable.Range(3, 4).Select(Function(c) CStr(g(r, c))))
+    End Function
+
     ''' <summary>Picks the entry whose text is sText, as a user does in the list.</summary>
     Public Sub Pick(ByVal cbo As ComboBox, ByVal sText As String)
         cbo.SelectedIndex = cbo.FindStringExact(sText)

@@ -38,12 +38,6 @@ Public Class frmLagerTests
         conn.Execute("INSERT INTO Wareneinkauf (Code, Mittelnr, BetriebsCode, Menge, Lieferscheindatum, Wirtschaftsjahr) VALUES ('" & Guid.NewGuid.ToString & "', '" & sMittel & "', '" & sBetrieb & "', " & dMenge & ", '" & J & "-01-01 00:00:00', " & J & ")")
     End Sub
 
-    Private Function Row(ByVal f As frmLager, ByVal sMittel As String) As String
-        Dim r As Integer = f.grdLager.FindRow(sMittel, 1, 1, False, True, False)
-        If r < 0 Then Return Nothing
-        Return String.Join("|", Enumerable.Range(3, 4).Select(Function(c) CStr(f.grdLager(r, c))))
-    End Function
-
     <Fact>
     Public Sub StockIsCountedFromOpeningPurchasesAndUseForTheStoreAndAFarm()
         TestRun.Open(J)
@@ -53,11 +47,11 @@ Public Class frmLagerTests
         Purchase("M1", "", 20)
         Stock("M1", "B1", J, 40)
         Using d As New Dialogs, f As frmLager = Open()
-            Assert.Equal("100|20|30|90", Row(f, "Funguran"))
+            Assert.Equal("100|20|30|90", StockRow(f.grdLager, "Funguran"))
             Assert.Equal(90.0, TestRun.Scalar("SELECT Endmenge FROM Lagerdruck WHERE Code = 'M1'"))
             f.cboBetrieb.SelectedIndex = 1
             f.cmdLoadBetrieb.PerformClick()
-            Assert.Equal("40|0|10|30", Row(f, "Funguran"))
+            Assert.Equal("40|0|10|30", StockRow(f.grdLager, "Funguran"))
             Assert.Contains("Lagerberechnung", d.Seen.Single)
             Assert.Equal(10.0, TestRun.Scalar("SELECT Verbrauchsmenge FROM Lager WHERE Betriebscode = 'B1'"))
         End Using
@@ -73,7 +67,7 @@ Public Class frmLagerTests
         Using d As New Dialogs, f As frmLager = Open()
             f.radMai.Checked = True
             f.cmdBerechnen.PerformClick()
-            Assert.Equal("100|0|30|70", Row(f, "Funguran"))
+            Assert.Equal("100|0|30|70", StockRow(f.grdLager, "Funguran"))
             Booking(3, New Date(J, 1, 1), "M1", 0, 0, 5)
             f.cmdBerechnen.PerformClick()
             Assert.Contains("leere Mittelmenge", d.Seen.Last)

@@ -40,12 +40,6 @@ Public Class frmMateriallagerTests
         conn.Execute("INSERT INTO WareneinkaufMaterial (Code, Materialnr, Betriebscode, Menge, Lieferscheindatum, Wirtschaftsjahr) VALUES ('" & Guid.NewGuid.ToString & "', '" & sMaterial & "', '" & sBetrieb & "', " & dMenge & ", '" & J & "-01-01 00:00:00', " & J & ")")
     End Sub
 
-    Private Function Row(ByVal f As frmMateriallager, ByVal sMaterial As String) As String
-        Dim r As Integer = f.grdLager.FindRow(sMaterial, 1, 1, False, True, False)
-        If r < 0 Then Return Nothing
-        Return String.Join("|", Enumerable.Range(3, 4).Select(Function(c) CStr(f.grdLager(r, c))))
-    End Function
-
     <Fact>
     Public Sub StockIsCountedForTheStoreAndAFarmsShareOfTheBookings()
         TestRun.Open(J)
@@ -55,13 +49,13 @@ Public Class frmMateriallagerTests
         Booking(10)
         Purchase("X1", "", 12)
         Using d As New Dialogs, f As frmMateriallager = Open()
-            Assert.Equal("5|12|10|7", Row(f, "Bindedraht"))
+            Assert.Equal("5|12|10|7", StockRow(f.grdLager, "Bindedraht"))
             Assert.Equal(7.0, TestRun.Scalar("SELECT Endmenge FROM Lagerdruck WHERE Code = 'X1'"))
             f.cboBetrieb.SelectedIndex = 1
             f.cmdLoadBetrieb.PerformClick()
-            Assert.Equal("3|0|0|3", Row(f, "Bindedraht"))
+            Assert.Equal("3|0|0|3", StockRow(f.grdLager, "Bindedraht"))
             f.cmdBerechnen.PerformClick()
-            Assert.Equal("3|0|4|-1", Row(f, "Bindedraht"))
+            Assert.Equal("3|0|4|-1", StockRow(f.grdLager, "Bindedraht"))
             Assert.Contains("Hof Gruber Anna", d.Seen.Single)
         End Using
     End Sub
@@ -72,7 +66,7 @@ Public Class frmMateriallagerTests
         Basics()
         Purchase("X2", "", 12)
         Using d As New Dialogs, f As frmMateriallager = Open()
-            Assert.Equal("0|12|0|12", Row(f, "Netzklammer"))
+            Assert.Equal("0|12|0|12", StockRow(f.grdLager, "Netzklammer"))
         End Using
     End Sub
 
@@ -106,7 +100,7 @@ Public Class frmMateriallagerTests
             f.cmdLagerUebernahme.PerformClick()
             Assert.Equal(40.0, TestRun.Scalar("SELECT Anfangsmenge FROM MaterialLager WHERE Materialnr = 'X1' AND Betriebscode = '' AND Wirtschaftsjahr = " & J))
             Assert.Equal(0L, TestRun.Scalar("SELECT COUNT(*) FROM MaterialLager WHERE Materialnr = 'X2' AND Wirtschaftsjahr = " & J))
-            Assert.Equal("40|0|0|40", Row(f, "Bindedraht"))
+            Assert.Equal("40|0|0|40", StockRow(f.grdLager, "Bindedraht"))
         End Using
     End Sub
 
