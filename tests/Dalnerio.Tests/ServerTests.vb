@@ -214,6 +214,7 @@ Public Class ServerTests
         End Using
         Assert.Equal("R-77", Scalar("SELECT Fahrgestellnummer FROM dwlGeraete WHERE Code = '" & sCode & "'"))
     End Sub
+
     ' A booked plant-protection treatment of the marked meadow, with its sprayer and user.
     Private Shared Sub Behandlung()
         conn.Execute("INSERT INTO Einheiten (Code, Bezeichnung, Aktiv, VerbandCode) VALUES ('E1', 'kg', -1, 'KG')")
