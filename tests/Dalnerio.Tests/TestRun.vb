@@ -98,9 +98,9 @@ Public Module TestRun
 End Module
 
 ''' <summary>
-''' Answers the message boxes and input boxes a job shows, as a user would, and keeps their
-''' captions and texts; the program's own dialog forms are left to the test. Shown dialogs are
-''' modal, so their own message loop runs this timer.
+''' Answers the message boxes and input boxes a job shows, as a user would (a box with only OK
+''' gets OK), and keeps their captions and texts; the program's own dialog forms are left to the
+''' test. Shown dialogs are modal, so their own message loop runs this timer.
 ''' </summary>
 Public Class Dialogs
     Implements IDisposable
@@ -121,7 +121,8 @@ Public Class Dialogs
             For Each t As TextBox In f.Controls.OfType(Of TextBox)()
                 t.Text = Input
             Next
-            f.DialogResult = If(fText Is Nothing And Answer = DialogResult.Yes, DialogResult.OK, Answer)
+            Dim fButtons = f.GetType.GetField("msgbox_buttons", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+            f.DialogResult = If((fText Is Nothing And Answer = DialogResult.Yes) OrElse (fButtons IsNot Nothing AndAlso fButtons.GetValue(f) = MessageBoxButtons.OK), DialogResult.OK, Answer)
         Next
     End Sub
 
