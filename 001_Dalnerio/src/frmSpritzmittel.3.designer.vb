@@ -387,11 +387,9 @@ Partial Class frmSpritzmittel
         Me.cmdAddMittelEinsatzgrund.Size = New System.Drawing.Size(44, 27)
         Me.cmdAddMittelEinsatzgrund.TabIndex = 128
         Me.cmdAddMittelEinsatzgrund.UseVisualStyleBackColor = True
-        Me.cmdAddMittelEinsatzgrund.Visible = False
         '
         'grdMittelEinsatzgrund
         '
-        Me.grdMittelEinsatzgrund.AllowEditing = False
         Me.grdMittelEinsatzgrund.ColumnInfo = resources.GetString("grdMittelEinsatzgrund.ColumnInfo")
         Me.grdMittelEinsatzgrund.Location = New System.Drawing.Point(3, 31)
         Me.grdMittelEinsatzgrund.Name = "grdMittelEinsatzgrund"

@@ -565,6 +565,7 @@ Fehler:
             grdMittelEinsatzgrund.Item(z, 2) = IstNull(rs.Fields("Kultur").Value)
             grdMittelEinsatzgrund.Item(z, 3) = IstNull(rs.Fields("Einsatzgrundnr").Value)
             grdMittelEinsatzgrund.Item(z, 4) = IstNull(rs.Fields("Zeitspanne").Value)
+            grdMittelEinsatzgrund.SetCellImage(z, 5, picDelete.Image)
             rs.MoveNext()
             z = z + 1
         Loop

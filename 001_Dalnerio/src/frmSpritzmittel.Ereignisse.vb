@@ -92,6 +92,53 @@ Partial Public Class frmSpritzmittel
         End If
     End Sub
 
+    Private Sub cmdAddMittelEinsatzgrund_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdAddMittelEinsatzgrund.Click
+        grdMittelEinsatzgrund.AddItem("")
+        grdMittelEinsatzgrund.SetCellImage(grdMittelEinsatzgrund.Rows.Count - 1, 5, picDelete.Image)
+        grdMittelEinsatzgrund.Focus()
+        grdMittelEinsatzgrund.Select(grdMittelEinsatzgrund.Rows.Count - 1, 3)
+    End Sub
+
+    ''' <summary>
+    ''' A legal use (guideline, crop, reason, period) is stored for the shown product once it names a
+    ''' reason.
+    ''' </summary>
+    Private Sub grdMittelEinsatzgrund_AfterEdit(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.RowColEventArgs) Handles grdMittelEinsatzgrund.AfterEdit
+        Dim rs As New ADODB.Recordset
+        Dim cmd As New ADODB.Command
+        Dim nRow As Integer = grdMittelEinsatzgrund.Row
+
+        If nRow < 1 OrElse lblmittelcode.Text = "" OrElse IstNull(grdMittelEinsatzgrund(nRow, 3)) = "" Then Exit Sub
+        If IstNull(grdMittelEinsatzgrund(nRow, 0)) = "" Then grdMittelEinsatzgrund(nRow, 0) = CreateGUID()
+        cmd.ActiveConnection = conn
+        cmd.CommandText = "SELECT * FROM MittelEinsatzgrund WHERE Code = ?"
+        cmd.Parameters.Append(cmd.CreateParameter("Code", ADODB.DataTypeEnum.adVarWChar, ADODB.ParameterDirectionEnum.adParamInput, Len(grdMittelEinsatzgrund(nRow, 0)), grdMittelEinsatzgrund(nRow, 0)))
+        rs.Open(cmd, , ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
+        If rs.EOF And rs.BOF Then rs.AddNew()
+        rs.Fields("Code").Value = grdMittelEinsatzgrund(nRow, 0)
+        rs.Fields("Mittelnr").Value = lblmittelcode.Text
+        rs.Fields("Richtlinie").Value = IstNull(grdMittelEinsatzgrund(nRow, 1))
+        rs.Fields("Kultur").Value = IstNull(grdMittelEinsatzgrund(nRow, 2))
+        rs.Fields("EinsatzGrundNr").Value = grdMittelEinsatzgrund(nRow, 3)
+        rs.Fields("Bezeichnung").Value = grdMittelEinsatzgrund.GetCellRange(nRow, 3).DataDisplay
+        rs.Fields("Zeitspanne").Value = IstNull(grdMittelEinsatzgrund(nRow, 4))
+        rs.Update()
+        rs.Close()
+    End Sub
+
+    Private Sub grdMittelEinsatzgrund_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles grdMittelEinsatzgrund.MouseClick
+        Dim cmd As New ADODB.Command
+        If grdMittelEinsatzgrund.MouseCol = 5 And grdMittelEinsatzgrund.Row > 0 Then
+            If MsgBox("Wollen Sie die Zeile wirklich löschen?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Löschen...") = MsgBoxResult.Yes Then
+                cmd.ActiveConnection = conn
+                cmd.CommandText = "DELETE FROM MittelEinsatzgrund WHERE Code = ?"
+                cmd.Parameters.Append(cmd.CreateParameter("Code", ADODB.DataTypeEnum.adVarWChar, ADODB.ParameterDirectionEnum.adParamInput, Math.Max(1, Len(IstNull(grdMittelEinsatzgrund(grdMittelEinsatzgrund.Row, 0)))), IstNull(grdMittelEinsatzgrund(grdMittelEinsatzgrund.Row, 0))))
+                cmd.Execute()
+                grdMittelEinsatzgrund.RemoveItem(grdMittelEinsatzgrund.Row)
+            End If
+        End If
+    End Sub
+
     Private Sub grdEinsatzgrundSuche_AfterEdit(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.RowColEventArgs) Handles grdEinsatzgrundSuche.AfterEdit
         Dim rs As New ADODB.Recordset
         Dim cmd As New ADODB.Command
@@ -155,6 +202,7 @@ Partial Public Class frmSpritzmittel
             Exit Sub
         End If
         SpritzmittelImportNew("", sUsername, sPW, bOidc)
+        loadalldwlcombos()
         FindMittel("")
     End Sub
 

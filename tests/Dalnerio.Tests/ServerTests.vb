@@ -130,7 +130,8 @@ Public Class ServerTests
         Assert.Equal("Tropfbewässerung", Scalar("SELECT BewaesserungArt FROM dwlBewaesserung WHERE BewaesserungCode = 'T'"))
     End Sub
 
-    ' SM-11: products, fertilisers and their master data downloaded with the standard farm's login.
+    ' SM-11: products, fertilisers and their master data downloaded with the standard farm's login;
+    ' the insert list offers the downloaded products at once.
     <Fact>
     Public Sub ProductsAndFertilisersAreDownloaded()
         TestRun.Open()
@@ -139,6 +140,7 @@ Public Class ServerTests
         Using d As New Dialogs, f As frmSpritzmittel = fMittel
             f.Show()
             CType(Member(f, "cmdGetPositivliste"), Button).PerformClick()
+            Assert.NotEqual(-1, CType(Member(f, "cboMittelInsert"), ComboBox).FindStringExact("Cupro Blau"))
         End Using
         Assert.Equal("1", Scalar("SELECT Pflart FROM dwlpositivliste WHERE Handelsname = 'Cupro Blau'"))
         Assert.Equal("2", Scalar("SELECT DuengerArtCode FROM dwlpositivlisteDuenger WHERE Handelsname = 'Kali 60'"))

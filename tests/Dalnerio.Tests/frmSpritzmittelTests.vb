@@ -98,6 +98,23 @@ Public Class frmSpritzmittelTests
     End Sub
 
     <Fact>
+    Public Sub LegalUseOfTheProductIsAddedEditedAndDeleted()
+        TestRun.Open()
+        Mittel("M1", "Score", "1")
+        conn.Execute("INSERT INTO Einsatzgrund (Code, Einsatzgrund, Aktiv) VALUES ('E1', 'Schorf', -1)")
+        conn.Execute("INSERT INTO Einsatzgrund (Code, Einsatzgrund, Aktiv) VALUES ('E2', 'Mehltau', -1)")
+        Using d As New Dialogs, f As frmSpritzmittel = Open()
+            ClickOnTab(Member(f, "cmdAddMittelEinsatzgrund"))
+            TypeCell(f.grdMittelEinsatzgrund, 1, 3, "Schorf")
+            Assert.Equal("E1 Schorf", TestRun.Scalar("SELECT EinsatzGrundNr || ' ' || Bezeichnung FROM Mitteleinsatzgrund WHERE Mittelnr = 'M1'"))
+            TypeCell(f.grdMittelEinsatzgrund, 1, 3, "Mehltau")
+            Assert.Equal("E2 Mehltau", TestRun.Scalar("SELECT group_concat(EinsatzGrundNr || ' ' || Bezeichnung) FROM Mitteleinsatzgrund"))
+            ClickCell(f.grdMittelEinsatzgrund, 1, 5)
+            Assert.Equal(0L, TestRun.Scalar("SELECT COUNT(*) FROM Mitteleinsatzgrund"))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub CodeCheckNamesProductsSharingACode()
         TestRun.Open()
         Mittel("M1", "Score", "1")
