@@ -435,7 +435,7 @@ Partial Public Class frmBuchungen
         Select Case MsgBox("Wollen Sie die Änderungen speichern?", MsgBoxStyle.YesNoCancel Or MsgBoxStyle.Question, "Speichern....")
             Case MsgBoxResult.Yes
                 SaveBuchung()
-                Return True
+                Return Not bEdit
             Case MsgBoxResult.No
                 Return True
         End Select

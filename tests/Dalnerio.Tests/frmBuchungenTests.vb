@@ -149,6 +149,10 @@ Public Class frmBuchungenTests
             b.cmdSave.PerformClick()
             Assert.Contains(d.Seen, Function(s) s.StartsWith("Buchungsart auswählen"))
             Assert.Equal(0L, CLng(TestRun.Scalar("SELECT COUNT(*) FROM Buchung")))
+            ' Saved on the question before the next booking, refused again: the booking stays.
+            b.txtVermerk.Text = "Mulchen"
+            b.cmdNew.PerformClick()
+            Assert.Equal("Mulchen", b.txtVermerk.Text)
         End Using
     End Sub
 
