@@ -47,7 +47,7 @@ Partial Public Class frmGlobalGapDrucken
                 ' When bEinstellungenNDF is True, the confirmation prompt is skipped and the
                 ' message is sent directly.
                 If bEinstellungenNDF = False Then
-                    If MsgBox("Bei den ausgewählten Wiesen/Wiesenabschnitten wurden im Zeitraum: " & dtFilterVon.Value & " - " & dtFilterBis.Value & " keine Behandlungen gefunden, wollen Sie dies dem Verband übermitteln ?", MsgBoxStyle.OkOnly, "Keine Massnahmen gefunden") = MsgBoxResult.No Then
+                    If MsgBox("Bei den ausgewählten Wiesen/Wiesenabschnitten wurden im Zeitraum: " & dtFilterVon.Value & " - " & dtFilterBis.Value & " keine Behandlungen gefunden, wollen Sie dies dem Verband übermitteln ?", MsgBoxStyle.YesNo, "Keine Massnahmen gefunden") = MsgBoxResult.No Then
                         Return False
                     End If
                 End If
@@ -59,7 +59,7 @@ Partial Public Class frmGlobalGapDrucken
             smeldung = get_ndf("her", CInt(Wirtid), dtFilterVon.Value, dtFilterBis.Value, sbetriebCode, swiesencode, verband, "", dtErsteAbgabe.Value)
             If smeldung <> "" Then
                 If bEinstellungenNDF = False Then
-                    If MsgBox("Bei den ausgewählten Wiesen/Wiesenabschnitten wurden im Zeitraum: " & dtFilterVon.Value & " - " & dtFilterBis.Value & " keine Herbizidbehandlungen gefunden, wollen Sie dies dem Verband übermitteln ?", MsgBoxStyle.OkOnly, "Keine Massnahmen gefunden") = MsgBoxResult.No Then
+                    If MsgBox("Bei den ausgewählten Wiesen/Wiesenabschnitten wurden im Zeitraum: " & dtFilterVon.Value & " - " & dtFilterBis.Value & " keine Herbizidbehandlungen gefunden, wollen Sie dies dem Verband übermitteln ?", MsgBoxStyle.YesNo, "Keine Massnahmen gefunden") = MsgBoxResult.No Then
                         Return False
                     End If
                 End If
@@ -71,7 +71,7 @@ Partial Public Class frmGlobalGapDrucken
             smeldung = get_ndf("due", CInt(Wirtid), dtFilterVon.Value, dtFilterBis.Value, sbetriebCode, swiesencode, verband, "", dtErsteAbgabe.Value)
             If smeldung <> "" Then
                 If bEinstellungenNDF = False Then
-                    If MsgBox("Bei den ausgewählten Wiesen/Wiesenabschnitten wurden im Zeitraum: " & dtFilterVon.Value & " - " & dtFilterBis.Value & " keine Düngebehandlungen gefunden, wollen Sie dies dem Verband übermitteln ?", MsgBoxStyle.OkOnly, "Keine Massnahmen gefunden") = MsgBoxResult.No Then
+                    If MsgBox("Bei den ausgewählten Wiesen/Wiesenabschnitten wurden im Zeitraum: " & dtFilterVon.Value & " - " & dtFilterBis.Value & " keine Düngebehandlungen gefunden, wollen Sie dies dem Verband übermitteln ?", MsgBoxStyle.YesNo, "Keine Massnahmen gefunden") = MsgBoxResult.No Then
                         Return False
                     End If
                 End If
@@ -83,7 +83,7 @@ Partial Public Class frmGlobalGapDrucken
             smeldung = get_ndf("oeko", CInt(Wirtid), dtFilterVon.Value, dtFilterBis.Value, sbetriebCode, swiesencode, verband, "", dtErsteAbgabe.Value)
             If smeldung <> "" Then
                 If bEinstellungenNDF = False Then
-                    If MsgBox("Bei den ausgewählten Wiesen/Wiesenabschnitten wurden im Zeitraum: " & dtFilterVon.Value & " - " & dtFilterBis.Value & " keine Ökologischen Behandlungen gefunden, wollen Sie dies dem Verband übermitteln ?", MsgBoxStyle.OkOnly, "Keine Massnahmen gefunden") = MsgBoxResult.No Then
+                    If MsgBox("Bei den ausgewählten Wiesen/Wiesenabschnitten wurden im Zeitraum: " & dtFilterVon.Value & " - " & dtFilterBis.Value & " keine Ökologischen Behandlungen gefunden, wollen Sie dies dem Verband übermitteln ?", MsgBoxStyle.YesNo, "Keine Massnahmen gefunden") = MsgBoxResult.No Then
                         Return False
                     End If
                 End If
@@ -95,7 +95,7 @@ Partial Public Class frmGlobalGapDrucken
             smeldung = get_ndf("zaehl", CInt(Wirtid), dtFilterVon.Value, dtFilterBis.Value, sbetriebCode, swiesencode, verband, "", dtErsteAbgabe.Value)
             If smeldung <> "" Then
                 If bEinstellungenNDF = False Then
-                    If MsgBox("Bei den ausgewählten Wiesen/Wiesenabschnitten wurden im Zeitraum: " & dtFilterVon.Value & " - " & dtFilterBis.Value & " keine Auszählungen gefunden, wollen Sie dies dem Verband übermitteln ?", MsgBoxStyle.OkOnly, "Keine Massnahmen gefunden") = MsgBoxResult.No Then
+                    If MsgBox("Bei den ausgewählten Wiesen/Wiesenabschnitten wurden im Zeitraum: " & dtFilterVon.Value & " - " & dtFilterBis.Value & " keine Auszählungen gefunden, wollen Sie dies dem Verband übermitteln ?", MsgBoxStyle.YesNo, "Keine Massnahmen gefunden") = MsgBoxResult.No Then
                         Return False
                     End If
                 End If

@@ -188,7 +188,7 @@ Partial Public Class frmGlobalGapDrucken
         strSuch = strSuch & " Einheiten.Bezeichnung, Mittel.Bezeichnung AS Produkt, Buchung.gap, Buchung.BuchungsartCode"
         strSuch = strSuch & " FROM (((Buchung INNER JOIN"
         strSuch = strSuch & " BuchungMittel ON Buchung.Wirtschaftsjahr = BuchungMittel.Wirtschaftsjahr AND Buchung.Buchungsnr = BuchungMittel.Buchungsnr) INNER JOIN"
-        strSuch = strSuch & " Mittel ON BuchungMittel.Mittelcode = Mittel.Code) INNER JOIN"
+        strSuch = strSuch & " Mittel ON BuchungMittel.Mittelcode = Mittel.Code) LEFT OUTER JOIN"
         strSuch = strSuch & " Einheiten ON Mittel.Einheitnr = Einheiten.Code)"
         strSuch = strSuch & " WHERE (Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (Buchung.BuchungsartCode = '1' OR"
         strSuch = strSuch & " Buchung.BuchungsartCode = '2' OR"

@@ -39,6 +39,7 @@ Partial Public Class frmGlobalGapDrucken
     Private Sub grpSpritzheft_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles grpSpritzheft.DoubleClick
         cmdDesign.Visible = Not cmdDesign.Visible
         cmdDesignDetail.Visible = cmdDesign.Visible
+        cmdPreviewDetail.Visible = cmdDesign.Visible
         cmdDesign_Deckblatt.Visible = cmdDesign.Visible
         cmdDesign_Deckblattzusatz.Visible = cmdDesign.Visible
     End Sub

@@ -257,6 +257,28 @@ Public Class ServerTests
         Assert.Equal(5.0, Scalar("SELECT bruehmenge FROM getmassnahme WHERE code = '12026'"))
     End Sub
 
+    ' GG-04: without a herbicide treatment in the period the send asks whether to report none done;
+    ' No reports nothing.
+    <Fact>
+    Public Sub NoTreatmentsFoundAreNotReportedWhenAnsweredNo()
+        TestRun.Open()
+        Farm()
+        Behandlung()
+        fGlobalGapDrucken = New frmGlobalGapDrucken
+        Using d As New Dialogs With {.Answer = DialogResult.No}, f As frmGlobalGapDrucken = fGlobalGapDrucken
+            f.Show()
+            Pick(f.cboBetrieb, "B1")
+            f.radErsteabgabe.Checked = True
+            f.dtFilterBis.Value = Now.Date
+            f.chkSendAlles.Checked = False
+            f.radHerbizid.Checked = True
+            ClickCell(f.grdWiesen, 1, 1)
+            f.cmdOnlineSend.PerformClick()
+            Assert.Contains(d.Seen, Function(s) s.StartsWith("Keine Massnahmen gefunden: ") And s.Contains("keine Herbizidbehandlungen gefunden"))
+            Assert.DoesNotContain(d.Seen, Function(s) s.Contains("erfolgreich übermittelt"))
+        End Using
+    End Sub
+
     ' The VOG farm's section with its planting UUID and its blossom and harvest dates.
     Private Shared Sub BluehErnte()
         conn.Execute("INSERT INTO Kulturen (Code, Kulturname) VALUES ('K1', 'Apfel')")

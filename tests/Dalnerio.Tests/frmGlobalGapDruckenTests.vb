@@ -43,6 +43,8 @@ Public Class frmGlobalGapDruckenTests
             f.cmdDelMark.PerformClick()
             Assert.DoesNotContain(f.grdSorten.Rows.Cast(Of C1.Win.C1FlexGrid.Row), Function(r) r.Selected)
             Raise(f.grpSpritzheft, "OnDoubleClick", EventArgs.Empty)
+            f.cmdPreviewDetail.PerformClick()
+            Assert.Contains("Mode Preview", Report("SpritzheftDetail"))
             f.cmdDesignDetail.PerformClick()
             Assert.Contains("Mode Design", File.ReadAllText(Path.Combine(sRun, "reports", "SpritzheftDetail.txt")))
         End Using
@@ -506,7 +508,9 @@ Public Class frmGlobalGapDruckenTests
                 conn.Execute("INSERT INTO BuchungMittelEinsatzgrund (Code, Buchungsnr, Wirtschaftsjahr, Mittelcode, Einsatzgrund) VALUES ('E" & m & "', " & m.Split(","c)(0) & ", 2026, '" & m.Split(","c)(1) & "', '101')")
             Next
             d.Seen.Clear()
+            conn.Execute("UPDATE Mittel SET Einheitnr = NULL WHERE Code = 'M2'")
             f.cmdVorkontrolle.PerformClick()
+            Assert.Contains("Folgende Mittel haben keine Einheitsangabe in den Stammdaten, bitte kontrollieren !:  Cuprozin" & vbCrLf, d.Seen)
             Assert.Contains("Vorkontrolle: Vorkontrolle ohne Fehler abgeschlossen !", d.Seen)
         End Using
     End Sub
