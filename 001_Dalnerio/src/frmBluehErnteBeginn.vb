@@ -239,7 +239,7 @@ Public Class frmBluehErnteBeginn
                     SetCellColor(grdBluehErnte, Row, 2, Color.Red, "Negativ")
                 End If
                 If IstNull(grdBluehErnte(Row, 2)) <> "" Then
-                    If IsDate(grdBluehErnte(Row, 2)) = True And Year(grdBluehErnte(Row, 2)) <> Now.Year Then
+                    If IsDate(grdBluehErnte(Row, 2)) = True AndAlso Year(grdBluehErnte(Row, 2)) <> Now.Year Then
                         SetCellColor(grdBluehErnte, Row, 2, Color.Red, "Negativ")
                     End If
                 End If
@@ -248,7 +248,7 @@ Public Class frmBluehErnteBeginn
                     SetCellColor(grdBluehErnte, Row, 3, Color.Red, "Negativ")
                 End If
                 If IstNull(grdBluehErnte(Row, 3)) <> "" Then
-                    If IsDate(grdBluehErnte(Row, 3)) = True And Year(grdBluehErnte(Row, 3)) <> Now.Year Then
+                    If IsDate(grdBluehErnte(Row, 3)) = True AndAlso Year(grdBluehErnte(Row, 3)) <> Now.Year Then
                         SetCellColor(grdBluehErnte, Row, 3, Color.Red, "Negativ")
                     End If
                 End If
@@ -259,7 +259,7 @@ Public Class frmBluehErnteBeginn
                     SetCellColor(grdBluehErnte, Row, 4, Color.Red, "Negativ")
                 End If
                 If IstNull(grdBluehErnte(Row, 4)) <> "" Then
-                    If IsDate(grdBluehErnte(Row, 4)) = True And Year(grdBluehErnte(Row, 4)) <> Now.Year Then
+                    If IsDate(grdBluehErnte(Row, 4)) = True AndAlso Year(grdBluehErnte(Row, 4)) <> Now.Year Then
                         SetCellColor(grdBluehErnte, Row, 4, Color.Red, "Negativ")
                     End If
                 End If

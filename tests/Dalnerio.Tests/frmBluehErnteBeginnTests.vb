@@ -36,7 +36,7 @@ Public Class frmBluehErnteBeginnTests
         conn.Execute("INSERT INTO Sorten (Code, Sortenname) VALUES ('S2', 'Fuji')")
         conn.Execute("UPDATE Wiesenabschnitte SET SortenCode = 'S2' WHERE Code = 'WAB2'")
         Entry("E1", "WAB1")
-        Entry("E2", "WAB2")
+        Entry("E2", "WAB2", "31.02.2026")
         Entry("E3", "WAB3")
         Entry("E0", "WAB1", nJahr:=2025)
         Using d As New Dialogs, f As frmBluehErnteBeginn = Open()
