@@ -269,6 +269,7 @@ Partial Public Class frmQualifikationsnachweis
         txtLandwirtschaftsschule.Text = ""
         txtStudium.Text = ""
         txtSonstiges.Text = ""
+        rchVermerk.Text = ""
 
         cboPerson.SelectedIndex = -1
         cboBetrieb.SelectedIndex = -1

@@ -46,6 +46,8 @@ Public Class frmQualifikationsnachweisTests
             f.cmdFind.PerformClick()
             Assert.Equal(2, f.grdResults.Rows.Count)
             Assert.Equal("Q2", f.grdResults(1, 0))
+            f.cmdNeueMassnahme.PerformClick()
+            Assert.Equal("", f.rchVermerk.Text)
         End Using
     End Sub
 
