@@ -173,8 +173,9 @@ Partial Public Class frmWiesen
         Dim ssdata As String = "", sstext As String = ""
         Dim bInsert As Boolean = True
 
-        ' Without a selection there is no code to look up, so the method stops here.
-        If cboWiesenabZuordnung.SelectedIndex < 0 Then
+        ' Without a section chosen (the blank entry 0 is none) there is no code to look up, so the
+        ' method stops here.
+        If cboWiesenabZuordnung.SelectedIndex < 1 Then
             MsgBox("Bitte wählen Sie zuerst einen Wiesenabschnitt aus dem Zuordnungsfeld aus !", MsgBoxStyle.Critical, "Wiesenabschnitt auswählen")
             Exit Sub
         Else

@@ -78,6 +78,7 @@ Partial Public Class frmWiesen
             txtDruck.Text = IstNull(rst.Fields("druck").Value)
             txtkmh.Text = IstNull(rst.Fields("kmh").Value)
             txtDuesenart.Text = IstNull(rst.Fields("duesenart").Value)
+            txtPfad.Text = IstNull(rst.Fields("planpfad").Value)
             txtBaumhoehe.Text = IstNull(rst.Fields("baumhoehe").Value)
             txtmuem.Text = IstNull(rst.Fields("meereshoehe").Value)
             '---
@@ -305,6 +306,15 @@ Partial Public Class frmWiesen
         Call UpdateAuswertungLieferscheineGrafik()
         Me.Text = "Grundparzellen - Wiesen - Wiesenabschnitte/Sortenquartiere - Speichern erfolgreich"
         Call SortenWiesenTableLoad()
+    End Sub
+
+    Friend dlgPlan As New OpenFileDialog
+
+    ''' <summary>
+    ''' The plan file of the section's plant-protection instruction; saveWiesenabschnitt stores it.
+    ''' </summary>
+    Private Sub btnPlan_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPlan.Click
+        If dlgPlan.ShowDialog(Me) = DialogResult.OK Then txtPfad.Text = dlgPlan.FileName
     End Sub
 
     Private Sub SortenWiesenTableLoad()

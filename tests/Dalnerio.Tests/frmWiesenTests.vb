@@ -189,7 +189,8 @@ Public Class frmWiesenTests
 
     <Fact>
     Public Sub NewSectionIsSavedWithItsPlantingAndSprayingData()
-        TestRun.Open()
+        Dim sPlan As String = Path.Combine(TestRun.Open(), "plan.pdf")
+        File.WriteAllText(sPlan, "")
         CadastralFarm()
         Using d As New Dialogs, f As frmWiesen = Open()
             f.tabMain.SelectedTab = f.tabAbschnitte
@@ -209,13 +210,19 @@ Public Class frmWiesenTests
             f.txtDuesenart.Text = "Albuz"
             f.txtAnzahlDuesen.Text = "8"
             f.rchNotizenWiesenAb.Text = "Hagelnetz"
+            PickFile(f.dlgPlan, sPlan)
+            ClickOnTab(f.btnPlan)
             ClickOnTab(f.cmdSaveWiesenabschnitt)
+            Assert.Equal(sPlan, TestRun.Scalar("SELECT planpfad FROM Wiesenabschnitte WHERE Flaeche = 1000"))
             Assert.Equal("W2 S1 KL1 B1 2020 1000 1.5 400 0.8 3,2 Albuz 8 Hagelnetz", TestRun.Scalar("SELECT WiesenCode || ' ' || SortenCode || ' ' || Klon || ' ' || BetriebsCode || ' ' || Pflanzdatum || ' ' || CAST(Flaeche AS INTEGER) || ' ' || Wassermenge || ' ' || CAST(Pflanzmenge AS INTEGER) || ' ' || Pflanzabstand || ' ' || Baumhoehe || ' ' || Duesenart || ' ' || AnzahlDuesen || ' ' || Bemerkung FROM Wiesenabschnitte WHERE Flaeche = 1000"))
             Assert.Equal("Leitenacker/Gala/2000|Sonnhang/Gala/1000", TestRun.Scalar("SELECT group_concat(Wiese || '/' || Sorte || '/' || CAST(Sortenflaeche AS INTEGER), '|') FROM (SELECT * FROM AuswertungWiesenSortenFlaeche ORDER BY Wiese)"))
             Assert.Equal("Gala/3000|Pinova/3000", TestRun.Scalar("SELECT group_concat(sorte || '/' || CAST(sortenflaeche AS INTEGER), '|') FROM (SELECT * FROM auswertunglieferscheinegrafik ORDER BY sorte)"))
             ClickOnTab(f.cmdSucheWiesenabschnitt)
             f.grdWiesenabschnittSuche.Row = 2
             Assert.Equal("Galaxy 400 Albuz Hagelnetz 15,000", f.cboSorteKlon.Text & " " & f.txtAnzahlPflanzen.Text & " " & f.txtDuesenart.Text & " " & f.rchNotizenWiesenAb.Text & " " & f.txtbrueheHa.Text)
+            Assert.Equal(sPlan, f.txtPfad.Text)
+            f.grdWiesenabschnittSuche.Row = 1
+            Assert.Equal("", f.txtPfad.Text)
         End Using
     End Sub
 
@@ -473,6 +480,9 @@ Public Class frmWiesenTests
         CadastralDownload()
         Using d As New Dialogs, f As frmWiesen = Open()
             f.tabMain.SelectedTab = f.tabAbschnitte
+            f.cboWiesenabZuordnung.SelectedIndex = 0
+            ClickOnTab(f.cmdWiesenabAdd)
+            Assert.Contains(d.Seen, Function(s) s.Contains("Bitte wählen Sie zuerst einen Wiesenabschnitt"))
             ChooseCode(f.cboWiesenabZuordnung, "67-175-3")
             ClickOnTab(f.cmdWiesenabAdd)
             Assert.Equal("B1 Bichl Braeburn Apfel 2021 1800 -1 -1", TestRun.Scalar("SELECT w.BetriebsCode || ' ' || Wiesenname || ' ' || Sortenname || ' ' || Kulturname || ' ' || Pflanzdatum || ' ' || CAST(Flaeche AS INTEGER) || ' ' || w.Aktiv || ' ' || w.Gap FROM Wiesenabschnitte w JOIN Wiesen ON Wiesen.Code = w.WiesenCode JOIN Sorten ON Sorten.Code = w.SortenCode JOIN Kulturen ON Kulturen.Code = w.KulturCode WHERE w.VerbandCode = '67-175-3'"))
