@@ -142,11 +142,19 @@ Public Class ServerTests
             CType(Member(f, "cmdGetPositivliste"), Button).PerformClick()
             Assert.NotEqual(-1, CType(Member(f, "cboMittelInsert"), ComboBox).FindStringExact("Cupro Blau"))
         End Using
-        Assert.Equal("1", Scalar("SELECT Pflart FROM dwlpositivliste WHERE Handelsname = 'Cupro Blau'"))
         Assert.Equal("2", Scalar("SELECT DuengerArtCode FROM dwlpositivlisteDuenger WHERE Handelsname = 'Kali 60'"))
         Assert.Equal(185.0, Scalar("SELECT maxmenge FROM Naehrstoffe WHERE Bezeichnung = 'K2O - Kaliumoxid'"))
         Assert.Equal(8.0, Scalar("SELECT Einsatzbeschr FROM Wirkstoffgruppe WHERE Code = 'M1'"))
         Assert.Equal("Landhandel Süd", Scalar("SELECT name FROM sd_vertrieb WHERE uid = 'V1'"))
+        ' A fungicide of the list is taken over as a plant-protection product (Mittelart 1), not a herbicide.
+        fMittel = New frmSpritzmittel
+        Using d As New Dialogs, f As frmSpritzmittel = fMittel
+            f.Show()
+            Dim cbo As ComboBox = Member(f, "cboMittelInsert")
+            cbo.SelectedIndex = cbo.FindStringExact("Cupro Blau")
+            ClickOnTab(Member(f, "cmdMittelInsert"))
+        End Using
+        Assert.Equal("1", Scalar("SELECT Mittelart FROM Mittel WHERE Bezeichnung = 'Cupro Blau'"))
     End Sub
 
     ' DU-06 and DU-07: a soil fertiliser of the positive list takes its nutrients from the
