@@ -157,6 +157,20 @@ Public Class ServerTests
         Assert.Equal("1", Scalar("SELECT Mittelart FROM Mittel WHERE Bezeichnung = 'Cupro Blau'"))
     End Sub
 
+    ' The association's master data (menu Stammdaten herunterladen) for a VOG farm: every list it asks for.
+    <Fact>
+    Public Sub MasterDataOfTheAssociationAreDownloaded()
+        TestRun.Open()
+        Farm("VOG")
+        Using d As New Dialogs
+            WithMainWindow(Sub(m) m.StammdatenDownloadVerbaende(""))
+            Assert.Contains(d.Seen, Function(s) s.Contains("Herunterladen der Stammdaten erfolgreich abgeschlossen"))
+        End Using
+        Assert.Equal("Bewölkt", Scalar("SELECT bezeichnung FROM dwlWitterung WHERE code = 'B'"))
+        Assert.Equal("Sprühen", Scalar("SELECT bezeichnung FROM dwlAusbringung WHERE Code = 'SP'"))
+        Assert.Equal("Obsthof Sonnleiten", Scalar("SELECT Name FROM dwlBetriebe WHERE Code = '67-175'"))
+    End Sub
+
     ' DU-06 and DU-07: a soil fertiliser of the positive list takes its nutrients from the
     ' association's addressed object (collections Naehrstoff, Hersteller), inserted and updated.
     <Fact>

@@ -83,11 +83,14 @@ Public Module TestRun
     ''' Runs act with a stand-in for the main window that stands behind the licence check: frmMain's
     ''' default instance made without its constructor (which opens the database through
     ''' Connection_Open and its licence check; that check is neither run nor passed here). It has only
-    ''' the year button. The default instance is taken away again afterwards.
+    ''' the year button and the SOAP service of its one field initializer. The default instance is
+    ''' taken away again afterwards.
     ''' </summary>
     Public Sub WithMainWindow(ByVal act As Action(Of frmMain))
         Dim fMain As frmMain = Runtime.Serialization.FormatterServices.GetUninitializedObject(GetType(frmMain))
         fMain.tbWJahr = New ToolStripButton
+        Dim soap = GetType(frmMain).GetProperty("sGARVIVOSoapDaten", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        soap.SetValue(fMain, Activator.CreateInstance(soap.PropertyType))
         Global.Dalnerio.My.MyProject.Forms.m_frmMain = fMain
         Try
             act(fMain)
