@@ -91,8 +91,13 @@ Public Class ServerTests
             Pick(f.cboDwlBetrieb, "B1")
             f.cmdGetKatasterdaten.PerformClick()
             Assert.Contains(d.Seen, Function(s) s.Contains("Herunterladen der Katasterdaten erfolgreich abgeschlossen"))
+            ' The farm's sections are listed (by its member number) and added under it.
+            Assert.Equal(3, f.grdVergleichDownload.Rows.Count)
+            f.cmdVergleichSelectAll.PerformClick()
+            f.mnuWiesenabAdd.PerformClick()
         End Using
-        Assert.Equal("GS", Scalar("SELECT Sortecode FROM dwlWiesenabschnitte WHERE Code = 'WA-1012' AND Wiesencode = 'W-101'"))
+        Assert.Equal("B1", Scalar("SELECT BetriebsCode FROM Wiesenabschnitte WHERE VerbandCode = '67-175-1012'"))
+        Assert.Equal("GS", Scalar("SELECT Sortecode FROM dwlWiesenabschnitte WHERE Code = '67-175-1012' AND Wiesencode = 'W-101'"))
         Assert.Equal("Tisens", Scalar("SELECT kgbez FROM dwlGrundparzellen WHERE parzellennr = '1201/3'"))
         Assert.Equal("Leitenacker", Scalar("SELECT Wiesenname FROM dwlWiesen WHERE Code = 'W-101'"))
     End Sub
