@@ -14,7 +14,7 @@ Partial Module DalnerioMod
     Public fErntegang As frmErntegang
     Public fEinheiten As frmEinheiten
     Public fVersteigerung As frmVersteigerung
-    Public fLieferscheine As frmVersteigerung
+    Public fLieferscheine As frmLieferscheine
     Public fPersonen As frmPersonen_Taetigkeiten
     Public fOgImport As frmOGImport
     Public fLager As frmLager

@@ -48,13 +48,23 @@ Partial Public Class frmMain
         End If
     End Sub
 
-    Private Sub VersteigerungslieferscheineToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles VersteigerungslieferscheineToolStripMenuItem.Click, ErntelieferscheineToolStripMenuItem.Click
+    Private Sub VersteigerungslieferscheineToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles VersteigerungslieferscheineToolStripMenuItem.Click
         If Not FindForms("frmVersteigerung") Then
             fVersteigerung = New frmVersteigerung
             fVersteigerung.MdiParent = Me
             fVersteigerung.Show()
         Else
             fVersteigerung.BringToFront()
+        End If
+    End Sub
+
+    Private Sub ErntelieferscheineToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ErntelieferscheineToolStripMenuItem.Click
+        If Not FindForms("frmLieferscheine") Then
+            fLieferscheine = New frmLieferscheine
+            fLieferscheine.MdiParent = Me
+            fLieferscheine.Show()
+        Else
+            fLieferscheine.BringToFront()
         End If
     End Sub
 
