@@ -374,8 +374,10 @@ Partial Public Class frmVersteigerung
         sTagAusgangDate = System.DateTime.Now.Date
         sTagSaldoDate = System.DateTime.Now.Date
 
-        ' Clearing grdWiesen keeps its header row only.
+        ' Clearing grdWiesen keeps its header row only; grdErloese keeps an empty row to type into.
         grdWiesen.Rows.Count = 1
+        grdErloese.Rows.Count = 1
+        grdErloese.AddItem("")
 
     End Sub
 
@@ -411,7 +413,7 @@ Partial Public Class frmVersteigerung
 
     ''' <summary>
     ''' Shows the auction delivery note sCode with its field sections (grdWiesen: code, section,
-    ''' area, share in percent). The sTag baselines take the loaded values, so Isedited sees no
+    ''' area, share in percent) and its sales rows (grdErloese: code, size, packing). The sTag baselines take the loaded values, so Isedited sees no
     ''' change until the user edits.
     ''' </summary>
     Private Sub LoadLieferschein(ByVal sCode As String)
@@ -467,13 +469,24 @@ Partial Public Class frmVersteigerung
             rs.MoveNext()
         Loop
         rs.Close()
+
+        rs.Open(LieferscheinCommand("SELECT * FROM VersteigerungErloese WHERE Code = ? AND Wirtschaftsjahr = ?", sCode, nJahr), , ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
+        Do Until rs.EOF
+            nRow = grdErloese.Rows.Count - 1
+            grdErloese(nRow, 0) = IstNull(rs.Fields("Code").Value)
+            grdErloese(nRow, 1) = IstNull(rs.Fields("Groesse").Value)
+            grdErloese(nRow, 2) = IstNull(rs.Fields("Verpackung").Value)
+            NeueErloeszeile(nRow)
+            rs.MoveNext()
+        Loop
+        rs.Close()
         bEdit = False
     End Sub
 
     ''' <summary>
     ''' Writes the shown note to Versteigerung, inserting it in the current year when its code is not
-    ''' stored yet, and replaces its field sections by the rows of grdWiesen. Without a code nothing
-    ''' is written.
+    ''' stored yet, and replaces its field sections and sales rows by the rows of grdWiesen and
+    ''' grdErloese. Without a code nothing is written.
     ''' </summary>
     Private Sub SaveLieferschein()
         Dim rs As New ADODB.Recordset
@@ -535,12 +548,36 @@ Partial Public Class frmVersteigerung
         Next
         rs.Close()
 
+        LieferscheinCommand("DELETE FROM VersteigerungErloese WHERE Code = ? AND Wirtschaftsjahr = ?", sCode, nJahr).Execute()
+        rs.Open(LieferscheinCommand("SELECT * FROM VersteigerungErloese WHERE Code = ? AND Wirtschaftsjahr = ?", sCode, nJahr), , ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
+        For nRow = 1 To grdErloese.Rows.Count - 1
+            If IstNull(grdErloese(nRow, 1)) & IstNull(grdErloese(nRow, 2)) <> "" Then
+                rs.AddNew()
+                rs.Fields("Code").Value = sCode
+                rs.Fields("Wirtschaftsjahr").Value = nJahr
+                rs.Fields("Groesse").Value = IstNull(grdErloese(nRow, 1)) & ""
+                rs.Fields("Verpackung").Value = IstNull(grdErloese(nRow, 2)) & ""
+                rs.Update()
+            End If
+        Next
+        rs.Close()
+
         sTagLieferDate = IstNullD(dtLieferscheindatum.Value)
         sTagSvDate = IstNullD(dtSv.Value)
         sTagEingangDate = IstNullD(dtEingang.Value)
         sTagAusgangDate = IstNullD(dtAusgang.Value)
         sTagSaldoDate = IstNullD(dtSaldo.Value)
         bEdit = False
+    End Sub
+
+    ''' <summary>
+    ''' A filled last row of grdErloese gets its delete icon (column 3) and a new empty row below.
+    ''' </summary>
+    Private Sub NeueErloeszeile(ByVal nRow As Integer)
+        If nRow = grdErloese.Rows.Count - 1 And IstNull(grdErloese(nRow, 1)) & IstNull(grdErloese(nRow, 2)) <> "" Then
+            AddDelPic(grdErloese, nRow, 3)
+            grdErloese.AddItem("")
+        End If
     End Sub
 
     ''' <summary>

@@ -101,6 +101,23 @@ Partial Public Class frmVersteigerung
         End If
     End Sub
 
+    Private Sub grdErloese_AfterEdit(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.RowColEventArgs) Handles grdErloese.AfterEdit
+        NeueErloeszeile(e.Row)
+        bEdit = True
+    End Sub
+
+    ''' <summary>
+    ''' Column 3 holds the delete image; the empty last row stays for the next entry.
+    ''' </summary>
+    Private Sub grdErloese_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles grdErloese.MouseClick
+        If grdErloese.MouseCol = 3 And grdErloese.Row > 0 And grdErloese.Row < grdErloese.Rows.Count - 1 Then
+            If MsgBox("Wollen Sie die Zeile wirklich löschen?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "Löschen...") = MsgBoxResult.Yes Then
+                grdErloese.RemoveItem(grdErloese.Row)
+                bEdit = True
+            End If
+        End If
+    End Sub
+
     ''' <summary>
     ''' Keeps the shown delivery date as the date of the notes made next (clearfields).
     ''' </summary>

@@ -114,6 +114,22 @@ Public Class frmVersteigerungTests
     End Sub
 
     <Fact>
+    Public Sub SalesRowsAreSavedLoadedAndRemovedByTheirDeleteCell()
+        TestRun.Open()
+        Note("A", "1", Format(Now.Date, "yyyy-MM-dd 00:00:00"), "Gala")
+        Using d As New Dialogs, f As frmVersteigerung = Open()
+            TypeCell(f.grdErloese, 1, 1, "70-75")
+            TypeCell(f.grdErloese, 1, 2, "Bins")
+            f.cmdSave.PerformClick()
+            Assert.Equal("A|70-75|Bins|2026", TestRun.Scalar("SELECT Code || '|' || Groesse || '|' || Verpackung || '|' || Wirtschaftsjahr FROM VersteigerungErloese"))
+            Assert.Equal({"70-75", "Bins"}, {f.grdErloese(1, 1), f.grdErloese(1, 2)})
+            ClickCell(f.grdErloese, 1, 3)
+            f.cmdSave.PerformClick()
+            Assert.Equal(0L, TestRun.Scalar("SELECT COUNT(*) FROM VersteigerungErloese"))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub SectionsPickedInTheDialogAreSavedWithTheirShareOfTheArea()
         TestRun.Open()
         Sections()
