@@ -112,11 +112,11 @@ Partial Public Class frmAuswertungen
             sQualitaetensql = "(" & sQualitaetensql & ")"
         End If
 
-        ' Selecting row 1 overrides any other picks in the same grid and restores match-all. The
-        ' quality grid has no such override.
+        ' Selecting row 1 overrides any other picks in the same grid and restores match-all.
         If grdLieferscheineWiesen.Rows(1).Selected = True Then sWiesensql = "(Wiesenabschnitte.WiesenCode LIKE '%')"
         If grdLieferscheineWiesenab.Rows(1).Selected = True Then sWiesenabschnittsql = "(LieferscheinWiesenabschnitte.WiesenabschnittCode LIKE '%')"
         If grdLieferscheineSorten.Rows(1).Selected = True Then sSortensql = "(Wiesenabschnitte.Sortencode LIKE '%')"
+        If grdLieferscheineQuali.Rows(1).Selected = True Then sQualitaetensql = "(Lieferscheine.Qualitaet LIKE '%')"
         sGrafik = sSortensql
         ' Only the variety, meadow and quality filters are passed here. The date range is not an
         ' argument; it sits in dStartdate and dEnddate, set above.
@@ -194,6 +194,7 @@ Partial Public Class frmAuswertungen
         If grdLieferscheineWiesen.Rows(1).Selected = True Then sWiesensql = "(Wiesenabschnitte.WiesenCode LIKE '%')"
         If grdLieferscheineWiesenab.Rows(1).Selected = True Then sWiesenabschnittsql = "(LieferscheinWiesenabschnitte.WiesenabschnittCode LIKE '%')"
         If grdLieferscheineSorten.Rows(1).Selected = True Then sSortensql = "(Wiesenabschnitte.Sortencode LIKE '%')"
+        If grdLieferscheineQuali.Rows(1).Selected = True Then sQualitaetensql = "(Lieferscheine.Qualitaet LIKE '%')"
         sGrafik = sSortensql
         sDaten = GetSqlGrafikLieferscheine(sGrafik, sWiesensql, sQualitaetensql)
         sBitteWarten = "Bitte haben Sie einen Moment Geduld ! " & vbCrLf & "Die Daten für Ihre Auswertung werden gerade bereitgestellt !"

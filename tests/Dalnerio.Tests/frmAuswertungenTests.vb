@@ -247,6 +247,7 @@ Public Class frmAuswertungenTests
             Lieferschein()
             conn.Execute("INSERT INTO LieferscheinWiesenabschnitte (Code, WiesenabschnittCode, Aufteilung, Wirtschaftsjahr) VALUES ('L1', 'WAB1', 10, 2026)")
             Reiter(f, f.docLieferscheine)
+            ClickCell(f.grdLieferscheineQuali, 1, 1)
             f.cmdPreviewPrintGrafik.PerformClick()
             Assert.Contains("Field Kg = 500 ", Bericht("AuswertungenLieferscheineGrafik"))
         End Using
