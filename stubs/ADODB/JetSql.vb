@@ -621,12 +621,13 @@ Friend Class FnCDate
     End Function
 End Class
 
-' Access Val(x): the leading number of a text, 0 if none.
+' Access Val(x): the leading number of a text, 0 if none; a number keeps its value.
 <SqliteFunction(Name:="val", Arguments:=1, FuncType:=FunctionType.Scalar)>
 Friend Class FnVal
     Inherits SqliteFunction
     Public Overrides Function Invoke(ByVal args() As Object) As Object
         If TypeOf args(0) Is DBNull Then Return DBNull.Value
+        If Not TypeOf args(0) Is String Then Return Convert.ToDouble(args(0), CultureInfo.InvariantCulture)
         Return Conversion.Val(CStr(args(0)))
     End Function
 End Class

@@ -103,13 +103,14 @@ Public Class frmOGImportTests
         Row("B1", 2026, "4711", "Obere", "Gala", 100, "0.45")
         Row("B1", 2026, "4711", "Obere", "Gala", 50, "0.4")
         Row("B1", 2025, "4001", "Obere", "Braeburn", 70, "0.4")
+        conn.Execute("UPDATE Endabrechnung SET Kg = 1200.5 WHERE Kg = 50")
         Using d As New Dialogs, f As frmOGImport = Open()
             f.radLieferschein.Checked = True
             f.cmdVorschauOgImport.PerformClick()
             Dim sOut As String = File.ReadAllText(Path.Combine(sRun, "reports", "EndabrechnungGrpLF.txt"))
             Assert.Contains("Gruppiert nach Lieferscheinnr.", sOut)
             Assert.Contains("End 1 page(s), 1 record(s)", sOut)
-            Assert.Contains("Field Betrag = 65 (Numeric)", sOut)
+            Assert.Contains("Field Betrag = 525.2 (Numeric)", sOut)
             f.cboAusdruck.SelectedIndex = 2
             Assert.True(f.radKeine.Checked)
             f.DesignGrafischToolStripMenuItem.PerformClick()
