@@ -62,6 +62,19 @@ Partial Public Class frmMain
         Updatekontrolle_XML()
     End Sub
 
+    ''' <summary>
+    ''' Remote support: the remote-support program from the download server, fetched beside the
+    ''' program and started as the update check does with the update.
+    ''' </summary>
+    Private Sub mnuFernwartung_Click(sender As Object, e As EventArgs) Handles mnuFernwartung.Click
+        If Not Interneton() Then
+            MsgBox("Bitte kontrollieren Sie Ihre Internetverbindung !", MsgBoxStyle.Critical, "Internetverbindung")
+            Exit Sub
+        End If
+        My.Computer.Network.DownloadFile("http://downloads.example/download/app/Fernwartung.exe", Application.StartupPath & "\Fernwartung.exe", "<update-user>", "<update-password>", True, 500, True, FileIO.UICancelOption.DoNothing)
+        Shell(Application.StartupPath & "\Fernwartung.exe", AppWinStyle.NormalFocus)
+    End Sub
+
     Private Sub mnuDatensicherung_Click(sender As Object, e As EventArgs) Handles mnuDatensicherung.Click, Dalnerio20OnlinesicherungToolStripMenuItem.Click
         Datensicherung("")
     End Sub

@@ -9,7 +9,7 @@ Option Explicit On
 ' - the association's REST web API behind the sAzure*/sAwsUrl* addresses, the QDB links and the
 '   product API (Rest.vb);
 ' - the HTTP downloads of downloads.example and files.example: LVW.CDB and LVW.fill of this repo,
-'   and a placeholder for the program update.
+'   and the program update and the remote-support program (the stand-in program of stubs/app).
 ' Logins are checked against data/accounts.txt (user, tab, password); what is sent is kept in
 ' files under the store folder (first argument, else store/ beside Server.exe), one folder per
 ' user. The FTP server and the ordering server are not here: see setup.
@@ -87,7 +87,8 @@ Module Server
 
     ' The program's downloads log in with the download account: the schema files (dbupdate,
     ' dbfill) under /download/Dalnerio/ are those of this repo (002_CreateDB/src), copied beside
-    ' Server.exe; the program update under /download/app/ is data/app/Update.exe, a placeholder.
+    ' Server.exe; the program update and the remote-support program under /download/app/
+    ' (data/app/Update.exe, Fernwartung.exe) are the stand-in program of stubs/app, copied there.
     Private Sub Download(ByVal ctx As HttpListenerContext)
         If Not BasicLogin(ctx) Then
             ctx.Response.AddHeader("WWW-Authenticate", "Basic realm=""download""")

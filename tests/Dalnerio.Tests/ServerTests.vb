@@ -292,4 +292,38 @@ Public Class ServerTests
         Assert.Contains("7_67-175", sHeld)
         Assert.Contains("1_67-175", sHeld)
     End Sub
+
+    ' MAIN-06 and MAIN-08 run in a process of their own (TestRun.Alone): the update ends the
+    ' program, and what the downloaded program says is seen in its output.
+    Public Shared Sub UpdateJob()
+        TestRun.Open()
+        Using d As New Dialogs
+            WithMainWindow(Sub(f)
+                               f.mnupdatekontrolle = New ToolStripButton
+                               f.mnupdatekontrolle.PerformClick()
+                           End Sub)
+        End Using
+    End Sub
+
+    Public Shared Sub FernwartungJob()
+        TestRun.Open()
+        WithMainWindow(Sub(f)
+                           f.mnuFernwartung = New ToolStripButton
+                           f.mnuFernwartung.PerformClick()
+                       End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub TheUpdateIsDownloadedAndStartedAndTheProgramEnds()
+        Dim nExit As Integer
+        Assert.Contains("Update.exe: stand-in for the Dalnerio program update", Alone(GetType(ServerTests), NameOf(UpdateJob), nExit))
+        Assert.Equal(0, nExit)
+    End Sub
+
+    <Fact>
+    Public Sub FernwartungDownloadsAndStartsTheRemoteSupportProgram()
+        Dim nExit As Integer
+        Assert.Contains("Fernwartung.exe: stand-in for the remote-support program", Alone(GetType(ServerTests), NameOf(FernwartungJob), nExit))
+        Assert.Equal(0, nExit)
+    End Sub
 End Class

@@ -95,6 +95,25 @@ Public Module TestRun
             Global.Dalnerio.My.MyProject.Forms.m_frmMain = Nothing
         End Try
     End Sub
+
+    ''' <summary>
+    ''' Runs a job that ends the program (End) or starts another in a process of its own, as the
+    ''' program is: a small host, made here once, calls the Public Shared Sub sJob of class t. Gives
+    ''' back what the job and the programs it started wrote, and the exit code.
+    ''' </summary>
+    Public Function Alone(ByVal t As Type, ByVal sJob As String, ByRef nExit As Integer) As String
+        Dim sHost As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Alone.exe")
+        If Not File.Exists(sHost) Then
+            Call New Microsoft.CSharp.CSharpCodeProvider().CompileAssemblyFromSource(New CodeDom.Compiler.CompilerParameters({}, sHost, False) With {.GenerateExecutable = True},
+                "static class Alone { [System.STAThread] static void Main(string[] a) { System.Reflection.Assembly.LoadFrom(a[0]).GetType(a[1]).GetMethod(a[2]).Invoke(null, null); } }")
+        End If
+        Dim psi As New ProcessStartInfo("mono", """" & sHost & """ """ & t.Assembly.Location & """ " & t.FullName & " " & sJob) With {.UseShellExecute = False, .RedirectStandardOutput = True}
+        Using p As Process = Process.Start(psi)
+            Alone = p.StandardOutput.ReadToEnd()
+            p.WaitForExit()
+            nExit = p.ExitCode
+        End Using
+    End Function
 End Module
 
 ''' <summary>
