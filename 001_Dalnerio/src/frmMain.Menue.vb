@@ -75,6 +75,11 @@ Partial Public Class frmMain
         Shell(Application.StartupPath & "\Fernwartung.exe", AppWinStyle.NormalFocus)
     End Sub
 
+    ' The program's name and version, as the splash screen shows them.
+    Private Sub Dalnerio20InfoToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles Dalnerio20InfoToolStripMenuItem.Click
+        MsgBox("Dalnerio 2.0" & vbNewLine & "Version " & Application.ProductVersion, MsgBoxStyle.Information, "Dalnerio 2.0 Info")
+    End Sub
+
     Private Sub mnuDatensicherung_Click(sender As Object, e As EventArgs) Handles mnuDatensicherung.Click, Dalnerio20OnlinesicherungToolStripMenuItem.Click
         Datensicherung("")
     End Sub

@@ -17,4 +17,18 @@ Public Class frmStartbildschirmTests
         Application.DoEvents()
         Assert.False(FormIsLoaded("frmStartbildschirm"))
     End Sub
+
+    ' MAIN-10: the tray's "Dalnerio 2.0 Info" shows the name and version that the splash shows.
+    <Fact>
+    Public Sub TrayInfoShowsTheSplashScreensNameAndVersion()
+        TestRun.Open()
+        Using d As New Dialogs, s As New frmStartbildschirm
+            s.Show()
+            WithMainWindow(Sub(f)
+                               f.Dalnerio20InfoToolStripMenuItem = New ToolStripMenuItem
+                               f.Dalnerio20InfoToolStripMenuItem.PerformClick()
+                           End Sub)
+            Assert.Equal({"Dalnerio 2.0 Info: " & s.lblTitel.Text & vbNewLine & s.lblVersion.Text}, d.Seen)
+        End Using
+    End Sub
 End Class
