@@ -16,7 +16,7 @@ Imports Newtonsoft.Json
 Partial Module DalnerioMod
 
     Public bLightversion As Boolean
-    Public sProkutname
+    Public sProkutname = Application.ProductName
 
 
     Public Sub erstellenzaehlung(ByVal datum As Date, ByVal einsatzgrundcode As String, ByVal guid As String, ByVal stunden As Single, ByVal ncount As Integer)
@@ -279,7 +279,7 @@ Partial Module DalnerioMod
                 s2 = s2 & CStr(k Mod 64)
                 s3 = s3 & CStr(k Mod 42)
 
-                If Mid(sKey, 5, 2) = 99 Then
+                If Mid(sKey, 5, 2) = "99" Then
                     bLightversion = True
                     sProkutname = "Light " & sProkutname
                 End If

@@ -86,4 +86,16 @@ Public Class frmDatenbankenTests
         Assert.False(File.Exists(Path.Combine(sRun, "Hof.mdb")))
         Assert.DoesNotContain("[Hof]", File.ReadAllText(Ini(sRun)))
     End Sub
+
+    ' Loading the standard database titles the main window with the product name.
+    <Fact>
+    Public Sub TheStandardDatabaseLoadedTitlesTheMainWindowWithTheProductName()
+        Dim sRun = TestRun.Open()
+        WithMainWindow(Sub(fMain)
+                           Using d As New Dialogs, f As frmDatenbanken = Open()
+                               f.cmdStandard.PerformClick()
+                           End Using
+                           Assert.Equal("Dalnerio - Wirtschaftsjahr 2026 - DB: " & sRun, fMain.Text)
+                       End Sub)
+    End Sub
 End Class
