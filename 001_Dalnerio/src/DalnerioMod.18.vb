@@ -31,7 +31,7 @@ Partial Module DalnerioMod
             If Interneton() = False Then
                 MsgBox("Bitte kontrollieren Sie Ihre Internetverbindung !", MsgBoxStyle.Critical, "Internetverbindung")
             Else
-                My.Computer.Network.DownloadFile("http://downloads.example/download/Dalnerio/LVW.cdb", Application.StartupPath & "\LVW.cdb", "<DOWNLOAD_USER>", "<DOWNLOAD_PASSWORD>", True, 500, True, FileIO.UICancelOption.DoNothing)
+                My.Computer.Network.DownloadFile("http://downloads.example/download/Dalnerio/LVW.cdb", Application.StartupPath & "\LVW.CDB", "<DOWNLOAD_USER>", "<DOWNLOAD_PASSWORD>", True, 500, True, FileIO.UICancelOption.DoNothing)
                 My.Computer.Network.DownloadFile("http://downloads.example/download/Dalnerio/LVW.fill", Application.StartupPath & "\LVW.fill", "<DOWNLOAD_USER>", "<DOWNLOAD_PASSWORD>", True, 500, True, FileIO.UICancelOption.DoNothing)
             End If
         End If

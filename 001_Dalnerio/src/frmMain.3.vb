@@ -132,7 +132,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub WiesenabschnittsgruppenToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles WiesenabschnittsgruppenToolStripMenuItem.Click
-        If Not FindForms("frmWiesenabschnittsgruppen") = True Then
+        If Not FindForms("frmWiesenabschnittgruppen") = True Then
             fWiesenabschnittgruppen = New frmWiesenabschnittgruppen
             fWiesenabschnittgruppen.MdiParent = Me
             fWiesenabschnittgruppen.Show()

@@ -326,4 +326,28 @@ Public Class ServerTests
         Assert.Contains("Fernwartung.exe: stand-in for the remote-support program", Alone(GetType(ServerTests), NameOf(FernwartungJob), nExit))
         Assert.Equal(0, nExit)
     End Sub
+
+    ' MAIN-03: Tools > Datenbankupdate applies the schema it downloads (the files beside the
+    ' program are kept and put back: the download replaces them).
+    <Fact>
+    Public Sub DatenbankupdateAppliesTheDownloadedSchema()
+        TestRun.Open()
+        Dim kept = {"LVW.CDB", "LVW.fill"}.ToDictionary(Function(s) Path.Combine(Application.StartupPath, s), Function(s) File.ReadAllBytes(Path.Combine(Application.StartupPath, s)))
+        Try
+            File.WriteAllText(kept.Keys(0), "")
+            conn.Execute("DROP TABLE Lieferanten")
+            Using d As New Dialogs
+                WithMainWindow(Sub(f)
+                                   f.DatenbankupdateToolStripMenuItem = New ToolStripMenuItem
+                                   f.DatenbankupdateToolStripMenuItem.PerformClick()
+                               End Sub)
+                Assert.Equal("Datenbank Update: Update der Datenbankstruktur erfolgreich abgeschlossen !", d.Seen.Last)
+            End Using
+            Assert.Equal(1L, CLng(Scalar("SELECT COUNT(*) FROM sqlite_master WHERE name = 'Lieferanten'")))
+        Finally
+            For Each k In kept
+                File.WriteAllBytes(k.Key, k.Value)
+            Next
+        End Try
+    End Sub
 End Class
