@@ -108,8 +108,12 @@ Public Class frmMain
                 ' The Jet 4.0 OLE DB provider exists only as a 32-bit component, so this process
                 ' must run as 32-bit to open the .mdb.
                 conn.Open("Provider = Microsoft.Jet.OLEDB.4.0;Data Source = " & sDbpath & "\Dalnerio.mdb")
-                ' Adds the MultiDB column that is read just below.
-                conn.Execute("ALTER TABLE Einstellungen ADD MultiDB bit NULL")
+                ' Adds the MultiDB column that is read just below; where it is there already
+                ' (LVW.CDB makes it), the ALTER fails and the read still runs.
+                Try
+                    conn.Execute("ALTER TABLE Einstellungen ADD MultiDB bit NULL")
+                Catch
+                End Try
                 rstimp.Open("select * from einstellungen", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
                 If rstimp.EOF = False And rstimp.BOF = False Then
                     bMultidb = IstNullB(rstimp.Fields("multidb").Value)
@@ -267,7 +271,7 @@ Public Class frmMain
                 Dim iniini As New IniFile
                 Dim anr As New ArrayList
                 Dim i As Integer
-                iniini.FileName = "C:\Dalnerio\dbDaten.ini"
+                iniini.FileName = sLocalPath & "dbDaten.ini"
                 anr = iniini.SectionNames
 
                 For i = 0 To anr.Count - 1
