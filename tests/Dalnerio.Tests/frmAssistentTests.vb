@@ -21,17 +21,19 @@ Public Class frmAssistentTests
         Return sJahr
     End Function
 
+    ' The marketing company is one of those a new database ships (LVW.fill), found again with its
+    ' association by the join the downloads and sends make.
     <Fact>
     Public Sub FinishingStoresYearStandardFarmAndLogin()
         TestRun.Open()
         conn.Execute("UPDATE Einstellungen SET showassistent = 0")
-        conn.Execute("INSERT INTO dwlVermarktungsbetriebe (Code, OG) VALUES ('100', 'OG Etschtal')")
         Dim sJahr As String = Finish(Sub(f)
                                          f.cboWirtschaftsjahr.SelectedItem = 2027
                                          f.cmdWeiter.PerformClick()
                                          f.txtFirma.Text = "Obsthof Gruber"
                                          f.txtMitgliedsnr.Text = "67-175"
-                                         f.cboOg.SelectedIndex = 1
+                                         Assert.Equal({"", "GARVIVO", "VOG"}, f.cboOg.Items.Cast(Of Object).Select(Function(i) i.ToString))
+                                         Pick(f.cboOg, "GARVIVO")
                                          f.txtBenutzer.Text = "sepp"
                                          f.txtKennwort.Text = "geheim"
                                          f.cmdWeiter.PerformClick()
@@ -40,8 +42,9 @@ Public Class frmAssistentTests
         Assert.Equal("2027", sJahr)
         Assert.Equal(2027, nWirtschaftsJahr)
         Assert.Equal("2027 -1", TestRun.Scalar("SELECT group_concat(Wirtschaftsjahr || ' ' || showassistent) FROM Einstellungen"))
-        Assert.Equal("Obsthof Gruber 67-175 100 OG Etschtal sepp geheim -1 -1", TestRun.Scalar("SELECT Firma || ' ' || MitgliedNr || ' ' || Vermarktungsbetrieb || ' ' || OG || ' ' || dwlUsername || ' ' || dwlpassword || ' ' || Aktiv || ' ' || Standard FROM Betriebe"))
+        Assert.Equal("Obsthof Gruber 67-175 100 GARVIVO sepp geheim -1 -1", TestRun.Scalar("SELECT Firma || ' ' || MitgliedNr || ' ' || Vermarktungsbetrieb || ' ' || OG || ' ' || dwlUsername || ' ' || dwlpassword || ' ' || Aktiv || ' ' || Standard FROM Betriebe"))
         Assert.Equal("sepp geheim 100", TestRun.Scalar("SELECT group_concat(Username || ' ' || kennwort || ' ' || og) FROM Startassistent"))
+        Assert.Equal("GARVIVO", TestRun.Scalar("SELECT Verband FROM (Betriebe INNER JOIN dwlVermarktungsbetriebe ON Betriebe.Vermarktungsbetrieb = dwlVermarktungsbetriebe.Code)"))
     End Sub
 
     <Fact>
