@@ -196,10 +196,10 @@ Partial Class frmMaschinen
         Me.tabMain.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
             Or System.Windows.Forms.AnchorStyles.Left) _
             Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.tabMain.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.tabMain.Controls.Add(Me.tabMaschinen)
         Me.tabMain.Controls.Add(Me.tabGeraeteart)
         Me.tabMain.Controls.Add(Me.tabOnlineSenden)
-        Me.tabMain.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.tabMain.Location = New System.Drawing.Point(3, 36)
         Me.tabMain.Name = "tabMain"
         Me.tabMain.SelectedIndex = 0
