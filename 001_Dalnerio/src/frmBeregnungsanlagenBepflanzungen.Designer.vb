@@ -106,7 +106,7 @@ Partial Class frmBeregnungsanlagenBepflanzungen
         '
         'cmdSelectAll
         '
-        Me.cmdSelectAll.Anchor = System.Windows.Forms.AnchorStyles.Right
+        Me.cmdSelectAll.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.cmdSelectAll.Font = New System.Drawing.Font("Microsoft Sans Serif", 11.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.cmdSelectAll.Location = New System.Drawing.Point(15, 246)
         Me.cmdSelectAll.Name = "cmdSelectAll"

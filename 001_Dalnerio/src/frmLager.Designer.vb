@@ -176,7 +176,7 @@ Partial Class frmLager
         '
         'cmdPrint
         '
-        Me.cmdPrint.Anchor = System.Windows.Forms.AnchorStyles.Right
+        Me.cmdPrint.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.cmdPrint.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.cmdPrint.Location = New System.Drawing.Point(13, 94)
         Me.cmdPrint.Name = "cmdPrint"
@@ -340,7 +340,7 @@ Partial Class frmLager
         '
         'cmdPrintAll
         '
-        Me.cmdPrintAll.Anchor = System.Windows.Forms.AnchorStyles.Right
+        Me.cmdPrintAll.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.cmdPrintAll.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.cmdPrintAll.Location = New System.Drawing.Point(13, 140)
         Me.cmdPrintAll.Name = "cmdPrintAll"
