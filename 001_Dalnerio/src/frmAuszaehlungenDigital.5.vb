@@ -192,9 +192,9 @@ Partial Public Class frmAuszaehlungenDigital
     Private Sub AlleAuszählungenDesAktuellenWirtschaftsjahresLöschenToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AlleAuszählungenDesAktuellenWirtschaftsjahresLöschenToolStripMenuItem.Click
         If MsgBox("Sind Sie sicher, dass Sie alle Auszählungen des Wirtschaftsjahres " & nWirtschaftsJahr & " löschen wollen ?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Löschen") = MsgBoxResult.Yes Then
             ' Points and section links are deleted before the survey heads that they join to.
-            conn.Execute("delete from zaehlungenpunkte where Wirtschaftsjahr = " & wnr & ";")
-            conn.Execute("delete from zaehlungenwiesenabschnitte where Wirtschaftsjahr = " & wnr & ";")
-            conn.Execute("delete from zaehlungen where Wirtschaftsjahr = " & wnr & ";")
+            conn.Execute("delete from zaehlungenpunkte where Wirtschaftsjahr = " & nWirtschaftsJahr & ";")
+            conn.Execute("delete from zaehlungenwiesenabschnitte where Wirtschaftsjahr = " & nWirtschaftsJahr & ";")
+            conn.Execute("delete from zaehlungen where Wirtschaftsjahr = " & nWirtschaftsJahr & ";")
             MsgBox("Löschung erfolgreich abgeschlossen !", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Löschung Erfolgreich")
             ' The fields are cleared before the grid is reloaded, so no deleted record stays on
             ' screen.

@@ -624,8 +624,8 @@ Public Class frmOekologischeMassnahmen
     End Sub
 
     Private Sub cboWirtschaftsjahr_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboWirtschaftsjahr.SelectedIndexChanged
-        ' wnr is the year used by every query, save, copy and delete on this form. It changes only
-        ' through this handler.
+        ' wnr is the year used by every query, save, copy and single delete on this form. It changes
+        ' only through this handler.
         wnr = cboWirtschaftsjahr.Text
     End Sub
 
@@ -873,13 +873,12 @@ Public Class frmOekologischeMassnahmen
 
     Private Sub AlleMassnahmenDesAktullenWirtschatfsjahresLöschenToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AlleMassnahmenDesAktullenWirtschatfsjahresLöschenToolStripMenuItem.Click
 
-        ' The prompt names nWirtschaftsJahr, but the three deletes use wnr, the year picked in
-        ' cboWirtschaftsjahr. The two only agree while the combo still shows the year set at load.
-        ' Child tables are emptied before the master table, as in cmdDelMassnahme_Click.
+        ' The current year nWirtschaftsJahr, as the prompt names it, whatever year cboWirtschaftsjahr
+        ' shows. Child tables are emptied before the master table, as in cmdDelMassnahme_Click.
         If MsgBox("Sind Sie sicher, dass Sie alle Massnahmen des Wirtschaftsjahres " & nWirtschaftsJahr & " löschen wollen ?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Löschen") = MsgBoxResult.Yes Then
-            conn.Execute("delete from massnahmenpunkte where Wirtschaftsjahr = " & wnr & ";")
-            conn.Execute("delete from massnahmenwiesenabschnitte where Wirtschaftsjahr = " & wnr & ";")
-            conn.Execute("delete from massnahmen where Wirtschaftsjahr = " & wnr & ";")
+            conn.Execute("delete from massnahmenpunkte where Wirtschaftsjahr = " & nWirtschaftsJahr & ";")
+            conn.Execute("delete from massnahmenwiesenabschnitte where Wirtschaftsjahr = " & nWirtschaftsJahr & ";")
+            conn.Execute("delete from massnahmen where Wirtschaftsjahr = " & nWirtschaftsJahr & ";")
 
             MsgBox("Löschung erfolgreich abgeschlossen !", MsgBoxStyle.Information, "Löschung Erfolgreich")
             clearfields()

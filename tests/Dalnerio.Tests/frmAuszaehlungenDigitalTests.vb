@@ -138,6 +138,7 @@ Public Class frmAuszaehlungenDigitalTests
             f.AlleMarkiertenAuszählungenLöschenToolStripMenuItem.PerformClick()
             Assert.Equal("Z2|Z4", Listed(f))
             d.Answer = DialogResult.Yes
+            f.cboWirtschaftsjahr.Text = "2025"
             f.AlleAuszählungenDesAktuellenWirtschaftsjahresLöschenToolStripMenuItem.PerformClick()
             Assert.Equal("Z0", TestRun.Scalar("SELECT group_concat(Code) FROM Zaehlungen"))
             Assert.Equal("Z0", TestRun.Scalar("SELECT group_concat(Code) FROM ZaehlungenPunkte"))

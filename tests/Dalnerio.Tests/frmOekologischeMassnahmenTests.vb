@@ -91,10 +91,11 @@ Public Class frmOekologischeMassnahmenTests
             Assert.Equal("M0,M2", TestRun.Scalar("SELECT group_concat(Code) FROM (SELECT Code FROM Massnahmen ORDER BY Code)"))
             Assert.Equal("M0,M2", TestRun.Scalar("SELECT group_concat(Code) FROM (SELECT Code FROM Massnahmenpunkte ORDER BY Code)"))
             d.Answer = DialogResult.Yes
+            f.cboWirtschaftsjahr.Text = "2025"
             f.AlleMassnahmenDesAktullenWirtschatfsjahresLöschenToolStripMenuItem.PerformClick()
             Assert.Equal("M0", TestRun.Scalar("SELECT group_concat(Code) FROM Massnahmen"))
             Assert.Equal("M0", TestRun.Scalar("SELECT group_concat(Code) FROM MassnahmenWiesenabschnitte"))
-            Assert.Equal(1, f.grdResults.Rows.Count)
+            Assert.Equal(2, f.grdResults.Rows.Count)
         End Using
     End Sub
 
