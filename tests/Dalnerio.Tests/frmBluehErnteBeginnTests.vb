@@ -173,17 +173,15 @@ Public Class frmBluehErnteBeginnTests
     Public Sub StateOfficeDatesFillTheEmptyBlossomDatesByAltitudeZone()
         TestRun.Open()
         Sections()
-        conn.Execute("INSERT INTO bienenzonen (code, datum, enddatum, Zonen) VALUES ('1', '2026-04-05 00:00:00', '2026-04-25 00:00:00', 'bis 500 m')")
-        conn.Execute("INSERT INTO bienenzonen (code, datum, enddatum, Zonen) VALUES ('4', '2026-04-15 00:00:00', '2026-05-05 00:00:00', '800 - 1000 m')")
         Entry("E1", "WAB1")
         Entry("E2", "WAB2")
         Entry("E3", "WAB3", "01.04.2026")
         Using d As New Dialogs, f As frmBluehErnteBeginn = Open()
             f.EintragenBlühbeginnLandesamtToolStripMenuItem.PerformClick()
-            Assert.Equal("WAB1=05.04.2026|WAB2=15.04.2026|WAB3=01.04.2026", Column("Bluehbeginn"))
+            Assert.Equal("WAB1=25.03.2026|WAB2=15.04.2026|WAB3=01.04.2026", Column("Bluehbeginn"))
             conn.Execute("UPDATE BluehErnteBeginn SET Bluehende = NULL")
             f.EintragenBlühendeLandesamtToolStripMenuItem.PerformClick()
-            Assert.Equal("WAB1=25.04.2026|WAB2=05.05.2026|WAB3=25.04.2026", Column("Bluehende"))
+            Assert.Equal("WAB1=05.05.2026|WAB2=31.05.2026|WAB3=05.05.2026", Column("Bluehende"))
         End Using
     End Sub
 
