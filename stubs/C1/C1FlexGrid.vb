@@ -961,6 +961,15 @@ Namespace C1.Win.C1FlexGrid
             LayoutChanged()
         End Sub
 
+        ' The form's autoscaling scales the column widths with the grid, so that the columns keep
+        ' their place under the controls laid out beside them.
+        Protected Overrides Sub ScaleControl(ByVal factor As SizeF, ByVal specified As BoundsSpecified)
+            MyBase.ScaleControl(factor, specified)
+            For Each c As Column In _cols.List
+                If c.Width > 0 Then c.Width = CInt(c.Width * factor.Width)
+            Next
+        End Sub
+
         Private Function DataHeight() As Integer
             Return ClientSize.Height - If(_hScroll.Visible, _hScroll.Height, 0)
         End Function

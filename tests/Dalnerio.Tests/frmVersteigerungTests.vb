@@ -24,9 +24,10 @@ Friend Module UserInput
         d.DynamicInvoke(g, e)
     End Sub
 
-    ''' <summary>Moves the mouse onto a grid cell, presses and releases it (Click, MouseClick).</summary>
+    ''' <summary>Scrolls a grid cell into view, moves the mouse onto it, presses and releases it (Click, MouseClick).</summary>
     Sub ClickCell(ByVal g As C1.Win.C1FlexGrid.C1FlexGrid, ByVal nRow As Integer, ByVal nCol As Integer)
         Dim t As Type = GetType(C1.Win.C1FlexGrid.C1FlexGrid)
+        t.GetMethod("ShowCell", F).Invoke(g, {nRow, nCol})
         Dim m As New MouseEventArgs(MouseButtons.Left, 1, t.GetMethod("ColLeft", F).Invoke(g, {nCol}) + 2, t.GetMethod("RowTop", F).Invoke(g, {nRow}) + 2, 0)
         For Each sOn As String In {"OnMouseMove", "OnMouseDown", "OnMouseUp", "OnClick", "OnMouseClick"}
             Raise(g, sOn, If(sOn = "OnClick", EventArgs.Empty, m))
