@@ -6,7 +6,7 @@ Imports System.Xml
 Partial Public Class frmBuchungen
     Inherits System.Windows.Forms.Form
 
-    Private WithEvents sGARVIVOSoapDaten As XWSNutriExchangeService
+    Private WithEvents sGARVIVOSoapDaten As New XWSNutriExchangeService
 
     ''' <summary>
     ''' Fetches the last submission date from the logbook of the business's association, GARVIVO or VOG,

@@ -357,7 +357,8 @@ Partial Public Class frmBuchungen
         strSQL = strSQL & " INNER JOIN BuchungWiesenabschnitte ON Buchung.Buchungsnr = BuchungWiesenabschnitte.Buchungsnr AND "
         strSQL = strSQL & " Buchung.Wirtschaftsjahr = BuchungWiesenabschnitte.Wirtschaftsjahr)"
 
-        strSQL = strSQL & " WHERE (Wirkstoffgruppe.Code = '" & Replace(scode, "'", "''") & "')" & strwab
+        ' The "all" entry passes an empty code, for which the group condition is dropped.
+        strSQL = strSQL & " WHERE (" & If(scode = "", "1 = 1", "Wirkstoffgruppe.Code = '" & Replace(scode, "'", "''") & "'") & ")" & strwab
 
         strSQL = strSQL & " GROUP BY Buchung.Code, Buchung.Buchungsdatum, Buchung.Buchungsnr, Buchung.BuchungsartCode, Buchung.Vermerk, Buchung.Wirtschaftsjahr, Buchung.Konzentration"
 

@@ -95,7 +95,7 @@ Partial Public Class frmBuchungen
         importErntebeginnBuchungen(dtFilterVon.Value, "GAP")
     End Sub
 
-    Private Sub AuszählungFürDieAktuelleBuchungErstellenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles AuszählungFürDieAktuelleBuchungErstellenToolStripMenuItem.Click
+    Private Sub AuszählungFürDieAktuelleBuchungErstellenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles AuszählungFürDieAktuelleBuchungErstellenToolStripMenuItem.Click, AuszählungFürDieAktuelleBuchungErstellenVOGToolStripMenuItem.Click
         Dim PersCode As String
         Dim PersName As String
         Dim sSql As String
@@ -239,8 +239,7 @@ Partial Public Class frmBuchungen
     Private Sub BuchungenNachAusbringungsmethodeFilternToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles BuchungenNachAusbringungsmethodeFilternToolStripMenuItem.Click
         Dim smyfiltercode As String
         smyfiltercode = ""
-        ' Index 0 passes an empty code. The query still compares Ausbringungcode with it instead
-        ' of dropping that condition.
+        ' Index 0 (all methods) passes an empty code, for which the query drops that condition.
         If tscboAusbringungsmethode.ComboBox.SelectedIndex > 0 Then
             Dim MyitemCode As mytxtItem
             ' DirectCast requires every selectable item to be a mytxtItem; any other item type
@@ -276,13 +275,14 @@ Partial Public Class frmBuchungen
 
         sSql = sSql & " FROM Buchung"
         If sAccess = 1 Then
-            ' Doubling single quotes keeps the method code inside its string literal.
-            sSql = sSql & " WHERE (Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (Buchungsdatum BETWEEN datevalue('" & dtFilterVon.Value & "') AND datevalue('" & dtFilterBis.Value & "')) AND (Ausbringungcode = '" & Replace(scode, "'", "''") & "')"
+            sSql = sSql & " WHERE (Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (Buchungsdatum BETWEEN datevalue('" & dtFilterVon.Value & "') AND datevalue('" & dtFilterBis.Value & "'))"
         Else
             ' The dates are embedded as text in the current culture's format. Style 104 reads them
             ' as dd.mm.yyyy, so this depends on a culture that writes dates that way.
-            sSql = sSql & " WHERE (Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & dtFilterVon.Value & "', 104) AND CONVERT(DATETIME,'" & dtFilterBis.Value & "', 104)) AND (Ausbringungcode = '" & Replace(scode, "'", "''") & "')"
+            sSql = sSql & " WHERE (Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & dtFilterVon.Value & "', 104) AND CONVERT(DATETIME,'" & dtFilterBis.Value & "', 104))"
         End If
+        ' Doubling single quotes keeps the method code inside its string literal.
+        If scode <> "" Then sSql = sSql & " AND (Ausbringungcode = '" & Replace(scode, "'", "''") & "')"
 
         sSql = sSql & " ORDER BY Buchung.Buchungsdatum DESC, Buchung.Buchungsnr DESC"
 

@@ -282,14 +282,18 @@ Public Class frmBuchungenTests
     End Sub
 
     <Fact>
-    Public Sub FilterMenuListsTheBookingsOfAnActiveSubstanceAMeadowAReasonAndAnApplicationMethod()
+    Public Sub FilterMenuListsTheBookingsOfAnActiveSubstanceAMeadowAReasonAndAnApplicationMethodAndAllForTheAllEntries()
         Stammdaten()
         conn.Execute("INSERT INTO Wirkstoffe (Code, Bezeichnung, WirkstoffgruppeCode) VALUES ('WS1', 'Dithianon', 'WG1')")
         conn.Execute("INSERT INTO Wirkstoffgruppe (Code, Bezeichnung) VALUES ('WG1', 'Chinone')")
         conn.Execute("INSERT INTO MittelWirkstoffe (Code, MittelNr, WirkstoffNr) VALUES ('MW1', 'M1', 'WS1')")
+        conn.Execute("INSERT INTO Wirkstoffe (Code, Bezeichnung, WirkstoffgruppeCode) VALUES ('WS2', 'Penconazol', 'WG2')")
+        conn.Execute("INSERT INTO Wirkstoffgruppe (Code, Bezeichnung) VALUES ('WG2', 'Triazole')")
+        conn.Execute("INSERT INTO Mittel (Code, Bezeichnung, Aktiv, Mittelart) VALUES ('M2', 'Topas', -1, '1')")
+        conn.Execute("INSERT INTO MittelWirkstoffe (Code, MittelNr, WirkstoffNr) VALUES ('MW2', 'M2', 'WS2')")
         conn.Execute("INSERT INTO dwlAusbringung (Code, Bezeichnung) VALUES ('A2', 'Handspritze')")
         Buchung(1, "2", Now.Date.AddDays(-2), "WA1", "M1")
-        Buchung(2, "2", Now.Date.AddDays(-1), "WA2")
+        Buchung(2, "2", Now.Date.AddDays(-1), "WA2", "M2")
         conn.Execute("UPDATE Buchung SET Ausbringungcode = 'A2' WHERE Buchungsnr = 2")
         conn.Execute("INSERT INTO BuchungMittelEinsatzgrund (Code, Buchungsnr, Wirtschaftsjahr, Mittelcode, Einsatzgrundcode, Einsatzgrund) VALUES ('BG1', 1, 2026, 'M1', 'G1', 'Schorf')")
         Using d As New Dialogs, b As frmBuchungen = Open()
@@ -309,6 +313,12 @@ Public Class frmBuchungenTests
             b.BuchungenNachAusbringungsmethodeFilternToolStripMenuItem.PerformClick()
             Assert.Equal("Handspritze 2", b.tscboAusbringungsmethode.Text & " " & Liste(b))
             Assert.Equal("1 Buchungen vorhanden", b.lblGesamtSuche.Text)
+            b.tscboAusbringungsmethode.SelectedIndex = 0
+            b.BuchungenNachAusbringungsmethodeFilternToolStripMenuItem.PerformClick()
+            Assert.Equal("2,1", Liste(b))
+            b.tscbowirkstoffgruppen.SelectedIndex = 0
+            b.BuchungenNachWirkstoffgruppenFilternToolStripMenuItem.PerformClick()
+            Assert.Equal("2,1", Liste(b))
         End Using
     End Sub
 
@@ -684,6 +694,28 @@ Public Class frmBuchungenTests
             Assert.Equal("P1 Gruber Sepp 5000", TestRun.Scalar("SELECT Anwender || ' ' || Anwendername || ' ' || printf('%g', Gesamtflaeche) FROM Zaehlungen"))
             Assert.Equal("WA1 01", TestRun.Scalar("SELECT WiesenabschnittCode || ' ' || Zeile FROM ZaehlungenWiesenabschnitte"))
             Assert.NotEqual(0L, CLng(TestRun.Scalar("SELECT COUNT(*) FROM ZaehlungenPunkte")))
+        End Using
+    End Sub
+
+    ''' <summary>Against the logbook stand-in (started as ServerTests starts it), for a farm of the cooperative.</summary>
+    <Fact>
+    Public Sub BookingsSinceTheLastSubmissionAreListedForACooperativeFarm()
+        Runtime.CompilerServices.RuntimeHelpers.RunClassConstructor(GetType(ServerTests).TypeHandle)
+        Stammdaten()
+        conn.Execute("INSERT INTO dwlVermarktungsbetriebe (Code, Verband) VALUES ('OG67', 'GARVIVO')")
+        conn.Execute("UPDATE Betriebe SET Standard = -1, dwlUsername = 'mitglied-67-175', dwlpassword = 'Apfelbaum1', Vermarktungsbetrieb = 'OG67'")
+        Using d As New Dialogs, f As New frmGlobalGapDrucken
+            f.Show()
+            ChooseCode(f.cboBetrieb, "BT1")
+            f.dtkontrolldatum.Value = Now.Date
+            f.cmdKontrolldatumSenden.PerformClick()
+        End Using
+        Buchung(1, "2", Now.Date.AddDays(-3))
+        Buchung(2, "2", Now.Date)
+        Using d As New Dialogs, b As frmBuchungen = Open()
+            b.LetzteAbgabe.PerformClick()
+            Assert.Equal(Now.Date, b.dtFilterVon.Value.Date)
+            Assert.Equal("2", Liste(b))
         End Using
     End Sub
 
