@@ -13,6 +13,7 @@ Option Explicit On
 ' AllowEditing True). A value runs to the next ";" or "|", so captions hold neither. The number
 ' of entries is Cols.Count. Example with three columns:
 '   Name=Code;Width=0;Visible=False|Name=Name;Caption=Bezeichnung;Width=180|Name=Aktiv;Caption=Aktiv;Width=50;DataType=Boolean
+' Widths are those of the designer's layout; the form's autoscaling scales them with the grid.
 ' StyleInfo may be empty; it is kept as given and not read.
 
 Namespace C1.Win.C1FlexGrid
