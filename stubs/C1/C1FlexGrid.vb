@@ -13,6 +13,7 @@ Option Explicit On
 ' AllowEditing True). A value runs to the next ";" or "|", so captions hold neither. The number
 ' of entries is Cols.Count. Example with three columns:
 '   Name=Code;Width=0;Visible=False|Name=Name;Caption=Bezeichnung;Width=180|Name=Aktiv;Caption=Aktiv;Width=50;DataType=Boolean
+' Widths are those of the designer's layout; the form's autoscaling scales them with the grid.
 ' StyleInfo may be empty; it is kept as given and not read.
 
 Namespace C1.Win.C1FlexGrid
@@ -959,6 +960,15 @@ Namespace C1.Win.C1FlexGrid
         Protected Overrides Sub OnResize(ByVal e As EventArgs)
             MyBase.OnResize(e)
             LayoutChanged()
+        End Sub
+
+        ' The form's autoscaling scales the column widths with the grid, so that the columns keep
+        ' their place under the controls laid out beside them.
+        Protected Overrides Sub ScaleControl(ByVal factor As SizeF, ByVal specified As BoundsSpecified)
+            MyBase.ScaleControl(factor, specified)
+            For Each c As Column In _cols.List
+                If c.Width > 0 Then c.Width = CInt(c.Width * factor.Width)
+            Next
         End Sub
 
         Private Function DataHeight() As Integer
