@@ -216,7 +216,8 @@ Partial Public Class frmBuchungen
         strSQL = strSQL & " Buchung.Wirtschaftsjahr = BuchungWiesenabschnitte.Wirtschaftsjahr)"
         ' strwab is appended right after the closing bracket, so it must be empty or start with
         ' AND.
-        strSQL = strSQL & " WHERE (Wirkstoffe.Code = '" & Replace(scode, "'", "''") & "')" & strwab
+        ' The "all" entry passes an empty code, for which the substance condition is dropped.
+        strSQL = strSQL & " WHERE (" & If(scode = "", "1 = 1", "Wirkstoffe.Code = '" & Replace(scode, "'", "''") & "'") & ")" & strwab
 
         ' The joins multiply a booking by its products, their substances and its field sections;
         ' grouping on the booking columns collapses these back to one row per booking, e.g. two

@@ -323,6 +323,9 @@ Public Class frmBuchungenTests
             b.tscbowirkstoffgruppen.SelectedIndex = 0
             b.BuchungenNachWirkstoffgruppenFilternToolStripMenuItem.PerformClick()
             Assert.Equal("2,1", Liste(b))
+            b.tscbowirkstoffe.SelectedIndex = 0
+            b.NachWirkstoffeFilToolStripMenuItem.PerformClick()
+            Assert.Equal("2,1", Liste(b))
         End Using
     End Sub
 
