@@ -33,7 +33,7 @@ Public Class LayoutTests
                             GetType(frmBeregnungsanlagenBepflanzungen), GetType(frmBewaesserung), GetType(frmBewaesserungDigital), GetType(frmBluehErnteBeginn),
                             GetType(frmBuchungen), GetType(frmDatenbanken), GetType(frmDuenger), GetType(frmEinheiten), GetType(frmEinstellungen), GetType(frmErloese),
                             GetType(frmErntegang), GetType(frmGlobalGapDrucken), GetType(frmImportAccess), GetType(frmKloneSorten),
-                            GetType(frmKosten), GetType(frmLager), GetType(frmMaschinen), GetType(frmMaterial), GetType(frmMateriallager), GetType(frmNeuanpflanzung),
+                            GetType(frmKosten), GetType(frmLager), GetType(frmLieferscheine), GetType(frmMaschinen), GetType(frmMaterial), GetType(frmMateriallager), GetType(frmNeuanpflanzung),
                             GetType(frmOGImport), GetType(frmOekologischeMassnahmen), GetType(frmPersonen_Taetigkeiten), GetType(frmProgrammbestellung),
                             GetType(frmQualifikationsnachweis), GetType(frmSelectWirtschaftsjahr), GetType(frmSpritzmittel), GetType(frmVermarktungsBetriebe),
                             GetType(frmVersteigerung), GetType(frmVorlagen), GetType(frmWareneinkauf), GetType(frmWartungsplan), GetType(frmWiesen),
