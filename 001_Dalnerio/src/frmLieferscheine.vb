@@ -79,8 +79,8 @@ Partial Public Class frmLieferscheine
 
     Private Sub cmdDelLieferschein_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdDelLieferschein.Click
         If MsgBox("Wollen Sie den Lieferschein wirklich löschen ?", MsgBoxStyle.OkCancel Or MsgBoxStyle.Question, "Lieferschein löschen") = MsgBoxResult.Ok Then
-            LieferscheinCommand("DELETE FROM LieferscheinWiesenabschnitte WHERE Code = ?", lbllieferscheincode.Text).Execute()
-            LieferscheinCommand("DELETE FROM Lieferscheine WHERE Code = ?", lbllieferscheincode.Text).Execute()
+            ParameterAbfrage("DELETE FROM LieferscheinWiesenabschnitte WHERE Code = ?", lbllieferscheincode.Text).Execute()
+            ParameterAbfrage("DELETE FROM Lieferscheine WHERE Code = ?", lbllieferscheincode.Text).Execute()
             clearfields()
             FindLieferscheine("")
         End If
@@ -243,17 +243,6 @@ Partial Public Class frmLieferscheine
     End Sub
 
     ''' <summary>
-    ''' A command on conn with the note code as its parameter.
-    ''' </summary>
-    Private Function LieferscheinCommand(ByVal sql As String, ByVal sCode As String) As ADODB.Command
-        Dim cmd As New ADODB.Command
-        cmd.ActiveConnection = conn
-        cmd.CommandText = sql
-        cmd.Parameters.Append(cmd.CreateParameter("Code", ADODB.DataTypeEnum.adVarWChar, ADODB.ParameterDirectionEnum.adParamInput, Math.Max(1, Len(sCode)), If(sCode, "")))
-        Return cmd
-    End Function
-
-    ''' <summary>
     ''' Shows the note sCode with its field sections (grdWiesen: code, section, area, share in percent).
     ''' </summary>
     Private Sub LoadLieferschein(ByVal sCode As String)
@@ -261,7 +250,7 @@ Partial Public Class frmLieferscheine
         Dim nRow As Integer = 1
 
         clearfields()
-        rs.Open(LieferscheinCommand("SELECT * FROM Lieferscheine WHERE Code = ?", sCode), , ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
+        rs.Open(ParameterAbfrage("SELECT * FROM Lieferscheine WHERE Code = ?", sCode), , ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
         If Not rs.EOF Then
             lbllieferscheincode.Text = sCode
             FindInCombo(cboBetrieb, IstNull(rs.Fields("BetriebsCode").Value))
@@ -278,7 +267,7 @@ Partial Public Class frmLieferscheine
         End If
         rs.Close()
 
-        rs.Open(LieferscheinCommand("SELECT * FROM LieferscheinWiesenabschnitte WHERE Code = ?", sCode), , ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
+        rs.Open(ParameterAbfrage("SELECT * FROM LieferscheinWiesenabschnitte WHERE Code = ?", sCode), , ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
         Do Until rs.EOF
             grdWiesen.AddItem("")
             grdWiesen(nRow, 0) = IstNull(rs.Fields("Code").Value)
@@ -303,7 +292,7 @@ Partial Public Class frmLieferscheine
         Dim nRow As Integer
 
         If sCode = "" Then Exit Sub
-        rs.Open(LieferscheinCommand("SELECT * FROM Lieferscheine WHERE Code = ?", sCode), , ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
+        rs.Open(ParameterAbfrage("SELECT * FROM Lieferscheine WHERE Code = ?", sCode), , ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         If rs.EOF Then
             rs.AddNew()
             rs.Fields("Code").Value = sCode
@@ -327,8 +316,8 @@ Partial Public Class frmLieferscheine
             SetText(txt, txt.Text)
         Next
 
-        LieferscheinCommand("DELETE FROM LieferscheinWiesenabschnitte WHERE Code = ?", sCode).Execute()
-        rs.Open(LieferscheinCommand("SELECT * FROM LieferscheinWiesenabschnitte WHERE Code = ?", sCode), , ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
+        ParameterAbfrage("DELETE FROM LieferscheinWiesenabschnitte WHERE Code = ?", sCode).Execute()
+        rs.Open(ParameterAbfrage("SELECT * FROM LieferscheinWiesenabschnitte WHERE Code = ?", sCode), , ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         For nRow = 1 To grdWiesen.Rows.Count - 1
             If IstNull(grdWiesen(nRow, 1)) <> "" Then
                 rs.AddNew()

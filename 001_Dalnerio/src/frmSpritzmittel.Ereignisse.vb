@@ -105,15 +105,11 @@ Partial Public Class frmSpritzmittel
     ''' </summary>
     Private Sub grdMittelEinsatzgrund_AfterEdit(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.RowColEventArgs) Handles grdMittelEinsatzgrund.AfterEdit
         Dim rs As New ADODB.Recordset
-        Dim cmd As New ADODB.Command
         Dim nRow As Integer = grdMittelEinsatzgrund.Row
 
         If nRow < 1 OrElse lblmittelcode.Text = "" OrElse IstNull(grdMittelEinsatzgrund(nRow, 3)) = "" Then Exit Sub
         If IstNull(grdMittelEinsatzgrund(nRow, 0)) = "" Then grdMittelEinsatzgrund(nRow, 0) = CreateGUID()
-        cmd.ActiveConnection = conn
-        cmd.CommandText = "SELECT * FROM MittelEinsatzgrund WHERE Code = ?"
-        cmd.Parameters.Append(cmd.CreateParameter("Code", ADODB.DataTypeEnum.adVarWChar, ADODB.ParameterDirectionEnum.adParamInput, Len(grdMittelEinsatzgrund(nRow, 0)), grdMittelEinsatzgrund(nRow, 0)))
-        rs.Open(cmd, , ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
+        rs.Open(ParameterAbfrage("SELECT * FROM MittelEinsatzgrund WHERE Code = ?", grdMittelEinsatzgrund(nRow, 0)), , ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         If rs.EOF And rs.BOF Then rs.AddNew()
         rs.Fields("Code").Value = grdMittelEinsatzgrund(nRow, 0)
         rs.Fields("Mittelnr").Value = lblmittelcode.Text
@@ -127,13 +123,9 @@ Partial Public Class frmSpritzmittel
     End Sub
 
     Private Sub grdMittelEinsatzgrund_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles grdMittelEinsatzgrund.MouseClick
-        Dim cmd As New ADODB.Command
         If grdMittelEinsatzgrund.MouseCol = 5 And grdMittelEinsatzgrund.Row > 0 Then
             If MsgBox("Wollen Sie die Zeile wirklich löschen?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Löschen...") = MsgBoxResult.Yes Then
-                cmd.ActiveConnection = conn
-                cmd.CommandText = "DELETE FROM MittelEinsatzgrund WHERE Code = ?"
-                cmd.Parameters.Append(cmd.CreateParameter("Code", ADODB.DataTypeEnum.adVarWChar, ADODB.ParameterDirectionEnum.adParamInput, Math.Max(1, Len(IstNull(grdMittelEinsatzgrund(grdMittelEinsatzgrund.Row, 0)))), IstNull(grdMittelEinsatzgrund(grdMittelEinsatzgrund.Row, 0))))
-                cmd.Execute()
+                ParameterAbfrage("DELETE FROM MittelEinsatzgrund WHERE Code = ?", IstNull(grdMittelEinsatzgrund(grdMittelEinsatzgrund.Row, 0))).Execute()
                 grdMittelEinsatzgrund.RemoveItem(grdMittelEinsatzgrund.Row)
             End If
         End If
