@@ -399,8 +399,10 @@ Weiter:
         rchAnzeige_Daten("Herunterladen der Nährstoffe ist beendet !")
 
         ' Local imports run only after all downloads have finished, so they work on the new data.
-        fEinheit = New frmEinheiten
+        ' The open units window where there is one; else one that is disposed (and unregistered) at once.
+        fEinheit = If(FindForms("frmEinheiten"), fEinheiten, New frmEinheiten)
         fEinheit.EinheitenImport("start")
+        If fEinheit IsNot fEinheiten Then fEinheit.Dispose()
         fMittel.EinsatzgrundImport("start")
         fMittel.LoadWirkstoffeinWirkstoffegrid()
         fMittel.LoadNaehrstoffeinWirkstoffegrid()

@@ -107,6 +107,7 @@ Partial Public Class frmSpritzmittel
 
 
         cbomittelart.Items.Clear()
+        cboVerwendung.Items.Clear()
 
         cbomittelart.Items.Add(New mytxtItem("", ""))
         ' Only the listed codes are offered. The same rows feed cbomittelart, cboVerwendung and

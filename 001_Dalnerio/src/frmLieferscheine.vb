@@ -133,7 +133,7 @@ Partial Public Class frmLieferscheine
 
         cboBetrieb.Items.Clear()
         cboBetrieb.Items.Add(New mytxtItem("Keine Auswahl", ""))
-        rs.Open("SELECT Code, Firma + ' ' + nachname + ' ' + Vorname AS Name FROM Betriebe WHERE aktiv = -1 ORDER BY (Firma + Nachname + Vorname)  ", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
+        rs.Open("SELECT Code, Firma + ' ' + nachname + ' ' + Vorname AS Name FROM Betriebe WHERE aktiv = " & IstTrue(-1) & " ORDER BY (Firma + Nachname + Vorname)  ", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
         Do Until rs.EOF
             cboBetrieb.Items.Add(New mytxtItem(rs.Fields("Name").Value, rs.Fields("Code").Value))
             rs.MoveNext()
@@ -297,6 +297,7 @@ Partial Public Class frmLieferscheine
             rs.AddNew()
             rs.Fields("Code").Value = sCode
             rs.Fields("Wirtschaftsjahr").Value = nWirtschaftsJahr
+            rs.Fields("Weinbau").Value = False
         End If
         nJahr = CInt(IstNullN(rs.Fields("Wirtschaftsjahr").Value))
         sTagBetrieb = ComboCode(cboBetrieb)

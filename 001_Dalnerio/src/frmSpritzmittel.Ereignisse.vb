@@ -195,6 +195,7 @@ Partial Public Class frmSpritzmittel
         End If
         SpritzmittelImportNew("", sUsername, sPW, bOidc)
         loadalldwlcombos()
+        LoadCombos()
         FindMittel("")
     End Sub
 

@@ -60,6 +60,7 @@ Partial Public Class frmVersteigerung
     Private Sub cmdDelLieferschein_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdDelLieferschein.Click
         If MsgBox("Wollen Sie den Lieferschein wirklich löschen ?", MsgBoxStyle.OkCancel Or MsgBoxStyle.Question, "Lieferschein löschen") = MsgBoxResult.Ok Then
             LieferscheinCommand("DELETE FROM VersteigerungWiesenabschnitte WHERE Code = ?", lbllieferscheincode.Text, 0).Execute()
+            LieferscheinCommand("DELETE FROM VersteigerungErloese WHERE Code = ?", lbllieferscheincode.Text, 0).Execute()
             LieferscheinCommand("DELETE FROM Versteigerung WHERE Code = ?", lbllieferscheincode.Text, 0).Execute()
             ' Without a code a save asked for by the list reload writes nothing.
             lbllieferscheincode.Text = ""

@@ -162,6 +162,32 @@ Public Class ServerTests
         Assert.Equal("1", Scalar("SELECT Mittelart FROM Mittel WHERE Bezeichnung = 'Cupro Blau'"))
     End Sub
 
+    ' After the products download the products window offers the units it brought and each product
+    ' use once, and the units window opens from the main window's menu (the import's window is gone).
+    <Fact>
+    Public Sub UnitsOfTheProductsDownloadAreOfferedAndTheirWindowOpens()
+        TestRun.Open()
+        Farm("VOG")
+        fMittel = New frmSpritzmittel
+        Using d As New Dialogs, f As frmSpritzmittel = fMittel
+            f.Show()
+            CType(Member(f, "cmdGetPositivliste"), Button).PerformClick()
+            Assert.NotEqual(-1, f.cboEinheit.FindStringExact("kg"))
+            Assert.Equal(f.cbomittelart.Items.Count - 1, CType(Member(f, "cboVerwendung"), ComboBox).Items.Count)
+        End Using
+        Using d As New Dialogs
+            WithMainWindow(Sub(m)
+                               GetType(Form).GetConstructor(Type.EmptyTypes).Invoke(m, Nothing)
+                               m.IsMdiContainer = True
+                               m.Show()
+                               m.EinheitenToolStripMenuItem = New ToolStripMenuItem
+                               m.EinheitenToolStripMenuItem.PerformClick()
+                               Assert.True(fEinheiten.Visible)
+                               Assert.Equal("kg", fEinheiten.grdEinheiten(1, 1))
+                           End Sub)
+        End Using
+    End Sub
+
     ' The association's master data (menu Stammdaten herunterladen) for a VOG farm: every list it asks for.
     <Fact>
     Public Sub MasterDataOfTheAssociationAreDownloaded()

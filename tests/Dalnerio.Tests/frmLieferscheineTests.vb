@@ -45,4 +45,33 @@ Public Class frmLieferscheineTests
             Assert.Contains("Field Kg = 600 ", s)
         End Using
     End Sub
+
+    ''' <summary>In SQL-Server mode (daten.ini Access: 0, the database of dbconfig.ini in the home folder) a bit
+    ''' column has no default and True is 1: a new note of an active farm is written as no vineyard note, which
+    ''' the evaluations select.</summary>
+    <Fact>
+    Public Sub NoteSavedInSqlServerModeIsNoVineyardNote()
+        Dim sRun As String = TestRun.Open()
+        File.WriteAllText(Path.Combine(sRun, "c:", "Dalnerio", "daten.ini"), "[Server]" & vbLf & "Access: 0" & vbLf & "Servername: (local)" & vbLf)
+        File.WriteAllText(Path.Combine(sRun, "dbconfig.ini"), "[Server]" & vbLf & "Dbname: Hof1" & vbLf)
+        File.WriteAllBytes(Path.Combine(sRun, "Hof1.mdf"), New Byte() {})
+        Environment.SetEnvironmentVariable("HOMEDRIVE", sRun)
+        Environment.SetEnvironmentVariable("HOMEPATH", "")
+        Environment.SetEnvironmentVariable("DALNERIO_SQLSERVER_DIR", sRun)
+        Try
+            conn.Close()
+            Connection_Open("Backup")
+            CreateTables()
+            conn.Execute("INSERT INTO Betriebe (Code, Firma, Nachname, Vorname, Aktiv) VALUES ('B1', 'Hof Egger', 'Egger', 'Anna', 1)")
+            Using d As New Dialogs, f As frmLieferscheine = Open()
+                f.cmdAddLieferschein.PerformClick()
+                Pick(f.cboBetrieb, "Hof Egger Egger Anna")
+                f.txtLieferscheinnr.Text = "22"
+                f.cmdSave.PerformClick()
+            End Using
+            Assert.Equal(1L, TestRun.Scalar("SELECT COUNT(*) FROM Lieferscheine WHERE BetriebsCode = 'B1' AND Weinbau = 0"))
+        Finally
+            Environment.SetEnvironmentVariable("DALNERIO_SQLSERVER_DIR", Nothing)
+        End Try
+    End Sub
 End Class

@@ -91,13 +91,15 @@ Public Class frmVersteigerungTests
     End Sub
 
     <Fact>
-    Public Sub DeleteRemovesTheNoteAndItsSections()
+    Public Sub DeleteRemovesTheNoteWithItsSectionsAndSalesRows()
         TestRun.Open()
         Note("A", "1", Format(Now.Date, "yyyy-MM-dd 00:00:00"), "Gala")
+        conn.Execute("INSERT INTO VersteigerungErloese (Code, Groesse, Verpackung, Wirtschaftsjahr) VALUES ('A', '70-75', 'Bins', 2026)")
         Using d As New Dialogs With {.Answer = DialogResult.OK}, f As frmVersteigerung = Open()
             f.cmdDelLieferschein.PerformClick()
             Assert.Equal(0L, TestRun.Scalar("SELECT COUNT(*) FROM Versteigerung"))
             Assert.Equal(0L, TestRun.Scalar("SELECT COUNT(*) FROM VersteigerungWiesenabschnitte"))
+            Assert.Equal(0L, TestRun.Scalar("SELECT COUNT(*) FROM VersteigerungErloese"))
             Assert.Equal(1, f.grdResults.Rows.Count)
         End Using
     End Sub
