@@ -711,11 +711,14 @@ Public Class frmBuchungenTests
         Stammdaten()
         conn.Execute("INSERT INTO dwlVermarktungsbetriebe (Code, Verband) VALUES ('OG67', 'GARVIVO')")
         conn.Execute("UPDATE Betriebe SET Standard = -1, dwlUsername = 'mitglied-67-175', dwlpassword = 'Apfelbaum1', Vermarktungsbetrieb = 'OG67'")
+        ' The digital logbook switched on in the settings shows the window's submission buttons.
+        conn.Execute("UPDATE Einstellungen SET digitalesspritzheft = -1")
         Using d As New Dialogs, f As New frmGlobalGapDrucken
             f.Show()
             ChooseCode(f.cboBetrieb, "BT1")
             f.dtkontrolldatum.Value = Now.Date
             f.cmdKontrolldatumSenden.PerformClick()
+            Assert.Contains(d.Seen, Function(s) s.Contains("Abgabe des Betriebsheftes eingetragen: " & Now.Date))
         End Using
         Buchung(1, "2", Now.Date.AddDays(-3))
         Buchung(2, "2", Now.Date)
