@@ -136,7 +136,9 @@ Public Class ServerTests
     End Sub
 
     ' SM-11: products, fertilisers and their master data downloaded with the standard farm's login;
-    ' the insert list offers the downloaded products at once.
+    ' the insert list offers the downloaded products at once, the unit list the units it brought and
+    ' each product use once, and the units window opens from the main window's menu (the import's
+    ' window is gone).
     <Fact>
     Public Sub ProductsAndFertilisersAreDownloaded()
         TestRun.Open()
@@ -146,32 +148,6 @@ Public Class ServerTests
             f.Show()
             CType(Member(f, "cmdGetPositivliste"), Button).PerformClick()
             Assert.NotEqual(-1, CType(Member(f, "cboMittelInsert"), ComboBox).FindStringExact("Cupro Blau"))
-        End Using
-        Assert.Equal("2", Scalar("SELECT DuengerArtCode FROM dwlpositivlisteDuenger WHERE Handelsname = 'Kali 60'"))
-        Assert.Equal(185.0, Scalar("SELECT maxmenge FROM Naehrstoffe WHERE Bezeichnung = 'K2O - Kaliumoxid'"))
-        Assert.Equal(8.0, Scalar("SELECT Einsatzbeschr FROM Wirkstoffgruppe WHERE Code = 'M1'"))
-        Assert.Equal("Landhandel Süd", Scalar("SELECT name FROM sd_vertrieb WHERE uid = 'V1'"))
-        ' A fungicide of the list is taken over as a plant-protection product (Mittelart 1), not a herbicide.
-        fMittel = New frmSpritzmittel
-        Using d As New Dialogs, f As frmSpritzmittel = fMittel
-            f.Show()
-            Dim cbo As ComboBox = Member(f, "cboMittelInsert")
-            cbo.SelectedIndex = cbo.FindStringExact("Cupro Blau")
-            ClickOnTab(Member(f, "cmdMittelInsert"))
-        End Using
-        Assert.Equal("1", Scalar("SELECT Mittelart FROM Mittel WHERE Bezeichnung = 'Cupro Blau'"))
-    End Sub
-
-    ' After the products download the products window offers the units it brought and each product
-    ' use once, and the units window opens from the main window's menu (the import's window is gone).
-    <Fact>
-    Public Sub UnitsOfTheProductsDownloadAreOfferedAndTheirWindowOpens()
-        TestRun.Open()
-        Farm("VOG")
-        fMittel = New frmSpritzmittel
-        Using d As New Dialogs, f As frmSpritzmittel = fMittel
-            f.Show()
-            CType(Member(f, "cmdGetPositivliste"), Button).PerformClick()
             Assert.NotEqual(-1, f.cboEinheit.FindStringExact("kg"))
             Assert.Equal(f.cbomittelart.Items.Count - 1, CType(Member(f, "cboVerwendung"), ComboBox).Items.Count)
         End Using
@@ -186,6 +162,19 @@ Public Class ServerTests
                                Assert.Equal("kg", fEinheiten.grdEinheiten(1, 1))
                            End Sub)
         End Using
+        Assert.Equal("2", Scalar("SELECT DuengerArtCode FROM dwlpositivlisteDuenger WHERE Handelsname = 'Kali 60'"))
+        Assert.Equal(185.0, Scalar("SELECT maxmenge FROM Naehrstoffe WHERE Bezeichnung = 'K2O - Kaliumoxid'"))
+        Assert.Equal(8.0, Scalar("SELECT Einsatzbeschr FROM Wirkstoffgruppe WHERE Code = 'M1'"))
+        Assert.Equal("Landhandel Süd", Scalar("SELECT name FROM sd_vertrieb WHERE uid = 'V1'"))
+        ' A fungicide of the list is taken over as a plant-protection product (Mittelart 1), not a herbicide.
+        fMittel = New frmSpritzmittel
+        Using d As New Dialogs, f As frmSpritzmittel = fMittel
+            f.Show()
+            Dim cbo As ComboBox = Member(f, "cboMittelInsert")
+            cbo.SelectedIndex = cbo.FindStringExact("Cupro Blau")
+            ClickOnTab(Member(f, "cmdMittelInsert"))
+        End Using
+        Assert.Equal("1", Scalar("SELECT Mittelart FROM Mittel WHERE Bezeichnung = 'Cupro Blau'"))
     End Sub
 
     ' The association's master data (menu Stammdaten herunterladen) for a VOG farm: every list it asks for.
