@@ -313,5 +313,13 @@ Partial Module DalnerioMod
 
     End Sub
 
+    ''' <summary>
+    ''' The code (mysData) of the chosen entry; "" for the blank entry at index 0 or no selection.
+    ''' </summary>
+    Public Function ComboCode(ByVal cbo As System.Windows.Forms.ComboBox) As String
+        If cbo.SelectedIndex > 0 Then Return CType(cbo.SelectedItem, mytxtItem).mysData & ""
+        Return ""
+    End Function
+
 
 End Module

@@ -428,8 +428,8 @@ Partial Public Class frmBuchungen
     Private Function Isedited() As Boolean
         If lblCode.Text = "" Then Return True
         If TextChange(txtVermerk) Or TextChange(txtSpritzVermerk) Or TextBooleanChange(chkGap) Then bEdit = True
-        If sTagWitterung <> TagCode(cboWitterung) Or sTagAusbringung <> TagCode(cboAusbringung) Then bEdit = True
-        If sTagVegetation <> TagCode(cboVegetation) Or sTagBuchungsart <> TagCode(cboBuchungsart) Then bEdit = True
+        If sTagWitterung <> ComboCode(cboWitterung) Or sTagAusbringung <> ComboCode(cboAusbringung) Then bEdit = True
+        If sTagVegetation <> ComboCode(cboVegetation) Or sTagBuchungsart <> ComboCode(cboBuchungsart) Then bEdit = True
         If sTagDate <> "" And (sTagDate <> IstNullD(dtBuchungsDatum.Value) Or sTagUhrzeit <> IstNullD(dtBuchungsUhrzeit.Value)) Then bEdit = True
         If bEdit = False Then Return True
         Select Case MsgBox("Wollen Sie die Änderungen speichern?", MsgBoxStyle.YesNoCancel Or MsgBoxStyle.Question, "Speichern....")
@@ -440,15 +440,6 @@ Partial Public Class frmBuchungen
                 Return True
         End Select
         Return False
-    End Function
-
-    ''' <summary>
-    ''' Code of the selected entry as SaveBuchung stores it in the sTag fields: "" for the blank
-    ''' entry 0 or no selection.
-    ''' </summary>
-    Private Function TagCode(ByVal cbo As ComboBox) As String
-        If cbo.SelectedIndex > 0 Then Return CType(cbo.SelectedItem, mytxtItem).mysData
-        Return ""
     End Function
 
     Private Sub cmdShowDiapersMasch_Click(sender As Object, e As EventArgs) Handles cmdShowDiapersMasch.Click

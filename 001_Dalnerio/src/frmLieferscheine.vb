@@ -213,18 +213,6 @@ Partial Public Class frmLieferscheine
         End If
     End Function
 
-    ''' <summary>
-    ''' The data of the chosen entry; "" for the placeholder at index 0.
-    ''' </summary>
-    Private Function ComboCode(ByVal cbo As ComboBox) As String
-        Dim myItem As mytxtItem
-        If cbo.SelectedIndex > 0 Then
-            myItem = cbo.SelectedItem
-            Return myItem.mysData
-        End If
-        Return ""
-    End Function
-
     Private Sub clearfields()
         lbllieferscheincode.Text = ""
         cboBetrieb.SelectedIndex = 0

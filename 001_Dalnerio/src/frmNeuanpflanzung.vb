@@ -93,15 +93,6 @@ Public Class frmNeuanpflanzung
         cbo.SelectedIndex = 0
     End Sub
 
-    Private Function ComboCode(ByVal cbo As ComboBox) As String
-        Dim myitem As mytxtItem
-        ComboCode = ""
-        If cbo.SelectedIndex > 0 Then
-            myitem = cbo.SelectedItem
-            ComboCode = myitem.mysData & ""
-        End If
-    End Function
-
     Private Sub cmdRodung_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdRodung.Click
         Dim rs As New ADODB.Recordset
         If grdWiesenabschnitte.Row < 1 Then
