@@ -194,7 +194,6 @@ Partial Public Class frmSpritzmittel
             Exit Sub
         End If
         SpritzmittelImportNew("", sUsername, sPW, bOidc)
-        loadalldwlcombos()
         LoadCombos()
         FindMittel("")
     End Sub
