@@ -70,6 +70,9 @@ Public Class ServerTests
     Public Sub DatabaseUploadedForInspectionIsRestored()
         Dim sRun As String = TestRun.Open()
         Farm()
+        ' A name of this run's own, so that the restore can only be what this run uploaded.
+        Dim sFirma As String = "Obsthof " & Guid.NewGuid.ToString("N").Substring(0, 8)
+        conn.Execute("UPDATE Betriebe SET Firma = '" & sFirma & "'")
         fForms.Clear()
         Using d As New Dialogs
             DatenUploadKontrolle("Kontrolle")
@@ -78,7 +81,7 @@ Public Class ServerTests
             DatenDownloadKontrolle()
             Assert.Contains(d.Seen, Function(s) s.Contains("Download Datenbank für Kontrolle erfolgreich abgeschlossen"))
         End Using
-        Assert.Equal("67-175", Scalar("SELECT MitgliedNr FROM Betriebe WHERE Code = 'B1'"))
+        Assert.Equal(sFirma, Scalar("SELECT Firma FROM Betriebe WHERE Code = 'B1'"))
         Assert.True(File.Exists(Path.Combine(sRun, "Dalnerio_old.mdb")))
     End Sub
 
@@ -282,6 +285,9 @@ Public Class ServerTests
         TestRun.Open()
         Farm()
         Behandlung()
+        ' A sprayer code of this run's own, so that the measure fetched can only be the one sent here.
+        Dim sGeraet As String = "G-" & Guid.NewGuid.ToString("N").Substring(0, 8)
+        conn.Execute("UPDATE Maschinen SET VerbandCode = '" & sGeraet & "'")
         fGlobalGapDrucken = New frmGlobalGapDrucken
         Using d As New Dialogs, f As frmGlobalGapDrucken = fGlobalGapDrucken
             f.Show()
@@ -295,7 +301,7 @@ Public Class ServerTests
             Assert.Contains(d.Seen, Function(s) s.Contains("Abgabe der Pflanzenschutzdaten des digitalen Betriebsheftes erfolgreich abgeschlossen"))
             Raise(f.cmdGetMassnahmen, "OnClick", EventArgs.Empty)
         End Using
-        Assert.Equal("G-1", Scalar("SELECT geraet FROM getmassnahme WHERE code = '12026'"))
+        Assert.Equal(sGeraet, Scalar("SELECT geraet FROM getmassnahme WHERE code = '12026'"))
         Assert.Equal(5.0, Scalar("SELECT bruehmenge FROM getmassnahme WHERE code = '12026'"))
     End Sub
 
