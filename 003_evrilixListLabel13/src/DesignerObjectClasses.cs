@@ -3,6 +3,7 @@ using System.Collections;
 using System.ComponentModel;
 using System.Diagnostics;
 using System.Runtime.InteropServices;
+using System.Runtime.Serialization;
 using System.Runtime.Serialization.Formatters.Binary;
 using System.Windows.Forms;
 using System.Drawing;
@@ -207,6 +208,7 @@ namespace evrilix.ListLabel13 {
 				LlMemoryStream stream = new LlMemoryStream(llStream);
 
 				BinaryFormatter formatter = new BinaryFormatter();
+				formatter.Binder = new PropertyBinder(this.GetType().Assembly);
 				m_ObjectProperties = (IDictionary)formatter.Deserialize(stream);
 			}
 			catch {}
@@ -631,6 +633,34 @@ namespace evrilix.ListLabel13 {
 		}
 		
 		#endregion //Events
+
+		/// <summary>Limits the types that may be restored from the stored properties.</summary>
+		private sealed class PropertyBinder : SerializationBinder {
+			private readonly System.Reflection.Assembly m_Owner;
+
+			public PropertyBinder(System.Reflection.Assembly owner) {
+				m_Owner = owner;
+			}
+
+			public override Type BindToType(string assemblyName, string typeName) {
+				Type type = Type.GetType(typeName + ", " + assemblyName, false);
+				if(type != null && IsAllowed(type))
+					return type;
+				throw new SerializationException("Type not allowed: " + typeName);
+			}
+
+			private bool IsAllowed(Type type) {
+				while(type.IsArray)
+					type = type.GetElementType();
+				if(type.IsPrimitive || type.IsEnum || type == typeof(string) || type == typeof(decimal)
+					|| type == typeof(DateTime) || type == typeof(TimeSpan) || type == typeof(Guid)
+					|| type == typeof(object) || type == typeof(Hashtable))
+					return true;
+				if(type.Assembly == m_Owner || type.Assembly == typeof(DesignerObject).Assembly)
+					return true;
+				return type.Assembly == typeof(Color).Assembly && type.Namespace == "System.Drawing";
+			}
+		}
 	}
 	#region EventArgs classes
 	
