@@ -112,6 +112,7 @@ namespace evrilix.ListLabel13.Dom {
 		/// </summary>
 		public void Close() {
 			domHandle = 0;
+			ResetInformation();
 			if(projectLoaded == true) {
 				parentComponent.Core.LlProjectClose();
 				projectLoaded = false;
