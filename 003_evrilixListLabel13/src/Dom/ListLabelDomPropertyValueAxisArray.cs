@@ -41,10 +41,9 @@ namespace evrilix.ListLabel13.Dom
 
             ListLabelDomPropertyValueAxisArray sourceArray = source as ListLabelDomPropertyValueAxisArray;
 
-			// The loop stops at the first null source element, so it copies as many axes as the
-			// source has.
-			for (int i=0; sourceArray[i] != null; i++)		{
-				// If the target has fewer axes than the source, this[i] is null at that index.
+			// The loop stops at the first null source or target element, so it copies as many axes
+			// as both arrays have.
+			for (int i=0; sourceArray[i] != null && this[i] != null; i++)		{
 				this[i].CopyFrom(sourceArray[i]);
 			}
 
