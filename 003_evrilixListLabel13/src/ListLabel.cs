@@ -69,6 +69,7 @@ namespace evrilix.ListLabel13
         private string m_sLicensingInfo = string.Empty;
         private string m_sProjectPassword = string.Empty;
         private LlLanguage m_Language = LlLanguage.Default;
+        private CultureInfo m_Culture;
         protected LlCore m_Core;
         protected LlCallbackHandler m_cb;
 
@@ -417,6 +418,7 @@ namespace evrilix.ListLabel13
             // the language path records the language.
             if (culture != null)
             {
+                m_Culture = culture;
                 Core.LlJobOpenLCID(culture.LCID);
             }
             else
@@ -2352,6 +2354,9 @@ namespace evrilix.ListLabel13
             get { return m_Language; }
             set
             {
+                // A culture given at construction is kept until a different language is set.
+                if (value != m_Language)
+                    m_Culture = null;
                 m_Language = value;
                 // A handle of -1 means no job is open yet. Only an open job has to be closed and
                 // have its settings restored.
@@ -2406,7 +2411,10 @@ namespace evrilix.ListLabel13
                 // why setting MaxRTFVersion reassigns Language.
                 Core.LlSetOption(LlOption.MaxRtfVersion, m_MaxRTFVersion);
 
-                Core.LlJobOpen((int)Language);
+                if (m_Culture != null)
+                    Core.LlJobOpenLCID(m_Culture.LCID);
+                else
+                    Core.LlJobOpen((int)Language);
 
                 // Restoring goes through the public setters, so each value is written to the newly
                 // opened job.
