@@ -129,6 +129,7 @@ namespace evrilix.ListLabel13
         /// <inheritdoc/>
         protected override void OnBeginPrint(PrintEventArgs e)
         {
+            base.OnBeginPrint(e);
             // try to load the file using PreviewFilename, if not available
             if (PreviewFile == null)
             {

@@ -134,4 +134,14 @@ public class PrintTests
         Assert.Contains("Mode Design\n", text);
         Assert.Contains("  Field Lieferungen.Sorte =  (Text)\n  Field Lieferungen.Menge =  (Numeric)\n", text);
     }
+
+    [Fact]
+    public void PrintingADocumentTellsItsBeginPrintSubscribers()
+    {
+        bool told = false;
+        ListLabelDocument document = new ListLabelDocument(Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") + ".lsl"));
+        document.BeginPrint += delegate { told = true; };
+        document.Print();
+        Assert.True(told);
+    }
 }
