@@ -20,9 +20,9 @@ namespace evrilix.ListLabel13.Dom
         /// </summary>
         protected override void InitializeList()
         {
-            // This Clear also deletes the DOM sub-objects if the list already holds entries. In
-            // the constructor the list is still empty.
-            Clear();
+            // The local list is emptied, leaving the DOM objects in place, before the list is
+            // rebuilt from the DOM.
+            InnerList.Clear();
             // The count is read once from the DOM, and each index is wrapped as a ruler guide.
             for(int i=0,end=DomItem.ItemCount;i<end;i++)
                 Insert(i,new ListLabelDomRulerGuide(DomItem[i]));

@@ -17,9 +17,9 @@ namespace evrilix.ListLabel13.Dom
         /// </summary>
         protected override void InitializeList()
         {
-            // The local list is emptied, and the DOM objects behind any existing entries are
-            // deleted, before the list is rebuilt from the DOM.
-            Clear();
+            // The local list is emptied, leaving the DOM objects in place, before the list is
+            // rebuilt from the DOM.
+            InnerList.Clear();
             for(int i=0,end=DomItem.ItemCount;i<end;i++)
                 Insert(i,new ListLabelDomUserVariable(DomItem[i]));
         }

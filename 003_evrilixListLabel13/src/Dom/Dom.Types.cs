@@ -211,7 +211,7 @@ namespace evrilix.ListLabel13.Dom
 
         protected override void InitializeList()
         {
-            Clear();
+            InnerList.Clear();
             for (int i = 0, end = DomItem.ItemCount; i < end; i++)
                 Insert(i, new ListLabelDomPropertyChartConditionalColor(DomItem[i]));
         }
@@ -228,7 +228,7 @@ namespace evrilix.ListLabel13.Dom
 
         protected override void InitializeList()
         {
-            Clear();
+            InnerList.Clear();
             for (int i = 0, end = DomItem.ItemCount; i < end; i++)
                 List.Insert(i, DomItem[i]);
         }
@@ -240,7 +240,7 @@ namespace evrilix.ListLabel13.Dom
 
         protected override void InitializeList()
         {
-            Clear();
+            InnerList.Clear();
             for (int i = 0, end = DomItem.ItemCount; i < end; i++)
                 List.Insert(i, new ListLabelDomTableLineFooter(DomItem[i]));
         }
@@ -252,7 +252,7 @@ namespace evrilix.ListLabel13.Dom
 
         protected override void InitializeList()
         {
-            Clear();
+            InnerList.Clear();
             for (int i = 0, end = DomItem.ItemCount; i < end; i++)
                 List.Insert(i, new ListLabelDomTableLineGroupFooter(DomItem[i]));
         }
@@ -264,7 +264,7 @@ namespace evrilix.ListLabel13.Dom
 
         protected override void InitializeList()
         {
-            Clear();
+            InnerList.Clear();
             for (int i = 0, end = DomItem.ItemCount; i < end; i++)
                 List.Insert(i, new ListLabelDomTableLineGroupHeader(DomItem[i]));
         }
@@ -277,7 +277,7 @@ namespace evrilix.ListLabel13.Dom
 
         protected override void InitializeList()
         {
-            Clear();
+            InnerList.Clear();
             for (int i = 0, end = DomItem.ItemCount; i < end; i++)
                 List.Insert(i, DomItem[i]);
         }
@@ -289,7 +289,7 @@ namespace evrilix.ListLabel13.Dom
 
         protected override void InitializeList()
         {
-            Clear();
+            InnerList.Clear();
             for (int i = 0, end = DomItem.ItemCount; i < end; i++)
                 List.Insert(i, DomItem[i]);
         }
@@ -301,7 +301,7 @@ namespace evrilix.ListLabel13.Dom
 
         protected override void InitializeList()
         {
-            Clear();
+            InnerList.Clear();
             for (int i = 0, end = DomItem.ItemCount; i < end; i++)
                 List.Insert(i, DomItem[i]);
         }
