@@ -1,4 +1,0 @@
-Partial Class frmEinstellungen
-    Inherits System.Windows.Forms.Form
-
-End Class

@@ -1,4 +1,0 @@
-Partial Class frmKosten
-    Inherits System.Windows.Forms.Form
-
-End Class

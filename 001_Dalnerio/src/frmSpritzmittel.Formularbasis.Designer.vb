@@ -1,4 +1,0 @@
-Partial Class frmSpritzmittel
-    Inherits System.Windows.Forms.Form
-
-End Class

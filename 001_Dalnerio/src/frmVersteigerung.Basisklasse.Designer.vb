@@ -1,4 +1,0 @@
-Partial Class frmVersteigerung
-    Inherits System.Windows.Forms.Form
-
-End Class

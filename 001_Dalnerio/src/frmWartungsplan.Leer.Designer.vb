@@ -1,4 +1,0 @@
-Partial Class frmWartungsplan
-    Inherits System.Windows.Forms.Form
-
-End Class
