@@ -943,7 +943,7 @@ Public Class frmBewaesserung
     ''' folds those repeats back together. Example: a meadow with 3 sections and 1 entry gives 3
     ''' joined rows and 1 grouped row, as long as the sections share a BetriebsCode.
     ''' </summary>
-    Private Sub ToolStripMenuItem2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItemWiese.Click
+    Private Sub ToolStripMenuItemWiese_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItemWiese.Click
         Dim sSql As String = ""
         Dim sbetrieb As String = ""
         Dim mytxtitemuser As mytxtItem
@@ -1027,7 +1027,7 @@ Public Class frmBewaesserung
 
     ''' <summary>
     ''' Prints the meadow report for the selected farm. The preparation is the same as in
-    ''' ToolStripMenuItem2_Click, but the layouts are Bewaesserung_wiese.lst and
+    ''' ToolStripMenuItemWiese_Click, but the layouts are Bewaesserung_wiese.lst and
     ''' Bewaesserung_wiese_vog.lst.
     ''' </summary>
     Private Sub cmdWiese_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdWiese.Click

@@ -258,7 +258,7 @@ Partial Public Class frmBuchungen
         AddDelPic(grdPersonen, grdPersonen.Rows.Count - 1, 6)
     End Sub
 
-    Private Sub ToolStripMenuItem3_Click(sender As Object, e As EventArgs) Handles AddRowWiesen.Click
+    Private Sub AddRowWiesen_Click(sender As Object, e As EventArgs) Handles AddRowWiesen.Click
         grdWiesen.AddItem("")
         AddDelPic(grdWiesen, grdWiesen.Rows.Count - 1, 7)
     End Sub

@@ -77,7 +77,7 @@ Public Class frmEinheiten
 
     End Sub
 
-    Private Sub cmdAddSpritzmittel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdAddEinheit.Click
+    Private Sub cmdAddEinheit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdAddEinheit.Click
         grdEinheiten.AddItem("")
         grdEinheiten.SetCellImage(grdEinheiten.Rows.Count - 1, 4, picDelete.Image)
         grdEinheiten(grdEinheiten.Rows.Count - 1, 2) = 1

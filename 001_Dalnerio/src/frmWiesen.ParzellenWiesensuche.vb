@@ -29,7 +29,7 @@ Partial Public Class frmWiesen
         rs.Close()
     End Sub
 
-    Private Sub cmdAddKultur_Click(sender As Object, e As EventArgs) Handles cmdAddParzellen.Click
+    Private Sub cmdAddParzellen_Click(sender As Object, e As EventArgs) Handles cmdAddParzellen.Click
         grdParzellen.AddItem("")
         ' Column 6 carries the delete image that MouseClick reacts to.
         grdParzellen.SetCellImage(grdParzellen.Rows.Count - 1, 6, picDelete.Image)
