@@ -230,12 +230,12 @@ Partial Public Class frmBuchungen
     ''' </summary>
     Private Sub calcDosierungHl(ByVal dMenge As Single, ByVal nRow As Integer)
         Dim dFlaeche As Single = IstNullN(lblGesamtFlaeche.Text)
-        Dim dHektar As Single = IstNullN(lblGesamthl.Text)
+        Dim dHektoliter As Single = IstNullN(lblGesamthl.Text)
         Dim nConc As Integer = IstNullN(cboKonzentration.Text)
 
         If CDbl(IstNullN(dMenge)) = 0 Then Exit Sub
 
-        grdMittel(nRow, 3) = dMenge / dHektar
+        grdMittel(nRow, 3) = dMenge / dHektoliter
         grdMittel(nRow, 4) = dMenge / (dFlaeche / 10000)
         If bKonzBerech Then grdMittel(nRow, 13) = grdMittel(nRow, 3) / nConc
     End Sub

@@ -19,7 +19,7 @@ Partial Public Class frmBuchungen
         Dim dFlaeche As Single
         Dim dMenge As Single
         dFlaeche = IstNullN(lblGesamtFlaeche.Text)
-        Dim dHektar As Single = IstNullN(lblGesamthl.Text)
+        Dim dHektoliter As Single = IstNullN(lblGesamthl.Text)
         Dim dEinsatzCalcMenge As Single = IstNullN(lblGesamtFlaeche.Text)
         Dim nConc As Integer = IstNullN(cboKonzentration.Text)
 
@@ -33,7 +33,7 @@ Partial Public Class frmBuchungen
         If cboBuchungsart.SelectedIndex = 6 Then    '!!!Chemie
 
             If nCol = 3 Then
-                grdMittel(nRow, 7) = grdMittel(nRow, 3) * dHektar
+                grdMittel(nRow, 7) = grdMittel(nRow, 3) * dHektoliter
                 If bKonzBerech Then
                     ' Column 13 is column 3 divided by the chosen concentration, and is only
                     ' updated when bKonzBerech is set. Example: 10 with concentration 2 gives 5.
@@ -47,19 +47,19 @@ Partial Public Class frmBuchungen
                     ' Reverse direction: column 4 of 2 with an area label of 25000 gives a total
                     ' of 5, and column 3 is then the total divided by lblGesamthl.
                     grdMittel(nRow, 7) = grdMittel(nRow, 4) * (dEinsatzCalcMenge / 10000)
-                    grdMittel(nRow, 3) = grdMittel(nRow, 7) / dHektar
+                    grdMittel(nRow, 3) = grdMittel(nRow, 7) / dHektoliter
                     If bKonzBerech Then grdMittel(nRow, 13) = grdMittel(nRow, 3) / nConc
                 End If
             End If
         Else
             If nCol = 3 Then
-                grdMittel(nRow, 7) = grdMittel(nRow, 3) * dHektar
+                grdMittel(nRow, 7) = grdMittel(nRow, 3) * dHektoliter
                 grdMittel(nRow, 4) = grdMittel(nRow, 7) / (dFlaeche / 10000)
                 If bKonzBerech Then grdMittel(nRow, 13) = grdMittel(nRow, 3) / nConc
             Else
                 If nCol = 4 Then
                     grdMittel(nRow, 7) = grdMittel(nRow, 4) * (dFlaeche / 10000)
-                    grdMittel(nRow, 3) = grdMittel(nRow, 7) / dHektar
+                    grdMittel(nRow, 3) = grdMittel(nRow, 7) / dHektoliter
                     If bKonzBerech Then grdMittel(nRow, 13) = grdMittel(nRow, 3) / nConc
                 End If
             End If
