@@ -78,9 +78,8 @@ Partial Public Class frmAuswertungen
     ''' "Alle Kulturen").
     ''' </summary>
     Private Sub cboLFFilterKultur_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboLFFilterKultur.SelectedIndexChanged
-        Dim myItem As mytxtItem = cboLFFilterKultur.SelectedItem
         If cboLFFilterKultur.SelectedIndex > 0 Then
-            FillAuswahl(grdLieferscheineSorten, "-> Alle Sorten <-", "SELECT Code, Sortenname FROM Sorten WHERE kulturcode = ? ORDER BY Sortenname", myItem.mysData)
+            FillAuswahl(grdLieferscheineSorten, "-> Alle Sorten <-", "SELECT Code, Sortenname FROM Sorten WHERE kulturcode = ? ORDER BY Sortenname", ComboCode(cboLFFilterKultur))
         Else
             FillAuswahl(grdLieferscheineSorten, "-> Alle Sorten <-", "SELECT Code, Sortenname FROM Sorten ORDER BY Sortenname")
         End If

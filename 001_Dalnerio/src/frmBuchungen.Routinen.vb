@@ -70,10 +70,7 @@ Partial Public Class frmBuchungen
         bStandardPer_Mas = bKeineStandard Or Not bStandard
         cboBuchungsart.SelectedIndex = nBuchungsart
         bStandardPer_Mas = bKeineStandard
-        If cboBuchungsart.SelectedIndex > 0 Then
-            Dim tmp As mytxtItem = cboBuchungsart.SelectedItem
-            sStatus = tmp.mysData
-        End If
+        If cboBuchungsart.SelectedIndex > 0 Then sStatus = ComboCode(cboBuchungsart)
     End Sub
 
     ''' <summary>
@@ -337,12 +334,7 @@ Partial Public Class frmBuchungen
     Private Sub getWiesen(ByVal sCode As String, ByVal nRow As Integer, ByVal gesamthl As Decimal, ByVal hlcount As Decimal, ByVal sWiesenabhl As String)
         Dim rsk As New ADODB.Recordset
         Dim hlwert As Single = 0
-        Dim sArt As String = ""
-
-        If cboBuchungsart.SelectedIndex > 0 Then
-            Dim tmp As mytxtItem = cboBuchungsart.SelectedItem
-            sArt = tmp.mysData
-        End If
+        Dim sArt As String = ComboCode(cboBuchungsart)
 
         Dim cmd As New ADODB.Command
         cmd.ActiveConnection = conn

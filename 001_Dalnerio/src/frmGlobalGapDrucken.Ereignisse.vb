@@ -7,8 +7,7 @@ Partial Public Class frmGlobalGapDrucken
     ''' The meadow list follows the chosen farm; "&lt;--Alle Betriebe--&gt;" lists every farm's.
     ''' </summary>
     Private Sub cboBetrieb_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboBetrieb.SelectedIndexChanged
-        Dim myItem As mytxtItem = cboBetrieb.SelectedItem
-        FindWiesen(If(cboBetrieb.SelectedIndex > 0, myItem.mysData, ""))
+        FindWiesen(ComboCode(cboBetrieb))
     End Sub
 
     ''' <summary>
