@@ -568,7 +568,7 @@ Partial Public Class frmBuchungen
         rs.Close()
         Try
             LL.DataSource = getdatenaauftrag()
-            LL.Print(0, evrilix.ListLabel13.LlProject.List, sAppPath & "\reports\Arbeitsauftrag.lst", 0, CType(4096, evrilix.ListLabel13.LlPrintMode), evrilix.ListLabel13.LlBoxType.StandardWait, Me.Handle, "Arbeitsauftrag", 1)
+            LL.Print(0, evrilix.ListLabel13.LlProject.List, sAppPath & "\reports\Arbeitsauftrag.lst", 0, evrilix.ListLabel13.LlPrintMode.Preview, evrilix.ListLabel13.LlBoxType.StandardWait, Me.Handle, "Arbeitsauftrag", 1)
         Catch ex As evrilix.ListLabel13.ListLabelException
         End Try
     End Sub
@@ -588,7 +588,7 @@ Partial Public Class frmBuchungen
         Next
         Try
             LL.DataSource = ds
-            LL.Print(0, evrilix.ListLabel13.LlProject.List, sAppPath & "\reports\AuflistungBuchungen.lst", 0, CType(4096, evrilix.ListLabel13.LlPrintMode), evrilix.ListLabel13.LlBoxType.StandardWait, Me.Handle, Me.Text, 1)
+            LL.Print(0, evrilix.ListLabel13.LlProject.List, sAppPath & "\reports\AuflistungBuchungen.lst", 0, evrilix.ListLabel13.LlPrintMode.Preview, evrilix.ListLabel13.LlBoxType.StandardWait, Me.Handle, Me.Text, 1)
         Catch ex As evrilix.ListLabel13.ListLabelException
         End Try
     End Sub
