@@ -263,20 +263,20 @@ Public Class Connection
 
     Private Sub UseDatabase(ByVal name As String)
         If Db IsNot Nothing AndAlso String.Equals(_catalog, name, StringComparison.OrdinalIgnoreCase) Then Return
-        Dim next1 As SqliteConnection
+        Dim newDb As SqliteConnection
         If name.Equals("master", StringComparison.OrdinalIgnoreCase) Then
-            next1 = New SqliteConnection("Data Source=:memory:;Version=3")
-            next1.Open()
+            newDb = New SqliteConnection("Data Source=:memory:;Version=3")
+            newDb.Open()
         Else
             Dim file = DatabaseFile(name)
             If file Is Nothing Then
                 Throw Fail(If(Db Is Nothing, "Cannot open database """ & name & """ requested by the login. The login failed.",
                               "Database '" & name & "' does not exist. Make sure that the name is entered correctly."))
             End If
-            next1 = OpenFile(file)
+            newDb = OpenFile(file)
         End If
         If Db IsNot Nothing Then Db.Close()
-        Db = next1
+        Db = newDb
         _catalog = name
     End Sub
 End Class
