@@ -70,7 +70,7 @@ Partial Public Class frmBuchungen
         bStandardPer_Mas = bKeineStandard Or Not bStandard
         cboBuchungsart.SelectedIndex = nBuchungsart
         bStandardPer_Mas = bKeineStandard
-        If cboBuchungsart.SelectedIndex > 0 Then sStatus = ComboCode(cboBuchungsart)
+        sStatus = ComboCode(cboBuchungsart)
     End Sub
 
     ''' <summary>
