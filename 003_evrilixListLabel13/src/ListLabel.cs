@@ -3575,7 +3575,7 @@ namespace evrilix.ListLabel13
                     }
                 }
                 InitDataBinding(false);
-                SimplePrint(null, realProjectType, projectFile, showFileSelect, printMode, boxType, windowHandle, null, showPrintOptions, tempPath);
+                SimplePrint(null, realProjectType, projectFile, showFileSelect, printMode, boxType, windowHandle, dialogTitle, showPrintOptions, tempPath);
             }
             finally
             {

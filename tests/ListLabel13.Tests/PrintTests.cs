@@ -93,6 +93,18 @@ public class PrintTests
     }
 
     [Fact]
+    public void ReaderPrintHandsTheEngineTheDialogTitle()
+    {
+        string project = Project();
+        using (ListLabel ll = new ListLabel())
+        {
+            ll.SetDataBinding(Deliveries().CreateDataReader());
+            Print(ll, project);
+        }
+        Assert.Contains("Title Test\n", Output(project));
+    }
+
+    [Fact]
     public void DataSetPrintsTheRowsOfItsRootTable()
     {
         DataSet ds = new DataSet();
