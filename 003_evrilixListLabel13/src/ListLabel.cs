@@ -477,9 +477,7 @@ namespace evrilix.ListLabel13
             InterCharSpacing = false;
             IncludeFontDescent = true;
             UseChartFields = false;
-            // This reassigns EnableCallbacks to true regardless of the constructor argument.
-            // Registration above has already used the argument's value.
-            EnableCallbacks = true;
+            EnableCallbacks = enableCallbacks;
             Dialog3DText = LlDialog3DText.Texts_2D;
             CompressStorage = false;
             PreviewZoom = 100;

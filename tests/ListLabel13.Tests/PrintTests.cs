@@ -156,4 +156,14 @@ public class PrintTests
         document.Print();
         Assert.True(told);
     }
+
+    [Fact]
+    public void CallbacksTurnedOffStayOffWhenTheJobIsReopened()
+    {
+        using (ListLabel ll = new ListLabel(LlLanguage.Default, false))
+        {
+            ll.Language = LlLanguage.Default;
+            Assert.Equal(0, ll.Core.LlGetOption(LlOption.CallbackMask));
+        }
+    }
 }
