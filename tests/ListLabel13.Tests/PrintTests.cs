@@ -2,6 +2,7 @@ using System;
 using System.Data;
 using System.IO;
 using evrilix.ListLabel13;
+using evrilix.ListLabel13.Dom;
 using Xunit;
 
 // What the wrapper hands the engine when a job prints or designs bound data. The stand-in engine
@@ -164,6 +165,22 @@ public class PrintTests
         {
             ll.Language = LlLanguage.Default;
             Assert.Equal(0, ll.Core.LlGetOption(LlOption.CallbackMask));
+        }
+    }
+
+    // a DOM item of a component; without public properties CopyFrom copies nothing
+    class Item : ListLabelDomItem
+    {
+        public Item(ListLabel ll) { parentComponent = ll; }
+    }
+
+    [Fact]
+    public void CopyingAnItemFromAnotherComponentResetsOption139OnTheTarget()
+    {
+        using (ListLabel source = new ListLabel(), target = new ListLabel())
+        {
+            new Item(target).CopyFrom(new Item(source));
+            Assert.Equal(0, target.Core.LlGetOption(139));
         }
     }
 }

@@ -154,8 +154,6 @@ namespace evrilix.ListLabel13.Dom
         /// </summary>
         virtual public void CopyFrom (ListLabelDomItem source)
         {
-            // Option 139 is set on this object's parent, but the finally block resets it on the
-            // source's parent. That is the same object only when both items share one ListLabel.
             parentComponent.Core.LlSetOption(139,1);
             try
             {
@@ -200,7 +198,7 @@ namespace evrilix.ListLabel13.Dom
             } 
             finally
             {
-                source.parentComponent.Core.LlSetOption(139,0);
+                parentComponent.Core.LlSetOption(139,0);
             }
         }
     }
