@@ -29,7 +29,7 @@ Partial Public Class frmSpritzmittel
             sortstr = "SELECT Einheiten.Bezeichnung, Mittel.Bezeichnung AS Produkt, Mittel.Code, MittelArt.Mittelart, Mittel.aktiv"
             sortstr = sortstr + " FROM ((((Buchung INNER JOIN"
             sortstr = sortstr + " BuchungMittel ON Buchung.Wirtschaftsjahr = BuchungMittel.Wirtschaftsjahr AND Buchung.Buchungsnr = BuchungMittel.Buchungsnr) INNER JOIN"
-            sortstr = sortstr + " Mittel ON BuchungMittel.Mittelcode = Mittel.Code) INNER JOIN"
+            sortstr = sortstr + " Mittel ON BuchungMittel.Mittelcode = Mittel.Code) LEFT OUTER JOIN"
             sortstr = sortstr + " Einheiten ON Mittel.Einheitnr = Einheiten.Code) INNER JOIN"
             sortstr = sortstr + " MittelArt ON Mittel.Mittelart = MittelArt.Code)"
             sortstr = sortstr + " WHERE (Buchung.Wirtschaftsjahr = " & wjahr & ") AND "

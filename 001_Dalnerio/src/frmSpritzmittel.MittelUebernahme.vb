@@ -288,7 +288,7 @@ Partial Public Class frmSpritzmittel
         sql = "SELECT Einheiten.Bezeichnung, Mittel.Bezeichnung AS Produkt, Mittel.Code, MittelArt.Mittelart, Mittel.aktiv"
         sql = sql + " FROM ((((Buchung INNER JOIN"
         sql = sql + " BuchungMittel ON Buchung.Wirtschaftsjahr = BuchungMittel.Wirtschaftsjahr AND Buchung.Buchungsnr = BuchungMittel.Buchungsnr) INNER JOIN"
-        sql = sql + " Mittel ON BuchungMittel.Mittelcode = Mittel.Code) INNER JOIN"
+        sql = sql + " Mittel ON BuchungMittel.Mittelcode = Mittel.Code) LEFT OUTER JOIN"
         sql = sql + " Einheiten ON Mittel.Einheitnr = Einheiten.Code) INNER JOIN"
         sql = sql + " MittelArt ON Mittel.Mittelart = MittelArt.Code)"
         sql = sql + " WHERE (Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (Buchung.BuchungsartCode = '1' OR"

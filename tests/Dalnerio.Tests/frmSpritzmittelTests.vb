@@ -184,6 +184,7 @@ Public Class frmSpritzmittelTests
         Gebucht("M2")
         Using d As New Dialogs, f As frmSpritzmittel = Open()
             Assert.Equal("Ohneart", Menu(f, "AlleMittelOhneMittelartAnzeigen"))
+            Assert.Equal("Roundup", Menu(f, "AlleMittelOhneEinheit"))
             Member(f, "AlleMittelOhneEinheitToolStripMenuItem1").PerformClick()
             Assert.Equal("Roundup", Listed(f))
         End Using
@@ -423,6 +424,7 @@ Public Class frmSpritzmittelTests
             Assert.Equal("Score", f.txtMittel.Text)
             Dim g As C1.Win.C1FlexGrid.C1FlexGrid = Member(f, "grdMittelliste")
             Menu(f, "MittelvergleichenUndAnpassen")
+            Assert.Contains(d.Seen, Function(s) s.Contains("Es gbit Mittel ohne Einheit in den Stammdaten"))
             Assert.Equal("Roundup Max|4712|Z-4712", TestRun.Scalar("SELECT Bezeichnung || '|' || MittelcodeVB || '|' || Handelsregisternr FROM Mittel WHERE Code = 'M2'"))
             Assert.Equal("Roundup Max,Score", Listed(g))
         End Using
