@@ -91,7 +91,7 @@ Partial Module DalnerioMod
         End If
 
         ' Gesamthl immer neu berechnen falls nicht richtig
-        r.Open("Select * from Buchung WHERE (gesamthl > 0) and (BuchungsartCode  <> '8' or BuchungsartCode  <> '3' or BuchungsartCode  <> '4') and Wirtschaftsjahr = " & nWirtschaftsJahr, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
+        r.Open("Select * from Buchung WHERE (gesamthl > 0) and (BuchungsartCode  <> '8' and BuchungsartCode  <> '3' and BuchungsartCode  <> '4') and Wirtschaftsjahr = " & nWirtschaftsJahr, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
         If Not r.EOF And Not r.BOF Then
             Do While Not r.EOF
                 ' Every product row of the booking gets Menge = menge_hl × the gesamthl read here.

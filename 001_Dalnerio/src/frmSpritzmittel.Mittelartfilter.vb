@@ -361,7 +361,7 @@ Partial Public Class frmSpritzmittel
         rs.Close()
         ' The bookings of the current year are recalculated only after every quantity and unit
         ' above has been updated. Bookings with gesamthl of zero or less are left out.
-        rs.Open("Select * from Buchung WHERE (gesamthl > 0) and (BuchungsartCode  <> '8' or BuchungsartCode  <> '3' or BuchungsartCode  <> '4') and Wirtschaftsjahr = " & nWirtschaftsJahr, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
+        rs.Open("Select * from Buchung WHERE (gesamthl > 0) and (BuchungsartCode  <> '8' and BuchungsartCode  <> '3' and BuchungsartCode  <> '4') and Wirtschaftsjahr = " & nWirtschaftsJahr, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
 
         If Not rs.EOF And Not rs.BOF Then
             Do While Not rs.EOF

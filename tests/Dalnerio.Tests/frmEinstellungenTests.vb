@@ -282,11 +282,14 @@ Public Class frmEinstellungenTests
         Booking(1, 2026, "#3/15/2026#")
         conn.Execute("INSERT INTO BuchungWiesenabschnitte (Buchungsnr, Wirtschaftsjahr, WiesenabschnittCode, Flaeche, hl) VALUES (1, 2026, 'W1', 1000, 3)")
         conn.Execute("INSERT INTO BuchungWiesenabschnitte (Buchungsnr, Wirtschaftsjahr, WiesenabschnittCode, Flaeche, hl) VALUES (1, 2026, 'W2', 2500, 4)")
+        conn.Execute("INSERT INTO Buchung (Code, Buchungsnr, Wirtschaftsjahr, BuchungsartCode, Gesamthl) VALUES ('Z', 2, 2026, '8', 10)")
+        conn.Execute("INSERT INTO BuchungMittel (Code, Buchungsnr, Wirtschaftsjahr, Menge_hl, Menge) VALUES ('ZM', 2, 2026, 0.5, 2)")
         Using d As New Dialogs, f As frmEinstellungen = Open()
             ClickOnTab(f.cmdDelDeaktivWAB)
         End Using
         Assert.Equal("W2", TestRun.Scalar("SELECT group_concat(WiesenabschnittCode) FROM BuchungWiesenabschnitte"))
-        Assert.Equal("2500|4", TestRun.Scalar("SELECT CAST(GesamtFlaeche AS int) || '|' || CAST(Gesamthl AS int) FROM Buchung"))
+        Assert.Equal("2500|4", TestRun.Scalar("SELECT CAST(GesamtFlaeche AS int) || '|' || CAST(Gesamthl AS int) FROM Buchung WHERE Buchungsnr = 1"))
+        Assert.Equal(2.0, TestRun.Scalar("SELECT Menge FROM BuchungMittel"))
     End Sub
 
     <Fact>
