@@ -146,7 +146,7 @@ Partial Public Class frmSpritzmittel
                     rs16.Fields("Einsatzmenge_hl").Value = IstNullN(dosis)
 
                     ' The per-hectare amount is 15 times the per-hectolitre dose, e.g. 0.2 gives
-                    ' 3. The bherkunft branch stores the same value in both fields.
+                    ' 3, as in the bherkunft branch.
                     rs16.Fields("Einsatzmenge_ha").Value = IstNullN(dosis) * 15
                 End If
 
@@ -160,7 +160,7 @@ Partial Public Class frmSpritzmittel
             End If
         Else
             rs16.Fields("Einsatzmenge_hl").Value = IstNullN(dosis)
-            rs16.Fields("Einsatzmenge_ha").Value = IstNullN(dosis)
+            rs16.Fields("Einsatzmenge_ha").Value = IstNullN(dosis) * 15
             rs16.Fields("Einheitnr").Value = seinheit
             rs16.Fields("Bezeichnung").Value = Handelsname
             rs16.Fields("hinweise").Value = anmerkung

@@ -385,6 +385,7 @@ Public Class frmSpritzmittelTests
             cbo.SelectedIndex = cbo.FindStringExact("Score")
             ClickOnTab(Member(f, "cmdMittelInsert"))
             Assert.Equal("1|Z-4711|E2|48|99", TestRun.Scalar("SELECT Mittelart || '|' || Handelsregisternr || '|' || Einheitnr || '|' || Wiedereintritt || '|' || CAST(maxbehandlung AS INTEGER) FROM Mittel WHERE Code = 'M_P4711' AND MittelcodeVB = '4711' AND aktiv = -1"))
+            Assert.Equal(3.0, TestRun.Scalar("SELECT Einsatzmenge_ha FROM Mittel"))
             Assert.Equal("Score", f.txtMittel.Text)
             PressKey(cbo, Keys.Enter)
             Assert.Contains(d.Seen, Function(s) s.Contains("Das Mittel Score mit dem Mittelkodex. 4711 ist bereits vorhanden !"))
