@@ -381,9 +381,8 @@ Partial Public Class frmWartungsplan
 
         Dim i As Integer = 0
 
-        ' Unlike the other clear routines, this one does not call LoadPunkteGrid. The main grid
-        ' keeps whichever BE or FE list it last showed.
         Me.panfertigberegnung.Enabled = False
+        LoadPunkteGrid(If(radFertig.Checked, "FE", "BE"))
         grdSubFertigBeregnung.Rows.Count = 1
         i = 1
         Do

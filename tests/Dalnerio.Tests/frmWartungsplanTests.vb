@@ -243,6 +243,21 @@ Public Class frmWartungsplanTests
     End Sub
 
     <Fact>
+    Public Sub NewIrrigationPlanStartsWithoutTheDatesOfTheShownOne()
+        TestRun.Open()
+        Farms()
+        Plan("F1", "BE", "B1", "Beregnung", "GARVIVO")
+        Using d As New Dialogs, f As frmWartungsplan = Open(3)
+            f.grdResultsFertigBeregnung.Row = 1
+            Assert.Equal("02.03.2026", f.grdMainFertigBeregnung(2, 3))
+            f.cmdAddFertigBeregnung.PerformClick()
+            f.cboBetriebFertigBeregnung.SelectedIndex = 0
+            f.cmdSaveFertigBeregnung.PerformClick()
+            Assert.Equal("F1", TestRun.Scalar("SELECT group_concat(Code) FROM WartungsplanPunkte"))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub IrrigationAndFertigationPlansArePrintedInTheirLayouts()
         TestRun.Open()
         Farms()
