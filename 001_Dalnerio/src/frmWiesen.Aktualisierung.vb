@@ -126,7 +126,7 @@ Partial Public Class frmWiesen
                 myrs.Fields("meereshoehe").Value = muem
 
                 ' The area is marked when the gross area exceeds the net area.
-                If IstNullN(gesamtfl) > IstNullN(nettoflaeche) Then
+                If CDbl(IstNullN(gesamtfl)) > CDbl(IstNullN(nettoflaeche)) Then
                     myrs.Fields("markflaeche").Value = aktiv
                 Else
                     myrs.Fields("markflaeche").Value = 0
@@ -173,7 +173,7 @@ Partial Public Class frmWiesen
             myrs.Fields("mfr").Value = mfr
             myrs.Fields("flaeche").Value = nettoflaeche
             myrs.Fields("bruttoflaeche").Value = IstNullN(gesamtfl)
-            If IstNullN(myrs.Fields("flaeche").Value) < IstNullN(myrs.Fields("bruttoflaeche").Value) Then
+            If CDbl(IstNullN(myrs.Fields("flaeche").Value)) < CDbl(IstNullN(myrs.Fields("bruttoflaeche").Value)) Then
                 myrs.Fields("markflaeche").Value = aktiv
                 ' Water amount is 0.0015 times the larger of net and gross area. For a gross area
                 ' of 10000 this gives 15, and the herbicide water is 10% of that, here 1.5.

@@ -501,10 +501,11 @@ Public Class frmWiesenTests
         CadastralDownload()
         conn.Execute("INSERT INTO Wiesen (Code, Wiesenname, Grundstuecksnr, Aktiv) VALUES ('W5', 'Bichl', 'G-105', -1)")
         conn.Execute("INSERT INTO Sorten (Code, Sortenname, Verbandcode, kulturcode, Aktiv) VALUES ('S3', 'Braeburn', 'BO', 'K1', -1)")
+        conn.Execute("UPDATE dwlwiesenabschnitte SET nettoflaeche = 9800, Lwnutzflaeche = 10200 WHERE Code = '67-175-3'")
         Using d As New Dialogs, f As frmWiesen = Open()
             Raise(f.lblWiesenabZuordnung, "OnDoubleClick", EventArgs.Empty)
             ClickOnTab(f.cmdWiesenabschnitteImport)
-            Assert.Equal("67-175-1 B1 W1 S1 2100 2300 -1 3.45|67-175-2 B1 W2 S2 3000 3300 -1 4.95|67-175-3 B1 W5 S3 1800 1800 0 2.7", TestRun.Scalar("SELECT group_concat(VerbandCode || ' ' || BetriebsCode || ' ' || WiesenCode || ' ' || SortenCode || ' ' || CAST(Flaeche AS INTEGER) || ' ' || CAST(Bruttoflaeche AS INTEGER) || ' ' || Markflaeche || ' ' || round(Wassermenge, 4), '|') FROM (SELECT * FROM Wiesenabschnitte ORDER BY VerbandCode)"))
+            Assert.Equal("67-175-1 B1 W1 S1 2100 2300 -1 3.45|67-175-2 B1 W2 S2 3000 3300 -1 4.95|67-175-3 B1 W5 S3 9800 10200 -1 15.3", TestRun.Scalar("SELECT group_concat(VerbandCode || ' ' || BetriebsCode || ' ' || WiesenCode || ' ' || SortenCode || ' ' || CAST(Flaeche AS INTEGER) || ' ' || CAST(Bruttoflaeche AS INTEGER) || ' ' || Markflaeche || ' ' || round(Wassermenge, 4), '|') FROM (SELECT * FROM Wiesenabschnitte ORDER BY VerbandCode)"))
             Assert.Contains(d.Seen, Function(s) s.Contains("Wiesenabschnittimport fertig"))
         End Using
     End Sub
@@ -568,13 +569,13 @@ Public Class frmWiesenTests
         TestRun.Open()
         CadastralFarm()
         CadastralDownload()
-        conn.Execute("UPDATE dwlwiesenabschnitte SET Kloncode = 'BO-H', Sortecode = 'BO' WHERE Code = '67-175-1'")
+        conn.Execute("UPDATE dwlwiesenabschnitte SET Kloncode = 'BO-H', Sortecode = 'BO', nettoflaeche = 9800, Lwnutzflaeche = 10200 WHERE Code = '67-175-1'")
         bDigitalesSpritzheft = True
         Using d As New Dialogs, f As frmWiesen = Open()
             f.docMainDigital.SelectedTab = f.tabVergleich
             ClickOnTab(f.cmdWiesenabschnitteAkt)
             Assert.Equal("Hillwell Braeburn", TestRun.Scalar("SELECT Klon || ' ' || Sortenname FROM Klone JOIN Sorten ON Sorten.Code = Klone.SorteCode WHERE Klone.Verbandcode = 'BO-H'"))
-            Assert.Equal("Braeburn Hillwell 2100 2300 -1 420", TestRun.Scalar("SELECT Sortenname || ' ' || Klone.Klon || ' ' || CAST(w.Flaeche AS INTEGER) || ' ' || CAST(w.Bruttoflaeche AS INTEGER) || ' ' || w.Markflaeche || ' ' || CAST(w.Meereshoehe AS INTEGER) FROM Wiesenabschnitte w JOIN Sorten ON Sorten.Code = w.SortenCode JOIN Klone ON Klone.Code = w.Klon WHERE w.Code = 'WAB1'"))
+            Assert.Equal("Braeburn Hillwell 9800 10200 -1 420", TestRun.Scalar("SELECT Sortenname || ' ' || Klone.Klon || ' ' || CAST(w.Flaeche AS INTEGER) || ' ' || CAST(w.Bruttoflaeche AS INTEGER) || ' ' || w.Markflaeche || ' ' || CAST(w.Meereshoehe AS INTEGER) FROM Wiesenabschnitte w JOIN Sorten ON Sorten.Code = w.SortenCode JOIN Klone ON Klone.Code = w.Klon WHERE w.Code = 'WAB1'"))
             Assert.Equal(2L, TestRun.Scalar("SELECT COUNT(*) FROM Wiesenabschnitte"))
             Assert.Contains(d.Seen, Function(s) s.Contains("Aktualisierung Wiesenabschnitte fertig"))
         End Using
