@@ -243,7 +243,7 @@ Public Class frmDatenbanken
                         ' SqlText doubles single quotes so the literal stays closed. A code a'b is
                         ' sent as 'a''b'.
                         rs_Q.Open("Select * from Mittelwirkstoffe where mittelnr ='" & SqlText(rs.Fields("code").value) & "'", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockOptimistic)
-                        If Not rs_Q.EOF And Not rs_Q.BOF Then
+                        Do While Not rs_Q.EOF
                             rs_Z.Open("Select * from Mittelwirkstoffe", newconn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
                             rs_Z.AddNew()
                             rs_Z.Fields("Code").value = rs_Q.Fields("code").value
@@ -253,11 +253,12 @@ Public Class frmDatenbanken
                             rs_Z.Fields("Wirkstoffnr").value = rs_Q.Fields("Wirkstoffnr").value
                             rs_Z.Update()
                             rs_Z.Close()
-                        End If
+                            rs_Q.MoveNext()
+                        Loop
                         rs_Q.Close()
                         '******** Nährstoffe
                         rs_Q.Open("Select * from Mittelnaehrstoffe where mittelnr ='" & SqlText(rs.Fields("code").value) & "'", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockOptimistic)
-                        If Not rs_Q.EOF And Not rs_Q.BOF Then
+                        Do While Not rs_Q.EOF
                             rs_Z.Open("Select * from Mittelnaehrstoffe", newconn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
                             rs_Z.AddNew()
                             rs_Z.Fields("Code").value = rs_Q.Fields("code").value
@@ -267,10 +268,11 @@ Public Class frmDatenbanken
                             rs_Z.Fields("naehrstoffnr").value = rs_Q.Fields("naehrstoffnr").value
                             rs_Z.Update()
                             rs_Z.Close()
-                        End If
+                            rs_Q.MoveNext()
+                        Loop
                         rs_Q.Close()
                         rs_Q.Open("Select * from Mitteleinsatzgrund where mittelnr ='" & SqlText(rs.Fields("code").value) & "'", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockOptimistic)
-                        If Not rs_Q.EOF And Not rs_Q.BOF Then
+                        Do While Not rs_Q.EOF
                             rs_Z.Open("Select * from Mitteleinsatzgrund", newconn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
                             rs_Z.AddNew()
                             rs_Z.Fields("Code").value = rs_Q.Fields("code").value
@@ -279,7 +281,8 @@ Public Class frmDatenbanken
                             rs_Z.Fields("Einsatzgrundnr").value = rs_Q.Fields("Einsatzgrundnr").value
                             rs_Z.Update()
                             rs_Z.Close()
-                        End If
+                            rs_Q.MoveNext()
+                        Loop
                         rs_Q.Close()
                         rs.MoveNext()
                     Loop Until rs.EOF = True

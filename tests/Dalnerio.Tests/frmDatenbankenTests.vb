@@ -40,6 +40,9 @@ Public Class frmDatenbankenTests
         conn.Execute("INSERT INTO Maschinen (Code, Bezeichnung, Aktiv) VALUES ('M1', 'Traktor', -1)")
         conn.Execute("INSERT INTO Personen (Code, Nachname, Aktiv) VALUES ('P1', 'Huber', -1)")
         conn.Execute("INSERT INTO Mittel (Code, Bezeichnung, Aktiv) VALUES ('12', 'Kupfer', -1)")
+        For Each t In {"MittelWirkstoffe", "MittelNaehrstoffe", "MittelEinsatzgrund"}
+            conn.Execute("INSERT INTO " & t & " (Code, Mittelnr) VALUES ('" & t & "1', '12'), ('" & t & "2', '12')")
+        Next
         conn.Execute("INSERT INTO Betriebe (Code, Firma, Aktiv) VALUES ('B1', 'Obsthof', -1)")
         conn.Execute("INSERT INTO Wiesen (Code, Wiesenname) VALUES ('WI', 'Anger')")
         conn.Execute("INSERT INTO Wiesenabschnitte (Code, WiesenCode, Aktiv, Flaeche) VALUES ('W1', 'WI', -1, 2500)")
@@ -56,8 +59,8 @@ Public Class frmDatenbankenTests
         Assert.True(File.Exists(Path.Combine(sRun, "backup", "Dalneriobackup.mdb")))
         c.Open("Provider = Microsoft.Jet.OLEDB.4.0;Data Source = " & Path.Combine(sRun, "Hof.mdb"))
         Dim rs As New Recordset
-        rs.Open("SELECT (SELECT group_concat(wirtschaftsjahr) FROM Einstellungen) || '|' || (SELECT COUNT(*) FROM Tatigkeiten) || '|' || (SELECT group_concat(Code) FROM (SELECT Code FROM Maschinen UNION ALL SELECT Code FROM Personen UNION ALL SELECT Code FROM Mittel UNION ALL SELECT Code FROM Betriebe UNION ALL SELECT Code FROM Wiesenabschnitte UNION ALL SELECT Code FROM Wiesen))", c, 0, 1)
-        Assert.Equal("2026|12|M1,P1,12,B1,W1,WI", rs.Fields(0).Value)
+        rs.Open("SELECT (SELECT group_concat(wirtschaftsjahr) FROM Einstellungen) || '|' || (SELECT COUNT(*) FROM Tatigkeiten) || '|' || (SELECT group_concat(Code) FROM (SELECT Code FROM Maschinen UNION ALL SELECT Code FROM Personen UNION ALL SELECT Code FROM Mittel UNION ALL SELECT Code FROM Betriebe UNION ALL SELECT Code FROM Wiesenabschnitte UNION ALL SELECT Code FROM Wiesen UNION ALL SELECT Code FROM MittelWirkstoffe UNION ALL SELECT Code FROM MittelNaehrstoffe UNION ALL SELECT Code FROM MittelEinsatzgrund))", c, 0, 1)
+        Assert.Equal("2026|12|M1,P1,12,B1,W1,WI,MittelWirkstoffe1,MittelWirkstoffe2,MittelNaehrstoffe1,MittelNaehrstoffe2,MittelEinsatzgrund1,MittelEinsatzgrund2", rs.Fields(0).Value)
         rs.Close()
         c.Close()
     End Sub
