@@ -796,32 +796,30 @@ Public Class frmDatenbanken
                 ' This title still shows the year of the previously loaded database, because
                 ' nWirtschaftsJahr is only read below.
                 frmMain.Text = sProkutname & " - Wirtschaftsjahr " & nWirtschaftsJahr & " - DB: " & sdb
-            End If
-        End If
 
-        ' This runs whether or not the user confirmed the load. After No, it reads the year of the
-        ' database that stays open.
-        rs.Open("SELECT wirtschaftsjahr FROM Einstellungen", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
+                rs.Open("SELECT wirtschaftsjahr FROM Einstellungen", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
 
-        ' An empty Einstellungen table gets one row with the current calendar year, and that year
-        ' becomes the working year.
-        If rs.EOF = True And rs.BOF = True Then
-            rs.AddNew()
-            rs.Fields("Wirtschaftsjahr").value = Year(Now)
-            rs.Update()
-            nWirtschaftsJahr = Year(Now())
-        Else
-            nWirtschaftsJahr = IstNull(rs.Fields("Wirtschaftsjahr").value)
-        End If
+                ' An empty Einstellungen table gets one row with the current calendar year, and that year
+                ' becomes the working year.
+                If rs.EOF = True And rs.BOF = True Then
+                    rs.AddNew()
+                    rs.Fields("Wirtschaftsjahr").value = Year(Now)
+                    rs.Update()
+                    nWirtschaftsJahr = Year(Now())
+                Else
+                    nWirtschaftsJahr = IstNull(rs.Fields("Wirtschaftsjahr").value)
+                End If
 
-        frmMain.ChangewirtschaftsJahr(nWirtschaftsJahr)
+                frmMain.ChangewirtschaftsJahr(nWirtschaftsJahr)
 
-        ' The title is rewritten with the year just read only when sAccess = 1.
-        If sAccess = 1 Then
-            If bDemoversion = True Then
-                frmMain.Text = "Demoversion - " & Application.ProductName & " - Wirtschaftsjahr " & nWirtschaftsJahr & " - DB: " & sdb
-            Else
-                frmMain.Text = sProkutname & " - Wirtschaftsjahr " & nWirtschaftsJahr & " - DB: " & sdb
+                ' The title is rewritten with the year just read only when sAccess = 1.
+                If sAccess = 1 Then
+                    If bDemoversion = True Then
+                        frmMain.Text = "Demoversion - " & Application.ProductName & " - Wirtschaftsjahr " & nWirtschaftsJahr & " - DB: " & sdb
+                    Else
+                        frmMain.Text = sProkutname & " - Wirtschaftsjahr " & nWirtschaftsJahr & " - DB: " & sdb
+                    End If
+                End If
             End If
         End If
         ' The form closes in every case once a row was selected.

@@ -76,6 +76,20 @@ Public Class frmDatenbankenTests
     End Sub
 
     <Fact>
+    Public Sub AFarmRefusedWithNoIsNotNamedInTheTitle()
+        Dim sRun = TestRun.Open()
+        File.WriteAllText(Ini(sRun), "[Hof]" & vbLf & "Datenbank=Hof" & vbLf)
+        WithMainWindow(Sub(fMain)
+                           fMain.Text = "Dalnerio"
+                           Using d As New Dialogs With {.Answer = DialogResult.No}, f As frmDatenbanken = Open()
+                               ClickCell(f.grdDatenbanken, 1, 1)
+                               f.cmdSelect.PerformClick()
+                           End Using
+                           Assert.Equal("Dalnerio", fMain.Text)
+                       End Sub)
+    End Sub
+
+    <Fact>
     Public Sub AFarmDatabaseIsDeletedByItsBinAfterTwoConfirmations()
         Dim sRun = TestRun.Open()
         File.WriteAllText(Ini(sRun), "[Hof]" & vbLf & "Datenbank=Hof" & vbLf & "[Berg]" & vbLf & "Datenbank=Berg" & vbLf)
