@@ -243,7 +243,7 @@ Public Class frmDatenbanken
                         ' SqlText doubles single quotes so the literal stays closed. A code a'b is
                         ' sent as 'a''b'.
                         rs_Q.Open("Select * from Mittelwirkstoffe where mittelnr ='" & SqlText(rs.Fields("code").value) & "'", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockOptimistic)
-                        If Not rs_Q.EOF And Not rs_Q.BOF Then
+                        Do While Not rs_Q.EOF
                             rs_Z.Open("Select * from Mittelwirkstoffe", newconn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
                             rs_Z.AddNew()
                             rs_Z.Fields("Code").value = rs_Q.Fields("code").value
@@ -253,11 +253,12 @@ Public Class frmDatenbanken
                             rs_Z.Fields("Wirkstoffnr").value = rs_Q.Fields("Wirkstoffnr").value
                             rs_Z.Update()
                             rs_Z.Close()
-                        End If
+                            rs_Q.MoveNext()
+                        Loop
                         rs_Q.Close()
                         '******** Nährstoffe
                         rs_Q.Open("Select * from Mittelnaehrstoffe where mittelnr ='" & SqlText(rs.Fields("code").value) & "'", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockOptimistic)
-                        If Not rs_Q.EOF And Not rs_Q.BOF Then
+                        Do While Not rs_Q.EOF
                             rs_Z.Open("Select * from Mittelnaehrstoffe", newconn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
                             rs_Z.AddNew()
                             rs_Z.Fields("Code").value = rs_Q.Fields("code").value
@@ -267,10 +268,11 @@ Public Class frmDatenbanken
                             rs_Z.Fields("naehrstoffnr").value = rs_Q.Fields("naehrstoffnr").value
                             rs_Z.Update()
                             rs_Z.Close()
-                        End If
+                            rs_Q.MoveNext()
+                        Loop
                         rs_Q.Close()
                         rs_Q.Open("Select * from Mitteleinsatzgrund where mittelnr ='" & SqlText(rs.Fields("code").value) & "'", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockOptimistic)
-                        If Not rs_Q.EOF And Not rs_Q.BOF Then
+                        Do While Not rs_Q.EOF
                             rs_Z.Open("Select * from Mitteleinsatzgrund", newconn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
                             rs_Z.AddNew()
                             rs_Z.Fields("Code").value = rs_Q.Fields("code").value
@@ -279,7 +281,8 @@ Public Class frmDatenbanken
                             rs_Z.Fields("Einsatzgrundnr").value = rs_Q.Fields("Einsatzgrundnr").value
                             rs_Z.Update()
                             rs_Z.Close()
-                        End If
+                            rs_Q.MoveNext()
+                        Loop
                         rs_Q.Close()
                         rs.MoveNext()
                     Loop Until rs.EOF = True
@@ -793,32 +796,30 @@ Public Class frmDatenbanken
                 ' This title still shows the year of the previously loaded database, because
                 ' nWirtschaftsJahr is only read below.
                 frmMain.Text = sProkutname & " - Wirtschaftsjahr " & nWirtschaftsJahr & " - DB: " & sdb
-            End If
-        End If
 
-        ' This runs whether or not the user confirmed the load. After No, it reads the year of the
-        ' database that stays open.
-        rs.Open("SELECT wirtschaftsjahr FROM Einstellungen", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
+                rs.Open("SELECT wirtschaftsjahr FROM Einstellungen", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
 
-        ' An empty Einstellungen table gets one row with the current calendar year, and that year
-        ' becomes the working year.
-        If rs.EOF = True And rs.BOF = True Then
-            rs.AddNew()
-            rs.Fields("Wirtschaftsjahr").value = Year(Now)
-            rs.Update()
-            nWirtschaftsJahr = Year(Now())
-        Else
-            nWirtschaftsJahr = IstNull(rs.Fields("Wirtschaftsjahr").value)
-        End If
+                ' An empty Einstellungen table gets one row with the current calendar year, and that year
+                ' becomes the working year.
+                If rs.EOF = True And rs.BOF = True Then
+                    rs.AddNew()
+                    rs.Fields("Wirtschaftsjahr").value = Year(Now)
+                    rs.Update()
+                    nWirtschaftsJahr = Year(Now())
+                Else
+                    nWirtschaftsJahr = IstNull(rs.Fields("Wirtschaftsjahr").value)
+                End If
 
-        frmMain.ChangewirtschaftsJahr(nWirtschaftsJahr)
+                frmMain.ChangewirtschaftsJahr(nWirtschaftsJahr)
 
-        ' The title is rewritten with the year just read only when sAccess = 1.
-        If sAccess = 1 Then
-            If bDemoversion = True Then
-                frmMain.Text = "Demoversion - " & Application.ProductName & " - Wirtschaftsjahr " & nWirtschaftsJahr & " - DB: " & sdb
-            Else
-                frmMain.Text = sProkutname & " - Wirtschaftsjahr " & nWirtschaftsJahr & " - DB: " & sdb
+                ' The title is rewritten with the year just read only when sAccess = 1.
+                If sAccess = 1 Then
+                    If bDemoversion = True Then
+                        frmMain.Text = "Demoversion - " & Application.ProductName & " - Wirtschaftsjahr " & nWirtschaftsJahr & " - DB: " & sdb
+                    Else
+                        frmMain.Text = sProkutname & " - Wirtschaftsjahr " & nWirtschaftsJahr & " - DB: " & sdb
+                    End If
+                End If
             End If
         End If
         ' The form closes in every case once a row was selected.

@@ -146,7 +146,7 @@ Partial Public Class frmSpritzmittel
                     rs16.Fields("Einsatzmenge_hl").Value = IstNullN(dosis)
 
                     ' The per-hectare amount is 15 times the per-hectolitre dose, e.g. 0.2 gives
-                    ' 3. The bherkunft branch stores the same value in both fields.
+                    ' 3, as in the bherkunft branch.
                     rs16.Fields("Einsatzmenge_ha").Value = IstNullN(dosis) * 15
                 End If
 
@@ -160,7 +160,7 @@ Partial Public Class frmSpritzmittel
             End If
         Else
             rs16.Fields("Einsatzmenge_hl").Value = IstNullN(dosis)
-            rs16.Fields("Einsatzmenge_ha").Value = IstNullN(dosis)
+            rs16.Fields("Einsatzmenge_ha").Value = IstNullN(dosis) * 15
             rs16.Fields("Einheitnr").Value = seinheit
             rs16.Fields("Bezeichnung").Value = Handelsname
             rs16.Fields("hinweise").Value = anmerkung
@@ -288,7 +288,7 @@ Partial Public Class frmSpritzmittel
         sql = "SELECT Einheiten.Bezeichnung, Mittel.Bezeichnung AS Produkt, Mittel.Code, MittelArt.Mittelart, Mittel.aktiv"
         sql = sql + " FROM ((((Buchung INNER JOIN"
         sql = sql + " BuchungMittel ON Buchung.Wirtschaftsjahr = BuchungMittel.Wirtschaftsjahr AND Buchung.Buchungsnr = BuchungMittel.Buchungsnr) INNER JOIN"
-        sql = sql + " Mittel ON BuchungMittel.Mittelcode = Mittel.Code) INNER JOIN"
+        sql = sql + " Mittel ON BuchungMittel.Mittelcode = Mittel.Code) LEFT OUTER JOIN"
         sql = sql + " Einheiten ON Mittel.Einheitnr = Einheiten.Code) INNER JOIN"
         sql = sql + " MittelArt ON Mittel.Mittelart = MittelArt.Code)"
         sql = sql + " WHERE (Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (Buchung.BuchungsartCode = '1' OR"
