@@ -105,6 +105,18 @@ Public Class frmMateriallagerTests
     End Sub
 
     <Fact>
+    Public Sub CarryOverOfTheStoreLeavesAFarmsRowOfTheSameMaterial()
+        TestRun.Open(J)
+        Basics()
+        Stock("X1", "", J - 1, 50, 30, 20)
+        Stock("X1", "B1", J, 9)
+        Using d As New Dialogs, f As frmMateriallager = Open()
+            f.cmdLagerUebernahme.PerformClick()
+            Assert.Equal("|40.0,B1|9.0", TestRun.Scalar("SELECT group_concat(Betriebscode || '|' || Anfangsmenge) FROM (SELECT * FROM MaterialLager WHERE Wirtschaftsjahr = " & J & " ORDER BY Betriebscode)"))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub DeleteRemovesTheStoresRowsOfThisYearOnly()
         TestRun.Open(J)
         Basics()
