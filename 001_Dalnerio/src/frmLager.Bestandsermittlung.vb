@@ -27,7 +27,7 @@ Partial Public Class frmLager
                 ssql = ssql & " GROUP BY Wareneinkauf.Mittelnr, Wareneinkauf.Wirtschaftsjahr, Mittel.Bezeichnung"
                 ' Wirtschaftsjahr is in the GROUP BY, so this HAVING filters the same rows a WHERE
                 ' would.
-                ssql = ssql & " HAVING (Wareneinkauf.Wirtschaftsjahr = " & nWirtschaftsJahr & ")"
+                ssql = ssql & " HAVING (Wareneinkauf.Wirtschaftsjahr = " & nJahr & ")"
             Else
                 ' This branch leaves out Wirtschaftsjahr, so purchases are summed across all years
                 ' in the date range.
@@ -59,7 +59,7 @@ Partial Public Class frmLager
                 End If
 
                 ssql = ssql & " GROUP BY Wareneinkauf.Mittelnr, Wareneinkauf.Wirtschaftsjahr, Mittel.Bezeichnung, Wareneinkauf.BetriebsCode"
-                ssql = ssql & " HAVING (Wareneinkauf.Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (Wareneinkauf.BetriebsCode = '" & Replace(scode, "'", "''") & "')"
+                ssql = ssql & " HAVING (Wareneinkauf.Wirtschaftsjahr = " & nJahr & ") AND (Wareneinkauf.BetriebsCode = '" & Replace(scode, "'", "''") & "')"
             Else
                 'Ausdruck ohne WJ
                 ssql = "SELECT Wareneinkauf.Mittelnr, sum(Wareneinkauf.Menge) AS Gesamtmenge, "

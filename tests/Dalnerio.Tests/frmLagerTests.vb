@@ -140,6 +140,20 @@ Public Class frmLagerTests
     End Sub
 
     <Fact>
+    Public Sub ChosenEarlierYearTakesItsOwnPurchases()
+        TestRun.Open(J)
+        Basics()
+        Stock("M1", "", J - 1, 100)
+        Purchase("M1", "", 20)
+        conn.Execute("INSERT INTO Wareneinkauf (Code, Mittelnr, BetriebsCode, Menge, Lieferscheindatum, Wirtschaftsjahr) VALUES ('W0', 'M1', '', 5, '" & (J - 1) & "-06-01 00:00:00', " & (J - 1) & ")")
+        Using d As New Dialogs, f As frmLager = Open()
+            f.cboWirtschaftsjahr.Text = CStr(J - 1)
+            f.cmdBerechnen.PerformClick()
+            Assert.Equal(5.0, TestRun.Scalar("SELECT Zukauf FROM Lager WHERE Wirtschaftsjahr = " & (J - 1)))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub DeleteRemovesTheStoresRowsOfTheChosenYearOnly()
         TestRun.Open(J)
         Basics()
