@@ -264,8 +264,8 @@ Public Class frmMaterial
     End Sub
 
     ''' <summary>
-    ''' This uses the same Like filter as FindMaterial but without the type join, and it leaves the
-    ''' type column empty.
+    ''' This uses the same Like filter as FindMaterial but without the type join; the type column
+    ''' gets the type code, as in FindMaterial.
     ''' </summary>
     Private Sub AllesAnzeigenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles AllesAnzeigenToolStripMenuItem.Click
         Dim rs As New Recordset
@@ -288,7 +288,7 @@ Public Class frmMaterial
                 grdMaterialSuche(lCounter, 0) = IstNull(rs.Fields("Code").Value)
                 grdMaterialSuche(lCounter, 1) = IstNull(rs.Fields("Bezeichnung").Value)
                 grdMaterialSuche(lCounter, 2) = IstNull(rs.Fields("einheitcode").Value)
-                grdMaterialSuche(lCounter, 3) = ""
+                grdMaterialSuche(lCounter, 3) = IstNull(rs.Fields("materialartcode").Value)
                 grdMaterialSuche(lCounter, 4) = IstNull(rs.Fields("Aktiv").Value)
                 grdMaterialSuche.SetCellImage(lCounter, 5, picDelete.Image)
                 rs.MoveNext()

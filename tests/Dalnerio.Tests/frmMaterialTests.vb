@@ -45,6 +45,18 @@ Public Class frmMaterialTests
     End Sub
 
     <Fact>
+    Public Sub EditAfterShowAllKeepsTheType()
+        TestRun.Open()
+        conn.Execute("INSERT INTO Materialart (Code, Bezeichnung, Aktiv) VALUES ('A1', 'Anlage', -1)")
+        conn.Execute("INSERT INTO Material (Code, Bezeichnung, Materialartcode, Aktiv) VALUES ('M1', 'Bindedraht', 'A1', -1)")
+        Using d As New Dialogs, f As frmMaterial = Open()
+            f.AllesAnzeigenToolStripMenuItem.PerformClick()
+            TypeCell(f.grdMaterialSuche, 1, 1, "Bindedraht verzinkt")
+            Assert.Equal("A1", TestRun.Scalar("SELECT Materialartcode FROM Material WHERE Bezeichnung = 'Bindedraht verzinkt'"))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub NewTypeIsSavedOfferedForMaterialAndDeletedByItsCell()
         TestRun.Open()
         Using d As New Dialogs, f As frmMaterial = Open()
