@@ -810,7 +810,7 @@ Public Class frmImportAccess
                 rs2.Fields("Tel").Value = IstNull(rs1.Fields("Telefonnr").Value)
                 rs2.Fields("Fax").Value = IstNull(rs1.Fields("Faxnr").Value)
                 rs2.Fields("mobil").Value = IstNull(rs1.Fields("handynr").Value)
-                rs2.Fields("Geburtsort").Value = IstNullD(rs1.Fields("Geburtsort").Value)
+                rs2.Fields("Geburtsort").Value = IstNull(rs1.Fields("Geburtsort").Value)
                 rs2.Fields("GeburtsDatum").Value = IstNullD(rs1.Fields("GeburtsDatum").Value)
                 rs2.Fields("Ausweisnr").Value = IstNull(rs1.Fields("Ausweis_nr").Value)
                 rs2.Fields("Kategorienr").Value = IstNull(rs1.Fields("Kategorienr").Value)

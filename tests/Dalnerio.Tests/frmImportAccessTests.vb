@@ -52,6 +52,17 @@ Public Class frmImportAccessTests
     End Sub
 
     <Fact>
+    Public Sub APersonWithoutBirthplaceComesOverWithoutOne()
+        Dim sRun = TestRun.Open()
+        Dim sOld = OldDb(Path.Combine(sRun, "Dalnerio_Daten.mdb"), Tables.Concat({
+            "INSERT INTO tblPersonal (Personalnr, aktiv, Vorname, Nachname) VALUES ('P1', -1, 'Anna', 'Huber')"}).ToArray)
+        Using d As New Dialogs
+            Import(sOld, d)
+        End Using
+        Assert.Equal("", TestRun.Scalar("SELECT Geburtsort FROM Personen WHERE Code = 'P1'"))
+    End Sub
+
+    <Fact>
     Public Sub ARepeatedBookingNumberStopsTheImportBeforeAnythingIsWritten()
         Dim sRun = TestRun.Open()
         Dim sOld = OldDb(Path.Combine(sRun, "Dalnerio_Daten.mdb"), Tables.Concat({
