@@ -150,6 +150,10 @@ Partial Public Class frmKosten
             End If
             oRs.Close()
         End If
+        If e.Col = 3 Then
+            ' Column 4 is divided by the packaging quantity in column 3, e.g. 50 / 25 = 2.
+            grdMaterialkosten.Item(e.Row, 4) = grdMaterialkosten.Item(e.Row, 4) / grdMaterialkosten.Item(e.Row, 3)
+        End If
         ' Row 0 is the header row and is never saved.
         If grdMaterialkosten.Row > 0 Then
             e.Cancel = True
@@ -189,10 +193,6 @@ Partial Public Class frmKosten
                 grdMaterialkosten.Select(nRow, 1)
                 e.Cancel = True
             End If
-        End If
-        If e.Col = 3 Then
-            ' Column 4 is divided by the packaging quantity in column 3, e.g. 50 / 25 = 2.
-            grdMaterialkosten.Item(e.Row, 4) = grdMaterialkosten.Item(e.Row, 4) / grdMaterialkosten.Item(e.Row, 3)
         End If
     End Sub
     Private Sub grdMaterialkosten_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles grdMaterialkosten.MouseClick

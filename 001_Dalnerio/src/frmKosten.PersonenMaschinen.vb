@@ -99,6 +99,11 @@ Partial Public Class frmKosten
             rs = Nothing
         End If
 
+        If e.Col = 3 Then
+            ' Runs before the save below, dividing column 4 by column 3, e.g. 20 with 4 gives 5.
+            grdMittelkosten.Item(e.Row, 4) = grdMittelkosten.Item(e.Row, 4) / grdMittelkosten.Item(e.Row, 3)
+        End If
+
         If grdMittelkosten.Row > 0 Then
 
             Dim a As Integer
@@ -149,11 +154,6 @@ Partial Public Class frmKosten
                 e.Cancel = True
             End If
 
-        End If
-
-        If e.Col = 3 Then
-            ' Runs after the save above, dividing column 4 by column 3, e.g. 20 with 4 gives 5.
-            grdMittelkosten.Item(e.Row, 4) = grdMittelkosten.Item(e.Row, 4) / grdMittelkosten.Item(e.Row, 3)
         End If
     End Sub
     Private Sub grdMittelkosten_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles grdMittelkosten.MouseClick
