@@ -300,8 +300,7 @@ Partial Public Class frmAuswertungen
         dEnddate = dtFilterBis.Value
 
         ' Each entry carries its own parentheses. After the 32-character default and the last " OR
-        ' " are cut off, the list gets no outer parentheses, unlike selb. Wrap it before combining
-        ' it with AND.
+        ' " are cut off, the list is put in parentheses, as selb is, before it is combined with AND.
         For Row = 1 To grdKostenWiesenab.Rows.Count - 1
             If grdKostenWiesenab.Rows(Row).Selected = True Then
                 selwa = selwa & "(Wiesenabschnitte.Code LIKE " & "'" & Replace(Convert.ToString(grdKostenWiesenab(Row, 0)), "'", "''") & "') OR "
@@ -311,6 +310,7 @@ Partial Public Class frmAuswertungen
         If selwa <> "(Wiesenabschnitte.Code LIKE '%')" Then
             'Sel aufbereiten Oracle gegen sql
             selwa = Mid(selwa, 33, selwa.Length - 36)
+            selwa = "(" & selwa & ")"
         End If
 
         For Row = 1 To grdKostenWiesen.Rows.Count - 1
@@ -322,6 +322,7 @@ Partial Public Class frmAuswertungen
         If selp <> "(Wiesenabschnitte.WiesenCode LIKE '%')" Then
             'Sel aufbereiten Oracle gegen sql
             selp = Mid(selp, 39, selp.Length - 42)
+            selp = "(" & selp & ")"
         End If
 
         For Row = 1 To grdKostenBetriebe.Rows.Count - 1

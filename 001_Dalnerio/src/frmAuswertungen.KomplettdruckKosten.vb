@@ -297,10 +297,11 @@ Partial Public Class frmAuswertungen
                 End If
             Next
             If Not sabquery = "(Wiesenabschnitte.Code LIKE '%')" Then
-                ' Each term here is already wrapped in parentheses, so after trimming the
-                ' 32-character seed and " OR " no outer pair is added. Two codes give
-                ' "(Wiesenabschnitte.Code LIKE 'A') OR (Wiesenabschnitte.Code LIKE 'B')".
+                ' Each term here is already wrapped in parentheses; after trimming the 32-character
+                ' seed and " OR " the list gets an outer pair, like the farm list. Two codes give
+                ' "((Wiesenabschnitte.Code LIKE 'A') OR (Wiesenabschnitte.Code LIKE 'B'))".
                 sabquery = Mid(sabquery, 33, sabquery.Length() - 36)
+                sabquery = "(" & sabquery & ")"
             End If
         End With
 
@@ -311,8 +312,9 @@ Partial Public Class frmAuswertungen
                 End If
             Next
             If Not swiesenquery = "(Wiesenabschnitte.WiesenCode LIKE '%')" Then
-                ' Same trimming with a 38-character seed. Terms keep their own parentheses.
+                ' Same trimming with a 38-character seed, then the same outer pair.
                 swiesenquery = Mid(swiesenquery, 39, swiesenquery.Length() - 42)
+                swiesenquery = "(" & swiesenquery & ")"
             End If
         End With
         With grdKostenBetriebe

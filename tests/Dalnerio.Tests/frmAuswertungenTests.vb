@@ -299,4 +299,23 @@ Public Class frmAuswertungenTests
             Assert.Contains("Field Firma = Obsthof ", s)
         End Using
     End Sub
+
+    <Fact>
+    Public Sub CostsOfTwoMarkedSectionsOrMeadowsKeepToTheYear()
+        Using d As New Dialogs, f As frmAuswertungen = Open()
+            conn.Execute("INSERT INTO Wiesen (Code, Wiesenname, Aktiv) VALUES ('W2', 'Muehlfeld', -1)")
+            conn.Execute("INSERT INTO Wiesenabschnitte (Code, WiesenCode, SortenCode, Flaeche, Aktiv, Pflanzdatum) VALUES ('WAB2', 'W2', 'S1', 1, -1, 2016)")
+            conn.Execute("INSERT INTO JahrWiesenabschnitterloese (Code, Wiesenabschnittcode, Wirtschaftsjahr, Erloes) VALUES ('E2', 'WAB2', 2025, 70)")
+            Reiter(f, f.docKostenrechnung)
+            For Each b As Button In {f.cmdKostenPrint, f.cmdKostenPreview}
+                For Each g As C1.Win.C1FlexGrid.C1FlexGrid In {f.grdKostenWiesenab, f.grdKostenWiesen}
+                    If g Is f.grdKostenWiesen Then f.radKostenWiesen.Checked = True Else f.radKostenWiesenab.Checked = True
+                    ClickCell(g, 2, 1)
+                    ClickCell(g, 3, 1)
+                    b.PerformClick()
+                    Assert.Equal(0L, TestRun.Scalar("SELECT COUNT(*) FROM Kostenrechnung WHERE wiesenabcode = 'WAB2'"))
+                Next
+            Next
+        End Using
+    End Sub
 End Class
