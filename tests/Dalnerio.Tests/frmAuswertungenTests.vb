@@ -318,4 +318,14 @@ Public Class frmAuswertungenTests
             Next
         End Using
     End Sub
+
+    <Fact>
+    Public Sub CostAccountingTakesAnAuctionNoteOnceWhateverItsSizes()
+        Using d As New Dialogs, f As frmAuswertungen = Open()
+            conn.Execute("INSERT INTO VersteigerungErloese (Code, Groesse, Verpackung, Wirtschaftsjahr) VALUES ('V1', '75-80', 'Bins', 2026)")
+            Reiter(f, f.docKostenrechnung)
+            f.cmdKostenPreview.PerformClick()
+            Assert.Equal(500.0, CDbl(TestRun.Scalar("SELECT Ernteerloese FROM Kostenrechnung WHERE wiesenabcode = 'WAB1'")))
+        End Using
+    End Sub
 End Class
