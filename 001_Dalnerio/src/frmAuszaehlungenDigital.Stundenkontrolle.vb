@@ -229,8 +229,7 @@ Partial Public Class frmAuszaehlungenDigital
         rsgesamt.Close()
 
         strsql = "SELECT Zaehlungen.Wirtschaftsjahr, "
-        ' The share here is taken from the section's own Flaeche in Wiesenabschnitte.
-        strsql = strsql & " SUM(100 / (Zaehlungen.Gesamtflaeche / Wiesenabschnitte.Flaeche) / 100 * ZaehlungenPunkte.Stunden) AS Gesamtstunden, Wiesenabschnitte.BetriebsCode"
+        strsql = strsql & " SUM(100 / (Zaehlungen.Gesamtflaeche / ZaehlungenWiesenabschnitte.Flaeche) / 100 * ZaehlungenPunkte.Stunden) AS Gesamtstunden, Wiesenabschnitte.BetriebsCode"
         strsql = strsql & " FROM (((Zaehlungen INNER JOIN"
         strsql = strsql & " ZaehlungenWiesenabschnitte ON Zaehlungen.Wirtschaftsjahr = ZaehlungenWiesenabschnitte.Wirtschaftsjahr AND "
         strsql = strsql & " Zaehlungen.Code = ZaehlungenWiesenabschnitte.Code) INNER JOIN"

@@ -238,6 +238,17 @@ Public Class frmAuszaehlungenDigitalTests
     End Sub
 
     <Fact>
+    Public Sub OverviewSharesTheHoursByTheCountedAreas()
+        TestRun.Open()
+        Sections()
+        Count("Z1", 2026, "2026-04-10 00:00:00", "WAB2", 1)
+        Using d As New Dialogs, f As frmAuszaehlungenDigital = Open()
+            f.cmdUebersicht.PerformClick()
+            Assert.Contains("Betrieb Hof Egger - Stunden gezählt: 1,00 bei", d.Seen.Last)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub SubmissionDateIsNotFetchedWithoutTheLogbookLogin()
         TestRun.Open()
         Using d As New Dialogs, f As frmAuszaehlungenDigital = Open()
