@@ -143,7 +143,7 @@ Partial Public Class frmBewaesserungDigital
         rs2.AddNew()
 
         rs2.Fields("code").Value = gcode
-        rs2.Fields("wirtschaftsjahr").Value = nWirtschaftsJahr
+        rs2.Fields("wirtschaftsjahr").Value = wnr
         rs2.Fields("erstellungsdatum").Value = erstelldate
         rs2.Fields("BewaesserungsArt").Value = sArt
         ' CSng throws on empty or non-numeric text, which aborts the save after the section rows

@@ -227,19 +227,18 @@ Partial Public Class frmBewaesserungDigital
 
         If IsNumeric(txtfrequenz.Text) And IstNullN(txtfrequenz.Text) > 0 Then
             iStep = txtfrequenz.Text
-            ' The number of entries is the span divided by the interval, rounded. For example, 30
-            ' days at an interval of 7 gives 4.29, rounded to 4 entries on days 0, 7, 14 and 21.
-            ' Day 28 is not generated even though it lies inside the range. Math.Round rounds
-            ' halves to even, so 2.5 becomes 2.
+            ' The number of entries is the whole intervals in the span plus the start day. For
+            ' example, 30 days at an interval of 7 gives 4 whole intervals and 5 entries on days 0,
+            ' 7, 14, 21 and 28.
             iZahl = ts.Days / iStep
-            iZahl = Math.Round(iZahl, 0)
+            iZahl = Math.Floor(iZahl) + 1
         Else
             ' An invalid or non-positive interval is reset to 1 and produces a single entry on the
             ' start date.
             txtfrequenz.Text = 1
             iZahl = 1
         End If
-        ' A span shorter than one interval rounds to 0. At least one entry is always written.
+        ' An end date up to one interval before the start gives 0. At least one entry is always written.
         If iZahl = 0 Then iZahl = 1
 
         'prüfung ob alle werte vorhanden sind

@@ -124,15 +124,16 @@ Public Class frmBewaesserungDigitalTests
     End Sub
 
     <Fact>
-    Public Sub AssistantCreatesOneIrrigationPerIntervalForTheListedSections()
+    Public Sub AssistantCreatesOneIrrigationPerIntervalToTheEndDateInTheWindowsYear()
         TestRun.Open()
         Basics()
         Using d As New Dialogs, f As frmBewaesserungDigital = Open()
+            f.cboWirtschaftsjahr.Text = "2025"
             f.cmdNeueBewaesserung.PerformClick()
             f.cmdAddRow.PerformClick()
             TypeCell(f.grdWiesen, 1, 1, "Obere Wiese / Gala / 2015")
-            f.dtVon.Value = New Date(2026, 5, 1)
-            f.dtBis.Value = New Date(2026, 5, 31)
+            f.dtVon.Value = New Date(2025, 6, 1)
+            f.dtBis.Value = New Date(2025, 7, 1)
             f.txtfrequenz.Text = "7"
             Pick(f.cboAssistentBewaesserungsart, "Tropfbewässerung")
             f.txtAssistentDauer.Text = "2"
@@ -142,9 +143,9 @@ Public Class frmBewaesserungDigitalTests
             Assert.Equal(0L, TestRun.Scalar("SELECT COUNT(*) FROM Bewaesserungen"))
             Pick(f.cboAssistentAnwender, "Gruber Anna")
             f.cmdAssistent.PerformClick()
-            Assert.Equal("01.05.2026,08.05.2026,15.05.2026,22.05.2026", TestRun.Scalar("SELECT group_concat(strftime('%d.%m.%Y', Erstellungsdatum)) FROM (SELECT * FROM Bewaesserungen WHERE Menge = 10 AND Anwender = 'P1' ORDER BY Erstellungsdatum)"))
-            Assert.Equal(4L, TestRun.Scalar("SELECT COUNT(*) FROM BewaesserungenWiesenabschnitte b JOIN Bewaesserungen USING (Code) WHERE b.WiesenabschnittCode = 'A2' AND b.Zeile = '01'"))
-            Assert.Equal("4 Bewässerungen vorhanden", f.lblCountBewaesserungen.Text)
+            Assert.Equal("01.06.2025,08.06.2025,15.06.2025,22.06.2025,29.06.2025", TestRun.Scalar("SELECT group_concat(strftime('%d.%m.%Y', Erstellungsdatum)) FROM (SELECT * FROM Bewaesserungen WHERE Menge = 10 AND Anwender = 'P1' ORDER BY Erstellungsdatum)"))
+            Assert.Equal(5L, TestRun.Scalar("SELECT COUNT(*) FROM BewaesserungenWiesenabschnitte b JOIN Bewaesserungen USING (Code, Wirtschaftsjahr) WHERE b.WiesenabschnittCode = 'A2' AND b.Zeile = '01' AND Wirtschaftsjahr = 2025"))
+            Assert.Equal("5 Bewässerungen vorhanden", f.lblCountBewaesserungen.Text)
         End Using
     End Sub
 
