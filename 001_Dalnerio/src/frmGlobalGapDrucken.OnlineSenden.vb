@@ -1130,7 +1130,7 @@ Partial Public Class frmGlobalGapDrucken
                 sdataveg = getDataAwsgetMongo("and", sBetriebsCode)
                 pflanzungendubletten = Mid(sdataveg, 2, sdataveg.Length - 4)
                 If sJsonAndereM.Length > 0 Then
-                    sdata = Mid(sJsonAndereM, 32, sJsonAndereM.Length - 34)
+                    sdata = Mid(sJsonAndereM, 33, sJsonAndereM.Length - 35)
                     ando = pflanzungendubletten & "," & sdata & "]},"
                     sJsonAndereM = ando
                 Else
