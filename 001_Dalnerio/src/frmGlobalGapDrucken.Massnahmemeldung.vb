@@ -1087,10 +1087,8 @@ Partial Public Class frmGlobalGapDrucken
                         ' Needs geCode to be at least 15 characters long, or Mid gets a negative
                         ' length and throws. It drops the first character and the last 14, then
                         ' appends "_", bcode, "-" and the measure. A 20-character code keeps
-                        ' characters 2 to 6. geCode is reassigned here, so each further row works
-                        ' on the value the row before produced.
-                        geCode = Mid(geCode, 2, geCode.Length - 15) & "_" & bcode & "-" & rs.Fields("massnahme").Value
-                        Erg = Erg & "{""Fields"" : {" & """AnwendungID"" : """ & geCode & """," & """Datum"" : """ & CDate(datumstring).ToString("yyyy-MM-dd") & """," & """AnwenderCode"" : """ & anCode & """," & """ArtCode"" : """ & rs.Fields("massnahme").Value & """},"
+                        ' characters 2 to 6.
+                        Erg = Erg & "{""Fields"" : {" & """AnwendungID"" : """ & Mid(geCode, 2, geCode.Length - 15) & "_" & bcode & "-" & rs.Fields("massnahme").Value & """," & """Datum"" : """ & CDate(datumstring).ToString("yyyy-MM-dd") & """," & """AnwenderCode"" : """ & anCode & """," & """ArtCode"" : """ & rs.Fields("massnahme").Value & """},"
                         Erg = Erg & WGU_Wirkung & "}},"
                         rs.MoveNext()
                     Loop
