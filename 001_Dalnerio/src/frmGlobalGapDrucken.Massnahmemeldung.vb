@@ -408,7 +408,7 @@ Partial Public Class frmGlobalGapDrucken
 
                             Else
                                 For Each key As String In Dict.Keys
-                                    dictionaryCheck.Add(wnr.ToString & "_" & buchnr & "_" & rs.Fields("Zulassungsnr").Value & "_" & key & "_" & dicMittel(rs.Fields("Zulassungsnr").Value) & "_" & dicWab(key) & "_" & dosierung / 1 * Dict(key) / dicWab(key) * 10000 & "_" & Datum, dosierung / 100 * Dict(key))
+                                    dictionaryCheck.Add(wnr.ToString & "_" & buchnr & "_" & rs.Fields("Zulassungsnr").Value & "_" & key & "_" & dicMittel(rs.Fields("Zulassungsnr").Value) & "_" & dicWab(key) & "_" & dosierung / 1 * Dict(key) / dicWab(key) * 10000 & "_" & Datum, dosierung / 1 * Dict(key))
 
                                 Next
                                 ' Closes the <Mittel> element after its <Grund> children.
