@@ -47,11 +47,9 @@ Partial Public Class frmGlobalGapDrucken
                     UUIDverband.Add(rs.Fields("UUID").Value, Replace(sAufteilungsschluessel, ",", "."))
                 Else
                     If rs.Fields("markflaeche").Value = True Then
-                        ' The factor here is per mille, not percent, e.g. total 4 and area 1 give
-                        ' 250. It is not rounded.
-                        sAufteilungsschluessel = 1000 / (rs.Fields("gesamtflaeche").Value / rs.Fields("bruttoflaeche").Value)
+                        sAufteilungsschluessel = 1 / (rs.Fields("gesamtflaeche").Value / rs.Fields("bruttoflaeche").Value)
                     Else
-                        sAufteilungsschluessel = 1000 / (rs.Fields("gesamtflaeche").Value / rs.Fields("flaeche").Value)
+                        sAufteilungsschluessel = 1 / (rs.Fields("gesamtflaeche").Value / rs.Fields("flaeche").Value)
                     End If
                     sCollektion = sCollektion & "<WA><Code>" & rs.Fields("Verbandcode").Value & "</Code><Faktor>" & Replace(sAufteilungsschluessel, ",", ".") & "</Faktor></WA>"
                 End If
