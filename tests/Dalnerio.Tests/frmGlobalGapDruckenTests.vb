@@ -560,4 +560,98 @@ Public Class frmGlobalGapDruckenTests
             Assert.Equal(3, d.Seen.Where(Function(x) x = "Benutzerdaten: Die Benutzerdaten des Digitalen Betriebsheftes sind unvollständig oder nicht vorhanden !").Count)
         End Using
     End Sub
+
+    ' --- The sends to the association, against the stand-in server (started as ServerTests starts it) ---
+
+    ''' <summary>Farm B1, member 67-175 of sVerband with the logbook login of stubs/server/data/accounts.txt, with
+    ''' Gap section WAB1 (Leitenacker/Gala 2015, 5000 m², blossom and harvest dates) and user Anna Gruber (P1).</summary>
+    Private Function Mitglied(ByVal sVerband As String) As String
+        Runtime.CompilerServices.RuntimeHelpers.RunClassConstructor(GetType(ServerTests).TypeHandle)
+        Dim sRun As String = TestRun.Open()
+        conn.Execute("UPDATE Einstellungen SET digitalesspritzheft = -1")
+        conn.Execute("INSERT INTO dwlVermarktungsbetriebe (Code, OG, Verband) VALUES ('OG67', '67', '" & sVerband & "')")
+        conn.Execute("INSERT INTO Betriebe (Code, Aktiv, Standard, Firma, MitgliedNr, UUID, Vermarktungsbetrieb, dwlUsername, dwlpassword) VALUES ('B1', -1, -1, 'Obsthof Sonnleiten', '67-175', 'c0ffee00-0067-0175-0000-000000000001', 'OG67', 'mitglied-67-175', 'Apfelbaum1')")
+        conn.Execute("INSERT INTO Wiesen (Code, Wiesenname) VALUES ('W1', 'Leitenacker')")
+        conn.Execute("INSERT INTO Sorten (Code, Sortenname) VALUES ('S1', 'Gala')")
+        conn.Execute("INSERT INTO Kulturen (Code, Kulturname) VALUES ('K1', 'Apfel')")
+        conn.Execute("INSERT INTO Wiesenabschnitte (Code, WiesenCode, SortenCode, KulturCode, BetriebsCode, Gap, Aktiv, Pflanzdatum, Flaeche, VerbandCode, UUID) VALUES ('WAB1', 'W1', 'S1', 'K1', 'B1', -1, -1, 2015, 5000, 'WA-1012', 'b0000000-0067-0175-0001-000000000002')")
+        conn.Execute("INSERT INTO BluehErnteBeginn (Code, Wirtschaftsjahr, WiesenabschnittCode, Bluehbeginn, Bluehende, Erntebeginn, SchaetzungEff, KeineErnte) VALUES ('" & CreateGUID() & "', 2026, 'WAB1', '10.04.2026', '25.04.2026', '01.09.2026', '30', 0)")
+        conn.Execute("INSERT INTO Personen (Code, Aktiv, Vorname, Nachname) VALUES ('P1', -1, 'Anna', 'Gruber')")
+        Return sRun
+    End Function
+
+    ''' <summary>Chooses farm B1 and the first submission up to today, marks meadow Leitenacker and sends.</summary>
+    Private Sub Senden(ByVal f As frmGlobalGapDrucken, ByVal bAlles As Boolean)
+        ChooseCode(f.cboBetrieb, "B1")
+        f.radErsteabgabe.Checked = True
+        f.dtFilterBis.Value = Now.Date
+        f.chkSendAlles.Checked = bAlles
+        ClickCell(f.grdWiesen, 1, 1)
+        f.cmdOnlineSend.PerformClick()
+    End Sub
+
+    ' VOG: the second submission adds the ecological measure (two rows, each with an ID from the measure's
+    ' code) to what the association holds of the first.
+    <Fact>
+    Public Sub SecondSubmissionAddsEachRowOfTheEcologicalMeasureToWhatTheAssociationHolds()
+        Dim sRun As String = Mitglied("VOG")
+        Dim sCode As String = CreateGUID()
+        conn.Execute("INSERT INTO Massnahmen (Code, Wirtschaftsjahr, Erstellungsdatum, Anwender) VALUES ('" & sCode & "', 2026, '" & Format(Now.Date, "yyyy-MM-dd 00:00:00") & "', 'P1')")
+        conn.Execute("INSERT INTO MassnahmenWiesenabschnitte (Code, Wirtschaftsjahr, WiesenabschnittCode) VALUES ('" & sCode & "', 2026, 'WAB1')")
+        For Each m In {"A1", "A2"}
+            conn.Execute("INSERT INTO Massnahmenpunkte (Code, Wirtschaftsjahr, Massnahme) VALUES ('" & sCode & "', 2026, '" & m & "')")
+        Next
+        File.WriteAllText(Path.Combine(sRun, "importprodata.json"), "{""Fields"": {""Erntejahr"": 2026, ""AgrarbetriebUUID"": ""c0ffee00-0067-0175-0000-000000000001"", ""Typ"": ""Abgabe""}, " &
+                          """Collections"": {""AndereMassnahme"": {""Data"": [{""Fields"": {""AnwendungID"": ""9_67-175"", ""Datum"": ""2026-05-02""}}]}}}")
+        Using d As New Dialogs, f As frmGlobalGapDrucken = Open()
+            f.chkJsonImport.Checked = True
+            Senden(f, False)
+            f.chkJsonImport.Checked = False
+            f.radZweiteabgabe.Checked = True
+            f.radOeko.Checked = True
+            f.cmdOnlineSend.PerformClick()
+        End Using
+        Dim sId As String = Mid(sCode, 2, 23) & "_67-175-"
+        Dim held = Newtonsoft.Json.Linq.JObject.Parse(getDataAwsgetMongo("and", "67-175")).SelectTokens("AndereMassnahme.Data[*].Fields.AnwendungID")
+        Assert.Equal({"9_67-175", sId & "A1", sId & "A2"}, held.Select(Function(t) CStr(t)))
+    End Sub
+
+    ' GARVIVO: the whole send warns of the dose above the product's maximum per hectare with the amount
+    ' the section got (all 1 kg: 0,2 kg/hl on its 5 hl).
+    <Fact>
+    Public Sub WholeSendWarnsOfTheDoseAboveTheMaximumWithTheSectionsAmount()
+        Mitglied("GARVIVO")
+        conn.Execute("INSERT INTO Einheiten (Code, Bezeichnung, Aktiv, VerbandCode) VALUES ('E1', 'kg', -1, 'KG')")
+        conn.Execute("INSERT INTO Mittel (Code, Bezeichnung, Mittelart, Einheitnr, Handelsregisternr, MittelcodeVB, Aktiv, MaxDosisProAnw) VALUES ('M1', 'Score', '1', 'E1', '710', '710', -1, 1)")
+        conn.Execute("INSERT INTO Maschinen (Code, Aktiv, Bezeichnung, Geraeteartcode, VerbandCode) VALUES ('MA1', -1, 'Sprüher Lipco', '4', 'G-1')")
+        conn.Execute("INSERT INTO Buchung (Code, Buchungsnr, Wirtschaftsjahr, Buchungsdatum, BuchungsartCode, Gap, Gesamthl, GesamtFlaeche, Spritzvermerk) VALUES ('BU1', 1, 2026, '" & Format(Now.Date, "yyyy-MM-dd 00:00:00") & "', '2', -1, 5, 5000, '')")
+        conn.Execute("INSERT INTO BuchungMittel (Code, Buchungsnr, Wirtschaftsjahr, Mittelcode, Einheit, Menge_hl, Menge) VALUES ('BM1', 1, 2026, 'M1', 'kg', 0.2, 1)")
+        conn.Execute("INSERT INTO BuchungMittelEinsatzgrund (Code, Buchungsnr, Wirtschaftsjahr, Mittelcode, Einsatzgrund) VALUES ('BE1', 1, 2026, 'M1', '101')")
+        conn.Execute("INSERT INTO BuchungWiesenabschnitte (Code, Buchungsnr, Wirtschaftsjahr, WiesenabschnittCode, Flaeche, hl) VALUES ('BW1', 1, 2026, 'WAB1', 5000, 5)")
+        conn.Execute("INSERT INTO BuchungMaschinen (Code, Buchungsnr, Wirtschaftsjahr, Maschinencode) VALUES ('BMA1', 1, 2026, 'MA1')")
+        conn.Execute("INSERT INTO BuchungPersonen (Code, Buchungsnr, Wirtschaftsjahr, Personencode) VALUES ('BP1', 1, 2026, 'P1')")
+        Using d As New Dialogs With {.Answer = DialogResult.Cancel}, f As frmGlobalGapDrucken = Open()
+            Senden(f, True)
+            Assert.Contains(d.Seen, Function(s) s.StartsWith("Überschreitung Maxmenge/Ha: Überschreitung Maxmenge/HA bei Buchung 1/") And s.Contains(" für das Mittel Score - Menge/Eff.: 1 Menge/Ha: 2 Max-Menge/Ha: 1 - "))
+        End Using
+    End Sub
+
+    ' GARVIVO: a count goes out with the section's share of the count's area as its factor (the whole of
+    ' it: 1), as the stand-in server keeps it.
+    <Fact>
+    Public Sub CountIsSentWithTheSectionsShareAsItsFactor()
+        Mitglied("GARVIVO")
+        Dim sCode As String = CreateGUID()
+        conn.Execute("INSERT INTO Zaehlungen (Code, Wirtschaftsjahr, Anwender, ZaehlungsArt, ZaehlMethode) VALUES ('" & sCode & "', 2026, 'P1', '1', '1')")
+        conn.Execute("INSERT INTO ZaehlungenWiesenabschnitte (Code, Wirtschaftsjahr, WiesenabschnittCode) VALUES ('" & sCode & "', 2026, 'WAB1')")
+        conn.Execute("INSERT INTO ZaehlungenPunkte (Code, Wirtschaftsjahr, Datum, Stunden, Zaehlergebnisart, Zaehlgrund, Zaehlergebnis, Zaehleinheit) VALUES ('" & sCode & "', 2026, '" & Format(Now.Date, "yyyy-MM-dd 00:00:00") & "', 4, '1', '1', 3, '1')")
+        Using d As New Dialogs, f As frmGlobalGapDrucken = Open()
+            f.radKrankheiten.Checked = True
+            Senden(f, False)
+            Assert.Contains("Ergebnis Abgabe Digitales Betriebsheft: Abgabe der Auszählungen des digitalen Betriebsheftes erfolgreich abgeschlossen", d.Seen)
+        End Using
+        Dim kept = Xml.Linq.XDocument.Load("/var/lib/dalnerio-server/store/mitglied-67-175/Massnahmen.xml").Descendants
+        Dim zaehlung = kept.Single(Function(x) x.Name.LocalName = "ID" AndAlso x.Value = sCode).Parent
+        Assert.Equal("1", zaehlung.Descendants.Single(Function(x) x.Name.LocalName = "Faktor").Value)
+    End Sub
 End Class
