@@ -371,8 +371,8 @@ Partial Module DalnerioMod
                             rsz1.Open("SELECT * FROM BuchungMaterial WHERE BuchungsNr =" &
                                     NumLiteral(IstNull(rsBuchung.Fields("Buchungsnr").Value)) &
                                     " AND wirtschaftsjahr =" & NumLiteral(rsBuchung.Fields("wirtschaftsjahr").Value) &
-                                    " And Mittelcode ='" &
-                                    Replace(rsBuchung.Fields("Mittelcode").Value & "", "'", "''") &
+                                    " And Materialcode ='" &
+                                    Replace(rsBuchung.Fields("Materialcode").Value & "", "'", "''") &
                                     "'", conn, 0, 2)
 
                             If rsz1.EOF And rsz1.BOF Then
@@ -411,8 +411,8 @@ Partial Module DalnerioMod
                     Do
 
 
-                        ' Reasons are matched by booking number, season and product code.
-                        rsz1.Open("SELECT * FROM BuchungMittelEinsatzgrund WHERE BuchungsNr =" & NumLiteral(IstNull(rsBuchung.Fields("Buchungsnr").Value)) & " AND wirtschaftsjahr =" & NumLiteral(rsBuchung.Fields("wirtschaftsjahr").Value) & " And Mittelcode ='" & Replace(rsBuchung.Fields("Mittelcode").Value & "", "'", "''") & "'", conn, 0, 2)
+                        ' Reasons are matched by booking number, season, product code and reason code.
+                        rsz1.Open(ParameterAbfrage("SELECT * FROM BuchungMittelEinsatzgrund WHERE BuchungsNr =" & NumLiteral(IstNull(rsBuchung.Fields("Buchungsnr").Value)) & " AND wirtschaftsjahr =" & NumLiteral(rsBuchung.Fields("wirtschaftsjahr").Value) & " And Mittelcode ='" & Replace(rsBuchung.Fields("Mittelcode").Value & "", "'", "''") & "' And einsatzgrundcode = ?", IstNull(rsBuchung.Fields("einsatzgrundcode").Value)), , 0, 2)
 
                         If rsz1.EOF And rsz1.BOF Then
                             rsz1.AddNew()

@@ -916,4 +916,28 @@ Public Class frmBuchungenTests
 
 #End Region
 
+    ' Importing a booking that is there already keeps one row of its material line, and every use
+    ' reason of its product.
+    <Fact>
+    Public Sub ImportKeepsOneMaterialLineAndEveryReasonOfAProduct()
+        Stammdaten()
+        conn.Execute("INSERT INTO dwlVermarktungsbetriebe (Code, Verband) VALUES ('VB1', 'VOG')")
+        conn.Execute("UPDATE Betriebe SET Standard = -1, dwlUsername = 'gruber', dwlpassword = 'geheim', Vermarktungsbetrieb = 'VB1'")
+        Buchung(7, "2", Now.Date.AddDays(-1), "WA1", "M1")
+        conn.Execute("INSERT INTO BuchungMaterial (Code, Buchungsnr, Wirtschaftsjahr, Materialcode, Menge, Zeile) VALUES ('BMA7', 7, 2026, 'D10', 10, 1)")
+        conn.Execute("INSERT INTO BuchungMittelEinsatzgrund (Code, Buchungsnr, Wirtschaftsjahr, Mittelcode, Einsatzgrundcode, Einsatzgrund) VALUES ('BE1', 7, 2026, 'M1', 'G1', 'Schorf')")
+        conn.Execute("INSERT INTO BuchungMittelEinsatzgrund (Code, Buchungsnr, Wirtschaftsjahr, Mittelcode, Einsatzgrundcode, Einsatzgrund) VALUES ('BE2', 7, 2026, 'M1', 'G2', 'Mehltau')")
+        Directory.CreateDirectory(Path.Combine(sRun, "c:", "Programme", "Alvara", "Import"))
+        conn.Close()
+        File.Copy(Path.Combine(sRun, "Dalnerio.mdb"), Path.Combine(sRun, "c:", "Programme", "Alvara", "Import", "dalnerio.mdb"))
+        Connection_Open("Backup")
+        conn.Execute("DELETE FROM BuchungMittelEinsatzgrund")
+        Using d As New Dialogs, b As frmBuchungen = Open()
+            b.dtFilterVon.Value = Now.Date.AddDays(-10)
+            b.ImportBuchungenToolStripMenuItemVonDatum.PerformClick()
+        End Using
+        Assert.Equal(1L, TestRun.Scalar("SELECT COUNT(*) FROM BuchungMaterial WHERE Buchungsnr = 7"))
+        Assert.Equal("Mehltau,Schorf", TestRun.Scalar("SELECT group_concat(Einsatzgrund) FROM (SELECT Einsatzgrund FROM BuchungMittelEinsatzgrund WHERE Buchungsnr = 7 ORDER BY Einsatzgrund)"))
+    End Sub
+
 End Class
