@@ -157,9 +157,9 @@ Module DalnerioMod
         ' LoadXml throws if the service answers with something that is not XML.
         xmlBez.LoadXml(sControlString)
 
-        ' The field variables are cleared only here, once per Collections node. A Wirkung or
-        ' Wartefrist object that lacks a field therefore keeps the value read for the object
-        ' before it.
+        ' These field variables are cleared once per Collections node, so a Wartefrist object
+        ' that lacks a field keeps the value read for the object before it. The limits of a
+        ' Wirkung are cleared for each Wirkung object.
         For Each XmlCollectionsNode In xmlBez.SelectNodes("Object/Collections")
 
             sWirkungStart = ""
@@ -171,31 +171,10 @@ Module DalnerioMod
             sWartefristStatus = ""
             sLatz = ""
             sWartefristKulturCode = ""
-            sCollKultur = ""
-            sCollSort = ""
             sWartefristAnbRl = ""
             sQ = ""
             sZugelassenAb = ""
             sZugelassenBis = ""
-            sEinsWeise = ""
-            sCollWirkung = ""
-            sMaxEinsJahr = ""
-            sMaxEinsFolge = ""
-            sMaxMengeJahr = ""
-            sMinAbst = ""
-            sMaxAbst = ""
-            sMinDosi = ""
-            sMaxDosi = ""
-            sMaxMengEins = ""
-            sCollMaxEinsJahr = ""
-            sCollMaxEinsFolge = ""
-            sCollMaxMengeJahr = ""
-            sCollMinAbst = ""
-            sCollMaxAbst = ""
-            sCollMinDosi = ""
-            sCollMaxDosi = ""
-            sCollAnbrl = ""
-            sCollAnbaurl = ""
 
             For Each XmlSubNode In XmlCollectionsNode.ChildNodes
 
@@ -310,6 +289,27 @@ Module DalnerioMod
                         ibm = 0
 
                         For Each XmlObjectNode In XmlSubNode.SelectNodes("Data/Object")
+                            sCollKultur = ""
+                            sCollSort = ""
+                            sEinsWeise = ""
+                            sCollWirkung = ""
+                            sMaxEinsJahr = ""
+                            sMaxEinsFolge = ""
+                            sMaxMengeJahr = ""
+                            sMinAbst = ""
+                            sMaxAbst = ""
+                            sMinDosi = ""
+                            sMaxDosi = ""
+                            sMaxMengEins = ""
+                            sCollMaxEinsJahr = ""
+                            sCollMaxEinsFolge = ""
+                            sCollMaxMengeJahr = ""
+                            sCollMinAbst = ""
+                            sCollMaxAbst = ""
+                            sCollMinDosi = ""
+                            sCollMaxDosi = ""
+                            sCollAnbrl = ""
+                            sCollAnbaurl = ""
 
                             For Each XmlFieldNode In XmlObjectNode.ChildNodes
 

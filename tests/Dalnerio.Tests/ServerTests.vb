@@ -422,4 +422,13 @@ Public Class ServerTests
             Next
         End Try
     End Sub
+
+    ' The second effect of a product, without a guideline restriction, takes none from the first.
+    <Fact>
+    Public Sub EffectWithoutGuidelineRestrictionTakesNoneFromTheOneBefore()
+        TestRun.Open()
+        Farm("VOG")
+        Dim a() As String = qryWirkstoffMittel("711", "Schwefel Fein")("Wirkung_001_2").Split("|"c)
+        Assert.Equal("10||", a(4) & "|" & a(13) & "|" & a(19))
+    End Sub
 End Class
