@@ -280,7 +280,7 @@ Partial Module DalnerioMod
                         buffer = System.Text.Encoding.Default.GetBytes(geraeteartCode)
                         geraeteartCode = System.Text.Encoding.UTF8.GetString(buffer)
                     Case "Gesperrt"
-                        geraetAktiv = ch3.InnerText
+                        geraetAktiv = Not CBool(ch3.InnerText)
                     Case "Kuerzel"
                         geraetkuerzel = ch3.InnerText
                         buffer = System.Text.Encoding.Default.GetBytes(geraetkuerzel)

@@ -431,4 +431,22 @@ Public Class ServerTests
         Dim a() As String = qryWirkstoffMittel("711", "Schwefel Fein")("Wirkung_001_2").Split("|"c)
         Assert.Equal("10||", a(4) & "|" & a(13) & "|" & a(19))
     End Sub
+
+    ' Geräte empfangen (VOG): a device the association has locked is listed inactive, an unlocked one active.
+    <Fact>
+    Public Sub LockedDeviceOfTheAssociationIsReceivedInactive()
+        TestRun.Open()
+        Farm("VOG")
+        Dim sCode As String = "V-" & Guid.NewGuid.ToString("N").Substring(0, 8)
+        For Each g As String In {"1", "0"}
+            Geraet_Senden_VOG("mitglied-67-175", "Apfelbaum1", "{""Fields"": {""Code"": """ & sCode & g & """, ""Geraeteart"": ""4"", ""Name"": ""Sprüher"", ""Rahmennummer"": ""R-7"", ""Gesperrt"": """ & g & """}}", False, False, sCode & g)
+        Next
+        Using d As New Dialogs, f As New frmMaschinen
+            f.Show()
+            f.tabMain.SelectedTab = f.tabOnlineSenden
+            Pick(f.cboBetrieb, "B1")
+            f.cmdDownloadGeraete.PerformClick()
+        End Using
+        Assert.Equal("-1 0", Scalar("SELECT group_concat(Aktiv, ' ') FROM (SELECT Aktiv FROM dwlGeraete WHERE Code LIKE '" & sCode & "%' ORDER BY Code)"))
+    End Sub
 End Class
