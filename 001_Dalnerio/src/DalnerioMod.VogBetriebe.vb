@@ -344,8 +344,6 @@ Partial Module DalnerioMod
         url += blparameter
 
         client = New WebClient()
-        username = HttpUtility.UrlEncode(username)
-        password = HttpUtility.UrlEncode(password)
         url = HttpUtility.UrlEncode(typ)
         blcode = HttpUtility.UrlEncode(blcode)
         sQuelle = String.Concat("username=", username, "&password=", password, "&url=", url, "&year=", nWirtschaftsJahr, "&blcode=", blcode)
@@ -395,8 +393,6 @@ Partial Module DalnerioMod
         url += blparameter
 
         client = New WebClient()
-        username = HttpUtility.UrlEncode(username)
-        password = HttpUtility.UrlEncode(password)
         url = HttpUtility.UrlEncode(typ)
         code = HttpUtility.UrlEncode(code)
         sQuelle = String.Concat("username=", username, "&password=", password, "&url=", url, "&year=", nWirtschaftsJahr, "&blcode=", code)

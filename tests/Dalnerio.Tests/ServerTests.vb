@@ -121,11 +121,13 @@ Public Class ServerTests
         End Using
     End Sub
 
-    ' WI-13, VOG branch: the association's lists, split-coded values and farm lookups land in the dwl tables.
+    ' WI-13, VOG branch: the association's lists, split-coded values and farm lookups land in the dwl tables,
+    ' also with a login whose user and password hold characters that the address encodes.
     <Fact>
     Public Sub CadastralDataIsDownloadedFromTheAssociation()
         TestRun.Open()
         Farm("VOG")
+        conn.Execute("UPDATE Betriebe SET dwlUsername = '<DWL_TEST_USERNAME>', dwlpassword = '<DWL_TEST_PASSWORD>'")
         Using d As New Dialogs With {.Answer = DialogResult.No}, f As New frmWiesen
             f.Show()
             Pick(f.cboDwlBetrieb, "B1")
