@@ -133,9 +133,8 @@ Partial Module DalnerioMod
         'Wirkstoff, Kultur, Anbaurichtlinien, Wirkung, Max. Einsätze/Jahr, Max. Einsätze in Folge, Max. Menge im Kalenderjahr
         '- Max. Einheit, Min. Abstand in Tagen, Max. Abstand in Tagen, Max. Einsätze alle Jahre, Sorte
         For Each collectionNode In doc.SelectNodes("List/Data/Object")
-            ' These values are reset per substance only. Kultur, Anbaurichtlinie, Sorte and
-            ' Wirkung therefore carry over to the next restriction of the same substance if it
-            ' omits them.
+            ' These values are reset per substance. Kultur, Anbaurichtlinie, Sorte and Wirkung
+            ' are reset per restriction below.
             wzähler = 0
             text1 = ""
             text2 = ""
@@ -143,11 +142,7 @@ Partial Module DalnerioMod
             wirkstoffgruppe = ""
             text4 = ""
             text8 = ""
-            kultur = ""
-            anbaurichtlinie = ""
             wirkstoffcode = ""
-            sorte = ""
-            wirkung = ""
             For Each fieldsNode In collectionNode.ChildNodes
                 Select Case fieldsNode.Name
                     Case "Fields"
@@ -196,8 +191,13 @@ Partial Module DalnerioMod
                         ' Collection/Data/Object/Fields below the Collections node.
                         For Each dataobjectNode In fieldsNode.SelectNodes("Collection/Data/Object/Fields")
                             layer5 = ""
-                            ' The numeric limits are reset per restriction, so a missing limit is
-                            ' stored as empty, not inherited.
+                            ' Kultur, Anbaurichtlinie, Sorte, Wirkung and the numeric limits are
+                            ' reset per restriction, so a missing one is stored as empty, not
+                            ' inherited.
+                            kultur = ""
+                            anbaurichtlinie = ""
+                            sorte = ""
+                            wirkung = ""
                             maxbehandlungprojahr = ""
                             maxeinsaetzefolge = ""
                             maxprojahrbehandlung = ""

@@ -170,6 +170,8 @@ Public Class ServerTests
         Assert.Equal("2", Scalar("SELECT DuengerArtCode FROM dwlpositivlisteDuenger WHERE Handelsname = 'Kali 60'"))
         Assert.Equal(185.0, Scalar("SELECT maxmenge FROM Naehrstoffe WHERE Bezeichnung = 'K2O - Kaliumoxid'"))
         Assert.Equal(8.0, Scalar("SELECT Einsatzbeschr FROM Wirkstoffgruppe WHERE Code = 'M1'"))
+        ' The substance's general restriction, after one for a variety, gives it its limits.
+        Assert.Equal("6", Scalar("SELECT maxbehandlung FROM Wirkstoffe WHERE Code = '2401'") & "")
         Assert.Equal("Landhandel Süd", Scalar("SELECT name FROM sd_vertrieb WHERE uid = 'V1'"))
         ' A fungicide of the list is taken over as a plant-protection product (Mittelart 1), not a herbicide.
         fMittel = New frmSpritzmittel
