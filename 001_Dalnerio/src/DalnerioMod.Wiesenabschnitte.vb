@@ -176,8 +176,8 @@ Partial Module DalnerioMod
                 sbruehmenge = Replace(bruehmenge.ToString, ",", ".")
                 sbaumhoehe = Replace(baumhoehe.ToString, ",", ".")
             Else
-                sbruehmenge = bruehmenge.ToString
-                sbaumhoehe = baumhoehe.ToString
+                sbruehmenge = Replace(bruehmenge.ToString, ",", ".")
+                sbaumhoehe = Replace(baumhoehe.ToString, ",", ".")
             End If
             Dim strWA As String = "<vegetationsjahr><Vegetationsjahre xmlns='http://localhost/nutriWebServices/v0003'><Vegetationsjahr><Jahr>" & wnr & "</Jahr><WiesenabschnittCode>" & Vcode & "</WiesenabschnittCode><Baumhoehe>" & sbaumhoehe & "</Baumhoehe><Bruehmenge>" & sbruehmenge & "</Bruehmenge><Pilzresistent>" & bpilz.ToString.ToLower & "</Pilzresistent><KeineErnte>" & keineernte.ToString.ToLower & "</KeineErnte><Anmerkung>" & vermerk & "</Anmerkung></Vegetationsjahr></Vegetationsjahre></vegetationsjahr>"
 

@@ -453,4 +453,15 @@ Public Class ServerTests
         End Using
         Assert.Equal("-1 0", Scalar("SELECT group_concat(Aktiv, ' ') FROM (SELECT Aktiv FROM dwlGeraete WHERE Code LIKE '" & sCode & "%' ORDER BY Code)"))
     End Sub
+
+    ' In SQL-Server mode the vegetation data sent without a harvest carry tree height and spray
+    ' volume with a decimal point.
+    <Fact>
+    Public Sub VegetationDataWithoutHarvestAreSentWithADecimalPoint()
+        TestRun.Open()
+        sAccess = "0"
+        Dim sTicket As String = GetTicketid_user_pass("mitglied-67-175", "Apfelbaum1", "GARVIVO")
+        Assert.Contains("Erfolgreich", WiesenabschickenKeineErnte("WAB1", "67-175-1012", "GARVIVO", sTicket, "Leitenacker", 5000, 2026, "", "", "", 3.5, 12.5, False, 0, True, ""))
+        Assert.Contains("<Baumhoehe>3.5</Baumhoehe><Bruehmenge>12.5</Bruehmenge>", New garvivo.betriebsheft.XWSNutriExchangeService().getVegetationsjahr(sTicket, 2026).OuterXml)
+    End Sub
 End Class
