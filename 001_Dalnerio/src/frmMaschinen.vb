@@ -635,8 +635,14 @@ Public Class frmMaschinen
             Select Case node.Name
                 ' -geräte
                 Case Is = "Geraet"
-                    ' The s-variables and bAktiv are not reset per device. A Geraet element that
-                    ' lacks a child keeps the previous device's value for that field.
+                    ' The s-variables and bAktiv are reset per device, so a Geraet element that
+                    ' lacks a child is stored with an empty value (False for Aktiv) for it.
+                    sCode = ""
+                    sBezeichnung = ""
+                    sGeraeteartCode = ""
+                    sFahrgestellnummer = ""
+                    sKuerzel = ""
+                    bAktiv = False
                     For Each child_node In node.ChildNodes
                         Select Case child_node.Name
                             Case Is = "Code" : sCode = child_node.InnerText

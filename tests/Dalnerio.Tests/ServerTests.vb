@@ -454,6 +454,25 @@ Public Class ServerTests
         Assert.Equal("-1 0", Scalar("SELECT group_concat(Aktiv, ' ') FROM (SELECT Aktiv FROM dwlGeraete WHERE Code LIKE '" & sCode & "%' ORDER BY Code)"))
     End Sub
 
+    ' Geräte empfangen (cooperative): a device without a chassis number is stored without one, and
+    ' without Aktiv inactive, whatever the device before it had.
+    <Fact>
+    Public Sub DeviceWithoutChassisNumberIsReceivedWithoutOne()
+        TestRun.Open()
+        Farm()
+        Dim sCode As String = "G-" & Guid.NewGuid.ToString("N").Substring(0, 8)
+        Dim doc As New Xml.XmlDocument
+        doc.LoadXml("<Geraete xmlns='http://localhost/nutriWebServices/v0003'><Geraet><Code>" & sCode & "A</Code><Fahrgestellnummer>R-77</Fahrgestellnummer><Aktiv>true</Aktiv></Geraet><Geraet><Code>" & sCode & "B</Code></Geraet></Geraete>")
+        Call New garvivo.betriebsheft.XWSNutriExchangeService().insUpGeraet(GetTicketid_user_pass("mitglied-67-175", "Apfelbaum1", "GARVIVO"), doc.DocumentElement)
+        Using d As New Dialogs, f As New frmMaschinen
+            f.Show()
+            f.tabMain.SelectedTab = f.tabOnlineSenden
+            Pick(f.cboBetrieb, "B1")
+            f.cmdDownloadGeraete.PerformClick()
+        End Using
+        Assert.Equal("|0", Scalar("SELECT IFNULL(Fahrgestellnummer, '') || '|' || Aktiv FROM dwlGeraete WHERE Code = '" & sCode & "B'"))
+    End Sub
+
     ' In SQL-Server mode the vegetation data sent without a harvest carry tree height and spray
     ' volume with a decimal point.
     <Fact>
