@@ -121,11 +121,13 @@ Public Class ServerTests
         End Using
     End Sub
 
-    ' WI-13, VOG branch: the association's lists, split-coded values and farm lookups land in the dwl tables.
+    ' WI-13, VOG branch: the association's lists, split-coded values and farm lookups land in the dwl tables,
+    ' also with a login whose user and password hold characters that the address encodes.
     <Fact>
     Public Sub CadastralDataIsDownloadedFromTheAssociation()
         TestRun.Open()
         Farm("VOG")
+        conn.Execute("UPDATE Betriebe SET dwlUsername = '<DWL_TEST_USERNAME>', dwlpassword = '<DWL_TEST_PASSWORD>'")
         Using d As New Dialogs With {.Answer = DialogResult.No}, f As New frmWiesen
             f.Show()
             Pick(f.cboDwlBetrieb, "B1")
@@ -168,6 +170,8 @@ Public Class ServerTests
         Assert.Equal("2", Scalar("SELECT DuengerArtCode FROM dwlpositivlisteDuenger WHERE Handelsname = 'Kali 60'"))
         Assert.Equal(185.0, Scalar("SELECT maxmenge FROM Naehrstoffe WHERE Bezeichnung = 'K2O - Kaliumoxid'"))
         Assert.Equal(8.0, Scalar("SELECT Einsatzbeschr FROM Wirkstoffgruppe WHERE Code = 'M1'"))
+        ' The substance's general restriction, after one for a variety, gives it its limits.
+        Assert.Equal("6", Scalar("SELECT maxbehandlung FROM Wirkstoffe WHERE Code = '2401'") & "")
         Assert.Equal("Landhandel Süd", Scalar("SELECT name FROM sd_vertrieb WHERE uid = 'V1'"))
         ' A fungicide of the list is taken over as a plant-protection product (Mittelart 1), not a herbicide.
         fMittel = New frmSpritzmittel
@@ -421,5 +425,62 @@ Public Class ServerTests
                 File.WriteAllBytes(k.Key, k.Value)
             Next
         End Try
+    End Sub
+
+    ' The second effect of a product, without a guideline restriction, takes none from the first.
+    <Fact>
+    Public Sub EffectWithoutGuidelineRestrictionTakesNoneFromTheOneBefore()
+        TestRun.Open()
+        Farm("VOG")
+        Dim a() As String = qryWirkstoffMittel("711", "Schwefel Fein")("Wirkung_001_2").Split("|"c)
+        Assert.Equal("10||", a(4) & "|" & a(13) & "|" & a(19))
+    End Sub
+
+    ' Geräte empfangen (VOG): a device the association has locked is listed inactive, an unlocked one active.
+    <Fact>
+    Public Sub LockedDeviceOfTheAssociationIsReceivedInactive()
+        TestRun.Open()
+        Farm("VOG")
+        Dim sCode As String = "V-" & Guid.NewGuid.ToString("N").Substring(0, 8)
+        For Each g As String In {"1", "0"}
+            Geraet_Senden_VOG("mitglied-67-175", "Apfelbaum1", "{""Fields"": {""Code"": """ & sCode & g & """, ""Geraeteart"": ""4"", ""Name"": ""Sprüher"", ""Rahmennummer"": ""R-7"", ""Gesperrt"": """ & g & """}}", False, False, sCode & g)
+        Next
+        Using d As New Dialogs, f As New frmMaschinen
+            f.Show()
+            f.tabMain.SelectedTab = f.tabOnlineSenden
+            Pick(f.cboBetrieb, "B1")
+            f.cmdDownloadGeraete.PerformClick()
+        End Using
+        Assert.Equal("-1 0", Scalar("SELECT group_concat(Aktiv, ' ') FROM (SELECT Aktiv FROM dwlGeraete WHERE Code LIKE '" & sCode & "%' ORDER BY Code)"))
+    End Sub
+
+    ' Geräte empfangen (cooperative): a device without a chassis number is stored without one, and
+    ' without Aktiv inactive, whatever the device before it had.
+    <Fact>
+    Public Sub DeviceWithoutChassisNumberIsReceivedWithoutOne()
+        TestRun.Open()
+        Farm()
+        Dim sCode As String = "G-" & Guid.NewGuid.ToString("N").Substring(0, 8)
+        Dim doc As New Xml.XmlDocument
+        doc.LoadXml("<Geraete xmlns='http://localhost/nutriWebServices/v0003'><Geraet><Code>" & sCode & "A</Code><Fahrgestellnummer>R-77</Fahrgestellnummer><Aktiv>true</Aktiv></Geraet><Geraet><Code>" & sCode & "B</Code></Geraet></Geraete>")
+        Call New garvivo.betriebsheft.XWSNutriExchangeService().insUpGeraet(GetTicketid_user_pass("mitglied-67-175", "Apfelbaum1", "GARVIVO"), doc.DocumentElement)
+        Using d As New Dialogs, f As New frmMaschinen
+            f.Show()
+            f.tabMain.SelectedTab = f.tabOnlineSenden
+            Pick(f.cboBetrieb, "B1")
+            f.cmdDownloadGeraete.PerformClick()
+        End Using
+        Assert.Equal("|0", Scalar("SELECT IFNULL(Fahrgestellnummer, '') || '|' || Aktiv FROM dwlGeraete WHERE Code = '" & sCode & "B'"))
+    End Sub
+
+    ' In SQL-Server mode the vegetation data sent without a harvest carry tree height and spray
+    ' volume with a decimal point.
+    <Fact>
+    Public Sub VegetationDataWithoutHarvestAreSentWithADecimalPoint()
+        TestRun.Open()
+        sAccess = "0"
+        Dim sTicket As String = GetTicketid_user_pass("mitglied-67-175", "Apfelbaum1", "GARVIVO")
+        Assert.Contains("Erfolgreich", WiesenabschickenKeineErnte("WAB1", "67-175-1012", "GARVIVO", sTicket, "Leitenacker", 5000, 2026, "", "", "", 3.5, 12.5, False, 0, True, ""))
+        Assert.Contains("<Baumhoehe>3.5</Baumhoehe><Bruehmenge>12.5</Bruehmenge>", New garvivo.betriebsheft.XWSNutriExchangeService().getVegetationsjahr(sTicket, 2026).OuterXml)
     End Sub
 End Class
