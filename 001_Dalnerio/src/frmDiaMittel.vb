@@ -511,7 +511,7 @@ Public Class frmDiaMittel
         grdMittel.Select(xRow, 1)
     End Sub
     ''' <summary>
-    ''' This rebuilds the grid around a typed letter. Rows passing the column-7 test are buffered in
+    ''' This rebuilds the grid around a typed letter. Rows marked in column 8 are buffered in
     ''' grdHidden and put back at the top with the mark -1. Then every active product whose name
     ''' starts with skey is appended below them. The buffer loop stops at the first such row with an
     ''' empty name.
@@ -532,7 +532,7 @@ Public Class frmDiaMittel
         ' grdHidden is cleared to its header row before buffering, so rows from an earlier key
         ' press never carry over.
         For xRow = 1 To grdMittel.Rows.Count - 1
-            If grdMittel(xRow, 7) = True Then
+            If grdMittel(xRow, 8) = True Then
                 If grdMittel(xRow, 1) <> "" Then
                     grdHidden.AddItem("")
                     grdHidden(nHiddenRows, 0) = grdMittel(xRow, 0)

@@ -781,6 +781,27 @@ Public Class frmBuchungenTests
     End Sub
 
     <Fact>
+    Public Sub AProductMarkedInTheDialogStaysMarkedAtTheTopWhenALetterIsTyped()
+        Stammdaten()
+        conn.Execute("INSERT INTO Mittel (Code, Bezeichnung, Aktiv, Mittelart, Einheitnr, Einsatzmenge_hl) VALUES ('M2', 'Score', -1, '1', 'E1', 0.1)")
+        conn.Execute("INSERT INTO Mittel (Code, Bezeichnung, Aktiv, Mittelart, Einheitnr, Einsatzmenge_hl) VALUES ('M3', 'Captan', -1, '1', 'E1', 0.1)")
+        Using d As New Dialogs, b As frmBuchungen = Open()
+            b.cmdNew.PerformClick()
+            Dim sListe As String = ""
+            WhenShown(Of frmDiaMittel)(Sub(f)
+                                          f.grdMittel.Select(f.grdMittel.FindRow("Score", 1, 1, False, True, False), 1)
+                                          Raise(f.grdMittel, "OnKeyDown", New KeyEventArgs(Keys.Space))
+                                          Raise(f.grdMittel, "OnKeyDown", New KeyEventArgs(Keys.C))
+                                          sListe = String.Join("|", From r In Enumerable.Range(1, f.grdMittel.Rows.Count - 1) Select f.grdMittel(r, 1))
+                                          f.cmdSetData.PerformClick()
+                                      End Sub)
+            b.cmdShowDiaMittelMaterial.PerformClick()
+            Assert.Equal("Score|Captan", sListe)
+            Assert.Equal("M2", b.grdMittel(1, 1))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub MaterialOfTheChosenTypeEntersTheBookingWithQuantityAndPrice()
         Stammdaten()
         For Each s As String In {
