@@ -52,9 +52,9 @@ Partial Public Class frmBuchungen
             grdMaschinen.Item(e.Row, 2) = getMaschinenKosten(grdMaschinen.Item(e.Row, 1))
         End If
 
-        ' Only edits to columns 3 and 4 refresh the machine sum; edits to other columns leave it
+        ' Only edits to columns 2 and 3 refresh the machine sum; edits to other columns leave it
         ' unchanged.
-        bCalc = e.Col = 3 Or e.Col = 4
+        bCalc = e.Col = 2 Or e.Col = 3
 
         If bCalc Then
             CalcMaschinen()
@@ -165,9 +165,10 @@ Partial Public Class frmBuchungen
         iRowCount = 0
         total = 0
         For i = 1 To grdMittel.Rows.Count - 1
-            ' The sum uses column 2 times column 7, the same product that AfterEdit writes into
-            ' column 8. The line cost is not written back to the grid here.
+            ' The sum uses column 2 times column 7, which is also written into column 8 as the
+            ' line cost.
             ll = ll + grdMittel.Item(i, 2) * grdMittel.Item(i, 7)
+            grdMittel.Item(i, 8) = grdMittel.Item(i, 2) * grdMittel.Item(i, 7)
             If Trim(grdMittel.Item(i, 1)) <> "" Then iRowCount = iRowCount + 1
         Next
         lblsummittelnr.Text = Format(ll, "N2")

@@ -196,6 +196,20 @@ Public Class frmBuchungenTests
     End Sub
 
     <Fact>
+    Public Sub ATypedPriceGivesTheLineCostAndSumOfAProductAndOfAMachine()
+        Stammdaten()
+        Using d As New Dialogs, b As frmBuchungen = NeueBuchung()
+            TypeCell(b.grdMittel, 1, 7, "5")
+            TypeCell(b.grdMittel, 1, 2, "12")
+            TypeCell(b.grdMaschinen, 1, 2, "40")
+            Assert.Equal({60.0, 80.0}, {CDbl(b.grdMittel(1, 8)), CDbl(b.grdMaschinen(1, 4))})
+            Assert.Equal("60,00 80,00", b.lblsummittelnr.Text & " " & b.lblsummaschinennr.Text)
+            b.cmdSave.PerformClick()
+            Assert.Equal(60.0, CDbl(TestRun.Scalar("SELECT Kosten FROM BuchungMittel")))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub TheDeletePictureRemovesAProductRowWithItsReasons()
         Stammdaten()
         Using d As New Dialogs, b As frmBuchungen = NeueBuchung()
