@@ -700,8 +700,9 @@ Schleife4:
                                         Loop
                                         rsTemp.Close()
                                         If sGesamt <> "" Then
-                                            ' Only the 110 stage shows its findings. It then skips
-                                            ' the potassium step.
+                                            ' The 110 stage shows its findings at once and skips
+                                            ' the potassium step. The other stages' findings are
+                                            ' shown after the potassium step.
                                             MsgBox(sGesamt, MsgBoxStyle.Critical, "Stickstoffüberschreitung Gesamtjahr > 110 KG/ Ha")
                                             GoTo Wirkstoffsonderkontrollen
                                         End If
@@ -713,9 +714,6 @@ Schleife4:
                                 End If
                             End If
                         End If
-                        ' The text gathered by the earlier nitrogen stages is reset here without
-                        ' having been shown.
-                        sGesamt = ""
                         sSqlStickstoff = ""
                         'Kaliumjahresdüngung maximal 300 kg/ Ha
                         sSqlStickstoff = duengerkontrollkalium("", 300, chkGap.Checked)

@@ -691,6 +691,23 @@ Public Class frmBuchungenTests
     End Sub
 
     <Fact>
+    Public Sub SavingAGapFertilisingOfMoreThan40KgNitrogenOnThisYearsPlantingWarns()
+        Stammdaten()
+        conn.Execute("INSERT INTO Mittel (Code, Bezeichnung, Aktiv, Mittelart, Einheitnr) VALUES ('D1', 'Kalkammonsalpeter', -1, '6', 'E1')")
+        conn.Execute("INSERT INTO MittelNaehrstoffe (Code, MittelNr, Kontrollelement, Menge_Einheit) VALUES ('MN1', 'D1', 'N', 27)")
+        conn.Execute("UPDATE Wiesenabschnitte SET Pflanzdatum = " & Now.Year)
+        Using d As New Dialogs, b As frmBuchungen = Open()
+            b.DüngungToolStripMenuItem.PerformClick()
+            b.chkGap.Checked = True
+            b.SetWiesen("WA1" & vbLf, 0, 8, "8" & vbLf)
+            b.SetMittel("D1" & vbLf, 1, "")
+            TypeCell(b.grdMittel, 1, 7, "100")
+            b.cmdSave.PerformClick()
+            Assert.Contains("Stickstoffüberschreitung:  Der Wiesenabschnitt Oberfeld Gala " & Now.Year & " - Stickstoffüberschreitung: Dünger Kalkammonsalpeter - Stickstoff/Ha: 54 Kg" & vbCrLf, d.Seen)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub GapIsSetOnTheTreatmentsOfTheYearOnly()
         Stammdaten()
         Buchung(1, "2", Now.Date.AddDays(-2))
