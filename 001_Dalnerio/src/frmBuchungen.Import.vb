@@ -184,8 +184,6 @@ Partial Public Class frmBuchungen
         Dim sMaschinencode As String
 
         rs3 = New ADODB.Recordset
-        sVerbCode = ""
-        sMaschinencode = ""
 
         nResult2 = 1
         grdResults.Rows.Count = 1
@@ -210,6 +208,8 @@ Partial Public Class frmBuchungen
 
         If rs2.EOF = False And rs2.BOF = False Then
             Do
+                sVerbCode = ""
+                sMaschinencode = ""
                 rs3.Open("Select * from buchungmaschinen where Buchungsnr = " & rs2.Fields("Nr").Value & " and wirtschaftsjahr =" & rs2.Fields("WJahr").Value, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
                 If rs3.EOF = False And rs3.BOF = False Then
                     sMaschinencode = rs3.Fields("Maschinencode").Value

@@ -784,6 +784,27 @@ Public Class frmBuchungenTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub ImportGivesABookingWithoutSprayerNoDeviceCodeOfTheBookingBefore()
+        Stammdaten()
+        conn.Execute("INSERT INTO dwlVermarktungsbetriebe (Code, Verband) VALUES ('VB1', 'VOG')")
+        conn.Execute("UPDATE Betriebe SET Standard = -1, dwlUsername = 'gruber', dwlpassword = 'geheim', Vermarktungsbetrieb = 'VB1'")
+        Buchung(1, "2", Now.Date.AddDays(-2))
+        Buchung(2, "2", Now.Date.AddDays(-1))
+        conn.Execute("INSERT INTO BuchungMaschinen (Code, Buchungsnr, Wirtschaftsjahr, Maschinencode) VALUES ('BK1', 1, 2026, 'MA1')")
+        Directory.CreateDirectory(Path.Combine(sRun, "c:", "Programme", "Alvara", "Import"))
+        conn.Close()
+        File.Copy(Path.Combine(sRun, "Dalnerio.mdb"), Path.Combine(sRun, "c:", "Programme", "Alvara", "Import", "dalnerio.mdb"))
+        Connection_Open("Backup")
+        conn.Execute("DELETE FROM Buchung")
+        conn.Execute("DELETE FROM BuchungMaschinen")
+        Using d As New Dialogs, b As frmBuchungen = Open()
+            b.dtFilterVon.Value = Now.Date.AddDays(-10)
+            b.ImportBuchungenAbgabeDatumVon.PerformClick()
+            Assert.Equal("1:VG1|2:", TestRun.Scalar("SELECT group_concat(Buchungsnr || ':' || IFNULL(Geraetecode, ''), '|') FROM (SELECT * FROM Buchung ORDER BY Buchungsnr)"))
+        End Using
+    End Sub
+
 #End Region
 
 #Region "Auswahlfenster"
