@@ -711,10 +711,9 @@ Public Class frmDiaWiesen
                 End If
             End If
         End If
-        ' This runs after the mode branch above whenever frmBuchungen is open, whatever sDiaWiesen
-        ' is. svorumnach is cleared here, but SIDs, mwert and svonnach keep whatever the mode
-        ' branch already added.
-        If FindForms("frmBuchungen") = True Then
+        ' This runs only when the bookings window asked for the sections. svorumnach is cleared
+        ' here, but SIDs, mwert and svonnach keep whatever the mode branch already added.
+        If sDiaWiesen = "Buchung" Then
             svorumnach = ""
             ' status decides how column 0 is read: as section codes, as meadow codes, or as meadow
             ' codes plus the variety code in column 6. It has to match the view last loaded into

@@ -119,4 +119,25 @@ Public Class frmDiaWiesenTests
             Assert.Equal("WAB1|WAB2", Codes(f.grdWiesen))
         End Using
     End Sub
+
+    <Fact>
+    Public Sub SectionsPickedForADeliveryNoteStayOutOfAnOpenBooking()
+        TestRun.Open()
+        Sections()
+        Using d As New Dialogs, b As New frmBuchungen, f As New frmLieferscheine
+            fBuchungen = b
+            b.Show()
+            b.cmdNew.PerformClick()
+            fLieferscheine = f
+            f.Show()
+            f.cmdAddLieferschein.PerformClick()
+            f.cmdAuswahl.PerformClick()
+            Dim dia As frmDiaWiesen = Application.OpenForms.OfType(Of frmDiaWiesen).Single
+            dia.grdWiesen.Rows(dia.grdWiesen.FindRow("WAB1", 1, 0, False, True, False)).Selected = True
+            dia.cmdGet.PerformClick()
+            dia.Close()
+            Assert.Equal("WAB1", f.grdWiesen(1, 1))
+            Assert.Equal("", b.grdWiesen(1, 1) & "")
+        End Using
+    End Sub
 End Class
