@@ -20,6 +20,7 @@ Partial Public Class frmEinstellungen
                 conn.Execute("delete from buchungpersonen")
                 conn.Execute("delete from buchungmaschinen")
                 conn.Execute("delete from buchungmittel")
+                conn.Execute("delete from buchungmitteleinsatzgrund")
                 conn.Execute("delete from buchungmaterial")
                 conn.Execute("delete from buchungwiesenabschnitte")
                 ' buchung is cleared only after all of its detail tables.
@@ -36,6 +37,11 @@ Partial Public Class frmEinstellungen
                 conn.Execute("delete from buchungpersonen where wirtschaftsjahr = " & lWJahr)
                 conn.Execute("delete from buchungmaschinen where wirtschaftsjahr = " & lWJahr)
                 conn.Execute("delete from buchungmittel where wirtschaftsjahr = " & lWJahr)
+                Dim cmd As New ADODB.Command
+                cmd.ActiveConnection = conn
+                cmd.CommandText = "delete from buchungmitteleinsatzgrund where wirtschaftsjahr = ?"
+                cmd.Parameters.Append(cmd.CreateParameter("jahr", ADODB.DataTypeEnum.adInteger, ADODB.ParameterDirectionEnum.adParamInput, 4, lWJahr))
+                cmd.Execute()
                 conn.Execute("delete from buchungmaterial where wirtschaftsjahr = " & lWJahr)
                 conn.Execute("delete from buchungwiesenabschnitte where wirtschaftsjahr = " & lWJahr)
                 conn.Execute("delete from buchung where wirtschaftsjahr = " & lWJahr)

@@ -296,12 +296,14 @@ Public Class frmEinstellungenTests
         Booking(1, 2025, "#3/15/2025#")
         conn.Execute("INSERT INTO BuchungMittel (Buchungsnr, Wirtschaftsjahr, Mittelcode) VALUES (1, 2026, '12')")
         conn.Execute("INSERT INTO BuchungMittel (Buchungsnr, Wirtschaftsjahr, Mittelcode) VALUES (1, 2025, '12')")
+        conn.Execute("INSERT INTO BuchungMittelEinsatzgrund (Buchungsnr, Wirtschaftsjahr, Mittelcode) VALUES (1, 2026, '12')")
+        conn.Execute("INSERT INTO BuchungMittelEinsatzgrund (Buchungsnr, Wirtschaftsjahr, Mittelcode) VALUES (1, 2025, '12')")
         Using d As New Dialogs With {.Answer = DialogResult.OK}, f As frmEinstellungen = Open()
             f.cboWirtschaftsjahr.Text = "2026"
             ClickOnTab(f.cmdDelete)
             Assert.Contains("Löschen der Buchungen erfolgreich abgeschlossen !", String.Join("|", d.Seen))
         End Using
-        Assert.Equal("2025|2025", TestRun.Scalar("SELECT group_concat(Wirtschaftsjahr) || '|' || (SELECT group_concat(Wirtschaftsjahr) FROM BuchungMittel) FROM Buchung"))
+        Assert.Equal("2025|2025|2025", TestRun.Scalar("SELECT group_concat(Wirtschaftsjahr) || '|' || (SELECT group_concat(Wirtschaftsjahr) FROM BuchungMittel) || '|' || (SELECT group_concat(Wirtschaftsjahr) FROM BuchungMittelEinsatzgrund) FROM Buchung"))
     End Sub
 
     <Fact>
