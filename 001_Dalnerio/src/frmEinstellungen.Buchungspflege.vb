@@ -143,7 +143,7 @@ Partial Public Class frmEinstellungen
             Do
                 ' Every row of buchungmittel is rebuilt, in all years. If an agent's text is too
                 ' long, the warning appears once for each booking row that uses that agent.
-                rs.Fields("Inhaltsstoffe").Value = SpeichernInhaltsstoffe(IstNullN(rs.Fields("mittelcode").Value))
+                rs.Fields("Inhaltsstoffe").Value = SpeichernInhaltsstoffe(IstNull(rs.Fields("mittelcode").Value))
 
                 rs.Update()
                 rs.MoveNext()

@@ -307,6 +307,18 @@ Public Class frmEinstellungenTests
     End Sub
 
     <Fact>
+    Public Sub ContentsOfAProductWithATextCodeAreWrittenIntoItsBookingRows()
+        TestRun.Open()
+        conn.Execute("INSERT INTO Naehrstoffe (Code, Kurzbez) VALUES ('NS1', 'N')")
+        conn.Execute("INSERT INTO MittelNaehrstoffe (Code, MittelNr, NaehrstoffNr, Menge_Einheit) VALUES ('MN1', 'M_1', 'NS1', 27)")
+        conn.Execute("INSERT INTO BuchungMittel (Buchungsnr, Wirtschaftsjahr, Mittelcode) VALUES (1, 2026, 'M_1')")
+        Using d As New Dialogs, f As frmEinstellungen = Open()
+            ClickOnTab(f.cmdSaveVCodeBuchung)
+        End Using
+        Assert.Equal("N-27", TestRun.Scalar("SELECT Inhaltsstoffe FROM BuchungMittel"))
+    End Sub
+
+    <Fact>
     Public Sub AnSqlStatementIsRun()
         TestRun.Open()
         Using d As New Dialogs, f As frmEinstellungen = Open()
