@@ -196,6 +196,20 @@ Public Class frmBuchungenTests
     End Sub
 
     <Fact>
+    Public Sub ATypedPriceGivesTheLineCostAndSumOfAProductAndOfAMachine()
+        Stammdaten()
+        Using d As New Dialogs, b As frmBuchungen = NeueBuchung()
+            TypeCell(b.grdMittel, 1, 7, "5")
+            TypeCell(b.grdMittel, 1, 2, "12")
+            TypeCell(b.grdMaschinen, 1, 2, "40")
+            Assert.Equal({60.0, 80.0}, {CDbl(b.grdMittel(1, 8)), CDbl(b.grdMaschinen(1, 4))})
+            Assert.Equal("60,00 80,00", b.lblsummittelnr.Text & " " & b.lblsummaschinennr.Text)
+            b.cmdSave.PerformClick()
+            Assert.Equal(60.0, CDbl(TestRun.Scalar("SELECT Kosten FROM BuchungMittel")))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub TheDeletePictureRemovesAProductRowWithItsReasons()
         Stammdaten()
         Using d As New Dialogs, b As frmBuchungen = NeueBuchung()
@@ -677,6 +691,23 @@ Public Class frmBuchungenTests
     End Sub
 
     <Fact>
+    Public Sub SavingAGapFertilisingOfMoreThan40KgNitrogenOnThisYearsPlantingWarns()
+        Stammdaten()
+        conn.Execute("INSERT INTO Mittel (Code, Bezeichnung, Aktiv, Mittelart, Einheitnr) VALUES ('D1', 'Kalkammonsalpeter', -1, '6', 'E1')")
+        conn.Execute("INSERT INTO MittelNaehrstoffe (Code, MittelNr, Kontrollelement, Menge_Einheit) VALUES ('MN1', 'D1', 'N', 27)")
+        conn.Execute("UPDATE Wiesenabschnitte SET Pflanzdatum = " & Now.Year)
+        Using d As New Dialogs, b As frmBuchungen = Open()
+            b.DüngungToolStripMenuItem.PerformClick()
+            b.chkGap.Checked = True
+            b.SetWiesen("WA1" & vbLf, 0, 8, "8" & vbLf)
+            b.SetMittel("D1" & vbLf, 1, "")
+            TypeCell(b.grdMittel, 1, 7, "100")
+            b.cmdSave.PerformClick()
+            Assert.Contains("Stickstoffüberschreitung:  Der Wiesenabschnitt Oberfeld Gala " & Now.Year & " - Stickstoffüberschreitung: Dünger Kalkammonsalpeter - Stickstoff/Ha: 54 Kg" & vbCrLf, d.Seen)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub GapIsSetOnTheTreatmentsOfTheYearOnly()
         Stammdaten()
         Buchung(1, "2", Now.Date.AddDays(-2))
@@ -753,6 +784,27 @@ Public Class frmBuchungenTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub ImportGivesABookingWithoutSprayerNoDeviceCodeOfTheBookingBefore()
+        Stammdaten()
+        conn.Execute("INSERT INTO dwlVermarktungsbetriebe (Code, Verband) VALUES ('VB1', 'VOG')")
+        conn.Execute("UPDATE Betriebe SET Standard = -1, dwlUsername = 'gruber', dwlpassword = 'geheim', Vermarktungsbetrieb = 'VB1'")
+        Buchung(1, "2", Now.Date.AddDays(-2))
+        Buchung(2, "2", Now.Date.AddDays(-1))
+        conn.Execute("INSERT INTO BuchungMaschinen (Code, Buchungsnr, Wirtschaftsjahr, Maschinencode) VALUES ('BK1', 1, 2026, 'MA1')")
+        Directory.CreateDirectory(Path.Combine(sRun, "c:", "Programme", "Alvara", "Import"))
+        conn.Close()
+        File.Copy(Path.Combine(sRun, "Dalnerio.mdb"), Path.Combine(sRun, "c:", "Programme", "Alvara", "Import", "dalnerio.mdb"))
+        Connection_Open("Backup")
+        conn.Execute("DELETE FROM Buchung")
+        conn.Execute("DELETE FROM BuchungMaschinen")
+        Using d As New Dialogs, b As frmBuchungen = Open()
+            b.dtFilterVon.Value = Now.Date.AddDays(-10)
+            b.ImportBuchungenAbgabeDatumVon.PerformClick()
+            Assert.Equal("1:VG1|2:", TestRun.Scalar("SELECT group_concat(Buchungsnr || ':' || IFNULL(Geraetecode, ''), '|') FROM (SELECT * FROM Buchung ORDER BY Buchungsnr)"))
+        End Using
+    End Sub
+
 #End Region
 
 #Region "Auswahlfenster"
@@ -777,6 +829,27 @@ Public Class frmBuchungenTests
             Assert.Equal("1 Mittel/Dünger vorhanden", nGefunden)
             Assert.Equal({"M1", "Schorf"}, {b.grdMittel(1, 1), b.grdMittel(1, 10)})
             Assert.Equal(0.4, Math.Round(CDbl(b.grdMittel(1, 7)), 3))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AProductMarkedInTheDialogStaysMarkedAtTheTopWhenALetterIsTyped()
+        Stammdaten()
+        conn.Execute("INSERT INTO Mittel (Code, Bezeichnung, Aktiv, Mittelart, Einheitnr, Einsatzmenge_hl) VALUES ('M2', 'Score', -1, '1', 'E1', 0.1)")
+        conn.Execute("INSERT INTO Mittel (Code, Bezeichnung, Aktiv, Mittelart, Einheitnr, Einsatzmenge_hl) VALUES ('M3', 'Captan', -1, '1', 'E1', 0.1)")
+        Using d As New Dialogs, b As frmBuchungen = Open()
+            b.cmdNew.PerformClick()
+            Dim sListe As String = ""
+            WhenShown(Of frmDiaMittel)(Sub(f)
+                                          f.grdMittel.Select(f.grdMittel.FindRow("Score", 1, 1, False, True, False), 1)
+                                          Raise(f.grdMittel, "OnKeyDown", New KeyEventArgs(Keys.Space))
+                                          Raise(f.grdMittel, "OnKeyDown", New KeyEventArgs(Keys.C))
+                                          sListe = String.Join("|", From r In Enumerable.Range(1, f.grdMittel.Rows.Count - 1) Select f.grdMittel(r, 1))
+                                          f.cmdSetData.PerformClick()
+                                      End Sub)
+            b.cmdShowDiaMittelMaterial.PerformClick()
+            Assert.Equal("Score|Captan", sListe)
+            Assert.Equal("M2", b.grdMittel(1, 1))
         End Using
     End Sub
 

@@ -299,12 +299,26 @@ Public Class frmEinstellungenTests
         Booking(1, 2025, "#3/15/2025#")
         conn.Execute("INSERT INTO BuchungMittel (Buchungsnr, Wirtschaftsjahr, Mittelcode) VALUES (1, 2026, '12')")
         conn.Execute("INSERT INTO BuchungMittel (Buchungsnr, Wirtschaftsjahr, Mittelcode) VALUES (1, 2025, '12')")
+        conn.Execute("INSERT INTO BuchungMittelEinsatzgrund (Buchungsnr, Wirtschaftsjahr, Mittelcode) VALUES (1, 2026, '12')")
+        conn.Execute("INSERT INTO BuchungMittelEinsatzgrund (Buchungsnr, Wirtschaftsjahr, Mittelcode) VALUES (1, 2025, '12')")
         Using d As New Dialogs With {.Answer = DialogResult.OK}, f As frmEinstellungen = Open()
             f.cboWirtschaftsjahr.Text = "2026"
             ClickOnTab(f.cmdDelete)
             Assert.Contains("Löschen der Buchungen erfolgreich abgeschlossen !", String.Join("|", d.Seen))
         End Using
-        Assert.Equal("2025|2025", TestRun.Scalar("SELECT group_concat(Wirtschaftsjahr) || '|' || (SELECT group_concat(Wirtschaftsjahr) FROM BuchungMittel) FROM Buchung"))
+        Assert.Equal("2025|2025|2025", TestRun.Scalar("SELECT group_concat(Wirtschaftsjahr) || '|' || (SELECT group_concat(Wirtschaftsjahr) FROM BuchungMittel) || '|' || (SELECT group_concat(Wirtschaftsjahr) FROM BuchungMittelEinsatzgrund) FROM Buchung"))
+    End Sub
+
+    <Fact>
+    Public Sub ContentsOfAProductWithATextCodeAreWrittenIntoItsBookingRows()
+        TestRun.Open()
+        conn.Execute("INSERT INTO Naehrstoffe (Code, Kurzbez) VALUES ('NS1', 'N')")
+        conn.Execute("INSERT INTO MittelNaehrstoffe (Code, MittelNr, NaehrstoffNr, Menge_Einheit) VALUES ('MN1', 'M_1', 'NS1', 27)")
+        conn.Execute("INSERT INTO BuchungMittel (Buchungsnr, Wirtschaftsjahr, Mittelcode) VALUES (1, 2026, 'M_1')")
+        Using d As New Dialogs, f As frmEinstellungen = Open()
+            ClickOnTab(f.cmdSaveVCodeBuchung)
+        End Using
+        Assert.Equal("N-27", TestRun.Scalar("SELECT Inhaltsstoffe FROM BuchungMittel"))
     End Sub
 
     <Fact>
