@@ -875,11 +875,7 @@ Public Class frmMateriallager
 
     Private Sub CopyLagerUebernahme(ByVal mnr As String, ByVal wnr As Integer, ByVal bnrcode As String, ByVal einheit As String, ByVal endmenge As Single)
         Dim rs As New ADODB.Recordset
-        Dim cmd As New ADODB.Command
-        cmd.ActiveConnection = conn
-        cmd.CommandText = "Select * from Materiallager where wirtschaftsjahr =" & wnr & " and materialnr ='" & SqlStr(mnr) & "' and betriebscode = ?"
-        cmd.Parameters.Append(cmd.CreateParameter("", ADODB.DataTypeEnum.adVarWChar, ADODB.ParameterDirectionEnum.adParamInput, 255, bnrcode))
-        rs.Open(cmd, , , ADODB.LockTypeEnum.adLockPessimistic)
+        rs.Open(ParameterAbfrage("Select * from Materiallager where wirtschaftsjahr =" & wnr & " and materialnr ='" & SqlStr(mnr) & "' and betriebscode = ?", bnrcode), , , ADODB.LockTypeEnum.adLockPessimistic)
         If rs.EOF = True Then
             rs.AddNew()
         End If
