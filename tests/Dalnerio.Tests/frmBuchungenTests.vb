@@ -65,6 +65,20 @@ Public Class frmBuchungenTests
         If sMittel <> "" Then conn.Execute("INSERT INTO BuchungMittel (Code, Buchungsnr, Wirtschaftsjahr, Mittelcode, Menge, Menge_hl, Einheit, EinsatzgrundCode, Zeile) VALUES ('BM" & nNr & "', " & nNr & ", 2026, '" & sMittel & "', 0.4, 0.05, 'kg', 'Schorf', 1)")
     End Sub
 
+    ''' <summary>Makes the standard farm a VOG member with its login and the database as it stands the
+    ''' import source that the booking import reads, then empties the named tables of the open one.</summary>
+    Private Sub Importquelle(ByVal ParamArray sTabellen() As String)
+        conn.Execute("INSERT INTO dwlVermarktungsbetriebe (Code, Verband) VALUES ('VB1', 'VOG')")
+        conn.Execute("UPDATE Betriebe SET Standard = -1, dwlUsername = 'gruber', dwlpassword = 'geheim', Vermarktungsbetrieb = 'VB1'")
+        Directory.CreateDirectory(Path.Combine(sRun, "c:", "Programme", "Alvara", "Import"))
+        conn.Close()
+        File.Copy(Path.Combine(sRun, "Dalnerio.mdb"), Path.Combine(sRun, "c:", "Programme", "Alvara", "Import", "dalnerio.mdb"))
+        Connection_Open("Backup")
+        For Each t As String In sTabellen
+            conn.Execute("DELETE FROM " & t)
+        Next
+    End Sub
+
     Private Function Liste(ByVal b As frmBuchungen) As String
         Dim s As New List(Of String)
         For r As Integer = 1 To b.grdResults.Rows.Count - 1
@@ -763,17 +777,9 @@ Public Class frmBuchungenTests
     <Fact>
     Public Sub ImportTakesTheBookingsAndHarvestBeginsOfAnotherDatabase()
         Stammdaten()
-        conn.Execute("INSERT INTO dwlVermarktungsbetriebe (Code, Verband) VALUES ('VB1', 'VOG')")
-        conn.Execute("UPDATE Betriebe SET Standard = -1, dwlUsername = 'gruber', dwlpassword = 'geheim', Vermarktungsbetrieb = 'VB1'")
         Buchung(7, "2", Now.Date.AddDays(-1), "WA1", "M1")
         conn.Execute("INSERT INTO BluehErnteBeginn (Code, Wirtschaftsjahr, WiesenabschnittCode, Erntebeginn) VALUES ('BE1', 2026, 'WA1', '01.09.2026')")
-        Directory.CreateDirectory(Path.Combine(sRun, "c:", "Programme", "Alvara", "Import"))
-        conn.Close()
-        File.Copy(Path.Combine(sRun, "Dalnerio.mdb"), Path.Combine(sRun, "c:", "Programme", "Alvara", "Import", "dalnerio.mdb"))
-        Connection_Open("Backup")
-        For Each t As String In {"Buchung", "BuchungWiesenabschnitte", "BuchungMittel", "BluehErnteBeginn"}
-            conn.Execute("DELETE FROM " & t)
-        Next
+        Importquelle("Buchung", "BuchungWiesenabschnitte", "BuchungMittel", "BluehErnteBeginn")
         Using d As New Dialogs, b As frmBuchungen = Open()
             b.dtFilterVon.Value = Now.Date.AddDays(-10)
             b.ImportBuchungenAbgabeDatumVon.PerformClick()
@@ -787,17 +793,10 @@ Public Class frmBuchungenTests
     <Fact>
     Public Sub ImportGivesABookingWithoutSprayerNoDeviceCodeOfTheBookingBefore()
         Stammdaten()
-        conn.Execute("INSERT INTO dwlVermarktungsbetriebe (Code, Verband) VALUES ('VB1', 'VOG')")
-        conn.Execute("UPDATE Betriebe SET Standard = -1, dwlUsername = 'gruber', dwlpassword = 'geheim', Vermarktungsbetrieb = 'VB1'")
         Buchung(1, "2", Now.Date.AddDays(-2))
         Buchung(2, "2", Now.Date.AddDays(-1))
         conn.Execute("INSERT INTO BuchungMaschinen (Code, Buchungsnr, Wirtschaftsjahr, Maschinencode) VALUES ('BK1', 1, 2026, 'MA1')")
-        Directory.CreateDirectory(Path.Combine(sRun, "c:", "Programme", "Alvara", "Import"))
-        conn.Close()
-        File.Copy(Path.Combine(sRun, "Dalnerio.mdb"), Path.Combine(sRun, "c:", "Programme", "Alvara", "Import", "dalnerio.mdb"))
-        Connection_Open("Backup")
-        conn.Execute("DELETE FROM Buchung")
-        conn.Execute("DELETE FROM BuchungMaschinen")
+        Importquelle("Buchung", "BuchungMaschinen")
         Using d As New Dialogs, b As frmBuchungen = Open()
             b.dtFilterVon.Value = Now.Date.AddDays(-10)
             b.ImportBuchungenAbgabeDatumVon.PerformClick()
@@ -994,17 +993,11 @@ Public Class frmBuchungenTests
     <Fact>
     Public Sub ImportKeepsOneMaterialLineAndEveryReasonOfAProduct()
         Stammdaten()
-        conn.Execute("INSERT INTO dwlVermarktungsbetriebe (Code, Verband) VALUES ('VB1', 'VOG')")
-        conn.Execute("UPDATE Betriebe SET Standard = -1, dwlUsername = 'gruber', dwlpassword = 'geheim', Vermarktungsbetrieb = 'VB1'")
         Buchung(7, "2", Now.Date.AddDays(-1), "WA1", "M1")
         conn.Execute("INSERT INTO BuchungMaterial (Code, Buchungsnr, Wirtschaftsjahr, Materialcode, Menge, Zeile) VALUES ('BMA7', 7, 2026, 'D10', 10, 1)")
         conn.Execute("INSERT INTO BuchungMittelEinsatzgrund (Code, Buchungsnr, Wirtschaftsjahr, Mittelcode, Einsatzgrundcode, Einsatzgrund) VALUES ('BE1', 7, 2026, 'M1', 'G1', 'Schorf')")
         conn.Execute("INSERT INTO BuchungMittelEinsatzgrund (Code, Buchungsnr, Wirtschaftsjahr, Mittelcode, Einsatzgrundcode, Einsatzgrund) VALUES ('BE2', 7, 2026, 'M1', 'G2', 'Mehltau')")
-        Directory.CreateDirectory(Path.Combine(sRun, "c:", "Programme", "Alvara", "Import"))
-        conn.Close()
-        File.Copy(Path.Combine(sRun, "Dalnerio.mdb"), Path.Combine(sRun, "c:", "Programme", "Alvara", "Import", "dalnerio.mdb"))
-        Connection_Open("Backup")
-        conn.Execute("DELETE FROM BuchungMittelEinsatzgrund")
+        Importquelle("BuchungMittelEinsatzgrund")
         Using d As New Dialogs, b As frmBuchungen = Open()
             b.dtFilterVon.Value = Now.Date.AddDays(-10)
             b.ImportBuchungenToolStripMenuItemVonDatum.PerformClick()
