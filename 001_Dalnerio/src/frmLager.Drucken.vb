@@ -12,7 +12,7 @@ Partial Public Class frmLager
   Inherits System.Windows.Forms.Form
 
   Dim bLagerstart As Boolean = False
-  Dim nJahr As Integer
+  Dim nJahr As Integer = nWirtschaftsJahr
   Dim dEnddate As Date
 
   Private Sub cmdPrint_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdPrint.Click

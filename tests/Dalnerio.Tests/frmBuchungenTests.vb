@@ -831,6 +831,23 @@ Public Class frmBuchungenTests
         End Using
     End Sub
 
+    ' With the Lager window closed, the dialog counts the stock of the program's year itself.
+    <Fact>
+    Public Sub TheDialogShowsTheStockOfAProductBoughtThisYearWithTheStoreWindowClosed()
+        Stammdaten()
+        conn.Execute("INSERT INTO Wareneinkauf (Code, Mittelnr, BetriebsCode, Menge, Lieferscheindatum, Wirtschaftsjahr) VALUES ('WE1', 'M1', '', 12.5, '" & Now.Year & "-01-01 00:00:00', " & Now.Year & ")")
+        Using d As New Dialogs, b As frmBuchungen = Open()
+            b.cmdNew.PerformClick()
+            Dim dBestand As Double
+            WhenShown(Of frmDiaMittel)(Sub(f)
+                                          dBestand = CDbl(f.grdMittel(1, 7))
+                                          f.Close()
+                                      End Sub)
+            b.cmdShowDiaMittelMaterial.PerformClick()
+            Assert.Equal(12.5, dBestand)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub AProductMarkedInTheDialogStaysMarkedAtTheTopWhenALetterIsTyped()
         Stammdaten()
