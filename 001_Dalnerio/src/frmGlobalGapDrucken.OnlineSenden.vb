@@ -40,6 +40,13 @@ Partial Public Class frmGlobalGapDrucken
         Dim b As Boolean
         Dim sRueckgabe As Boolean
 
+        sJsonPFL = ""
+        sJsonHerb = ""
+        sJsonDueng = ""
+        sJsonAndereM = ""
+        sJsonAuszaehl = ""
+        sJsonBewaesserung = ""
+
         If cboAbgabetyp.SelectedIndex > -1 Then
             Dim mytem As mytxtItem
             mytem = cboAbgabetyp.SelectedItem
