@@ -591,7 +591,7 @@ Public Class frmGlobalGapDruckenTests
     End Sub
 
     ' VOG: the second submission adds the ecological measure (two rows, each with an ID from the measure's
-    ' code) to what the association holds of the first.
+    ' code) to what the association holds of the first; a further send in the same window sends them no second time.
     <Fact>
     Public Sub SecondSubmissionAddsEachRowOfTheEcologicalMeasureToWhatTheAssociationHolds()
         Dim sRun As String = Mitglied("VOG")
@@ -610,36 +610,11 @@ Public Class frmGlobalGapDruckenTests
             f.radZweiteabgabe.Checked = True
             f.radOeko.Checked = True
             f.cmdOnlineSend.PerformClick()
+            f.cmdOnlineSend.PerformClick()
         End Using
         Dim sId As String = Mid(sCode, 2, 23) & "_67-175-"
         Dim held = Newtonsoft.Json.Linq.JObject.Parse(getDataAwsgetMongo("and", "67-175")).SelectTokens("AndereMassnahme.Data[*].Fields.AnwendungID")
         Assert.Equal({"9_67-175", sId & "A1", sId & "A2"}, held.Select(Function(t) CStr(t)))
-    End Sub
-
-    ' VOG: a further submission of the ecological measure and then another one in the same open window: the
-    ' second (nothing new since the first) is built from what the association holds, as in a newly opened
-    ' window, not from the first send's merged text, so each row is held once.
-    <Fact>
-    Public Sub SecondSendInTheSameWindowIsBuiltFromWhatTheAssociationHolds()
-        Dim sRun As String = Mitglied("VOG")
-        Dim sCode As String = CreateGUID()
-        conn.Execute("INSERT INTO Massnahmen (Code, Wirtschaftsjahr, Erstellungsdatum, Anwender) VALUES ('" & sCode & "', 2026, '" & Format(Now.Date, "yyyy-MM-dd 00:00:00") & "', 'P1')")
-        conn.Execute("INSERT INTO MassnahmenWiesenabschnitte (Code, Wirtschaftsjahr, WiesenabschnittCode) VALUES ('" & sCode & "', 2026, 'WAB1')")
-        conn.Execute("INSERT INTO Massnahmenpunkte (Code, Wirtschaftsjahr, Massnahme) VALUES ('" & sCode & "', 2026, 'A1')")
-        File.WriteAllText(Path.Combine(sRun, "importprodata.json"), "{""Fields"": {""Erntejahr"": 2026, ""AgrarbetriebUUID"": ""c0ffee00-0067-0175-0000-000000000001"", ""Typ"": ""Abgabe""}, ""Collections"": {" &
-                          """Pflanzenschutz"": {""Data"": []}, ""Herbizideinsatz"": {""Data"": []}, ""Duengung"": {""Data"": []}, ""Auszaehlung"": {""Data"": []}, ""Bewaesserung"": {""Data"": []}, " &
-                          """AndereMassnahme"": {""Data"": [{""Fields"": {""AnwendungID"": ""9_67-175"", ""Datum"": ""2026-05-02""}}]}}}")
-        Using d As New Dialogs, f As frmGlobalGapDrucken = Open()
-            f.chkJsonImport.Checked = True
-            Senden(f, False)
-            f.chkJsonImport.Checked = False
-            f.radZweiteabgabe.Checked = True
-            f.radOeko.Checked = True
-            f.cmdOnlineSend.PerformClick()
-            f.cmdOnlineSend.PerformClick()
-        End Using
-        Dim held = Newtonsoft.Json.Linq.JObject.Parse(getDataAwsgetMongo("and", "67-175")).SelectTokens("AndereMassnahme.Data[*].Fields.AnwendungID")
-        Assert.Equal({"9_67-175", Mid(sCode, 2, 23) & "_67-175-A1"}, held.Select(Function(t) CStr(t)))
     End Sub
 
     ' GARVIVO: the whole send warns of the dose above the product's maximum per hectare with the amount
