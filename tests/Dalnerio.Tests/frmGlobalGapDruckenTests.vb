@@ -591,7 +591,7 @@ Public Class frmGlobalGapDruckenTests
     End Sub
 
     ' VOG: the second submission adds the ecological measure (two rows, each with an ID from the measure's
-    ' code) to what the association holds of the first.
+    ' code) to what the association holds of the first; a further send in the same window sends them no second time.
     <Fact>
     Public Sub SecondSubmissionAddsEachRowOfTheEcologicalMeasureToWhatTheAssociationHolds()
         Dim sRun As String = Mitglied("VOG")
@@ -609,6 +609,7 @@ Public Class frmGlobalGapDruckenTests
             f.chkJsonImport.Checked = False
             f.radZweiteabgabe.Checked = True
             f.radOeko.Checked = True
+            f.cmdOnlineSend.PerformClick()
             f.cmdOnlineSend.PerformClick()
         End Using
         Dim sId As String = Mid(sCode, 2, 23) & "_67-175-"
