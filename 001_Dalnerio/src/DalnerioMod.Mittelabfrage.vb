@@ -157,9 +157,9 @@ Module DalnerioMod
         ' LoadXml throws if the service answers with something that is not XML.
         xmlBez.LoadXml(sControlString)
 
-        ' These field variables are cleared once per Collections node, so a Wartefrist object
-        ' that lacks a field keeps the value read for the object before it. The limits of a
-        ' Wirkung are cleared for each Wirkung object.
+        ' These field variables are cleared once per Collections node. The fields of a
+        ' Wartefrist are cleared for each Wartefrist object and the limits of a Wirkung for
+        ' each Wirkung object.
         For Each XmlCollectionsNode In xmlBez.SelectNodes("Object/Collections")
 
             sWirkungStart = ""
@@ -167,14 +167,6 @@ Module DalnerioMod
             sAnteil = ""
             sDosiereinheit = ""
             sProzent = ""
-            sWartefrist = ""
-            sWartefristStatus = ""
-            sLatz = ""
-            sWartefristKulturCode = ""
-            sWartefristAnbRl = ""
-            sQ = ""
-            sZugelassenAb = ""
-            sZugelassenBis = ""
 
             For Each XmlSubNode In XmlCollectionsNode.ChildNodes
 
@@ -222,6 +214,14 @@ Module DalnerioMod
                     Case "Wartefrist"
 
                         For Each XmlObjectNode In XmlSubNode.SelectNodes("Data/Object/Fields")
+                            sWartefrist = ""
+                            sWartefristStatus = ""
+                            sLatz = ""
+                            sWartefristKulturCode = ""
+                            sWartefristAnbRl = ""
+                            sQ = ""
+                            sZugelassenAb = ""
+                            sZugelassenBis = ""
 
                             For Each XmlFieldNode In XmlObjectNode.ChildNodes
 

@@ -436,6 +436,14 @@ Public Class ServerTests
         Assert.Equal("10||", a(4) & "|" & a(13) & "|" & a(19))
     End Sub
 
+    ' A waiting period without an end date takes none from the one before it (for another crop).
+    <Fact>
+    Public Sub WaitingPeriodWithoutEndDateTakesNoneFromTheOneBefore()
+        TestRun.Open()
+        Farm("VOG")
+        Assert.Equal("", qryWirkstoffMittel("711", "Schwefel Fein")("Wartefrist_001_1").Split("|"c)(4))
+    End Sub
+
     ' Geräte empfangen (VOG): a device the association has locked is listed inactive, an unlocked one active.
     <Fact>
     Public Sub LockedDeviceOfTheAssociationIsReceivedInactive()
