@@ -427,21 +427,16 @@ Public Class ServerTests
         End Try
     End Sub
 
-    ' The second effect of a product, without a guideline restriction, takes none from the first.
+    ' The second effect of a product, without a guideline restriction, takes none from the first;
+    ' a waiting period without an end date takes none from the one before it (for another crop).
     <Fact>
-    Public Sub EffectWithoutGuidelineRestrictionTakesNoneFromTheOneBefore()
+    Public Sub EffectOrWaitingPeriodWithoutAFieldTakesNoneFromTheOneBefore()
         TestRun.Open()
         Farm("VOG")
-        Dim a() As String = qryWirkstoffMittel("711", "Schwefel Fein")("Wirkung_001_2").Split("|"c)
+        Dim dic = qryWirkstoffMittel("711", "Schwefel Fein")
+        Dim a() As String = dic("Wirkung_001_2").Split("|"c)
         Assert.Equal("10||", a(4) & "|" & a(13) & "|" & a(19))
-    End Sub
-
-    ' A waiting period without an end date takes none from the one before it (for another crop).
-    <Fact>
-    Public Sub WaitingPeriodWithoutEndDateTakesNoneFromTheOneBefore()
-        TestRun.Open()
-        Farm("VOG")
-        Assert.Equal("", qryWirkstoffMittel("711", "Schwefel Fein")("Wartefrist_001_1").Split("|"c)(4))
+        Assert.Equal("", dic("Wartefrist_001_1").Split("|"c)(4))
     End Sub
 
     ' Geräte empfangen (VOG): a device the association has locked is listed inactive, an unlocked one active.
