@@ -357,6 +357,7 @@ Public Class ServerTests
             f.cmdOnlineSend.PerformClick()
             Assert.Contains(d.Seen, Function(s) s.Contains("Versenden der Spritzdaten an die Vog erfolgreich abgeschlossen"))
             f.chkJsonImport.Checked = False
+            dVogAbgabedatum = #5/3/2026# ' as the cockpit hands it on; from October the association's reply sets it
             f.radZweiteabgabe.Checked = True
             f.dtFilterBis.Value = Now.Date
             f.chkSendAlles.Checked = False

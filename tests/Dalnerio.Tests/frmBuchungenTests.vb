@@ -835,7 +835,7 @@ Public Class frmBuchungenTests
     <Fact>
     Public Sub TheDialogShowsTheStockOfAProductBoughtThisYearWithTheStoreWindowClosed()
         Stammdaten()
-        conn.Execute("INSERT INTO Wareneinkauf (Code, Mittelnr, BetriebsCode, Menge, Lieferscheindatum, Wirtschaftsjahr) VALUES ('WE1', 'M1', '', 12.5, '" & Now.Year & "-01-01 00:00:00', " & Now.Year & ")")
+        conn.Execute("INSERT INTO Wareneinkauf (Code, Mittelnr, BetriebsCode, Menge, Lieferscheindatum, Wirtschaftsjahr) VALUES ('WE1', 'M1', '', 12.5, '2026-01-01 00:00:00', 2026)")
         Using d As New Dialogs, b As frmBuchungen = Open()
             b.cmdNew.PerformClick()
             Dim dBestand As Double

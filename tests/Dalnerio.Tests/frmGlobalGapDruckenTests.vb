@@ -591,12 +591,13 @@ Public Class frmGlobalGapDruckenTests
     End Sub
 
     ' VOG: the second submission adds the ecological measure (two rows, each with an ID from the measure's
-    ' code) to what the association holds of the first; a further send in the same window sends them no second time.
+    ' code) to what the association holds of the first; a further send in the same window, from the day after
+    ' the measure, sends them no second time.
     <Fact>
     Public Sub SecondSubmissionAddsEachRowOfTheEcologicalMeasureToWhatTheAssociationHolds()
         Dim sRun As String = Mitglied("VOG")
         Dim sCode As String = CreateGUID()
-        conn.Execute("INSERT INTO Massnahmen (Code, Wirtschaftsjahr, Erstellungsdatum, Anwender) VALUES ('" & sCode & "', 2026, '" & Format(Now.Date, "yyyy-MM-dd 00:00:00") & "', 'P1')")
+        conn.Execute("INSERT INTO Massnahmen (Code, Wirtschaftsjahr, Erstellungsdatum, Anwender) VALUES ('" & sCode & "', 2026, '2026-06-01 00:00:00', 'P1')")
         conn.Execute("INSERT INTO MassnahmenWiesenabschnitte (Code, Wirtschaftsjahr, WiesenabschnittCode) VALUES ('" & sCode & "', 2026, 'WAB1')")
         For Each m In {"A1", "A2"}
             conn.Execute("INSERT INTO Massnahmenpunkte (Code, Wirtschaftsjahr, Massnahme) VALUES ('" & sCode & "', 2026, '" & m & "')")
@@ -607,9 +608,12 @@ Public Class frmGlobalGapDruckenTests
             f.chkJsonImport.Checked = True
             Senden(f, False)
             f.chkJsonImport.Checked = False
+            dVogAbgabedatum = #5/3/2026# ' as the cockpit hands it on; from October the association's reply sets it
             f.radZweiteabgabe.Checked = True
+            f.dtFilterBis.Value = Now.Date
             f.radOeko.Checked = True
             f.cmdOnlineSend.PerformClick()
+            f.dtFilterVon.Value = #6/2/2026#
             f.cmdOnlineSend.PerformClick()
         End Using
         Dim sId As String = Mid(sCode, 2, 23) & "_67-175-"

@@ -61,6 +61,7 @@ Public Class frmVersteigerungTests
             f.cmdAddLieferscheinPosition.PerformClick()
             f.grdWiesen(1, 1) = "WAB1"
             f.grdWiesen(1, 3) = 100
+            f.dtFilterVon.Value = #1/1/2026#
             f.cmdSave.PerformClick()
             Assert.Equal(450.0, TestRun.Scalar("SELECT Netto * Preis FROM Versteigerung WHERE Lieferscheinnr = '17' AND Lieferscheindatum = '2026-05-01 00:00:00'"))
             Assert.Equal("WAB1", TestRun.Scalar("SELECT WiesenabschnittCode FROM VersteigerungWiesenabschnitte"))
