@@ -66,6 +66,7 @@ Partial Module DalnerioMod
         If Not rMittel.EOF And Not rMittel.BOF Then
             MsgBox("Bitte kontrollieren Sie folgende Mittel auf die Richtigkeit der Zulassungsnr. :" & rMittel.Fields("Bezeichnung").Value, MsgBoxStyle.Information, "Mittelkontrolle")
             MittelKontrolleVCode = True
+            rMittel.Close()
         Else
             rMittel.Close()
         End If
@@ -120,7 +121,20 @@ Partial Module DalnerioMod
                                 Return "Unknown"
                         End Select
                     Case 3
-                        Return "Vista/Win2008Server"
+                        Select Case Environment.OSVersion.Version.Minor
+                            Case 0
+                                Return "Vista/Win2008Server"
+                            Case 1
+                                Return "Win7"
+                            Case 2
+                                Return "Win8"
+                            Case 3
+                                Return "Win8.1"
+                            Case Else
+                                Return "Unknown"
+                        End Select
+                    Case 7
+                        Return "Win10"
                     Case Else
                         Return "Unknown"
                 End Select
