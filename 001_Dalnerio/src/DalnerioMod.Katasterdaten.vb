@@ -21,6 +21,7 @@ Partial Module DalnerioMod
         Dim sBetriebsleitercode As String = ""
         Dim sQulaitaetsprogramm As String = ""
         Dim sHausname As String = ""
+        Dim xmlStammdaten As Xml.XmlNode = xml
         For Each xml In xml.ChildNodes
             Select Case xml.Name
                 Case "Betrieb"
@@ -37,7 +38,7 @@ Partial Module DalnerioMod
                             Case "BetriebsleiterCode"
                                 sBetriebsleitercode = xmlnode_child_child.InnerText
                             Case "Qualitaetsprogramm"
-                                sQulaitaetsprogramm = xmlnode_child_child.ChildNodes.Item(0).InnerText
+                                If xmlnode_child_child.FirstChild IsNot Nothing Then sQulaitaetsprogramm = xmlnode_child_child.ChildNodes.Item(0).InnerText
                         End Select
                     Next
                     rs.Open("SELECT * FROM dwlBetriebe WHERE Code ='" & Replace(sBetriebscode, "'", "''") & "'", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
@@ -54,6 +55,7 @@ Partial Module DalnerioMod
                     rs.Close()
             End Select
         Next
+        xml = xmlStammdaten
         If verband = "GARVIVO" Then
             xml = sGARVIVOSoapDaten.getStammdaten(sSessionid)
         End If
@@ -87,6 +89,7 @@ Partial Module DalnerioMod
         '--------------------------------------------------------------------------------------------
         ' Katasterdaten
         '-------------------------------------------------------------------------------------------
+        xml = xmlStammdaten
         If verband = "GARVIVO" Then
             xml = sGARVIVOSoapDaten.getKatasterdaten(sSessionid)
         End If
@@ -141,6 +144,8 @@ Partial Module DalnerioMod
                                 sWiesenStatusCode = xmlnode_child_child.InnerText
                             Case "Parzelle"
                                 If xmlnode_child_child.ChildNodes.Count = 3 Then
+                                    skgnr = ""
+                                    skgbez = ""
                                     sparzellennr = xmlnode_child_child.ChildNodes.Item(0).InnerText
                                     sParzellenflaeche = xmlnode_child_child.ChildNodes.Item(1).InnerText
                                 Else
@@ -161,6 +166,7 @@ Partial Module DalnerioMod
 
                             Case "WA"
                                 sWiesenabschnittstatuscode = ""
+                                lMeereshoehe = ""
                                 sEUPflanzpass = ""
                                 sBaumformcode = ""
                                 sBewaesserungcode = ""
