@@ -482,13 +482,14 @@ Partial Module DalnerioMod
 
         For Each xml In xmlDoc.SelectNodes("List/Data/Object")
 
-            ' Only these fields are reset per object; katparz and anlagencode keep whatever was
-            ' last split.
+            ' All fields are reset per object, including the split katparz and anlagencode.
             anlageid = ""
             parzellenflaeche = ""
             kgname = ""
             anlagenstatus = ""
             gesperrt = ""
+            katparz = Nothing
+            anlagencode = Nothing
             For Each xmla In xml.ChildNodes
                 For Each xmlb In xmla.ChildNodes
 
@@ -515,27 +516,36 @@ Partial Module DalnerioMod
             If gesperrt = "1" Then
             Else
                 rec.Open("select * from dwlGrundparzellen", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
-                rec.AddNew()
-                rec.Fields("parzellennr").Value = anlageid
+                Try
+                    rec.AddNew()
+                    rec.Fields("parzellennr").Value = anlageid
 
-                rec.Fields("kgnr").Value = katparz(3)
-                rec1.Open(ParameterAbfrage("Select * from dwlkatastergemeinden where code = ?", katparz(3)), System.Reflection.Missing.Value, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockOptimistic)
-                ' If no municipality matches, kgbez is stored empty; likewise, an unmatched
-                ' plantation leaves wiesencode empty.
-                If rec1.EOF = False And rec1.BOF = False Then
-                    kgname = rec1.Fields("bezeichnung").Value
-                End If
-                rec1.Close()
-                rec.Fields("kgbez").Value = kgname
-                rec.Fields("Parzellenflaeche").Value = parzellenflaeche
-                rec1.Open(ParameterAbfrage("Select * from dwlwiesen where wiesenstatuscode = ?", anlagencode(1)), System.Reflection.Missing.Value, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockOptimistic)
-                If rec1.EOF = False And rec1.BOF = False Then
-                    anlagenstatus = rec1.Fields("code").Value
-                End If
-                rec1.Close()
-                rec.Fields("wiesencode").Value = anlagenstatus
-                rec.Update()
-                rec.Close()
+                    rec.Fields("kgnr").Value = katparz(3)
+                    rec1.Open(ParameterAbfrage("Select * from dwlkatastergemeinden where code = ?", katparz(3)), System.Reflection.Missing.Value, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockOptimistic)
+                    ' If no municipality matches, kgbez is stored empty; likewise, an unmatched
+                    ' plantation leaves wiesencode empty.
+                    If rec1.EOF = False And rec1.BOF = False Then
+                        kgname = rec1.Fields("bezeichnung").Value
+                    End If
+                    rec1.Close()
+                    rec.Fields("kgbez").Value = kgname
+                    rec.Fields("Parzellenflaeche").Value = parzellenflaeche
+                    rec1.Open(ParameterAbfrage("Select * from dwlwiesen where wiesenstatuscode = ?", anlagencode(1)), System.Reflection.Missing.Value, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockOptimistic)
+                    If rec1.EOF = False And rec1.BOF = False Then
+                        anlagenstatus = rec1.Fields("code").Value
+                    End If
+                    rec1.Close()
+                    rec.Fields("wiesencode").Value = anlagenstatus
+                    rec.Update()
+                Finally
+                    If rec1.State = ADODB.ObjectStateEnum.adStateOpen Then
+                        rec1.Close()
+                    End If
+                    If rec.EditMode = ADODB.EditModeEnum.adEditAdd Then
+                        rec.CancelUpdate()
+                    End If
+                    rec.Close()
+                End Try
             End If
         Next
 
