@@ -111,6 +111,11 @@ Partial Module DalnerioMod
             gesperrt = ""
             meereshoehe = ""
             uuid = ""
+            fruchtcode = ""
+            betriebsbogencodeSplit = Nothing
+            katastergemeindeagcodeSplit = Nothing
+            fruchtcodeSplit = Nothing
+            wiesencodeSplit = Nothing
 
             ' Field values sit two levels below each Object.
             For Each xmlNode_userNodes In xmlNode_GP.ChildNodes
@@ -212,6 +217,7 @@ Partial Module DalnerioMod
                 ' The recordset is opened and closed for every section; AddNew on the
                 ' full-table select appends one row.
                 rc.Open("SELECT * FROM dwlwiesenabschnitte", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
+                Try
                 rc.AddNew()
 
                 ' Wiesencode joins the first three parts of Code with "-", so "12~3-4~5"
@@ -269,7 +275,12 @@ Partial Module DalnerioMod
                 rc.Fields("Meereshoehe").Value = meereshoehe
 
                 rc.Update()
-                rc.Close()
+                Finally
+                    If rc.State <> ObjectStateEnum.adStateClosed Then
+                        If rc.EditMode = EditModeEnum.adEditAdd Then rc.CancelUpdate()
+                        rc.Close()
+                    End If
+                End Try
 
             End If
         Next
