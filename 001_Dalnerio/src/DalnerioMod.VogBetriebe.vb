@@ -264,6 +264,12 @@ Partial Module DalnerioMod
         xmlDoc.LoadXml(result)
 
         For Each objNode In xmlDoc.SelectNodes("List/Data/Object")
+            Betrieb = ""
+            name = ""
+            id = ""
+            Suchbegriff = ""
+            UUID = ""
+            aBetriebsleiter = Nothing
 
             For Each tmpNode In objNode.ChildNodes
                 For Each tmpsubNode In tmpNode.ChildNodes
@@ -291,6 +297,7 @@ Partial Module DalnerioMod
                 Next
             Next
             rs.Open("SELECT * FROM dwlBetriebe WHERE Code ='" + Betrieb.Replace("'", "''") + "'", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
+            Try
             If rs.EOF And rs.BOF Then
                 rs.AddNew()
             End If
@@ -317,7 +324,10 @@ Partial Module DalnerioMod
             End If
 
             rs.Update()
-            rs.Close()
+            Finally
+                If rs.EditMode <> EditModeEnum.adEditNone Then rs.CancelUpdate()
+                rs.Close()
+            End Try
         Next
     End Sub
     Private Function get_dwlBetriebsleiter_vog(ByVal username As String, ByVal password As String, ByVal blcode As String, ByVal typ As String, ByVal port As String, ByVal oidc As Boolean) As String
@@ -369,6 +379,9 @@ Partial Module DalnerioMod
                 End Select
             Next
         Next
+        If aBetriebsleiter Is Nothing OrElse aBetriebsleiter.Length < 2 Then
+            Return name
+        End If
         Return String.Concat(name, "~", aBetriebsleiter(1))
     End Function
 
