@@ -86,6 +86,7 @@ Partial Module DalnerioMod
             strcode = ""
             strbez = ""
             Vogkatastersorte = ""
+            fields = Nothing
             For Each xmNode In xmlAuth.ChildNodes
                 For Each xNode2 As XmlNode In xmNode.ChildNodes
                     Select Case xNode2.Attributes("Name").Value
@@ -108,7 +109,7 @@ Partial Module DalnerioMod
             localRecordset.Fields("Code").Value = strcode
             localRecordset.Fields("Bezeichnung").Value = strbez
             localRecordset.Fields("Kurzbezeichnung").Value = strbez
-            If fields.Length > 0 Then
+            If fields IsNot Nothing AndAlso fields.Length > 1 Then
                 localRecordset.Fields("sortecode").Value = fields(1)
             End If
             localRecordset.Update()
@@ -174,6 +175,7 @@ Partial Module DalnerioMod
             strcode = ""
             strbez = ""
             sFruchtcode = ""
+            fields = Nothing
             For Each xmNode In xmlAuth.ChildNodes
                 For Each xNode2 As XmlNode In xmNode.ChildNodes
                     Select Case xNode2.Attributes("Name").Value
@@ -196,7 +198,7 @@ Partial Module DalnerioMod
             localRecordset.Fields("Code").Value = strcode
             localRecordset.Fields("Bezeichnung").Value = strbez
             localRecordset.Fields("Kurzbezeichnung").Value = strbez
-            If fields.Length > 0 Then
+            If fields IsNot Nothing AndAlso fields.Length > 1 Then
                 localRecordset.Fields("fruchtcode").Value = fields(1)
             End If
             localRecordset.Fields("Verband").Value = "VOG"
@@ -520,6 +522,7 @@ errorsicherung:
 
                 If Not Interneton() Then
                     MsgBox("Bitte kontrollieren Sie Ihre Internetverbindung !", MsgBoxStyle.Critical, "Internetverbindung")
+                    Call Connection_Open("Backup")
                     Exit Sub
                 Else
                     My.Computer.Network.DownloadFile("ftp://ftp.files.example/download/Dalnerio/Austausch/download/" & strdat, sAppPath & "\download\" & strdat, "ftpuser", "<FTP_PASSWORD>", True, 500, True, UICancelOption.DoNothing)
