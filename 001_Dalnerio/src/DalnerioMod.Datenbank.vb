@@ -58,24 +58,25 @@ Partial Module DalnerioMod
 
         rs.Open(cmd, , CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
 
-        If rs.EOF = False And rs.BOF = False Then
+        Do While Not rs.EOF
             Select Case bkontrolle
                 Case True
                     If rs.Fields("Einsatz").Value > IstNull99(rs.Fields("Maxbehandlung").Value) Then
-                        strKontrolle = "Überschreitung Wirkstoffgruppeneinsatzhäufigkeit (" & rs.Fields("Wirkstoffgruppe").Value & ") bei " & sWiese & vbNewLine
+                        strKontrolle &= "Überschreitung Wirkstoffgruppeneinsatzhäufigkeit (" & rs.Fields("Wirkstoffgruppe").Value & ") bei " & sWiese & vbNewLine
                         bErgebnis = False
                     ElseIf rs.Fields("Einsatz").Value = IstNullN(rs.Fields("Maxbehandlung").Value) Then
-                        strKontrolle = "Erreichen Wirkstoffgruppeneinsatzhäufigkeit (" & rs.Fields("Wirkstoffgruppe").Value & ") bei " & sWiese & vbNewLine
+                        strKontrolle &= "Erreichen Wirkstoffgruppeneinsatzhäufigkeit (" & rs.Fields("Wirkstoffgruppe").Value & ") bei " & sWiese & vbNewLine
                         bErgebnis = True
                     End If
-                Case Not bkontrolle
+                Case False
                     If rs.Fields("Einsatz").Value > IstNull99(rs.Fields("Maxbehandlung").Value) Then
-                        strKontrolle = "Überschreitung Wirkstoffgruppeneinsatzhäufigkeit (" & rs.Fields("Wirkstoffgruppe").Value & ") bei " & sWiese & vbNewLine
+                        strKontrolle &= "Überschreitung Wirkstoffgruppeneinsatzhäufigkeit (" & rs.Fields("Wirkstoffgruppe").Value & ") bei " & sWiese & vbNewLine
                         bErgebnis = False
                     End If
             End Select
 
-        End If
+            rs.MoveNext()
+        Loop
 
         rs.Close()
 
@@ -356,6 +357,7 @@ weiter:
                 conn.Open("Provider = Microsoft.Jet.OLEDB.4.0;Data Source = " & sAppPath & "\Dalnerio.mdb")
             Catch
                 MsgBox(Err.Description)
+                If conn.State = 0 Then End
             End Try
 
         ElseIf sBenutzer.Trim().Length > 0 Then
