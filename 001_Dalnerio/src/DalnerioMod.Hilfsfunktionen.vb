@@ -42,7 +42,10 @@ Partial Module DalnerioMod
                 If start = "" Then
                     ' Neue Änderungen vorhandene DB-s ändern
                     conn.Open("Provider = Microsoft.Jet.OLEDB.4.0;Data Source = " & sAppPath & "\Dalnerio.mdb")
-                    conn.Execute("ALTER TABLE Einstellungen ADD MultiDB bit NULL")
+                    Try
+                        conn.Execute("ALTER TABLE Einstellungen ADD MultiDB bit NULL")
+                    Catch
+                    End Try
 
                 End If
                 'Einstellungen
@@ -80,6 +83,7 @@ Partial Module DalnerioMod
                     conn.Open("Provider = Microsoft.Jet.OLEDB.4.0;Data Source = " & sAppPath & "\Dalnerio.mdb")
                 Catch
                     MsgBox(Err.Description)
+                    End
                 End Try
             End If
         End If
@@ -148,7 +152,12 @@ Partial Module DalnerioMod
         Dim cnxn As New OleDbConnection(sJetDb)
         cnxn.Open()
         Dim cmd As OleDbCommand = New OleDbCommand(sSqlselect, cnxn)
-        Return cmd.ExecuteReader(CommandBehavior.CloseConnection)
+        Try
+            Return cmd.ExecuteReader(CommandBehavior.CloseConnection)
+        Catch
+            cnxn.Close()
+            Throw
+        End Try
     End Function
     Function ErnteBluehCheck(ByVal nwnr As Integer) As Boolean
         ' Ist nur GlobalGAP ein Vermerk Pflicht ?
@@ -193,6 +202,7 @@ Partial Module DalnerioMod
         If Not RecTmp.EOF And Not RecTmp.BOF Then
             MsgBox("Bitte kontrollieren Sie den Erntebeginn der Wiesenabschnitte, ein/einige Wiesenabschnitt/e enthalten keine Daten !", MsgBoxStyle.Critical, "Kontrolle Erntebeginn")
             bOK = False
+            RecTmp.Close()
         Else
             RecTmp.Close()
             nGallglap = 0
