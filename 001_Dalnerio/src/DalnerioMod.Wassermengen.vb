@@ -71,7 +71,7 @@ Partial Module DalnerioMod
             If Not rsWAB.EOF And Not rsWAB.BOF Then
                 Do While Not rsWAB.EOF
 
-                    WiesenabhlBuchung(rsWAB.Fields("Code").Value, rsWAB.Fields("wassermenge").Value, rsWAB.Fields("herbizidwassermenge").Value)
+                    WiesenabhlBuchung(rsWAB.Fields("Code").Value, IstNullN(rsWAB.Fields("wassermenge").Value), IstNullN(rsWAB.Fields("herbizidwassermenge").Value))
                     I = I + 1
                     rsWAB.MoveNext()
                 Loop
@@ -160,7 +160,7 @@ Partial Module DalnerioMod
 
             ' Only active sections with a positive quantity are copied. Sections at zero leave
             ' their booking values untouched.
-            rsWAB.Open("Select * from wiesenabschnitte where wassermenge > 0" & " and aktiv = -1", conn, CursorTypeEnum.adOpenForwardOnly, 2, -1)
+            rsWAB.Open("Select * from wiesenabschnitte where wassermenge > 0" & " and aktiv = " & IstTrue(-1), conn, CursorTypeEnum.adOpenForwardOnly, 2, -1)
             If Not rsWAB.EOF And Not rsWAB.BOF Then
                 Do While Not rsWAB.EOF
 
