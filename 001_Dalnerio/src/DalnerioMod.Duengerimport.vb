@@ -22,7 +22,7 @@ Partial Module DalnerioMod
             If sAccess = 1 Then
                 oreflieferant.Fields("Menge_einheit").Value = CSng(VB.Replace(dictionary(wirkstoffnr).Split("|")(0), ".", ","))
             Else
-                oreflieferant.Fields("Menge_einheit").Value = CDec(dictionary(wirkstoffnr).Split("|")(0))
+                oreflieferant.Fields("Menge_einheit").Value = Decimal.Parse(dictionary(wirkstoffnr).Split("|")(0), Globalization.NumberStyles.Number, Globalization.CultureInfo.InvariantCulture)
             End If
             oreflieferant.Fields("Wirkstoffnr").Value = wirkstoffnr
             oreflieferant.Fields("code").Value = CreateGUID()
@@ -127,7 +127,7 @@ Partial Module DalnerioMod
             rsTemp.Fields("hinweise").Value = anmerkung
             rsTemp.Fields("ausbringung").Value = ausbringung
             rsTemp.Fields("zugelassenbis").Value = dzugelassenbis
-            rsTemp.Fields("zulassungsstatus").Value = 1
+            rsTemp.Fields("zulassungsstatus").Value = zulassungstatuscode
             rsTemp.Update()
             rsTemp.Close()
             ' Old rows are deleted first so a reimport does not leave duplicates.
