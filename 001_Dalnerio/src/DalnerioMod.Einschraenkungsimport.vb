@@ -48,7 +48,7 @@ Partial Module DalnerioMod
         Dim gefunden As Integer = 0
         ' The JSON is wrapped under a "root" element so it can be walked as XML.
         Dim xmlrecord As XmlDocument = JsonConvert.DeserializeXmlNode(reader, "root")
-        doc.LoadXml(xmlrecord.InnerXml)
+        If xmlrecord IsNot Nothing Then doc.LoadXml(xmlrecord.InnerXml)
         Dim nodeItems As XmlNode
         For Each navRecords1 As XmlNode In doc.SelectNodes("root")
             ' The second child of root is read as the hit count; a non-numeric value makes CInt
@@ -106,6 +106,7 @@ Partial Module DalnerioMod
         End If
         If dicEinschraenkung.ContainsKey("Wirkung_001_1") Then
             rs2.Open("Select * from mittel where code ='" & Replace(mcode, "'", "''") & "'", conn, 2, 3)
+            Try
             If Not rs2.EOF And Not rs2.BOF Then
 
                 ' A service count of 0 or a missing one means "not given", so the restriction data
@@ -132,35 +133,35 @@ Partial Module DalnerioMod
                 rs2.Fields("MinimalerAbstandZumNaechstenEinsatz").Value = CInt(IstNullN(dicEinschraenkung("Wirkung_001_1").Split("|"c)(5)))
                 rs2.Fields("MaximalerAbstandZumNaechstenEinsatz").Value = CInt(IstNullN(dicEinschraenkung("Wirkung_001_1").Split("|"c)(6)))
                 If sAccess = 1 Then
-                    rs2.Fields("MinDosis").Value = CSng(Replace(dicEinschraenkung("Wirkung_001_1").Split("|"c)(7), ".", ","))
+                    rs2.Fields("MinDosis").Value = CSng(Replace(IstNullN(dicEinschraenkung("Wirkung_001_1").Split("|"c)(7)), ".", ","))
                     If mengehl > 0 Then
                         rs2.Fields("MaxDosisProAnwBruehe").Value = mengehl
                     Else
                         ' A zero in the first restriction set falls back to "Wirkung_001_2", but
                         ' only when its field 18 contains "3"; otherwise the stored value stays
                         ' unchanged.
-                        If CSng(Replace(dicEinschraenkung("Wirkung_001_1").Split("|"c)(8), ".", ",")) = 0 Then
+                        If CSng(Replace(IstNullN(dicEinschraenkung("Wirkung_001_1").Split("|"c)(8)), ".", ",")) = 0 Then
                             If dicEinschraenkung.ContainsKey("Wirkung_001_2") Then
                                 If dicEinschraenkung("Wirkung_001_2").Split("|"c)(18).Contains("3") Then
-                                    rs2.Fields("MaxDosisProAnwBruehe").Value = CSng(Replace(dicEinschraenkung("Wirkung_001_2").Split("|"c)(8), ".", ","))
+                                    rs2.Fields("MaxDosisProAnwBruehe").Value = CSng(Replace(IstNullN(dicEinschraenkung("Wirkung_001_2").Split("|"c)(8)), ".", ","))
                                 End If
                             End If
                         Else
-                            rs2.Fields("MaxDosisProAnwBruehe").Value = CSng(Replace(dicEinschraenkung("Wirkung_001_1").Split("|"c)(8), ".", ","))
+                            rs2.Fields("MaxDosisProAnwBruehe").Value = CSng(Replace(IstNullN(dicEinschraenkung("Wirkung_001_1").Split("|"c)(8)), ".", ","))
                         End If
 
                     End If
                     If mengeha > 0 Then
                         rs2.Fields("maxdosisproanw").Value = mengeha
                     Else
-                        If CSng(Replace(dicEinschraenkung("Wirkung_001_1").Split("|"c)(9), ".", ",")) = 0 Then
+                        If CSng(Replace(IstNullN(dicEinschraenkung("Wirkung_001_1").Split("|"c)(9)), ".", ",")) = 0 Then
                             If dicEinschraenkung.ContainsKey("Wirkung_001_2") Then
                                 If dicEinschraenkung("Wirkung_001_2").Split("|"c)(18).Contains("3") Then
-                                    rs2.Fields("maxdosisproanw").Value = CSng(Replace(dicEinschraenkung("Wirkung_001_2").Split("|"c)(9), ".", ","))
+                                    rs2.Fields("maxdosisproanw").Value = CSng(Replace(IstNullN(dicEinschraenkung("Wirkung_001_2").Split("|"c)(9)), ".", ","))
                                 End If
                             End If
                         Else
-                            rs2.Fields("maxdosisproanw").Value = CSng(Replace(dicEinschraenkung("Wirkung_001_1").Split("|"c)(9), ".", ","))
+                            rs2.Fields("maxdosisproanw").Value = CSng(Replace(IstNullN(dicEinschraenkung("Wirkung_001_1").Split("|"c)(9)), ".", ","))
                         End If
                     End If
                     ' The application amount per hl starts at the minimum dose.
@@ -208,7 +209,10 @@ Partial Module DalnerioMod
                 ' conversion above leaves the row unchanged.
                 rs2.Update()
             End If
+            Finally
+            If Not rs2.EOF AndAlso Not rs2.BOF AndAlso rs2.EditMode <> EditModeEnum.adEditNone Then rs2.CancelUpdate()
             rs2.Close()
+            End Try
         End If
 
     End Sub
