@@ -19,7 +19,7 @@ Partial Friend Module DalnerioMod
         ' bookings dated after the cutoff are touched.
         If dVogAbgabedatum = "01.01.1971" Then
             ' Quotes in the code are doubled so it can sit inside an SQL string literal.
-            sl = "SELECT * from BuchungMitteleinsatzgrund  WHERE (Wirtschaftsjahr = " & CStr(nWirtschaftsJahr) & ") AND (Mittelcode = '" & Replace(scode, "'", "''") & "')" & " AND (EinsatzgrundVerbandCode IS NOT NULL OR EinsatzgrundVerbandCode <> '')"
+            sl = "SELECT * from BuchungMitteleinsatzgrund  WHERE (Wirtschaftsjahr = " & CStr(nWirtschaftsJahr) & ") AND (Mittelcode = '" & Replace(scode, "'", "''") & "')" & " AND (EinsatzgrundVerbandCode IS NOT NULL AND EinsatzgrundVerbandCode <> '')"
         Else
             sl = "SELECT BuchungMittelEinsatzgrund.Code, BuchungMittelEinsatzgrund.Buchungsnr, BuchungMittelEinsatzgrund.Wirtschaftsjahr, BuchungMittelEinsatzgrund.Mittelcode, "
             sl = sl & " BuchungMittelEinsatzgrund.Einsatzgrundcode, BuchungMittelEinsatzgrund.Einsatzgrund, BuchungMittelEinsatzgrund.EinsatzgrundVerbandCode,"
@@ -34,7 +34,7 @@ Partial Friend Module DalnerioMod
                 sl = sl & " WHERE (Buchung.Buchungsdatum > CONVERT(DATETIME,'" & dVogAbgabedatum & "', 104))"
             End If
             sl = sl & " AND (BuchungMittelEinsatzgrund.Wirtschaftsjahr = " & CStr(nWirtschaftsJahr) & ") AND "
-            sl = sl & " (BuchungMittelEinsatzgrund.Mittelcode = '" & Replace(scode, "'", "''") & "') AND (BuchungMittelEinsatzgrund.EinsatzgrundVerbandCode IS NOT NULL OR"
+            sl = sl & " (BuchungMittelEinsatzgrund.Mittelcode = '" & Replace(scode, "'", "''") & "') AND (BuchungMittelEinsatzgrund.EinsatzgrundVerbandCode IS NOT NULL AND"
             ' Rows whose reason is 'Alle' are left unchanged, but only in the date-filtered
             ' branch.
             sl = sl & " BuchungMittelEinsatzgrund.EinsatzgrundVerbandCode <> '') AND (BuchungMittelEinsatzgrund.Einsatzgrund <> 'Alle')"
@@ -52,6 +52,7 @@ Auto51:
             If Not EinsatzRs.EOF And Not EinsatzRs.BOF Then
                 Buchungrs.Fields("einsatzgrundcode").Value = IstNull(EinsatzRs.Fields("code").Value)
                 Buchungrs.Fields("einsatzgrund").Value = IstNull(EinsatzRs.Fields("einsatzgrund").Value)
+                Buchungrs.Update()
 
                 ' Edit mode inserts nothing. It only rebuilds the joined reason text, and it does
                 ' so for every booking line of this product in the year, not just the current one.
@@ -108,9 +109,11 @@ Auto52:
             If Not EinsatzRs.EOF And Not EinsatzRs.BOF Then
 Auto53:
 
-                ' With a booking number, a row is added only while that booking has no row for
-                ' this product. After the delete above, the first default therefore always gets
-                ' in.
+                ' With a booking number, the helper adds a row only while that booking has no row
+                ' for this product. So each default is inserted here first, and the helper then
+                ' rebuilds the joined reason text.
+                EinsatzgrundZeileAnfuegen(IstNull(EinsatzRs.Fields("einsatzgrundnr").Value), IstNull(EinsatzRs.Fields("bezeichnung").Value),
+                                          EinsatzRs.Fields("mittelnr").Value, IstNull(EinsatzRs.Fields("verbandcode").Value), ii)
                 ausbessernbuchungeinsatzgrund(IstNull(EinsatzRs.Fields("einsatzgrundnr").Value), IstNull(EinsatzRs.Fields("bezeichnung").Value),
                                               EinsatzRs.Fields("mittelnr").Value, IstNull(EinsatzRs.Fields("verbandcode").Value), "Add", ii)
                 EinsatzRs.MoveNext()
@@ -154,7 +157,8 @@ Auto54:
                 rs.Open("select * from Mitteleinsatzgrund where Mittelnr ='" & Replace(scode, "'", "''") & "' and Wirkung ='H' AND (Verbandcode <> '0')", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockOptimistic)
                 If Not rs.EOF And Not rs.BOF Then
 Auto55:
-                    ausbessernbuchungeinsatzgrund(rs.Fields("einsatzgrundnr").Value, rs.Fields("bezeichnung").Value, rs.Fields("mittelnr").Value, IstNull(rs.Fields("verbandcode").Value), "Add", ii)
+                    EinsatzgrundZeileAnfuegen(IstNull(rs.Fields("einsatzgrundnr").Value), IstNull(rs.Fields("bezeichnung").Value), rs.Fields("mittelnr").Value, IstNull(rs.Fields("verbandcode").Value), ii)
+                    ausbessernbuchungeinsatzgrund(IstNull(rs.Fields("einsatzgrundnr").Value), IstNull(rs.Fields("bezeichnung").Value), rs.Fields("mittelnr").Value, IstNull(rs.Fields("verbandcode").Value), "Add", ii)
                     rs.MoveNext()
                     If Not (rs.EOF) Then GoTo Auto55
                 End If
@@ -245,6 +249,21 @@ Auto57:
             If Not (rs.EOF) Then GoTo Auto56
         End If
         rs.Close()
+    End Sub
+
+    Private Sub EinsatzgrundZeileAnfuegen(ByVal einsatzcode As String, ByVal einsatzgrund As String, ByVal mcode As String, ByVal vbcode As String, ByVal buchnr As Integer)
+        Dim neuRs As ADODB.Recordset = New ADODB.Recordset
+        neuRs.Open("Select * from buchungmitteleinsatzgrund where Buchungsnr =" & buchnr & " and wirtschaftsjahr =" & nWirtschaftsJahr & " and mittelcode = '" & Replace(mcode, "'", "''") & "'", conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
+        neuRs.AddNew()
+        neuRs.Fields("code").Value = CreateGUID()
+        neuRs.Fields("buchungsnr").Value = buchnr
+        neuRs.Fields("wirtschaftsjahr").Value = nWirtschaftsJahr
+        neuRs.Fields("mittelcode").Value = mcode
+        neuRs.Fields("Einsatzgrundcode").Value = einsatzcode
+        neuRs.Fields("Einsatzgrund").Value = einsatzgrund
+        neuRs.Fields("EinsatzgrundVerbandCode").Value = vbcode
+        neuRs.Update()
+        neuRs.Close()
     End Sub
 
 End Module
