@@ -163,16 +163,16 @@ Partial Module DalnerioMod
 
                         ' The decimal point is turned into a comma before CSng, which parses with
                         ' the current culture, e.g. "2.5" becomes 2,5.
-                        rsSource.Fields!MinMengeProHl.Value = CSng(Replace(dicEinsatzgrund("Wirkung_" & "001" & "_" & iCounter).Split("|"c)(7), ".", ","))
-                        rsSource.Fields!MaxmengeProHl.Value = CSng(Replace(dicEinsatzgrund("Wirkung_" & "001" & "_" & iCounter).Split("|"c)(8), ".", ","))
+                        rsSource.Fields!MinMengeProHl.Value = CSng(Replace(IstNullN(dicEinsatzgrund("Wirkung_" & "001" & "_" & iCounter).Split("|"c)(7)), ".", ","))
+                        rsSource.Fields!MaxmengeProHl.Value = CSng(Replace(IstNullN(dicEinsatzgrund("Wirkung_" & "001" & "_" & iCounter).Split("|"c)(8)), ".", ","))
                         'Mengenhl Übernahme Einsatzgrund oder Etikette
                         If IstNull(dicEinsatzgrund("Wirkung_" & "001" & "_" & iCounter).Split("|"c)(13)) = "" Then
                             ' Field 13 takes priority over field 4 when it is non-empty.
-                            rsSource.Fields!MaxMengeProHa.Value = CSng(Replace(dicEinsatzgrund("Wirkung_" & "001" & "_" & iCounter).Split("|"c)(4), ".", ","))
+                            rsSource.Fields!MaxMengeProHa.Value = CSng(Replace(IstNullN(dicEinsatzgrund("Wirkung_" & "001" & "_" & iCounter).Split("|"c)(4)), ".", ","))
                         Else
                             rsSource.Fields!MaxMengeProHa.Value = CSng(Replace(dicEinsatzgrund("Wirkung_" & "001" & "_" & iCounter).Split("|"c)(13), ".", ","))
                         End If
-                        rsSource.Fields!MaxMengeProAnwendungHa.Value = CSng(Replace(dicEinsatzgrund("Wirkung_" & "001" & "_" & iCounter).Split("|"c)(9), ".", ","))
+                        rsSource.Fields!MaxMengeProAnwendungHa.Value = CSng(Replace(IstNullN(dicEinsatzgrund("Wirkung_" & "001" & "_" & iCounter).Split("|"c)(9)), ".", ","))
 
                         rsSource.Fields!MaxEinsatzJahr.Value = IstNull99(dicEinsatzgrund("Wirkung_" & "001" & "_" & iCounter).Split("|"c)(2))
                     Else
@@ -246,7 +246,7 @@ Partial Module DalnerioMod
                 '24/08/2017 problem 100000 Pro Liter
                 If sEinheit = "l" And IstNullN(rsSource1.Fields!maxprojahr.Value) > 1000 Then
                     rsSource.Fields!maxdosis.Value = IstNull(rsSource1.Fields!maxprojahr.Value / 1000)
-                    rsSource.Fields!maxdosisproanw.Value = IstNullN(rsSource1.Fields!maxproanw.Value / 1000)
+                    rsSource.Fields!maxdosisproanw.Value = IstNullN(rsSource1.Fields!maxproanw.Value) / 1000
                 Else
                     rsSource.Fields!maxdosis.Value = IstNullN(rsSource1.Fields!maxprojahr.Value)
                     rsSource.Fields!maxdosisproanw.Value = IstNullN(rsSource1.Fields!maxproanw.Value)
