@@ -297,6 +297,8 @@ Partial Module DalnerioMod
     End Sub
 
 
+    Private ReadOnly randomDateGenerator As New Random()
+
     Public Function RandomDate(ByVal StartDate) As Date
         Dim dStart As Date
         Dim LastDate As Date
@@ -321,7 +323,7 @@ Partial Module DalnerioMod
         ' Next excludes its upper bound. For example, start 15.04. and end 20.05. is 35 days,
         ' giving an offset of 0..34, so the latest result is 19.05. A start after the end date
         ' makes Next throw.
-        DifferenceDate = New Random().Next(0, CInt(DifferenceDate))
+        DifferenceDate = randomDateGenerator.Next(0, CInt(DifferenceDate))
         dStart = DateAdd(DateInterval.Day, DifferenceDate, dStart)
         RandomDate = dStart
     End Function
