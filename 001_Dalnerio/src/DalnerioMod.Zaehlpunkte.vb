@@ -165,6 +165,7 @@ Partial Module DalnerioMod
                         .Update()
                     End With
                 End If
+                rs.Close()
             End If
         End If
 
@@ -328,6 +329,7 @@ Partial Module DalnerioMod
             lindarecord.Close()
             Return ""
         Else
+            lindarecord.Close()
             Return asql
         End If
     End Function
