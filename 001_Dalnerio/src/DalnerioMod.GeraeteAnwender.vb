@@ -70,13 +70,15 @@ Partial Module DalnerioMod
         ' The fourth and fifth child of a LogEntry (indexes 3 and 4) are read as the action and
         ' the message, so this depends on the element order of the response. If there are several
         ' LogEntry nodes, the last one wins.
-        For Each node In searchResult.ChildNodes
-            sRetText = node.Name
-            If sRetText = "LogEntry" Then
-                sAktion = node.ChildNodes(3).InnerText
-                sSuchtext = node.ChildNodes(4).InnerText
-            End If
-        Next
+        If searchResult IsNot Nothing Then
+            For Each node In searchResult.ChildNodes
+                sRetText = node.Name
+                If sRetText = "LogEntry" Then
+                    sAktion = node.ChildNodes(3).InnerText
+                    sSuchtext = node.ChildNodes(4).InnerText
+                End If
+            Next
+        End If
         ' An empty status reports in a dialog. "Abgabe" writes into fGlobalGapDrucken, which must
         ' already exist. Any other status is a deactivation, where only "Änderung" counts as
         ' success.
@@ -144,13 +146,15 @@ Partial Module DalnerioMod
         Next
         sAktion = ""
         sSuchtext = ""
-        For Each node In searchResult.ChildNodes
-            sRetText = node.Name
-            If sRetText = "LogEntry" Then
-                sAktion = node.ChildNodes(3).InnerText
-                sSuchtext = node.ChildNodes(4).InnerText
-            End If
-        Next
+        If searchResult IsNot Nothing Then
+            For Each node In searchResult.ChildNodes
+                sRetText = node.Name
+                If sRetText = "LogEntry" Then
+                    sAktion = node.ChildNodes(3).InnerText
+                    sSuchtext = node.ChildNodes(4).InnerText
+                End If
+            Next
+        End If
         If status = "" Then
             If sAktion = "Änderung" Or sAktion = "Neuanlage" Then
                 MsgBox("Der Anwender " & sNachname & " " & sVorname & " wurde erfolgreich übertragen !" & vbCrLf & sSuchtext, MsgBoxStyle.Information, "Übertragung Anwender")
