@@ -86,6 +86,7 @@ Partial Module DalnerioMod
         Else
             VCodeMaschinenKontrolle = False
         End If
+        rsData.Close()
     End Function
     ''' <summary>
     ''' Trims every approval number in mittel; pass "NoMessage" to suppress the closing message.
@@ -184,6 +185,7 @@ Partial Module DalnerioMod
                 GoTo Weiter
             End If
         End If
+        rsEinstellungen.Close()
         ' After the user answers No once, that product is left unchanged and every later product
         ' in the same run is saved without asking.
         If bKostenInsert = True Then GoTo Weiter
@@ -192,6 +194,8 @@ Partial Module DalnerioMod
             ' Only No skips saving; Yes and Cancel both fall through and save the new price.
             If MsgBox("Beim Produkt " & BEZ & " weicht der neue Preis (" & preis & " €) um " & prozentsatz & " % vom alten Preis ( " & IstNullN(rsData.Fields("Preis").Value) & " €) ab ! Trotzdem übernehmen", MsgBoxStyle.Question + MsgBoxStyle.YesNoCancel, "Preisabweichung") = MsgBoxResult.No Then
                 bKostenInsert = True
+                If rsData.EditMode <> EditModeEnum.adEditNone Then rsData.CancelUpdate()
+                rsData.Close()
                 Exit Sub
             End If
         End If
@@ -256,6 +260,8 @@ Weiter:
         If prozentsatz > 10 Then
             If MsgBox("Beim Produkt " & BEZ & " weicht der neue Preis (" & preis & " €) um " & prozentsatz & " % vom alten Preis ( " & IstNullN(rsData.Fields("Preis").Value) & " €) ab ! Trotzdem übernehmen", MsgBoxStyle.Question + MsgBoxStyle.YesNoCancel, "Preisabweichung") = MsgBoxResult.No Then
                 bKostenInsert = True
+                If rsData.EditMode <> EditModeEnum.adEditNone Then rsData.CancelUpdate()
+                rsData.Close()
                 Exit Sub
             End If
         End If
