@@ -43,6 +43,7 @@ Partial Module DalnerioMod
     doc.LoadXml(mittelStamm)
     For Each child In doc.SelectNodes("List/Data/Object")
       code = ""
+      lastchange = Nothing
       RegNr = ""
       Handelsname = ""
       ZulassungStatusCode = ""
@@ -70,8 +71,8 @@ Partial Module DalnerioMod
             Case "Registrierungsnummer"
               RegNr = element.InnerText
             Case "LetzteAenderungSBR"
-              ' lastchange is not reset for each object, so an empty value keeps the date from the
-              ' previous object.
+              ' lastchange is reset for each object, so an empty value leaves it unset for this
+              ' object.
               If element.InnerText <> "" Then
                 lastchange = CDate(element.InnerText)
               End If
@@ -274,9 +275,10 @@ Partial Module DalnerioMod
     rs0.Open(sql, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
     If rs0.EOF = False And rs0.BOF = False Then
       Do
-        ' This expects the group with this code to have been created in the first pass. Setting
-        ' fields on an empty result raises an error.
+        ' This expects the group with this code to have been created in the first pass. A code
+        ' with no group row is skipped.
         rs0n.Open("select * from wirkstoffgruppe where code = '" & Replace(rs0.Fields("Code").Value & "", "'", "''") & "'", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
+        If Not (rs0n.EOF And rs0n.BOF) Then
         ' A limit of zero or null leaves the existing einsatzbeschr unchanged.
         If IstNullN(rs0.Fields("maxbehandlungprojahr").Value) > 0 Then rs0n.Fields("einsatzbeschr").Value = rs0.Fields("maxbehandlungprojahr").Value
         rs0n.Fields("BisBluehbeginn").Value = rs0.Fields("BisBluehbeginn").Value
@@ -285,6 +287,7 @@ Partial Module DalnerioMod
         rs0n.Fields("AbBluehende").Value = rs0.Fields("AbBluehende").Value
         rs0n.Fields("Anmerkung").Value = rs0.Fields("Anmerkung").Value
         rs0n.Update()
+        End If
         rs0n.Close()
         rs0.MoveNext()
       Loop Until rs0.EOF
