@@ -193,8 +193,8 @@ Partial Module DalnerioMod
         xmlD.LoadXml(text)
         For Each Listnode As XmlNode In xmlD.SelectNodes("List/Data/Object")
             ' Reset per object so values from the previous group do not carry over. Within one
-            ' group the collection values are not reset, so a field missing from one restriction
-            ' keeps the value of the entry before it.
+            ' group the collection values are reset again for each restriction entry, so a field
+            ' missing from one restriction stays empty.
             key = ""
             dn = ""
             ni = ""
@@ -240,6 +240,17 @@ Partial Module DalnerioMod
                         record.Close()
                     Case "Collections"
                         For Each Collection As XmlNode In Objnode.SelectNodes("Collection/Data/Object/Fields")
+                            indexKultur = ""
+                            indexAR = ""
+                            indexSorte = ""
+                            indexWirkung = ""
+                            indexEE = ""
+                            indexxERSEtzeninfolge = ""
+                            indexMEJB = ""
+                            indexMEJE = ""
+                            indexMEPM1 = ""
+                            indexMEPM2 = ""
+                            indexMEAJ = ""
                             For Each suboject In Collection.ChildNodes
                                 Select Case suboject.Attributes("Name").Value
                                     Case "Wirkstoffgruppe"
