@@ -26,6 +26,7 @@ Partial Module DalnerioMod
             End Using
         Catch ex As Exception
             MessageBox.Show("Die Datei " & Pfad & " konnte nicht gelesen werden", "Dekomprimierungsfehler", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            Exit Sub
         End Try
 
         Dim CXML As XmlDocument
@@ -55,8 +56,8 @@ Partial Module DalnerioMod
         For Each N1 As XmlNode In CXML.ChildNodes
             If N1.Name = "root" Then
                 For Each n2 As XmlNode In N1.ChildNodes
-                    ' The fields are reset only per n2 node, so every n3 child of the same n2
-                    ' starts with the values the previous n3 set.
+                    ' The fields are reset per n2 node and again per n3 node, so every n3
+                    ' child starts with empty values.
                     duengeID = ""
                     kulturID = ""
                     richtlinieID = ""
@@ -65,6 +66,14 @@ Partial Module DalnerioMod
                     karenzzeitID = ""
 
                     For Each n3 As XmlNode In n2.ChildNodes
+                        duengeID = ""
+                        kulturID = ""
+                        richtlinieID = ""
+                        sbrEmpfohlen = ""
+                        wiedereintrittszeitID = ""
+                        karenzzeitID = ""
+                        zugelassen_ab = Nothing
+                        zugelassen_bis = Nothing
                         For Each n4 As XmlNode In n3.ChildNodes
                             Select Case n4.Name
                                 Case "duenge_id"
@@ -81,7 +90,7 @@ Partial Module DalnerioMod
                                     karenzzeitID = n4.InnerText
                                 Case "zugelassen_ab"
                                     ' "0000-00-00" cannot be converted by CDate, so it is skipped
-                                    ' and the date variable keeps the value it already holds.
+                                    ' and the date variable keeps the empty value set above.
                                     If n4.InnerText <> "0000-00-00" Then zugelassen_ab = CDate(IstNullD(n4.InnerText))
                                 Case "zugelassen_bis"
                                     If n4.InnerText <> "0000-00-00" Then zugelassen_bis = CDate(IstNullD(n4.InnerText))
@@ -141,11 +150,11 @@ Partial Module DalnerioMod
         ' Request data from AWS
         xmlDatei = getDataAwsStammdaten(username, pw, method, "", oidc)
 
+        xmlDoc.LoadXml(xmlDatei)
+
         ' Alle alten Daten löschen
         conn.Execute("Delete from dwlnaehrstoffe")
         conn.Execute("delete from naehrstoffe")
-
-        xmlDoc.LoadXml(xmlDatei)
 
         For Each dueMittel_details As XmlNode In xmlDoc.SelectNodes("List/Data/Object")
             code = ""
