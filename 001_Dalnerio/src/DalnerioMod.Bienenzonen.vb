@@ -30,13 +30,14 @@ Partial Module DalnerioMod
         Dim rwiesenabschnitte As New Recordset
         Dim DatumVon As Date
         Dim DatumBis As Date
+        Dim bZone As Boolean
         'zone 1
         rBienengefahr.Open("select * from bienenzonen where code='1'", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockOptimistic)
-        ' The dates are assigned only when a bienenzonen row exists. If code '1' is missing,
-        ' DatumVon and DatumBis keep the Date default. In later zones, a missing row leaves the
-        ' previous zone's period in effect. A NULL datum or enddatum cannot be assigned to a Date
+        ' The dates are assigned only when a bienenzonen row exists. If a zone's row is missing,
+        ' that zone is not checked. A NULL datum or enddatum cannot be assigned to a Date
         ' and raises an exception.
-        If Not rBienengefahr.EOF And Not rBienengefahr.BOF Then
+        bZone = Not rBienengefahr.EOF And Not rBienengefahr.BOF
+        If bZone Then
 
             DatumVon = rBienengefahr.Fields("datum").Value
             DatumBis = rBienengefahr.Fields("enddatum").Value
@@ -100,11 +101,11 @@ Partial Module DalnerioMod
                 " AND CONVERT(DATETIME,'" & DatumBis & "', 104))"
         End If
         sSQL = sSQL & " ORDER BY Wiesen.Wiesenname, Sorten.Sortenname"
-        rwiesenabschnitte.Open(sSQL, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
+        If bZone Then rwiesenabschnitte.Open(sSQL, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
 
         ' Do ... Loop Until runs its body before testing EOF. This guard keeps the field reads off
         ' an empty result set.
-        If Not rwiesenabschnitte.EOF And Not rwiesenabschnitte.BOF Then
+        If bZone AndAlso Not rwiesenabschnitte.EOF AndAlso Not rwiesenabschnitte.BOF Then
             Do
                 ' Each entry starts with a space and ends with vbCrLf. So every line after the
                 ' first begins with " Falscher Zeitraum". The period shown is the one read for
@@ -117,11 +118,12 @@ Partial Module DalnerioMod
             Loop Until rwiesenabschnitte.EOF
         End If
         ' This close is needed before rwiesenabschnitte is opened again for the next zone.
-        rwiesenabschnitte.Close()
+        If bZone Then rwiesenabschnitte.Close()
 
         'zone 2
         rBienengefahr.Open("select * from bienenzonen where code='5'", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockOptimistic)
-        If Not rBienengefahr.EOF And Not rBienengefahr.BOF Then
+        bZone = Not rBienengefahr.EOF And Not rBienengefahr.BOF
+        If bZone Then
             DatumVon = rBienengefahr.Fields("datum").Value
             DatumBis = rBienengefahr.Fields("enddatum").Value
         End If
@@ -165,9 +167,9 @@ Partial Module DalnerioMod
                 " AND CONVERT(DATETIME,'" & DatumBis & "', 104))"
         End If
         sSQL = sSQL & " ORDER BY Wiesen.Wiesenname, Sorten.Sortenname"
-        rwiesenabschnitte.Open(sSQL, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
+        If bZone Then rwiesenabschnitte.Open(sSQL, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
 
-        If Not rwiesenabschnitte.EOF And Not rwiesenabschnitte.BOF Then
+        If bZone AndAlso Not rwiesenabschnitte.EOF AndAlso Not rwiesenabschnitte.BOF Then
             Do
                 Fehlermeldung = _
                     Fehlermeldung + " " + _
@@ -176,11 +178,12 @@ Partial Module DalnerioMod
                 rwiesenabschnitte.MoveNext()
             Loop Until rwiesenabschnitte.EOF
         End If
-        rwiesenabschnitte.Close()
+        If bZone Then rwiesenabschnitte.Close()
 
         'zone 3
         rBienengefahr.Open("select * from bienenzonen where code='2'", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockOptimistic)
-        If Not rBienengefahr.EOF And Not rBienengefahr.BOF Then
+        bZone = Not rBienengefahr.EOF And Not rBienengefahr.BOF
+        If bZone Then
             DatumVon = rBienengefahr.Fields("datum").Value
             DatumBis = rBienengefahr.Fields("enddatum").Value
         End If
@@ -222,9 +225,9 @@ Partial Module DalnerioMod
                 " AND CONVERT(DATETIME,'" & DatumBis & "', 104))"
         End If
         sSQL = sSQL & " ORDER BY Wiesen.Wiesenname, Sorten.Sortenname"
-        rwiesenabschnitte.Open(sSQL, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
+        If bZone Then rwiesenabschnitte.Open(sSQL, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
 
-        If Not rwiesenabschnitte.EOF And Not rwiesenabschnitte.BOF Then
+        If bZone AndAlso Not rwiesenabschnitte.EOF AndAlso Not rwiesenabschnitte.BOF Then
             Do
                 Fehlermeldung = _
                     Fehlermeldung + " " + _
@@ -233,11 +236,12 @@ Partial Module DalnerioMod
                 rwiesenabschnitte.MoveNext()
             Loop Until rwiesenabschnitte.EOF
         End If
-        rwiesenabschnitte.Close()
+        If bZone Then rwiesenabschnitte.Close()
 
         'zone 4
         rBienengefahr.Open("select * from bienenzonen where code='3'", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockOptimistic)
-        If Not rBienengefahr.EOF And Not rBienengefahr.BOF Then
+        bZone = Not rBienengefahr.EOF And Not rBienengefahr.BOF
+        If bZone Then
             DatumVon = rBienengefahr.Fields("datum").Value
             DatumBis = rBienengefahr.Fields("enddatum").Value
         End If
@@ -280,9 +284,9 @@ Partial Module DalnerioMod
                 " AND CONVERT(DATETIME,'" & DatumBis & "', 104))"
         End If
         sSQL = sSQL & " ORDER BY Wiesen.Wiesenname, Sorten.Sortenname"
-        rwiesenabschnitte.Open(sSQL, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
+        If bZone Then rwiesenabschnitte.Open(sSQL, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
 
-        If Not rwiesenabschnitte.EOF And Not rwiesenabschnitte.BOF Then
+        If bZone AndAlso Not rwiesenabschnitte.EOF AndAlso Not rwiesenabschnitte.BOF Then
             Do
                 Fehlermeldung = _
                     Fehlermeldung + " " + _
@@ -291,11 +295,12 @@ Partial Module DalnerioMod
                 rwiesenabschnitte.MoveNext()
             Loop Until rwiesenabschnitte.EOF
         End If
-        rwiesenabschnitte.Close()
+        If bZone Then rwiesenabschnitte.Close()
 
         'zone 5
         rBienengefahr.Open("select * from bienenzonen where code='4'", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockOptimistic)
-        If Not rBienengefahr.EOF And Not rBienengefahr.BOF Then
+        bZone = Not rBienengefahr.EOF And Not rBienengefahr.BOF
+        If bZone Then
             DatumVon = rBienengefahr.Fields("datum").Value
             DatumBis = rBienengefahr.Fields("enddatum").Value
         End If
@@ -335,9 +340,9 @@ Partial Module DalnerioMod
                 " AND CONVERT(DATETIME,'" & DatumBis & "', 104))"
         End If
         sSQL = sSQL & " ORDER BY Wiesen.Wiesenname, Sorten.Sortenname"
-        rwiesenabschnitte.Open(sSQL, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
+        If bZone Then rwiesenabschnitte.Open(sSQL, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
 
-        If Not rwiesenabschnitte.EOF And Not rwiesenabschnitte.BOF Then
+        If bZone AndAlso Not rwiesenabschnitte.EOF AndAlso Not rwiesenabschnitte.BOF Then
             Do
                 Fehlermeldung = _
                     Fehlermeldung + " " + _
@@ -347,11 +352,12 @@ Partial Module DalnerioMod
             Loop Until rwiesenabschnitte.EOF
         End If
 
-        rwiesenabschnitte.Close()
+        If bZone Then rwiesenabschnitte.Close()
 
         'zone 6
         rBienengefahr.Open("select * from bienenzonen where code='6'", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockOptimistic)
-        If Not rBienengefahr.EOF And Not rBienengefahr.BOF Then
+        bZone = Not rBienengefahr.EOF And Not rBienengefahr.BOF
+        If bZone Then
             DatumVon = rBienengefahr.Fields("datum").Value
             DatumBis = rBienengefahr.Fields("enddatum").Value
         End If
@@ -389,9 +395,9 @@ Partial Module DalnerioMod
                 " AND CONVERT(DATETIME,'" & DatumBis & "', 104))"
         End If
         sSQL = sSQL & " ORDER BY Wiesen.Wiesenname, Sorten.Sortenname"
-        rwiesenabschnitte.Open(sSQL, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
+        If bZone Then rwiesenabschnitte.Open(sSQL, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
 
-        If Not rwiesenabschnitte.EOF And Not rwiesenabschnitte.BOF Then
+        If bZone AndAlso Not rwiesenabschnitte.EOF AndAlso Not rwiesenabschnitte.BOF Then
             Do
                 Fehlermeldung = _
                     Fehlermeldung + " " + _
@@ -400,7 +406,7 @@ Partial Module DalnerioMod
                 rwiesenabschnitte.MoveNext()
             Loop Until rwiesenabschnitte.EOF
         End If
-        rwiesenabschnitte.Close()
+        If bZone Then rwiesenabschnitte.Close()
 
         Fehlermeldung = Fehlermeldung
 
