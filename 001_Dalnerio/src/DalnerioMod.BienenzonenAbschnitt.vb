@@ -28,11 +28,13 @@ Partial Module DalnerioMod
         Dim anzgruen As Integer = 0
         Dim bienezoneStart As Date
         Dim bienezoneEnd As Date
-        ' Zone periods come from bienenzonen by code. When no row exists, the d1start/d1end
-        ' override is skipped too and the period keeps its previous value: the Date default for
-        ' zone 1, and the preceding zone's period for the others.
+        Dim bZone As Boolean
+        ' Zone periods come from bienenzonen by code. When no row exists, that zone is not
+        ' checked, whatever d1start/d1end hold.
         der_rs.Open("select * from bienenzonen where code='1'", conn, 0, LockTypeEnum.adLockOptimistic)
-        If Not der_rs.EOF And Not der_rs.BOF Then
+        bZone = Not der_rs.EOF And Not der_rs.BOF
+        Try
+        If bZone Then
             ' An empty string means the stored date is used. A NULL datum or enddatum cannot be
             ' assigned to a Date and raises an exception.
             If d1start = "" Then
@@ -48,9 +50,11 @@ Partial Module DalnerioMod
                 bienezoneEnd = CDate(d1end)
             End If
         End If
+        Finally
         ' The same recordset is reopened for each zone, so it must be closed here, because ADO
         ' does not allow Open on a recordset that is already open.
         der_rs.Close()
+        End Try
         ' The query is rebuilt for each zone. The six versions differ only in the UUID filter, the
         ' altitude range and the period.
         db_edit1txt = "SELECT BuchungWiesenabschnitte.WiesenabschnittCode, Wiesen.Wiesenname, Sorten.Sortenname, "
@@ -97,9 +101,9 @@ Partial Module DalnerioMod
         db_edit1txt = db_edit1txt & " AND (BuchungWiesenabschnitte.WiesenabschnittCode = '" & Replace(wabcode, "'", "''") & "')"
         db_edit1txt = db_edit1txt & " ORDER BY Wiesen.Wiesenname, Sorten.Sortenname"
         ' Opened with cursor type 0 (forward-only), so the loop can only advance with MoveNext.
-        buchungen.Open(db_edit1txt, conn, 0, LockTypeEnum.adLockPessimistic)
+        If bZone Then buchungen.Open(db_edit1txt, conn, 0, LockTypeEnum.adLockPessimistic)
         ' An empty result has both EOF and BOF set, and the zone then adds nothing.
-        If Not buchungen.EOF And Not buchungen.BOF Then
+        If bZone AndAlso Not buchungen.EOF AndAlso Not buchungen.BOF Then
             Do Until buchungen.EOF
                 ' Bezeichnung is Mittel.Bezeichnung, the product name, because the ingredient's
                 ' Bezeichnung is aliased to wirkstoff. ADO field lookup ignores case, so
@@ -110,9 +114,11 @@ Partial Module DalnerioMod
             Loop
         End If
         ' Closed before the next zone reuses the same object.
-        buchungen.Close()
+        If bZone Then buchungen.Close()
         der_rs.Open("select * from bienenzonen where code='2'", conn, 0, LockTypeEnum.adLockOptimistic)
-        If Not der_rs.EOF And Not der_rs.BOF Then
+        bZone = Not der_rs.EOF And Not der_rs.BOF
+        Try
+        If bZone Then
             If d1start = "" Then
                 bienezoneStart = der_rs.Fields("datum").Value
             Else
@@ -124,7 +130,9 @@ Partial Module DalnerioMod
                 bienezoneEnd = CDate(d1end)
             End If
         End If
+        Finally
         der_rs.Close()
+        End Try
         db_edit1txt = "SELECT BuchungWiesenabschnitte.WiesenabschnittCode, Wiesen.Wiesenname, Sorten.Sortenname, "
         db_edit1txt = db_edit1txt & " Wiesenabschnitte.Pflanzdatum, Wiesenabschnitte.UUID, Wirkstoffe.Bezeichnung AS wirkstoff, Wirkstoffe.Code, Buchung.Buchungsdatum, Buchung.gap, "
         db_edit1txt = db_edit1txt & " BluehErnteBeginn.Bluehbeginn, BluehErnteBeginn.Erntebeginn, BluehErnteBeginn.Bluehende, Mittel.Bezeichnung, Mittel.Bienengefahr, Wiesenabschnitte.Meereshoehe"
@@ -155,16 +163,18 @@ Partial Module DalnerioMod
         End If
         db_edit1txt = db_edit1txt & " AND (BuchungWiesenabschnitte.WiesenabschnittCode = '" & Replace(wabcode, "'", "''") & "')"
         db_edit1txt = db_edit1txt & " ORDER BY Wiesen.Wiesenname, Sorten.Sortenname"
-        buchungen.Open(db_edit1txt, conn, 0, LockTypeEnum.adLockPessimistic)
-        If Not buchungen.EOF And Not buchungen.BOF Then
+        If bZone Then buchungen.Open(db_edit1txt, conn, 0, LockTypeEnum.adLockPessimistic)
+        If bZone AndAlso Not buchungen.EOF AndAlso Not buchungen.BOF Then
             Do Until buchungen.EOF
                 fehler = fehler & " " & "Falscher Zeitraum - Zone 500-750 m: Einsatz am " & buchungen.Fields("Buchungsdatum").Value & " - Zonenverbot vom: " & bienezoneStart & " - " & bienezoneEnd & " - " & buchungen.Fields("Bezeichnung").Value & " - " & buchungen.Fields("wirkstoff").Value & ": " & buchungen.Fields("wiesenname").Value & " " & buchungen.Fields("sortenname").Value & " " & buchungen.Fields("pflanzdatum").Value & vbCrLf
                 buchungen.MoveNext()
             Loop
         End If
-        buchungen.Close()
+        If bZone Then buchungen.Close()
         der_rs.Open("select * from bienenzonen where code='3'", conn, 0, LockTypeEnum.adLockOptimistic)
-        If Not der_rs.EOF And Not der_rs.BOF Then
+        bZone = Not der_rs.EOF And Not der_rs.BOF
+        Try
+        If bZone Then
             If d1start = "" Then
                 bienezoneStart = der_rs.Fields("datum").Value
             Else
@@ -176,7 +186,9 @@ Partial Module DalnerioMod
                 bienezoneEnd = CDate(d1end)
             End If
         End If
+        Finally
         der_rs.Close()
+        End Try
         db_edit1txt = "SELECT BuchungWiesenabschnitte.WiesenabschnittCode, Wiesen.Wiesenname, Sorten.Sortenname, "
         db_edit1txt = db_edit1txt & " Wiesenabschnitte.Pflanzdatum,  Wiesenabschnitte.UUID, Wirkstoffe.Bezeichnung AS wirkstoff, Wirkstoffe.Code, Buchung.Buchungsdatum, Buchung.gap, "
         db_edit1txt = db_edit1txt & " BluehErnteBeginn.Bluehbeginn, BluehErnteBeginn.Erntebeginn, BluehErnteBeginn.Bluehende, Mittel.Bezeichnung, Mittel.Bienengefahr, Wiesenabschnitte.Meereshoehe"
@@ -205,16 +217,18 @@ Partial Module DalnerioMod
         End If
         db_edit1txt = db_edit1txt & " AND (BuchungWiesenabschnitte.WiesenabschnittCode = '" & Replace(wabcode, "'", "''") & "')"
         db_edit1txt = db_edit1txt & " ORDER BY Wiesen.Wiesenname, Sorten.Sortenname"
-        buchungen.Open(db_edit1txt, conn, 0, LockTypeEnum.adLockPessimistic)
-        If Not buchungen.EOF And Not buchungen.BOF Then
+        If bZone Then buchungen.Open(db_edit1txt, conn, 0, LockTypeEnum.adLockPessimistic)
+        If bZone AndAlso Not buchungen.EOF AndAlso Not buchungen.BOF Then
             Do Until buchungen.EOF
                 fehler = fehler & " " & "Falscher Zeitraum - Zone über 750m VOG: Einsatz am " & buchungen.Fields("Buchungsdatum").Value & " - Zonenverbot vom: " & bienezoneStart & " - " & bienezoneEnd & " - " & buchungen.Fields("Bezeichnung").Value & " - " & buchungen.Fields("wirkstoff").Value & ": " & buchungen.Fields("wiesenname").Value & " " & buchungen.Fields("sortenname").Value & " " & buchungen.Fields("pflanzdatum").Value & vbCrLf
                 buchungen.MoveNext()
             Loop
         End If
-        buchungen.Close()
+        If bZone Then buchungen.Close()
         der_rs.Open("select * from bienenzonen where code='4'", conn, 0, LockTypeEnum.adLockOptimistic)
-        If Not der_rs.EOF And Not der_rs.BOF Then
+        bZone = Not der_rs.EOF And Not der_rs.BOF
+        Try
+        If bZone Then
             If d1start = "" Then
                 bienezoneStart = der_rs.Fields("datum").Value
             Else
@@ -226,7 +240,9 @@ Partial Module DalnerioMod
                 bienezoneEnd = CDate(d1end)
             End If
         End If
+        Finally
         der_rs.Close()
+        End Try
         db_edit1txt = "SELECT BuchungWiesenabschnitte.WiesenabschnittCode, Wiesen.Wiesenname, Sorten.Sortenname, "
         db_edit1txt = db_edit1txt & " Wiesenabschnitte.Pflanzdatum, Wiesenabschnitte.UUID, Wirkstoffe.Bezeichnung AS wirkstoff, Wirkstoffe.Code, Buchung.Buchungsdatum, Buchung.gap, "
         db_edit1txt = db_edit1txt & " BluehErnteBeginn.Bluehbeginn, BluehErnteBeginn.Erntebeginn, BluehErnteBeginn.Bluehende, Mittel.Bezeichnung, Mittel.Bienengefahr, Wiesenabschnitte.Meereshoehe"
@@ -258,16 +274,18 @@ Partial Module DalnerioMod
         End If
         db_edit1txt = db_edit1txt & " AND (BuchungWiesenabschnitte.WiesenabschnittCode = '" & Replace(wabcode, "'", "''") & "')"
         db_edit1txt = db_edit1txt & " ORDER BY Wiesen.Wiesenname, Sorten.Sortenname"
-        buchungen.Open(db_edit1txt, conn, 0, LockTypeEnum.adLockPessimistic)
-        If Not buchungen.EOF And Not buchungen.BOF Then
+        If bZone Then buchungen.Open(db_edit1txt, conn, 0, LockTypeEnum.adLockPessimistic)
+        If bZone AndAlso Not buchungen.EOF AndAlso Not buchungen.BOF Then
             Do Until buchungen.EOF
                 fehler = fehler & " " & "Falscher Zeitraum -  Zone 800m-1000m GARVIVO: Einsatz am " & buchungen.Fields("Buchungsdatum").Value & " - Zonenverbot vom: " & bienezoneStart & " - " & bienezoneEnd & " - " & buchungen.Fields("Bezeichnung").Value & " - " & buchungen.Fields("wirkstoff").Value & ": " & buchungen.Fields("wiesenname").Value & " " & buchungen.Fields("sortenname").Value & " " & buchungen.Fields("pflanzdatum").Value & vbCrLf
                 buchungen.MoveNext()
             Loop
         End If
-        buchungen.Close()
+        If bZone Then buchungen.Close()
         der_rs.Open("select * from bienenzonen where code='5'", conn, 0, LockTypeEnum.adLockOptimistic)
-        If Not der_rs.EOF And Not der_rs.BOF Then
+        bZone = Not der_rs.EOF And Not der_rs.BOF
+        Try
+        If bZone Then
             If d1start = "" Then
                 bienezoneStart = der_rs.Fields("datum").Value
             Else
@@ -279,7 +297,9 @@ Partial Module DalnerioMod
                 bienezoneEnd = CDate(d1end)
             End If
         End If
+        Finally
         der_rs.Close()
+        End Try
         db_edit1txt = "SELECT BuchungWiesenabschnitte.WiesenabschnittCode, Wiesen.Wiesenname, Sorten.Sortenname, "
         db_edit1txt = db_edit1txt & " Wiesenabschnitte.Pflanzdatum, Wiesenabschnitte.UUID, Wirkstoffe.Bezeichnung AS wirkstoff, Wirkstoffe.Code, Buchung.Buchungsdatum, Buchung.gap, "
         db_edit1txt = db_edit1txt & " BluehErnteBeginn.Bluehbeginn, BluehErnteBeginn.Erntebeginn, BluehErnteBeginn.Bluehende, Mittel.Bezeichnung, Mittel.Bienengefahr, Wiesenabschnitte.Meereshoehe"
@@ -309,16 +329,18 @@ Partial Module DalnerioMod
         End If
         db_edit1txt = db_edit1txt & " AND (BuchungWiesenabschnitte.WiesenabschnittCode = '" & Replace(wabcode, "'", "''") & "')"
         db_edit1txt = db_edit1txt & " ORDER BY Wiesen.Wiesenname, Sorten.Sortenname"
-        buchungen.Open(db_edit1txt, conn, 0, LockTypeEnum.adLockPessimistic)
-        If Not buchungen.EOF And Not buchungen.BOF Then
+        If bZone Then buchungen.Open(db_edit1txt, conn, 0, LockTypeEnum.adLockPessimistic)
+        If bZone AndAlso Not buchungen.EOF AndAlso Not buchungen.BOF Then
             Do Until buchungen.EOF
                 fehler = fehler & " " & "Falscher Zeitraum -  Zone 500m-800m GARVIVO: Einsatz am " & buchungen.Fields("Buchungsdatum").Value & " - Zonenverbot vom: " & bienezoneStart & " - " & bienezoneEnd & " - " & buchungen.Fields("Bezeichnung").Value & " - " & buchungen.Fields("wirkstoff").Value & ": " & buchungen.Fields("wiesenname").Value & " " & buchungen.Fields("sortenname").Value & " " & buchungen.Fields("pflanzdatum").Value & vbCrLf
                 buchungen.MoveNext()
             Loop
         End If
-        buchungen.Close()
+        If bZone Then buchungen.Close()
         der_rs.Open("select * from bienenzonen where code='6'", conn, 0, LockTypeEnum.adLockOptimistic)
-        If Not der_rs.EOF And Not der_rs.BOF Then
+        bZone = Not der_rs.EOF And Not der_rs.BOF
+        Try
+        If bZone Then
             If d1start = "" Then
                 bienezoneStart = der_rs.Fields("datum").Value
             Else
@@ -330,7 +352,9 @@ Partial Module DalnerioMod
                 bienezoneEnd = CDate(d1end)
             End If
         End If
+        Finally
         der_rs.Close()
+        End Try
         db_edit1txt = "SELECT BuchungWiesenabschnitte.WiesenabschnittCode, Wiesen.Wiesenname, Sorten.Sortenname, "
         db_edit1txt = db_edit1txt & " Wiesenabschnitte.Pflanzdatum, Wiesenabschnitte.UUID, Wirkstoffe.Bezeichnung AS wirkstoff, Wirkstoffe.Code, Buchung.Buchungsdatum, Buchung.gap, "
         db_edit1txt = db_edit1txt & " BluehErnteBeginn.Bluehbeginn, BluehErnteBeginn.Erntebeginn, BluehErnteBeginn.Bluehende, Mittel.Bezeichnung, Mittel.Bienengefahr, Wiesenabschnitte.Meereshoehe"
@@ -358,14 +382,14 @@ Partial Module DalnerioMod
         End If
         db_edit1txt = db_edit1txt & " AND (BuchungWiesenabschnitte.WiesenabschnittCode = '" & Replace(wabcode, "'", "''") & "')"
         db_edit1txt = db_edit1txt & " ORDER BY Wiesen.Wiesenname, Sorten.Sortenname"
-        buchungen.Open(db_edit1txt, conn, 0, LockTypeEnum.adLockPessimistic)
-        If Not buchungen.EOF And Not buchungen.BOF Then
+        If bZone Then buchungen.Open(db_edit1txt, conn, 0, LockTypeEnum.adLockPessimistic)
+        If bZone AndAlso Not buchungen.EOF AndAlso Not buchungen.BOF Then
             Do Until buchungen.EOF
                 fehler = fehler & " " & "Falscher Zeitraum -  Zone über 1000m GARVIVO: Einsatz am " & buchungen.Fields("Buchungsdatum").Value & " - Zonenverbot vom: " & bienezoneStart & " - " & bienezoneEnd & " - " & buchungen.Fields("Bezeichnung").Value & " - " & buchungen.Fields("wirkstoff").Value & ": " & buchungen.Fields("wiesenname").Value & " " & buchungen.Fields("sortenname").Value & " " & buchungen.Fields("pflanzdatum").Value & vbCrLf
                 buchungen.MoveNext()
             Loop
         End If
-        buchungen.Close()
+        If bZone Then buchungen.Close()
 
         ' Lines appear in zone order 1 to 6 and, within each zone, by meadow name and then
         ' variety.
