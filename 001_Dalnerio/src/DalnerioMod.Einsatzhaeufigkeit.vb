@@ -54,9 +54,9 @@ Partial Module DalnerioMod
         sSql = sSql & " WHERE(BuchungWiesenabschnitte.Wirtschaftsjahr = " & nWirtschaftsJahr & " and Buchung.gap = " & IstTrue(gap) & ")"
         sSql = sSql & " GROUP BY BuchungWiesenabschnitte.WiesenabschnittCode, Wiesen.Wiesenname, Sorten.Sortenname, Wiesenabschnitte.Pflanzdatum, "
         sSql = sSql & " Wirkstoffe.maxbehandlung, Wirkstoffe.Bezeichnung, Wirkstoffe.Code, Sorten.VerbandCode"
-        ' A maxbehandlung of 0 means no general limit, and only groups already over the general
-        ' limit ever reach the loop below.
-        sSql = sSql & " HAVING (COUNT(Wirkstoffe.Code) > Wirkstoffe.maxbehandlung) AND (Wirkstoffe.maxbehandlung > 0)"
+        ' A maxbehandlung of 0 means no general limit; every group reaches the loop below so a
+        ' crop-specific limit can still be checked.
+        sSql = sSql & " HAVING (Wirkstoffe.maxbehandlung >= 0)"
         sSql = sSql & " ORDER BY Wiesen.Wiesenname, Sorten.Sortenname"
 
         rsE.Open(sSql, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
@@ -102,7 +102,7 @@ Partial Module DalnerioMod
                         sFehler = sFehler & " " & "Überschreitung " & rsE.Fields("wirkstoff").Value & ": " & rsE.Fields("wiesenname").Value & " " & rsE.Fields("sortenname").Value & " " & rsE.Fields("pflanzdatum").Value & " - Einsätze: " & nEinsatz & " - max. zulässige Einsätze: " & nMaxjahr & vbNewLine
                     End If
                 Else
-                    If nEinsatz > nMaxBehandlung Then
+                    If nMaxBehandlung > 0 And nEinsatz > nMaxBehandlung Then
                         sFehler = sFehler & " " & "Überschreitung " & rsE.Fields("wirkstoff").Value & ": " & rsE.Fields("wiesenname").Value & " " & rsE.Fields("sortenname").Value & " " & rsE.Fields("pflanzdatum").Value & " - Einsätze: " & nEinsatz & " - max. zulässige Einsätze: " & rsE.Fields("maxbehandlung").Value & vbNewLine
                     End If
                 End If
