@@ -211,7 +211,7 @@ Partial Module DalnerioMod
             sql = sql & " SUM(BuchungMittel.Menge_hl * BuchungWiesenabschnitte.hl / BuchungWiesenabschnitte.Flaeche * 10000) AS Referenz, BuchungMittel.Einheit,"
             sql = sql & " Wiesenabschnitte.WiesenCode, Wiesenabschnitte.SortenCode, BuchungMittel.Menge_hl, BuchungWiesenabschnitte.hl,"
             If sAccess = 1 Then
-                sql = sql & " MittelWirkstoffe.Menge_Einheit, MittelWirkstoffe.Bezeichnung, SUM(BuchungMittel.Menge_hl * BuchungWiesenabschnitte.hl / BuchungWiesenabschnitte.Flaeche * 10000 * Val(MittelWirkstoffe.Menge_Einheit) / 100) AS wirkreferenz,"
+                sql = sql & " MittelWirkstoffe.Menge_Einheit, MittelWirkstoffe.Bezeichnung, SUM(BuchungMittel.Menge_hl * BuchungWiesenabschnitte.hl / BuchungWiesenabschnitte.Flaeche * 10000 * Val(MittelWirkstoffe.Menge_Einheit) / 1000) AS wirkreferenz,"
             Else
                 ' wirkreferenz is Referenz times the ingredient content over the divisor. Example:
                 ' Referenz 8 and Menge_Einheit 250 give 8 * 250 / 1000 = 2. decimal(10,3) holds at
