@@ -100,7 +100,7 @@ Partial Module DalnerioMod
             Else
                 SQLStr = SQLStr & " HAVING (SUM(BuchungMittel.Menge / (Buchung.GesamtFlaeche / BuchungWiesenabschnitte.Flaeche) * cast(MittelNaehrstoffe.Menge_Einheit as decimal(10,3)) "
             End If
-            SQLStr = SQLStr & " / 100 / BuchungWiesenabschnitte.Flaeche * 10000) > 40) " & pflanzjahr
+            SQLStr = SQLStr & " / 100 / BuchungWiesenabschnitte.Flaeche * 10000) > 400) " & pflanzjahr
             SQLStr = SQLStr & " ORDER BY Wiesenabschnitte.Code, Buchung.Wirtschaftsjahr"
 
 
