@@ -132,7 +132,7 @@ Partial Module DalnerioMod
         Else
             sqlDK = sqlDK & " HAVING (SUM(BuchungMittel.Menge / (Buchung.GesamtFlaeche / BuchungWiesenabschnitte.Flaeche) * cast(MittelNaehrstoffe.Menge_Einheit as decimal(10,3)) "
         End If
-        sqlDK = sqlDK & " / 100 / BuchungWiesenabschnitte.Flaeche * 10000) > " & maxmenge & ")"
+        sqlDK = sqlDK & " / 100 / BuchungWiesenabschnitte.Flaeche * 10000) > " & maxmenge.ToString(System.Globalization.CultureInfo.InvariantCulture) & ")"
         sqlDK = sqlDK & " ORDER BY Wiesenabschnitte.Code, Buchung.Wirtschaftsjahr"
 
         Return sqlDK
@@ -168,7 +168,7 @@ Partial Module DalnerioMod
         Else
             sqlDK = sqlDK & " HAVING (SUM(BuchungMittel.Menge / (Buchung.GesamtFlaeche / BuchungWiesenabschnitte.Flaeche) * cast(MittelNaehrstoffe.Menge_Einheit as decimal(10,3)) "
         End If
-        sqlDK = sqlDK & " / 100 / BuchungWiesenabschnitte.Flaeche * 10000) > 65)"
+        sqlDK = sqlDK & " / 100 / BuchungWiesenabschnitte.Flaeche * 10000) > " & maxmenge.ToString(System.Globalization.CultureInfo.InvariantCulture) & ")"
         sqlDK = sqlDK & " ORDER BY Wiesenabschnitte.Code, Buchung.Wirtschaftsjahr"
 
         Return sqlDK
@@ -298,6 +298,7 @@ Partial Module DalnerioMod
                 Loop While Not rs1.EOF
             End If
             rs1.Close()
+            rs.Close()
 
             ' Mid from position 3 drops the leading " ;" of the first separator.
             MsgBox("Folgende Mittel/Dünger in den Stammdaten verwenden die gleiche Codierung, bitte überprüfen Sie die Mittel:" & Mid(BezMittel, 3), MsgBoxStyle.Critical, "Doppelte Codierung Mittel")
