@@ -34,9 +34,9 @@ Partial Module DalnerioMod
                 ' A marked section counts with its gross area, otherwise with Flaeche; a marked
                 ' gross 2.5 plus an unmarked 1.5 gives 4.0.
                 If ZHSet.Fields("markflaeche").Value = True Then
-                    sngZFlaeche = sngZFlaeche + ZHSet.Fields("bruttoflaeche").Value
+                    sngZFlaeche = sngZFlaeche + IstNullN(ZHSet.Fields("bruttoflaeche").Value)
                 Else
-                    sngZFlaeche = sngZFlaeche + ZHSet.Fields("flaeche").Value
+                    sngZFlaeche = sngZFlaeche + IstNullN(ZHSet.Fields("flaeche").Value)
                 End If
                 ZHSet.MoveNext()
             Loop While Not ZHSet.EOF
@@ -168,6 +168,7 @@ Partial Module DalnerioMod
         recBuchung.Open("SELECT Buchungsnr AS Nr FROM Buchung WHERE Wirtschaftsjahr =" & nWirtschaftsjahr & " ORDER BY Buchungsnr", conn, CursorTypeEnum.adOpenStatic, LockTypeEnum.adLockReadOnly)
 
         If recBuchung.EOF And recBuchung.BOF Then
+            recBuchung.Close()
             FindNextBuchungsnr = 1
 
         Else
