@@ -368,6 +368,7 @@ Partial Public Class frmSpritzmittel
             ' Focus moves to the grid only when at least one row was found.
             grdWirkstoffSuche.Focus()
         End If
+        rs.Close()
         ' The header row is subtracted. An empty result shows "0 Wirkstoffe vorhanden".
         lblWirkstoffCount.Text = CInt(grdWirkstoffSuche.Rows.Count - 1) & " Wirkstoffe vorhanden"
 
