@@ -37,7 +37,8 @@ Partial Public Class frmAuswertungen
         sSQLpers = sSQLpers + " Betriebe ON Wiesenabschnitte.BetriebsCode = Betriebe.Code) LEFT OUTER JOIN"
         sSQLpers = sSQLpers + " JahrPersonenKosten ON BuchungPersonen.Wirtschaftsjahr = JahrPersonenKosten.Wirtschaftsjahr AND"
         sSQLpers = sSQLpers + " BuchungPersonen.Personencode = JahrPersonenKosten.PersonenCode)"
-        sSQLpers = sSQLpers + " WHERE (Buchung.Wirtschaftsjahr between " & Wnr & " and " & Wnr2 & ")"
+        sSQLpers = sSQLpers + " WHERE (Buchung.Wirtschaftsjahr between " & Wnr & " and " & Wnr2 & ")" &
+                    " AND (Buchung.Buchungsdatum BETWEEN datevalue('" & dStartdate & "') AND datevalue('" & dEnddate & "'))"
         sSQLpers = sSQLpers + " GROUP BY Wiesen.Wiesenname, Sorten.Sortenname, Wiesenabschnitte.WiesenCode, wiesenabschnitte.pflanzmenge, Wiesenabschnitte.SortenCode, Wiesenabschnitte.Pflanzdatum,"
         sSQLpers = sSQLpers + " Wiesenabschnitte.Code, Betriebe.Firma, Wiesenabschnitte.BetriebsCode, Wiesenabschnitte.Flaeche, Wiesen.Gesamtflaeche"
         sSQLpers = sSQLpers + " HAVING " & ssql
@@ -178,7 +179,7 @@ Partial Public Class frmAuswertungen
         sSQLvv = sSQLvv + " Wiesenabschnitte ON JahrWiesenabkosten.Wiesenabcode = Wiesenabschnitte.Code) INNER JOIN"
         sSQLvv = sSQLvv + " Wiesen ON Wiesenabschnitte.WiesenCode = Wiesen.Code) INNER JOIN"
         sSQLvv = sSQLvv + " Sorten ON Wiesenabschnitte.SortenCode = Sorten.Code)"
-        sSQLvv = sSQLvv + " where wiesenabschnitte.aktiv = -1"
+        sSQLvv = sSQLvv + " where wiesenabschnitte.aktiv = " & IstTrue(-1)
         sSQLvv = sSQLvv + " GROUP BY Sorten.Sortenname, Wiesen.Wiesenname, Wiesenabschnitte.Pflanzdatum, wiesenabschnitte.pflanzmenge, Wiesenabschnitte.Flaeche, Wiesen.Gesamtflaeche,"
         sSQLvv = sSQLvv + " JahrWiesenabkosten.Wirtschaftsjahr, Wiesenabschnitte.Code,"
         sSQLvv = sSQLvv + " Wiesenabschnitte.SortenCode, Wiesenabschnitte.WiesenCode, Wiesenabschnitte.BetriebsCode"
@@ -200,7 +201,7 @@ Partial Public Class frmAuswertungen
                 RsT2.Fields("Pfljahr").Value = RsT.Fields("pflanzdatum").Value
                 RsT2.Fields("PFlaeche").Value = RsT.Fields("flaeche").Value
                 RsT2.Fields("WFlaeche").Value = RsT.Fields("wiesengesamtflaeche").Value
-                RsT2.Fields("sonstigerbetrag").Value = RsT.Fields("kosten").Value
+                RsT2.Fields("sonstigerbetrag").Value = IstNullN(RsT2.Fields("sonstigerbetrag").Value) + RsT.Fields("kosten").Value
                 RsT2.Fields("betriebscode").Value = RsT.Fields("betriebscode").Value
                 RsT2.Fields("Pflanzmenge").Value = RsT.Fields("pflanzmenge").Value
                 RsT2.Update()
@@ -218,7 +219,7 @@ Partial Public Class frmAuswertungen
         sSQLvv = sSQLvv + " Wiesen ON Wiesenabschnitte.WiesenCode = Wiesen.Code) INNER JOIN"
         sSQLvv = sSQLvv + " Sorten ON Wiesenabschnitte.SortenCode = Sorten.Code) INNER JOIN"
         sSQLvv = sSQLvv + " JahrWiesenkosten ON Wiesenabschnitte.WiesenCode = JahrWiesenkosten.Wiesencode)"
-        sSQLvv = sSQLvv + " where wiesenabschnitte.aktiv = -1"
+        sSQLvv = sSQLvv + " where wiesenabschnitte.aktiv = " & IstTrue(-1)
         sSQLvv = sSQLvv + " GROUP BY Sorten.Sortenname, Wiesen.Wiesenname, Wiesenabschnitte.Pflanzdatum, Wiesenabschnitte.Flaeche, wiesenabschnitte.pflanzmenge, Wiesen.Gesamtflaeche,"
         sSQLvv = sSQLvv + " Wiesenabschnitte.Code, Wiesenabschnitte.SortenCode, Wiesenabschnitte.WiesenCode, Wiesenabschnitte.BetriebsCode,"
         sSQLvv = sSQLvv + " JahrWiesenkosten.Wirtschaftsjahr"
@@ -258,7 +259,7 @@ Partial Public Class frmAuswertungen
         sSQLvv = sSQLvv + " Sorten ON Wiesenabschnitte.SortenCode = Sorten.Code) INNER JOIN"
         sSQLvv = sSQLvv + " JahrBetriebsKosten ON Wiesenabschnitte.BetriebsCode = JahrBetriebsKosten.Betriebscode) INNER JOIN"
         sSQLvv = sSQLvv + " Betriebe ON Wiesenabschnitte.BetriebsCode = Betriebe.Code)"
-        sSQLvv = sSQLvv + " where wiesenabschnitte.aktiv = -1"
+        sSQLvv = sSQLvv + " where wiesenabschnitte.aktiv = " & IstTrue(-1)
         sSQLvv = sSQLvv + " GROUP BY Sorten.Sortenname, Wiesen.Wiesenname, Wiesenabschnitte.Pflanzdatum, Wiesenabschnitte.Flaeche, wiesenabschnitte.pflanzmenge, Wiesen.Gesamtflaeche,"
         sSQLvv = sSQLvv + " Wiesenabschnitte.Code, Wiesenabschnitte.SortenCode, Wiesenabschnitte.WiesenCode, Wiesenabschnitte.BetriebsCode,"
         sSQLvv = sSQLvv + " JahrBetriebsKosten.Wirtschaftsjahr"
@@ -298,7 +299,7 @@ Partial Public Class frmAuswertungen
         sSQLmV = sSQLmV + " Sorten ON Wiesenabschnitte.SortenCode = Sorten.Code) INNER JOIN"
         sSQLmV = sSQLmV + " JahrVersteigerungsKosten ON Wiesenabschnitte.BetriebsCode = JahrVersteigerungsKosten.Betriebscode) INNER JOIN"
         sSQLmV = sSQLmV + " Betriebe ON Wiesenabschnitte.BetriebsCode = Betriebe.Code)"
-        sSQLmV = sSQLmV + " where wiesenabschnitte.aktiv = -1"
+        sSQLmV = sSQLmV + " where wiesenabschnitte.aktiv = " & IstTrue(-1)
         sSQLmV = sSQLmV + " GROUP BY Sorten.Sortenname, Wiesen.Wiesenname, Wiesenabschnitte.Pflanzdatum, Wiesenabschnitte.Flaeche, wiesenabschnitte.pflanzmenge, Wiesen.Gesamtflaeche,"
         sSQLmV = sSQLmV + " Wiesenabschnitte.Code, Wiesenabschnitte.SortenCode, Wiesenabschnitte.WiesenCode, Wiesenabschnitte.BetriebsCode,"
         sSQLmV = sSQLmV + " JahrVersteigerungsKosten.Wirtschaftsjahr"
@@ -320,7 +321,7 @@ Partial Public Class frmAuswertungen
                 RsT2.Fields("Pfljahr").Value = RsT.Fields("pflanzdatum").Value
                 RsT2.Fields("PFlaeche").Value = RsT.Fields("flaeche").Value
                 RsT2.Fields("WFlaeche").Value = RsT.Fields("wiesengesamtflaeche").Value
-                RsT2.Fields("versteigerungsbetrag").Value = RsT.Fields("kosten").Value
+                RsT2.Fields("versteigerungsbetrag").Value = IstNullN(RsT2.Fields("versteigerungsbetrag").Value) + RsT.Fields("kosten").Value
                 RsT2.Fields("betriebscode").Value = RsT.Fields("betriebscode").Value
                 RsT2.Fields("Pflanzmenge").Value = RsT.Fields("pflanzmenge").Value
                 RsT2.Update()
@@ -518,7 +519,7 @@ Partial Public Class frmAuswertungen
         sSQLp = sSQLp + " Wiesenabschnitte ON JahrWiesenabschnitterloese.Wiesenabschnittcode = Wiesenabschnitte.Code) INNER JOIN"
         sSQLp = sSQLp + " Wiesen ON Wiesenabschnitte.WiesenCode = Wiesen.Code) INNER JOIN"
         sSQLp = sSQLp + " Sorten ON Wiesenabschnitte.SortenCode = Sorten.Code)"
-        sSQLp = sSQLp + " where wiesenabschnitte.aktiv = -1"
+        sSQLp = sSQLp + " where wiesenabschnitte.aktiv = " & IstTrue(-1)
         sSQLp = sSQLp + " GROUP BY Sorten.Sortenname, Wiesen.Wiesenname, Wiesenabschnitte.Pflanzdatum, wiesenabschnitte.pflanzmenge, Wiesenabschnitte.Flaeche, Wiesen.Gesamtflaeche,"
         sSQLp = sSQLp + " JahrWiesenabschnitterloese.Wirtschaftsjahr, Wiesenabschnitte.Code,"
         sSQLp = sSQLp + " Wiesenabschnitte.SortenCode, Wiesenabschnitte.WiesenCode, Wiesenabschnitte.BetriebsCode"
@@ -558,7 +559,7 @@ Partial Public Class frmAuswertungen
         sSQLp = sSQLp + " Wiesen ON Wiesenabschnitte.WiesenCode = Wiesen.Code) INNER JOIN"
         sSQLp = sSQLp + " Sorten ON Wiesenabschnitte.SortenCode = Sorten.Code) INNER JOIN"
         sSQLp = sSQLp + " JahrWiesenErloese ON Wiesenabschnitte.WiesenCode = JahrWiesenErloese.Wiesencode)"
-        sSQLp = sSQLp + " where wiesenabschnitte.aktiv = -1"
+        sSQLp = sSQLp + " where wiesenabschnitte.aktiv = " & IstTrue(-1)
         sSQLp = sSQLp + " GROUP BY Sorten.Sortenname, Wiesen.Wiesenname, Wiesenabschnitte.Pflanzdatum, wiesenabschnitte.pflanzmenge, Wiesenabschnitte.Flaeche, Wiesen.Gesamtflaeche,"
         sSQLp = sSQLp + " Wiesenabschnitte.Code, Wiesenabschnitte.SortenCode, Wiesenabschnitte.WiesenCode, Wiesenabschnitte.BetriebsCode,"
         sSQLp = sSQLp + " JahrWiesenErloese.Wirtschaftsjahr"
@@ -598,7 +599,7 @@ Partial Public Class frmAuswertungen
         sSQLp = sSQLp + " Sorten ON Wiesenabschnitte.SortenCode = Sorten.Code) INNER JOIN"
         sSQLp = sSQLp + " JahrBetriebserloese ON Wiesenabschnitte.BetriebsCode = JahrBetriebserloese.Betriebscode) INNER JOIN"
         sSQLp = sSQLp + " Betriebe ON Wiesenabschnitte.BetriebsCode = Betriebe.Code)"
-        sSQLp = sSQLp + " where wiesenabschnitte.aktiv = -1"
+        sSQLp = sSQLp + " where wiesenabschnitte.aktiv = " & IstTrue(-1)
         sSQLp = sSQLp + " GROUP BY Sorten.Sortenname, Wiesen.Wiesenname, Wiesenabschnitte.Pflanzdatum, wiesenabschnitte.pflanzmenge, Wiesenabschnitte.Flaeche, Wiesen.Gesamtflaeche,"
         sSQLp = sSQLp + " Wiesenabschnitte.Code, Wiesenabschnitte.SortenCode, Wiesenabschnitte.WiesenCode, Wiesenabschnitte.BetriebsCode,"
         sSQLp = sSQLp + " JahrBetriebserloese.Wirtschaftsjahr"
