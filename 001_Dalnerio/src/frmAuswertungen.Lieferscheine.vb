@@ -6,6 +6,7 @@ Partial Public Class frmAuswertungen
     ''' SelectionSave runs after every flip, in both branches.
     ''' </summary>
     Private Sub grdMittelWiesenabschnitte_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles grdMittelWiesenabschnitte.Click
+        If grdMittelWiesenabschnitte.Row < 1 Then Exit Sub
         If grdMittelWiesenabschnitte.Item(grdMittelWiesenabschnitte.Row, 2) = -1 Then
             grdMittelWiesenabschnitte.Item(grdMittelWiesenabschnitte.Row, 2) = 0
             Call SelectionSave(grdMittelWiesenabschnitte)
@@ -20,6 +21,7 @@ Partial Public Class frmAuswertungen
     ''' runs.
     ''' </summary>
     Private Sub grdMittelWiesen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles grdMittelWiesen.Click
+        If grdMittelWiesen.Row < 1 Then Exit Sub
         If grdMittelWiesen.Item(grdMittelWiesen.Row, 2) = -1 Then
             grdMittelWiesen.Item(grdMittelWiesen.Row, 2) = 0
             Call SelectionSave(grdMittelWiesen)
@@ -34,6 +36,7 @@ Partial Public Class frmAuswertungen
     ''' runs.
     ''' </summary>
     Private Sub grdMittelart_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles grdMittelart.Click
+        If grdMittelart.Row < 1 Then Exit Sub
         If grdMittelart.Item(grdMittelart.Row, 2) = -1 Then
             grdMittelart.Item(grdMittelart.Row, 2) = 0
             Call SelectionSave(grdMittelart)
@@ -223,6 +226,7 @@ Partial Public Class frmAuswertungen
             ' string is 59 + 48 + 4 = 111 characters, and Mid(…, 60, 48) keeps exactly the added
             ' clause.
             strAbschnitt = Mid(strAbschnitt, 60, strAbschnitt.Length - 63)
+            strAbschnitt = "(" & strAbschnitt & ")"
         End If
 
         'Wiesenliste auswerten
@@ -235,6 +239,7 @@ Partial Public Class frmAuswertungen
             ' The seed is 38 characters, so the remainder starts at 39 and 38 + 4 characters are
             ' cut off.
             strKultur = Mid(strKultur, 39, strKultur.Length - 42)
+            strKultur = "(" & strKultur & ")"
         End If
 
         'Sortenliste auswerten
@@ -246,6 +251,7 @@ Partial Public Class frmAuswertungen
         If strSorte <> "(Wiesenabschnitte.Sortencode LIKE '%')" Then
             ' Same arithmetic as for fields: a 38-character seed plus the trailing " OR ".
             strSorte = Mid(strSorte, 39, strSorte.Length - 42)
+            strSorte = "(" & strSorte & ")"
         End If
 
         'Keine Kategorie selektiert -> Alle anzeigen
