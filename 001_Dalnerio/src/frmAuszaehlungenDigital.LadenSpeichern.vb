@@ -71,9 +71,9 @@ Partial Public Class frmAuszaehlungenDigital
             If Not rs.EOF And Not rs.BOF Then
                 Do
                     If rs.Fields("markflaeche").Value = True Then
-                        nSumFlaeche = nSumFlaeche + rs.Fields("bruttoflaeche").Value
+                        nSumFlaeche = nSumFlaeche + IstNullN(rs.Fields("bruttoflaeche").Value)
                     Else
-                        nSumFlaeche = nSumFlaeche + rs.Fields("flaeche").Value
+                        nSumFlaeche = nSumFlaeche + IstNullN(rs.Fields("flaeche").Value)
                     End If
                     rs.MoveNext()
                 Loop Until rs.EOF
@@ -129,6 +129,7 @@ Partial Public Class frmAuszaehlungenDigital
                 If grdWiesen.Item(i, 1) = "" Then Exit For
                 sSQL = sSQL & "Code ='" & Replace(grdWiesen.Item(i, 1) & "", "'", "''") & "' or "
             Next
+            If sSQL <> "" Then
             sSQL = "(" & Mid(sSQL, 1, sSQL.Length - 3) & ")"
             sSQL = "select * from wiesenabschnitte where " & sSQL
 
@@ -136,14 +137,15 @@ Partial Public Class frmAuszaehlungenDigital
             If Not rs.EOF And Not rs.BOF Then
                 Do
                     If rs.Fields("markflaeche").Value = True Then
-                        nTotalFlaeche = nTotalFlaeche + rs.Fields("bruttoflaeche").Value
+                        nTotalFlaeche = nTotalFlaeche + IstNullN(rs.Fields("bruttoflaeche").Value)
                     Else
-                        nTotalFlaeche = nTotalFlaeche + rs.Fields("flaeche").Value
+                        nTotalFlaeche = nTotalFlaeche + IstNullN(rs.Fields("flaeche").Value)
                     End If
                     rs.MoveNext()
                 Loop Until rs.EOF
             End If
             rs.Close()
+            End If
 
             rs.Open("Select * from zaehlungen where code = '" & Replace(lblCode.Text, "'", "''") & "' and wirtschaftsjahr =" & wnr, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
             ' If no row with this code and business year exists, a new one is added. Otherwise the
