@@ -33,7 +33,7 @@ Partial Public Class frmAuszaehlungenDigital
         dGesamtHl = 0.0
         i = 0
         For nWiesen = 1 To grdWiesen.Rows.Count - 1
-            dGesamtHl = dGesamtHl + IstNullN(CDec(grdWiesen(nWiesen, 2)))
+            If Convert.ToString(grdWiesen(nWiesen, 2)) <> "" Then dGesamtHl = dGesamtHl + IstNullN(CDec(grdWiesen(nWiesen, 2)))
         Next
         lblGesamtflaeche.Text = "Gesamtfläche " & Format(dGesamtHl, "N2") & " m²"
     End Sub
@@ -274,11 +274,13 @@ Partial Public Class frmAuszaehlungenDigital
         Dim sCode As String
         sCode = lblCode.Text
 
-        ' List & Label errors while designing are caught and not shown.
+        ' List & Label errors while designing are caught and shown as information.
         Try
             LL.DataSource = getdaten()
             LL.Design(0, Me.Handle, "", LlProject.List, sAppPath & "\reports\AuszaehlungenDigital.lst", False)
         Catch ex As evrilix.ListLabel13.ListLabelException
+            Dim message As [String] = "Information: " + ex.Message + ControlChars.Cr + ControlChars.Lf
+            MessageBox.Show(message, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
 
         End Try
     End Sub
