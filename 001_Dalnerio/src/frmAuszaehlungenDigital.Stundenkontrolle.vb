@@ -68,9 +68,9 @@ Partial Public Class frmAuszaehlungenDigital
                         ' Sections flagged markflaeche count with their gross area, and all others
                         ' with their net area.
                         If rsbetrieb.Fields("markflaeche").Value = True Then
-                            nOrt = nOrt + rsbetrieb.Fields("bruttoflaeche").Value
+                            nOrt = nOrt + IstNullN(rsbetrieb.Fields("bruttoflaeche").Value)
                         Else
-                            nOrt = nOrt + rsbetrieb.Fields("flaeche").Value
+                            nOrt = nOrt + IstNullN(rsbetrieb.Fields("flaeche").Value)
                         End If
                         rsbetrieb.MoveNext()
                     Loop Until rsbetrieb.EOF = True
@@ -242,16 +242,16 @@ Partial Public Class frmAuszaehlungenDigital
         If Not rsgesamt.EOF = True And Not rsgesamt.BOF = True Then
             Do
                 strsql = "SELECT * FROM Wiesenabschnitte"
-                strsql = strsql & " where aktiv = -1 and gap = -1"
+                strsql = strsql & " where aktiv = " & IstTrue(-1) & " and gap = " & IstTrue(-1)
                 strsql = strsql & " and (BetriebsCode = '" & Replace(rsgesamt.Fields("BetriebsCode").Value & "", "'", "''") & "')"
                 nOrt = 0
                 rsbetrieb.Open(strsql, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
                 If Not rsbetrieb.EOF = True And Not rsbetrieb.BOF = True Then
                     Do
                         If rsbetrieb.Fields("markflaeche").Value = True Then
-                            nOrt = nOrt + rsbetrieb.Fields("bruttoflaeche").Value
+                            nOrt = nOrt + IstNullN(rsbetrieb.Fields("bruttoflaeche").Value)
                         Else
-                            nOrt = nOrt + rsbetrieb.Fields("flaeche").Value
+                            nOrt = nOrt + IstNullN(rsbetrieb.Fields("flaeche").Value)
                         End If
                         rsbetrieb.MoveNext()
                     Loop Until rsbetrieb.EOF = True
@@ -325,7 +325,7 @@ Partial Public Class frmAuszaehlungenDigital
         ' summed here whatever markflaeche says.
         rs.Open("SELECT SUM(Bruttoflaeche) AS Gesamtflaeche FROM Wiesenabschnitte WHERE " & Mid(strbetrieb, 1, strbetrieb.Length - 3), conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
 
-        If Not rs.EOF = True And Not rs.BOF = True Then
+        If Not rs.EOF = True And Not rs.BOF = True AndAlso Not IsDBNull(rs.Fields("gesamtflaeche").Value) Then
             lblGesamtflaeche.Text = "Gesamtfläche " & Format(rs.Fields("gesamtflaeche").Value, "N2") & " m²"
             ' The suggested time assumes 12 h per hectare. For example, 25000 m² / 10000 * 12 =
             ' 30.0 hours.
