@@ -172,7 +172,7 @@ Partial Public Class frmAuszaehlungenDigital
             GoTo sprungende
         End If
 
-        ' Only GARVIVO and VOG are handled; any other value leaves tempdate at its default.
+        ' Only GARVIVO and VOG are handled; any other value ends the handler without setting the date.
         If verband = "GARVIVO" Then
             tickid = GetTicketid_user_pass(Username, Password, verband)
 
@@ -181,12 +181,13 @@ Partial Public Class frmAuszaehlungenDigital
             Dim xmlAbgaben As XmlNode = sGARVIVOSoapDaten.getAbgabedatumListe(tickid)
             Dim node As XmlNode
             ' Each node overwrites akt, so only the last entry is kept. An empty list leaves akt
-            ' empty, and converting it to a date throws.
+            ' empty, and the handler then ends without setting the date.
             For Each node In xmlAbgaben.ChildNodes
                 akt = node.ChildNodes(1).InnerText
                 datum = node.ChildNodes(2).InnerText
             Next
 
+            If akt = "" Then GoTo sprungende
             tempdate = akt
         ElseIf verband = "VOG" Then
             lastactio = lastactionVOG(ID, Username, Password)
@@ -194,6 +195,8 @@ Partial Public Class frmAuszaehlungenDigital
             newdate = CDate(lastactio.Split("|")(0))
             ' Converting to the short date string and back drops the time of day.
             tempdate = CDate(newdate.ToShortDateString)
+        Else
+            GoTo sprungende
         End If
 
         dtDatum.Value = tempdate
