@@ -45,7 +45,8 @@ Partial Class frmBeregnungsanlagenBepflanzungen
         '
         'grdWiesen
         '
-        Me.grdWiesen.Anchor = System.Windows.Forms.AnchorStyles.Left
+        Me.grdWiesen.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+            Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
         Me.grdWiesen.ColumnInfo = resources.GetString("grdWiesen.ColumnInfo")
         Me.grdWiesen.Cursor = System.Windows.Forms.Cursors.Default
         Me.grdWiesen.ExtendLastCol = True
@@ -201,6 +202,7 @@ Partial Class frmBeregnungsanlagenBepflanzungen
         '
         'lblParzellenCountNr
         '
+        Me.lblParzellenCountNr.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
         Me.lblParzellenCountNr.AutoSize = True
         Me.lblParzellenCountNr.Font = New System.Drawing.Font("Microsoft Sans Serif", 11.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.lblParzellenCountNr.Location = New System.Drawing.Point(405, 515)
@@ -211,6 +213,7 @@ Partial Class frmBeregnungsanlagenBepflanzungen
         '
         'lblParzellenCount
         '
+        Me.lblParzellenCount.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
         Me.lblParzellenCount.AutoSize = True
         Me.lblParzellenCount.Font = New System.Drawing.Font("Microsoft Sans Serif", 11.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.lblParzellenCount.Location = New System.Drawing.Point(-1, 515)
