@@ -270,6 +270,7 @@ Public Class frmBeregnungsanlagenBepflanzungen
             Loop
         End If
         rs.Close()
+        loadWabBeregnungsanlage(sBeregungsanlageCode)
         ' The header row is not counted.
         lblParzellenCount.Text = "Anzahl Wiesenabschnitte/Sortenquartiere: " & grdWiesen.Rows.Count - 1
         ' Sum of column 4 with two decimals, e.g. 12.5 and 7.25 give 19.75.
@@ -281,9 +282,13 @@ Public Class frmBeregnungsanlagenBepflanzungen
 
     Private Sub cmdSelectAll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSelectAll.Click
         If grdWiesen.Rows.Count > 1 Then
-            ' Acts as a toggle. If the selection already reaches the last row, only the header
-            ' cell is selected; otherwise all data rows are selected and marked.
-            If grdWiesen.Selection.BottomRow = grdWiesen.Rows.Count - 1 Then
+            ' Acts as a toggle. If every data row is already selected, only the header cell is
+            ' selected; otherwise all data rows are selected and marked.
+            Dim bAlle As Boolean = True
+            For i As Integer = 1 To grdWiesen.Rows.Count - 1
+                If Not grdWiesen.Rows(i).Selected Then bAlle = False
+            Next
+            If bAlle Then
                 grdWiesen.Select(0, 0, 0, 0, True)
             Else
                 grdWiesen.Select(1, 0, grdWiesen.Rows.Count - 1, grdWiesen.Cols.Count - 1, True)
@@ -319,6 +324,7 @@ Public Class frmBeregnungsanlagenBepflanzungen
     Private Sub grdWiesen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles grdWiesen.Click
         ' Column 5 decides the selection. The click toggles the mark, and SelectionSave then
         ' replaces the grid's own ListBox selection with the marked rows.
+        If grdWiesen.Row < 1 Then Exit Sub
         If grdWiesen.Item(grdWiesen.Row, 5) = -1 Then
             grdWiesen.Item(grdWiesen.Row, 5) = 0
             Call SelectionSave("")
@@ -361,8 +367,8 @@ Public Class frmBeregnungsanlagenBepflanzungen
     End Sub
 
     ''' <summary>
-    ''' Replaces all assignments of sBeregungsanlageCode with the selected listed rows, then closes.
-    ''' Sections hidden by a filter cannot be selected, so saving removes their assignment.
+    ''' Replaces the assignments of sBeregungsanlageCode for the listed rows with the selected ones, then closes.
+    ''' Sections hidden by a filter keep their assignment.
     ''' </summary>
     Sub WiesenabschnitteSenden()
 
@@ -371,9 +377,8 @@ Public Class frmBeregnungsanlagenBepflanzungen
         Dim rs As Recordset = New Recordset
         Dim ssql As String = ""
 
-        conn.Execute("Delete from beregnungsanlagenWiesenabschnitte where code = '" & Replace(sBeregungsanlageCode, "'", "''") & "'")
-
         For icount = 1 To grdWiesen.Rows.Count - 1
+            conn.Execute("Delete from beregnungsanlagenWiesenabschnitte where code = '" & Replace(sBeregungsanlageCode, "'", "''") & "' and wiesenabschnittcode = '" & Replace(CStr(grdWiesen.Item(icount, 0)), "'", "''") & "'")
             If grdWiesen.Rows(icount).Selected Then
 
                 ' The recordset is reopened for every selected row and closed after each insert.
