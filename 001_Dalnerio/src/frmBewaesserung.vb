@@ -8,7 +8,7 @@ Imports evrilix.ListLabel13
 ''' section (grdBewaesserung), per meadow (grdBewaesserungWiesen), and maintenance of the irrigation
 ''' system (grdWartungBeregnung). In the first two grids, column 0 holds Code, 1 the date, 2 the
 ''' section or meadow code, 3 the water amount, 4 the rainfall amount, 5 the delete image and 6 the
-''' date cut to 10 characters.
+''' date as a date value for sorting.
 ''' </summary>
 Public Class frmBewaesserung
 
@@ -68,13 +68,14 @@ Public Class frmBewaesserung
                 grdBewaesserung.Item(nCount, 4) = IstNull(rsloc.Fields("wassermengeniederschlag").Value)
                 Me.grdBewaesserung.SetCellImage(nCount, 5, Me.picDelete.Image)
 
-                Me.grdBewaesserung.Item(nCount, 6) = IstNull(Mid(rsloc.Fields("datum").Value, 1, 10))
+                If IsDate(rsloc.Fields("datum").Value) Then Me.grdBewaesserung.Item(nCount, 6) = CDate(rsloc.Fields("datum").Value)
                 rsloc.MoveNext()
                 nCount = nCount + 1
             Loop While Not rsloc.EOF
             grdBewaesserung.Focus()
         End If
-        ' Rows are sorted by the text in column 6, not by the date value in column 1.
+        rsloc.Close()
+        ' Rows are sorted by the date value in column 6.
         Me.grdBewaesserung.Sort(1, 6)
     End Sub
 
@@ -98,12 +99,13 @@ Public Class frmBewaesserung
                 grdBewaesserungWiesen.Item(nCount, 4) = IstNull(rsloc.Fields("wassermengeniederschlag").Value)
                 Me.grdBewaesserungWiesen.SetCellImage(nCount, 5, Me.picDelete.Image)
 
-                Me.grdBewaesserungWiesen.Item(nCount, 6) = IstNull(Mid(rsloc.Fields("datum").Value, 1, 10))
+                If IsDate(rsloc.Fields("datum").Value) Then Me.grdBewaesserungWiesen.Item(nCount, 6) = CDate(rsloc.Fields("datum").Value)
                 rsloc.MoveNext()
                 nCount = nCount + 1
             Loop While Not rsloc.EOF
             grdBewaesserungWiesen.Focus()
         End If
+        rsloc.Close()
         Me.grdBewaesserungWiesen.Sort(1, 6)
     End Sub
 
@@ -630,7 +632,7 @@ Public Class frmBewaesserung
 
     ''' <summary>
     ''' Maintenance is saved as delete-then-insert. All rows of this farm and year already stored
-    ''' under lblcode are removed, then every grid row is written again under that same Code, with
+    ''' are removed, then every grid row is written again under the Code in lblcode, with
     ''' zeile keeping the grid order. Rows removed from the grid are therefore gone from the table
     ''' after saving.
     ''' </summary>
@@ -663,7 +665,7 @@ Public Class frmBewaesserung
         End If
         rs.Close()
         If lblcode.Text <> "" Then
-            conn.Execute("Delete from wartungberegnung where code = '" & SqlText(lblcode.Text) & "' and wirtschaftsjahr = " & nWirtschaftsJahr)
+            conn.Execute("Delete from wartungberegnung where betrieb = '" & SqlText(sCode) & "' and wirtschaftsjahr = " & nWirtschaftsJahr)
         End If
         rs.Open("Select * from wartungberegnung", conn, 0, 2)
         ' Every grid row from 1 is written, blank ones too. clearfields leaves one empty row, so
@@ -1002,9 +1004,9 @@ Public Class frmBewaesserung
         End If
         Try
             If sVerband = "VOG" Then
-                Me.LL.SetDataBinding(dsDaten)
+                Me.LLWiese.SetDataBinding(dsDaten)
             Else
-                Me.LL.SetDataBinding((GetDaten(sSql)))
+                Me.LLWiese.SetDataBinding((GetDaten(sSql)))
             End If
 
 
@@ -1014,9 +1016,9 @@ Public Class frmBewaesserung
                 Exit Sub
             End If
             If sVerband = "GARVIVO" Then
-                Me.LL.Design(0, Me.Handle, "Bewässerung", LlProject.List, sAppPath & "\reports\Bewaesserung_wiese.lst", False)
+                Me.LLWiese.Design(0, Me.Handle, "Bewässerung", LlProject.List, sAppPath & "\reports\Bewaesserung_wiese.lst", False)
             ElseIf sVerband = "VOG" Then
-                Me.LL.Design(0, Me.Handle, "Bewässerung", LlProject.List, sAppPath & "\reports\Bewaesserung_wiese_vog.lst", False)
+                Me.LLWiese.Design(0, Me.Handle, "Bewässerung", LlProject.List, sAppPath & "\reports\Bewaesserung_wiese_vog.lst", False)
             End If
         Catch ex As evrilix.ListLabel13.ListLabelException
             MessageBox.Show("Information: " & ex.Message & vbNewLine, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -1089,9 +1091,9 @@ Public Class frmBewaesserung
         End If
         Try
             If sVerband = "VOG" Then
-                Me.LL.SetDataBinding(dsDaten)
+                Me.LLWiese.SetDataBinding(dsDaten)
             Else
-                Me.LL.SetDataBinding((GetDaten(sSql)))
+                Me.LLWiese.SetDataBinding((GetDaten(sSql)))
             End If
 
 
@@ -1101,9 +1103,9 @@ Public Class frmBewaesserung
                 Exit Sub
             End If
             If sVerband = "GARVIVO" Then
-                Me.LL.Print(0, LlProject.List, sAppPath & "\reports\Bewaesserung_wiese.lst", False, CType(4096, LlPrintMode), CType(6, LlBoxType), Me.Handle, "Bewässerungs- und Niederschlagsmengen", True, "")
+                Me.LLWiese.Print(0, LlProject.List, sAppPath & "\reports\Bewaesserung_wiese.lst", False, CType(4096, LlPrintMode), CType(6, LlBoxType), Me.Handle, "Bewässerungs- und Niederschlagsmengen", True, "")
             ElseIf sVerband = "VOG" Then
-                Me.LL.Print(0, LlProject.List, sAppPath & "\reports\Bewaesserung_wiese_vog.lst", False, CType(4096, LlPrintMode), CType(6, LlBoxType), Me.Handle, "Bewässerungs- und Niederschlagsmengen", True, "")
+                Me.LLWiese.Print(0, LlProject.List, sAppPath & "\reports\Bewaesserung_wiese_vog.lst", False, CType(4096, LlPrintMode), CType(6, LlBoxType), Me.Handle, "Bewässerungs- und Niederschlagsmengen", True, "")
             End If
         Catch ex As evrilix.ListLabel13.ListLabelException
             MessageBox.Show("Information: " & ex.Message & vbNewLine, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
