@@ -272,7 +272,7 @@ Partial Public Class frmBewaesserungDigital
         Dim i As Integer = 1
 
         For i = 1 To Me.grdWiesen.Rows.Count - 1
-            totalflaeche += IstNullN(CDec(Me.grdWiesen(i, 2)))
+            If Convert.ToString(Me.grdWiesen(i, 2)) <> "" Then totalflaeche += IstNullN(CDec(Me.grdWiesen(i, 2)))
         Next
 
         Me.lblGesamtflaeche.Text = "Gesamtfläche " & Format(totalflaeche, "N2") & " m²"
