@@ -34,7 +34,7 @@ Partial Public Class frmBewaesserungDigital
         myItem = cboArt.SelectedItem
         ' Frost protection is tied to the display text of the downloaded method. Renaming these
         ' methods in the master data changes which methods count as valid for frost irrigation.
-        If myItem.mysShowText = "Überkronenberegnung" Or myItem.mysShowText = "Oberkronenbewässerung" Or myItem.mysShowText = "Frostschutzberegnung" Then
+        If myItem IsNot Nothing AndAlso (myItem.mysShowText = "Überkronenberegnung" Or myItem.mysShowText = "Oberkronenbewässerung" Or myItem.mysShowText = "Frostschutzberegnung") Then
             frosty = "1"
         End If
         If chkFrostberegnung.Checked And frosty <> "1" Then
@@ -62,25 +62,27 @@ Partial Public Class frmBewaesserungDigital
 
         ' Cuts the last three characters, "or ", off the final clause. For example, "Code ='A' or
         ' " becomes "(Code ='A' )".
-        flaechencodes = "(" & Mid(flaechencodes, 1, flaechencodes.Length - 3) & ")"
-        flaechencodes = "select * from wiesenabschnitte where " & flaechencodes
+        If flaechencodes <> "" Then
+            flaechencodes = "(" & Mid(flaechencodes, 1, flaechencodes.Length - 3) & ")"
+            flaechencodes = "select * from wiesenabschnitte where " & flaechencodes
 
-        recflaeche.Open(flaechencodes, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
+            recflaeche.Open(flaechencodes, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
 
-        If recflaeche.EOF = False And recflaeche.BOF = False Then
-            Do
-                ' Marked sections count with their gross area, all others with their net area. For
-                ' example, a marked 1.2 gross / 1.0 net section plus a plain 0.5 section gives
-                ' 1.7.
-                If recflaeche.Fields("markflaeche").Value = True Then
-                    flaeche = flaeche + recflaeche.Fields("bruttoflaeche").Value
-                Else
-                    flaeche = flaeche + recflaeche.Fields("flaeche").Value
-                End If
-                recflaeche.MoveNext()
-            Loop Until recflaeche.EOF = True
+            If recflaeche.EOF = False And recflaeche.BOF = False Then
+                Do
+                    ' Marked sections count with their gross area, all others with their net area. For
+                    ' example, a marked 1.2 gross / 1.0 net section plus a plain 0.5 section gives
+                    ' 1.7.
+                    If recflaeche.Fields("markflaeche").Value = True Then
+                        flaeche = flaeche + recflaeche.Fields("bruttoflaeche").Value
+                    Else
+                        flaeche = flaeche + recflaeche.Fields("flaeche").Value
+                    End If
+                    recflaeche.MoveNext()
+                Loop Until recflaeche.EOF = True
+            End If
+            recflaeche.Close()
         End If
-        recflaeche.Close()
 
         ' Code plus business year identifies the entry. An existing row is overwritten, and a new
         ' one is added only when none matches.
