@@ -133,11 +133,12 @@ Partial Public Class frmBewaesserungDigital
         code = Me.lblCode.Text
         Try
             ' An empty message selects the single-irrigation query, so the designer works on the
-            ' code in lblCode only. List & Label errors are dropped without notice.
+            ' code in lblCode only. List & Label errors are shown in a message box.
             LL.DataSource = getdaten("")
             LL.Design(0, Me.Handle, "", LlProject.List, sAppPath & "\reports\BewaesserungDigital.lst", False)
 
         Catch eLL As ListLabelException
+            MessageBox.Show("Information: " & eLL.Message & Chr(13) & Chr(10), "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End Try
 
     End Sub
