@@ -213,6 +213,7 @@ Partial Public Class frmBuchungen
             LLSpritz.SetDataBinding(GetDaten(sSQL_Mittel)) 'Über interfaces
             LLSpritz.Design(0, Me.Handle, "", evrilix.ListLabel13.LlProject.List, sAppPath & "\reports\mittelzulassungskontrolle.lst", False)
         Catch ex As evrilix.ListLabel13.ListLabelException
+            MessageBox.Show("Information: " & ex.Message & Chr(13) & Chr(10), "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End Try
     End Sub
 
@@ -372,9 +373,7 @@ Partial Public Class frmBuchungen
         sMaxDosis = ""
         RSmittel = New ADODB.Recordset
 
-        ' CInt throws when txtBuchungsNr is empty or not a whole number, so the check needs a
-        ' valid booking number in the box.
-        sSQL_Mittel = maxdosis_sql("pflproanw", "", dtFilterVon.Value, dtFilterBis.Value, "", CInt(txtBuchungsNr.Text), chkGap.Checked)
+        sSQL_Mittel = maxdosis_sql("pflproanw", "", dtFilterVon.Value, dtFilterBis.Value, "", CInt(Val(txtBuchungsNr.Text)), chkGap.Checked)
 
         RSmittel.Open(sSQL_Mittel, conn, 0, ADODB.LockTypeEnum.adLockPessimistic)
         If RSmittel.EOF And RSmittel.BOF Then
