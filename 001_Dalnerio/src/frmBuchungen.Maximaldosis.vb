@@ -8,9 +8,7 @@ Partial Public Class frmBuchungen
         Dim rstResult As New ADODB.Recordset
         Dim sMengen As String = ""
         Dim sResult As String = ""
-        ' CInt throws when the booking number box is empty or not numeric, which happens before
-        ' the scratch table is emptied.
-        sMengen = maxdosis_sql("wirkstoffmaxdosis", "", dtFilterVon.Value, dtFilterBis.Value, "", CInt(txtBuchungsNr.Text), chkGap.Checked)
+        sMengen = maxdosis_sql("wirkstoffmaxdosis", "", dtFilterVon.Value, dtFilterBis.Value, "", CInt(Val(txtBuchungsNr.Text)), chkGap.Checked)
         ' MengenCheck is a shared scratch table emptied on every run, so it only ever holds the
         ' rows of the last check started.
         conn.Execute("delete from mengencheck")
@@ -58,8 +56,8 @@ Partial Public Class frmBuchungen
                 rstResult.Update()
                 rstResult.MoveNext()
             Loop
-            rstResult.Close()
         End If
+        rstResult.Close()
 
 
         sMengen = "SELECT MengenCheck.Code, MengenCheck.Jahr, MengenCheck.Wiese, MengenCheck.Sorte, MengenCheck.Flaeche, MengenCheck.wirkstoff, "
@@ -102,7 +100,7 @@ Partial Public Class frmBuchungen
         Dim rstResult As New ADODB.Recordset
         Dim sMengen As String = ""
         Dim sResult As String = ""
-        sMengen = maxdosis_sql("mittelmaxdosisbruehe", "", dtFilterVon.Value, dtFilterBis.Value, "", CInt(txtBuchungsNr.Text), chkGap.Checked)
+        sMengen = maxdosis_sql("mittelmaxdosisbruehe", "", dtFilterVon.Value, dtFilterBis.Value, "", CInt(Val(txtBuchungsNr.Text)), chkGap.Checked)
         conn.Execute("delete from mengencheck")
 
         rstKontrolle.Open(sMengen, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
@@ -150,6 +148,7 @@ Partial Public Class frmBuchungen
                 MessageBox.Show("Information: " & ex.Message & Chr(13) & Chr(10) & ex.StackTrace & Chr(13) & Chr(10), "Information",
                                     MessageBoxButtons.OK, MessageBoxIcon.Information)
             End Try
+            rstKontrolle.Close()
             ' The message below is only reached when no excess was found.
             Exit Sub
 
@@ -211,7 +210,7 @@ Partial Public Class frmBuchungen
 
                 ' Column 6 is hl per hectare derived back from column 5. Example: 3 hl on 4000 m²
                 ' gives 7.5. Values above 20 are marked red.
-                grdWiesen(i, 6) = (grdWiesen(i, 5) / grdWiesen(i, 2)) * 10000
+                If grdWiesen(i, 2) <> 0 Then grdWiesen(i, 6) = (grdWiesen(i, 5) / grdWiesen(i, 2)) * 10000
                 If grdWiesen(i, 6) > 20 Then
                     SetCellColor(grdWiesen, i, 6, Color.Red, "Negativ")
                 Else
