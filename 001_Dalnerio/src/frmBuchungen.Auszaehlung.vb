@@ -166,7 +166,8 @@ Partial Public Class frmBuchungen
         rstempBuchung.Close()
 
         ' The section rows above are already written under VorgabeCode when this lookup runs. If
-        ' no default user exists, the method exits without creating the matching zaehlungen row.
+        ' no default user exists, those rows are removed again and the method exits without
+        ' creating the matching zaehlungen row.
         sSql = "SELECT Code, Vorname, Nachname FROM Personen WHERE (Standard = " & nBuchung & ")"
         rstempBuchung.Open(sSql, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockOptimistic)
         If rstempBuchung.EOF = False And rstempBuchung.BOF = False Then
@@ -177,6 +178,8 @@ Partial Public Class frmBuchungen
             'Standardanwender muss zuerst in den Einstellungen definiert werden
             '************************************************************************************************************************
             MsgBox("Es gibt keinen Standardanwender ! Bitte zuerst einen Standardanwender definieren !", vbCritical, "Standardanwender")
+            rstempBuchung.Close()
+            ParameterAbfrage("DELETE FROM zaehlungenwiesenabschnitte WHERE code = ?", VorgabeCode).Execute()
             Exit Sub
         End If
         rstempZaehlungen.Open("Select * from zaehlungen", conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
@@ -218,7 +221,7 @@ Partial Public Class frmBuchungen
             'geschätzt wird mit 3",5 Bund wird hier mit 0,0003 pro dm2 geschätzt
             '******************************************************************************************************
             lngfeld = 0.0003 * dgesamtflaeche
-            If lngfeld > 8 Then lngfeld = 7
+            If lngfeld > 7 Then lngfeld = 7
             ' The counter is reused here as the running number passed to each count.
             lrsestand = 0
             Do While rstempZaehlungen.EOF = False
