@@ -95,11 +95,13 @@ Partial Public Class frmBuchungen
                     grdWiesen(nCount, 5) = nMenge_hl
                     ' Sprayed volume per section scaled to area: 0.5 hl on an area of 2500 gives
                     ' 0.5 / 2500 * 10000 = 2.
-                    grdWiesen(nCount, 6) = nMenge_hl / nFläche * 10000
-                    ' Any value above 20 is painted red with the "Negativ" cell style; values of
-                    ' exactly 20 stay unmarked.
-                    If grdWiesen(nCount, 6) > 20 Then
-                        SetCellColor(grdWiesen, nCount, 6, Color.Red, "Negativ")
+                    If nFläche <> 0 Then
+                        grdWiesen(nCount, 6) = nMenge_hl / nFläche * 10000
+                        ' Any value above 20 is painted red with the "Negativ" cell style; values of
+                        ' exactly 20 stay unmarked.
+                        If grdWiesen(nCount, 6) > 20 Then
+                            SetCellColor(grdWiesen, nCount, 6, Color.Red, "Negativ")
+                        End If
                     End If
 
                     AddDelPic(grdWiesen, nCount, 7)
