@@ -277,7 +277,7 @@ Partial Public Class frmBuchungen
                 grdWiesen.AddItem("")
                 grdWiesen.Item(grdWiesen.Rows.Count - 1, 1) = Replace(aa(i), vbLf, "")
                 getWiesen(Replace(aa(i), vbLf, ""), grdWiesen.Rows.Count - 1, IstNullN(dHl), IstNull(nhlsum) _
-                          , Replace(aaab(i), vbLf, ""))
+                          , If(i <= UBound(aaab), Replace(aaab(i), vbLf, ""), ""))
 
                 AddDelPic(grdWiesen, grdWiesen.Rows.Count - 1, 7)
             Next
