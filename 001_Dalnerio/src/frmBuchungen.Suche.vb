@@ -89,7 +89,7 @@ Partial Public Class frmBuchungen
         Dim cRs As New Recordset
         cRs.Open("SELECT NormalLohn AS Kosten FROM JahrPersonenKosten WHERE PersonenCode = '" & Replace(sCode, "'", "''") & "' AND Wirtschaftsjahr = " & nWirtschaftsJahr, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
         If Not cRs.EOF And Not cRs.BOF Then
-            getPersonalKosten = cRs.Fields("Kosten").Value
+            getPersonalKosten = IstNullN(cRs.Fields("Kosten").Value)
         Else
             getPersonalKosten = 0
         End If
@@ -102,7 +102,7 @@ Partial Public Class frmBuchungen
         Dim cRs As New Recordset
         cRs.Open("SELECT Preis AS Kosten FROM JahrMaterialKosten WHERE Materialcode = '" & Replace(sCode, "'", "''") & "' AND Wirtschaftsjahr = " & nWirtschaftsJahr, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
         If Not cRs.EOF And Not cRs.BOF Then
-            getMaterialKosten = cRs.Fields("Kosten").Value
+            getMaterialKosten = IstNullN(cRs.Fields("Kosten").Value)
         Else
             getMaterialKosten = 0
         End If
