@@ -41,7 +41,7 @@ Partial Public Class frmBuchungen
 
                 grdWiesen.Item(j, 5) = hl_aufteilung(sWert, hlhelp, IstNullN(rsWe.Fields("Wassermenge").Value))
                 ' Column 6 is column 5 per 10000 of column 2, e.g. 150 on 2500 gives 600.
-                grdWiesen.Item(j, 6) = grdWiesen.Item(j, 5) / grdWiesen.Item(j, 2) * 10000
+                If grdWiesen.Item(j, 2) <> 0 Then grdWiesen.Item(j, 6) = grdWiesen.Item(j, 5) / grdWiesen.Item(j, 2) * 10000
                 rsWe.Close()
             Next j
 
