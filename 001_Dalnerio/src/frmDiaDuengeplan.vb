@@ -182,6 +182,13 @@ Public Class frmDiaDuengeplan
         Dim i As Integer = 1
         Dim scode As String = ""
         Dim myData As mytxtItem
+        Dim bAktiv As Integer = 0
+
+        If DalnerioMod.sAccess = 1 Then
+            bAktiv = -1
+        Else
+            bAktiv = 1
+        End If
 
         If bWait = True Then
             Exit Sub
@@ -200,7 +207,7 @@ Public Class frmDiaDuengeplan
         mySQL = mySQL & " MittelNaehrstoffe ON Mittel.Code = MittelNaehrstoffe.MittelNr) INNER JOIN"
         mySQL = mySQL & " Einheiten ON Mittel.Einheitnr = Einheiten.Code)"
         mySQL = mySQL & " WHERE (Mittel.Mittelart = '6' OR"
-        mySQL = mySQL & " Mittel.Mittelart = '7') AND (Mittel.aktiv = - 1) order by Mittel.Bezeichnung"
+        mySQL = mySQL & " Mittel.Mittelart = '7') AND (Mittel.aktiv = " & bAktiv & ") order by Mittel.Bezeichnung, Mittel.Code"
 
         ' Count 1 keeps only the header row.
         grdDuenger.Rows.Count = 1
@@ -223,7 +230,7 @@ Public Class frmDiaDuengeplan
                     mySQL = mySQL & " MittelNaehrstoffe ON Mittel.Code = MittelNaehrstoffe.MittelNr) INNER JOIN"
                     mySQL = mySQL & " Einheiten ON Mittel.Einheitnr = Einheiten.Code)"
                     mySQL = mySQL & " WHERE (Mittel.Mittelart = '6' OR"
-                    mySQL = mySQL & " Mittel.Mittelart = '7') AND (Mittel.aktiv = - 1) AND (MittelNaehrstoffe.NaehrstoffNr = '" & myData.mysData & "') order by Mittel.Bezeichnung"
+                    mySQL = mySQL & " Mittel.Mittelart = '7') AND (Mittel.aktiv = " & bAktiv & ") AND (MittelNaehrstoffe.NaehrstoffNr = '" & myData.mysData & "') order by Mittel.Bezeichnung"
 
                     rs.Open(mySQL, DalnerioMod.conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
 
@@ -258,7 +265,7 @@ Public Class frmDiaDuengeplan
                     mySQL = mySQL & " MittelNaehrstoffe ON Mittel.Code = MittelNaehrstoffe.MittelNr) INNER JOIN"
                     mySQL = mySQL & " Einheiten ON Mittel.Einheitnr = Einheiten.Code)"
                     mySQL = mySQL & " WHERE (Mittel.Mittelart = '6' OR"
-                    mySQL = mySQL & " Mittel.Mittelart = '7') AND (Mittel.aktiv = - 1) and (" & scode & ") order by Mittel.Bezeichnung"
+                    mySQL = mySQL & " Mittel.Mittelart = '7') AND (Mittel.aktiv = " & bAktiv & ") and (" & scode & ") order by Mittel.Bezeichnung, Mittel.Code"
                 Else
                     mySQL = "SELECT Mittel.Code as mcode, Mittel.Bezeichnung, MittelArt.Mittelart, MittelNaehrstoffe.Bezeichnung AS Naehrstoff, MittelNaehrstoffe.Menge_Einheit,"
                     mySQL = mySQL & " Mittel.Mittelart AS mittelartcode, Einheiten.Bezeichnung AS Einheit"
@@ -267,7 +274,7 @@ Public Class frmDiaDuengeplan
                     mySQL = mySQL & " MittelNaehrstoffe ON Mittel.Code = MittelNaehrstoffe.MittelNr) INNER JOIN"
                     mySQL = mySQL & " Einheiten ON Mittel.Einheitnr = Einheiten.Code)"
                     mySQL = mySQL & " WHERE (Mittel.Mittelart = '6' OR"
-                    mySQL = mySQL & " Mittel.Mittelart = '7') AND (Mittel.aktiv = - 1) order by Mittel.Bezeichnung"
+                    mySQL = mySQL & " Mittel.Mittelart = '7') AND (Mittel.aktiv = " & bAktiv & ") order by Mittel.Bezeichnung, Mittel.Code"
                 End If
 
         End Select
@@ -383,8 +390,8 @@ Public Class frmDiaDuengeplan
         Dim i As Integer = 1
         Dim bAktiv As Integer = 0
 
-        ' sAccess decides which aktiv value counts as active here. Loadduenger always uses -1 and
-        ' ignores this setting, the search text and the full-list checkbox.
+        ' sAccess decides which aktiv value counts as active here. Loadduenger uses the same rule
+        ' but ignores the search text and the full-list checkbox.
         If DalnerioMod.sAccess = 1 Then
             bAktiv = -1
         Else
@@ -403,14 +410,14 @@ Public Class frmDiaDuengeplan
             mySQL = mySQL & " Einheiten ON Mittel.Einheitnr = Einheiten.Code)"
             mySQL = mySQL & " WHERE (Mittel.Mittelart = '6' OR"
             ' Doubling single quotes lets the search text contain apostrophes.
-            mySQL = mySQL & " Mittel.Mittelart = '7') AND (Mittel.aktiv = " & bAktiv & ") AND (Mittel.Bezeichnung LIKE '%" & Replace(txtSucheDuenger.Text, "'", "''") & "%') order by Mittel.Bezeichnung"
+            mySQL = mySQL & " Mittel.Mittelart = '7') AND (Mittel.aktiv = " & bAktiv & ") AND (Mittel.Bezeichnung LIKE '%" & Replace(txtSucheDuenger.Text, "'", "''") & "%') order by Mittel.Bezeichnung, Mittel.Code"
         Else
             mySQL = "SELECT dwlPositivlisteDuenger.Zulassungsnr AS Mcode, dwlPositivlisteDuenger.Handelsname AS Bezeichnung, dwlDuengerart.Bezeichnung AS Mittelart, "
             mySQL = mySQL & " dwlNaehrstoffZuPositivlisteDuenger.Gehalt AS Menge_Einheit, dwlNaehrstoffZuPositivlisteDuenger.Element AS Naehrstoff"
             mySQL = mySQL & " FROM dwlNaehrstoffZuPositivlisteDuenger, dwlPositivlisteDuenger, dwlDuengerkategorie, dwlDuengerart"
             mySQL = mySQL & " WHERE dwlNaehrstoffZuPositivlisteDuenger.Code = dwlPositivlisteDuenger.Zulassungsnr AND "
             mySQL = mySQL & " dwlPositivlisteDuenger.DuengerKategorieCode = dwlDuengerkategorie.Code AND dwlPositivlisteDuenger.DuengerArtCode = dwlDuengerart.Code AND "
-            mySQL = mySQL & " (dwlDuengerart.Bezeichnung <> 'Blattdünger') AND (dwlPositivlisteDuenger.Handelsname LIKE '%" & Replace(txtSucheDuenger.Text, "'", "''") & "%') ORDER BY Bezeichnung"
+            mySQL = mySQL & " (dwlDuengerart.Bezeichnung <> 'Blattdünger') AND (dwlPositivlisteDuenger.Handelsname LIKE '%" & Replace(txtSucheDuenger.Text, "'", "''") & "%') ORDER BY Bezeichnung, dwlPositivlisteDuenger.Zulassungsnr"
         End If
 
         grdDuenger.Rows.Count = 1
@@ -452,8 +459,8 @@ Public Class frmDiaDuengeplan
     ''' <summary>
     ''' Merges one fertiliser's nutrient rows into a single grid row. A new row starts only when
     ''' mcode differs from duengercode, the code of the previous row. So all rows of one code must
-    ''' arrive one after another, and the queries sort only by name. Example: (12, P2O5, 18) then
-    ''' (12, K2O, 46) gives one row with column 4 = 18 and column 5 = 46.
+    ''' arrive one after another, so the queries sort by name and then code. Example: (12, P2O5,
+    ''' 18) then (12, K2O, 46) gives one row with column 4 = 18 and column 5 = 46.
     ''' </summary>
     Private Sub grdcreator(ByVal mcode As String, ByVal bez As String, ByVal mittelart As String, ByVal einheit As String, ByVal naehrstoff As String, ByVal menge_einheit As Single)
         If Not duengercode = mcode Then
@@ -585,6 +592,10 @@ Public Class frmDiaDuengeplan
         ' Checks the current cursor row, not the marked rows. An official-list row keeps its
         ' approval number in column 0 until activation writes the Mittel code there. So it is
         ' rejected here unless that number also matches a Mittel code.
+        If Me.grdDuenger.Row < 1 Then
+            MsgBox("Bitte wählen Sie einen Dünger aus !", MsgBoxStyle.Information, "Düngerauswahl")
+            Exit Sub
+        End If
         rs.Open("Select * from mittel where code = '" & Me.grdDuenger(Me.grdDuenger.Row, 0) & "'", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
 
         If rs.EOF And rs.BOF Then
@@ -747,8 +758,12 @@ Public Class frmDiaDuengeplan
             End If
         Next
 
-        ' Only more than one marked row is refused. The calculation uses the last marked row
+        ' No marked row or more than one is refused. The calculation uses the last marked row
         ' found.
+        If nAnz = 0 Then
+            MsgBox("Bitte wählen Sie einen Dünger für die Berechnung aus !", MsgBoxStyle.Information, "Düngerauswahl")
+            Exit Sub
+        End If
         If nAnz > 1 Then
             MsgBox("Bitte wählen Sie nur einen Dünger für die Berechnung aus !", MsgBoxStyle.Information, "Düngerauswahl")
             Exit Sub
