@@ -40,12 +40,17 @@ Public Class frmDiaMaschinen
     Private Sub cmdSelectAll_Click(sender As Object, e As EventArgs) Handles cmdSelectAll.Click
 
         If grdMaschinen.Rows.Count > 1 Then
-            ' If the selection already reaches the last row, the click clears it.
-            If grdMaschinen.Selection.BottomRow = grdMaschinen.Rows.Count - 1 Then
+            ' If every row is already selected, the click clears the selection.
+            Dim bAlle As Boolean = True
+            For i As Integer = 1 To grdMaschinen.Rows.Count - 1
+                If Not grdMaschinen.Rows(i).Selected Then bAlle = False
+            Next
+            If bAlle Then
                 grdMaschinen.Select(0, 0, 0, 0, True)
             Else
                 grdMaschinen.Select(1, 0, grdMaschinen.Rows.Count - 1, grdMaschinen.Cols.Count - 1, True)
             End If
+            SelectionInsert()
         End If
 
     End Sub
@@ -111,6 +116,7 @@ Public Class frmDiaMaschinen
 
         ' Column 3 holds the marker (-1 marked, 0 not); SelectionSave then rebuilds the row
         ' selection from it, so a click toggles one row without clearing the other marks.
+        If grdMaschinen.Row < 1 Then Exit Sub
         If grdMaschinen.Item(grdMaschinen.Row, 3) = -1 Then
             grdMaschinen.Item(grdMaschinen.Row, 3) = 0
             SelectionSave()
