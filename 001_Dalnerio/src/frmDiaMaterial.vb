@@ -130,9 +130,13 @@ Public Class frmDiaMaterial
 
             Dim l As Integer = 0
             Dim j As Integer = 1
-            ' Toggle: if the selection reaches the last row, all marks are cleared. Otherwise all
+            ' Toggle: if every row is already marked, all marks are cleared. Otherwise all
             ' rows are selected and marked.
-            If grdMaterial.Selection.BottomRow = grdMaterial.Rows.Count - 1 Then
+            Dim allMarked As Boolean = True
+            For l = j To grdMaterial.Rows.Count - 1
+                If grdMaterial.Item(l, 4) <> -1 Then allMarked = False
+            Next
+            If allMarked Then
                 grdMaterial.Select(0, 0, 0, 0, True)
                 For l = j To grdMaterial.Rows.Count - 1
 
@@ -187,6 +191,7 @@ Public Class frmDiaMaterial
 
     Private Sub grdMaterial_Click(sender As System.Object, e As System.EventArgs) Handles grdMaterial.Click
 
+        If grdMaterial.Row < 1 Then Exit Sub
         If grdMaterial.Item(grdMaterial.Row, 4) = -1 Then   ' Bei Click auf die Zeile muss zuerst die eigene Auswahl
             grdMaterial.Item(grdMaterial.Row, 4) = 0         'übernommen werden
             Call SelectionSave()
