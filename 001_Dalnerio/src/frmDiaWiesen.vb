@@ -1,7 +1,7 @@
 Public Class frmDiaWiesen
     ''' <summary>
     ''' This records which view is in grdWiesen for sending: "Wiesenabschnitte", "Wiesen" or
-    ''' "WiesenSorten". Only the grouping buttons change it.
+    ''' "WiesenSorten". The grouping buttons set it, and LoadWiesenAbschnitt resets it.
     ''' </summary>
     Dim status As String = "Wiesenabschnitte"
     ''' <summary>
@@ -171,10 +171,10 @@ Public Class frmDiaWiesen
             lblErntebeginn.Text = "Ende"
             lblBluehbeginn.Text = "Beginn"
             dtBluehbeginn.Format = DateTimePickerFormat.Custom
-            ' In .NET custom formats, hh is the 12-hour clock, and this format has no AM/PM part.
-            dtBluehbeginn.CustomFormat = "dd.MM.yyyy - hh:mm"
+            ' In .NET custom formats, HH is the 24-hour clock, so no AM/PM part is needed.
+            dtBluehbeginn.CustomFormat = "dd.MM.yyyy - HH:mm"
             dtErntebeginn.Format = DateTimePickerFormat.Custom
-            dtErntebeginn.CustomFormat = "dd.MM.yyyy - hh:mm"
+            dtErntebeginn.CustomFormat = "dd.MM.yyyy - HH:mm"
             lblGesamtHl.Text = "Wasser in mm"
             lblGesamtHl.Visible = True
             txtHl.Visible = True
@@ -198,9 +198,9 @@ Public Class frmDiaWiesen
             lblErntebeginn.Text = "Ende"
             lblBluehbeginn.Text = "Beginn"
             dtBluehbeginn.Format = DateTimePickerFormat.Custom
-            dtBluehbeginn.CustomFormat = "dd.MM.yyyy - hh:mm"
+            dtBluehbeginn.CustomFormat = "dd.MM.yyyy - HH:mm"
             dtErntebeginn.Format = DateTimePickerFormat.Custom
-            dtErntebeginn.CustomFormat = "dd.MM.yyyy - hh:mm"
+            dtErntebeginn.CustomFormat = "dd.MM.yyyy - HH:mm"
             lblGesamtHl.Text = "Wasser in mm"
             lblGesamtHl.Visible = True
             txtHl.Visible = True
@@ -395,6 +395,7 @@ Public Class frmDiaWiesen
         sSQL = ""
         If sAccess = 1 Then irow = -1 Else irow = 1
         lblParzellenCount.Text = "Anzahl Wiesenabschnitte/Sortenquartiere:"
+        status = "Wiesenabschnitte"
         ' The headers are reset here because the grouping views overwrite them.
         grdWiesen(0, 1) = "Wiesenabschnitt"
         grdWiesen(0, 2) = "Kultur - Sorte - Klon"
@@ -481,9 +482,13 @@ Public Class frmDiaWiesen
 
     Private Sub cmdSelectAll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSelectAll.Click
         If grdWiesen.Rows.Count > 1 Then
-            ' If the selection already reaches the last row, selecting the header cell clears the
-            ' row selection. Otherwise all data rows are selected and marked.
-            If grdWiesen.Selection.BottomRow = grdWiesen.Rows.Count - 1 Then
+            ' If every row is already selected, selecting the header cell clears the row
+            ' selection. Otherwise all data rows are selected and marked.
+            Dim bAlle As Boolean = True
+            For row As Integer = 1 To grdWiesen.Rows.Count - 1
+                If Not grdWiesen.Rows(row).Selected Then bAlle = False
+            Next
+            If bAlle Then
                 grdWiesen.Select(0, 0, 0, 0, True)
             Else
                 grdWiesen.Select(1, 0, grdWiesen.Rows.Count - 1, grdWiesen.Cols.Count - 1, True)
@@ -773,7 +778,7 @@ Public Class frmDiaWiesen
                                     ' so the factor is 5 / 10 = 0.5 and the shares are 2 and 3.
                                     ' With booking type "6", column 4 holds herbicide hl, but the
                                     ' weights still come from wassermenge.
-                                    dHlWiese2 = dHlWiese / dummy1
+                                    If dummy1 <> 0 Then dHlWiese2 = dHlWiese / dummy1 Else dHlWiese2 = 0
                                     svonnach = svonnach & (IstNullN(rs.Fields("Wassermenge").Value) * dHlWiese2) & vbLf
                                     rs.MoveNext()
                                 Loop Until rs.EOF = True
@@ -821,8 +826,8 @@ Public Class frmDiaWiesen
                                 rs.MoveFirst()
                                 Do
                                     SIDs = SIDs & IstNull(rs.Fields("Code").Value) & vbLf
-                                    dHlWiese2 = dHlWiese / dummy1
-                                    svonnach = svonnach & (rs.Fields("Wassermenge").Value * dHlWiese2) & vbLf
+                                    If dummy1 <> 0 Then dHlWiese2 = dHlWiese / dummy1 Else dHlWiese2 = 0
+                                    svonnach = svonnach & (IstNullN(rs.Fields("Wassermenge").Value) * dHlWiese2) & vbLf
                                     rs.MoveNext()
                                 Loop Until rs.EOF = True
                             End If
@@ -859,6 +864,7 @@ Public Class frmDiaWiesen
         ' A click toggles the current row's mark in column 5. SelectionSave then resets every
         ' row's selection from column 5, so the highlighted rows follow the marks rather than the
         ' mouse selection.
+        If grdWiesen.Row < 1 Then Exit Sub
         If grdWiesen(grdWiesen.Row, 5) = -1 Then
             grdWiesen(grdWiesen.Row, 5) = 0
             SelectionSave("")
