@@ -18,6 +18,8 @@ Public Class frmDuenger
     End Sub
 
     Private Sub cmdAddDuenger_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdAddDuenger.Click
+        If Not Isedited() Then Exit Sub
+        bEdit = False
         txtDuenger.Focus()
         panmain.Enabled = True
         lblDuengercode.Text = CreateGUID()
@@ -92,7 +94,7 @@ Public Class frmDuenger
             Item = cboHersteller.SelectedItem
             sTagArtname = Item.mysData
         End If
-        ' bEdit is only ever set here. LoadDuengerNaehrstoffe and SaveDuenger clear it, so a
+        ' bEdit is only ever set here. LoadDuengerNaehrstoffe, SaveDuenger and the add button clear it, so a
         ' change flagged once stays flagged until one of them runs.
         If TextChange(txtDuenger) Then bEdit = True
         If TextChange(txtDosierung) Then bEdit = True
@@ -265,6 +267,7 @@ Public Class frmDuenger
             Loop While Not (rsLst.EOF)
             grdNaehrstoffe.Focus()
         End If
+        rsLst.Close()
     End Sub
     Private Sub FindDuenger()
         Dim rsLst As Recordset
@@ -315,6 +318,7 @@ Public Class frmDuenger
             ' saved against a stale code.
             clearfields()
             panmain.Enabled = False
+            grdDuenger.Redraw = True
         End If
         rsLst.Close()
         grdDuenger.Focus()
@@ -403,7 +407,7 @@ Public Class frmDuenger
             Do
                 grdDuengerNaehrstoffe.AddItem("")
                 grdDuengerNaehrstoffe.Item(nCount, 0) = IstNull(rsLst.Fields("Code").Value)
-                grdDuengerNaehrstoffe.Item(nCount, 1) = IstNull(rsLst.Fields("Bezeichnung").Value)
+                grdDuengerNaehrstoffe.Item(nCount, 1) = IstNull(rsLst.Fields("naehrstoffnr").Value)
                 grdDuengerNaehrstoffe.Item(nCount, 2) = IstNull(rsLst.Fields("Menge_Einheit").Value)
                 grdDuengerNaehrstoffe.SetCellImage(nCount, 3, picDelete.Image)
                 rsLst.MoveNext()
@@ -620,6 +624,7 @@ Public Class frmDuenger
             rsData.Close()
             Exit Sub
         Else
+            rsData.Close()
             DuengerAktualisieren(sSql)
             MsgBox("Aktualisierung aller Dünger erfolgreich abgeschlossen !", MsgBoxStyle.Information, "Düngeraktualisierung")
         End If
@@ -873,15 +878,16 @@ Public Class frmDuenger
                 grdDuenger.Item(nCount, 0) = IstNull(rsLst.Fields("Code").Value)
                 grdDuenger.Item(nCount, 1) = IstNull(rsLst.Fields("Bezeichnung").Value)
                 grdDuenger.Item(nCount, 2) = IstNull(rsLst.Fields("Mittelart").Value)
-                ' Column 3 receives aktiv. This is also the column that Mehrfachauswahl makes
+                ' Column 3 starts unticked. This is the column that Mehrfachauswahl makes
                 ' editable and that the selected-delete reads.
-                grdDuenger.Item(nCount, 3) = IstNull(rsLst.Fields("aktiv").Value)
+                grdDuenger.Item(nCount, 3) = False
                 rsLst.MoveNext()
                 nCount = nCount + 1
             Loop While Not (rsLst.EOF)
             LoadDuengerNaehrstoffe(grdDuenger.Item(grdDuenger.Row, 0))
             grdDuenger.Focus()
         End If
+        rsLst.Close()
         lblDuengerCount.Text = CStr(grdDuenger.Rows.Count - 1) & " Dünger vorh."
     End Sub
 
@@ -893,9 +899,9 @@ Public Class frmDuenger
             MsgBox("Es ist kein Dünger zum Aktualisieren ausgewählt !", MsgBoxStyle.Information, "Dünger aktualisieren")
             Exit Sub
         End If
-        ' Only a fertiliser with Mittelart 6 matches this query. For any other type the import
+        ' Only a fertiliser with Mittelart 6 or 7 matches this query. For any other type the import
         ' loop runs on no rows.
-        DuengerAktualisieren("select * from mittel where code ='" & lblDuengercode.Text & "' and Mittelart ='6'")
+        DuengerAktualisieren("select * from mittel where code ='" & lblDuengercode.Text & "' and (Mittelart ='6' OR Mittelart ='7')")
         MsgBox("Aktualisierung des Düngers " & txtDuenger.Text & " erfolgreich abgeschlossen !", MsgBoxStyle.Information, "Düngeraktualisierung")
     End Sub
 
@@ -1016,8 +1022,8 @@ Public Class frmDuenger
             Loop While Not (rsLst.EOF)
             LoadDuengerNaehrstoffe(grdDuenger.Item(1, 0))
             grdDuenger.Focus()
-            rsLst.Close()
         End If
+        rsLst.Close()
         lblDuengerCount.Text = CStr(grdDuenger.Rows.Count - 1) & " Dünger vorhanden"
     End Sub
 
@@ -1077,7 +1083,7 @@ Public Class frmDuenger
                 grdDuenger.Item(nCount, 0) = IstNull(rsLst.Fields("Code").Value)
                 grdDuenger.Item(nCount, 1) = IstNull(rsLst.Fields("Bezeichnung").Value)
                 grdDuenger.Item(nCount, 2) = IstNull(rsLst.Fields("Mittelart").Value)
-                grdDuenger.Item(nCount, 3) = IstNull(rsLst.Fields("aktiv").Value)
+                grdDuenger.Item(nCount, 3) = False
                 rsLst.MoveNext()
                 nCount = nCount + 1
             Loop While Not (rsLst.EOF)
@@ -1085,6 +1091,7 @@ Public Class frmDuenger
             grdDuenger.Focus()
 
         End If
+        rsLst.Close()
         lblDuengerCount.Text = CStr(grdDuenger.Rows.Count - 1) & " Dünger vorh."
     End Sub
 
@@ -1118,8 +1125,8 @@ Public Class frmDuenger
             Loop While Not (rsLst.EOF)
             LoadDuengerNaehrstoffe(grdDuenger.Item(1, 0))
             grdDuenger.Focus()
-            rsLst.Close()
         End If
+        rsLst.Close()
         lblDuengerCount.Text = CStr(grdDuenger.Rows.Count - 1) & " Dünger vorhanden"
     End Sub
 
