@@ -41,6 +41,7 @@ Public Class frmDuengerNaehrstoffe
             Loop While Not rs.EOF
 
         End If
+        rs.Close()
 
 
     End Sub
