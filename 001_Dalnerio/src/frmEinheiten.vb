@@ -74,6 +74,7 @@ Public Class frmEinheiten
             Loop
             grdEinheiten.Focus()
         End If
+        rsEinheiten.Close()
 
     End Sub
 
@@ -164,6 +165,7 @@ Public Class frmEinheiten
                 rsEinheiten.MoveNext()
             Loop
         End If
+        rsEinheiten.Close()
         ' A non-empty sCode skips the message and the grid reload.
         If sCode = "" Then
             MsgBox("Einheitenimport fertig")
@@ -226,6 +228,7 @@ Public Class frmEinheiten
             Loop
             grdEinheiten.Focus()
         End If
+        rsEinheiten.Close()
     End Sub
 
     Private Sub cmdDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdDelete.Click
