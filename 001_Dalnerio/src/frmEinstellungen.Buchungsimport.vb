@@ -40,6 +40,7 @@ Partial Public Class frmEinstellungen
 
         AdoConnTmp = CreateObject("ADODB.Connection")
         AdoConnTmp.Open("Provider = Microsoft.Jet.OLEDB.4.0;Data Source = " & OpenFile.FileName, "", "")
+        Try
 
         Rs = New ADODB.Recordset
         rsParzellen = New ADODB.Recordset
@@ -220,7 +221,7 @@ Partial Public Class frmEinstellungen
                             rsParzellen("Buchungsnr").Value = IstNull(Rs("buchungsnr").Value)
 
                             rsParzellen("MittelCode").Value = IstNull(rsMaschinen("MittelNr").Value)
-                            rsMittel.Open("SELECT Bezeichnung FROM tblEinheiten WHERE Einheitennr = " & rsMaschinen("Einheitnr").Value, AdoConnTmp, 0, 1)
+                            rsMittel.Open("SELECT Bezeichnung FROM tblEinheiten WHERE Einheitennr = " & IstNullN(rsMaschinen("Einheitnr").Value), AdoConnTmp, 0, 1)
                             If Not rsMittel.EOF And Not rsMittel.BOF Then
                                 ' If no unit matches, Einheit is left unset.
                                 rsParzellen("Einheit").Value = rsMittel("Bezeichnung").Value
@@ -282,6 +283,9 @@ Partial Public Class frmEinstellungen
         End If
 
         Rs.Close()
+        Finally
+            AdoConnTmp.Close()
+        End Try
 
 
         MsgBox("Importvorgang wurde abgeschlossen!")
