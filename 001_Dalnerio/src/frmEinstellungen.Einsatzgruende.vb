@@ -238,6 +238,7 @@ Partial Public Class frmEinstellungen
                 bt = rs.EOF
             Loop Until bt = True
             sb = sql
+            rs.Close()
         Else
             rs.Close()
         End If
@@ -261,6 +262,7 @@ Partial Public Class frmEinstellungen
         Else
             'einsatzgrund nicht gefunden !
         End If
+        rs.Close()
         ChangeEinsatzgrund = sbCode
     End Function
     ''' <summary>
@@ -278,6 +280,7 @@ Partial Public Class frmEinstellungen
         Else
             'einsatzgrund nicht gefunden !
         End If
+        rs.Close()
         InsertEinsatzgrundCode = sbCode
     End Function
 
