@@ -104,9 +104,9 @@ Partial Public Class frmEinstellungen
             Loop While Not rs.EOF
         End If
         rs.Close()
-        ' The parts are joined with " / ", and Mid from position 3 removes the leading separator
+        ' The parts are joined with " / ", and Mid from position 4 removes the leading separator
         ' characters.
-        SpeichernBuchungPerson = IstNull(Mid(SpeichernBuchungPerson, 3, SpeichernBuchungPerson.Length))
+        SpeichernBuchungPerson = IstNull(Mid(SpeichernBuchungPerson, 4, SpeichernBuchungPerson.Length))
         ' A summary longer than 50 characters is stored as an empty string rather than being cut
         ' short.
         If SpeichernBuchungPerson.Length > 50 Then SpeichernBuchungPerson = ""
@@ -131,7 +131,7 @@ Partial Public Class frmEinstellungen
             Loop While Not rs.EOF
         End If
         rs.Close()
-        SpeichernBuchungMaschine = IstNull(Mid(SpeichernBuchungMaschine, 3, SpeichernBuchungMaschine.Length))
+        SpeichernBuchungMaschine = IstNull(Mid(SpeichernBuchungMaschine, 4, SpeichernBuchungMaschine.Length))
         ' A summary longer than 50 characters is stored as an empty string rather than being cut
         ' short.
         If SpeichernBuchungMaschine.Length > 50 Then SpeichernBuchungMaschine = ""
@@ -229,7 +229,7 @@ Partial Public Class frmEinstellungen
         OpenFile.FileName = "C:\Programme\Talnolintem\Dalnerio\Dalnerio_Daten.mdb"
         OpenFile.Filter = "Access Datenbank (*.mdb)|*.mdb"
 
-        OpenFile.ShowDialog(Me)
+        If OpenFile.ShowDialog(Me) <> System.Windows.Forms.DialogResult.OK Then Exit Sub
 
         If OpenFile.FileName.Length = 0 Then
 
@@ -240,6 +240,7 @@ Partial Public Class frmEinstellungen
             ' The Jet 4.0 provider opens the .mdb file chosen in the dialog. This connection is
             ' separate from the main one.
             cnNorm.Open("Provider = Microsoft.Jet.OLEDB.4.0;Data Source = " & OpenFile.FileName)
+            Try
             rs = New ADODB.Recordset
             rs1 = New ADODB.Recordset
             iCounter = 1
@@ -317,7 +318,7 @@ Partial Public Class frmEinstellungen
             sSql = sSql & " FROM (tblBuchung INNER JOIN"
             sSql = sSql & " tblBuchungMittel ON tblBuchung.BuchungsID = tblBuchungMittel.Buchungsnr)"
             sSql = sSql & " WHERE(tblBuchung.WirtschaftsjahrID = " & nWirtschaftsJahr - 2000 & ")"
-            rs.Open("Select * from tblbuchung where wirtschaftsjahrid = " & nWirtschaftsJahr - 2000, cnNorm, adOpenForwardOnly, adLockPessimistic)
+            rs.Open(sSql, cnNorm, adOpenForwardOnly, adLockPessimistic)
             If Not rs.EOF And Not rs.BOF Then
                 Do
                     sendBuchungOldMittel(rs.Fields("buchungsnr").Value, rs.Fields("Wirtschaftsjahrid").Value + 2000)
@@ -326,6 +327,9 @@ Partial Public Class frmEinstellungen
             End If
             rs.Close()
             MsgBox("That's it ;-)")
+            Finally
+                cnNorm.Close()
+            End Try
         End If
 
     End Sub
