@@ -11,7 +11,7 @@ Partial Public Class frmEinstellungen
         index = 1
         OpenFile.FileName = "C:\Programme\Alvara\Dalnerio\Dalnerio_Daten.mdb"
         OpenFile.Filter = "Access Datenbank (*.mdb)|*.mdb"
-        OpenFile.ShowDialog(Me)
+        If OpenFile.ShowDialog(Me) <> System.Windows.Forms.DialogResult.OK Then Exit Sub
         If OpenFile.FileName.Length = 0 Then Exit Sub
         'db Öffnen:
         db = CType(CreateObject("ADODB.Connection"), ADODB.Connection)
@@ -49,6 +49,7 @@ Partial Public Class frmEinstellungen
         End If
 
         rstErntebeginn.Close()
+        db.Close()
         MsgBox("Importvorgang wurde abgeschlossen!")
     End Sub
 
@@ -168,7 +169,7 @@ Partial Public Class frmEinstellungen
         index = 1
         OpenFile.FileName = "C:\Programme\Alvara\Dalnerio\Dalnerio_Daten.mdb"
         OpenFile.Filter = "Access Datenbank (*.mdb)|*.mdb"
-        OpenFile.ShowDialog(Me)
+        If OpenFile.ShowDialog(Me) <> System.Windows.Forms.DialogResult.OK Then Exit Sub
         If OpenFile.FileName.Length = 0 Then Exit Sub
         'Datenbank Öffnen:
         db = CType(CreateObject("ADODB.Connection"), ADODB.Connection)
@@ -240,6 +241,7 @@ Partial Public Class frmEinstellungen
             Loop Until rstLieferscheine.EOF
         End If
         rstLieferscheine.Close()
+        db.Close()
 
         MsgBox("Importvorgang wurde abgeschlossen!")
         ' This import closes the settings window when it finishes. The bloom and harvest import
