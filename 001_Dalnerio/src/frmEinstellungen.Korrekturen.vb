@@ -37,8 +37,8 @@ Partial Public Class frmEinstellungen
                 rsBemitteleinsatzgrund.Close()
                 rsBuchmittel.MoveNext()
             End While
-            rsBuchmittel.Close()
         End If
+        rsBuchmittel.Close()
         ' The message also appears when buchungmittel has no rows and nothing was copied.
         MsgBox("Umkopieren erfolgreich abgeschlossen !", MsgBoxStyle.Information, "Fertig !")
     End Sub
@@ -96,7 +96,7 @@ Partial Public Class frmEinstellungen
         rsauszaehlungwa.Open(sSql, conn, CursorTypeEnum.adOpenForwardOnly,
                              LockTypeEnum.adLockPessimistic)
         If Not rsauszaehlungwa.EOF And Not rsauszaehlungwa.BOF Then
-            gFlaeche = rsauszaehlungwa.Fields("gflaeche").Value
+            If Not IsDBNull(rsauszaehlungwa.Fields("gflaeche").Value) Then gFlaeche = rsauszaehlungwa.Fields("gflaeche").Value
         End If
         rsauszaehlungwa.Close()
 
