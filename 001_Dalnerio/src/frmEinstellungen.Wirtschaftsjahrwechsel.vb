@@ -111,6 +111,7 @@ Partial Public Class frmEinstellungen
         ' also the old year. Rows matching just one of the two stay where they are.
         recBuch.Open("Select * from buchung WHERE (Buchungsdatum BETWEEN #1/1/" & OldWnr & "# AND #31/12/" & OldWnr & "#) AND (Wirtschaftsjahr = " & OldWnr & ")", conn, 2, 3)
 
+        Try
         If recBuch.EOF = False And recBuch.BOF = False Then
 
             Do While recBuch.EOF = False
@@ -131,9 +132,8 @@ Partial Public Class frmEinstellungen
                 datum = recBuch.Fields("buchungsdatum").Value
 
                 ' Only the year is replaced; day and month are kept, so 15.3.2019 moved to 2020
-                ' becomes 15.3.2020. A 29 February cannot be built in a non-leap year, and CDate
-                ' then throws.
-                newdate = CStr(datum.Day) & "." & CStr(datum.Month) & "." & CStr(newwnr)
+                ' becomes 15.3.2020. A 29 February becomes 28 February in a non-leap year.
+                newdate = CStr(Math.Min(datum.Day, DateTime.DaysInMonth(newwnr, datum.Month))) & "." & CStr(datum.Month) & "." & CStr(newwnr)
 
                 recBuch.Fields("buchungsdatum").Value = CDate(newdate)
 
@@ -143,8 +143,9 @@ Partial Public Class frmEinstellungen
             Loop
 
         End If
-
+        Finally
         recBuch.Close()
+        End Try
 
         ' Shown only after all matching bookings have been moved.
         MsgBox("Fertig")
