@@ -30,7 +30,7 @@ Public Class frmErloese
         Dim mrow As Integer = 1
 
         ' The one recordset is reused for all three lists and must be closed before each new Open.
-        rs.Open("Select * from Betriebe where aktiv = -1 order by Nachname + ' ' + Vorname", conn)
+        rs.Open("Select * from Betriebe where aktiv = " & IstTrue(-1) & " order by Nachname + ' ' + Vorname", conn)
         If Not rs.EOF And Not rs.BOF Then
             Do
                 strDaten = istnull(rs.Fields("Nachname").Value) & " " & istnull(rs.Fields("Vorname").Value)
@@ -45,7 +45,7 @@ Public Class frmErloese
         ' map.
         grdBetriebe.Cols(1).DataMap = ldBetr
 
-        rs.Open("Select * from wiesen where aktiv = -1 order by wiesenname", conn)
+        rs.Open("Select * from wiesen where aktiv = " & IstTrue(-1) & " order by wiesenname", conn)
         If Not rs.EOF And Not rs.BOF Then
             Do
                 strDaten = istnull(rs.Fields("Wiesenname").Value) + " " + istnullN(rs.Fields("gesamtflaeche").Value)
@@ -102,6 +102,7 @@ Public Class frmErloese
             Loop Until rs.EOF
             grdBetriebe.Focus()
         End If
+        rs.Close()
 
     End Sub
 
@@ -130,6 +131,7 @@ Public Class frmErloese
             Loop Until rs.EOF
             grdWiesen.Focus()
         End If
+        rs.Close()
 
     End Sub
 
@@ -160,6 +162,7 @@ Public Class frmErloese
             Loop Until rs.EOF
             grdWiesenabschnitte.Focus()
         End If
+        rs.Close()
 
     End Sub
 
