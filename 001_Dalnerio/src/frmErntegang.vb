@@ -6,6 +6,8 @@ Public Class frmErntegang
 
     Dim sXmlErgebnis As String = ""
     Dim wnr As Integer
+    ' Year of the run shown in the edit panel; 0 while a new run is being entered.
+    Dim nLadeJahr As Integer
 
 
     Private Sub frmErntegang_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
@@ -134,6 +136,7 @@ Public Class frmErntegang
 
         clearfields()
         panMain.Enabled = True
+        nLadeJahr = nWnr
 
         rsBuchung.Open("Select * from erntegang where code ='" & Replace(sCode, "'", "''") & "' and wirtschaftsjahr = " & nWnr, conn, 0, 2)
         If rsBuchung.EOF = False And rsBuchung.BOF = False Then
@@ -165,6 +168,11 @@ Public Class frmErntegang
         Me.grdWiesen.Rows.Count = 1
     End Sub
 
+    Private Function BuchungsJahr() As Integer
+        If nLadeJahr <> 0 Then Return nLadeJahr
+        Return wnr
+    End Function
+
     ''' <summary>
     ''' Puts the hidden picDelete image into the given cell as a delete marker.
     ''' </summary>
@@ -180,6 +188,7 @@ Public Class frmErntegang
     Private Sub cmdSaveMassnahme_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSaveMassnahme.Click
 
         Dim rsBuchung As New ADODB.Recordset, rsWiesen As New ADODB.Recordset, nX As Integer = 0, sZeile As String = ""
+        Dim nJahr As Integer = BuchungsJahr()
 
         ' A run without a code gets a new GUID here, so the save below inserts it.
         If Me.lblCode.Text = "" Then
@@ -191,33 +200,34 @@ Public Class frmErntegang
             Exit Sub
         End If
 
-        ' An existing run is looked up by code and the year held in wnr. If no row matches, a new
-        ' one is added, so the same code under another year becomes a separate row.
-        rsBuchung.Open("Select * from erntegang where code = '" & Replace(Me.lblCode.Text, "'", "''") & "' and wirtschaftsjahr =" & wnr, conn, 0, 2)
-        If rsBuchung.EOF = True And rsBuchung.BOF = True Then
-            rsBuchung.AddNew()
-        End If
-        rsBuchung.Fields("Code").Value = Me.lblCode.Text
-        rsBuchung.Fields("Wirtschaftsjahr").Value = wnr
-        rsBuchung.Fields("Erstellungsdatum").Value = Me.dtDatum.Value
-        rsBuchung.Fields("Enddatum").Value = Me.dtEndDatum.Value
-        rsBuchung.Fields("kommentar").Value = Me.rchKommentar.Text
-        rsBuchung.Update()
-        rsBuchung.Close()
-
-        ' This check runs after the run row was already written above. Exiting here leaves the run
-        ' stored with its previous section rows.
+        ' This check runs before the run row is written below, so exiting here stores nothing.
         If Me.grdWiesen.Rows.Count < 2 Or Me.grdWiesen(1, 1) = "" Then
             MsgBox("Bitte wählen Sie mindestens einen Wiesenabschnitt aus !", vbInformation, "Auswahl Wiesenabschnitt/e")
             Me.grdWiesen.Focus()
             Exit Sub
         End If
 
+        ' An existing run is looked up by code and the year of the loaded run (or wnr for a new
+        ' one). If no row matches, a new one is added, so the same code under another year becomes
+        ' a separate row.
+        rsBuchung.Open("Select * from erntegang where code = '" & Replace(Me.lblCode.Text, "'", "''") & "' and wirtschaftsjahr =" & nJahr, conn, 0, 2)
+        If rsBuchung.EOF = True And rsBuchung.BOF = True Then
+            rsBuchung.AddNew()
+        End If
+        rsBuchung.Fields("Code").Value = Me.lblCode.Text
+        rsBuchung.Fields("Wirtschaftsjahr").Value = nJahr
+        rsBuchung.Fields("Erstellungsdatum").Value = Me.dtDatum.Value
+        rsBuchung.Fields("Enddatum").Value = Me.dtEndDatum.Value
+        rsBuchung.Fields("kommentar").Value = Me.rchKommentar.Text
+        rsBuchung.Update()
+        rsBuchung.Close()
+        nLadeJahr = nJahr
+
         ' Every section row of this run and year is deleted and then rewritten from the grid, so
         ' saving replaces the whole assignment list.
-        conn.Execute("Delete from erntegangwiesenabschnitte where code = '" & Replace(Me.lblCode.Text, "'", "''") & "' and wirtschaftsjahr = " & wnr)
+        conn.Execute("Delete from erntegangwiesenabschnitte where code = '" & Replace(Me.lblCode.Text, "'", "''") & "' and wirtschaftsjahr = " & nJahr)
 
-        rsWiesen.Open("Select * from erntegangwiesenabschnitte where wirtschaftsjahr = " & wnr & " and code ='" & Replace(Me.lblCode.Text, "'", "''") & "'", conn, 0, 2)
+        rsWiesen.Open("Select * from erntegangwiesenabschnitte where wirtschaftsjahr = " & nJahr & " and code ='" & Replace(Me.lblCode.Text, "'", "''") & "'", conn, 0, 2)
 
         For nX = 1 To Me.grdWiesen.Rows.Count - 1
             ' Saving stops at the first row with an empty section, so rows after a blank one are
@@ -228,7 +238,7 @@ Public Class frmErntegang
 
             rsWiesen.AddNew()
             rsWiesen.Fields("Code").Value = Me.lblCode.Text
-            rsWiesen.Fields("Wirtschaftsjahr").Value = wnr
+            rsWiesen.Fields("Wirtschaftsjahr").Value = nJahr
             rsWiesen.Fields("wiesenabschnittcode").Value = Me.grdWiesen(nX, 1)
             ' Zeile is padded to two digits, so row 1 becomes "01" and row 12 stays "12"; from row
             ' 100 it has three digits.
@@ -282,6 +292,7 @@ Public Class frmErntegang
     Private Sub cmdNeueMassnahme_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdNeueMassnahme.Click
         panMain.Enabled = True
         clearfields()
+        nLadeJahr = 0
         Me.dtDatum.Value = Now.Date
         Me.dtEndDatum.Value = Now.Date
         Me.rchKommentar.Text = ""
@@ -309,8 +320,8 @@ Public Class frmErntegang
     Private Sub cmdDelMassnahme_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdDelMassnahme.Click
         If MsgBox("Wollen Sie den Erntegang wirklich löschen ?", vbQuestion + vbOKCancel, "Erntegang löschen") = vbOK Then
             ' The section rows go first, then the run row they belong to.
-            conn.Execute("Delete from erntegangwiesenabschnitte where wirtschaftsjahr = " & wnr & " and code = '" & Replace(Me.lblCode.Text, "'", "''") & "'")
-            conn.Execute("Delete from erntegang where wirtschaftsjahr = " & wnr & " and code = '" & Replace(Me.lblCode.Text, "'", "''") & "'")
+            conn.Execute("Delete from erntegangwiesenabschnitte where wirtschaftsjahr = " & BuchungsJahr() & " and code = '" & Replace(Me.lblCode.Text, "'", "''") & "'")
+            conn.Execute("Delete from erntegang where wirtschaftsjahr = " & BuchungsJahr() & " and code = '" & Replace(Me.lblCode.Text, "'", "''") & "'")
             clearfields()
             FindResults()
 
