@@ -182,7 +182,7 @@ Partial Public Class frmGlobalGapDrucken
                     fWiesen.tabMain.SelectedIndex = 3
                     fWiesen.docMainDigital.SelectedIndex = 0
                 End If
-                Exit Sub
+                GoTo ende
             End If
 
             Dim index As Integer
@@ -194,7 +194,7 @@ Partial Public Class frmGlobalGapDrucken
 
             If sPFL = "" Then
                 MsgBox("Bitte wählen Sie eine Wiese aus !", MsgBoxStyle.Critical, "Wiesenauswahl")
-                Exit Sub
+                GoTo ende
             End If
 
 
@@ -207,7 +207,7 @@ Partial Public Class frmGlobalGapDrucken
                 System.Threading.Thread.Sleep(5000)
             Else
                 If MsgBox("Übermittlung der Daten starten ?", MsgBoxStyle.Question + MsgBoxStyle.OkCancel, "Datenübermittlung") = MsgBoxResult.Cancel Then
-                    Exit Sub
+                    GoTo ende
                 End If
             End If
             sXmlErgebnis = ""
@@ -230,6 +230,7 @@ Partial Public Class frmGlobalGapDrucken
                 rsBuchungen.Open(sDataPflanzung, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockOptimistic)
                 If rsBuchungen.EOF = False And rsBuchungen.BOF = False Then
                     MsgBox("Es sind Maschinen in den Stammdaten, welche für Globalgap-Behandlungen benutzt wurden und keine Geräteart haben. Bitte weisen Sie allen Maschinen, welche für Globalgap-Behandlungen verwendet wurden eine Geräteart zu !", MsgBoxStyle.Critical, "Geräteart Maschinen")
+                    rsBuchungen.Close()
                     If FindForms("frmMaschinen") = False Then
                         fmaschinen = New frmMaschinen
                         fmaschinen.MdiParent = frmMain
@@ -285,7 +286,7 @@ Partial Public Class frmGlobalGapDrucken
                     End If
                     rsBuchungen.Close()
 
-                    sMaschinen = Mid(sMaschinen, 1, sMaschinen.Length - 1)
+                    If sMaschinen.EndsWith(",") Then sMaschinen = Mid(sMaschinen, 1, sMaschinen.Length - 1)
                     sMaschinen = sMaschinen & "]},"
                 End If
 
@@ -334,17 +335,21 @@ Partial Public Class frmGlobalGapDrucken
                         rsPersonen.Open("select * from personen where code ='" & Replace(rsBuchungen.Fields("code").Value & "", "'", "''") & "'", conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockPessimistic)
                         If IstNull(rsPersonen.Fields("nachname").Value) = "" Then
                             MsgBox("Bitte kontrollieren Sie bei folgender Person: " & rsPersonen.Fields("vorname").Value & " ob in den Stammdaten ein Nachname angegeben ist ?", MsgBoxStyle.OkOnly, "Personendatenkontrolle")
-                            Exit Sub
+                            rsPersonen.Close()
+                            rsBuchungen.Close()
+                            GoTo ende
                         End If
                         If IstNull(rsPersonen.Fields("vorname").Value) = "" Then
                             MsgBox("Bitte kontrollieren Sie bei folgender Person: " & rsPersonen.Fields("nachname").Value & " ob in den Stammdaten ein Vorname angegeben ist ?", MsgBoxStyle.OkOnly, "Personendatenkontrolle")
-                            Exit Sub
+                            rsPersonen.Close()
+                            rsBuchungen.Close()
+                            GoTo ende
                         End If
-                        rsPersonen.Fields("kuerzel").Value = IstNull(Mid(rsPersonen.Fields("vorname").Value, 1, 2)) & IstNull(Mid(rsPersonen.Fields("nachname").Value, rsPersonen.Fields("nachname").Value.ToString.Length - 1, 2))
+                        rsPersonen.Fields("kuerzel").Value = IstNull(Mid(rsPersonen.Fields("vorname").Value, 1, 2)) & IstNull(Mid(rsPersonen.Fields("nachname").Value, Math.Max(1, rsPersonen.Fields("nachname").Value.ToString.Length - 1), 2))
                         rsPersonen.Fields("verbandcode").Value = nVbcode
                         rsPersonen.Update()
                         rsPersonen.Close()
-                        nVbcode = nVbcode + nVbcode
+                        nVbcode = nVbcode + 1
                         rsBuchungen.MoveNext()
                     Loop Until rsBuchungen.EOF = True
                 End If
@@ -363,17 +368,21 @@ Partial Public Class frmGlobalGapDrucken
                         rsPersonen.Open("select * from personen where code ='" & Replace(rsBuchungen.Fields("code").Value & "", "'", "''") & "'", conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockPessimistic)
                         If IstNull(rsPersonen.Fields("nachname").Value) = "" Then
                             MsgBox("Bitte kontrollieren Sie bei folgender Person: " & rsPersonen.Fields("vorname").Value & " ob in den Stammdaten ein Nachname angegeben ist ?", MsgBoxStyle.OkOnly, "Personendatenkontrolle")
-                            Exit Sub
+                            rsPersonen.Close()
+                            rsBuchungen.Close()
+                            GoTo ende
                         End If
                         If IstNull(rsPersonen.Fields("vorname").Value) = "" Then
                             MsgBox("Bitte kontrollieren Sie bei folgender Person: " & rsPersonen.Fields("nachname").Value & " ob in den Stammdaten ein Vorname angegeben ist ?", MsgBoxStyle.OkOnly, "Personendatenkontrolle")
-                            Exit Sub
+                            rsPersonen.Close()
+                            rsBuchungen.Close()
+                            GoTo ende
                         End If
-                        rsPersonen.Fields("kuerzel").Value = IstNull(Mid(rsPersonen.Fields("vorname").Value, 1, 2)) & IstNull(Mid(rsPersonen.Fields("nachname").Value, rsPersonen.Fields("nachname").Value.ToString.Length - 1, 2))
+                        rsPersonen.Fields("kuerzel").Value = IstNull(Mid(rsPersonen.Fields("vorname").Value, 1, 2)) & IstNull(Mid(rsPersonen.Fields("nachname").Value, Math.Max(1, rsPersonen.Fields("nachname").Value.ToString.Length - 1), 2))
                         rsPersonen.Fields("verbandcode").Value = nVbcode
                         rsPersonen.Update()
                         rsPersonen.Close()
-                        nVbcode = nVbcode + nVbcode
+                        nVbcode = nVbcode + 1
                         rsBuchungen.MoveNext()
                     Loop Until rsBuchungen.EOF = True
                 End If
@@ -392,17 +401,21 @@ Partial Public Class frmGlobalGapDrucken
                         rsPersonen.Open("select * from personen where code ='" & Replace(rsBuchungen.Fields("code").Value & "", "'", "''") & "'", conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockPessimistic)
                         If IstNull(rsPersonen.Fields("nachname").Value) = "" Then
                             MsgBox("Bitte kontrollieren Sie bei folgender Person: " & rsPersonen.Fields("vorname").Value & " ob in den Stammdaten ein Nachname angegeben ist ?", MsgBoxStyle.OkOnly, "Personendatenkontrolle")
-                            Exit Sub
+                            rsPersonen.Close()
+                            rsBuchungen.Close()
+                            GoTo ende
                         End If
                         If IstNull(rsPersonen.Fields("vorname").Value) = "" Then
                             MsgBox("Bitte kontrollieren Sie bei folgender Person: " & rsPersonen.Fields("nachname").Value & " ob in den Stammdaten ein Vorname angegeben ist ?", MsgBoxStyle.OkOnly, "Personendatenkontrolle")
-                            Exit Sub
+                            rsPersonen.Close()
+                            rsBuchungen.Close()
+                            GoTo ende
                         End If
-                        rsPersonen.Fields("kuerzel").Value = IstNull(Mid(rsPersonen.Fields("vorname").Value, 1, 2)) & IstNull(Mid(rsPersonen.Fields("nachname").Value, rsPersonen.Fields("nachname").Value.ToString.Length - 1, 2))
+                        rsPersonen.Fields("kuerzel").Value = IstNull(Mid(rsPersonen.Fields("vorname").Value, 1, 2)) & IstNull(Mid(rsPersonen.Fields("nachname").Value, Math.Max(1, rsPersonen.Fields("nachname").Value.ToString.Length - 1), 2))
                         rsPersonen.Fields("verbandcode").Value = nVbcode
                         rsPersonen.Update()
                         rsPersonen.Close()
-                        nVbcode = nVbcode + nVbcode
+                        nVbcode = nVbcode + 1
                         rsBuchungen.MoveNext()
                     Loop Until rsBuchungen.EOF = True
                 End If
@@ -444,7 +457,7 @@ Partial Public Class frmGlobalGapDrucken
                     End If
                     rsBuchungen.Close()
 
-                    sAnwender = Mid(sAnwender, 1, sAnwender.Length - 1)
+                    If sAnwender.EndsWith(",") Then sAnwender = Mid(sAnwender, 1, sAnwender.Length - 1)
                     sAnwender = sAnwender & "]},"
                 End If
 
@@ -482,6 +495,7 @@ Partial Public Class frmGlobalGapDrucken
                 rsBuchungen.Open(sDataPflanzung, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockOptimistic)
                 If rsBuchungen.EOF = False And rsBuchungen.BOF = False Then
                     MsgBox("Es sind Einheiten vorhanden, welche keine Verbandscodezuordnung haben, bitte korrigieren Sie dies !", MsgBoxStyle.Exclamation, "Einheiten")
+                    rsBuchungen.Close()
                     If FindForms("frmEinheiten") = False Then
                         fEinheiten = New frmEinheiten
                         fEinheiten.MdiParent = frmMain
@@ -720,6 +734,7 @@ Partial Public Class frmGlobalGapDrucken
                 rsBuchungen.Open(sDataPflanzung, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
                 If rsBuchungen.EOF = False And rsBuchungen.BOF = False Then
                     MsgBox("Es sind ökologische Massnahmen vorhanden, welche keinen Anwender eingetragen haben. Bitte kontrollieren !", MsgBoxStyle.Critical, "Kontrolle Anwender")
+                    rsBuchungen.Close()
                     If FindForms("frmoekologischemassnahmen") = False Then
                         fOekologischeMassnahmen = New frmOekologischeMassnahmen
                         fOekologischeMassnahmen.MdiParent = frmMain
@@ -743,6 +758,7 @@ Partial Public Class frmGlobalGapDrucken
                 rsBuchungen.Open(sDataPflanzung, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
                 If rsBuchungen.EOF = False And rsBuchungen.BOF = False Then
                     MsgBox("Es sind Auszählungen vorhanden, welche keinen Anwender/Auszählart oder Zählmethode eingetragen haben. Bitte kontrollieren !", MsgBoxStyle.Critical, "Kontrolle Zählungen")
+                    rsBuchungen.Close()
                     If FindForms("frmAuszaehlungenDigital") = False Then
                         fAuszaehlungenDigital = New frmAuszaehlungenDigital
                         fAuszaehlungenDigital.MdiParent = frmMain
@@ -767,6 +783,7 @@ Partial Public Class frmGlobalGapDrucken
                 rsBuchungen.Open(sDataPflanzung, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
                 If rsBuchungen.EOF = False And rsBuchungen.BOF = False Then
                     MsgBox("Es sind Auszählungen vorhanden, welche keinen Zählergebnisart/Zählgrund/Zählergebnis/Zähleinheit oder Stunden eingetragen haben. Bitte kontrollieren !", MsgBoxStyle.Critical, "Kontrolle Zählungen")
+                    rsBuchungen.Close()
                     If FindForms("frmAuszaehlungenDigital") = False Then
                         fAuszaehlungenDigital = New frmAuszaehlungenDigital
                         fAuszaehlungenDigital.MdiParent = frmMain
@@ -810,16 +827,16 @@ Partial Public Class frmGlobalGapDrucken
                 If rsBuchungen.EOF = False And rsBuchungen.BOF = False Then
                     Do
                         sDataPflanzung = "SELECT * FROM Wiesenabschnitte"
-                        sDataPflanzung = sDataPflanzung & " where aktiv = -1 and gap = -1"
+                        sDataPflanzung = sDataPflanzung & " where aktiv = " & IstTrue(-1) & " and gap = " & IstTrue(-1)
                         sDataPflanzung = sDataPflanzung & " and (BetriebsCode = '" & Replace(rsBuchungen.Fields("BetriebsCode").Value & "", "'", "''") & "')"
                         schuetzung = 0
                         rsWabs.Open(sDataPflanzung, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
                         If rsWabs.EOF = False And rsWabs.BOF = False Then
                             Do
                                 If rsWabs.Fields("markflaeche").Value = True Then
-                                    schuetzung = schuetzung + rsWabs.Fields("bruttoflaeche").Value
+                                    schuetzung = schuetzung + IstNullN(rsWabs.Fields("bruttoflaeche").Value)
                                 Else
-                                    schuetzung = schuetzung + rsWabs.Fields("flaeche").Value
+                                    schuetzung = schuetzung + IstNullN(rsWabs.Fields("flaeche").Value)
                                 End If
                                 rsWabs.MoveNext()
                             Loop Until rsWabs.EOF = True
@@ -1063,7 +1080,7 @@ Partial Public Class frmGlobalGapDrucken
                 Loop Until rsPersonen.EOF = True
             End If
             rsPersonen.Close()
-            sDatabew = Mid(sDatabew, 1, sDatabew.Length - 1)
+            If sDatabew <> "" Then sDatabew = Mid(sDatabew, 1, sDatabew.Length - 1)
             sDatabew = """Vegetationsjahr""" & " : { ""Data"" : [" & sDatabew & "]},"
             If sDataErnte <> "" Then
                 sDataErnte = Mid(sDataErnte, 1, sDataErnte.Length - 1)
@@ -1085,6 +1102,10 @@ Partial Public Class frmGlobalGapDrucken
 
                 If chkveg.Checked = True Then
                     sdataveg = getDataAwsgetMongo("veg", sBetriebsCode)
+                    If sdataveg = "" Then
+                        MsgBox("Keine Remotedaten verfügbar, bitte prüfen (Mitgliedsnr, etc.)", MsgBoxStyle.Critical, "Remotedaten")
+                        GoTo ende
+                    End If
 
                     pflanzungendubletten = Mid(sdataveg, 2, sdataveg.Length - 4)
                     If sDatabew.Length > 0 Then
@@ -1101,6 +1122,7 @@ Partial Public Class frmGlobalGapDrucken
                 sdataveg = getDataAwsgetMongo("pfl", sBetriebsCode)
                 If sdataveg = "" Then
                     MsgBox("Keine Remotedaten verfügbar, bitte prüfen (Mitgliedsnr, etc.)", MsgBoxStyle.Critical, "Remotedaten")
+                    GoTo ende
                 End If
                 pflanzungendubletten = Mid(sdataveg, 2, sdataveg.Length - 4)
                 If sJsonPFL.Length > 0 Then
