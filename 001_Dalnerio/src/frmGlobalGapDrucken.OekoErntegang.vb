@@ -58,6 +58,7 @@ Partial Public Class frmGlobalGapDrucken
                     System.Threading.Thread.Sleep(3000)
                 Else
                     If MsgBox(nMassnahmenCount & " ökologische Massnahmen zum Senden vorhanden !", MsgBoxStyle.Information + vbOKCancel, "Massnahmen Senden") = vbCancel Then
+                        rsOeko.Close()
                         oeko_senden = False
                         Exit Function
                     End If
@@ -70,6 +71,7 @@ Partial Public Class frmGlobalGapDrucken
         ' send even when this query returned no rows.
         If nMassnahmenCount > 100 Then
             MsgBox("Bitte verkleinern Sie den Zeitraum der gesendeten Massnahmen, da nicht mehr als 100 Massnahme pro Sendevorgang übermittelt werden sollen !", MsgBoxStyle.Information, "Zuviele Massnahmen pro Sendevorgang")
+            rsOeko.Close()
             oeko_senden = False
             Exit Function
         ElseIf rsOeko.EOF = True Then
@@ -84,8 +86,9 @@ Partial Public Class frmGlobalGapDrucken
         'übersetzen nach xml-Format
         progbarGlobalgapSenden.Value = 0
         progbarGlobalgapSenden.Maximum = nMassnahmenCount
-        ' Only the first record is tested. The LEFT OUTER JOIN leaves anwendercode null when
+        ' Every record is tested. The LEFT OUTER JOIN leaves anwendercode null when
         ' Anwender has no Personen row, and that aborts the whole send with False.
+        Do
         If IstNull(rsOeko.Fields("Anwendercode").Value) = "" Then
             Application.DoEvents()
             rchAnzeige.Text = "Bitte kontrollieren Sie die Ökologische Massnahme vom " & rsOeko.Fields("Erstellungsdatum").Value & " dort wurde kein Anwender eingetragen !" & vbCrLf & rchAnzeige.Text & vbCrLf
@@ -94,7 +97,6 @@ Partial Public Class frmGlobalGapDrucken
             oeko_senden = False
             Exit Function
         End If
-        Do
             ' Quotes in the code are doubled so the SQL literal stays intact. sBearbeiter keeps
             ' its previous value when this lookup finds no row.
             rsBearbeiter.Open("Select * from massnahmen where code ='" & Replace(rsOeko.Fields("code").Value & "", "'", "''") & "' and wirtschaftsjahr =" & nWirtschaftsJahr, conn, 0, 2)
@@ -186,6 +188,7 @@ Partial Public Class frmGlobalGapDrucken
                     System.Threading.Thread.Sleep(3000)
                 Else
                     If MsgBox(nMassnahmenCount & " Erntegänge zum Senden vorhanden !", MsgBoxStyle.Information + vbOKCancel, "Erntegänge Senden") = vbCancel Then
+                        rsEga.Close()
                         erntegang_senden = False
                         Exit Function
                     End If
@@ -197,6 +200,7 @@ Partial Public Class frmGlobalGapDrucken
         ' count.
         If nMassnahmenCount > 1000 Then
             MsgBox("Bitte verkleinern Sie den Zeitraum der gesendeten Erntegänge, da nicht mehr als 1000 Erntegänge pro Sendevorgang übermittelt werden sollen !", MsgBoxStyle.Information, "Zuviele Massnahmen pro Sendevorgang")
+            rsEga.Close()
             erntegang_senden = False
             Exit Function
         ElseIf rsEga.EOF = True Then
