@@ -143,6 +143,7 @@ Partial Public Class frmGlobalGapDrucken
                 Else
                     ' Cancel ends the run before any booking is checked or sent.
                     If MsgBox(CStr(nMassnahmenCount) & " Pflanzenschutzmassnahmen zum Senden vorhanden !", MsgBoxStyle.OkCancel + MsgBoxStyle.Information, "Massnahmen Senden") = MsgBoxResult.Cancel Then
+                        rsbuchung.Close()
                         pfl_senden = False
                         Exit Function
                     End If
@@ -155,6 +156,7 @@ Partial Public Class frmGlobalGapDrucken
                     System.Threading.Thread.Sleep(3000)
                 Else
                     If MsgBox(CStr(nMassnahmenCount) & " Herbizidmassnahmen zum Senden vorhanden !", MsgBoxStyle.OkCancel + MsgBoxStyle.Information, "Massnahmen Senden") = MsgBoxResult.Cancel Then
+                        rsbuchung.Close()
                         pfl_senden = False
                         Exit Function
                     End If
@@ -167,6 +169,7 @@ Partial Public Class frmGlobalGapDrucken
                     System.Threading.Thread.Sleep(3000)
                 Else
                     If MsgBox(CStr(nMassnahmenCount) & " Düngemassnahmen zum Senden vorhanden !", MsgBoxStyle.OkCancel + MsgBoxStyle.Information, "Massnahmen Senden") = MsgBoxResult.Cancel Then
+                        rsbuchung.Close()
                         pfl_senden = False
                         Exit Function
                     End If
@@ -179,6 +182,7 @@ Partial Public Class frmGlobalGapDrucken
                     System.Threading.Thread.Sleep(3000)
                 Else
                     If MsgBox(CStr(nMassnahmenCount) & " Dispensermassnahmen zum Senden vorhanden !", MsgBoxStyle.OkCancel + MsgBoxStyle.Information, "Massnahmen Senden") = MsgBoxResult.Cancel Then
+                        rsbuchung.Close()
                         pfl_senden = False
                         Exit Function
                     End If
@@ -193,6 +197,7 @@ Partial Public Class frmGlobalGapDrucken
         ' This check runs only after the user has confirmed the count.
         If nMassnahmenCount > 1000 Then
             MsgBox("Bitte verkleinern Sie den Zeitraum der gesendeten Massnahmen, da nicht mehr als 1000 Massnahme pro Sendevorgang übermittelt werden sollen !", MsgBoxStyle.Information, "Zuviele Massnahmen pro Sendevorgang")
+            rsbuchung.Close()
             pfl_senden = False
             Exit Function
         End If
@@ -204,6 +209,7 @@ Partial Public Class frmGlobalGapDrucken
             rchAnzeige.Text = "Keine Behandlungen zum Senden vorhanden !" & vbNewLine & rchAnzeige.Text & vbNewLine
             System.Threading.Thread.Sleep(3000)
 
+            rsbuchung.Close()
             ndf_senden(nWirtschaftsJahr, sSession, verband, sCode, sWiesen, sUUID, bcode)
 
             pfl_senden = True
@@ -211,6 +217,7 @@ Partial Public Class frmGlobalGapDrucken
 
         ElseIf rsbuchung.EOF And verband = "VOG" Then
             'keine Behandlungen, es werden nur die weiteren Daten zusammengestellt
+            rsbuchung.Close()
         Else
 
             progbarGlobalgapSenden.Value = 0
@@ -236,6 +243,7 @@ Partial Public Class frmGlobalGapDrucken
                         fBuchungen.BringToFront()
                     End If
                     fBuchungen.LoadBuchung(rsbuchung.Fields("Buchungsnr").Value, rsbuchung.Fields("wirtschaftsjahr").Value)
+                    rsbuchung.Close()
                     pfl_senden = False
                     Exit Function
                 End If
@@ -257,6 +265,7 @@ Partial Public Class frmGlobalGapDrucken
                         fBuchungen.BringToFront()
                     End If
                     fBuchungen.LoadBuchung(rsbuchung.Fields("Buchungsnr").Value, rsbuchung.Fields("wirtschaftsjahr").Value)
+                    rsbuchung.Close()
                     pfl_senden = False
                     Exit Function
                 End If
@@ -299,6 +308,7 @@ Partial Public Class frmGlobalGapDrucken
                 ' dropped.
                 If sSQL1 = "" Then
                     MsgBox("Kontrollieren Sie bitte Buchung Nr. " & rsbuchung.Fields("Buchungsnr").Value & "/" & rsbuchung.Fields("Wirtschaftsjahr").Value, MsgBoxStyle.Critical, "Kontrolle Buchung")
+                    rsbuchung.Close()
                     pfl_senden = False
                     Exit Function
                 Else
@@ -367,9 +377,9 @@ Partial Public Class frmGlobalGapDrucken
             ' [{a},{b}, becomes "Duengung" : { "Data" : [{a},{b}, here, and after the next two
             ' lines it ends as "Duengung" : { "Data" : [{a},{b}]},
             sXML = Mid(sXML, 2, sXML.Length)
-            ' Removes the last character, taken to be the comma after the last item, so each
+            ' Removes the last character when it is the comma after the last item, so each
             ' fragment from massnahmeschicken and get_ndf must end with one separator comma.
-            sXML = Mid(sXML, 1, sXML.Length - 1)
+            If sXML.EndsWith(",") Then sXML = Mid(sXML, 1, sXML.Length - 1)
             sXML = sXML & "]},"
 
             'die Daten an die richtige Stelle eintragen
@@ -381,7 +391,7 @@ Partial Public Class frmGlobalGapDrucken
                 sJsonDueng = sXML
             ElseIf sCode = "Oeko" Then
                 sJsonAndereM = sXML
-            ElseIf sCode = "Auszaehlung" Then
+            ElseIf sCode = "Zaehlung" Then
                 sJsonAuszaehl = sXML
             End If
 
