@@ -160,6 +160,7 @@ Partial Public Class frmGlobalGapDrucken
             nodes = sGARVIVOSoapDaten.deleteMassnahme(sTicketid, dVonDatum, Anwender, dVonDatum)
 
         End If
+        If nodes Is Nothing Then Return False
 
         ' Collects the Comment text of every LogEntry, one per line.
         For Each n2 In nodes.ChildNodes
@@ -433,7 +434,8 @@ Partial Public Class frmGlobalGapDrucken
 
             nodes = Nothing
             ' From here on any error, including a failed service call or date conversion, jumps to
-            ' z. The sub then ends without a message and leaves the date pickers as they were.
+            ' z. The sub then ends, shows a message when quelle is "Button", and leaves the date
+            ' pickers as they were.
             On Error GoTo z
 
             nodes = sGARVIVOSoapDaten.getAbgabedatumListe(sTicketid)
@@ -462,6 +464,9 @@ Partial Public Class frmGlobalGapDrucken
         Exit Sub
 
 z:
+        If quelle = "Button" Then
+            MsgBox("Das Kontrolldatum konnte nicht ermittelt werden: " & Err.Description, MsgBoxStyle.Exclamation, "Betriebsheftabgabe")
+        End If
 
 
     End Sub
