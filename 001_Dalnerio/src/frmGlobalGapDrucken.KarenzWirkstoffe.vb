@@ -38,6 +38,7 @@ Partial Public Class frmGlobalGapDrucken
             LLSpritz.SetDataBinding(GetDaten(strsql))
             LLSpritz.Design(0, Me.Handle, "", LlProject.List, sAppPath & "\reports\Karenzzeitkontrolle.lst", False)
         Catch ex As ListLabelException
+            MessageBox.Show("Information: " & ex.Message & Chr(13) & Chr(10), "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
 
         End Try
 
@@ -294,6 +295,7 @@ Partial Public Class frmGlobalGapDrucken
             LLSpritz.SetDataBinding(GetDaten(strSQL))
             LLSpritz.Design(0, Me.Handle, "", LlProject.List, sAppPath & "\reports\wirkstoffkontrolle.lst", False)
         Catch ex As ListLabelException
+            MessageBox.Show("Information: " & ex.Message & Chr(13) & Chr(10), "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End Try
     End Sub
 
@@ -344,7 +346,7 @@ Partial Public Class frmGlobalGapDrucken
         strsql = strsql & " Wiesenabschnitte ON BuchungWiesenabschnitte.WiesenabschnittCode = Wiesenabschnitte.Code) INNER JOIN"
         strsql = strsql & " Sorten ON Wiesenabschnitte.SortenCode = Sorten.Code) INNER JOIN"
         strsql = strsql & " Wiesen ON Wiesenabschnitte.WiesenCode = Wiesen.Code)"
-        strsql = strsql & " WHERE(BuchungWiesenabschnitte.Wirtschaftsjahr = 2008)"
+        strsql = strsql & " WHERE(BuchungWiesenabschnitte.Wirtschaftsjahr = " & nWirtschaftsJahr & ")"
         strsql = strsql & " GROUP BY BuchungWiesenabschnitte.WiesenabschnittCode, BuchungMittel.Mittelcode, Mittel.Bezeichnung, Wirkstoffgruppe.Einsatzbeschr,"
         strsql = strsql & " Wirkstoffgruppe.Bezeichnung, Wiesen.Wiesenname, Sorten.Sortenname, Wiesenabschnitte.Pflanzdatum"
         ' The count runs per section, product and active-ingredient group, and is tested against
@@ -358,6 +360,7 @@ Partial Public Class frmGlobalGapDrucken
             LLSpritz.SetDataBinding(GetDaten(strsql))
             LLSpritz.Design(0, Me.Handle, "", LlProject.List, sAppPath & "\reports\wirkstoffgruppenkontrolle.lst", False)
         Catch ex As ListLabelException
+            MessageBox.Show("Information: " & ex.Message & Chr(13) & Chr(10), "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End Try
     End Sub
 
