@@ -61,7 +61,7 @@ Partial Public Class frmGlobalGapDrucken
         rsData.Open(strSQL, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic, -1)
         If rsData.EOF And rsData.BOF Then
             'Wenn keine Ueberschreitungen gefunden wurden:
-            meldung = "Keine Überschreitungen der Maximaldosis bei den Behandlungen vorhanden !" & vbCrLf
+            meldung = meldung & "Keine Überschreitungen der Maximaldosis bei den Behandlungen vorhanden !" & vbCrLf
             rsData.Close()
             Me.Cursor = Cursors.Default
         Else
@@ -71,6 +71,7 @@ Partial Public Class frmGlobalGapDrucken
             Catch ex As evrilix.ListLabel13.ListLabelException
                 MessageBox.Show("Information: " & ex.Message & vbCrLf & ex.StackTrace & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
             End Try
+            rsData.Close()
             Me.Cursor = Cursors.Default
             'Funktion vorzeitig beedet
             Exit Sub
@@ -136,6 +137,7 @@ Partial Public Class frmGlobalGapDrucken
             Catch ex As evrilix.ListLabel13.ListLabelException
                 MessageBox.Show("Information: " & ex.Message & vbCrLf & ex.StackTrace & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
             End Try
+            rsData.Close()
             Me.Cursor = Cursors.Default
             'Funktion vorzeitig beedet
             Exit Sub
@@ -159,6 +161,7 @@ Partial Public Class frmGlobalGapDrucken
             Catch ex As evrilix.ListLabel13.ListLabelException
                 MessageBox.Show("Information: " & ex.Message & vbCrLf & ex.StackTrace & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
             End Try
+            rsData.Close()
             Me.Cursor = Cursors.Default
             'Funktion vorzeitig beedet
             Exit Sub
