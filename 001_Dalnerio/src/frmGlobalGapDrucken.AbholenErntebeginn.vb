@@ -226,10 +226,10 @@ MsgBoxStyle.Exclamation, "Benutzerdaten")
         MsgBox("Es wurden " & massnahmenanzahl & " Massnahmen abgeholt ! ", MsgBoxStyle.Information, "Massnahmen abgeholt")
     End Sub
     Private Sub lblBindestrich_Click(sender As Object, e As EventArgs) Handles lblBindestrich.Click
-        ' The strings are day.month.year and are read with the current culture. The range runs
+        ' The Bis string is day.month.year and is read with the current culture. The range runs
         ' from the same day one year back up to today.
         dtFilterBis.Value = Now.Day & "." & Now.Month & "." & Now.Year
-        dtFilterVon.Value = Now.Day & "." & Now.Month & "." & Now.Year - 1
+        dtFilterVon.Value = Now.Date.AddYears(-1)
     End Sub
     Private Sub cmdEmEt_Click(sender As Object,
                               e As EventArgs) Handles cmdEmEt.Click
