@@ -535,6 +535,7 @@ Partial Public Class frmGlobalGapDrucken
             LLSpritz.SetDataBinding(DalnerioMod.GetDaten(dsql))
             LLSpritz.Design(0, (Me.Handle), "", (LlProject.List), DalnerioMod.sAppPath & "\reports\wirkstoffeinsatzkontrolle.lst", False)
         Catch eLL As ListLabelException
+            MessageBox.Show("Information: " + eLL.Message + Chr(13) + Chr(10), "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End Try
 
 
