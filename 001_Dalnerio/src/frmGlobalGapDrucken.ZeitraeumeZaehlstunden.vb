@@ -124,6 +124,7 @@ Partial Public Class frmGlobalGapDrucken
         ' SQL through GetDaten.
         If rs.BOF = True And rs.EOF = True Then
             MsgBox("Es sind keine Düngedaten vorhanden !", MsgBoxStyle.OkOnly + MsgBoxStyle.Information, "Düngedaten nicht vorhanden")
+            rs.Close()
             Exit Sub
         End If
         rs.Close()
@@ -197,9 +198,9 @@ Partial Public Class frmGlobalGapDrucken
                         ' Sections flagged markflaeche count with their gross area, all others
                         ' with their net area.
                         If rsWiesenabschnitt.Fields("markflaeche").Value = True Then
-                            sum = sum + rsWiesenabschnitt.Fields("bruttoflaeche").Value
+                            sum = sum + IstNullN(rsWiesenabschnitt.Fields("bruttoflaeche").Value)
                         Else
-                            sum = sum + rsWiesenabschnitt.Fields("flaeche").Value
+                            sum = sum + IstNullN(rsWiesenabschnitt.Fields("flaeche").Value)
                         End If
                         rsWiesenabschnitt.MoveNext()
                     Loop
@@ -345,6 +346,7 @@ Partial Public Class frmGlobalGapDrucken
             Catch ex As ListLabelException
                 MessageBox.Show("Information: " & ex.Message & vbCrLf & ex.StackTrace & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
             End Try
+            rs.Close()
             ' Leaves after the preview, so meldung is only ever set when nothing exceeds the
             ' maximum dose.
             Exit Sub
