@@ -152,6 +152,7 @@ Partial Public Class frmGlobalGapDrucken
             text = text & "Keine Überschreitungen der Wirkstoffeinsätze !"
             rs.Close()
         Else
+            rs.Close()
             Try
                 LLSpritz.SetDataBinding(GetDaten(Strsql))
                 ' The report is shown as a preview with the given window title, not sent straight
