@@ -41,7 +41,7 @@ Partial Public Class frmGlobalGapDrucken
                 ' & "" turns a Null MittelcodeVB into an empty string. If no product row matches,
                 ' referenzmittel and strBlub1 both stay empty.
                 referenzmittel = "(Mittel.MittelcodeVB = '" & Replace(rs1.Fields("MittelcodeVB").Value & "", "'", "''") & "')"
-                strBlub1 = rs1.Fields("MittelcodeVB").Value
+                strBlub1 = rs1.Fields("MittelcodeVB").Value & ""
             End If
             rs1.Close()
             blub = extra_sql("", "", dtFilterVon.Value, dtFilterBis.Value, referenzmittel, 0, Me.chkKontrollGap.Checked)
@@ -95,7 +95,7 @@ Partial Public Class frmGlobalGapDrucken
                 Do
                     ' RS3 is reopened for each row of blub and closed before the next row, because
                     ' the same object is reused.
-                    RS3.Open("Select * from mengencheck where code = '" & Replace(rs1.Fields("code").Value & "", "'", "''") & "' and referenzmittel =" & rs1.Fields("mittelcodevb").Value, conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
+                    RS3.Open("Select * from mengencheck where code = '" & Replace(rs1.Fields("code").Value & "", "'", "''") & "' and referenzmittel =" & Val(rs1.Fields("mittelcodevb").Value & ""), conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
 
                     If RS3.EOF = False And RS3.BOF = False Then
                         Do
@@ -133,7 +133,7 @@ Partial Public Class frmGlobalGapDrucken
         Else
             strSQL = "SELECT Code, Jahr, Wiese, Sorte, Handelsname, flaeche, gesamtmenge, Buchungsdatum, konzentration, COUNT(wirkstoffcode) AS wirkstoffeinsatz"
             strSQL = strSQL & " FROM MengenCheck"
-            strSQL = strSQL & " WHERE (ReferenzMittel = " & strBlub1 & ")"
+            strSQL = strSQL & " WHERE (ReferenzMittel = " & Val(strBlub1) & ")"
             strSQL = strSQL & " GROUP BY Code, Jahr, Wiese, Sorte, Handelsname, Buchungsdatum, flaeche, gesamtmenge, konzentration"
         End If
         ' This open only tests whether rows exist; the report gets its data from GetDaten with the
