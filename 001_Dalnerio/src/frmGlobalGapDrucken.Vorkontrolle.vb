@@ -114,7 +114,7 @@ Partial Public Class frmGlobalGapDrucken
             Exit Sub
         End If
         '*** Wenn Brutto > Netto =0 wählen
-        rs.Open("Select * from wiesenabschnitte where flaeche > 0 and aktiv = -1", conn, 2, 3)
+        rs.Open("Select * from wiesenabschnitte where flaeche > 0 and aktiv = " & IstAktiv(-1), conn, 2, 3)
         If (Not rs.EOF) And (Not rs.BOF) Then
             Do
                 If rs.Fields("flaeche").Value < rs.Fields("bruttoflaeche").Value Then
@@ -606,10 +606,10 @@ Partial Public Class frmGlobalGapDrucken
         strSuch = strSuch & " BuchungWiesenabschnitte ON Buchung.Buchungsnr = BuchungWiesenabschnitte.Buchungsnr AND "
         strSuch = strSuch & " Buchung.Wirtschaftsjahr = BuchungWiesenabschnitte.Wirtschaftsjahr) INNER JOIN"
         strSuch = strSuch & " Wiesenabschnitte ON BuchungWiesenabschnitte.WiesenabschnittCode = Wiesenabschnitte.Code)"
-        strSuch = strSuch & " WHERE (Buchung.BuchungsartCode = '2') AND (Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") OR"
+        strSuch = strSuch & " WHERE (Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND ((Buchung.BuchungsartCode = '2') OR"
         strSuch = strSuch & " (Buchung.BuchungsartCode = '5') OR"
         strSuch = strSuch & " (Buchung.BuchungsartCode = '6') OR"
-        strSuch = strSuch & " (Buchung.BuchungsartCode = '7')"
+        strSuch = strSuch & " (Buchung.BuchungsartCode = '7'))"
         strSuch = strSuch & " GROUP BY Wiesenabschnitte.BetriebsCode, Wiesenabschnitte.Code, Wiesenabschnitte.aktiv"
         ' Blocks if any active section used in these bookings has no farm assigned. This check has
         ' no follow-up form.
@@ -618,6 +618,7 @@ Partial Public Class frmGlobalGapDrucken
         rs.Open(strSuch, conn, 0, 1)
         If (Not rs.EOF) And (Not rs.BOF) Then
             MsgBox("Bitte kontrollieren Sie die Katasterdaten/Wiesenabschnitte-Sortenquartiere, denn es gibt Wiesenabschnitte, welche keine Betriebszuordnung haben !", MsgBoxStyle.Critical, "Betriebszuordnung")
+            rs.Close()
             Exit Sub
         End If
         rs.Close()
@@ -684,6 +685,7 @@ Partial Public Class frmGlobalGapDrucken
         rs.Open(strSuch, conn, 0, 3)
         If (Not rs.EOF) And (Not rs.BOF) Then
             MsgBox("Es sind Einheiten vorhanden, welche keine Verbandscodezuordnung haben, bitte korrigieren Sie dies !", MsgBoxStyle.Exclamation, "Einheiten")
+            rs.Close()
             If Not FindForms("frmEinheiten") Then
                 fEinheiten = New frmEinheiten()
                 fEinheiten.MdiParent = frmMain
@@ -786,6 +788,7 @@ Partial Public Class frmGlobalGapDrucken
         rs.Open(strSuch, conn, 0, 1)
         If (Not rs.EOF) And (Not rs.BOF) Then
             MsgBox("Es sind ökologische Massnahmen vorhanden, welche keinen Anwender eingetragen haben. Bitte kontrollieren !", MsgBoxStyle.Critical, "Kontrolle Anwender")
+            rs.Close()
             If Not FindForms("frmoekologischemassnahmen") Then
                 fOekologischeMassnahmen = New frmOekologischeMassnahmen()
                 fOekologischeMassnahmen.MdiParent = frmMain
@@ -811,6 +814,7 @@ Partial Public Class frmGlobalGapDrucken
         rs.Open(strSuch, conn, 0, 1)
         If (Not rs.EOF) And (Not rs.BOF) Then
             MsgBox("Es sind Auszählungen vorhanden, welche keinen Anwender/Auszählart oder Zählmethode eingetragen haben. Bitte kontrollieren !", MsgBoxStyle.Critical, "Kontrolle Zählungen")
+            rs.Close()
             If Not FindForms("frmAuszaehlungenDigital") Then
                 fAuszaehlungenDigital = New frmAuszaehlungenDigital()
                 fAuszaehlungenDigital.MdiParent = frmMain
@@ -836,6 +840,7 @@ Partial Public Class frmGlobalGapDrucken
         rs.Open(strSuch, conn, 0, 1)
         If (Not rs.EOF) And (Not rs.BOF) Then
             MsgBox("Es sind Auszählungen vorhanden, welche keinen Zählergebnisart/Zählgrund/Zählergebnis/Zähleinheit oder Stunden eingetragen haben. Bitte kontrollieren !", MsgBoxStyle.Critical, "Kontrolle Zählungen")
+            rs.Close()
             If Not FindForms("frmAuszaehlungenDigital") Then
                 fAuszaehlungenDigital = New frmAuszaehlungenDigital()
                 fAuszaehlungenDigital.MdiParent = frmMain
