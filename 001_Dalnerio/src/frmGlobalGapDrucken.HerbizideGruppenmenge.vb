@@ -116,6 +116,7 @@ Partial Public Class frmGlobalGapDrucken
             Catch ex As evrilix.ListLabel13.ListLabelException
                 MessageBox.Show("Information: " & ex.Message & vbCrLf & ex.StackTrace & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
             End Try
+            rsWirkstoffe.Close()
             ' The method leaves here once the preview is shown, so msg is displayed only when
             ' there was nothing to print.
             Exit Sub
@@ -155,6 +156,7 @@ Partial Public Class frmGlobalGapDrucken
             Catch ex As evrilix.ListLabel13.ListLabelException
                 MessageBox.Show("Information: " & ex.Message & vbCrLf & ex.StackTrace & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
             End Try
+            rsWirkstoffe.Close()
             Exit Sub
         End If
 
