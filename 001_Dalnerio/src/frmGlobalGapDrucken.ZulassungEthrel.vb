@@ -223,6 +223,7 @@ Partial Public Class frmGlobalGapDrucken
             meldung = meldung & "Keine Überschreitungen bei Ethrel !"
             rs_extra.Close()
         Else
+            rs_extra.Close()
             'GAP Ethrel
             Try
                 'Fill the listlabel object with the data in the recordset
