@@ -79,6 +79,7 @@ Partial Public Class frmGlobalGapDrucken
             rssteroleinsatz.Close()
 
         Else
+            rssteroleinsatz.Close()
 
             Try
                 LLSpritz.SetDataBinding(GetDaten(sSQL))
