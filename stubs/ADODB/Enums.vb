@@ -18,6 +18,17 @@ Public Enum LockTypeEnum
     adLockOptimistic = 3
 End Enum
 
+Public Enum ObjectStateEnum
+    adStateClosed = 0
+    adStateOpen = 1
+End Enum
+
+Public Enum EditModeEnum
+    adEditNone = 0
+    adEditInProgress = 1
+    adEditAdd = 2
+End Enum
+
 Public Enum CursorLocationEnum
     adUseClient = 3
 End Enum

@@ -152,6 +152,26 @@ Public Class Recordset
         End Get
     End Property
 
+    Public ReadOnly Property State() As ObjectStateEnum
+        Get
+            Return If(_open, ObjectStateEnum.adStateOpen, ObjectStateEnum.adStateClosed)
+        End Get
+    End Property
+
+    Public ReadOnly Property EditMode() As EditModeEnum
+        Get
+            CheckOpen()
+            Return If(_buffer Is Nothing, EditModeEnum.adEditNone, If(_adding, EditModeEnum.adEditAdd, EditModeEnum.adEditInProgress))
+        End Get
+    End Property
+
+    ' Drops the pending edit or new row unsaved.
+    Public Sub CancelUpdate()
+        CheckOpen()
+        _buffer = Nothing
+        _adding = False
+    End Sub
+
     Public Sub MoveNext()
         Save()
         If _pos >= _rows.Count Then Throw NoCurrentRecord()
