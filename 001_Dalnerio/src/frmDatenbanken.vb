@@ -792,6 +792,7 @@ Public Class frmDatenbanken
                     conn.Open("Provider = Microsoft.Jet.OLEDB.4.0;Data Source = " & sAppPath & "\" & sdb & ".mdb")
                 Catch
                     MsgBox(Err.Description)
+                    End
                 End Try
                 ' This title still shows the year of the previously loaded database, because
                 ' nWirtschaftsJahr is only read below.
@@ -835,6 +836,7 @@ Public Class frmDatenbanken
                 conn.Open("Provider = Microsoft.Jet.OLEDB.4.0;Data Source = " & sAppPath & "\Dalnerio.mdb")
             Catch
                 MsgBox(Err.Description)
+                End
             End Try
 
             ' An empty sdb marks the standard database as loaded, and the title shows sAppPath
