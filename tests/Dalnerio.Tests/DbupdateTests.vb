@@ -50,6 +50,26 @@ Public Class DbupdateTests
     End Sub
 
     <Fact>
+    Public Sub TheStartUpdateAlsoMendsEveryFarmDatabaseWhenMultiDbIsOn()
+        Dim sRun = TestRun.Open()
+        File.Copy(Path.Combine(sRun, "Dalnerio.mdb"), Path.Combine(sRun, "Hof.mdb"))
+        File.WriteAllText(Path.Combine(sRun, "c:", "Dalnerio", "dbDaten.ini"), "[Hof]" & vbLf & "Datenbank=Hof" & vbLf)
+        Dim c As New Connection
+        c.Open("Provider = Microsoft.Jet.OLEDB.4.0;Data Source = " & Path.Combine(sRun, "Hof.mdb"))
+        c.Execute("DROP TABLE Lieferanten")
+        c.Close()
+        conn.Execute("UPDATE Einstellungen SET multidb = -1")
+        conn.Close()
+        bMultidb = False
+        Using d As New Dialogs
+            dbupdate("")
+        End Using
+        c.Open("Provider = Microsoft.Jet.OLEDB.4.0;Data Source = " & Path.Combine(sRun, "Hof.mdb"))
+        Assert.True(HasTable(c, "Lieferanten"))
+        c.Close()
+    End Sub
+
+    <Fact>
     Public Sub TheServerSetupRefillsTheRowsTheProgramLooksFor()
         TestRun.Open()
         conn.Execute("DELETE FROM MittelArt")

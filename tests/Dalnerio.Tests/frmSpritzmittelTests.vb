@@ -349,6 +349,19 @@ Public Class frmSpritzmittelTests
     End Sub
 
     <Fact>
+    Public Sub ReasonRepairAfterTheImportGivesTheBookingEveryDefaultReason()
+        TestRun.Open()
+        Mittel("M1", "Score", "1")
+        Gebucht("M1")
+        conn.Execute("INSERT INTO BuchungMittelEinsatzgrund (Code, Buchungsnr, Wirtschaftsjahr, Mittelcode, Einsatzgrund, EinsatzgrundVerbandCode) VALUES ('BE1', 1, 2026, 'M1', 'alt', '')")
+        conn.Execute("INSERT INTO Mitteleinsatzgrund (Code, Mittelnr, Einsatzgrundnr, Bezeichnung, Wirkung, Verbandcode) VALUES ('ME1', 'M1', 'E1', 'Schorf', 'H', 'EG1')")
+        conn.Execute("INSERT INTO Mitteleinsatzgrund (Code, Mittelnr, Einsatzgrundnr, Bezeichnung, Wirkung, Verbandcode) VALUES ('ME2', 'M1', 'E2', 'Mehltau', 'H', 'EG2')")
+        dVogAbgabedatum = #1/1/1971#
+        EinsatzgrundinBuchungAusbessern("M1")
+        Assert.Equal("Schorf; Mehltau", TestRun.Scalar("SELECT EinsatzgrundCode FROM BuchungMittel"))
+    End Sub
+
+    <Fact>
     Public Sub YearMenusCorrectDoseWeatherAndReferenceAreaOfAllBookings()
         TestRun.Open()
         conn.Execute("INSERT INTO Einheiten (Code, aktiv, Bezeichnung) VALUES ('E2', -1, 'l')")
