@@ -283,9 +283,9 @@ Partial Module DalnerioMod
                 ' For example, a marked section with bruttoflaeche 1.2 and an unmarked one with
                 ' flaeche 0.8 give 2.0.
                 If r.Fields("markflaeche").Value = True Then
-                    gesamtflaeche = gesamtflaeche + r.Fields("bruttoflaeche").Value
+                    gesamtflaeche = gesamtflaeche + IstNullN(r.Fields("bruttoflaeche").Value)
                 Else
-                    gesamtflaeche = gesamtflaeche + r.Fields("flaeche").Value
+                    gesamtflaeche = gesamtflaeche + IstNullN(r.Fields("flaeche").Value)
                 End If
                 r.MoveNext()
             Loop
