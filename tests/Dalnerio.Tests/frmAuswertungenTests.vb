@@ -301,6 +301,20 @@ Public Class frmAuswertungenTests
     End Sub
 
     <Fact>
+    Public Sub CostAccountingTakesTheWagesOfTheChosenPeriod()
+        Using d As New Dialogs, f As frmAuswertungen = Open()
+            conn.Execute("INSERT INTO Betriebe (Code, Aktiv, Firma) VALUES ('B1', -1, 'Obsthof')")
+            conn.Execute("UPDATE Wiesenabschnitte SET BetriebsCode = 'B1'")
+            conn.Execute("INSERT INTO JahrPersonenKosten (Code, PersonenCode, Wirtschaftsjahr, NormalLohn) VALUES ('J1', 'P1', 2026, 15)")
+            Buchung(2, 2026, Now.Date.AddDays(-10), "P1", 4)
+            f.radWoche.Checked = True
+            Reiter(f, f.docKostenrechnung)
+            f.cmdKostenPreview.PerformClick()
+            Assert.Equal(45.0, CDbl(TestRun.Scalar("SELECT Betrag FROM Kostenrechnung WHERE wiesenabcode = 'WAB1'")))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub CostsOfTwoMarkedSectionsOrMeadowsKeepToTheYear()
         Using d As New Dialogs, f As frmAuswertungen = Open()
             conn.Execute("INSERT INTO Wiesen (Code, Wiesenname, Aktiv) VALUES ('W2', 'Muehlfeld', -1)")

@@ -238,6 +238,19 @@ Public Class frmAuszaehlungenDigitalTests
     End Sub
 
     <Fact>
+    Public Sub HourCheckTakesACountedSectionWithoutAreaAsNone()
+        TestRun.Open()
+        Sections()
+        conn.Execute("UPDATE Wiesenabschnitte SET Flaeche = NULL, Gap = 0 WHERE Code = 'WAB3'")
+        Count("Z1", 2026, "2026-04-10 00:00:00", "WAB1", 1)
+        conn.Execute("INSERT INTO ZaehlungenWiesenabschnitte (Code, Wirtschaftsjahr, WiesenabschnittCode, Zeile) VALUES ('Z1', 2026, 'WAB3', '02')")
+        Using d As New Dialogs, f As frmAuszaehlungenDigital = Open()
+            f.cmdStundenzaehlung.PerformClick()
+            Assert.Equal(2000.0, TestRun.Scalar("SELECT Gesamtflaeche FROM Zaehlungen WHERE Code = 'Z1'"))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub OverviewSharesTheHoursByTheCountedAreas()
         TestRun.Open()
         Sections()

@@ -691,6 +691,20 @@ Public Class frmBuchungenTests
     End Sub
 
     <Fact>
+    Public Sub SubstanceCheckNamesAnOverrunOfTheVarietysOwnLimit()
+        Stammdaten()
+        conn.Execute("UPDATE Sorten SET VerbandCode = 'SV1'")
+        conn.Execute("INSERT INTO Wirkstoffe (Code, Bezeichnung, maxbehandlung) VALUES ('WS1', 'Dithianon', 0)")
+        conn.Execute("INSERT INTO MittelWirkstoffe (Code, MittelNr, WirkstoffNr) VALUES ('MW1', 'M1', 'WS1')")
+        conn.Execute("INSERT INTO dwlWirkstoffe (Code, Bezeichnung) VALUES ('WS1', 'Dithianon')")
+        conn.Execute("INSERT INTO dwlEinschraenkungWirkstoffe (Code, SorteCode, MaxbehandlungproJahr) VALUES ('WS1', 'SV1', 1)")
+        Using d As New Dialogs, b As frmBuchungen = Kontrollbuchungen()
+            b.WirkstoffeinsatzhäufigkeitToolStripMenuItem.PerformClick()
+            Assert.Equal("Überschreitung Einsatzhäufigkeit von Wirkstoffen/Mittel:  Überschreitung Dithianon: Oberfeld Gala 2015 - Einsätze: 2 - max. zulässige Einsätze: 1" & vbCrLf, d.Seen.First)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub NitrogenCheckNamesASectionFertilisedAgainWithinThreeWeeks()
         Stammdaten()
         conn.Execute("INSERT INTO Mittel (Code, Bezeichnung, Aktiv, Mittelart) VALUES ('D1', 'Kalkammonsalpeter', -1, '6')")
