@@ -88,12 +88,16 @@ Partial Public Class frmBuchungen
                     sVermerk = xmlnodeAbgabe.ChildNodes(2).InnerText
                 Next
             End With
-            ' The text is converted to Date implicitly, using the current culture's date format.
+            ' An empty list ends the handler. The text is converted to Date implicitly, using the
+            ' current culture's date format.
+            If sAbgabe = "" Then Exit Sub
             dAbgabedatum = sAbgabe
         ElseIf sVerband = "VOG" Then
             sVOG = getAbgabeVog(sDwlUser, sDwlPwd, oidc, sTill)
             ' dVogAbgabedatum is read only after getAbgabeVog has run.
             dAbgabedatum = dVogAbgabedatum
+        Else
+            Exit Sub
         End If
         ' The Von filter shows the fetched submission date. The query below uses dAbgabedatum
         ' itself.
