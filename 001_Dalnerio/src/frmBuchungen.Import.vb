@@ -84,21 +84,23 @@ Partial Public Class frmBuchungen
                 sBhcode = ""
                 VIPXMLDoc = sGARVIVOSoapDaten.getAbgabedatumListe(sTicket)
                 ' Each node overwrites sDatum, so the date of the last node wins. Child positions
-                ' 1 and 2 hold the date and the code. An empty list leaves sDatum empty, which
-                ' CDate cannot convert.
+                ' 1 and 2 hold the date and the code. An empty list leaves sDatum empty and ends
+                ' the import.
                 For Each aField In VIPXMLDoc.ChildNodes
                     sDatum = aField.ChildNodes(1).InnerText
                     sBhcode = aField.ChildNodes(2).InnerText
                 Next
+                If sDatum = "" Then Exit Sub
                 StartDate = CDate(sDatum)
             ElseIf sVerband = "VOG" Then
                 ' getAbgabeVog runs before dVogAbgabedatum is read into StartDate.
                 sLiefervertrag = DalnerioMod.getAbgabeVog(sUsername, sPassword, OIDC, sUUID)
 
-                ' Any association other than GARVIVO or VOG leaves StartDate at the default Date
-                ' value.
                 StartDate = dVogAbgabedatum
 
+            Else
+                ' Any association other than GARVIVO or VOG gives no start date and ends the import.
+                Exit Sub
             End If
         End If
 
