@@ -42,7 +42,6 @@ Public Class frmBeregnungsanlagenBepflanzungenTests
             f.cmdShowAll.PerformClick()
             Assert.Equal("Anzahl Wiesenabschnitte/Sortenquartiere: 3", f.lblParzellenCount.Text)
             ClickCell(f.grdWiesen, 1, 1)
-            ClickCell(f.grdWiesen, 2, 1)
             Assert.Equal("WAB1,WAB2", Marked(f))
             f.cmdSelectAll.PerformClick()
             Assert.Equal("WAB1,WAB2,WAB3", Marked(f))
@@ -62,5 +61,19 @@ Public Class frmBeregnungsanlagenBepflanzungenTests
             Raise(f.grdWiesen, "OnDoubleClick", EventArgs.Empty)
         End Using
         Assert.Equal("WAB1 WAB2", TestRun.Scalar("SELECT group_concat(WiesenabschnittCode, ' ') FROM (SELECT * FROM BeregnungsanlagenWiesenabschnitte WHERE Code = 'A1' ORDER BY WiesenabschnittCode)"))
+    End Sub
+
+    <Fact>
+    Public Sub SavingUnderAFilterKeepsTheHiddenAndTheShownAssignments()
+        TestRun.Open()
+        Sections()
+        conn.Execute("INSERT INTO BeregnungsanlagenWiesenabschnitte (Code, WiesenabschnittCode) VALUES ('A1', 'WAB1')")
+        Using d As New Dialogs, f As frmBeregnungsanlagenBepflanzungen = Open()
+            ChooseCode(f.cboWiesen, "W2")
+            Assert.Equal("WAB2", Marked(f))
+            ClickCell(f.grdWiesen, 2, 1)
+            f.cmdGet.PerformClick()
+        End Using
+        Assert.Equal("WAB1 WAB2 WAB3", TestRun.Scalar("SELECT group_concat(WiesenabschnittCode, ' ') FROM (SELECT * FROM BeregnungsanlagenWiesenabschnitte WHERE Code = 'A1' ORDER BY WiesenabschnittCode)"))
     End Sub
 End Class

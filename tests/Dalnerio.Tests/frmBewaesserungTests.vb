@@ -43,6 +43,19 @@ Public Class frmBewaesserungTests
     End Sub
 
     <Fact>
+    Public Sub EntriesAreListedByDate()
+        TestRun.Open()
+        conn.Execute("INSERT INTO Bewaesserung (Code, Datum, Wirtschaftsjahr) VALUES ('X1', '02.05.2026', 2026)")
+        conn.Execute("INSERT INTO Bewaesserung (Code, Datum, Wirtschaftsjahr) VALUES ('X2', '10.04.2026', 2026)")
+        conn.Execute("INSERT INTO BewaesserungWiesen (Code, Datum, Wirtschaftsjahr) VALUES ('Y1', '02.05.2026', 2026)")
+        conn.Execute("INSERT INTO BewaesserungWiesen (Code, Datum, Wirtschaftsjahr) VALUES ('Y2', '10.04.2026', 2026)")
+        Using d As New Dialogs, f As frmBewaesserung = Open()
+            Assert.Equal("X2,X1", f.grdBewaesserung(1, 0) & "," & f.grdBewaesserung(2, 0))
+            Assert.Equal("Y2,Y1", f.grdBewaesserungWiesen(1, 0) & "," & f.grdBewaesserungWiesen(2, 0))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub SelectedSectionsComeFromTheDialogWithDateAndWater()
         TestRun.Open()
         Farm()
@@ -129,6 +142,10 @@ Public Class frmBewaesserungTests
             Assert.Contains("Gala", sOut)
             Assert.Contains("Keine", sOut)
             Assert.Equal(1L, TestRun.Scalar("SELECT COUNT(*) FROM wartungberegnung WHERE betrieb = 'B1' AND Reparatur = 'Keine'"))
+            f.docMain.SelectedTab = f.tabrep
+            TypeCell(f.grdWartungBeregnung, 1, 2, "Filter getauscht")
+            f.cmdSave.PerformClick()
+            Assert.Equal("Filter getauscht", TestRun.Scalar("SELECT group_concat(Reparatur) FROM wartungberegnung"))
         End Using
     End Sub
 
