@@ -16,7 +16,7 @@ Public Class frmImportAccess
 
         OpenFile.FileName = "C:\Programme\Alvara\Dalnerio\Dalnerio_Daten.mdb"
         OpenFile.Filter = "Access Datenbank (*.mdb)|*.mdb"
-        OpenFile.ShowDialog(Me)
+        If OpenFile.ShowDialog(Me) <> System.Windows.Forms.DialogResult.OK Then Exit Sub
 
         ' An empty file name ends the import before any connection is opened.
         If OpenFile.FileName.Length = 0 Then Exit Sub
