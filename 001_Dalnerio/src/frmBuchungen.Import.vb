@@ -117,7 +117,7 @@ Partial Public Class frmBuchungen
         openfile.FileName = "C:\Programme\Alvara\Import\dalnerio.mdb"
         openfile.Filter = "Access Datenbank (*.mdb)|*.mdb"
 
-        openfile.ShowDialog(Me)
+        If openfile.ShowDialog(Me) <> System.Windows.Forms.DialogResult.OK Then Exit Sub
         If openfile.FileName.Length = 0 Then
             Exit Sub
         End If
