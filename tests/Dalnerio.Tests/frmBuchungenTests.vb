@@ -796,6 +796,7 @@ Public Class frmBuchungenTests
         Importquelle("Buchung", "BuchungWiesenabschnitte", "BuchungMittel", "BluehErnteBeginn")
         Using d As New Dialogs, b As frmBuchungen = Open()
             b.dtFilterVon.Value = Now.Date.AddDays(-10)
+            PickFile(b.openfile, Path.Combine(sRun, "c:", "Programme", "Alvara", "Import", "dalnerio.mdb"))
             b.ImportBuchungenAbgabeDatumVon.PerformClick()
             Assert.Equal("7", Liste(b))
             Assert.Equal("WA1", b.grdWiesen(1, 1))
@@ -813,6 +814,7 @@ Public Class frmBuchungenTests
         Importquelle("Buchung", "BuchungMaschinen")
         Using d As New Dialogs, b As frmBuchungen = Open()
             b.dtFilterVon.Value = Now.Date.AddDays(-10)
+            PickFile(b.openfile, Path.Combine(sRun, "c:", "Programme", "Alvara", "Import", "dalnerio.mdb"))
             b.ImportBuchungenAbgabeDatumVon.PerformClick()
             Assert.Equal("1:VG1|2:", TestRun.Scalar("SELECT group_concat(Buchungsnr || ':' || IFNULL(Geraetecode, ''), '|') FROM (SELECT * FROM Buchung ORDER BY Buchungsnr)"))
         End Using
@@ -1031,6 +1033,7 @@ Public Class frmBuchungenTests
         Importquelle("BuchungMittelEinsatzgrund")
         Using d As New Dialogs, b As frmBuchungen = Open()
             b.dtFilterVon.Value = Now.Date.AddDays(-10)
+            PickFile(b.openfile, Path.Combine(sRun, "c:", "Programme", "Alvara", "Import", "dalnerio.mdb"))
             b.ImportBuchungenToolStripMenuItemVonDatum.PerformClick()
         End Using
         Assert.Equal(1L, TestRun.Scalar("SELECT COUNT(*) FROM BuchungMaterial WHERE Buchungsnr = 7"))

@@ -106,6 +106,34 @@ Public Class frmDuengerTests
     End Sub
 
     <Fact>
+    Public Sub AmountOfAStoredNutrientIsSavedUnderTheNutrientsCode()
+        TestRun.Open()
+        Fertiliser("D1", "Kali 60")
+        conn.Execute("INSERT INTO Naehrstoffe (Code, Bezeichnung) VALUES ('N1', 'K2O')")
+        conn.Execute("INSERT INTO MittelNaehrstoffe (Code, MittelNr, NaehrstoffNr, Bezeichnung, Menge_Einheit) VALUES ('MN1', 'D1', 'N1', 'K2O', 40)")
+        Using d As New Dialogs, f As frmDuenger = Open()
+            TypeCell(f.grdDuengerNaehrstoffe, 1, 2, "60")
+            Assert.Equal("K2O N1 60", TestRun.Scalar("SELECT Bezeichnung || ' ' || NaehrstoffNr || ' ' || CAST(Menge_Einheit AS INTEGER) FROM MittelNaehrstoffe WHERE MittelNr = 'D1'"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SelectedDeleteInTheYearViewDeletesOnlyTheTickedFertiliser()
+        TestRun.Open()
+        Fertiliser("D1", "Kali 60")
+        Fertiliser("D2", "Kalkammon")
+        conn.Execute("INSERT INTO BuchungMittel (Buchungsnr, Wirtschaftsjahr, Mittelcode) VALUES (1, 2026, 'D1')")
+        conn.Execute("INSERT INTO BuchungMittel (Buchungsnr, Wirtschaftsjahr, Mittelcode) VALUES (2, 2026, 'D2')")
+        Using d As New Dialogs, f As frmDuenger = Open()
+            f.AlleImWirtschaftsjahrVerwendetenDüngerAnzeigenToolStripMenuItem.PerformClick()
+            f.MehrfachauswahlAktivierenToolStripMenuItem.PerformClick()
+            ClickCell(f.grdDuenger, 2, 3)
+            f.AlleAusgewähltenDüngerLöschenToolStripMenuItem.PerformClick()
+            Assert.Equal("D1", TestRun.Scalar("SELECT group_concat(Code) FROM Mittel"))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub FertilisersAreDeletedOneChosenOrAll()
         TestRun.Open()
         Fertiliser("D1", "Kali 60")

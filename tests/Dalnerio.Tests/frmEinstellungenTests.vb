@@ -201,6 +201,18 @@ Public Class frmEinstellungenTests
     End Sub
 
     <Fact>
+    Public Sub ALeapDayBookingMovesToTheLastDayOfFebruary()
+        TestRun.Open()
+        Booking(1, 2024, "#2/29/2024#")
+        Using d As New Dialogs, f As frmEinstellungen = Open()
+            f.cboChangeWnrOld.Text = "2024"
+            f.cboChangeWnrNew.Text = "2025"
+            ClickOnTab(f.cmdChangeWNRNeu)
+        End Using
+        Assert.Equal(#2/28/2025#, CDate(TestRun.Scalar("SELECT Buchungsdatum FROM Buchung WHERE Buchungsnr = 1 AND Wirtschaftsjahr = 2025")))
+    End Sub
+
+    <Fact>
     Public Sub BookingsDatedInTheNextYearAreFiledUnderIt()
         TestRun.Open()
         Booking(1, 2026, "#3/15/2026#")
