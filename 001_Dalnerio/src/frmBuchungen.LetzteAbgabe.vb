@@ -272,6 +272,7 @@ Partial Public Class frmBuchungen
 
 
             Catch ex As ListLabelException
+                MessageBox.Show("Information: " & ex.Message & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
 
             End Try
         End If
