@@ -97,6 +97,7 @@ Partial Public Class frmBuchungen
             LL.DataSource = getdatenaauftrag()
             LL.Design(0, Me.Handle, "", LlProject.List, sAppPath & "\reports\Arbeitsauftragklein.lst")
         Catch ex As ListLabelException
+            MessageBox.Show("Information: " & ex.Message & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End Try
     End Sub
 
