@@ -547,7 +547,7 @@ Public Class frmOGImport
             strSql += " GROUP BY Wirtschaftsjahr, Sorte, Sortebez, Wiese"
             strSql += " HAVING(Wirtschaftsjahr = " & njahr & ")"
         End If
-        ' Only List & Label exceptions are caught, and they are dropped without a message.
+        ' Only List & Label exceptions are caught, and they are shown in a message.
         Try
             LL.SetDataBinding(GetDaten(strSql))
 
@@ -562,6 +562,7 @@ Public Class frmOGImport
             End If
 
         Catch ex As ListLabelException
+            MessageBox.Show("Information: " & ex.Message & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End Try
 
     End Sub
@@ -1048,6 +1049,7 @@ Public Class frmOGImport
 
                 LL.Design(0, Me.Handle, "Endabrechnung Grafisch", LlProject.List, sAppPath & "\reports\" & "EndabrechnungGrafischSorten" & ".lst", False)
             Catch ex As ListLabelException
+                MessageBox.Show("Information: " & ex.Message & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
             End Try
         ElseIf strAusdruck = 3 Then
 
@@ -1056,6 +1058,7 @@ Public Class frmOGImport
 
                 LL.Design(0, Me.Handle, "Endabrechnung Grafisch", LlProject.List, sAppPath & "\reports\" & "EndabrechnungGrafischWiesen" & ".lst", False)
             Catch ex As ListLabelException
+                MessageBox.Show("Information: " & ex.Message & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
             End Try
         ElseIf strAusdruck = 4 Then
             Try
@@ -1063,6 +1066,7 @@ Public Class frmOGImport
 
                 LL.Design(0, Me.Handle, "Endabrechnung Grafisch", LlProject.List, sAppPath & "\reports\" & "EndabrechnungGrafischWiesenSorten" & ".lst", False)
             Catch ex As ListLabelException
+                MessageBox.Show("Information: " & ex.Message & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
             End Try
         End If
 
