@@ -536,6 +536,7 @@ Public Class frmOekologischeMassnahmen
             LL.DataSource = getdaten() ' daten für label
             LL.Design(0, Me.Handle, "", evrilix.ListLabel13.LlProject.List, sAppPath & "\reports\OekologischeMassnahmen.lst", False)
         Catch ex As ListLabelException
+            MessageBox.Show("Information: " & ex.Message & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End Try
     End Sub
 
