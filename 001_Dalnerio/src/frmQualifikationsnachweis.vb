@@ -745,6 +745,7 @@ Partial Public Class frmQualifikationsnachweis
             End If
 
         Catch ex As ListLabelException
+            MessageBox.Show("Information: " & ex.Message & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
 
 
         End Try
@@ -922,6 +923,7 @@ Partial Public Class frmQualifikationsnachweis
             End If
 
         Catch ex As ListLabelException
+            MessageBox.Show("Information: " & ex.Message & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
 
 
         End Try
