@@ -96,6 +96,7 @@ Partial Public Class frmWartungsplan
                 End If
             End With
         Catch e1 As evrilix.ListLabel13.ListLabelException
+            MessageBox.Show("Information: " & e1.Message & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End Try
 
     End Sub
@@ -318,6 +319,7 @@ Partial Public Class frmWartungsplan
                 End If
             End With
         Catch e1 As evrilix.ListLabel13.ListLabelException
+            MessageBox.Show("Information: " & e1.Message & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End Try
 
     End Sub
