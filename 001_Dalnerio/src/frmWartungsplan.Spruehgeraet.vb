@@ -224,6 +224,7 @@ Partial Public Class frmWartungsplan
 
             End If
         Catch exLL As evrilix.ListLabel13.ListLabelException
+            MessageBox.Show("Information: " & exLL.Message & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
 
         End Try
     End Sub
