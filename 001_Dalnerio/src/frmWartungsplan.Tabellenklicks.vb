@@ -260,6 +260,7 @@ Partial Public Class frmWartungsplan
             End If
 
         Catch ex As evrilix.ListLabel13.ListLabelException
+            MessageBox.Show("Information: " & ex.Message & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End Try
 
     End Sub
