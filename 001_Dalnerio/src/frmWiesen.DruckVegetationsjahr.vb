@@ -126,6 +126,7 @@ Partial Public Class frmWiesen
             LL.Design(0, Me.Handle, "Test", evrilix.ListLabel13.LlProject.List, sAppPath & "\reports\Katasterdaten.lst", False)
 
         Catch ex As evrilix.ListLabel13.ListLabelException
+            MessageBox.Show("Information: " & ex.Message & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End Try
 
     End Sub
