@@ -122,6 +122,7 @@ Partial Public Class frmWiesen
             LL.SetDataBinding(GetDaten(aktivsql))
             LL.Design(0, Me.Handle, "Test", evrilix.ListLabel13.LlProject.List, sAppPath & "\reports\KatasterdatenBruehe.lst", False)
         Catch myE As evrilix.ListLabel13.ListLabelException
+            MessageBox.Show("Information: " & myE.Message & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End Try
     End Sub
 End Class
