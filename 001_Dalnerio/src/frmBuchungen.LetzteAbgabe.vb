@@ -390,6 +390,7 @@ Partial Public Class frmBuchungen
             Catch lle As ListLabelException
                 MessageBox.Show("Information: " & lle.Message & vbNewLine & lle.StackTrace & vbNewLine, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
             End Try
+            rs.Close()
             ' Leaving here skips the message box, which is meant only for the case with no
             ' exceedances.
             Exit Sub
