@@ -63,8 +63,10 @@ Partial Public Class frmBuchungen
 
         If rs.EOF And rs.BOF Then
             MsgBox("Bitte speichern Sie zuerst die Buchung", MsgBoxStyle.Information, "Buchung speichern")
+            rs.Close()
             Exit Sub
         End If
+        rs.Close()
 
         Try
             LL.DataSource = getdatenaauftrag()
@@ -90,8 +92,10 @@ Partial Public Class frmBuchungen
 
         If rs.EOF And rs.BOF Then
             MsgBox("Bitte speichern Sie zuerst die Buchung", MsgBoxStyle.Information, "Buchung speichern")
+            rs.Close()
             Exit Sub
         End If
+        rs.Close()
 
         Try
             LL.DataSource = getdatenaauftrag()
