@@ -659,4 +659,26 @@ Public Class frmGlobalGapDruckenTests
         Dim zaehlung = kept.Single(Function(x) x.Name.LocalName = "ID" AndAlso x.Value = sCode).Parent
         Assert.Equal("1", zaehlung.Descendants.Single(Function(x) x.Name.LocalName = "Faktor").Value)
     End Sub
+
+    ' --- Checks and prints: a product without association code, the group designer's year ---
+
+    <Fact>
+    Public Sub ChosenProductWithoutAssociationCodeShowsNoUses()
+        Spritzungen()
+        conn.Execute("UPDATE Mittel SET MittelcodeVB = Null WHERE Code = 'M2'")
+        Using d As New Dialogs, f As frmGlobalGapDrucken = Open()
+            ChooseCode(f.cboMittelWirkstoffAnzeige, "M2")
+            f.cmdAnzahlwirkstoffeinsätze.PerformClick()
+            Assert.Contains("Wirkstoffeinsätze: Es wurden keine Wirkstoffeinsätze gefunden !", d.Seen)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ActiveSubstanceGroupDesignerGetsThisYearsUses()
+        Spritzungen()
+        Using d As New Dialogs, f As frmGlobalGapDrucken = Open()
+            Design(f.cmdDesignWirkstoffgruppe)
+            Assert.Contains("Field Wiesenname = Leitenacker (Text)", Report("wirkstoffgruppenkontrolle"))
+        End Using
+    End Sub
 End Class
