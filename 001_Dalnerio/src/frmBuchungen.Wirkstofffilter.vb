@@ -56,10 +56,9 @@ Partial Public Class frmBuchungen
 
         rs = New ADODB.Recordset
 
-        ' CInt throws if either text box is empty or not numeric. The work order is only printed
-        ' for a booking that already exists in the Buchung table for this business year and
-        ' number.
-        rs.Open("select * from buchung where wirtschaftsjahr =" & CInt(txtWirtschaftsjahr.Text) & " and buchungsnr =" & CInt(txtBuchungsNr.Text), conn, 0, 2)
+        ' The work order is only printed for a booking that already exists in the Buchung table
+        ' for this business year and number.
+        rs.Open("select * from buchung where wirtschaftsjahr =" & CInt(Val(txtWirtschaftsjahr.Text)) & " and buchungsnr =" & CInt(Val(txtBuchungsNr.Text)), conn, 0, 2)
 
         If rs.EOF And rs.BOF Then
             MsgBox("Bitte speichern Sie zuerst die Buchung", MsgBoxStyle.Information, "Buchung speichern")
@@ -88,7 +87,7 @@ Partial Public Class frmBuchungen
 
         ' Same check as for printing: the designer is only opened for a booking that is already
         ' stored.
-        rs.Open("select * from buchung where wirtschaftsjahr =" & CInt(txtWirtschaftsjahr.Text) & " and buchungsnr =" & CInt(txtBuchungsNr.Text), conn, 0, 2)
+        rs.Open("select * from buchung where wirtschaftsjahr =" & CInt(Val(txtWirtschaftsjahr.Text)) & " and buchungsnr =" & CInt(Val(txtBuchungsNr.Text)), conn, 0, 2)
 
         If rs.EOF And rs.BOF Then
             MsgBox("Bitte speichern Sie zuerst die Buchung", MsgBoxStyle.Information, "Buchung speichern")
