@@ -372,8 +372,7 @@ Partial Public Class frmBuchungen
         Dim strSqlString As String = ""
         Dim sKontrolle As String = ""
         rs = New ADODB.Recordset
-        ' txtBuchungsNr must hold an integer, or CInt throws before any query runs.
-        strSqlString = maxdosis_sql("pfl", "", dtFilterVon.Value, dtFilterBis.Value, "", CInt(txtBuchungsNr.Text), chkGap.Checked)
+        strSqlString = maxdosis_sql("pfl", "", dtFilterVon.Value, dtFilterBis.Value, "", CInt(Val(txtBuchungsNr.Text)), chkGap.Checked)
 
         rs.Open(strSqlString, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
         ' An empty result means no treatment exceeds its maximum dose.
