@@ -361,7 +361,7 @@ Partial Public Class frmBuchungen
             End If
             If gesamthl > 0 Then hlwert = gesamthl * hlwert / hlcount
             grdWiesen(nRow, 5) = hlwert
-            grdWiesen(nRow, 6) = grdWiesen(nRow, 5) / grdWiesen(nRow, 2) * 10000
+            If grdWiesen(nRow, 2) <> 0 Then grdWiesen(nRow, 6) = grdWiesen(nRow, 5) / grdWiesen(nRow, 2) * 10000
         End If
         rsk.Close()
     End Sub
