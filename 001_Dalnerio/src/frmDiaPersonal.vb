@@ -117,11 +117,14 @@ Public Class frmDiaPersonal
     End Sub
 
     Private Sub cmdSelectAll_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdSelectAll.Click
-        'check if all items are already selected, if the bottom row is selected then all rows are selected.
+        'check if all items are already selected
         If grdPersonen.Rows.Count > 1 Then
-            ' If the bottom data row is selected, everything is taken as already selected and the
-            ' selection is cleared.
-            If grdPersonen.Selection.BottomRow = grdPersonen.Rows.Count - 1 Then
+            ' If every data row is already selected, the selection is cleared.
+            Dim bAlle As Boolean = True
+            For i As Integer = 1 To grdPersonen.Rows.Count - 1
+                If Not grdPersonen.Rows(i).Selected Then bAlle = False
+            Next
+            If bAlle Then
                 'reset selection
                 grdPersonen.Select(0, 0, 0, 0, True)
             Else
@@ -187,6 +190,7 @@ Public Class frmDiaPersonal
     Private Sub grdPersonen_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles grdPersonen.Click
         ' A click flips the row's flag in column 2 and then reapplies all flags, overriding the
         ' selection the grid made on its own.
+        If grdPersonen.Row < 1 Then Exit Sub
         If grdPersonen(grdPersonen.Row, 2) = -1 Then
             grdPersonen(grdPersonen.Row, 2) = 0
             SelectionSave()
