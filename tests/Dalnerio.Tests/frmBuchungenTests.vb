@@ -610,6 +610,17 @@ Public Class frmBuchungenTests
     End Sub
 
     <Fact>
+    Public Sub MaxDoseChecksRunWithoutALoadedBooking()
+        Stammdaten()
+        Using d As New Dialogs, b As frmBuchungen = Open()
+            b.MaxDosisWirkstoffeHaToolStripMenuItem.PerformClick()
+            b.MaxDosisMittelhlToolStripMenuItem.PerformClick()
+            Assert.Contains("Kontrolle Wirkstoffmaximaldosierung/Ha: Keine Überschreitungen der Wirkstoffmaximaldosis/Ha vorhanden !", d.Seen)
+            Assert.Contains("Kontrolle Maximaldosierung Mittel/Hl: Keine Überschreitungen der Mittelmaximaldosis/Hl vorhanden !", d.Seen)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub PreHarvestIntervalCheckPrintsTheSectionsHarvestedTooEarly()
         Stammdaten()
         conn.Execute("UPDATE Mittel SET Karenzzeit = 30")
@@ -760,6 +771,17 @@ Public Class frmBuchungenTests
             Assert.Equal("P1 Gruber Sepp 5000", TestRun.Scalar("SELECT Anwender || ' ' || Anwendername || ' ' || printf('%g', Gesamtflaeche) FROM Zaehlungen"))
             Assert.Equal("WA1 01", TestRun.Scalar("SELECT WiesenabschnittCode || ' ' || Zeile FROM ZaehlungenWiesenabschnitte"))
             Assert.NotEqual(0L, CLng(TestRun.Scalar("SELECT COUNT(*) FROM ZaehlungenPunkte")))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CountWithoutAStandardUserLeavesNoSectionRows()
+        Stammdaten()
+        Using d As New Dialogs, b As frmBuchungen = NeueBuchung()
+            b.cmdSave.PerformClick()
+            b.AuszählungFürDieAktuelleBuchungErstellenToolStripMenuItem.PerformClick()
+            Assert.Contains("Standardanwender: Es gibt keinen Standardanwender ! Bitte zuerst einen Standardanwender definieren !", d.Seen)
+            Assert.Equal(0L, CLng(TestRun.Scalar("SELECT COUNT(*) FROM ZaehlungenWiesenabschnitte")))
         End Using
     End Sub
 
@@ -1001,6 +1023,24 @@ Public Class frmBuchungenTests
                                       End Sub)
             b.cmdShowDiaWiesen.PerformClick()
             Assert.Equal("WA1 4|WA3 1", String.Join("|", From r In Enumerable.Range(1, b.grdWiesen.Rows.Count - 1) Select b.grdWiesen(r, 1) & " " & b.grdWiesen(r, 5)))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AMeadowAndVarietyPickedInTheDialogGivesASectionWithoutWaterNoHl()
+        Stammdaten()
+        conn.Execute("INSERT INTO Wiesenabschnitte (Code, WiesenCode, SortenCode, KulturCode, Flaeche, Pflanzdatum, Aktiv) VALUES ('WA3', 'WI1', 'S1', 'K1', 2500, 2019, -1)")
+        Using d As New Dialogs, b As frmBuchungen = Open()
+            b.cmdNew.PerformClick()
+            WhenShown(Of frmDiaWiesen)(Sub(f)
+                                          f.cmdWiesenSortengruppierung.PerformClick()
+                                          Dim r As Integer = f.grdWiesen.FindRow("WI1", 1, 0, False, True, False)
+                                          f.grdWiesen(r, 4) = 5
+                                          ClickCell(f.grdWiesen, r, 1)
+                                          f.cmdGet.PerformClick()
+                                      End Sub)
+            b.cmdShowDiaWiesen.PerformClick()
+            Assert.Equal("WA1 5|WA3 0", String.Join("|", From r In Enumerable.Range(1, b.grdWiesen.Rows.Count - 1) Select b.grdWiesen(r, 1) & " " & b.grdWiesen(r, 5)))
         End Using
     End Sub
 
