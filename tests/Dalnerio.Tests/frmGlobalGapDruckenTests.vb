@@ -216,6 +216,18 @@ Public Class frmGlobalGapDruckenTests
         End Using
     End Sub
 
+    ' Within every limit, the summary names each of the checks.
+    <Fact>
+    Public Sub MaxDoseCheckSumsUpEveryCheckWithinTheLimits()
+        Spritzungen()
+        conn.Execute("UPDATE Mittel SET MaxDosisProAnw = 5, MaxDosis = 10 WHERE Code = 'M1'")
+        Using d As New Dialogs, f As frmGlobalGapDrucken = Open()
+            f.cmdMaxdosis.PerformClick()
+            Dim s As String = d.Seen.Single(Function(x) x.StartsWith("Kontrolle Maximaldosierung:"))
+            Assert.Contains("Keine Überschreitungen der Maximaldosis pro Anwendung/Ha bei den Behandlungen vorhanden !" & vbCrLf & "Keine Überschreitungen der Maximaldosis bei den Behandlungen vorhanden !", s)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub MaxDosePerHlCheckPrintsTheTreatmentsAboveIt()
         Spritzungen()
@@ -619,6 +631,28 @@ Public Class frmGlobalGapDruckenTests
         Dim sId As String = Mid(sCode, 2, 23) & "_67-175-"
         Dim held = Newtonsoft.Json.Linq.JObject.Parse(getDataAwsgetMongo("and", "67-175")).SelectTokens("AndereMassnahme.Data[*].Fields.AnwendungID")
         Assert.Equal({"9_67-175", sId & "A1", sId & "A2"}, held.Select(Function(t) CStr(t)))
+    End Sub
+
+    ' VOG: before any blossom date is entered, the ecological measure goes out with an empty vegetation year.
+    <Fact>
+    Public Sub EcologicalMeasureIsSentBeforeAnyBlossomDate()
+        Dim sRun As String = Mitglied("VOG")
+        conn.Execute("DELETE FROM BluehErnteBeginn")
+        Dim sCode As String = CreateGUID()
+        conn.Execute("INSERT INTO Massnahmen (Code, Wirtschaftsjahr, Erstellungsdatum, Anwender) VALUES ('" & sCode & "', 2026, '" & Format(Now.Date, "yyyy-MM-dd 00:00:00") & "', 'P1')")
+        conn.Execute("INSERT INTO MassnahmenWiesenabschnitte (Code, Wirtschaftsjahr, WiesenabschnittCode) VALUES ('" & sCode & "', 2026, 'WAB1')")
+        conn.Execute("INSERT INTO Massnahmenpunkte (Code, Wirtschaftsjahr, Massnahme) VALUES ('" & sCode & "', 2026, 'A1')")
+        File.WriteAllText(Path.Combine(sRun, "importprodata.json"), "{""Fields"": {""Erntejahr"": 2026, ""AgrarbetriebUUID"": ""c0ffee00-0067-0175-0000-000000000001"", ""Typ"": ""Abgabe""}, " &
+                          """Collections"": {""AndereMassnahme"": {""Data"": [{""Fields"": {""AnwendungID"": ""9_67-175"", ""Datum"": ""2026-05-02""}}]}}}")
+        Using d As New Dialogs, f As frmGlobalGapDrucken = Open()
+            f.chkJsonImport.Checked = True ' a former submission, which a send from December asks the association about
+            Senden(f, False)
+            f.chkJsonImport.Checked = False
+            f.radOeko.Checked = True
+            f.cmdOnlineSend.PerformClick()
+        End Using
+        Dim held = Newtonsoft.Json.Linq.JObject.Parse(getDataAwsgetMongo("and", "67-175")).SelectTokens("AndereMassnahme.Data[*].Fields.AnwendungID")
+        Assert.Contains(Mid(sCode, 2, 23) & "_67-175-A1", held.Select(Function(t) CStr(t)))
     End Sub
 
     ' GARVIVO: the whole send warns of the dose above the product's maximum per hectare with the amount
