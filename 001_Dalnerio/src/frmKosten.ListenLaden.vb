@@ -156,7 +156,7 @@ Partial Public Class frmKosten
         strAnzeige = ""
         DauerAbschnitt = 1
         'Personen
-        RecSLoad.Open("Select * from Personen where aktiv = -1 order by Nachname + ' ' + Vorname", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly, CommandTypeEnum.adCmdUnspecified)
+        RecSLoad.Open("Select * from Personen where aktiv = " & IstTrue(-1) & " order by Nachname + ' ' + Vorname", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly, CommandTypeEnum.adCmdUnspecified)
         If Not RecSLoad.EOF And Not RecSLoad.BOF Then
             Do
                 strAnzeige = IstNull(RecSLoad.Fields("Nachname").Value) & " " & IstNull(RecSLoad.Fields("Vorname").Value)
@@ -172,7 +172,7 @@ Partial Public Class frmKosten
         grdPersonenkosten.Cols(1).DataMap = PersonenListe
 
         'Maschinen
-        RecSLoad.Open("Select * from maschinen where aktiv = -1 order by bezeichnung", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly, CommandTypeEnum.adCmdUnspecified)
+        RecSLoad.Open("Select * from maschinen where aktiv = " & IstTrue(-1) & " order by bezeichnung", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly, CommandTypeEnum.adCmdUnspecified)
         If Not RecSLoad.EOF And Not RecSLoad.BOF Then
             Do
                 ' Example: Bezeichnung "Traktor" with Kaufjahr 2015 is shown as "Traktor 2015".
@@ -185,7 +185,7 @@ Partial Public Class frmKosten
         grdMaschinenkosten.Cols(1).DataMap = MaschinenListe
 
         'Mittel
-        RecSLoad.Open("Select * from mittel where aktiv = -1 order by bezeichnung", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly, CommandTypeEnum.adCmdUnspecified)
+        RecSLoad.Open("Select * from mittel where aktiv = " & IstTrue(-1) & " order by bezeichnung", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly, CommandTypeEnum.adCmdUnspecified)
         If Not RecSLoad.EOF And Not RecSLoad.BOF Then
             Do
                 strAnzeige = IstNull(RecSLoad.Fields("Bezeichnung").Value)
@@ -197,7 +197,7 @@ Partial Public Class frmKosten
         grdMittelkosten.Cols(1).DataMap = MittelListe
 
         'Material
-        RecSLoad.Open("Select * from material where aktiv = -1 order by bezeichnung", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly, CommandTypeEnum.adCmdUnspecified)
+        RecSLoad.Open("Select * from material where aktiv = " & IstTrue(-1) & " order by bezeichnung", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly, CommandTypeEnum.adCmdUnspecified)
         If Not RecSLoad.EOF And Not RecSLoad.BOF Then
             Do
                 strAnzeige = IstNull(RecSLoad.Fields("Bezeichnung").Value)
@@ -209,7 +209,7 @@ Partial Public Class frmKosten
         grdMaterialkosten.Cols(1).DataMap = MaterialListe
 
         'Betriebe
-        RecSLoad.Open("Select * from betriebe where aktiv = -1 order by Firma", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly, CommandTypeEnum.adCmdUnspecified)
+        RecSLoad.Open("Select * from betriebe where aktiv = " & IstTrue(-1) & " order by Firma", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly, CommandTypeEnum.adCmdUnspecified)
         If Not RecSLoad.EOF And Not RecSLoad.BOF Then
             Do
                 strAnzeige = IstNull(RecSLoad.Fields("Firma").Value)
@@ -223,7 +223,7 @@ Partial Public Class frmKosten
         grdVersteigerung.Cols(1).DataMap = BetriebeListe
 
         'Wiesen
-        RecSLoad.Open("Select * from wiesen where aktiv = -1 order by wiesenname", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly, CommandTypeEnum.adCmdUnspecified)
+        RecSLoad.Open("Select * from wiesen where aktiv = " & IstTrue(-1) & " order by wiesenname", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly, CommandTypeEnum.adCmdUnspecified)
         If Not RecSLoad.EOF And Not RecSLoad.BOF Then
             Do
                 strAnzeige = IstNull(RecSLoad.Fields("wiesenname").Value)
