@@ -240,7 +240,7 @@ Partial Public Class frmKosten
         Dim rs As ADODB.Recordset
         rs = New ADODB.Recordset
         ' Matches master records whose aktiv equals -1, the value VB uses for True.
-        rs.Open("Select * from personen where aktiv = -1", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
+        rs.Open("Select * from personen where aktiv = " & IstTrue(-1), conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         If Not rs.EOF And Not rs.BOF Then
             Do Until rs.EOF
                 ' Imported persons start with zero rates. Persons already present for this year
@@ -280,7 +280,7 @@ Partial Public Class frmKosten
         Dim rs As ADODB.Recordset
 
         rs = New ADODB.Recordset
-        rs.Open("Select * from maschinen where aktiv = -1", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
+        rs.Open("Select * from maschinen where aktiv = " & IstTrue(-1), conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         If Not rs.EOF And Not rs.BOF Then
             Do Until rs.EOF
                 ' Same as the person import: zero rates, and existing machine records for the year
