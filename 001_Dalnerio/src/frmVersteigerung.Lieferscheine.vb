@@ -90,7 +90,7 @@ Partial Public Class frmVersteigerung
         cboBetrieb.SelectedIndex = 0
 
         'Betriebe laden
-        rsdLieferscheine.Open("SELECT Code, Firma + ' ' + nachname + ' ' + Vorname AS Name FROM Betriebe WHERE aktiv = -1 ORDER BY (Firma + Nachname + Vorname)  ", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
+        rsdLieferscheine.Open("SELECT Code, Firma + ' ' + nachname + ' ' + Vorname AS Name FROM Betriebe WHERE aktiv = " & IstTrue(-1) & " ORDER BY (Firma + Nachname + Vorname)  ", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
         If Not rsdLieferscheine.EOF And Not rsdLieferscheine.BOF Then
             Do Until rsdLieferscheine.EOF
                 cboBetrieb.Items.Add(New mytxtItem(rsdLieferscheine.Fields("Name").Value, rsdLieferscheine.Fields("Code").Value))
