@@ -360,7 +360,7 @@ Partial Public Class frmWiesen
         sSql = sSql & " Sorten ON Wiesenabschnitte.SortenCode = Sorten.Code)"
         ' Unlike the Wiesen/Sorten summary, this one has no GAP filter, so inactive sections are
         ' left out but non-GAP ones are included.
-        sSql = sSql & " Where (wiesenabschnitte.aktiv = -1)"
+        sSql = sSql & " Where (wiesenabschnitte.aktiv = " & IstTrue(-1) & ")"
         sSql = sSql & " GROUP BY Sorten.Sortenname, Sorten.code ORDER BY Sorten.Sortenname"
         conn.Execute("Delete from auswertunglieferscheinegrafik")
         rstWiesenabschnitt.Open("select * from auswertunglieferscheinegrafik", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
