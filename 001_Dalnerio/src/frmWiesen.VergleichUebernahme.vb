@@ -334,7 +334,7 @@ Partial Public Class frmWiesen
             End If
 
             ' Only sections with both aktiv and gap equal to -1 are recalculated.
-            rs.Open("Select * from wiesenabschnitte where aktiv = -1 and gap = -1", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
+            rs.Open("Select * from wiesenabschnitte where aktiv = " & IstTrue(-1) & " and gap = " & IstTrue(-1), conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
             If Not rs.EOF And Not rs.BOF Then
                 Do While Not rs.EOF
                     baumhoehe1 = IstNullN(rs.Fields("baumhoehe").Value)
