@@ -27,6 +27,7 @@ Partial Public Class frmAuswertungen
             grdKomplettMaterial.Click, grdKostenBetriebe.Click, grdKostenWiesen.Click, grdKostenWiesenab.Click,
             grdEndAbKlass.Click, grdEndAbWiesen.Click, grdEndAbWiesenab.Click
         Dim grd As C1.Win.C1FlexGrid.C1FlexGrid = sender
+        If grd.Row < 1 Then Exit Sub
         If grd.Item(grd.Row, 2) = -1 Then
             grd.Item(grd.Row, 2) = 0
         Else
