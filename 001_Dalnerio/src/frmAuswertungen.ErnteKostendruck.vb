@@ -255,6 +255,7 @@ Partial Public Class frmAuswertungen
     ''' Vermerk grids use the same pattern.
     ''' </summary>
     Private Sub grdVersteigerungVerpackung_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles grdVersteigerungVerpackung.Click
+        If grdVersteigerungVerpackung.Row < 1 Then Exit Sub
         If grdVersteigerungVerpackung.Item(grdVersteigerungVerpackung.Row, 2) = -1 Then
             grdVersteigerungVerpackung.Item(grdVersteigerungVerpackung.Row, 2) = 0
             SelectionSave(Me.grdVersteigerungVerpackung)
@@ -266,6 +267,7 @@ Partial Public Class frmAuswertungen
 
     'Klick Ereignis für Grid zur Grössenauswahl
     Private Sub grdVersteigerungGroessen_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles grdVersteigerungGroessen.Click
+        If grdVersteigerungGroessen.Row < 1 Then Exit Sub
         If grdVersteigerungGroessen.Item(grdVersteigerungGroessen.Row, 2) = -1 Then
             grdVersteigerungGroessen.Item(grdVersteigerungGroessen.Row, 2) = 0
             SelectionSave(Me.grdVersteigerungGroessen)
@@ -400,6 +402,7 @@ Partial Public Class frmAuswertungen
     End Sub
 
     Private Sub grdVersteigerungVermerk_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles grdVersteigerungVermerk.Click
+        If grdVersteigerungVermerk.Row < 1 Then Exit Sub
         If grdVersteigerungVermerk.Item(grdVersteigerungVermerk.Row, 2) = -1 Then
             grdVersteigerungVermerk.Item(grdVersteigerungVermerk.Row, 2) = 0
             SelectionSave(Me.grdVersteigerungVermerk)
