@@ -6,6 +6,7 @@ Partial Public Class frmAuswertungen
     Private Sub grdLieferscheineWiesenab_Click(sender As System.Object, e As System.EventArgs) Handles grdLieferscheineWiesenab.Click
         ' -1 and 0 are VB's numeric True and False. Any value other than -1, including an empty
         ' cell, counts as unchecked, so the click sets it to -1.
+        If grdLieferscheineWiesenab.Row < 1 Then Exit Sub
         If grdLieferscheineWiesenab(grdLieferscheineWiesenab.Row, 2) = -1 Then
             grdLieferscheineWiesenab(grdLieferscheineWiesenab.Row, 2) = 0 'deaktivieren
             ' SelectionSave runs after every toggle in both branches, right after the cell
@@ -17,6 +18,7 @@ Partial Public Class frmAuswertungen
         End If
     End Sub
     Private Sub grdLieferscheineWiesen_Click(sender As System.Object, e As System.EventArgs) Handles grdLieferscheineWiesen.Click
+        If grdLieferscheineWiesen.Row < 1 Then Exit Sub
         If grdLieferscheineWiesen(grdLieferscheineWiesen.Row, 2) = -1 Then
             grdLieferscheineWiesen(grdLieferscheineWiesen.Row, 2) = 0 'deaktivieren
             SelectionSave(grdLieferscheineWiesen)
@@ -26,6 +28,7 @@ Partial Public Class frmAuswertungen
         End If
     End Sub
     Private Sub grdLieferscheineSorten_Click(sender As System.Object, e As System.EventArgs) Handles grdLieferscheineSorten.Click
+        If grdLieferscheineSorten.Row < 1 Then Exit Sub
         If grdLieferscheineSorten(grdLieferscheineSorten.Row, 2) = -1 Then
             grdLieferscheineSorten(grdLieferscheineSorten.Row, 2) = 0 'deaktivieren
             SelectionSave(grdLieferscheineSorten)
