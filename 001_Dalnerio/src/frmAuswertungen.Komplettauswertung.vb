@@ -361,6 +361,7 @@ Partial Public Class frmAuswertungen
     ''' </summary>
     Private Sub grdKomplettMaschinen_Click(ByVal sender As Object, ByVal e As EventArgs) Handles grdKomplettMaschinen.Click
 
+        If Me.grdKomplettMaschinen.Row < 1 Then Exit Sub
         If Me.grdKomplettMaschinen(Me.grdKomplettMaschinen.Row, 2) = -1 Then
             Me.grdKomplettMaschinen(Me.grdKomplettMaschinen.Row, 2) = 0
             Call SelectionSave(grdKomplettMaschinen)
@@ -373,6 +374,7 @@ Partial Public Class frmAuswertungen
     End Sub
     Private Sub grdKomplettMittel_Click(ByVal sender As Object, ByVal e As EventArgs) Handles grdKomplettMittel.Click
 
+        If Me.grdKomplettMittel.Row < 1 Then Exit Sub
         If Me.grdKomplettMittel(Me.grdKomplettMittel.Row, 2) = -1 Then
             Me.grdKomplettMittel(Me.grdKomplettMittel.Row, 2) = 0
             Call SelectionSave(grdKomplettMittel)
@@ -385,6 +387,7 @@ Partial Public Class frmAuswertungen
     Private Sub grdKomplettPersonen_Click(ByVal sender As Object, ByVal e As EventArgs) Handles grdKomplettPersonen.Click
 
 
+        If Me.grdKomplettPersonen.Row < 1 Then Exit Sub
         If Me.grdKomplettPersonen(Me.grdKomplettPersonen.Row, 2) = -1 Then
             Me.grdKomplettPersonen(Me.grdKomplettPersonen.Row, 2) = 0
             Call SelectionSave(grdKomplettPersonen)
@@ -396,6 +399,7 @@ Partial Public Class frmAuswertungen
     End Sub
     Private Sub grdKomplettWiesen_Click(ByVal sender As Object, ByVal e As EventArgs) Handles grdKomplettWiesen.Click
 
+        If Me.grdKomplettWiesen.Row < 1 Then Exit Sub
         If Me.grdKomplettWiesen(Me.grdKomplettWiesen.Row, 2) = -1 Then
             Me.grdKomplettWiesen(Me.grdKomplettWiesen.Row, 2) = 0
             Call SelectionSave(grdKomplettWiesen)
@@ -407,6 +411,7 @@ Partial Public Class frmAuswertungen
     End Sub
     Private Sub grdKomplettWiesenab_Click(ByVal sender As Object, ByVal e As EventArgs) Handles grdKomplettWiesenab.Click
 
+        If Me.grdKomplettWiesenab.Row < 1 Then Exit Sub
         If Me.grdKomplettWiesenab(Me.grdKomplettWiesenab.Row, 2) = -1 Then
             Me.grdKomplettWiesenab(Me.grdKomplettWiesenab.Row, 2) = 0
             Call SelectionSave(grdKomplettWiesenab)
