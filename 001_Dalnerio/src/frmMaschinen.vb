@@ -933,6 +933,7 @@ Public Class frmMaschinen
         ' Column 6 toggles between -1 (marked) and 0; any other value, blank included, becomes -1.
         ' SelectionSave then reapplies every mark, because a ListBox-mode click changes the row
         ' selection.
+        If grdGeraetSenden.Row < 1 Then Exit Sub
         If grdGeraetSenden.Item(grdGeraetSenden.Row, 6) = -1 Then
             grdGeraetSenden.Item(grdGeraetSenden.Row, 6) = 0
             SelectionSave(grdGeraetSenden)
