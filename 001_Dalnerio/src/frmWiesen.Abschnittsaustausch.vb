@@ -379,6 +379,7 @@ Partial Public Class frmWiesen
     Private Sub grdVergleichDownload_Click(sender As Object, e As EventArgs) Handles grdVergleichDownload.Click
         ' Column 5 holds the selection flag, -1 for selected and 0 for not. A click toggles it,
         ' and the selection is saved after every change.
+        If grdVergleichDownload.Row < 1 Then Exit Sub
         If grdVergleichDownload(grdVergleichDownload.Row, 5) = -1 Then
             grdVergleichDownload(grdVergleichDownload.Row, 5) = 0
             Call SelectionSaveWeb(grdVergleichDownload)
