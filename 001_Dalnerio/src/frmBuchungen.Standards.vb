@@ -108,7 +108,7 @@ Partial Public Class frmBuchungen
                 grdWiesen(i, 5) = rs.Fields("anzahl").Value
                 ' Count per 10000 area units. For example, anzahl 12 on flaeche 3000 gives 12 /
                 ' 3000 * 10000 = 40.
-                grdWiesen(i, 6) = (grdWiesen(i, 5) / grdWiesen(i, 2)) * 10000
+                If grdWiesen(i, 2) <> 0 Then grdWiesen(i, 6) = (grdWiesen(i, 5) / grdWiesen(i, 2)) * 10000
                 AddDelPic(grdWiesen, i, 7)
                 i = i + 1
                 rs.MoveNext()
