@@ -191,19 +191,7 @@ Auto56:
             ii = rs.Fields("Buchungsnr").Value
             If sMode <> "Edit" Then
                 If Sendbuchnr = 0 Then
-                    Buchungrs.Open("Select * from buchungmitteleinsatzgrund", conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
-                    Buchungrs.AddNew()
-                    ' Each new reason row gets a fresh GUID as its key.
-                    Buchungrs.Fields("code").Value = CreateGUID()
-                    Buchungrs.Fields("buchungsnr").Value = ii
-                    Buchungrs.Fields("wirtschaftsjahr").Value = nWirtschaftsJahr
-
-                    Buchungrs.Fields("mittelcode").Value = mcode
-                    Buchungrs.Fields("Einsatzgrundcode").Value = einsatzcode
-                    Buchungrs.Fields("Einsatzgrund").Value = einsatzgrund
-                    Buchungrs.Fields("EinsatzgrundVerbandCode").Value = vbcode
-                    Buchungrs.Update()
-                    Buchungrs.Close()
+                    EinsatzgrundZeileAnfuegen(einsatzcode, einsatzgrund, mcode, vbcode, ii)
                 Else
                     Buchungrs.Open("Select * from buchungmitteleinsatzgrund where Buchungsnr =" & Sendbuchnr & " and wirtschaftsjahr =" & nWirtschaftsJahr & " and mittelcode = '" & Replace(mcode, "'", "''") & "'", conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
                     If Buchungrs.EOF And Buchungrs.BOF Then
@@ -251,10 +239,12 @@ Auto57:
         rs.Close()
     End Sub
 
+    ' Adds one reason row of the product to the booking buchnr of this year.
     Private Sub EinsatzgrundZeileAnfuegen(ByVal einsatzcode As String, ByVal einsatzgrund As String, ByVal mcode As String, ByVal vbcode As String, ByVal buchnr As Integer)
         Dim neuRs As ADODB.Recordset = New ADODB.Recordset
         neuRs.Open("Select * from buchungmitteleinsatzgrund where Buchungsnr =" & buchnr & " and wirtschaftsjahr =" & nWirtschaftsJahr & " and mittelcode = '" & Replace(mcode, "'", "''") & "'", conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
         neuRs.AddNew()
+        ' Each new reason row gets a fresh GUID as its key.
         neuRs.Fields("code").Value = CreateGUID()
         neuRs.Fields("buchungsnr").Value = buchnr
         neuRs.Fields("wirtschaftsjahr").Value = nWirtschaftsJahr

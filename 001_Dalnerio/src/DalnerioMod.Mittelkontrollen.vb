@@ -73,6 +73,13 @@ Partial Module DalnerioMod
     End Function
 
 #End Region
+    ' True when every data row of the grid is selected.
+    Public Function AlleZeilenAusgewaehlt(grd As C1FlexGrid) As Boolean
+        For i As Integer = 1 To grd.Rows.Count - 1
+            If Not grd.Rows(i).Selected Then Return False
+        Next
+        Return True
+    End Function
     Public Sub SetCellColor(grd As C1FlexGrid, Row As Integer, Col As Integer, Clr As System.Drawing.Color, sStyle As String)
 
         Dim cs As CellStyle

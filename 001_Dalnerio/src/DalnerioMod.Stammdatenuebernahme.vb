@@ -192,24 +192,13 @@ Partial Module DalnerioMod
         conn.Execute("Delete from dwlEinschzuWirkstoffgruppe")
         xmlD.LoadXml(text)
         For Each Listnode As XmlNode In xmlD.SelectNodes("List/Data/Object")
-            ' Reset per object so values from the previous group do not carry over. Within one
-            ' group the collection values are reset again for each restriction entry, so a field
-            ' missing from one restriction stays empty.
+            ' Reset per object so values from the previous group do not carry over. The collection
+            ' values are reset for each restriction entry below, so a field missing from one
+            ' restriction stays empty.
             key = ""
             dn = ""
             ni = ""
             baustelle = ""
-            indexKultur = ""
-            indexAR = ""
-            indexSorte = ""
-            indexWirkung = ""
-            indexEE = ""
-            indexxERSEtzeninfolge = ""
-            indexMEJB = ""
-            indexMEJE = ""
-            indexMEPM1 = ""
-            indexMEPM2 = ""
-            indexMEAJ = ""
             For Each Objnode As XmlNode In Listnode.ChildNodes
                 Select Case Objnode.Name
                     Case "Fields"

@@ -276,10 +276,8 @@ Partial Module DalnerioMod
 
                 rc.Update()
                 Finally
-                    If rc.State <> ObjectStateEnum.adStateClosed Then
-                        If rc.EditMode = EditModeEnum.adEditAdd Then rc.CancelUpdate()
-                        rc.Close()
-                    End If
+                    If rc.EditMode = EditModeEnum.adEditAdd Then rc.CancelUpdate()
+                    rc.Close()
                 End Try
 
             End If

@@ -56,15 +56,8 @@ Partial Module DalnerioMod
         For Each N1 As XmlNode In CXML.ChildNodes
             If N1.Name = "root" Then
                 For Each n2 As XmlNode In N1.ChildNodes
-                    ' The fields are reset per n2 node and again per n3 node, so every n3
-                    ' child starts with empty values.
-                    duengeID = ""
-                    kulturID = ""
-                    richtlinieID = ""
-                    sbrEmpfohlen = ""
-                    wiedereintrittszeitID = ""
-                    karenzzeitID = ""
-
+                    ' The fields are reset per n3 node, so every n3 child starts with empty
+                    ' values.
                     For Each n3 As XmlNode In n2.ChildNodes
                         duengeID = ""
                         kulturID = ""

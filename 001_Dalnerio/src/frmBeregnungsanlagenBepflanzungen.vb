@@ -284,11 +284,7 @@ Public Class frmBeregnungsanlagenBepflanzungen
         If grdWiesen.Rows.Count > 1 Then
             ' Acts as a toggle. If every data row is already selected, only the header cell is
             ' selected; otherwise all data rows are selected and marked.
-            Dim bAlle As Boolean = True
-            For i As Integer = 1 To grdWiesen.Rows.Count - 1
-                If Not grdWiesen.Rows(i).Selected Then bAlle = False
-            Next
-            If bAlle Then
+            If AlleZeilenAusgewaehlt(grdWiesen) Then
                 grdWiesen.Select(0, 0, 0, 0, True)
             Else
                 grdWiesen.Select(1, 0, grdWiesen.Rows.Count - 1, grdWiesen.Cols.Count - 1, True)

@@ -41,11 +41,7 @@ Public Class frmDiaMaschinen
 
         If grdMaschinen.Rows.Count > 1 Then
             ' If every row is already selected, the click clears the selection.
-            Dim bAlle As Boolean = True
-            For i As Integer = 1 To grdMaschinen.Rows.Count - 1
-                If Not grdMaschinen.Rows(i).Selected Then bAlle = False
-            Next
-            If bAlle Then
+            If AlleZeilenAusgewaehlt(grdMaschinen) Then
                 grdMaschinen.Select(0, 0, 0, 0, True)
             Else
                 grdMaschinen.Select(1, 0, grdMaschinen.Rows.Count - 1, grdMaschinen.Cols.Count - 1, True)

@@ -120,11 +120,7 @@ Public Class frmDiaPersonal
         'check if all items are already selected
         If grdPersonen.Rows.Count > 1 Then
             ' If every data row is already selected, the selection is cleared.
-            Dim bAlle As Boolean = True
-            For i As Integer = 1 To grdPersonen.Rows.Count - 1
-                If Not grdPersonen.Rows(i).Selected Then bAlle = False
-            Next
-            If bAlle Then
+            If AlleZeilenAusgewaehlt(grdPersonen) Then
                 'reset selection
                 grdPersonen.Select(0, 0, 0, 0, True)
             Else

@@ -484,11 +484,7 @@ Public Class frmDiaWiesen
         If grdWiesen.Rows.Count > 1 Then
             ' If every row is already selected, selecting the header cell clears the row
             ' selection. Otherwise all data rows are selected and marked.
-            Dim bAlle As Boolean = True
-            For row As Integer = 1 To grdWiesen.Rows.Count - 1
-                If Not grdWiesen.Rows(row).Selected Then bAlle = False
-            Next
-            If bAlle Then
+            If AlleZeilenAusgewaehlt(grdWiesen) Then
                 grdWiesen.Select(0, 0, 0, 0, True)
             Else
                 grdWiesen.Select(1, 0, grdWiesen.Rows.Count - 1, grdWiesen.Cols.Count - 1, True)

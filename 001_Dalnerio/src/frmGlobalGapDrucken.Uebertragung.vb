@@ -153,7 +153,9 @@ Partial Public Class frmGlobalGapDrucken
         Else
             fileName = sFirma & "_" & bcode & "_" & Now.ToShortDateString & "_" & Now.ToFileTimeUtc & ".json"
         End If
-        fileName = GueltigerDateiname(fileName)
+        For Each c As Char In Path.GetInvalidFileNameChars()
+            fileName = fileName.Replace(c, "_"c)
+        Next
 
         ' The file is written relative to the current directory and opened for appending. A name
         ' that already exists gets the data added at its end.
@@ -163,12 +165,6 @@ Partial Public Class frmGlobalGapDrucken
 
         mystream.Close()
     End Sub
-    Private Function GueltigerDateiname(name As String) As String
-        For Each c As Char In Path.GetInvalidFileNameChars()
-            name = name.Replace(c, "_"c)
-        Next
-        Return name
-    End Function
     Private Function ReadJsonFromFile() As String
         Dim ret As String = ""
         ' The name is fixed. ReadAllText throws if the file is not there.
