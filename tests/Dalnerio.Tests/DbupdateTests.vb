@@ -12,15 +12,22 @@ Public Class DbupdateTests
         rs.Close()
     End Function
 
-    <Fact>
-    Public Sub UpdateDatenbankMendsTheStandardAndEveryFarmDatabase()
-        Dim sRun = TestRun.Open()
+    ' A farm database "Hof" beside the standard one, listed in dbDaten.ini, without the table
+    ' Lieferanten; the returned connection to it is closed.
+    Private Shared Function FarmDatabaseWithoutLieferanten(ByVal sRun As String) As Connection
         File.Copy(Path.Combine(sRun, "Dalnerio.mdb"), Path.Combine(sRun, "Hof.mdb"))
         File.WriteAllText(Path.Combine(sRun, "c:", "Dalnerio", "dbDaten.ini"), "[Hof]" & vbLf & "Datenbank=Hof" & vbLf)
         Dim c As New Connection
         c.Open("Provider = Microsoft.Jet.OLEDB.4.0;Data Source = " & Path.Combine(sRun, "Hof.mdb"))
         c.Execute("DROP TABLE Lieferanten")
         c.Close()
+        Return c
+    End Function
+
+    <Fact>
+    Public Sub UpdateDatenbankMendsTheStandardAndEveryFarmDatabase()
+        Dim sRun = TestRun.Open()
+        Dim c As Connection = FarmDatabaseWithoutLieferanten(sRun)
         conn.Execute("DROP TABLE Lieferanten")
         conn.Execute("UPDATE Einstellungen SET multidb = -1")
         Using d As New Dialogs, f As New frmEinstellungen
@@ -52,12 +59,7 @@ Public Class DbupdateTests
     <Fact>
     Public Sub TheStartUpdateAlsoMendsEveryFarmDatabaseWhenMultiDbIsOn()
         Dim sRun = TestRun.Open()
-        File.Copy(Path.Combine(sRun, "Dalnerio.mdb"), Path.Combine(sRun, "Hof.mdb"))
-        File.WriteAllText(Path.Combine(sRun, "c:", "Dalnerio", "dbDaten.ini"), "[Hof]" & vbLf & "Datenbank=Hof" & vbLf)
-        Dim c As New Connection
-        c.Open("Provider = Microsoft.Jet.OLEDB.4.0;Data Source = " & Path.Combine(sRun, "Hof.mdb"))
-        c.Execute("DROP TABLE Lieferanten")
-        c.Close()
+        Dim c As Connection = FarmDatabaseWithoutLieferanten(sRun)
         conn.Execute("UPDATE Einstellungen SET multidb = -1")
         conn.Close()
         bMultidb = False
