@@ -31,6 +31,8 @@ Partial Public Class frmGlobalGapDrucken
         ' ends of the range.
         dStartdate = dtFilterVon.Value
         dEnddate = dtFilterBis.Value
+        Dim sStartSql As String = dtFilterVon.Value.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture)
+        Dim sEndSql As String = dtFilterBis.Value.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture)
         ' The branches are tested in this order, and only the first checked button is used.
         If radPfl.Checked = True Then 'Pflanzenschutz
 
@@ -85,10 +87,10 @@ Partial Public Class frmGlobalGapDrucken
             If sAccess = 1 Then 'Datenbank Access
                 SQL = SQL & " HAVING (Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") and (Buchung.Buchungsdatum BETWEEN datevalue('" & dStartdate & "') AND datevalue('" & dEnddate & "')) AND " & sCode & sScode
             Else
-                ' CONVERT style 104 reads the text as dd.mm.yyyy, so the dates turned into text by
-                ' the concatenation must come out in that form under the current culture. The
-                ' Access branch passes the same text to datevalue instead.
-                SQL = SQL & " HAVING (Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") and (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & dStartdate & "', 104) AND CONVERT(DATETIME,'" & dEnddate & "', 104)) AND " & sCode & sScode
+                ' CONVERT style 104 reads the text as dd.mm.yyyy, so the dates are written in that
+                ' form with the invariant culture. The Access branch passes the dates as text to
+                ' datevalue instead.
+                SQL = SQL & " HAVING (Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") and (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & sStartSql & "', 104) AND CONVERT(DATETIME,'" & sEndSql & "', 104)) AND " & sCode & sScode
             End If
 
             ' Date first by default. With bsort, rows are grouped by orchard, section and variety
@@ -141,7 +143,7 @@ Partial Public Class frmGlobalGapDrucken
             If sAccess = 1 Then 'Datenbank Access
                 SQL = SQL & " HAVING (Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") and (Buchung.Buchungsdatum BETWEEN datevalue('" & dStartdate & "') AND datevalue('" & dEnddate & "')) AND " & sCode & sScode
             Else
-                SQL = SQL & " HAVING (Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") and (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & dStartdate & "', 104) AND CONVERT(DATETIME,'" & dEnddate & "', 104)) AND " & sCode & sScode
+                SQL = SQL & " HAVING (Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") and (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & sStartSql & "', 104) AND CONVERT(DATETIME,'" & sEndSql & "', 104)) AND " & sCode & sScode
             End If
 
             If Not bsort Then
@@ -192,7 +194,7 @@ Partial Public Class frmGlobalGapDrucken
             If sAccess = 1 Then 'Datenbank Access
                 SQL = SQL & " HAVING (Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") and (Buchung.Buchungsdatum BETWEEN datevalue('" & dStartdate & "') AND datevalue('" & dEnddate & "')) AND " & sCode & sScode
             Else
-                SQL = SQL & " HAVING (Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") and (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & dStartdate & "', 104) AND CONVERT(DATETIME,'" & dEnddate & "', 104)) AND " & sCode & sScode
+                SQL = SQL & " HAVING (Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") and (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & sStartSql & "', 104) AND CONVERT(DATETIME,'" & sEndSql & "', 104)) AND " & sCode & sScode
             End If
 
             If Not bsort Then
@@ -231,7 +233,7 @@ Partial Public Class frmGlobalGapDrucken
                 ' joined column.
                 SQL = SQL & " WHERE (Zaehlungen.Wirtschaftsjahr = " & nWirtschaftsJahr & ") and (Zaehlungenpunkte.datum BETWEEN datevalue('" & dStartdate & "') AND datevalue('" & dEnddate & "')) AND " & sCode & sScode
             Else
-                SQL = SQL & " WHERE (Zaehlungen.Wirtschaftsjahr = " & nWirtschaftsJahr & ") and (Zaehlungenpunkte.datum BETWEEN CONVERT(DATETIME,'" & dStartdate & "', 104) AND CONVERT(DATETIME,'" & dEnddate & "', 104)) AND " & sCode & sScode
+                SQL = SQL & " WHERE (Zaehlungen.Wirtschaftsjahr = " & nWirtschaftsJahr & ") and (Zaehlungenpunkte.datum BETWEEN CONVERT(DATETIME,'" & sStartSql & "', 104) AND CONVERT(DATETIME,'" & sEndSql & "', 104)) AND " & sCode & sScode
             End If
             ' zaehlungenpunkte.zeile is only sorted on, not selected. Points of the same date
             ' therefore keep their Zeile order.
@@ -253,7 +255,7 @@ Partial Public Class frmGlobalGapDrucken
             If sAccess = 1 Then 'Datenbank Access
                 SQL = SQL & " WHERE (Massnahmen.Wirtschaftsjahr = " & nWirtschaftsJahr & ") and (Massnahmen.Erstellungsdatum BETWEEN datevalue('" & dStartdate & "') AND datevalue('" & dEnddate & "')) AND " & sCode & sScode
             Else
-                SQL = SQL & " WHERE (Massnahmen.Wirtschaftsjahr = " & nWirtschaftsJahr & ") and (Massnahmen.Erstellungsdatum BETWEEN CONVERT(DATETIME,'" & dStartdate & "', 104) AND CONVERT(DATETIME,'" & dEnddate & "', 104)) AND " & sCode & sScode
+                SQL = SQL & " WHERE (Massnahmen.Wirtschaftsjahr = " & nWirtschaftsJahr & ") and (Massnahmen.Erstellungsdatum BETWEEN CONVERT(DATETIME,'" & sStartSql & "', 104) AND CONVERT(DATETIME,'" & sEndSql & "', 104)) AND " & sCode & sScode
             End If
             SQL = SQL & " order by wiesen.wiesenname, wiesenabschnitte.wiesencode, sorten.sortenname, Massnahmen.erstellungsdatum, MassnahmenPunkte.zeile"
         ElseIf radErnteBluehbeginn.Checked = True Then  'Ernte- und Bluehbeginn
@@ -323,7 +325,7 @@ Partial Public Class frmGlobalGapDrucken
             If sAccess = 1 Then 'Datenbank Access
                 SQL = SQL & " HAVING (Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") and (Buchung.Buchungsdatum BETWEEN datevalue('" & dStartdate & "') AND datevalue('" & dEnddate & "')) AND " & sCode & sScode
             Else
-                SQL = SQL & " HAVING (Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") and (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & dStartdate & "', 104) AND CONVERT(DATETIME,'" & dEnddate & "', 104)) AND " & sCode & sScode
+                SQL = SQL & " HAVING (Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") and (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & sStartSql & "', 104) AND CONVERT(DATETIME,'" & sEndSql & "', 104)) AND " & sCode & sScode
             End If
 
             If Not bsort Then
