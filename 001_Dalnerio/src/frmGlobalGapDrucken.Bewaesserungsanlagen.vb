@@ -77,9 +77,10 @@ Partial Public Class frmGlobalGapDrucken
                             ' TropfAnzahlDuesen otherwise. Any other type value is reported as
                             ' Tropfbewaesserung in the JSON.
                             If rsBewaesserung.Fields("Tropfbewaesserung").Value = "Oberkronenbewaesserung" Then
+                                sTest = "Oberkronenbewaesserung"
                                 lngTest = IstNullN(rsBewaesserung.Fields("OberAnzahlRegner").Value)
                             Else
-                                rsBewaesserung.Fields("Tropfbewaesserung").Value = "Tropfbewaesserung"
+                                sTest = "Tropfbewaesserung"
 
                                 lngTest = IstNullN(rsBewaesserung.Fields("TropfanzahlDuesen").Value)
                             End If
@@ -87,12 +88,11 @@ Partial Public Class frmGlobalGapDrucken
                             ' The system fields are taken from the first joined row only. Decimal
                             ' commas become points so that, for example, 0,5 is written as the
                             ' JSON number 0.5.
-                            sBewaesserungsanlageID = "{""Fields"" : {""Name"" : """ & rsBewaesserung.Fields("name").Value & """," &
+                            sBewaesserungsanlageID = "{""Fields"" : {""Name"" : """ & Replace(Replace(rsBewaesserung.Fields("name").Value & "", "\", "\\"), """", "\""") & """," &
                             """GueltigAbErnte"" : " & rsBewaesserung.Fields("GueltigAbErnte").Value & "," &
-                            """Bewaesserungstyp"" : " & rsBewaesserung.Fields("GueltigAbErnte").Value & "," &
                             """BewaesserungsanlageID"" : """ & rsBewaesserung.Fields("BewaesserungsanlageID").Value & """," &
                             """AnlageUUID"" : """ & rsBewaesserung.Fields("UUID").Value & """," &
-                            """Bewaesserungstyp"" : """ & rsBewaesserung.Fields("Tropfbewaesserung").Value & """," &
+                            """Bewaesserungstyp"" : """ & sTest & """," &
                             """AbstandDuese"" : " & Replace(IstNullN(rsBewaesserung.Fields("TropfabstandDuese").Value), ",", ".") &
                             "," & """WassermengeProAbgabepunkt"" : " & Replace(IstNullN(rsBewaesserung.Fields("TropfwassermengeProAbgabepunkt").Value), ",", ".") &
                             "," & """Anzahl"" : " & lngTest &
@@ -123,6 +123,7 @@ Partial Public Class frmGlobalGapDrucken
                                    MsgBoxStyle.Critical, "Bewässerungsanlagen")
                             sJsonBewaesserungsanlagen = ""
 
+                            rsBewaesserungsanlagen.Close()
                             Exit Sub
                         End If
 
@@ -132,6 +133,7 @@ Partial Public Class frmGlobalGapDrucken
 
                             MsgBox("Für die Wiese " & grdWiesen.Item(i, 1) & " wurden keine Daten gefunden",
                                    MsgBoxStyle.Critical, "Beregnungsanlagen")
+                            rsBewaesserungsanlagen.Close()
                             Exit Sub
                         End If
 
@@ -148,6 +150,7 @@ Partial Public Class frmGlobalGapDrucken
 
                         ' Reset so the next system starts an empty planting list.
                         sBewaesserungColl = ""
+                        sBewaesserungsanlageID = ""
 
                         rsBewaesserungsanlagen.MoveNext()
 

@@ -655,6 +655,24 @@ Public Class frmGlobalGapDruckenTests
         Assert.Contains(Mid(sCode, 2, 23) & "_67-175-A1", held.Select(Function(t) CStr(t)))
     End Sub
 
+    ' VOG: an irrigation system whose name holds an inch sign is prepared for the association as valid JSON,
+    ' under that name and with its type once.
+    <Fact>
+    Public Sub IrrigationSystemWithAnInchSignInItsNameIsPreparedAsValidJson()
+        Dim sRun As String = Mitglied("VOG")
+        conn.Execute("UPDATE Wiesen SET Grundstuecksnr = 'G1'")
+        conn.Execute("INSERT INTO dwlwiesen (Code, UUID) VALUES ('G1', 'a0000000-0067-0175-0001-000000000001')")
+        conn.Execute("INSERT INTO Beregnungsanlagen (BewaesserungsanlageID, Name, AnlageUUID, GueltigAbErnte, Tropfbewaesserung, TropfAnzahlDuesen, Aktiv) VALUES ('BA1', 'Tropf 3/4""', 'W1', 2026, 'Tropfbewaesserung', 4, -1)")
+        conn.Execute("INSERT INTO BeregnungsanlagenWiesenabschnitte (Code, WiesenabschnittCode) VALUES ('BA1', 'WAB1')")
+        Using d As New Dialogs With {.Answer = DialogResult.No}, f As frmGlobalGapDrucken = Open() ' kept in the run folder, not sent
+            ChooseCode(f.cboAbgabetyp, "3")
+            Senden(f, False)
+        End Using
+        Dim sSent As String = File.ReadAllText(Directory.GetFiles(sRun, "BEW_*.json").Single)
+        Assert.Equal("Tropf 3/4""", CStr(Newtonsoft.Json.Linq.JObject.Parse(sSent).SelectToken("Collections.Bewaesserungsanlage.Data[0].Fields.Name")))
+        Assert.Equal(2, Split(sSent, """Bewaesserungstyp""").Length)
+    End Sub
+
     ' GARVIVO: the whole send warns of the dose above the product's maximum per hectare with the amount
     ' the section got (all 1 kg: 0,2 kg/hl on its 5 hl).
     <Fact>
