@@ -37,7 +37,7 @@ Partial Public Class frmGlobalGapDrucken
                     rst.Open("select * from maschinen where code ='" & Replace(rstMaschinen("code").Value.ToString(), "'", "''") & "'", conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockPessimistic)
                     ' The plate field gets the first two and the last two characters of the
                     ' description. For example, "Traktor" gives "Tror".
-                    rst.Fields("kennzeichen").Value = Mid(rstMaschinen("bezeichnung").Value, 1, 2) & Mid(rstMaschinen("bezeichnung").Value, rstMaschinen("bezeichnung").Value.ToString.Length - 1, 2)
+                    rst.Fields("kennzeichen").Value = Mid(IstNull(rstMaschinen("bezeichnung").Value), 1, 2) & Mid(IstNull(rstMaschinen("bezeichnung").Value), Math.Max(1, IstNull(rstMaschinen("bezeichnung").Value).Length - 1), 2)
                     rst.Fields("verbandcode").Value = nautoincr
                     rst.Update()
                     ' The row recordset is closed after each update so the same object can be
@@ -114,6 +114,7 @@ Partial Public Class frmGlobalGapDrucken
                     Thread.Sleep(3000)
                 Else
                     If MsgBox(nMassnahmenCount & " Bewässerungen zum Senden vorhanden !", MsgBoxStyle.Information + MsgBoxStyle.OkCancel, "Bewässerungen Senden") = MsgBoxResult.Cancel Then
+                        rst.Close()
                         bewaesserung_senden = False
                         Exit Function
                     End If
@@ -128,6 +129,7 @@ Partial Public Class frmGlobalGapDrucken
         ' applies to the count including what earlier calls left in it.
         If nMassnahmenCount > 1500 Then
             MsgBox("Bitte verkleinern Sie den Zeitraum der gesendeten Massnahmen, da nicht mehr als 1500 Massnahme pro Sendevorgang übermittelt werden sollen !", MsgBoxStyle.Information, "Zuviele Massnahmen pro Sendevorgang")
+            rst.Close()
             bewaesserung_senden = False
             Exit Function
         End If
@@ -143,8 +145,9 @@ Partial Public Class frmGlobalGapDrucken
 
         progbarGlobalgapSenden.Value = 0
         progbarGlobalgapSenden.Maximum = nMassnahmenCount
-        ' Only the current row, which is the first record, is checked for a missing irrigation
-        ' type or association code before building.
+        ' Each row is checked for a missing irrigation type or association code before it is
+        ' built.
+        Do
         If IstNull(rst.Fields("BewaesserungArt").Value) = "" Or IstNull(rst.Fields("verbandcode").Value) = "" Then
             Application.DoEvents()
             rchAnzeige.Text = "Bitte kontrollieren Sie die Bewässerung vom " & rst.Fields("Erstellungsdatum").Value & " dort wurden benötigte Daten nicht eingetragen z.b. Anwender, Bewässerungsart usw. !" & vbNewLine & rchAnzeige.Text & vbNewLine
@@ -153,7 +156,6 @@ Partial Public Class frmGlobalGapDrucken
             rst.Close()
             Return False
         End If
-        Do
             sSendString = sSendString & bewaesserungschicken(rst.Fields("Wirtschaftsjahr").Value, rst.Fields("code").Value, verband, sSession, rst.Fields("Erstellungsdatum").Value, IstNull(rst.Fields("BewaesserungArt").Value), IstNullN(rst.Fields("dauerstunden").Value), IstNull(rst.Fields("verbandcode").Value), sCode, sWiesen, bcode, IstNullN(rst.Fields("menge").Value), IstNullB(rst.Fields("frostberegnung").Value), bLarge, IstNull(rst.Fields("Methode").Value))
             rst.MoveNext()
             progbarGlobalgapSenden.Value = progbarGlobalgapSenden.Value + 1

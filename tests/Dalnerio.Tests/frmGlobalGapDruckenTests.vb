@@ -693,6 +693,23 @@ Public Class frmGlobalGapDruckenTests
         End Using
     End Sub
 
+    ' GARVIVO: in the whole send, a later irrigation without a user stops the irrigation send with a warning.
+    <Fact>
+    Public Sub LaterIrrigationWithoutUserIsNotSentWithoutWarning()
+        Mitglied("GARVIVO")
+        conn.Execute("INSERT INTO Zaehlungen (Code, Wirtschaftsjahr, Anwender, ZaehlungsArt, ZaehlMethode) VALUES ('Z1', 2026, 'P1', '1', '1')") ' gives Anna Gruber her user code
+        conn.Execute("INSERT INTO dwlBewaesserung (BewaesserungArt, BewaesserungCode) VALUES ('Tropfbewässerung', 'T')")
+        For Each a In {"BE1,'P1'", "BE2,Null"}
+            Dim v() As String = a.Split(","c)
+            conn.Execute("INSERT INTO Bewaesserungen (Code, Wirtschaftsjahr, Erstellungsdatum, Bewaesserungsart, Anwender, DauerStunden, Menge) VALUES ('" & v(0) & "', 2026, '" & Format(Now.Date, "yyyy-MM-dd 00:00:00") & "', 'T', " & v(1) & ", 2, 10)")
+            conn.Execute("INSERT INTO BewaesserungenWiesenabschnitte (Code, Wirtschaftsjahr, WiesenabschnittCode) VALUES ('" & v(0) & "', 2026, 'WAB1')")
+        Next
+        Using d As New Dialogs With {.Answer = DialogResult.No}, f As frmGlobalGapDrucken = Open() ' no harvest start sent as harvest
+            Senden(f, True)
+            Assert.Contains(d.Seen, Function(s) s.StartsWith("Fehlende Daten bei der Bewässerung: Bitte kontrollieren Sie die Bewässerung vom " & Now.Date))
+        End Using
+    End Sub
+
     ' GARVIVO: a count goes out with the section's share of the count's area as its factor (the whole of
     ' it: 1), as the stand-in server keeps it.
     <Fact>
