@@ -74,6 +74,7 @@ Partial Public Class frmGlobalGapDrucken
                     System.Threading.Thread.Sleep(3000)
                 Else
                     If MsgBox(nMassnahmenCount & " Auszählungen zum Senden vorhanden !", MsgBoxStyle.Information + MsgBoxStyle.OkCancel, "Auszählungen Senden") = MsgBoxResult.Cancel Then
+                        mrs.Close()
                         zaehlung_senden = False
                         Exit Function
                     End If
@@ -86,6 +87,7 @@ Partial Public Class frmGlobalGapDrucken
         ' More than 3000 records in the period stops the send before anything is built.
         If nMassnahmenCount > 3000 Then
             MsgBox("Bitte verkleinern Sie den Zeitraum der gesendeten Massnahmen, da nicht mehr als 3000 Massnahme pro Sendevorgang übermittelt werden sollen !", MsgBoxStyle.Information, "Zuviele Massnahmen pro Sendevorgang")
+            mrs.Close()
             zaehlung_senden = False
             Exit Function
         End If
@@ -130,6 +132,7 @@ Partial Public Class frmGlobalGapDrucken
             If verband = "GARVIVO" And nMassnahmenCount = normalstart Then
                 If sJSONFull = "" Then
                     MsgBox("Keine Daten zum Senden vorhanden !", MsgBoxStyle.Critical, "Daten Senden")
+                    mrs.Close()
                     ' Leaves without assigning a result, so the function returns False.
                     Exit Function
                 End If
@@ -142,6 +145,7 @@ Partial Public Class frmGlobalGapDrucken
                     System.Threading.Thread.Sleep(3000)
                 Else
                     If MsgBox("Daten für das Senden zusammengestellt ! Wollen Sie die Daten jetzt an den Verband übertragen ?", MsgBoxStyle.Information + MsgBoxStyle.YesNo, "Datenübertragung") = MsgBoxResult.No Then
+                        mrs.Close()
                         zaehlung_senden = False
                         Exit Function
                     End If
