@@ -38,6 +38,7 @@ Partial Public Class frmKosten
             Loop While RecSetWiesen.EOF = False
             grdWiesenkosten.Focus()
         End If
+        RecSetWiesen.Close()
     End Sub
     Private Sub FindWiesenab()
         Dim RecSetWiesenAb As Recordset
@@ -74,6 +75,7 @@ Partial Public Class frmKosten
             Loop While RecSetWiesenAb.EOF = False
             grdWiesenabkosten.Focus()
         End If
+        RecSetWiesenAb.Close()
     End Sub
     Private Sub FindKategorie()
         Dim RecSetKategorie As Recordset
@@ -100,6 +102,7 @@ Partial Public Class frmKosten
             Loop While RecSetKategorie.EOF = False
             grdKategorie.Focus()
         End If
+        RecSetKategorie.Close()
     End Sub
     Private Sub FindKategorieVersteigerung()
         Dim RecSetVKategorie As Recordset
@@ -125,6 +128,7 @@ Partial Public Class frmKosten
             Loop While RecSetVKategorie.EOF = False
             grdKategorieVersteigerung.Focus()
         End If
+        RecSetVKategorie.Close()
     End Sub
     Private Sub LoadGridCombos()
         Dim RecSLoad As ADODB.Recordset
@@ -337,10 +341,9 @@ Partial Public Class frmKosten
                 ' cell is cleared below.
                 lngRow = Me.grdPersonenkosten.FindRow(CType(Me.grdPersonenkosten.GetCellRange(Me.grdPersonenkosten.Row, 1).DataDisplay, String), 0, 1, True, True, False)
                 MsgBox("Person  " & grdPersonenkosten.GetCellRange(Me.grdPersonenkosten.Row, 1).DataDisplay & " schon vorhanden !", MsgBoxStyle.Information, "Person")
-                ' Clearing person and key leaves the row unsaved. A later valid choice then gets a
-                ' new GUID.
+                ' Only the person is cleared. A saved row keeps its key, so a later valid choice
+                ' updates its record instead of adding a second one.
                 grdPersonenkosten.Item(grdPersonenkosten.Row, 1) = Nothing
-                grdPersonenkosten.Item(grdPersonenkosten.Row, 0) = Nothing
                 grdPersonenkosten.Select(lngRow, 1)
                 e.Cancel = True
             End If

@@ -47,6 +47,21 @@ Public Class frmKostenTests
     End Sub
 
     <Fact>
+    Public Sub RefusedPersonThenANewOneChangesTheSavedRow()
+        TestRun.Open()
+        Person("P1", "Gruber")
+        Person("P2", "Huber")
+        Person("P3", "Mair")
+        PersonCost("P1", 2026, 12, 0)
+        PersonCost("P2", 2026, 10, 0)
+        Using d As New Dialogs, f As frmKosten = Open()
+            TypeCell(f.grdPersonenkosten, 2, 1, "Gruber Sepp")
+            TypeCell(f.grdPersonenkosten, 2, 1, "Mair Sepp")
+            Assert.Equal("P1 12.0|P3 10.0", TestRun.Scalar("SELECT group_concat(PersonenCode || ' ' || NormalLohn, '|') FROM (SELECT * FROM JahrPersonenKosten ORDER BY PersonenCode)"))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub NewCategoryIsOfferedForAFarmCostRow()
         TestRun.Open()
         conn.Execute("INSERT INTO Betriebe (Code, Firma, Aktiv) VALUES ('B1', 'Hof Egger', -1)")
