@@ -173,6 +173,7 @@ Partial Public Class frmKosten
             If MsgBox("Wollen Sie die Zeile wirklich löschen?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Löschen...") = MsgBoxResult.Yes Then
                 conn.Execute("DELETE FROM kostenkategorie WHERE Code = '" & EscapeSql(grdKategorie(grdKategorie.Row, 0)) & "'")
                 grdKategorie.RemoveItem(grdKategorie.Row)
+                LoadGridCombos()
             End If
         End If
     End Sub

@@ -77,6 +77,18 @@ Public Class frmKostenTests
     End Sub
 
     <Fact>
+    Public Sub DeletedCategoryIsNoLongerOffered()
+        TestRun.Open()
+        conn.Execute("INSERT INTO kostenkategorie (Code, Kategorie) VALUES ('K1', 'Pacht')")
+        Using d As New Dialogs, f As frmKosten = Open()
+            ClickOnTab(f.cmdAddKategorie)
+            ClickCell(f.grdKategorie, 1, 2)
+            Assert.Equal(0L, TestRun.Scalar("SELECT COUNT(*) FROM kostenkategorie"))
+            Assert.False(f.grdBetriebskosten.Cols(2).DataMap.Contains("K1"))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub LastYearsWagesFillOnlyPersonsMissingThisYear()
         TestRun.Open()
         Person("P1", "Gruber")
