@@ -133,6 +133,8 @@ Partial Public Class frmKosten
 
         End If
 
+        rs.Close()
+
     End Sub
 
     Private Sub FindMaschinen()
@@ -176,6 +178,8 @@ Partial Public Class frmKosten
             Me.grdMaschinenkosten.Focus()
 
         End If
+
+        rs.Close()
 
     End Sub
 
@@ -221,6 +225,8 @@ Partial Public Class frmKosten
 
         End If
 
+        rs.Close()
+
     End Sub
 
     Private Sub FindMaterial()
@@ -265,6 +271,8 @@ Partial Public Class frmKosten
 
         End If
 
+        rs.Close()
+
     End Sub
 
     Private Sub FindBetriebe()
@@ -308,6 +316,8 @@ Partial Public Class frmKosten
             Me.grdBetriebskosten.Focus()
 
         End If
+
+        rs.Close()
 
     End Sub
 
@@ -354,6 +364,8 @@ Partial Public Class frmKosten
             Me.grdVersteigerung.Focus()
 
         End If
+
+        rs.Close()
 
     End Sub
 
