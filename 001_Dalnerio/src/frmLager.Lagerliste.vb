@@ -37,6 +37,7 @@ Partial Class frmLager
                 sBcode = rs.Fields("Code").Value
             Else
                 MsgBox("Sie haben keinen Betrieb als Standardbetrieb deklariert und es wurde kein Betrieb ausgewählt", MsgBoxStyle.Critical, "Betrieb auswählen")
+                rs.Close()
                 Exit Sub
             End If
             rs.Close()
@@ -293,6 +294,7 @@ Partial Class frmLager
                 i = i + 1
             Loop Until rsBetrieb.EOF
         End If
+        rsBetrieb.Close()
     End Sub
     Private Sub grdLager_AfterEdit(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.RowColEventArgs) Handles grdLager.AfterEdit
         Dim rs As ADODB.Recordset
