@@ -49,6 +49,7 @@ Partial Public Class frmLager
         sBetrieb = rst.Fields("Code").Value
       Else
         MsgBox("Sie haben keinen Betrieb als Standardbetrieb deklariert und es wurde kein Betrieb ausgewählt", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Betrieb auswählen")
+        rst.Close()
         Exit Sub
       End If
       rst.Close()
@@ -71,8 +72,10 @@ Partial Public Class frmLager
     '  LIST LABEL PRINTING
     '*********************************************************************************************************
 
+    Dim rdr As OleDbDataReader = Nothing
     Try
-      LLlager.SetDataBinding(InitDataReader())
+      rdr = InitDataReader()
+      LLlager.SetDataBinding(rdr)
 
       If sVerband = "" Then   'Betrieb hat keine Genossenschaftszuordnung
         MsgBox("Dem ausgewählten Betrieb wurde keine Genossenschaft zugewiesen !", 64, "Betrieb")
@@ -106,6 +109,8 @@ Partial Public Class frmLager
       ' Only List & Label errors are caught here; any other exception propagates to the caller.
       MessageBox.Show("Information: " & ex.Message & ControlChars.CrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
 
+    Finally
+      If rdr IsNot Nothing Then rdr.Close()
     End Try
 
   End Sub
