@@ -148,7 +148,11 @@ Partial Public Class frmLager
                 sAnzeige = sAnzeige & " Mittel.Bezeichnung AS Mittel"
                 sAnzeige = sAnzeige & " FROM (Wareneinkauf INNER JOIN"
                 sAnzeige = sAnzeige & " Mittel ON Wareneinkauf.Mittelnr = Mittel.Code)"
-                sAnzeige = sAnzeige & " WHERE (Wareneinkauf.Lieferscheindatum BETWEEN datevalue('" & dStartdate & "') AND datevalue('" & dEnddate & "')) and " & sBetrieb1
+                If sAccess = 1 Then
+                    sAnzeige = sAnzeige & " WHERE (Wareneinkauf.Lieferscheindatum BETWEEN datevalue('" & dStartdate & "') AND datevalue('" & dEnddate & "')) and " & sBetrieb1
+                Else
+                    sAnzeige = sAnzeige & " WHERE (Wareneinkauf.Lieferscheindatum BETWEEN CONVERT(DATETIME,'" & dStartdate & "', 104) AND CONVERT(DATETIME,'" & dEnddate & "', 104)) and " & sBetrieb1
+                End If
                 sAnzeige = sAnzeige & " GROUP BY Wareneinkauf.Mittelnr, Wareneinkauf.Wirtschaftsjahr, Mittel.Bezeichnung"
                 sAnzeige = sAnzeige & " HAVING (Wareneinkauf.Wirtschaftsjahr = " & nJahr & ")"
             Else
@@ -156,7 +160,11 @@ Partial Public Class frmLager
                 sAnzeige = sAnzeige & " Mittel.Bezeichnung AS Mittel"
                 sAnzeige = sAnzeige & " FROM (Wareneinkauf INNER JOIN"
                 sAnzeige = sAnzeige & " Mittel ON Wareneinkauf.Mittelnr = Mittel.Code)"
-                sAnzeige = sAnzeige & " WHERE (Wareneinkauf.Lieferscheindatum BETWEEN datevalue('" & dStartdate & "') AND datevalue('" & dEnddate & "')) and " & sBetrieb1
+                If sAccess = 1 Then
+                    sAnzeige = sAnzeige & " WHERE (Wareneinkauf.Lieferscheindatum BETWEEN datevalue('" & dStartdate & "') AND datevalue('" & dEnddate & "')) and " & sBetrieb1
+                Else
+                    sAnzeige = sAnzeige & " WHERE (Wareneinkauf.Lieferscheindatum BETWEEN CONVERT(DATETIME,'" & dStartdate & "', 104) AND CONVERT(DATETIME,'" & dEnddate & "', 104)) and " & sBetrieb1
+                End If
                 sAnzeige = sAnzeige & " GROUP BY Wareneinkauf.Mittelnr, Mittel.Bezeichnung"
             End If
         End If
