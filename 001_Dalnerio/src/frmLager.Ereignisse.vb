@@ -80,6 +80,7 @@ Partial Public Class frmLager
                 sBnr = rs.Fields("Code").Value
             Else
                 MsgBox("Sie haben keinen Betrieb als Standardbetrieb deklariert und es wurde kein Betrieb ausgewählt", vbOKOnly + vbCritical, "Betrieb auswählen")
+                rs.Close()
                 Exit Sub
             End If
             rs.Close()
