@@ -116,8 +116,8 @@ Partial Public Class frmMain
 
     Private Sub tsBeenden_Click(sender As System.Object, e As System.EventArgs) Handles tsBeenden.Click, Dalnerio20BeendenToolStripMenuItem.Click
         If MsgBox("Wollen Sie Dalnerio wirklich beenden?", vbYesNo + vbQuestion, "Dalnerio") = vbYes Then
-            ' From here on every error is ignored, including a failed backup copy, and End still
-            ' runs.
+            ' From here on errors are ignored, except that a failed backup copy is reported, and
+            ' End still runs.
             On Error Resume Next
             conn.Close() : conn = Nothing
             notDalnerio.Visible = False
@@ -147,7 +147,9 @@ Partial Public Class frmMain
                     sQuelldatei = DalnerioMod.sAppPath & "\dalnerio.mdb"
                     sZieldatei = DalnerioMod.sAppPath & "\backup\dalnerio_" & sTag & ".mdb"
                     If Not Directory.Exists(DalnerioMod.sAppPath & "\backup") Then Directory.CreateDirectory(DalnerioMod.sAppPath & "\backup")
+                    Err.Clear()
                     File.Copy(sQuelldatei, sZieldatei, True)
+                    If Err.Number <> 0 Then MsgBox("Die Datensicherung ist fehlgeschlagen: " & Err.Description, vbExclamation, "Datensicherung")
                 End If
 
             End If
@@ -232,7 +234,7 @@ Partial Public Class frmMain
                 If File.Exists((sPfad & "\dalnerio.mdb")) = False Then
                     openDB.InitialDirectory = "C:\"
                     openDB.Filter = "Access Datenbank (*.mdb)|*.mdb"
-                    openDB.ShowDialog(Me)
+                    If openDB.ShowDialog(Me) <> System.Windows.Forms.DialogResult.OK Then End
                     ' Removes the last 12 characters, which are "\dalnerio.mdb", to get the folder.
                     ' For example, C:\Daten\dalnerio.mdb gives C:\Daten. This only works if the
                     ' chosen file has exactly that name.
@@ -259,8 +261,8 @@ Partial Public Class frmMain
             recPreis.Open("SELECT * FROM Einstellungen", conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
             If (Not recPreis.EOF And Not recPreis.BOF) Then
                 recPreis.Fields.Item("mittelhinweise").Value = False
+                recPreis.Update()
             End If
-            recPreis.Update()
             recPreis.Close()
         End If
 
@@ -285,6 +287,7 @@ Partial Public Class frmMain
             bKeineDaten = DalnerioMod.IstNullB(recPreis.Fields.Item("showassistent").Value)
             nWirtschaftsJahr = DalnerioMod.IstNull(recPreis.Fields.Item("Wirtschaftsjahr").Value)
         End If
+        recPreis.Close()
 
         If bKeineDaten = False Then
             If FindForms("frmassistent") = False Then
