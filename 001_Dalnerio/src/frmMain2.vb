@@ -136,6 +136,7 @@ Partial Public Class frmMain
             sVerband = IstNull(rs.Fields("verband").Value)
             boolOidc = CBool(IstNullB(rs.Fields("oidc").Value))
         End If
+        rs.Close()
         ' Nothing has been deleted yet, so an incomplete login leaves the lookup tables as they
         ' were.
         If sUser = "" Or sPass = "" Then
@@ -199,6 +200,7 @@ Partial Public Class frmMain
             sPass = IstNull(rs.Fields("dwlpassword").Value)
             sVerband = IstNull(rs.Fields("verband").Value)
         End If
+        rs.Close()
         If sUser = "" Or sPass = "" Then
             MsgBox("Die Benutzerdaten des Digitalen Betriebsheftes sind unvollständig oder nicht vorhanden !", MsgBoxStyle.Exclamation, "Benutzerdaten")
             Exit Sub
