@@ -76,6 +76,7 @@ Public Class frmMaschinen
             Loop Until rs1.EOF = True
             grdMaschinenSuche.Focus()
         End If
+        rs1.Close()
     End Sub
 
     ''' <summary>
@@ -228,6 +229,7 @@ Public Class frmMaschinen
         End If
 
         grdGeraetSenden.Rows.Count = 1
+        If s = "" Then Exit Sub
         rst.Open(s, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
         If rst.EOF = False And rst.BOF = False Then
             Do
@@ -332,6 +334,7 @@ Public Class frmMaschinen
             Loop Until rst.EOF = True
             grdGeraeteart.Focus()
         End If
+        rst.Close()
     End Sub
     Private Sub cmdAddMaschinen_Click(sender As Object, e As EventArgs) Handles cmdAddMaschinen.Click
         grdMaschinenSuche.AddItem("")
@@ -493,6 +496,7 @@ Public Class frmMaschinen
                 ' VOG uses the Verbandcode as the device key, so nothing is sent without it.
                 If IstNull(rst.Fields("Verbandcode").Value) = "" Then
                     MsgBox("Für das Gerät " & rst.Fields("Bezeichnung").Value & " ist kein Verbandcode vorhanden ! Dies ist zwingend notwendig", MsgBoxStyle.Critical, "Verbandcode fehlt")
+                    rst.Close()
                     Exit Sub
                 Else
                     rst_json = "{" & Chr(34) & "Fields" & Chr(34) & " : {" & Chr(34) & "Code" & Chr(34) & ":" & Chr(34) & rst.Fields("Verbandcode").Value & Chr(34) & "," _
@@ -720,6 +724,7 @@ Public Class frmMaschinen
             Loop Until rs1.EOF = True
             grdMaschinenSuche.Focus()
         End If
+        rs1.Close()
     End Sub
 
     Private Sub cmdSendAll_Click(sender As Object, e As EventArgs) Handles cmdSendAll.Click
@@ -833,6 +838,7 @@ Public Class frmMaschinen
         Dim Aux() As String
         Dim anzSuchemaschine As mytxtItem
         Dim selTyp As Boolean
+        Dim oidc As Boolean = False
         Dim currentYear As Integer
         Dim dsdate As String = ""
 
@@ -859,7 +865,7 @@ Public Class frmMaschinen
             Exit Sub
         End If
 
-        s = "SELECT Betriebe.Code, Betriebe.Firma, Betriebe.Mitgliednr, Betriebe.Aktiv, Betriebe.dwlUsername, Betriebe.dwlpassword, dwlVermarktungsbetriebe.Verband"
+        s = "SELECT Betriebe.Code, Betriebe.Firma, Betriebe.Mitgliednr, Betriebe.Aktiv, Betriebe.oidc, Betriebe.dwlUsername, Betriebe.dwlpassword, dwlVermarktungsbetriebe.Verband"
         s = s & " FROM (Betriebe INNER JOIN dwlVermarktungsbetriebe ON Betriebe.Vermarktungsbetrieb = dwlVermarktungsbetriebe.Code)"
         Aux = {s, " WHERE (Betriebe.Aktiv = ", aktstat, ") AND (Betriebe.Code = '", Replace(h_betrieb, "'", "''"), "')"}
         s = String.Join("", Aux)
@@ -869,6 +875,7 @@ Public Class frmMaschinen
             sPW = IstNull(rst.Fields("dwlpassword").Value)
             vVerband = IstNull(rst.Fields("verband").Value)
             h_betrieb = IstNull(rst.Fields("Mitgliednr").Value)
+            oidc = IstNullB(rst.Fields("oidc").Value)
         End If
         rst.Close()
 
@@ -896,9 +903,9 @@ Public Class frmMaschinen
                           & Chr(34) & "Kuerzel" & Chr(34) & ":" & Chr(34) & IstNull(rst.Fields("kuerzel").Value) & Chr(34) & "," _
                           & Chr(34) & "Verkaufdatum" & Chr(34) & ":" & Chr(34) & dsdate & Chr(34) & "," _
                           & Chr(34) & "Rahmennummer" & Chr(34) & ":" & Chr(34) & IstNull(rst.Fields("fahrgestellnummer").Value) & Chr(34) & "}}"
-                        gAnswer = Geraet_Senden_VOG(sUsername, sPW, rst_json, selTyp, True, rst.Fields("Code").Value)
-                        ' This message appears whatever gAnswer holds.
-                        MsgBox("Änderung erfolgreich", MsgBoxStyle.Information, "VOG Gerät Ändern: " & rst.Fields("Bezeichnung").Value)
+                        gAnswer = Geraet_Senden_VOG(sUsername, sPW, rst_json, oidc, True, rst.Fields("Code").Value)
+                        ' The message shows the answer returned for the change.
+                        MsgBox(gAnswer, MsgBoxStyle.Information, "VOG Gerät Ändern: " & rst.Fields("Bezeichnung").Value)
                     End If
                     rst.Close()
                 End If
@@ -1091,10 +1098,10 @@ Public Class frmMaschinen
                     & Chr(34) & "Kuerzel" & Chr(34) & ":" & Chr(34) & IstNull(rst.Fields("Kennzeichen").Value) & Chr(34) & "," _
                     & Chr(34) & "Verkaufdatum" & Chr(34) & ":" & Chr(34) & vkdate & Chr(34) & "," _
                     & Chr(34) & "Rahmennummer" & Chr(34) & ":" & Chr(34) & IstNull(rst.Fields("fahrgestellnummer").Value) & Chr(34) & "}}"
-                ' Unlike sending, this path does not stop on an empty Verbandcode. The success
-                ' message is shown whatever gAnswer holds.
+                ' Unlike sending, this path does not stop on an empty Verbandcode. The message
+                ' shows the answer returned for the change.
                 gAnswer = Geraet_Senden_VOG(sUsername, sPW, rst_json, oidc, True, rst.Fields("Verbandcode").Value)
-                MsgBox("Änderung erfolgreich", MsgBoxStyle.Information, "VOG Gerät Ändern: " & rst.Fields("Bezeichnung").Value)
+                MsgBox(gAnswer, MsgBoxStyle.Information, "VOG Gerät Ändern: " & rst.Fields("Bezeichnung").Value)
             End If
         End If
         rst.Close()
