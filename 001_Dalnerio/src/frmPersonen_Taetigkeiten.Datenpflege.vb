@@ -30,9 +30,9 @@ Partial Public Class frmPersonen_Taetigkeiten
         '---------------------------------------------------'
         If lblpersonencode.Text <> "" Then
             bStandard = chkPersonenStd.Checked
-            ' Only the first row with standard = -1 is compared, so this check assumes at most one
-            ' person carries the default flag.
-            rsGruppen.Open("select * from personen where standard = - 1", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockOptimistic)
+            ' Only the first row with the default flag set is compared, so this check assumes at
+            ' most one person carries the default flag.
+            rsGruppen.Open("select * from personen where standard = " & If(sAccess = 1, -1, 1), conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockOptimistic)
             If Not rsGruppen.EOF And Not rsGruppen.BOF Then
                 If bStandard = True Then
                     ' If this person already holds the default flag, the warning is skipped and
@@ -289,6 +289,7 @@ leave:
             Me.grdPersonengruppe.Focus()
 
         End If
+        rsFind.Close()
 
     End Sub
     ''' <summary>
@@ -380,9 +381,9 @@ leave:
                 rsFind.MoveNext()
                 iCount = iCount + 1
             Loop
-            rsFind.Close()
             Me.grdTaetigkeiten.Focus()
         End If
+        rsFind.Close()
         ' The header row is not counted; for example, 4 grid rows give "3 Tätigkeiten gefunden".
         Me.lblcount.Text = CStr(Me.grdTaetigkeiten.Rows.Count - 1) & " Tätigkeiten gefunden"
     End Sub
@@ -410,8 +411,8 @@ leave:
                 rsFind.MoveNext()
                 iCount = iCount + 1
             Loop
-            rsFind.Close()
         End If
+        rsFind.Close()
     End Sub
     Private Sub cmdAddTatigkeiten_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdAddTatigkeiten.Click
         grdTaetigkeiten.AddItem("")
