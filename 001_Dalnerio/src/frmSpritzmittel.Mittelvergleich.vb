@@ -157,8 +157,8 @@ Partial Public Class frmSpritzmittel
                 End If
                 rs.MoveNext()
             End While
-            rs.Close()
         End If
+        rs.Close()
         ' Subtract the header row. For example, 5 grid rows give "4 Mittel vorh.".
         lblmittelcountliste.Text = grdMittelliste.Rows.Count - 1 & " Mittel vorh."
 
