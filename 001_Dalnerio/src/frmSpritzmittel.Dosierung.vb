@@ -20,13 +20,13 @@ Partial Public Class frmSpritzmittel
         Dim listDictionary As Collections.Specialized.ListDictionary
         listDictionary = New Collections.Specialized.ListDictionary()
         ' The empty key comes first so that cells without a registry number map to a blank name.
-        ' ListDictionary.Add throws on a duplicate key, so a repeated zulassungsnr, or an empty
-        ' one, in the registry table aborts the whole comparison.
+        ' A repeated zulassungsnr, or an empty one, in the registry table keeps the entry already
+        ' in the map for that key.
         listDictionary.Add("", "")
         rs.Open("SELECT Handelsname, zulassungsnr FROM dwlpositivlisteduenger ORDER BY Handelsname", conn)
         If Not rs.EOF And Not rs.BOF Then
             Do While Not rs.EOF
-                listDictionary.Add(IstNull(rs.Fields("zulassungsnr").Value), IstNull(rs.Fields("handelsname").Value))
+                If Not listDictionary.Contains(IstNull(rs.Fields("zulassungsnr").Value)) Then listDictionary.Add(IstNull(rs.Fields("zulassungsnr").Value), IstNull(rs.Fields("handelsname").Value))
                 rs.MoveNext()
             Loop
         End If
@@ -104,8 +104,8 @@ Partial Public Class frmSpritzmittel
                 rs.MoveNext()
                 i = i + 1
             Loop
-            rs.Close()
         End If
+        rs.Close()
         ' Subtracts the header row. The figure counts products shown, not bookings.
         lblmittelcountliste.Text = (grdMittelliste.Rows.Count - 1) & " Dünger vorh."
 
@@ -214,8 +214,8 @@ Partial Public Class frmSpritzmittel
             LoadMittelEinsatzgruende(grdSpritzmittelSuche(1, 0))
             LoadMittelwirkstoffe(grdSpritzmittelSuche(1, 0), grdSpritzmittelSuche(1, 2))
             Me.grdSpritzmittelSuche.Focus()
-            rs.Close()
         End If
+        rs.Close()
         lblMittelCount.Text = (grdSpritzmittelSuche.Rows.Count - 1) & " Mittel vorh."
     End Sub
 
@@ -259,8 +259,8 @@ Partial Public Class frmSpritzmittel
             LoadMittelEinsatzgruende(grdSpritzmittelSuche(1, 0))
             LoadMittelwirkstoffe(grdSpritzmittelSuche(1, 0), grdSpritzmittelSuche(1, 2))
             Me.grdSpritzmittelSuche.Focus()
-            rs.Close()
         End If
+        rs.Close()
         lblMittelCount.Text = (grdSpritzmittelSuche.Rows.Count - 1) & " Mittel vorh."
     End Sub
 
@@ -320,6 +320,7 @@ Partial Public Class frmSpritzmittel
                     rstEinhAustausch.MoveNext()
                 Loop
             End If
+            rstEinhAustausch.Close()
             ' This message also appears when no product qualified.
             MsgBox("Austauschen Standarddosis und Einheit bei allen Mitteln des aktuellen Wirtschaftsjahres erfolgreich abgeschlossen !", MsgBoxStyle.Information, "Austausch Dosis und Einheit alle Mittel (Wirtschaftsjahr)")
         End If

@@ -506,6 +506,20 @@ Public Class frmSpritzmittelTests
     End Sub
 
     <Fact>
+    Public Sub FertilisersAreComparedWhenTheListRepeatsOrLacksANumber()
+        TestRun.Open()
+        conn.Execute("INSERT INTO dwlpositivlisteDuenger (Code, Zulassungsnr, Handelsname) VALUES ('815', '815', 'Folicin')")
+        conn.Execute("INSERT INTO dwlpositivlisteDuenger (Code, Zulassungsnr, Handelsname) VALUES ('816', '815', 'Folicin neu')")
+        conn.Execute("INSERT INTO dwlpositivlisteDuenger (Code, Zulassungsnr, Handelsname) VALUES ('817', '', 'Ohne Nummer')")
+        Mittel("M1", "Folicin", "5", "", "815")
+        Using d As New Dialogs, f As frmSpritzmittel = Open()
+            Dim g As C1.Win.C1FlexGrid.C1FlexGrid = Member(f, "grdMittelliste")
+            ClickOnTab(Member(f, "cmdLoadListeDuengerAll"))
+            Assert.Equal("Folicin", Listed(g))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub FertilisersAreMatchedToThePositiveListAndCompared()
         TestRun.Open()
         conn.Execute("INSERT INTO dwlpositivlisteDuenger (Code, Zulassungsnr, Handelsname) VALUES ('815', '815', 'Folicin')")
