@@ -75,8 +75,8 @@ Partial Public Class frmSpritzmittel
             LoadMittelwirkstoffe(grdSpritzmittelSuche(1, 0), grdSpritzmittelSuche(1, 2))
 
             grdSpritzmittelSuche.Focus()
-            rsMittel.Close()
         End If
+        rsMittel.Close()
 
         ' The header row is subtracted, so an empty result shows 0.
         lblMittelCount.Text = grdSpritzmittelSuche.Rows.Count - 1 & " Mittel vorh."
@@ -155,8 +155,8 @@ Partial Public Class frmSpritzmittel
             LoadMittelwirkstoffe(grdSpritzmittelSuche(1, 0), grdSpritzmittelSuche(1, 2))
 
             grdSpritzmittelSuche.Focus()
-            rsMittel.Close()
         End If
+        rsMittel.Close()
 
         lblMittelCount.Text = grdSpritzmittelSuche.Rows.Count - 1 & " Mittel vorh."
     End Sub
@@ -295,8 +295,8 @@ Partial Public Class frmSpritzmittel
             LoadMittelwirkstoffe(grdSpritzmittelSuche(1, 0), grdSpritzmittelSuche(1, 2))
 
             grdSpritzmittelSuche.Focus()
-            rsMittel.Close()
         End If
+        rsMittel.Close()
 
         lblMittelCount.Text = grdSpritzmittelSuche.Rows.Count - 1 & " Mittel vorh."
     End Sub
