@@ -75,7 +75,6 @@ Partial Public Class frmSpritzmittel
                     SetCellColor(grdSpritzmittelSuche, nFNR, 1, Color.Orange, "Negativ")
                     SetCellColor(grdSpritzmittelSuche, nFNR, 2, Color.Orange, "Negativ")
                     SetCellColor(grdSpritzmittelSuche, nFNR, 3, Color.Orange, "Negativ")
-                    grdSpritzmittelSuche.Item(nFNR, 3) = True
                 Else
                     ' The type name comes from the outer join, so it is empty when the product's
                     ' type code has no MittelArt row. Such rows are yellow.

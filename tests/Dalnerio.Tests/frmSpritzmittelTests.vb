@@ -149,6 +149,18 @@ Public Class frmSpritzmittelTests
     End Sub
 
     <Fact>
+    Public Sub ProductsOfTwoYearsShowTheirMaxDosePerUse()
+        TestRun.Open()
+        Mittel("M1", "Score", "1")
+        conn.Execute("UPDATE Mittel SET maxdosisproanw = 3")
+        Gebucht("M1", 2025)
+        Using d As New Dialogs, f As frmSpritzmittel = Open()
+            Menu(f, "AlleMittelDesAktuellenUndVorherigenJahresAnzeigen")
+            Assert.Equal("3", CStr(f.grdSpritzmittelSuche(1, 3)))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub SubstanceFiltersListTheProductsHoldingThem()
         TestRun.Open()
         Mittel("M1", "Score", "1")
