@@ -76,6 +76,7 @@ Partial Public Class frmSpritzmittel
             grdWirkstoffgruppeSuche.Focus()
 
         End If
+        rs.Close()
 
         ' The header row is excluded from the count, so an empty result shows 0.
         lblWirkstoffgruppeCount.Text = (grdWirkstoffgruppeSuche.Rows.Count - 1) & " Wirkstoffgruppen vorhanden"
@@ -128,6 +129,7 @@ Partial Public Class frmSpritzmittel
 
             grdEinsatzgrundSuche.Focus()
         End If
+        rs.Close()
 
         lblEinsatzgrundanzahl.Text = (grdEinsatzgrundSuche.Rows.Count - 1) & " Einsatzgründe vorhanden"
 
@@ -367,9 +369,8 @@ Partial Public Class frmSpritzmittel
                 z = z + 1
             Loop While Not rs.EOF
 
-            rs.Close()
-
         End If
+        rs.Close()
 
     End Sub
     Public Sub LoadNaehrstoffeinWirkstoffegrid()
