@@ -97,6 +97,8 @@ Partial Public Class frmSpritzmittel
                         BisBluehende = False
                         AbBluehende = False
                         ZusaetzlichErlaubteEinsaetze = ""
+                        AnbArt = ""
+                        Anm = ""
                         For Each child_node3 In child_node2.ChildNodes
                            Select Case child_node3.Name
                               Case "AnbauartCode"
