@@ -265,7 +265,7 @@ Partial Public Class frmSpritzmittel
         MsgBox("Im aktuellen Wirtschaftsjahr wurden insgesamt " & i_anzahlmittel & " Mittel/Blattdünger verwendet, welche jetzt aktualisiert werden !", MsgBoxStyle.Information, "Aktualisieren")
         rs14.Close()
         ' Each selected product is refreshed from the register before the unit lists are reloaded.
-        MittelAktualisieren(sql)
+        If Not MittelAktualisieren(sql) Then Exit Sub
 
         loadCboEinheiten(Aktiv)
         EinheitenLagerAktualisieren()
@@ -351,7 +351,7 @@ Partial Public Class frmSpritzmittel
         Loop Until rs14.EOF
         MsgBox("Im aktuellen Wirtschaftsjahr wurden insgesamt " & i_anzahlmittel & " Mittel/Blattdünger verwendet, welche jetzt aktualisiert werden !", MsgBoxStyle.Information, "Aktualisieren")
         rs14.Close()
-        MittelAktualisieren(sql)
+        If Not MittelAktualisieren(sql) Then Exit Sub
 
         loadCboEinheiten(Aktiv)
 

@@ -12,8 +12,9 @@ Partial Public Class frmSpritzmittel
     ''' Refreshes products from the catalogue, then reapplies fixed dose limits and allowed periods.
     ''' sSql must return mittelcodevb, bezeichnung and mittelart for each product to import.
     ''' Afterwards the grids for the product shown in lblmittelcode are reloaded.
+    ''' Gives False when the user stops it at a booked product without VB code.
     ''' </summary>
-    Private Sub MittelAktualisieren(ByVal sSql As String)
+    Private Function MittelAktualisieren(ByVal sSql As String) As Boolean
         Dim Rs As New ADODB.Recordset
         Dim i As Integer = 0
         Dim sSql_2 As String = ""
@@ -40,7 +41,10 @@ Partial Public Class frmSpritzmittel
             If Not Rs.EOF And Not Rs.BOF Then
                 Do Until Rs.EOF
                 If IstNull(Rs.Fields("mittelcodevb").Value) = "" Then
-                    MsgBox("Produkt: " & Rs.Fields("bezeichnung").Value & " hat keinen VB Code, soll abgebrochen werden ?", MsgBoxStyle.Critical, "VB Code")
+                    If MsgBox("Produkt: " & Rs.Fields("bezeichnung").Value & " hat keinen VB Code, soll abgebrochen werden ?", MsgBoxStyle.Critical + MsgBoxStyle.YesNo, "VB Code") = MsgBoxResult.Yes Then
+                        Rs.Close()
+                        Exit Function
+                    End If
                 End If
                 ' Single quotes are doubled so a code containing one stays inside the SQL literal.
                 sAddSql &= "Code = '" & Replace(IstNull(Rs.Fields("code").Value), "'", "''") & "' OR "
@@ -175,7 +179,8 @@ Partial Public Class frmSpritzmittel
         ' Rows.Count - 1 leaves out the grid's header row.
         lblWirkstoffCount.Text = (grdWirkstoffSuche.Rows.Count - 1) & " Wirkstoffe vorhanden"
         lblWirkstoffgruppeCount.Text = (grdWirkstoffgruppeSuche.Rows.Count - 1) & " Wirkstoffgruppen vorhanden"
-    End Sub
+        MittelAktualisieren = True
+    End Function
 
     Private Sub cmdMittelInsert_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdMittelInsert.Click
         Mittelinsert()

@@ -183,7 +183,7 @@ Partial Public Class frmSpritzmittel
         End If
 
         ' Products with Mittelart '6' are left out, so they are never updated here.
-        MittelAktualisieren("select * from mittel where code ='" & Replace(lblmittelcode.Text, "'", "''") & "' and mittelart <> '6'")
+        If Not MittelAktualisieren("select * from mittel where code ='" & Replace(lblmittelcode.Text, "'", "''") & "' and mittelart <> '6'") Then Exit Sub
 
         MsgBox("Aktualisierung des Mittels " & txtMittel.Text & " erfolgreich abgeschlossen !", MsgBoxStyle.Information, "Mittelaktualisierung")
 

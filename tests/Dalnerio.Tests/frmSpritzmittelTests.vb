@@ -449,6 +449,11 @@ Public Class frmSpritzmittelTests
         Using d As New Dialogs, f As frmSpritzmittel = Open()
             f.grdSpritzmittelSuche.Row = 2
             ClickOnTab(Member(f, "cmdAktMittelAkt"))
+            Assert.Equal("Score alt", TestRun.Scalar("SELECT Bezeichnung FROM Mittel WHERE Code = 'M1'"))
+            Assert.DoesNotContain(d.Seen, Function(m) m.Contains("erfolgreich"))
+            d.Answer = DialogResult.No
+            ClickOnTab(Member(f, "cmdAktMittelAkt"))
+            d.Answer = DialogResult.Yes
             Assert.Equal("Score|48|9", TestRun.Scalar("SELECT Bezeichnung || '|' || Wiedereintritt || '|' || Zulassungsstatus FROM Mittel WHERE Code = 'M1'"))
             Assert.Equal("Score", f.txtMittel.Text)
             Dim g As C1.Win.C1FlexGrid.C1FlexGrid = Member(f, "grdMittelliste")
