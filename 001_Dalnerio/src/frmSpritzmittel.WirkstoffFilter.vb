@@ -155,9 +155,9 @@ Partial Public Class frmSpritzmittel
             LoadMittelwirkstoffe(grdSpritzmittelSuche(1, 0), grdSpritzmittelSuche(1, 2))
 
             grdSpritzmittelSuche.Focus()
-            rs.Close()
 
         End If
+        rs.Close()
 
         ' The header row is not counted. For example, 5 grid rows gives "4 Mittel vorh.", and an
         ' empty result gives 0.
@@ -336,9 +336,9 @@ Partial Public Class frmSpritzmittel
             LoadMittelwirkstoffe(grdSpritzmittelSuche(1, 0), grdSpritzmittelSuche(1, 2))
 
             grdSpritzmittelSuche.Focus()
-            rs.Close()
 
         End If
+        rs.Close()
 
         lblMittelCount.Text = grdSpritzmittelSuche.Rows.Count - 1 & " Mittel vorh."
 
@@ -395,9 +395,9 @@ Partial Public Class frmSpritzmittel
             LoadMittelwirkstoffe(grdSpritzmittelSuche(1, 0), grdSpritzmittelSuche(1, 2))
 
             grdSpritzmittelSuche.Focus()
-            rs.Close()
 
         End If
+        rs.Close()
 
         lblMittelCount.Text = grdSpritzmittelSuche.Rows.Count - 1 & " Mittel vorh."
 
