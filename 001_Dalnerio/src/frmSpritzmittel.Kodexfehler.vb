@@ -84,6 +84,7 @@ Partial Public Class frmSpritzmittel
             ' With no flagged rows the method returns here, so the detail panes keep whatever they
             ' showed before.
             If grdSpritzmittelSuche.Rows.Count = 1 Then
+                lblMittelCount.Text = grdSpritzmittelSuche.Rows.Count - 1 & " Mittel vorh."
                 Exit Sub
             End If
 
@@ -91,6 +92,8 @@ Partial Public Class frmSpritzmittel
             LoadMittelEinsatzgruende(grdSpritzmittelSuche.Item(1, 0))
             LoadMittelwirkstoffe(grdSpritzmittelSuche.Item(1, 0), grdSpritzmittelSuche.Item(1, 2))
             grdSpritzmittelSuche.Focus()
+        Else
+            rs5.Close()
         End If
 
         lblMittelCount.Text = grdSpritzmittelSuche.Rows.Count - 1 & " Mittel vorh."
@@ -374,6 +377,7 @@ Partial Public Class frmSpritzmittel
             grdEinsatzgrundSuche.Focus()
 
         End If
+        rs.Close()
     End Sub
 
     Private Sub cboWirkstoffgruppe_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboWirkstoffgruppe.SelectedIndexChanged
