@@ -41,6 +41,8 @@ Partial Public Class frmSpritzmittel
             Me.grdEinsatzgrundSuche.Focus()
         End If
 
+        rs.Close()
+
         ' The header row is subtracted, so an empty result shows 0.
         Me.lblEinsatzgrundanzahl.Text = CStr(grdEinsatzgrundSuche.Rows.Count - 1) & " Einsatzgründe vorhanden"
 
@@ -222,8 +224,9 @@ Partial Public Class frmSpritzmittel
 
             Me.grdSpritzmittelSuche.Focus()
 
-            rs.Close()
         End If
+
+        rs.Close()
 
         lblMittelCount.Text = CStr(grdSpritzmittelSuche.Rows.Count - 1) & " Mittel vorh."
     End Sub
