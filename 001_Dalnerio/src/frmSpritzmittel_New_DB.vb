@@ -75,8 +75,8 @@ Partial Public Class frmSpritzmittel
             LoadMittelEinsatzgruende(grdSpritzmittelSuche(1, 0))
             LoadMittelwirkstoffe(grdSpritzmittelSuche(1, 0), grdSpritzmittelSuche(1, 2))
             grdSpritzmittelSuche.Focus()
-            rsBuchungsMittel.Close()
         End If
+        rsBuchungsMittel.Close()
         ' Subtract 1 so row 0 is not counted.
         lblMittelCount.Text = grdSpritzmittelSuche.Rows.Count - 1 & " Mittel vorh."
     End Sub
@@ -124,8 +124,8 @@ Partial Public Class frmSpritzmittel
             Loop Until rsbuchungsMittel.EOF
         End If
         rsbuchungsMittel.Close()
-        ' With no Lager rows nothing is queried, and the grid and label keep their previous
-        ' content.
+        ' With no Lager rows no product is excluded, so every product of these types is
+        ' listed.
         If sqlbuchung.Length <= 0 Then
         Else
             ' Removes the trailing " OR " (4 characters). Example: "Mittel.Code = 'A' OR " becomes
@@ -134,6 +134,7 @@ Partial Public Class frmSpritzmittel
             ' The NOT(...) keeps only products of the same types that have no Lager row this
             ' season.
             sqlbuchung = "AND (NOT (" & sqlbuchung & "))"
+        End If
             sql = "SELECT Mittel.Code, Mittel.Bezeichnung, MittelArt.Mittelart, Mittel.aktiv"
             sql = sql + " FROM (Mittel LEFT OUTER JOIN"
             sql = sql + " MittelArt ON Mittel.Mittelart = MittelArt.Code)"
@@ -165,10 +166,9 @@ Partial Public Class frmSpritzmittel
                 LoadMittelEinsatzgruende(grdSpritzmittelSuche(1, 0))
                 LoadMittelwirkstoffe(grdSpritzmittelSuche(1, 0), grdSpritzmittelSuche(1, 2))
                 grdSpritzmittelSuche.Focus()
-                rsbuchungsMittel.Close()
             End If
+            rsbuchungsMittel.Close()
             lblMittelCount.Text = grdSpritzmittelSuche.Rows.Count - 1 & " Mittel vorh."
-        End If
     End Sub
 
     Private Sub tsfilternwirkstoffe_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsfilternwirkstoffe.Click
@@ -247,8 +247,8 @@ Partial Public Class frmSpritzmittel
             LoadMittelEinsatzgruende(grdSpritzmittelSuche(1, 0))
             LoadMittelwirkstoffe(grdSpritzmittelSuche(1, 0), grdSpritzmittelSuche(1, 2))
             grdSpritzmittelSuche.Focus()
-            rsBuchungsMittel.Close()
         End If
+        rsBuchungsMittel.Close()
         lblMittelCount.Text = grdSpritzmittelSuche.Rows.Count - 1 & " Mittel vorh."
     End Sub
     Private Sub BienengefährlicheMittelImAktuellenWirtschaftsjahrToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BienengefährlicheMittelImAktuellenWirtschaftsjahrToolStripMenuItem.Click
@@ -300,8 +300,8 @@ Partial Public Class frmSpritzmittel
             LoadMittelEinsatzgruende(grdSpritzmittelSuche(1, 0))
             LoadMittelwirkstoffe(grdSpritzmittelSuche(1, 0), grdSpritzmittelSuche(1, 2))
             grdSpritzmittelSuche.Focus()
-            rsBuchungsMittel.Close()
         End If
+        rsBuchungsMittel.Close()
         lblMittelCount.Text = grdSpritzmittelSuche.Rows.Count - 1 & " Mittel vorh."
     End Sub
 
@@ -366,7 +366,11 @@ Partial Public Class frmSpritzmittel
 
         stMittelnr = lblmittelcode.Text
         ' The text is converted to Single under the current culture, for example "1,5" on a German
-        ' system. Empty or non-numeric text raises an InvalidCastException.
+        ' system. Empty or non-numeric text is rejected before the conversion.
+        If Not IsNumeric(txtDosierung.Text) Then
+            MsgBox("Für das Produkt wurde keine gültige Dosierung angegeben", MsgBoxStyle.Critical, "Dosierung fehlt")
+            Exit Sub
+        End If
         dosis = txtDosierung.Text
 
         AustauschDosis_Einheit_Buchung(stMittelnr, einheit, dosis)

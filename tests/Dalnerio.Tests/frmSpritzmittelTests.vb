@@ -161,6 +161,18 @@ Public Class frmSpritzmittelTests
     End Sub
 
     <Fact>
+    Public Sub WithoutStockRowsEveryProductIsListedAsUnused()
+        TestRun.Open()
+        Mittel("M1", "Score", "1")
+        Mittel("M2", "Roundup", "2")
+        Gebucht("M1")
+        Using d As New Dialogs, f As frmSpritzmittel = Open()
+            Assert.Equal("Score", Menu(f, "AllePflanzenschutzmittelDesAktuellenWirtschaftsjahresAnzeigen"))
+            Assert.Equal("Roundup,Score", Menu(f, "AlleMittelWelcheImAktuellenWirtschaftsjahrNichtVerwendetWurden"))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub SubstanceFiltersListTheProductsHoldingThem()
         TestRun.Open()
         Mittel("M1", "Score", "1")
@@ -357,6 +369,19 @@ Public Class frmSpritzmittelTests
             ClickOnTab(Member(f, "cmdEinsatzgrundNachtragen"))
             Assert.Equal("EG1", TestRun.Scalar("SELECT EinsatzgrundVerbandCode FROM BuchungMittelEinsatzgrund WHERE Buchungsnr = 1 AND Mittelcode = 'M1'"))
             Assert.Equal("Schorf", TestRun.Scalar("SELECT EinsatzgrundCode FROM BuchungMittel"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub DoseRebookOfAProductWithoutDoseLeavesTheBookings()
+        TestRun.Open()
+        conn.Execute("INSERT INTO Einheiten (Code, aktiv, Bezeichnung) VALUES ('E2', -1, 'l')")
+        Mittel("M1", "Score", "1", "E2")
+        Gebucht("M1")
+        Using d As New Dialogs, f As frmSpritzmittel = Open()
+            ClickOnTab(Member(f, "cmdDosisNachBuchen"))
+            Assert.Contains(d.Seen, Function(s) s.Contains("keine gültige Dosierung"))
+            Assert.Equal("kg", TestRun.Scalar("SELECT Einheit FROM BuchungMittel"))
         End Using
     End Sub
 
