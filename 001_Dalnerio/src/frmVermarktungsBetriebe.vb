@@ -275,10 +275,10 @@ Public Class frmVermarktungsBetriebe
     End Sub
 
     ''' <summary>
-    ''' Returns False when the user picks Cancel; closing, searching and moving in the grid are then
-    ''' stopped. bEdit accumulates here and is cleared by LoadBetrieb and Savebetrieb.
+    ''' Sets bEdit when a field differs from what was last loaded or saved, and returns it. bEdit
+    ''' accumulates here and is cleared by LoadBetrieb and Savebetrieb.
     ''' </summary>
-    Private Function Isedited() As Boolean
+    Private Function Geaendert() As Boolean
         Dim sAnbau As String = ""
         Dim sQuali As String = ""
         Dim sOgCode As String = ""
@@ -312,6 +312,16 @@ Public Class frmVermarktungsBetriebe
         If TextChange(txtdwlKennwort) = True Then bEdit = True
         If TextBooleanChange(chkAktiv) = True Then bEdit = True
         If TextBooleanChange(chkStandard) = True Then bEdit = True
+        If TextBooleanChange(chkOidc) = True Then bEdit = True
+        If TextChange(txtLeiterNachname) = True Then bEdit = True
+        If TextChange(txtLeiterVorname) = True Then bEdit = True
+        If TextChange(txtLeiterStrasse) = True Then bEdit = True
+        If TextChange(txtLeiterPLZ) = True Then bEdit = True
+        If TextChange(txtLeiterOrt) = True Then bEdit = True
+        If TextChange(txtBerater) = True Then bEdit = True
+        If TextChange(txtberatungsorg) = True Then bEdit = True
+        If TextChange(txtErsteHilfe) = True Then bEdit = True
+        If TextChange(txtArbeitssicherheit) = True Then bEdit = True
         ' Combo changes are found by comparing the selected codes with the tags captured at load
         ' or save.
         If sTaganbau <> sAnbau Then
@@ -323,10 +333,22 @@ Public Class frmVermarktungsBetriebe
         If stagog <> sOgCode Then
             bEdit = True
         End If
-        If bEdit = True Then
+        Return bEdit
+    End Function
+
+    ''' <summary>
+    ''' Returns False when the user picks Cancel or the save is refused; closing, searching and
+    ''' moving in the grid are then stopped.
+    ''' </summary>
+    Private Function Isedited() As Boolean
+        If Geaendert() = True Then
             Select Case MsgBox("Wollen Sie die Änderungen speichern?", MsgBoxStyle.Question + MsgBoxStyle.YesNoCancel, "Speichern....")
                 Case MsgBoxResult.Yes
                     Call Savebetrieb()
+                    If bEdit = True Then
+                        bSave = False
+                        Return False
+                    End If
                     Return True
                 Case MsgBoxResult.No
                     Return True
@@ -513,8 +535,11 @@ Public Class frmVermarktungsBetriebe
     End Sub
 
     Private Sub cmdAddBetrieb_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdAddBetrieb.Click
-        ' The current farm is saved without a prompt before the form is cleared.
+        ' The current farm is saved without a prompt before the form is cleared. A changed farm
+        ' whose save is refused stays on screen.
+        bSave = False
         Call Savebetrieb()
+        If bSave = True AndAlso Geaendert() = True Then Exit Sub
         Call ClearFields()
         ' The GUID becomes Code, and the row is inserted only by the next Savebetrieb.
         lblCode.Text = CreateGUID()
@@ -618,6 +643,7 @@ Public Class frmVermarktungsBetriebe
             rs.Open("Select * from betriebe", conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
             rs.Fields("standard").Value = -1
             rs.Update()
+            rs.Close()
         End If
         ' An empty sCode marks the call from the import button. Only then is the list refreshed
         ' and the message shown.
@@ -646,9 +672,13 @@ Public Class frmVermarktungsBetriebe
         'Create Betriebscode
         uBindex = sCode.IndexOf("-")
         ' The OG code is the member code's prefix before the first hyphen. For "12-345", IndexOf
-        ' gives 2 and Mid(sCode, 1, 2) yields "12". A code without a hyphen gives -1, and Mid
-        ' rejects a negative length.
-        sBzNr = Mid(sCode, 1, uBindex)
+        ' gives 2 and Mid(sCode, 1, 2) yields "12". A code without a hyphen gives -1 and yields
+        ' no prefix.
+        If uBindex < 0 Then
+            sBzNr = ""
+        Else
+            sBzNr = Mid(sCode, 1, uBindex)
+        End If
         ' OG codes 100 and 101 replace the prefix, so those farms are looked up and stored under
         ' that code instead.
         If sOgCode = "100" Or sOgCode = "101" Then

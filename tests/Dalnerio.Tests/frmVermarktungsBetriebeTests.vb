@@ -84,6 +84,35 @@ Public Class frmVermarktungsBetriebeTests
     End Sub
 
     <Fact>
+    Public Sub ManagerAndAdviserChangedAloneAreSavedOnRowChange()
+        TestRun.Open()
+        Farm("B1", "Apfelhof")
+        Farm("B2", "Birnenhof")
+        Using d As New Dialogs, f As frmVermarktungsBetriebe = Open()
+            f.txtLeiterNachname.Text = "Gruber"
+            f.txtBerater.Text = "Pichler"
+            f.grdSucheBetrieb.Row = 2
+            Assert.Equal("Gruber|Pichler", TestRun.Scalar("SELECT Betriebsleiter_Nachname || '|' || Berater FROM Betriebe WHERE Code = 'B1'"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ChangedFarmThatCannotBeSavedStaysOnNewFarmAndRowChange()
+        TestRun.Open()
+        conn.Execute("INSERT INTO Betriebe (Code, Aktiv, Standard, Firma, Nachname) VALUES ('B1', -1, 0, 'Apfelhof', '')")
+        Farm("B2", "Birnenhof")
+        Using d As New Dialogs, f As frmVermarktungsBetriebe = Open()
+            f.cmdAddBetrieb.PerformClick()
+            Assert.NotEqual("B1", f.lblCode.Text)
+            f.txtBetrieb.Text = "Obsthof"
+            f.cmdAddBetrieb.PerformClick()
+            Assert.Equal("Obsthof", f.txtBetrieb.Text)
+            f.grdSucheBetrieb.Row = 2
+            Assert.Equal("Obsthof", f.txtBetrieb.Text)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub CentralFarmChosenGivesMemberNumberAndUUID()
         TestRun.Open()
         Farm("B1", "Apfelhof")
@@ -122,6 +151,16 @@ Public Class frmVermarktungsBetriebeTests
                 "SELECT Nachname || '|' || Vorname || '|' || Betriebsleiter_vorname || '|' || OG || '|' || Vermarktungsbetrieb || '|' || Standard FROM Betriebe WHERE MitgliedNr = '67-175'"))
             Assert.Equal("Mair Josef Anton", f.txtBetrieb.Text)
             Assert.Contains(d.Seen, Function(s) s.Contains("Betriebsimport fertig"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ImportTakesAMemberCodeWithoutHyphen()
+        TestRun.Open()
+        conn.Execute("INSERT INTO dwlBetriebe (Code, name, Betriebsleitername, UUID) VALUES ('175', 'Mair Josef', 'Mair Anna', 'U-1')")
+        Using d As New Dialogs, f As frmVermarktungsBetriebe = Open()
+            f.cmdImportBetriebe.PerformClick()
+            Assert.Equal("Mair Josef", TestRun.Scalar("SELECT Firma FROM Betriebe WHERE MitgliedNr = '175'"))
         End Using
     End Sub
 End Class
