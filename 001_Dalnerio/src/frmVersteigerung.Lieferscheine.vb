@@ -170,6 +170,7 @@ Partial Public Class frmVersteigerung
             LoadLieferschein(grdResults(1, 0))
             grdResults.Focus()
         End If
+        rsdLieferscheine.Close()
         If slabel = "" Then
             slabel = "Versteigerungslieferscheine"
         End If
@@ -292,7 +293,8 @@ Partial Public Class frmVersteigerung
     End Function
 
     ''' <summary>
-    ''' The fields are reset to an empty note, and the sTag baselines are reset to "" and today.
+    ''' The fields are reset to an empty note, and their baselines (text tags, sTag) to the empty
+    ''' values and the shown dates; the note counts as unedited.
     ''' </summary>
     Private Sub clearfields()
 
@@ -364,11 +366,14 @@ Partial Public Class frmVersteigerung
         txtSaldoPal.Text = ""
         txtSaldoFaller.Text = ""
         txtSaldoKarton.Text = ""
+        For Each feld As KeyValuePair(Of String, TextBox) In Lieferscheinfelder(False).Concat(Lieferscheinfelder(True))
+            SetText(feld.Value, "")
+        Next
 
         sTagQualitaet = ""
         sTagBetrieb = ""
 
-        sTagLieferDate = System.DateTime.Now.Date
+        sTagLieferDate = dtLieferscheindatum.Value.Date
         sTagSvDate = System.DateTime.Now.Date
         sTagEingangDate = System.DateTime.Now.Date
         sTagAusgangDate = System.DateTime.Now.Date
@@ -378,6 +383,7 @@ Partial Public Class frmVersteigerung
         grdWiesen.Rows.Count = 1
         grdErloese.Rows.Count = 1
         grdErloese.AddItem("")
+        bEdit = False
 
     End Sub
 

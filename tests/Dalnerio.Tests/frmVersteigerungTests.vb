@@ -70,6 +70,20 @@ Public Class frmVersteigerungTests
     End Sub
 
     <Fact>
+    Public Sub UntouchedNewNoteOnTheFixedDateAsksNothing()
+        TestRun.Open()
+        Note("A", "1", Format(Now.Date.AddDays(-3), "yyyy-MM-dd 00:00:00"), "Gala")
+        Using d As New Dialogs With {.Answer = DialogResult.No}, f As frmVersteigerung = Open()
+            f.txtVermerk.Text = "Gala 2"
+            Raise(f.lblLieferscheindatum, "OnDoubleClick", EventArgs.Empty)
+            f.cmdAddLieferschein.PerformClick()
+            d.Seen.Clear()
+            f.cmdAddLieferschein.PerformClick()
+            Assert.Empty(d.Seen)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub SearchListsMatchingNotesAndLoadsTheChosenOne()
         TestRun.Open()
         Note("A", "1", Format(Now.Date, "yyyy-MM-dd 00:00:00"), "Gala")
