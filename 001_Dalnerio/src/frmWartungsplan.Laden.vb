@@ -72,7 +72,7 @@ Partial Public Class frmWartungsplan
 
                     ' A stored "Kein Eintrag" is shown as an empty cell. Any other value is shown
                     ' as it is.
-                    If rsset4.Fields("reparatur").Value = "Kein Eintrag" Then
+                    If IstNull(rsset4.Fields("reparatur").Value) = "Kein Eintrag" Then
                         grdSubSpruehgeraet.Item(nRows, 1) = ""
                     Else
                         grdSubSpruehgeraet.Item(nRows, 1) = IstNull(rsset4.Fields("reparatur").Value)
@@ -91,6 +91,7 @@ Partial Public Class frmWartungsplan
 
             rsset4.Close()
         End If
+        rsset3.Close()
 
     End Sub
 
@@ -147,7 +148,7 @@ Partial Public Class frmWartungsplan
 
 
                     ' A stored "Kein Eintrag" is shown as an empty cell.
-                    If rsset4.Fields("reparatur").Value = "Kein Eintrag" Then
+                    If IstNull(rsset4.Fields("reparatur").Value) = "Kein Eintrag" Then
                         grdSubHerbizid.Item(nRows, 1) = ""
                     Else
                         grdSubHerbizid.Item(nRows, 1) = IstNull(rsset4.Fields("reparatur").Value)
@@ -165,6 +166,7 @@ Partial Public Class frmWartungsplan
 
             rsset4.Close()
         End If
+        rsset3.Close()
 
     End Sub
     ''' <summary>
@@ -239,6 +241,7 @@ Partial Public Class frmWartungsplan
 
             rsset4.Close()
         End If
+        rsset3.Close()
 
     End Sub
     ''' <summary>
@@ -279,9 +282,9 @@ Partial Public Class frmWartungsplan
             ' The checklist grid is loaded for this Art before the dates are placed, so the Zeile
             ' numbers below refer to that layout. An Art other than "BE" or "FE" leaves the grid
             ' as it was.
-            If rsset3.Fields("Art").Value = "BE" Then
+            If IstNull(rsset3.Fields("Art").Value) = "BE" Then
                 Me.LoadPunkteGrid("BE")
-            ElseIf rsset3.Fields("Art").Value = "FE" Then
+            ElseIf IstNull(rsset3.Fields("Art").Value) = "FE" Then
                 Me.LoadPunkteGrid("FE")
             End If
 
@@ -329,6 +332,7 @@ Partial Public Class frmWartungsplan
 
             rsset4.Close()
         End If
+        rsset3.Close()
 
     End Sub
 

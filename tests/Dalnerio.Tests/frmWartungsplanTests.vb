@@ -80,6 +80,19 @@ Public Class frmWartungsplanTests
     End Sub
 
     <Fact>
+    Public Sub PlansWithARepairWithoutTextAreLoaded()
+        TestRun.Open()
+        Farms()
+        Plan("S1", "SP", "B1", "M4", "GARVIVO")
+        Plan("H1", "HE", "B1", "M2", "GARVIVO")
+        conn.Execute("UPDATE WartungsplanReparaturen SET Reparatur = NULL")
+        Using d As New Dialogs, f As frmWartungsplan = Open(0)
+            Assert.Equal("Werkstatt Gruber", f.grdSubSpruehgeraet(1, 2))
+            Assert.Equal("Werkstatt Gruber", f.grdSubHerbizid(1, 2))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub SprayerPlanIsPrintedInTheLayoutOfItsAssociation()
         TestRun.Open()
         Farms()
