@@ -82,7 +82,7 @@ Partial Public Class frmWartungsplan
                     End If
                     grdMainDuenger.SetCellImage(i, 4, picDelete.Image)
                     i = i + 1
-                Loop While i <= 10
+                Loop While i <= 9
                 grdMainDuenger.Item(1, 1) = "Kalibrierung (siehe Anweisung)"
                 grdMainDuenger.Item(2, 1) = "Öffnungen"
                 grdMainDuenger.Item(3, 1) = "Lager schmieren"
