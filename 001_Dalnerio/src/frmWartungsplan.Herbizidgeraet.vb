@@ -149,22 +149,28 @@ Partial Public Class frmWartungsplan
         End If
         rs.Close()
 
-        ' An existing row with this code is overwritten, otherwise a new one is added.
-        rs.Open("select * from wartungsplan where code = '" & Replace(lblHerbizidCode.Text, "'", "''") & "'", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
-        If rs.EOF And rs.BOF Then
-            rs.AddNew()
-        End If
+        ' An existing row with this code and year is overwritten, otherwise a new one is added.
+        rs.Open("select * from wartungsplan where code = '" & Replace(lblHerbizidCode.Text, "'", "''") & "' and wirtschaftsjahr = " & nWirtschaftsJahr, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
+        Try
+            If rs.EOF And rs.BOF Then
+                rs.AddNew()
+            End If
 
-        rs.Fields("Code").Value = lblHerbizidCode.Text
-        rs.Fields("Baujahr").Value = txtBaujahrHerbizid.Text
-        rs.Fields("Kaufjahr").Value = txtKaufjahrHerbizid.Text
-        rs.Fields("Ergebnis").Value = txtErgebnisHerbizid.Text
-        rs.Fields("Wirtschaftsjahr").Value = nWirtschaftsJahr
-        rs.Fields("Art").Value = "HE"
-        rs.Fields("Betrieb").Value = sBetrieb
-        rs.Fields("Bezeichnung").Value = sBezeichnung
-        rs.Fields("Verband").Value = sVerband
-        rs.Update()
+            rs.Fields("Code").Value = lblHerbizidCode.Text
+            rs.Fields("Baujahr").Value = txtBaujahrHerbizid.Text
+            rs.Fields("Kaufjahr").Value = txtKaufjahrHerbizid.Text
+            rs.Fields("Ergebnis").Value = txtErgebnisHerbizid.Text
+            rs.Fields("Wirtschaftsjahr").Value = nWirtschaftsJahr
+            rs.Fields("Art").Value = "HE"
+            rs.Fields("Betrieb").Value = sBetrieb
+            rs.Fields("Bezeichnung").Value = sBezeichnung
+            rs.Fields("Verband").Value = sVerband
+            rs.Update()
+        Catch
+            If rs.EditMode <> EditModeEnum.adEditNone Then rs.CancelUpdate()
+            rs.Close()
+            Throw
+        End Try
         rs.Close()
 
         ' Old checkpoints are deleted and rewritten only when checkgrd accepts column 2 of the

@@ -148,6 +148,18 @@ Public Class frmWartungsplanTests
     End Sub
 
     <Fact>
+    Public Sub HerbicideSprayerPlanSavedInTheNextYearKeepsItsPlanOfThisYear()
+        TestRun.Open()
+        Farms()
+        Plan("H1", "HE", "B1", "M2", "GARVIVO")
+        Using d As New Dialogs, f As frmWartungsplan = Open(1)
+            nWirtschaftsJahr = 2027
+            f.cmdSaveHerbizidgeraet.PerformClick()
+            Assert.Equal("2026 Pumpe|2027 Pumpe", TestRun.Scalar("SELECT group_concat(s, '|') FROM (SELECT w.Wirtschaftsjahr || ' ' || p.Kontrollpunkt AS s FROM Wartungsplan w JOIN WartungsplanPunkte p ON p.Code = w.Code AND p.Wirtschaftsjahr = w.Wirtschaftsjahr WHERE w.Code = 'H1' ORDER BY 1)"))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub HerbicideSprayerPlanIsPrintedInTheLayoutOfItsAssociation()
         TestRun.Open()
         Farms()
