@@ -23,17 +23,17 @@ Partial Public Class frmWiesen
             ' A checked Markflaeche switches the base from net area to gross area. The same rule
             ' applies per row in the bulk handlers.
             If Not chkMarkflaeche.Checked Then
-                txtwassermenge.Text = Format(CDbl(txtnettoflaeche.Text) * sngHLFaktor, "N4")
+                txtwassermenge.Text = Format(CDbl(IstNullN(txtnettoflaeche.Text)) * sngHLFaktor, "N4")
             Else
-                txtwassermenge.Text = Format(CDbl(txtBruttoflaeche.Text) * sngHLFaktor, "N4")
+                txtwassermenge.Text = Format(CDbl(IstNullN(txtBruttoflaeche.Text)) * sngHLFaktor, "N4")
             End If
         Else
             ' When sAccess is not 1, decimal points in the formatted result are turned into commas
             ' before the text is stored.
             If Not chkMarkflaeche.Checked Then
-                txtwassermenge.Text = Replace(Format(CDbl(txtnettoflaeche.Text) * sngHLFaktor, "N4"), ".", ",")
+                txtwassermenge.Text = Replace(Format(CDbl(IstNullN(txtnettoflaeche.Text)) * sngHLFaktor, "N4"), ".", ",")
             Else
-                txtwassermenge.Text = Replace(Format(CDbl(txtBruttoflaeche.Text) * sngHLFaktor, "N4"), ".", ",")
+                txtwassermenge.Text = Replace(Format(CDbl(IstNullN(txtBruttoflaeche.Text)) * sngHLFaktor, "N4"), ".", ",")
             End If
 
         End If
@@ -245,6 +245,7 @@ Partial Public Class frmWiesen
                 rsHilf.MoveNext()
             Loop Until rsHilf.EOF
         End If
+        rsHilf.Close()
         ' This message appears even when no booking matched.
         MsgBox("Codeaustausch erfolgreich abgeschlossen !", MsgBoxStyle.Information, "Codeaustausch")
     End Sub
