@@ -80,6 +80,7 @@ Partial Public Class frmWiesen
             If rsAdo.EOF And rsAdo.BOF Then
                 'neuen Datensatz hinzufügen
                 rsAdo.AddNew()
+                rsAdo.Fields("Code").Value = grdUploadWiesenabschnitte(e.Row, 0)
             End If
             ' These fields are written both for a found row and for a newly added one.
             rsAdo.Fields("Verbandcode").Value = grdUploadWiesenabschnitte(e.Row, 1)
@@ -171,7 +172,7 @@ Partial Public Class frmWiesen
         Dim rsAdo As New Recordset
         Dim cboOinhalt As mytxtItem
         Dim ssdata As String = "", sstext As String = ""
-        Dim bInsert As Boolean = True
+        Dim bInsert As Boolean = False
 
         ' Without a section chosen (the blank entry 0 is none) there is no code to look up, so the
         ' method stops here.

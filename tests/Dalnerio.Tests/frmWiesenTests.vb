@@ -495,6 +495,25 @@ Public Class frmWiesenTests
     End Sub
 
     <Fact>
+    Public Sub SectionRemovedFromTheDownloadedListIsNotReportedAsAdded()
+        TestRun.Open()
+        CadastralFarm()
+        CadastralDownload()
+        bDigitalesSpritzheft = True
+        Using d As New Dialogs, f As frmWiesen = Open()
+            f.tabMain.SelectedTab = f.tabOnlineSenden
+            f.docMainDigital.SelectedTab = f.tabVergleich
+            ClickCell(f.grdVergleichDownload, 1, 1)
+            f.WiesenabschnittAusListeLöschenToolStripMenuItem.PerformClick()
+            f.tabMain.SelectedTab = f.tabAbschnitte
+            ChooseCode(f.cboWiesenabZuordnung, "67-175-3")
+            ClickOnTab(f.cmdWiesenabAdd)
+            Assert.Contains(d.Seen, Function(s) s.Contains("wurde nicht hinzugefügt"))
+            Assert.DoesNotContain(d.Seen, Function(s) s.Contains("erfolgreich hinzugefügt"))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub DownloadedSectionsAreImportedOverTheOwnOnes()
         TestRun.Open()
         CadastralFarm()
