@@ -105,7 +105,7 @@ Partial Public Class frmWiesen
             MsgBox(fehlercodes, vbCritical, "Fehlende Codes")
 
         End If
-        If wiCode = "" Or sCode = "" Or kString = "" Then
+        If wiCode = "" Or sCode = "" Or kString = "" Or bString = "" Then
             Return False
         End If
         'Code testen ob er bereits vorhanden ist
@@ -168,6 +168,7 @@ Partial Public Class frmWiesen
         End If
 
         tmpRec.Update()
+        tmpRec.Close()
         Return True
 
 

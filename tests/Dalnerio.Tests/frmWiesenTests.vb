@@ -495,6 +495,22 @@ Public Class frmWiesenTests
     End Sub
 
     <Fact>
+    Public Sub DownloadedSectionOfAnUnknownFarmIsNotAdded()
+        TestRun.Open()
+        CadastralFarm()
+        CadastralDownload()
+        conn.Execute("UPDATE Betriebe SET MitgliedNr = '67-176'")
+        Using d As New Dialogs, f As frmWiesen = Open()
+            f.tabMain.SelectedTab = f.tabAbschnitte
+            ChooseCode(f.cboWiesenabZuordnung, "67-175-3")
+            ClickOnTab(f.cmdWiesenabAdd)
+            Assert.Contains(d.Seen, Function(s) s.Contains("Betrieb mit Mitgliedsnr: 67-175 nicht gefunden"))
+            Assert.Contains(d.Seen, Function(s) s.Contains("wurde nicht hinzugefügt"))
+            Assert.Equal(2L, TestRun.Scalar("SELECT COUNT(*) FROM Wiesenabschnitte"))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub SectionRemovedFromTheDownloadedListIsNotReportedAsAdded()
         TestRun.Open()
         CadastralFarm()
