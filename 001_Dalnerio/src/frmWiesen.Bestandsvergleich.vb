@@ -50,7 +50,7 @@ Partial Public Class frmWiesen
                 Do While Not Rst.EOF
                     ' Download farms are matched through Betriebe.MitgliedNr against
                     ' dwlbetriebe.code, not through Betriebscode as in the other modes.
-                    test = test & "Betriebe.MitgliedNr = '" & Rst.Fields("code").Value & "' OR "
+                    test = test & "Betriebe.MitgliedNr = '" & Replace(CStr(Rst.Fields("code").Value & ""), "'", "''") & "' OR "
                     Rst.MoveNext()
                 Loop
             End If
