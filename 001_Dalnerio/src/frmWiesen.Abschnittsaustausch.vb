@@ -66,6 +66,7 @@ Partial Public Class frmWiesen
             If rsmtemp.EOF = False And rsmtemp.BOF = False Then
                 MsgBox(WName & " schon vorhanden ", MsgBoxStyle.Information, "Wiese hinzufügen")
                 NeueWieseInsert = False
+                rsmtemp.Close()
 
             Else
                 rsmtemp.AddNew()
@@ -90,6 +91,7 @@ Partial Public Class frmWiesen
 
 
         End If
+        rsmodules.Close()
 
     End Function
 
@@ -364,7 +366,7 @@ Partial Public Class frmWiesen
             Do
                 ' Overwrites the herbicide area of every active gap section, whatever value it
                 ' had. Example: Flaeche 2.5 at 10 percent gives 0.25.
-                rswiesenabschnitt.Fields("herbizidflaeche").Value = IstNull(rswiesenabschnitt.Fields("flaeche").Value) * nProzentwert
+                rswiesenabschnitt.Fields("herbizidflaeche").Value = IstNullN(rswiesenabschnitt.Fields("flaeche").Value) * nProzentwert
                 rswiesenabschnitt.Update()
                 rswiesenabschnitt.MoveNext()
             Loop Until rswiesenabschnitt.EOF = True
