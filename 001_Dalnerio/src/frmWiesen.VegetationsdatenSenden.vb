@@ -81,6 +81,7 @@ Partial Public Class frmWiesen
 
             grdWiesenabschnittSuche.Focus()
         End If
+        Call Rs.Close()
         ' Runs even when nothing was found.
         Call RechneParzellen()
 
@@ -407,7 +408,7 @@ Partial Public Class frmWiesen
         sSql = sSql + " Wiesenabschnitte ON Sorten.Code = Wiesenabschnitte.SortenCode) LEFT OUTER JOIN"
         sSql = sSql + " Wiesen ON Wiesenabschnitte.WiesenCode = Wiesen.Code)"
         '22.08.2016 BuG MarkFlaeche entfernt wegen Fehlermeldung läuft längere Zeit
-        sSql = sSql + " WHERE wiesenabschnitte.aktiv = true"
+        sSql = sSql + " WHERE wiesenabschnitte.aktiv = " & IstTrue(True)
         sSql = sSql + " ORDER BY Wiesen.Wiesenname, Sorten.Sortenname"
 
         ' A dynamic cursor with a pessimistic lock is used because the loop writes back through
