@@ -126,8 +126,8 @@ Partial Public Class frmWiesen
                 i = i + 1
 
             Loop Until rs.EOF = True
-            rs.Close()
         End If
+        rs.Close()
         ' The header row is not counted; for example, 5 grid rows show as 4 sent sections.
         lblCountGesendete.Text = "Gesendete Wiesenab.: " & grdWiesenabschnitteSenden.Rows.Count - 1
     End Sub
