@@ -135,6 +135,7 @@ Partial Public Class frmWiesen
                 rs.MoveNext()
             Loop
         End If
+        rs.Close()
         RechneParzellen()
     End Sub
     Private Sub SaveParzellen()
@@ -166,10 +167,11 @@ Partial Public Class frmWiesen
     End Sub
     Private Sub grdParzellen_MouseClick(sender As Object, e As MouseEventArgs) Handles grdParzellen.MouseClick
         ' Only a click in the delete column on a data row asks for confirmation.
-        If grdParzellen.MouseCol = 6 And grdParzellen.Row > 0 Then
+        Dim iMouseRow As Integer = grdParzellen.MouseRow
+        If grdParzellen.MouseCol = 6 And iMouseRow > 0 Then
             If MsgBox("Wollen Sie die Zeile wirklich löschen?", vbQuestion + vbYesNo, "Löschen...") = vbYes Then
-                conn.Execute("DELETE FROM grundparzellen WHERE Code = '" & Replace(grdParzellen(grdParzellen.Row, 0) & "", "'", "''") & "'")
-                grdParzellen.RemoveItem(grdParzellen.Row)
+                conn.Execute("DELETE FROM grundparzellen WHERE Code = '" & Replace(grdParzellen(iMouseRow, 0) & "", "'", "''") & "'")
+                grdParzellen.RemoveItem(iMouseRow)
             End If
         End If
     End Sub
@@ -240,6 +242,7 @@ Partial Public Class frmWiesen
             LoadWiese(grdWiesenSuche(1, 0))
             grdWiesenSuche.Focus()
         End If
+        rs.Close()
         ' Runs even with no hits, so the labels drop to 0 rows.
         RechneWiesen()
     End Sub

@@ -84,6 +84,19 @@ Public Class frmWiesenTests
     End Sub
 
     <Fact>
+    Public Sub ClickOnTheHeaderOfTheDeleteColumnDeletesNoParcel()
+        TestRun.Open()
+        conn.Execute("INSERT INTO Grundparzellen (Code, Parzellnr, kgbez, aktiv, parzellflaeche, wiesencode) VALUES ('P1', '1201/3', 'Tisens', -1, 800, 'G-101')")
+        Using d As New Dialogs, f As frmWiesen = Open()
+            f.tabMain.SelectedTab = f.tabParzellen
+            f.grdParzellen.Row = 1
+            ClickCell(f.grdParzellen, 0, 6)
+            Assert.Empty(d.Seen)
+            Assert.Equal(1L, TestRun.Scalar("SELECT COUNT(*) FROM Grundparzellen"))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub MeadowsAreSearchedAndTheChosenOneShown()
         TestRun.Open()
         CadastralFarm()
