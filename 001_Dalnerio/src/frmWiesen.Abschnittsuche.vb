@@ -224,6 +224,7 @@ Partial Public Class frmWiesen
             Call LoadWiesenabschnitt(grdWiesenabschnittSuche.Item(1, 0))
             grdWiesenabschnittSuche.Focus()
         End If
+        rsWork.Close()
 
         Call RechneParzellen()
     End Sub
