@@ -212,6 +212,7 @@ Partial Public Class frmWiesen
         Else
             MsgBox("Es sind keine Grundparzellen zum Importieren vorhanden !", MsgBoxStyle.Information, "Grundparzellen Importieren")
         End If
+        rst.Close()
     End Sub
 
     Private Sub SendGrundparzellen(ByVal parznr As String, ByVal kgnr As String, ByVal kgbez As String, ByVal parzflaeche As String, ByVal wnrCode As String)
@@ -266,6 +267,7 @@ Partial Public Class frmWiesen
         Else
             MsgBox("Es sind keine Wiesen zum Importieren vorhanden !", MsgBoxStyle.Information, "Wiesen Importieren")
         End If
+        rst.Close()
     End Sub
 
     Private Sub SendWiesen(ByVal art As String, ByVal sparz As String, ByVal skg As String, ByVal code As String, ByVal WName As String, ByVal gflaeche As String, ByVal wieseid As String)
@@ -283,6 +285,8 @@ Partial Public Class frmWiesen
                 rst.Fields("Parzellen").Value = sparz
                 rst.Fields("KG").Value = skg
                 rst.Update()
+                rst.Close()
+            Else
                 rst.Close()
             End If
         Else
@@ -346,5 +350,6 @@ Partial Public Class frmWiesen
         Else
             MsgBox("Es sind keine Wiesenabschnitte zum Importieren vorhanden !", MsgBoxStyle.Information, "Wiesenabschnitte Importieren")
         End If
+        rst.Close()
     End Sub
 End Class
