@@ -132,8 +132,8 @@ Partial Public Class frmWiesen
                     myrs.Fields("markflaeche").Value = 0
                 End If
                 myrs.Update()
-                myrs.Close()
             End If
+            myrs.Close()
 
         Else
             OpenParamRecordset(myrs, "Select * from wiesenabschnitte where verbandcode = ?", SearchCode, 3)
@@ -225,6 +225,7 @@ Partial Public Class frmWiesen
                 myrs.MoveNext()
             Loop Until myrs.EOF = True
         End If
+        myrs.Close()
         FindWiese()
         MsgBox("Wiesenaktualisierung fertig")
     End Sub
@@ -241,6 +242,7 @@ Partial Public Class frmWiesen
             ' parcels the result stays empty.
             strParznr = Mid(strParznr, 3)
         End If
+        myrs.Close()
         Return strParznr
     End Function
     Private Function GetKGWiese(ByVal code As String) As String
@@ -252,6 +254,7 @@ Partial Public Class frmWiesen
             strKG = myrs.Fields("kgbez").Value
 
         End If
+        myrs.Close()
         Return strKG
     End Function
 
@@ -303,6 +306,7 @@ Partial Public Class frmWiesen
                 myrs.MoveNext()
             Loop Until myrs.EOF = True
         End If
+        myrs.Close()
         LoadCombos()
         FindWiesenabschnitt("")
         ' An empty message suppresses the completion box.
