@@ -505,7 +505,7 @@ Public Class frmduengeplan
         rs.Fields("datum").Value = dtDatum.Text
         rs.Fields("nr").Value = DalnerioMod.IstNull(txtNr.Text)
         rs.Fields("betriebsleiter").Value = DalnerioMod.IstNull(txtBetriebsleiter.Text)
-        rs.Fields("flaeche").Value = DalnerioMod.IstNullN(CSng(txtflaeche.Text))
+        rs.Fields("flaeche").Value = DalnerioMod.IstNullN(If(txtflaeche.Text.Trim() = "", 0, CSng(txtflaeche.Text)))
 
         If cboBetrieb.SelectedIndex > 0 Then
             stxt = CType(cboBetrieb.SelectedItem, mytxtItem)
@@ -606,10 +606,14 @@ Public Class frmduengeplan
         If cboAnlage.SelectedIndex > 0 Then
             stxt = CType(cboAnlage.SelectedItem, mytxtItem)
             staganlage = stxt.mysData
+        Else
+            staganlage = ""
         End If
         If cboBetrieb.SelectedIndex > 0 Then
             stxt = CType(cboBetrieb.SelectedItem, mytxtItem)
             stagbetrieb = stxt.mysData
+        Else
+            stagbetrieb = ""
         End If
 
         If cboPhosphat.SelectedIndex > 0 Then
@@ -803,6 +807,7 @@ Public Class frmduengeplan
             staysd = DalnerioMod.IstNullN(rs.Fields("Gesamtnettoflaeche").Value)
             rs.Close()
         Else
+            staysd = "0"
             rs.Close()
         End If
         ' The area is shown with two decimals. Example: 1234.5 becomes 1,234.50 (separators follow
@@ -869,14 +874,14 @@ Public Class frmduengeplan
         cCode = lblcode.Text
 
         Try
-            LL.SetDataBinding(InitDataReader(cCode))
-            ' The data binding is set before the Verband check, so a missing Verband still opens
-            ' the reader.
+            ' The data binding is set after the Verband check and only for a known report, so no
+            ' reader is opened when no report is shown.
             If bVerband = "" Then
                 MsgBox("Dem ausgewählten Betrieb wurde keine Genossenschaft zugewiesen !", MsgBoxStyle.Information, "Betrieb")
                 cboBetrieb.Focus()
                 Exit Sub
             End If
+            If bVerband = "GARVIVO" Or bVerband = "VOG" Then LL.SetDataBinding(InitDataReader(cCode))
 
             ' Only "GARVIVO" and "VOG" choose a report. Any other non-empty Verband does nothing and
             ' shows no message. Print and Design follow the same rule.
@@ -974,12 +979,12 @@ Public Class frmduengeplan
         cCode = lblcode.Text
 
         Try
-            LL.SetDataBinding(InitDataReader(cCode))
             If bVerband = "" Then
                 MsgBox("Dem ausgewählten Betrieb wurde keine Genossenschaft zugewiesen !", MsgBoxStyle.Information, "Betrieb")
                 cboBetrieb.Focus()
                 Exit Sub
             End If
+            If bVerband = "GARVIVO" Or bVerband = "VOG" Then LL.SetDataBinding(InitDataReader(cCode))
 
             If bVerband = "GARVIVO" Then
                 LL.Print(0, LlProject.List, sAppPath & "\reports\Duengeplan_GARVIVO.lst", False, LlPrintMode.Normal, LlBoxType.StandardWait, Me.Handle, "Wartungsplan", True, "")
@@ -1028,12 +1033,12 @@ Public Class frmduengeplan
         cCode = lblcode.Text
 
         Try
-            LL.SetDataBinding(InitDataReader(cCode))
             If bVerband = "" Then
                 MsgBox("Dem ausgewählten Betrieb wurde keine Genossenschaft zugewiesen !", MsgBoxStyle.Information, "Betrieb")
                 cboBetrieb.Focus()
                 Exit Sub
             End If
+            If bVerband = "GARVIVO" Or bVerband = "VOG" Then LL.SetDataBinding(InitDataReader(cCode))
 
             If bVerband = "GARVIVO" Then
                 LL.Design(0, Me.Handle, "", LlProject.List, sAppPath & "\reports\Duengeplan_GARVIVO.lst", False)
@@ -1171,7 +1176,7 @@ Public Class frmduengeplan
         If e.Col = 5 And grdduenger.Row > 0 Then grdduenger(e.Row, 6) = CDbl(DalnerioMod.IstNullN(grdduenger(e.Row, 5))) / 10000 * CDbl(DalnerioMod.IstNullN(txtflaeche.Text))
         ' This is the inverse of the line above. Example: 50 on 2500 m² gives 50 / 2500 * 10000 =
         ' 200 per ha.
-        If e.Col = 6 And grdduenger.Row > 0 Then grdduenger(e.Row, 5) = CDbl(DalnerioMod.IstNullN(grdduenger(e.Row, 6))) / CDbl(DalnerioMod.IstNullN(txtflaeche.Text)) * 10000
+        If e.Col = 6 And grdduenger.Row > 0 AndAlso CDbl(DalnerioMod.IstNullN(txtflaeche.Text)) <> 0 Then grdduenger(e.Row, 5) = CDbl(DalnerioMod.IstNullN(grdduenger(e.Row, 6))) / CDbl(DalnerioMod.IstNullN(txtflaeche.Text)) * 10000
 
     End Sub
 
@@ -1194,7 +1199,7 @@ Public Class frmduengeplan
     Private Sub cmdAddRow_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdAddRow.Click
         grdduenger.AddItem("")
         AddDelPic(grdduenger, grdduenger.Rows.Count - 1, 10)
-        grdduenger(grdduenger.Row, 4) = "B"
+        grdduenger(grdduenger.Rows.Count - 1, 4) = "B"
     End Sub
 
 

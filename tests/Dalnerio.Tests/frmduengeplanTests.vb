@@ -95,6 +95,21 @@ Public Class frmduengeplanTests
     End Sub
 
     <Fact>
+    Public Sub NewPlanWithoutAreaGetsNoAmountPerHectare()
+        TestRun.Open()
+        SoilData()
+        conn.Execute("INSERT INTO Wiesen (Code, Wiesenname, Aktiv) VALUES ('W3', 'Brache', -1)")
+        Using d As New Dialogs, f As frmduengeplan = OpenPlan()
+            f.cmdNew.PerformClick()
+            TypeCell(f.grdduenger, 1, 3, "Kali 60")
+            TypeCell(f.grdduenger, 1, 6, "50")
+            Assert.Null(f.grdduenger(1, 5))
+            Pick(f.cboAnlage, "Brache")
+            Assert.Equal("0,00", f.txtflaeche.Text)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ChangedPlanIsSavedWhenAnotherIsChosen()
         TestRun.Open()
         SoilData()
@@ -105,6 +120,22 @@ Public Class frmduengeplanTests
             f.grdresults.Row = 2
             Assert.Contains("Änderungen speichern", d.Seen.Single)
             Assert.Equal("11", TestRun.Scalar("SELECT Nr FROM Bodenanalyse WHERE Code = 'P1'"))
+            Assert.Equal("2", f.txtNr.Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub PlanWhosePlantIsClearedIsSavedWithoutArea()
+        TestRun.Open()
+        SoilData()
+        SoilAnalysis("P1", 2026, "W1", 1, "2026-03-01")
+        SoilAnalysis("P2", 2026, "W2", 2, "2026-04-01")
+        Using d As New Dialogs, f As frmduengeplan = OpenPlan()
+            Pick(f.cboAnlage, "")
+            f.cmdSave.PerformClick()
+            Assert.Equal("'' 0.0", TestRun.Scalar("SELECT quote(Anlage) || ' ' || Flaeche FROM Bodenanalyse WHERE Code = 'P1'"))
+            f.grdresults.Row = 2
+            Assert.Empty(d.Seen)
             Assert.Equal("2", f.txtNr.Text)
         End Using
     End Sub
