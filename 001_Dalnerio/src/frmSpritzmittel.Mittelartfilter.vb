@@ -56,8 +56,8 @@ Partial Public Class frmSpritzmittel
             LoadMittelwirkstoffe(grdSpritzmittelSuche.Item(1, 0), grdSpritzmittelSuche.Item(1, 2))
 
             grdSpritzmittelSuche.Focus()
-            rs.Close()
         End If
+        rs.Close()
         ' The header row is not counted, so an empty list shows 0.
         lblMittelCount.Text = grdSpritzmittelSuche.Rows.Count - 1 & " Mittel vorh."
     End Sub
@@ -103,8 +103,8 @@ Partial Public Class frmSpritzmittel
             LoadMittelwirkstoffe(grdSpritzmittelSuche.Item(1, 0), grdSpritzmittelSuche.Item(1, 2))
 
             grdSpritzmittelSuche.Focus()
-            rs.Close()
         End If
+        rs.Close()
         ' The header row is not counted, so an empty list shows 0.
         lblMittelCount.Text = grdSpritzmittelSuche.Rows.Count - 1 & " Mittel vorh."
 
@@ -151,8 +151,8 @@ Partial Public Class frmSpritzmittel
             LoadMittelwirkstoffe(grdSpritzmittelSuche.Item(1, 0), grdSpritzmittelSuche.Item(1, 2))
 
             grdSpritzmittelSuche.Focus()
-            rs.Close()
         End If
+        rs.Close()
         ' The header row is not counted, so an empty list shows 0.
         lblMittelCount.Text = grdSpritzmittelSuche.Rows.Count - 1 & " Mittel vorh."
 
@@ -201,8 +201,8 @@ Partial Public Class frmSpritzmittel
             LoadMittelwirkstoffe(grdSpritzmittelSuche.Item(1, 0), grdSpritzmittelSuche.Item(1, 2))
 
             grdSpritzmittelSuche.Focus()
-            rs.Close()
         End If
+        rs.Close()
         ' The header row is not counted, so an empty list shows 0.
         lblMittelCount.Text = grdSpritzmittelSuche.Rows.Count - 1 & " Mittel vorh."
     End Sub
