@@ -301,6 +301,7 @@ Partial Public Class frmSpritzmittel
             MsgBox("Es gbit Mittel ohne Einheit in den Stammdaten", vbCritical, "Mittel ohne Angabe der Einheit")
             showmittelohneEinheit(nWirtschaftsJahr)
         End If
+        rs14.Close()
     End Sub
 
     Private Sub AlleMittelAktualisierenTotal()
