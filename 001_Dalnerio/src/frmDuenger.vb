@@ -1061,12 +1061,13 @@ Public Class frmDuenger
             Loop While Not (rsLst.EOF)
         End If
         rsLst.Close()
-        ' If the current year has no stock rows, the grid is left as it was.
-        If sMittelCode.Length <= 0 Then Exit Sub
-        ' Drops the trailing " OR " (4 characters). For codes A and B the filter becomes "AND (NOT
-        ' (Mittel.Code = 'A' OR Mittel.Code = 'B'))".
-        sMittelCode = Mid(sMittelCode, 1, sMittelCode.Length - 4)
-        sMittelCode = "AND (NOT (" & sMittelCode & "))"
+        ' If the current year has no stock rows, no fertiliser is excluded.
+        If sMittelCode.Length > 0 Then
+            ' Drops the trailing " OR " (4 characters). For codes A and B the filter becomes "AND
+            ' (NOT (Mittel.Code = 'A' OR Mittel.Code = 'B'))".
+            sMittelCode = Mid(sMittelCode, 1, sMittelCode.Length - 4)
+            sMittelCode = "AND (NOT (" & sMittelCode & "))"
+        End If
         sSql = "SELECT Mittel.Code, Mittel.Bezeichnung, MittelArt.Mittelart, Mittel.aktiv"
         sSql = sSql & " FROM (Mittel LEFT OUTER JOIN"
         sSql = sSql & " MittelArt ON Mittel.Mittelart = MittelArt.Code)"

@@ -61,6 +61,18 @@ Public Class frmDuengerTests
     End Sub
 
     <Fact>
+    Public Sub WithoutStockRowsEveryFertiliserIsListedAsUnused()
+        TestRun.Open()
+        Fertiliser("D1", "Kali 60")
+        Fertiliser("D2", "Kalkammon")
+        Using d As New Dialogs, f As frmDuenger = Open()
+            f.AlleImWirtschaftsjahrVerwendetenDüngerAnzeigenToolStripMenuItem.PerformClick()
+            f.AlleImWirtschaftsjahrNichtVerwendetenDüngerAnzeigenToolStripMenuItem.PerformClick()
+            Assert.Equal("Kali 60,Kalkammon", String.Join(",", Enumerable.Range(1, f.grdDuenger.Rows.Count - 1).Select(Function(r) f.grdDuenger(r, 1))))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub NewFertiliserIsSavedWithItsListsAndAChangeIsSavedOnRowChange()
         TestRun.Open()
         Fertiliser("D1", "Kali 60")
