@@ -196,8 +196,8 @@ Public Class frmMateriallager
             If rs.EOF = False And rs.BOF = False Then
                 sEinheitCode = IstNull(rs.Fields("einheitcode").Value)
                 grdLager(grdLager.Row, 2) = sEinheitCode
-                rs.Close()
             End If
+            rs.Close()
             rs.Open("SELECT * FROM Materiallager WHERE Code = '" & SqlStr(grdLager(grdLager.Row, 0)) & "'" & "and betriebscode = '" & SqlStr(sBcode) & "'", conn, , ADODB.LockTypeEnum.adLockPessimistic)
             If rs.EOF = True And rs.BOF = True Then
                 rs.AddNew()
