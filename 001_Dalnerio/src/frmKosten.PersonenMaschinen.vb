@@ -211,8 +211,8 @@ Partial Public Class frmKosten
                 rs2.Update()
                 rs2.MoveNext()
             Loop
-            rs2.Close()
         End If
+        rs2.Close()
         rs2 = Nothing
     End Sub
 
