@@ -69,10 +69,9 @@ Partial Public Class frmKosten
                 End With
                 ' The cursor is moved to row a, found from row 0 by the same display text.
                 MsgBox("Maschine " & " " & grdMaschinenkosten.GetCellRange(grdMaschinenkosten.Row, 1).DataDisplay & " schon vorhanden !", MsgBoxStyle.Information, "Maschine")
-                ' Clearing both the code and the key leaves a blank row, which the empty-code exit
-                ' will not save.
+                ' Only the code is cleared; the empty-code exit will not save the blank row. A
+                ' saved row keeps its key, so a later valid choice updates its record.
                 grdMaschinenkosten.Item(grdMaschinenkosten.Row, 1) = vbNullString
-                grdMaschinenkosten.Item(grdMaschinenkosten.Row, 0) = vbNullString
                 grdMaschinenkosten.Select(a, 1)
                 e.Cancel = True
             End If
@@ -149,7 +148,6 @@ Partial Public Class frmKosten
                 End With
                 MsgBox("Mittel " & " " & grdMittelkosten.GetCellRange(grdMittelkosten.Row, 1).DataDisplay & " schon vorhanden !", MsgBoxStyle.Information, "Mittel")
                 grdMittelkosten.Item(grdMittelkosten.Row, 1) = vbNullString
-                grdMittelkosten.Item(grdMittelkosten.Row, 0) = vbNullString
                 grdMittelkosten.Select(a, 1)
                 e.Cancel = True
             End If
