@@ -186,10 +186,9 @@ Partial Public Class frmKosten
                 ' nRow is the first row with the same code, starting the search at row 0.
                 nRow = grdMaterialkosten.FindRow(grdMaterialkosten.GetCellRange(grdMaterialkosten.Row, 1).DataDisplay, 0, 1, True, True, False)
                 MsgBox("Material  " & grdMaterialkosten.GetCellRange(grdMaterialkosten.Row, 1).DataDisplay & " schon vorhanden !", MsgBoxStyle.Information, "Material")
-                ' Clearing code and key leaves this row unsaved; the selection moves to the row
-                ' that already holds the material.
+                ' Only the code is cleared; a saved row keeps its key, so a later valid choice
+                ' updates its record. The selection moves to the row holding the material.
                 grdMaterialkosten.Item(grdMaterialkosten.Row, 1) = Nothing
-                grdMaterialkosten.Item(grdMaterialkosten.Row, 0) = Nothing
                 grdMaterialkosten.Select(nRow, 1)
                 e.Cancel = True
             End If
