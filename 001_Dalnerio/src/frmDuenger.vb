@@ -482,10 +482,9 @@ Public Class frmDuenger
             Else
                 nind = grdDuengerNaehrstoffe.FindRow(grdDuengerNaehrstoffe.GetCellRange(grdDuengerNaehrstoffe.Row, 1).DataDisplay, 0, 1, True, True, False)
                 MsgBox("Nährstoff  " & grdDuengerNaehrstoffe.GetCellRange(grdDuengerNaehrstoffe.Row, 1).DataDisplay & " schon vorhanden !", MsgBoxStyle.Information, "Nährstoff")
-                ' The edited row is emptied, and the selection moves to the row FindRow returns
-                ' for the duplicate name.
+                ' The nutrient is cleared but a saved row keeps its key, so a later valid choice
+                ' updates its record. The selection moves to the row FindRow returns for the name.
                 grdDuengerNaehrstoffe.Item(grdDuengerNaehrstoffe.Row, 1) = Nothing
-                grdDuengerNaehrstoffe.Item(grdDuengerNaehrstoffe.Row, 0) = Nothing
                 grdDuengerNaehrstoffe.Select(nind, 1)
                 e.Cancel = True
             End If
