@@ -7,6 +7,7 @@ Partial Public Class frmKosten
             If MsgBox("Wollen Sie die Zeile wirklich löschen?", vbYesNo + vbQuestion, "Löschen...") = vbYes Then
                 conn.Execute("DELETE FROM kostenversteigerungskategorie WHERE Code = '" & Replace(grdKategorieVersteigerung(grdKategorieVersteigerung.Row, 0) & "", "'", "''") & "'")
                 grdKategorieVersteigerung.RemoveItem(grdKategorieVersteigerung.Row)
+                LoadGridCombos()
             End If
         End If
     End Sub
