@@ -57,8 +57,10 @@ Partial Class frmLager
         rs.Close()
 
 
+        Dim rdr As OleDb.OleDbDataReader = Nothing
         Try
-            LLlager.SetDataBinding(InitDataReader())
+            rdr = InitDataReader()
+            LLlager.SetDataBinding(rdr)
             'hier erfolgt die Auswahl des Names der listlabel Vorlage
             '--------------------------------------------------------------------
             'bei Betriebe die nicht zu einer Genossenschaft gehören, konnt der Druck
@@ -102,6 +104,8 @@ Partial Class frmLager
             ' Only List & Label errors are caught here. Database errors raised above this block
             ' are not.
             MessageBox.Show("Information: " & ex.Message & vbNewLine, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        Finally
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
     End Sub
 
