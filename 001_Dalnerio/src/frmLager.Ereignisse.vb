@@ -97,8 +97,10 @@ Partial Public Class frmLager
         rs.Close()
 
 
+        Dim rdr As OleDb.OleDbDataReader = Nothing
         Try
-            LLlager.SetDataBinding(InitDataReader())
+            rdr = InitDataReader()
+            LLlager.SetDataBinding(rdr)
             ' The check runs after the data binding. An association other than GARVIVO or VOG opens no
             ' designer and shows no message.
             If sBGenossenschaft = "" Then
@@ -125,6 +127,8 @@ Partial Public Class frmLager
         Catch LlEx As evrilix.ListLabel13.ListLabelException
             ' Errors from the report designer are shown to the user and do not propagate.
             MessageBox.Show("Information: " + LlEx.Message + vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        Finally
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
 
     End Sub
@@ -271,8 +275,10 @@ Partial Public Class frmLager
     ''' The complete report does not depend on the farm's association, so it has no farm lookup.
     ''' </summary>
     Private Sub DesignKomplettToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DesignKomplettToolStripMenuItem.Click
+        Dim rdr As OleDb.OleDbDataReader = Nothing
         Try
-            LLlager.SetDataBinding(InitDataReader())
+            rdr = InitDataReader()
+            LLlager.SetDataBinding(rdr)
             If radPfl.Checked = True Then
                 LLlager.Design(0, Handle, "", evrilix.ListLabel13.LlProject.List, sAppPath & "\reports\globalgaplager_komplett_pfl.lst", False)
             ElseIf radDuenger.Checked = True Then
@@ -280,6 +286,8 @@ Partial Public Class frmLager
             End If
         Catch LlEx As evrilix.ListLabel13.ListLabelException
             MessageBox.Show("Information: " + LlEx.Message + vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        Finally
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
 
     End Sub
@@ -288,8 +296,10 @@ Partial Public Class frmLager
         ' The stock is recalculated before the data is bound, so the preview shows current
         ' amounts.
         Lagerberechnung(True, True)
+        Dim rdr As OleDb.OleDbDataReader = Nothing
         Try
-            LLlager.SetDataBinding(InitDataReader())
+            rdr = InitDataReader()
+            LLlager.SetDataBinding(rdr)
             If radPfl.Checked = True Then
                 LLlager.Print(0, evrilix.ListLabel13.LlProject.List, sAppPath & "\reports\globalgaplager_komplett_pfl.lst", False, evrilix.ListLabel13.LlPrintMode.PrintModeDisplay, evrilix.ListLabel13.LlBoxType.StandardBox, Handle, "Lagerausdruck", False, "")
             ElseIf radDuenger.Checked = True Then
@@ -299,6 +309,8 @@ Partial Public Class frmLager
 
         Catch LlEx As evrilix.ListLabel13.ListLabelException
             MessageBox.Show("Information: " + LlEx.Message + vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        Finally
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
 
     End Sub
@@ -307,8 +319,10 @@ Partial Public Class frmLager
         ' The stock is recalculated before printing, as in the preview, so the printout matches
         ' the preview.
         Lagerberechnung(True, True)
+        Dim rdr As OleDb.OleDbDataReader = Nothing
         Try
-            LLlager.SetDataBinding(InitDataReader())
+            rdr = InitDataReader()
+            LLlager.SetDataBinding(rdr)
             If radPfl.Checked = True Then
                 LLlager.Print(0, evrilix.ListLabel13.LlProject.List, sAppPath & "\reports\globalgaplager_komplett_pfl.lst", False, evrilix.ListLabel13.LlPrintMode.PrintModePrinter, evrilix.ListLabel13.LlBoxType.StandardBox, Handle, "Lagerausdruck", True, "")
             ElseIf radDuenger.Checked = True Then
@@ -317,6 +331,8 @@ Partial Public Class frmLager
 
         Catch LlEx As evrilix.ListLabel13.ListLabelException
             MessageBox.Show("Information: " + LlEx.Message + vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        Finally
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
     End Sub
 
