@@ -47,7 +47,7 @@ Partial Public Class frmWartungsplan
             lblverband.Text = sVerband
         End If
         rsSearch.Close()
-        rsSearch.Open(CreateCodeCommand("select * from wartungsplan where code = ?", lblSpruehCode.Text), , CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
+        rsSearch.Open(CreateCodeCommand("select * from wartungsplan where code = ? and wirtschaftsjahr = " & CStr(nWirtschaftsJahr), lblSpruehCode.Text), , CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
         If rsSearch.EOF = True And rsSearch.BOF = True Then
             rsSearch.AddNew()
         End If
