@@ -169,10 +169,10 @@ Partial Public Class frmWartungsplan
 
         'Erst die Kopfdaten:
 
-        rs.Open("select * from wartungsplan where code = '" & Replace(lblFertigCode.Text, "'", "''") & "'", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
+        rs.Open("select * from wartungsplan where code = '" & Replace(lblFertigCode.Text, "'", "''") & "' and wirtschaftsjahr = " & nWirtschaftsJahr, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
 
-        ' The header is looked up by code alone. An existing row is overwritten in place,
-        ' including its Wirtschaftsjahr, and a new row is added only when none exists.
+        ' The header is looked up by code and year. An existing row is overwritten in place,
+        ' and a new row is added only when none exists.
         If rs.EOF And rs.BOF Then
             rs.AddNew()
         End If
