@@ -187,14 +187,14 @@ Partial Public Class frmWartungsplan
         mysql = mysql & " WHERE (Betriebe.Code = '" & Replace(MaschinenBetrieb, "'", "''") & "')"
 
         ' Verband comes from the farm's marketing operation. If no row matches, myVerband stays
-        ' empty and lblverband keeps its old text.
+        ' empty and lblverband is set empty as well.
         temprst.Open(mysql, DalnerioMod.conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         If Not temprst.EOF And Not temprst.BOF Then
             myVerband = DalnerioMod.IstNull(temprst.Fields("Verband").Value)
-            ' lblverband decides whether the _garvivo or the _vog report layout is used later.
-            lblverband.Text = myVerband
         End If
         temprst.Close()
+        ' lblverband decides whether the _garvivo or the _vog report layout is used later.
+        lblverband.Text = myVerband
 
         'Header speichern
         temprst.Open("select * from wartungsplan where code = '" & Replace(lblduengercode.Text, "'", "''") & "' and wirtschaftsjahr = " & DalnerioMod.nWirtschaftsJahr, DalnerioMod.conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)

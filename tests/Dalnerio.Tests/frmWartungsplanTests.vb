@@ -233,6 +233,23 @@ Public Class frmWartungsplanTests
     End Sub
 
     <Fact>
+    Public Sub NewSpreaderPlanOfAFarmWithoutAssociationIsNotPrintedInTheGarvivoLayoutOfThePlanShown()
+        TestRun.Open()
+        Farms()
+        conn.Execute("INSERT INTO Betriebe (Code, Firma, Nachname, Vorname, Aktiv) VALUES ('B3', 'Hof Drei', 'Kofler', 'Paul', -1)")
+        Plan("D1", "DU", "B1", "M1", "GARVIVO")
+        Using d As New Dialogs, f As frmWartungsplan = Open(2)
+            f.cmdAddDuengerstreuer.PerformClick()
+            f.cboBetriebDuenger.SelectedIndex = f.cboBetriebDuenger.FindStringExact("Hof Drei Kofler Paul")
+            f.cboMaschineDuenger.SelectedIndex = 0
+            f.cmdSaveDuengerstreuer.PerformClick()
+            f.cmdPreviewDuenger.PerformClick()
+            Assert.Equal("", Report("WartungsplanDuengerstreuer_garvivo"))
+            Assert.NotEqual("", Report("WartungsplanDuengerstreuer_vog"))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub FertigationPlanIsSavedLoadedAndDeleted()
         TestRun.Open()
         Farms()
