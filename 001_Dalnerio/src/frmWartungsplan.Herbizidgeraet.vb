@@ -145,9 +145,9 @@ Partial Public Class frmWartungsplan
 
         If Not rs.EOF And Not rs.BOF Then
             sVerband = IstNull(rs.Fields("Verband").Value)
-            lblverband.Text = sVerband
         End If
         rs.Close()
+        lblverband.Text = sVerband
 
         ' An existing row with this code and year is overwritten, otherwise a new one is added.
         rs.Open("select * from wartungsplan where code = '" & Replace(lblHerbizidCode.Text, "'", "''") & "' and wirtschaftsjahr = " & nWirtschaftsJahr, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
