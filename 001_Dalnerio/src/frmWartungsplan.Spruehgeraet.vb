@@ -44,9 +44,9 @@ Partial Public Class frmWartungsplan
         rsSearch.Open(CreateCodeCommand(sSQL, sBetrieb), , CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
         If rsSearch.EOF = False And rsSearch.BOF = False Then
             sVerband = IstNull(rsSearch.Fields("Verband").Value)
-            lblverband.Text = sVerband
         End If
         rsSearch.Close()
+        lblverband.Text = sVerband
         rsSearch.Open(CreateCodeCommand("select * from wartungsplan where code = ? and wirtschaftsjahr = " & CStr(nWirtschaftsJahr), lblSpruehCode.Text), , CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
         If rsSearch.EOF = True And rsSearch.BOF = True Then
             rsSearch.AddNew()
