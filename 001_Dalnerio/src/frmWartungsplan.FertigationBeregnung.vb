@@ -160,12 +160,12 @@ Partial Public Class frmWartungsplan
 
 
         ' If the farm has no matching row in the inner join, verband stays empty and is stored
-        ' that way, and lblverband keeps its previous text.
+        ' that way, and lblverband is set empty as well.
         If rs.EOF = False And rs.BOF = False Then
             verband = IstNull(rs.Fields("Verband").Value)
-            lblverband.Text = verband
         End If
         rs.Close()
+        lblverband.Text = verband
 
         'Erst die Kopfdaten:
 
