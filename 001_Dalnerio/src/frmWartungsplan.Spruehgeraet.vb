@@ -170,8 +170,10 @@ Partial Public Class frmWartungsplan
 
         Dim sCode = lblSpruehCode.Text
 
+        Dim rdr As OleDb.OleDbDataReader = Nothing
         Try
-            LL.SetDataBinding(InitDataReader(sCode))
+            rdr = InitDataReader(sCode)
+            LL.SetDataBinding(rdr)
             If lblverband.Text = "GARVIVO" Then
                 LL.Print(0, evrilix.ListLabel13.LlProject.List, sAppPath & "\reports\WartungsplanSpruehgeraet_garvivo.lst", False, evrilix.ListLabel13.LlPrintMode.Preview, evrilix.ListLabel13.LlBoxType.StandardWait, Me.Handle, "Wartungsplan Sprühgerät")
             Else
@@ -181,6 +183,8 @@ Partial Public Class frmWartungsplan
             End If
         Catch exLL As evrilix.ListLabel13.ListLabelException
             MessageBox.Show("Information: " & exLL.Message & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        Finally
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
     End Sub
 
@@ -214,8 +218,10 @@ Partial Public Class frmWartungsplan
     Private Sub cmdDesign_Click(sender As Object, e As EventArgs) Handles cmdDesign.Click
         Dim sCode = lblSpruehCode.Text
 
+        Dim rdr As OleDb.OleDbDataReader = Nothing
         Try
-            LL.SetDataBinding(InitDataReader(sCode))
+            rdr = InitDataReader(sCode)
+            LL.SetDataBinding(rdr)
             If lblverband.Text = "GARVIVO" Then
                 LL.Design(0, Me.Handle, "", evrilix.ListLabel13.LlProject.List, sAppPath & "\reports\wartungsplanspruehgeraet_garvivo.lst", False)
             Else
@@ -226,6 +232,8 @@ Partial Public Class frmWartungsplan
         Catch exLL As evrilix.ListLabel13.ListLabelException
             MessageBox.Show("Information: " & exLL.Message & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
 
+        Finally
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
     End Sub
 
