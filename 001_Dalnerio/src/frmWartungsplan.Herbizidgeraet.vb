@@ -261,10 +261,12 @@ Partial Public Class frmWartungsplan
 
         Dim sListe As String = lblSpruehCode.Text
 
+        Dim rdr As OleDb.OleDbDataReader = Nothing
         Try
             ' The data binding uses the sprayer code. The report file depends on whether the
             ' association is "GARVIVO".
-            LL.SetDataBinding(InitDataReader(sListe))
+            rdr = InitDataReader(sListe)
+            LL.SetDataBinding(rdr)
 
             If lblverband.Text = "GARVIVO" Then
                 ' Normal mode prints directly, whereas the herbicide button below opens a preview.
@@ -275,6 +277,8 @@ Partial Public Class frmWartungsplan
 
         Catch ex As ListLabelException
             MessageBox.Show("Information: " & ex.Message & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        Finally
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
 
     End Sub
@@ -305,8 +309,10 @@ Partial Public Class frmWartungsplan
     Private Sub cmdPreviewHerbizid_Click(sender As Object, e As EventArgs) Handles cmdPreviewHerbizid.Click
         Dim sListe As String = lblHerbizidCode.Text
 
+        Dim rdr As OleDb.OleDbDataReader = Nothing
         Try
-            LLHerbizid.SetDataBinding(InitDataReader(sListe))
+            rdr = InitDataReader(sListe)
+            LLHerbizid.SetDataBinding(rdr)
 
             If lblverband.Text = "GARVIVO" Then
                 LLHerbizid.Print(0, LlProject.List, sAppPath & "\reports\WartungsplanHerbizidgeraet_garvivo.lst", False, LlPrintMode.Preview, LlBoxType.StandardWait, Me.Handle, "Wartungsplan Herbizidgerät", False, "")
@@ -315,6 +321,8 @@ Partial Public Class frmWartungsplan
             End If
         Catch ex As ListLabelException
             MessageBox.Show("Information: " & ex.Message & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        Finally
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
 
     End Sub
