@@ -84,9 +84,11 @@ Partial Public Class frmWartungsplan
         Dim myCode As String
         myCode = Me.lblHerbizidCode.Text
 
+        Dim rdr As OleDb.OleDbDataReader = Nothing
         Try
             With LLHerbizid
-                .SetDataBinding(InitDataReader(myCode))
+                rdr = InitDataReader(myCode)
+                .SetDataBinding(rdr)
                 ' Only the exact text "GARVIVO" selects the _garvivo layout. Any other value, including
                 ' empty, uses _vog.
                 If lblverband.Text = "GARVIVO" Then
@@ -97,6 +99,8 @@ Partial Public Class frmWartungsplan
             End With
         Catch e1 As evrilix.ListLabel13.ListLabelException
             MessageBox.Show("Information: " & e1.Message & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        Finally
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
 
     End Sub
@@ -309,9 +313,11 @@ Partial Public Class frmWartungsplan
         Dim myCode As String
         myCode = Me.lblduengercode.Text
 
+        Dim rdr As OleDb.OleDbDataReader = Nothing
         Try
             With LLDuenger
-                .SetDataBinding(InitDataReader(myCode))
+                rdr = InitDataReader(myCode)
+                .SetDataBinding(rdr)
                 If lblverband.Text = "GARVIVO" Then
                     .Design(0, Me.Handle, "", evrilix.ListLabel13.LlProject.List, sAppPath & "\reports\wartungsplanDuengerstreuer_garvivo.lst", False)
                 Else
@@ -320,6 +326,8 @@ Partial Public Class frmWartungsplan
             End With
         Catch e1 As evrilix.ListLabel13.ListLabelException
             MessageBox.Show("Information: " & e1.Message & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        Finally
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
 
     End Sub
@@ -328,11 +336,13 @@ Partial Public Class frmWartungsplan
 
         Dim myCode As String
         myCode = Me.lblduengercode.Text
+        Dim rdr As OleDb.OleDbDataReader = Nothing
         Try
             With LLDuenger
                 ' The data reader is bound for the current plan code before each preview, print or
                 ' design call.
-                .SetDataBinding(InitDataReader(myCode))
+                rdr = InitDataReader(myCode)
+                .SetDataBinding(rdr)
                 If lblverband.Text = "GARVIVO" Then
                     ' Preview mode shows the report on screen. The Print handler uses Normal mode
                     ' to send it to the printer.
@@ -344,6 +354,8 @@ Partial Public Class frmWartungsplan
         Catch e1 As evrilix.ListLabel13.ListLabelException
             ' List & Label errors during preview are shown as information, not raised further.
             System.Windows.Forms.MessageBox.Show("Information: " & e1.Message & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        Finally
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
 
     End Sub
@@ -353,10 +365,12 @@ Partial Public Class frmWartungsplan
         Dim myCode As String
         myCode = Me.lblduengercode.Text
 
+        Dim rdr As OleDb.OleDbDataReader = Nothing
         Try
             With LLDuenger
 
-                .SetDataBinding(InitDataReader(myCode))
+                rdr = InitDataReader(myCode)
+                .SetDataBinding(rdr)
 
                 If lblverband.Text = "GARVIVO" Then
                     .Print(0, evrilix.ListLabel13.LlProject.List, sAppPath & "\reports\WartungsplanDuengerstreuer_garvivo.lst", False, evrilix.ListLabel13.LlPrintMode.Normal, evrilix.ListLabel13.LlBoxType.StandardWait, Me.Handle, "Wartungsplan", True, "")
@@ -366,6 +380,8 @@ Partial Public Class frmWartungsplan
             End With
         Catch e1 As evrilix.ListLabel13.ListLabelException
             System.Windows.Forms.MessageBox.Show("Information: " & e1.Message & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        Finally
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
 
     End Sub
