@@ -7,9 +7,11 @@ Partial Public Class frmWartungsplan
 
         Dim params As String = lblHerbizidCode.Text
 
+        Dim rdr As OleDb.OleDbDataReader = Nothing
         Try
 
-            LLHerbizid.SetDataBinding(InitDataReader(params))
+            rdr = InitDataReader(params)
+            LLHerbizid.SetDataBinding(rdr)
             ' Any value other than "GARVIVO", including an empty label, selects the _vog layout.
             If lblverband.Text = "GARVIVO" Then
                 LLHerbizid.Print(0, evrilix.ListLabel13.LlProject.List, DalnerioMod.sAppPath & "\reports\WartungsplanHerbizidgeraet_garvivo.lst", False, evrilix.ListLabel13.LlPrintMode.Normal, evrilix.ListLabel13.LlBoxType.StandardWait, Me.Handle, "Wartungsplan", True, "")
@@ -22,6 +24,8 @@ Partial Public Class frmWartungsplan
             ' Only List & Label exceptions are caught here. Any other error propagates to the
             ' caller.
             MessageBox.Show("Information: " + ex.Message + vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        Finally
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
 
     End Sub
@@ -336,9 +340,11 @@ Partial Public Class frmWartungsplan
 
         Dim params As String = lblFertigCode.Text
 
+        Dim rdr As OleDb.OleDbDataReader = Nothing
         Try
 
-            LLFertig.SetDataBinding(InitDataReader(params))
+            rdr = InitDataReader(params)
+            LLFertig.SetDataBinding(rdr)
             ' If neither radio button is checked, no designer opens.
             If radBeregnung.Checked Then
                 LLFertig.Design(0, Me.Handle, "", evrilix.ListLabel13.LlProject.List, DalnerioMod.sAppPath & "\reports\wartungsplanBeregnung.lst", False)
@@ -350,6 +356,8 @@ Partial Public Class frmWartungsplan
         Catch ex As evrilix.ListLabel13.ListLabelException
             MessageBox.Show("Information: " & ex.Message & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
 
+        Finally
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
 
 
@@ -359,9 +367,11 @@ Partial Public Class frmWartungsplan
 
         Dim params As String = lblFertigCode.Text
 
+        Dim rdr As OleDb.OleDbDataReader = Nothing
         Try
 
-            LLFertig.SetDataBinding(InitDataReader(params))
+            rdr = InitDataReader(params)
+            LLFertig.SetDataBinding(rdr)
             If radBeregnung.Checked Then
                 LLFertig.Print(0, evrilix.ListLabel13.LlProject.List, DalnerioMod.sAppPath & "\reports\WartungsplanBeregnung.lst", False, evrilix.ListLabel13.LlPrintMode.Preview, evrilix.ListLabel13.LlBoxType.StandardWait, Me.Handle, "Wartungsplan Beregnung", False, "")
 
@@ -371,6 +381,8 @@ Partial Public Class frmWartungsplan
 
         Catch ex As evrilix.ListLabel13.ListLabelException
             MessageBox.Show("Information: " + ex.Message + vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        Finally
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
 
     End Sub
@@ -380,9 +392,11 @@ Partial Public Class frmWartungsplan
 
         Dim params As String = lblFertigCode.Text
 
+        Dim rdr As OleDb.OleDbDataReader = Nothing
         Try
 
-            LLFertig.SetDataBinding(InitDataReader(params))
+            rdr = InitDataReader(params)
+            LLFertig.SetDataBinding(rdr)
             If radBeregnung.Checked Then
                 LLFertig.Print(0, evrilix.ListLabel13.LlProject.List, DalnerioMod.sAppPath & "\reports\WartungsplanBeregnung.lst", False, evrilix.ListLabel13.LlPrintMode.Normal, evrilix.ListLabel13.LlBoxType.StandardWait, Me.Handle, "Wartungsplan", True, "")
 
@@ -392,6 +406,8 @@ Partial Public Class frmWartungsplan
 
         Catch ex As evrilix.ListLabel13.ListLabelException
             MessageBox.Show("Information: " + ex.Message + vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        Finally
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
 
     End Sub
