@@ -48,21 +48,27 @@ Partial Public Class frmWartungsplan
         rsSearch.Close()
         lblverband.Text = sVerband
         rsSearch.Open(CreateCodeCommand("select * from wartungsplan where code = ? and wirtschaftsjahr = " & CStr(nWirtschaftsJahr), lblSpruehCode.Text), , CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
-        If rsSearch.EOF = True And rsSearch.BOF = True Then
-            rsSearch.AddNew()
-        End If
+        Try
+            If rsSearch.EOF = True And rsSearch.BOF = True Then
+                rsSearch.AddNew()
+            End If
 
-        rsSearch.Fields("Code").Value = lblSpruehCode.Text
-        rsSearch.Fields("Baujahr").Value = txtBaujahr.Text
-        rsSearch.Fields("Kaufjahr").Value = txtKaufjahr.Text
-        rsSearch.Fields("Spruehertest").Value = txtSpruehertest.Text
-        rsSearch.Fields("Ergebnis").Value = txtErgebnis.Text
-        rsSearch.Fields("Wirtschaftsjahr").Value = nWirtschaftsJahr
-        rsSearch.Fields("Art").Value = "SP"
-        rsSearch.Fields("Betrieb").Value = sBetrieb
-        rsSearch.Fields("Bezeichnung").Value = sMaschinenID
-        rsSearch.Fields("Verband").Value = sVerband
-        rsSearch.Update()
+            rsSearch.Fields("Code").Value = lblSpruehCode.Text
+            rsSearch.Fields("Baujahr").Value = txtBaujahr.Text
+            rsSearch.Fields("Kaufjahr").Value = txtKaufjahr.Text
+            rsSearch.Fields("Spruehertest").Value = txtSpruehertest.Text
+            rsSearch.Fields("Ergebnis").Value = txtErgebnis.Text
+            rsSearch.Fields("Wirtschaftsjahr").Value = nWirtschaftsJahr
+            rsSearch.Fields("Art").Value = "SP"
+            rsSearch.Fields("Betrieb").Value = sBetrieb
+            rsSearch.Fields("Bezeichnung").Value = sMaschinenID
+            rsSearch.Fields("Verband").Value = sVerband
+            rsSearch.Update()
+        Catch
+            If rsSearch.EditMode <> EditModeEnum.adEditNone Then rsSearch.CancelUpdate()
+            rsSearch.Close()
+            Throw
+        End Try
 
         rsSearch.Close()
 
