@@ -205,22 +205,28 @@ Partial Public Class frmWartungsplan
 
         ' Upsert: a header row is added only when none exists for this code and year; otherwise
         ' the existing row is overwritten.
-        If temprst.EOF And temprst.BOF Then
-            temprst.AddNew()
-        End If
+        Try
+            If temprst.EOF And temprst.BOF Then
+                temprst.AddNew()
+            End If
 
-        temprst.Fields("Code").Value = lblduengercode.Text
-        temprst.Fields("Baujahr").Value = txtBaujahrDuenger.Text
-        temprst.Fields("Kaufjahr").Value = txtKaufjahrDuenger.Text
-        temprst.Fields("Ergebnis").Value = txtErgebnisDuenger.Text
-        temprst.Fields("Wirtschaftsjahr").Value = DalnerioMod.nWirtschaftsJahr
-        ' "DU" marks this header as a fertilizer spreader plan.
-        temprst.Fields("Art").Value = "DU" 'Düngerstreuer
-        temprst.Fields("Betrieb").Value = MaschinenBetrieb
-        temprst.Fields("Bezeichnung").Value = myMaschine
+            temprst.Fields("Code").Value = lblduengercode.Text
+            temprst.Fields("Baujahr").Value = txtBaujahrDuenger.Text
+            temprst.Fields("Kaufjahr").Value = txtKaufjahrDuenger.Text
+            temprst.Fields("Ergebnis").Value = txtErgebnisDuenger.Text
+            temprst.Fields("Wirtschaftsjahr").Value = DalnerioMod.nWirtschaftsJahr
+            ' "DU" marks this header as a fertilizer spreader plan.
+            temprst.Fields("Art").Value = "DU" 'Düngerstreuer
+            temprst.Fields("Betrieb").Value = MaschinenBetrieb
+            temprst.Fields("Bezeichnung").Value = myMaschine
 
-        temprst.Fields("Verband").Value = myVerband
-        temprst.Update()
+            temprst.Fields("Verband").Value = myVerband
+            temprst.Update()
+        Catch
+            If temprst.EditMode <> ADODB.EditModeEnum.adEditNone Then temprst.CancelUpdate()
+            temprst.Close()
+            Throw
+        End Try
         temprst.Close()
 
         ' The points are deleted and rewritten only when checkgrd returns True for column 2;
