@@ -177,22 +177,28 @@ Partial Public Class frmWartungsplan
 
         ' The header is looked up by code and year. An existing row is overwritten in place,
         ' and a new row is added only when none exists.
-        If rs.EOF And rs.BOF Then
-            rs.AddNew()
-        End If
-        rs.Fields("Code").Value = lblFertigCode.Text
-        rs.Fields("Baujahr").Value = txtBaujahrFertigBeregnung.Text
-        rs.Fields("Ergebnis").Value = txtErgebnisFertig.Text
-        rs.Fields("Wirtschaftsjahr").Value = nWirtschaftsJahr
-        If radBeregnung.Checked Then
-            rs.Fields("Art").Value = "BE"
-        Else
-            rs.Fields("Art").Value = "FE"
-        End If
-        rs.Fields("Betrieb").Value = params1
-        rs.Fields("Bezeichnung").Value = bezeichnung
-        rs.Fields("Verband").Value = verband
-        rs.Update()
+        Try
+            If rs.EOF And rs.BOF Then
+                rs.AddNew()
+            End If
+            rs.Fields("Code").Value = lblFertigCode.Text
+            rs.Fields("Baujahr").Value = txtBaujahrFertigBeregnung.Text
+            rs.Fields("Ergebnis").Value = txtErgebnisFertig.Text
+            rs.Fields("Wirtschaftsjahr").Value = nWirtschaftsJahr
+            If radBeregnung.Checked Then
+                rs.Fields("Art").Value = "BE"
+            Else
+                rs.Fields("Art").Value = "FE"
+            End If
+            rs.Fields("Betrieb").Value = params1
+            rs.Fields("Bezeichnung").Value = bezeichnung
+            rs.Fields("Verband").Value = verband
+            rs.Update()
+        Catch
+            If rs.EditMode <> EditModeEnum.adEditNone Then rs.CancelUpdate()
+            rs.Close()
+            Throw
+        End Try
 
         rs.Close()
 
