@@ -4,8 +4,8 @@ Partial Public Class frmWiesen
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' Builds a caption such as "Wiese / Sorte / Pflanzdatum" for the correction dialog. Both combo
-    ''' boxes need a selection, since a Nothing item fails at mysShowText.
+    ''' Builds a caption such as "Wiese / Sorte / Pflanzdatum" for the correction dialog. A combo
+    ''' box without a selection leaves its part of the caption empty.
     ''' </summary>
     Private Sub cmdHlAustauschBuchung_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdHlAustauschBuchung.Click
         Dim sName As String = ""
@@ -14,9 +14,9 @@ Partial Public Class frmWiesen
 
         Dim SortItem As mytxtItem
         SortItem = cboSorte.SelectedItem
-        sSorte = SortItem.mysShowText
+        If SortItem IsNot Nothing Then sSorte = SortItem.mysShowText
         SortItem = cboWiese.SelectedItem
-        sWiese = SortItem.mysShowText
+        If SortItem IsNot Nothing Then sWiese = SortItem.mysShowText
         sName = sWiese & " / " & sSorte & " / " & txtpflanzdatum.Text
         AnpassungHlproWAG(sName, lblWiesenabschnittCode.Text)
     End Sub

@@ -383,6 +383,20 @@ Public Class frmWiesenTests
     End Sub
 
     <Fact>
+    Public Sub WaterOfASectionOnAnInactiveMeadowIsCarriedIntoItsBookings()
+        TestRun.Open()
+        CadastralFarm()
+        conn.Execute("UPDATE Wiesen SET Aktiv = 0 WHERE Code = 'W1'")
+        SectionBooking(1, "2", "2026-05-02", "WAB1")
+        Using d As New Dialogs, f As frmWiesen = Open()
+            Raise(f.lblWiesenabZuordnung, "OnDoubleClick", EventArgs.Empty)
+            ClickOnTab(f.cmdHlAustauschBuchung)
+            Assert.Contains(d.Seen, Function(s) s.Contains(" / Gala / 2015"))
+            Assert.Equal(3.0, TestRun.Scalar("SELECT round(hl, 4) FROM BuchungWiesenabschnitte"))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub SectionCodeIsReplacedInThisYearsBookings()
         TestRun.Open()
         CadastralFarm()
