@@ -127,6 +127,7 @@ Partial Public Class frmWiesen
         For i As Integer = 1 To grd.Rows.Count - 1
             If grd.Rows(i).Selected = True Then
                 anymark = True
+                wok = False
                 mcode = grd(i, 0)
                 a = grd(i, 1) & " " & grd(i, 2) & " " & grd(i, 3)
                 rs.Open("Select * from dwlwiesenabschnitte where code ='" & SqlWert(mcode) & "'", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
@@ -333,7 +334,7 @@ Partial Public Class frmWiesen
                 Exit Sub
             End If
 
-            ' Only sections with both aktiv and gap equal to -1 are recalculated.
+            ' Only sections with both aktiv and gap True are recalculated.
             rs.Open("Select * from wiesenabschnitte where aktiv = " & IstTrue(-1) & " and gap = " & IstTrue(-1), conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
             If Not rs.EOF And Not rs.BOF Then
                 Do While Not rs.EOF
