@@ -91,9 +91,9 @@ Partial Public Class frmWiesen
                             If Not CBool(IstNullB(rsHilf.Fields("markflaeche").Value)) Then
                                 ' Area comes straight from the database row, so unlike the
                                 ' single-section handler no display rounding is applied.
-                                rsHilf.Fields("wassermenge").Value = CDbl(IstNull(rsHilf.Fields("flaeche").Value)) * sngHLFaktor
+                                rsHilf.Fields("wassermenge").Value = CDbl(IstNullN(rsHilf.Fields("flaeche").Value)) * sngHLFaktor
                             Else
-                                rsHilf.Fields("wassermenge").Value = CDbl(IstNull(rsHilf.Fields("bruttoflaeche").Value)) * sngHLFaktor
+                                rsHilf.Fields("wassermenge").Value = CDbl(IstNullN(rsHilf.Fields("bruttoflaeche").Value)) * sngHLFaktor
                             End If
                             rsHilf.Update()
                             rsHilf.MoveNext()
@@ -107,9 +107,9 @@ Partial Public Class frmWiesen
             If Not rsHilf.EOF And Not rsHilf.BOF Then
                 Do
                     If Not CBool(IstNullB(rsHilf.Fields("markflaeche").Value)) Then
-                        rsHilf.Fields("wassermenge").Value = CDbl(IstNull(rsHilf.Fields("flaeche").Value)) * sngHLFaktor
+                        rsHilf.Fields("wassermenge").Value = CDbl(IstNullN(rsHilf.Fields("flaeche").Value)) * sngHLFaktor
                     Else
-                        rsHilf.Fields("wassermenge").Value = CDbl(IstNull(rsHilf.Fields("bruttoflaeche").Value)) * sngHLFaktor
+                        rsHilf.Fields("wassermenge").Value = CDbl(IstNullN(rsHilf.Fields("bruttoflaeche").Value)) * sngHLFaktor
                     End If
                     rsHilf.Update()
                     rsHilf.MoveNext()
@@ -146,9 +146,9 @@ Partial Public Class frmWiesen
                     If Not rsHilf.EOF And Not rsHilf.BOF Then
                         Do
                             If Not CBool(IstNullB(rsHilf.Fields("markflaeche").Value)) Then
-                                rsHilf.Fields("herbizidwassermenge").Value = CDbl(IstNull(rsHilf.Fields("flaeche").Value)) * sngHLFaktor
+                                rsHilf.Fields("herbizidwassermenge").Value = CDbl(IstNullN(rsHilf.Fields("flaeche").Value)) * sngHLFaktor
                             Else
-                                rsHilf.Fields("herbizidwassermenge").Value = CDbl(IstNull(rsHilf.Fields("bruttoflaeche").Value)) * sngHLFaktor
+                                rsHilf.Fields("herbizidwassermenge").Value = CDbl(IstNullN(rsHilf.Fields("bruttoflaeche").Value)) * sngHLFaktor
                             End If
                             rsHilf.Update()
                             rsHilf.MoveNext()
@@ -162,9 +162,9 @@ Partial Public Class frmWiesen
             If Not rsHilf.EOF And Not rsHilf.BOF Then
                 Do
                     If Not CBool(IstNullB(rsHilf.Fields("markflaeche").Value)) Then
-                        rsHilf.Fields("herbizidwassermenge").Value = CDbl(IstNull(rsHilf.Fields("flaeche").Value)) * sngHLFaktor
+                        rsHilf.Fields("herbizidwassermenge").Value = CDbl(IstNullN(rsHilf.Fields("flaeche").Value)) * sngHLFaktor
                     Else
-                        rsHilf.Fields("herbizidwassermenge").Value = CDbl(IstNull(rsHilf.Fields("bruttoflaeche").Value)) * sngHLFaktor
+                        rsHilf.Fields("herbizidwassermenge").Value = CDbl(IstNullN(rsHilf.Fields("bruttoflaeche").Value)) * sngHLFaktor
                     End If
                     rsHilf.Update()
                     rsHilf.MoveNext()
