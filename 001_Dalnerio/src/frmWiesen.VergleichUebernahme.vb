@@ -347,7 +347,7 @@ Partial Public Class frmWiesen
                         ' With a height of 3.5 and 5 per metre, hlm2 is 17.5. With flaeche 2500,
                         ' wassermenge becomes 17.5 * 2500 / 10000 = 4.375.
                         hlm2 = CDbl(IstNullN(rs.Fields("baumhoehe").Value)) * CSng(sHlm2)
-                        rs.Fields("wassermenge").Value = (hlm2 * rs.Fields("flaeche").Value) / 10000
+                        rs.Fields("wassermenge").Value = (hlm2 * IstNullN(rs.Fields("flaeche").Value)) / 10000
                         rs.Update()
                     End If
                     rs.MoveNext()
