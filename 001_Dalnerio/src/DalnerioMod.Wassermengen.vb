@@ -39,7 +39,7 @@ Partial Module DalnerioMod
                 ' Gross area wins when it is set. A gross area of zero falls back to the net area.
                 If IstNullN(rsabschnitt.Fields("bruttoflaeche").Value) = 0 Then
 
-                    rsabschnitt.Fields("wassermenge").Value = IstNull(rsabschnitt.Fields("flaeche").Value) * wassermenge
+                    rsabschnitt.Fields("wassermenge").Value = IstNullN(rsabschnitt.Fields("flaeche").Value) * wassermenge
                     ' Herbicide water is always a tenth of the standard water, e.g. 15 gives 1.5.
                     rsabschnitt.Fields("herbizidwassermenge").Value = rsabschnitt.Fields("wassermenge").Value * 0.1
                 Else
