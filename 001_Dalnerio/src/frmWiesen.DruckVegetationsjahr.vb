@@ -353,16 +353,15 @@ Partial Public Class frmWiesen
                     ' When chkMarkflaeche is checked, the gross area is used instead of the net
                     ' area.
                     If chkMarkflaeche.Checked = False Then
-                        ' CDbl throws if the area box is empty or not numeric.
-                        txtherbizidwassermenge.Text = Format(CDbl(txtnettoflaeche.Text) * singleBetrag, "N4")
+                        txtherbizidwassermenge.Text = Format(CDbl(IstNullN(txtnettoflaeche.Text)) * singleBetrag, "N4")
                     Else
-                        txtherbizidwassermenge.Text = Format(CDbl(txtBruttoflaeche.Text) * singleBetrag, "N4")
+                        txtherbizidwassermenge.Text = Format(CDbl(IstNullN(txtBruttoflaeche.Text)) * singleBetrag, "N4")
                     End If
                 Else
                     If chkMarkflaeche.Checked = False Then
-                        txtherbizidwassermenge.Text = Replace(Format(CDbl(txtnettoflaeche.Text) * singleBetrag, "N4"), ".", ",")
+                        txtherbizidwassermenge.Text = Replace(Format(CDbl(IstNullN(txtnettoflaeche.Text)) * singleBetrag, "N4"), ".", ",")
                     Else
-                        txtherbizidwassermenge.Text = Replace(Format(CDbl(txtBruttoflaeche.Text) * singleBetrag, "N4"), ".", ",")
+                        txtherbizidwassermenge.Text = Replace(Format(CDbl(IstNullN(txtBruttoflaeche.Text)) * singleBetrag, "N4"), ".", ",")
                     End If
                 End If
 
