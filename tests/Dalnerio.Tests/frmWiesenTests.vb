@@ -317,6 +317,27 @@ Public Class frmWiesenTests
     End Sub
 
     <Fact>
+    Public Sub SectionsWithoutAreaGetNoSprayWaterNorHerbicideArea()
+        TestRun.Open()
+        CadastralFarm()
+        conn.Execute("INSERT INTO Wiesenabschnitte (Code, WiesenCode, SortenCode, Baumhoehe, Aktiv, Gap) VALUES ('WAB3', 'W2', 'S1', '4', -1, -1)")
+        Using d As Dialogs = Answers("10"), f As frmWiesen = Open()
+            f.tabMain.SelectedTab = f.tabAbschnitte
+            f.grdWiesenabschnittSuche.Row = 1
+            f.txtnettoflaeche.Text = ""
+            ClickOnTab(f.cmdCalcWassermenge)
+            ClickOnTab(f.cmdCalcHebizidwassermenge)
+            Assert.Equal("0,0000 0,0000", f.txtwassermenge.Text & " " & f.txtherbizidwassermenge.Text)
+            ClickOnTab(f.cmdCalcAllWassermenge)
+            ClickOnTab(f.cmdCalcAllHerbizidwassermenge)
+            ClickOnTab(f.cmdCalcHfl)
+            d.Input = "5"
+            ClickOnTab(f.cmdClacHlnachBaumhoehe)
+            Assert.Equal("WAB1 3.0 2.0 200|WAB3 0.0 0.0 0", TestRun.Scalar("SELECT group_concat(Code || ' ' || round(Wassermenge, 4) || ' ' || round(Herbizidwassermenge, 4) || ' ' || CAST(Herbizidflaeche AS INTEGER), '|') FROM (SELECT * FROM Wiesenabschnitte WHERE Gap = -1 ORDER BY Code)"))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub SprayWaterIsCalculatedForTheChosenSectionsOnlyWithMultipleChoice()
         TestRun.Open()
         CadastralFarm()
