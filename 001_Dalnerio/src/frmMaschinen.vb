@@ -243,8 +243,8 @@ Public Class frmMaschinen
                 rst.MoveNext()
                 nCounter = nCounter + 1
             Loop Until rst.EOF = True
-            rst.Close()
         End If
+        rst.Close()
     End Sub
     Sub TabRemove()
         If Me.tabMain.TabPages.Contains(tabOnlineSenden) Then
