@@ -170,9 +170,9 @@ Public Class frmMaschinen
         LoadComboBetrieb()
         LoadComboGeraet()
         Dim rst As New ADODB.Recordset
-        ' The default farm is looked up with the literal -1, not the sAccess rule. With no match,
+        ' The default farm is looked up with the backend's True value. With no match,
         ' FindInCombo receives 0.
-        rst.Open("select code from betriebe where standard = -1", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
+        rst.Open("select code from betriebe where standard = " & IstTrue(-1), conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         If rst.EOF = False And rst.BOF = False Then
             FindInCombo(cboBetrieb, rst.Fields("code").Value)
         Else
