@@ -379,7 +379,7 @@ Public Class frmVermarktungsBetriebe
                 sStandard = chkStandard.Checked
                 ' Only one farm may be the standard farm. If another farm already holds the flag,
                 ' this one is saved with standard set to false after the message.
-                rs.Open("select * from betriebe where standard = - 1", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
+                rs.Open("select * from betriebe where standard = " & IstTrue(-1), conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
                 If rs.EOF = False And rs.BOF = False Then
                     If sStandard = True Then
                         If rs.Fields("Code").Value <> lblCode.Text Then
