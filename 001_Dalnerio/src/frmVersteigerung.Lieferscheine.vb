@@ -58,7 +58,7 @@ Partial Public Class frmVersteigerung
         sCboList.Add("", "")
         sSQL = "SELECT Wiesen.Wiesenname, Wiesenabschnitte.Code, Wiesen.Aktiv, Sorten.Sortenname, Wiesenabschnitte.Pflanzdatum AS Pflanzjahr"
         sSQL = sSQL & " FROM Wiesen, Wiesenabschnitte, Sorten"
-        sSQL = sSQL & " WHERE Wiesen.Code = Wiesenabschnitte.WiesenCode And Wiesenabschnitte.SortenCode = Sorten.Code And (Wiesenabschnitte.Aktiv = -1)"
+        sSQL = sSQL & " WHERE Wiesen.Code = Wiesenabschnitte.WiesenCode And Wiesenabschnitte.SortenCode = Sorten.Code And (Wiesenabschnitte.Aktiv = " & IstTrue(-1) & ")"
         sSQL = sSQL & " ORDER BY Wiesen.Wiesenname, sorten.sortenname, wiesenabschnitte.Pflanzdatum"
 
         rsdLieferscheine.Open(sSQL, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
