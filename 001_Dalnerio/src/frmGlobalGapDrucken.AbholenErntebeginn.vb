@@ -100,7 +100,7 @@ MsgBoxStyle.Question + MsgBoxStyle.YesNo,
             sSQL = "SELECT Betriebe.Code, Betriebe.Firma, Betriebe.Aktiv, Betriebe.dwlUsername, Betriebe.dwlpassword, dwlVermarktungsbetriebe.Verband"
             sSQL = sSQL & " FROM " &
                 "(Betriebe INNER JOIN dwlVermarktungsbetriebe ON Betriebe.Vermarktungsbetrieb = dwlVermarktungsbetriebe.Code)"
-            sSQL = sSQL & " WHERE (Betriebe.Aktiv = " & IstTrue(True) & ") AND (Betriebe.standard = -1)"
+            sSQL = sSQL & " WHERE (Betriebe.Aktiv = " & IstTrue(True) & ") AND (Betriebe.standard = " & IstTrue(True) & ")"
             rs.Open(sSQL, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
 
             ' If no standard Betrieb exists either, the credentials stay "" and the check below
