@@ -121,7 +121,7 @@ Partial Public Class frmGlobalGapDrucken
             oRsB.Close()
             sSQL = "SELECT Betriebe.Code, Betriebe.Firma, Betriebe.mitgliednr, Betriebe.Aktiv, Betriebe.dwlUsername, Betriebe.dwlpassword, dwlVermarktungsbetriebe.Verband"
             sSQL = sSQL & " FROM (Betriebe INNER JOIN dwlVermarktungsbetriebe ON Betriebe.Vermarktungsbetrieb = dwlVermarktungsbetriebe.Code)"
-            sSQL = sSQL & " WHERE (Betriebe.Aktiv = " & IstTrue(True) & ") AND (Betriebe.standard = -1)"
+            sSQL = sSQL & " WHERE (Betriebe.Aktiv = " & IstTrue(True) & ") AND (Betriebe.standard = " & IstTrue(True) & ")"
             oRsB.Open(sSQL, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockOptimistic)
             If Not oRsB.EOF And Not oRsB.BOF Then
                 sBenutzer = IstNull(oRsB.Fields("dwlusername").Value)
