@@ -231,7 +231,7 @@ Partial Public Class frmGlobalGapDrucken
             ' Falls back to the active farm flagged as standard when the selected farm gave no
             ' row. If that also finds nothing, all three values stay empty and the check below
             ' stops.
-            strSQL = strSQL & " WHERE (Betriebe.Aktiv = " & IstTrue(True) & ") AND (Betriebe.standard = -1)"
+            strSQL = strSQL & " WHERE (Betriebe.Aktiv = " & IstTrue(True) & ") AND (Betriebe.standard = " & IstTrue(True) & ")"
             rsBetrieb.Open(strSQL, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
             If rsBetrieb.EOF = False And rsBetrieb.BOF = False Then
                 strHTTP = IstNull(rsBetrieb.Fields("dwlusername").Value)
