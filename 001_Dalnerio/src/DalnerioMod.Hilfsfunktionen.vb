@@ -208,7 +208,7 @@ Partial Module DalnerioMod
             nGallglap = 0
             sSql = "SELECT COUNT(Code) AS Anzahl FROM Wiesenabschnitte"
             sSql = sSql & " GROUP BY aktiv, Gap"
-            sSql = sSql & "  HAVING (aktiv = - 1) AND (Gap = - 1)"
+            sSql = sSql & "  HAVING (aktiv = " & IstTrue(-1) & ") AND (Gap = " & IstTrue(-1) & ")"
             RecTmp.Open(sSql, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockOptimistic)
             If Not RecTmp.EOF And Not RecTmp.BOF Then
                 nGallglap = RecTmp.Fields("anzahl").Value
