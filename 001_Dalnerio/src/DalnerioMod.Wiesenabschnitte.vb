@@ -26,9 +26,9 @@ Partial Module DalnerioMod
                 strWAFind = strWAFind & " FROM ((Wiesenabschnitte INNER JOIN"
                 strWAFind = strWAFind & " Wiesen ON Wiesenabschnitte.WiesenCode = Wiesen.Code) INNER JOIN"
                 strWAFind = strWAFind & " Sorten ON Wiesenabschnitte.SortenCode = Sorten.Code)"
-                ' -1 is how Access stores True. Only active sections with Gap set are named in the
-                ' message, so duplicates of other sections are counted but not reported.
-                strWAFind = strWAFind & " WHERE (Wiesenabschnitte.Gap = - 1) AND (Wiesenabschnitte.aktiv = - 1) and (Wiesenabschnitte.Code ='" & Replace(rst.Fields("wiesenabschnittcode").Value & "", "'", "''") & "')"
+                ' Only active sections with Gap set are named in the message, so duplicates of other
+                ' sections are counted but not reported.
+                strWAFind = strWAFind & " WHERE (Wiesenabschnitte.Gap = " & IstTrue(-1) & ") AND (Wiesenabschnitte.aktiv = " & IstTrue(-1) & ") and (Wiesenabschnitte.Code ='" & Replace(rst.Fields("wiesenabschnittcode").Value & "", "'", "''") & "')"
                 strWAFind = strWAFind & " ORDER BY Wiesen.Wiesenname, Sorten.Sortenname, Wiesenabschnitte.Pflanzdatum"
 
                 rstFind.Open(strWAFind, DalnerioMod.conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
@@ -303,7 +303,7 @@ Partial Module DalnerioMod
         sSql = sSql & " FROM ((Wiesenabschnitte INNER JOIN"
         sSql = sSql & " Wiesen ON Wiesenabschnitte.WiesenCode = Wiesen.Code) INNER JOIN"
         sSql = sSql & " Sorten ON Wiesenabschnitte.SortenCode = Sorten.Code)"
-        sSql = sSql & " WHERE (Wiesenabschnitte.aktiv = - 1) AND (Wiesenabschnitte.Flaeche IS NULL OR"
+        sSql = sSql & " WHERE (Wiesenabschnitte.aktiv = " & IstTrue(-1) & ") AND (Wiesenabschnitte.Flaeche IS NULL OR"
         sSql = sSql & " Wiesenabschnitte.Flaeche = 0)"
         rst.Open(sSql, DalnerioMod.conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
         If Not rst.EOF And Not rst.BOF Then
