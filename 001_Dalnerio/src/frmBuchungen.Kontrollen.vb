@@ -260,10 +260,10 @@ Partial Public Class frmBuchungen
         sSQL_Globalgap = sSQL_Globalgap & " FROM  ((Wiesenabschnitte INNER JOIN"
         sSQL_Globalgap = sSQL_Globalgap & " Sorten ON Wiesenabschnitte.SortenCode = Sorten.Code) INNER JOIN"
         sSQL_Globalgap = sSQL_Globalgap & " Wiesen ON Wiesenabschnitte.WiesenCode = Wiesen.Code)"
-        ' -1 is the stored True value for Gap and aktiv. A height of 0 is treated like a missing
+        ' Gap and aktiv take the stored True value. A height of 0 is treated like a missing
         ' one, so sections set to 0 by the UPDATE further down still trigger this warning on later
         ' runs.
-        sSQL_Globalgap = sSQL_Globalgap & " WHERE (Wiesenabschnitte.Gap = - 1) AND (Wiesenabschnitte.aktiv = - 1) AND (Wiesenabschnitte.Meereshoehe IS NULL OR"
+        sSQL_Globalgap = sSQL_Globalgap & " WHERE (Wiesenabschnitte.Gap = " & IstTrue(-1) & ") AND (Wiesenabschnitte.aktiv = " & IstTrue(-1) & ") AND (Wiesenabschnitte.Meereshoehe IS NULL OR"
         sSQL_Globalgap = sSQL_Globalgap & " Wiesenabschnitte.Meereshoehe = 0)"
 
         ' This is only a warning; the remaining checks still run.
