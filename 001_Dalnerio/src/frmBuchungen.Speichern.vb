@@ -794,9 +794,9 @@ Wirkstoffsonderkontrollen:
         sSqlKontroll = sSqlKontroll & " FROM  ((Wiesenabschnitte INNER JOIN"
         sSqlKontroll = sSqlKontroll & " Sorten ON Wiesenabschnitte.SortenCode = Sorten.Code) INNER JOIN"
         sSqlKontroll = sSqlKontroll & " Wiesen ON Wiesenabschnitte.WiesenCode = Wiesen.Code)"
-        ' Gap and aktiv are compared with -1, the stored value of true in these yes/no columns.
+        ' Gap and aktiv are compared with the stored value of true in these yes/no columns.
         ' The query covers all active GAP sections in master data, not only those in this booking.
-        sSqlKontroll = sSqlKontroll & " WHERE (Wiesenabschnitte.Gap = - 1) AND (Wiesenabschnitte.aktiv = - 1) AND (Wiesenabschnitte.Meereshoehe IS NULL OR"
+        sSqlKontroll = sSqlKontroll & " WHERE (Wiesenabschnitte.Gap = " & IstTrue(-1) & ") AND (Wiesenabschnitte.aktiv = " & IstTrue(-1) & ") AND (Wiesenabschnitte.Meereshoehe IS NULL OR"
         sSqlKontroll = sSqlKontroll & " Wiesenabschnitte.Meereshoehe = 0)"
 
         rsTemp.Open(sSqlKontroll, conn, 0, 3)
