@@ -58,7 +58,7 @@ Public Class frmErloese
 
         strsql = "SELECT Wiesen.Wiesenname, Wiesenabschnitte.Code, Wiesen.Aktiv, Sorten.Sortenname, Wiesenabschnitte.Pflanzdatum AS Pflanzjahr"
         strsql += " FROM Wiesen, Wiesenabschnitte, Sorten"
-        strsql += " WHERE Wiesen.Code = Wiesenabschnitte.WiesenCode And Wiesenabschnitte.SortenCode = Sorten.Code And (Wiesenabschnitte.Aktiv = -1)"
+        strsql += " WHERE Wiesen.Code = Wiesenabschnitte.WiesenCode And Wiesenabschnitte.SortenCode = Sorten.Code And (Wiesenabschnitte.Aktiv = " & IstTrue(-1) & ")"
         strsql += " ORDER BY Wiesen.Wiesenname, sorten.sortenname, wiesenabschnitte.Pflanzdatum"
         rs.Open(strsql, conn)
         If Not rs.EOF And Not rs.BOF Then
