@@ -52,7 +52,7 @@ Partial Public Class frmKosten
         oRs.Open("SELECT Mittel.Code, Einheiten.Bezeichnung AS einheit, MittelArt.Mittelart " & _
                  "FROM ((Mittel INNER JOIN Einheiten ON Mittel.Einheitnr = Einheiten.Code)" & _
                        " INNER JOIN MittelArt ON Mittel.Mittelart = MittelArt.Code)" & _
-                 " WHERE (Mittel.aktiv = - 1)", conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
+                 " WHERE (Mittel.aktiv = " & IstTrue(-1) & ")", conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
         If Not oRs.EOF And Not oRs.BOF Then
             Do
                 ' Imported items start with price and packaging 0, to be filled in by the user.
@@ -103,7 +103,7 @@ Partial Public Class frmKosten
         oRs.Open("SELECT material.Code, Einheiten.Bezeichnung AS einheit, materialart.bezeichnung as materialart " & _
                  "FROM ((material INNER JOIN Einheiten ON material.einheitcode = Einheiten.Code)" & _
                        " INNER JOIN materialart ON material.materialartcode = materialart.Code)" & _
-                 " WHERE (material.aktiv = - 1)", conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
+                 " WHERE (material.aktiv = " & IstTrue(-1) & ")", conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
         If Not oRs.EOF And Not oRs.BOF Then
             Do
                 StammdatenMaterialInsert(oRs("code").Value, 0, IstNull(oRs("Materialart").Value), 0, IstNull(oRs("Einheit").Value))
