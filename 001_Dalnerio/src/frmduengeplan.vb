@@ -1184,12 +1184,12 @@ Public Class frmduengeplan
         ' Column 10 holds the delete image, and a click there removes the row after confirmation.
         ' Column 4 holds the marker "B", and a click there opens the nutrient dialog for the
         ' fertiliser in column 3.
-        If grdduenger.MouseCol = 10 And grdduenger.Row > 0 Then
+        If grdduenger.MouseCol = 10 And grdduenger.MouseRow > 0 Then
             If MsgBox("Wollen Sie die Zeile wirklich löschen?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "Löschen...") = MsgBoxResult.Yes Then
                 grdduenger.RemoveItem(grdduenger.Row)
                 bEdit = True
             End If
-        ElseIf grdduenger.MouseCol = 4 And grdduenger.Row > 0 Then
+        ElseIf grdduenger.MouseCol = 4 And grdduenger.MouseRow > 0 Then
             sdnCode = DalnerioMod.IstNull(grdduenger(grdduenger.Row, 3))
             Dim Dia As frmDuengerNaehrstoffe = New frmDuengerNaehrstoffe
             Dia.ShowDialog()
