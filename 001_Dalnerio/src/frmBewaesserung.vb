@@ -345,7 +345,7 @@ Public Class frmBewaesserung
 
     ''' <summary>
     ''' Prints the orchard-section report for one farm. The farm's cooperative (Verband) picks the
-    ''' layout: "VOG" uses the related DataSet from getdatendataset, anything else gets a flat
+    ''' layout: "VOG" uses the related DataSet from getdatendataset, "GARVIVO" gets a flat
     ''' GetDaten source. An empty Verband stops the report; values other than "GARVIVO" and "VOG" print
     ''' nothing.
     ''' </summary>
@@ -416,11 +416,10 @@ Public Class frmBewaesserung
             If sVerband = "VOG" Then
 
                 Me.LL.SetDataBinding(dsDaten)
-            Else
+            ElseIf sVerband = "GARVIVO" Then
                 Me.LL.SetDataBinding((GetDaten(sSql)))
             End If
-            ' This check comes after the lookup and data binding, so both have already run when it
-            ' exits.
+            ' Only GARVIVO opens a reader above, so an empty Verband leaves none open.
             If sVerband = "" Then
                 MsgBox("Dem ausgewählten Betrieb wurde keine Genossenschaft zugewiesen !", vbInformation + vbOKOnly, "Betrieb")
                 cbobetrieb.Focus()
@@ -571,7 +570,7 @@ Public Class frmBewaesserung
             If sVerband = "VOG" Then
 
                 Me.LL.SetDataBinding(dsDaten)
-            Else
+            ElseIf sVerband = "GARVIVO" Then
                 Me.LL.SetDataBinding((GetDaten(sSql)))
             End If
 
@@ -917,7 +916,7 @@ Public Class frmBewaesserung
         Try
             If sVerband = "VOG" Then
                 Me.LLWiese.SetDataBinding(dsDaten)
-            Else
+            ElseIf sVerband = "GARVIVO" Then
                 Me.LLWiese.SetDataBinding((GetDaten(sSql)))
             End If
 
@@ -1005,7 +1004,7 @@ Public Class frmBewaesserung
         Try
             If sVerband = "VOG" Then
                 Me.LLWiese.SetDataBinding(dsDaten)
-            Else
+            ElseIf sVerband = "GARVIVO" Then
                 Me.LLWiese.SetDataBinding((GetDaten(sSql)))
             End If
 
@@ -1092,7 +1091,7 @@ Public Class frmBewaesserung
         Try
             If sVerband = "VOG" Then
                 Me.LLWiese.SetDataBinding(dsDaten)
-            Else
+            ElseIf sVerband = "GARVIVO" Then
                 Me.LLWiese.SetDataBinding((GetDaten(sSql)))
             End If
 
