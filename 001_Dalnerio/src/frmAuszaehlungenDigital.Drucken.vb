@@ -6,7 +6,7 @@ Partial Public Class frmAuszaehlungenDigital
     Private Sub grdAuszaehlung_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles grdAuszaehlung.MouseClick
         Dim nResult As MsgBoxResult
         'löschen ?
-        If grdAuszaehlung.MouseCol = 7 And grdAuszaehlung.Row > 0 Then
+        If grdAuszaehlung.MouseCol = 7 And grdAuszaehlung.MouseRow > 0 Then
             nResult = MsgBox("Wollen Sie die Zeile wirklich löschen?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Löschen...")
             If nResult = vbYes Then
                 grdAuszaehlung.RemoveItem(grdAuszaehlung.Row)
@@ -73,7 +73,7 @@ Partial Public Class frmAuszaehlungenDigital
     Private Sub grdWiesen_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles grdWiesen.MouseClick
         Dim nResult As MsgBoxResult
         'löschen ?
-        If grdWiesen.MouseCol = 3 And grdWiesen.Row > 0 Then
+        If grdWiesen.MouseCol = 3 And grdWiesen.MouseRow > 0 Then
             nResult = MsgBox("Wollen Sie die Zeile wirklich löschen?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Löschen...")
             If nResult = vbYes Then
                 grdWiesen.RemoveItem(grdWiesen.Row)
