@@ -302,7 +302,7 @@ Public Class frmBewaesserung
     ''' the DELETE has run.
     ''' </summary>
     Private Sub grdBewaesserung_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles grdBewaesserung.MouseClick
-        If Me.grdBewaesserung.MouseCol = 5 And Me.grdBewaesserung.Row > 0 Then
+        If Me.grdBewaesserung.MouseCol = 5 And Me.grdBewaesserung.MouseRow > 0 Then
             If MsgBox("Wollen Sie die Zeile wirklich löschen?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Löschen...") = MsgBoxResult.Yes Then
                 conn.Execute("DELETE FROM bewaesserung WHERE Code = '" & SqlText(Me.grdBewaesserung.Item(Me.grdBewaesserung.Row, 0)) & "'")
                 Me.grdBewaesserung.RemoveItem(Me.grdBewaesserung.Row)
@@ -621,7 +621,7 @@ Public Class frmBewaesserung
     End Sub
 
     Private Sub grdBewaesserungWiesen_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles grdBewaesserungWiesen.MouseClick
-        If Me.grdBewaesserungWiesen.MouseCol = 5 And Me.grdBewaesserungWiesen.Row > 0 Then
+        If Me.grdBewaesserungWiesen.MouseCol = 5 And Me.grdBewaesserungWiesen.MouseRow > 0 Then
             If MsgBox("Wollen Sie die Zeile wirklich löschen?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Löschen...") = MsgBoxResult.Yes Then
                 conn.Execute("DELETE FROM bewaesserungwiesen WHERE Code = '" & SqlText(Me.grdBewaesserungWiesen.Item(Me.grdBewaesserungWiesen.Row, 0)) & "'")
                 Me.grdBewaesserungWiesen.RemoveItem(Me.grdBewaesserungWiesen.Row)
@@ -706,7 +706,7 @@ Public Class frmBewaesserung
 
 
     Private Sub grdWartungBeregnung_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles grdWartungBeregnung.MouseClick
-        If Me.grdWartungBeregnung.MouseCol = 4 And Me.grdWartungBeregnung.Row > 0 Then
+        If Me.grdWartungBeregnung.MouseCol = 4 And Me.grdWartungBeregnung.MouseRow > 0 Then
             If MsgBox("Wollen Sie die Zeile wirklich löschen?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Löschen...") = MsgBoxResult.Yes Then
                 Me.grdWartungBeregnung.RemoveItem(Me.grdWartungBeregnung.Row)
             End If
