@@ -5,8 +5,8 @@ Partial Public Class frmBewaesserungDigital
     Inherits System.Windows.Forms.Form
 
     Private Sub grdWiesen_MouseClick(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles grdWiesen.MouseClick
-        ' Column 3 acts as the delete column; Row > 0 keeps the header row from being removed.
-        If grdWiesen.MouseCol = 3 And grdWiesen.Row > 0 Then
+        ' Column 3 acts as the delete column; MouseRow > 0 keeps the header row from being removed.
+        If grdWiesen.MouseCol = 3 And grdWiesen.MouseRow > 0 Then
             If MsgBox("Wollen Sie die Zeile wirklich löschen?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Löschen...") = MsgBoxResult.Yes Then
                 grdWiesen.RemoveItem(grdWiesen.Row)
                 Dim nAnzahl As Integer = 0
