@@ -459,7 +459,7 @@ Public Class frmBluehErnteBeginn
 
     Private Sub grdBluehErnte_MouseClick(sender As Object, e As MouseEventArgs) Handles grdBluehErnte.MouseClick
         'LÖSCHEN IN DER FLEXGRID
-        If Me.grdBluehErnte.MouseCol = 9 And Me.grdBluehErnte.Row > 0 Then
+        If Me.grdBluehErnte.MouseCol = 9 And Me.grdBluehErnte.MouseRow > 0 Then
             If MsgBox("Wollen Sie die Zeile wirklich löschen?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Löschen...") = MsgBoxResult.Yes Then
                 ' A row never stored has an empty code, so the DELETE matches nothing and only the
                 ' grid row is removed.
