@@ -713,10 +713,10 @@ Public Class frmDatenbanken
         ini.FileName = sLocalPath & "dbDaten.ini"
 
         ' The name is read from the current row before the position check, so it may be header
-        ' text. It is only used once Row > 0 holds.
+        ' text. It is only used once MouseRow > 0 holds.
         strDBName = grdDatenbanken.Item(grdDatenbanken.Row, 1)
         ' Row 0 is the header. Column 2 is the trash icon column that AddDelPic fills.
-        If grdDatenbanken.MouseCol = 2 And grdDatenbanken.Row > 0 Then
+        If grdDatenbanken.MouseCol = 2 And grdDatenbanken.MouseRow > 0 Then
             ' Two separate confirmations are required before anything is removed.
             If MsgBox("Wollen Sie die Datenbank " & strDBName & " wirklich löschen?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Löschen...") = MsgBoxResult.Yes Then
                 If MsgBox("Sind Sie wirklich zu 100 % sicher, dass Sie die Datenbank " & strDBName & " von Ihrer Festplatte löschen wollen ?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Löschen...") = MsgBoxResult.Yes Then
