@@ -500,7 +500,7 @@ Public Class frmDuenger
     Private Sub grdDuengerNaehrstoffe_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles grdDuengerNaehrstoffe.MouseClick
         ' Column 3 holds the delete image set with SetCellImage. Only a click in that column on a
         ' data row offers the delete.
-        If grdDuengerNaehrstoffe.MouseCol() = 3 And grdDuengerNaehrstoffe.Row > 0 Then
+        If grdDuengerNaehrstoffe.MouseCol() = 3 And grdDuengerNaehrstoffe.MouseRow > 0 Then
             If MsgBox("Wollen Sie die Zeile wirklich löschen?", MsgBoxStyle.Question Or MsgBoxStyle.YesNo, "Löschen...") = MsgBoxResult.Yes Then
                 conn.Execute("DELETE FROM mittelnaehrstoffe WHERE Code = '" & grdDuengerNaehrstoffe.Item(grdDuengerNaehrstoffe.Row, 0) & "'")
                 grdDuengerNaehrstoffe.RemoveItem(grdDuengerNaehrstoffe.Row)
@@ -843,7 +843,7 @@ Public Class frmDuenger
         End If
     End Sub
     Private Sub grdNaehrstoffe_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles grdNaehrstoffe.MouseClick
-        If grdNaehrstoffe.MouseCol() = 3 And grdNaehrstoffe.Row > 0 Then
+        If grdNaehrstoffe.MouseCol() = 3 And grdNaehrstoffe.MouseRow > 0 Then
             If MsgBox("Wollen Sie die Zeile wirklich löschen?", MsgBoxStyle.Question Or MsgBoxStyle.YesNo, "Löschen...") = MsgBoxResult.Yes Then
                 ' This deletes only the master nutrient. mittelnaehrstoffe rows that point to it
                 ' are left as they are.
