@@ -120,7 +120,7 @@ Public Class frmEinheiten
 
     Private Sub grdEinheiten_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles grdEinheiten.MouseClick
         ' Column 4 holds the delete image. Row 0 is the header and is never deleted.
-        If grdEinheiten.MouseCol = 4 And grdEinheiten.Row > 0 Then
+        If grdEinheiten.MouseCol = 4 And grdEinheiten.MouseRow > 0 Then
             If MsgBox("Wollen Sie die Zeile wirklich löschen?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Löschen...") = MsgBoxResult.Yes Then
                 conn.Execute("DELETE FROM einheiten WHERE Code = '" & Replace(grdEinheiten(grdEinheiten.Row, 0) & "", "'", "''") & "'")
                 grdEinheiten.RemoveItem(grdEinheiten.Row)
