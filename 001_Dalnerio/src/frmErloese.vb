@@ -304,7 +304,7 @@ Public Class frmErloese
 
     Private Sub grdBetriebe_MouseClick(sender As Object, e As MouseEventArgs) Handles grdBetriebe.MouseClick
         ' Only a click on the delete image in column 4 of a data row counts; row 0 is the header.
-        If Me.grdBetriebe.MouseCol = 4 And Me.grdBetriebe.Row > 0 Then
+        If Me.grdBetriebe.MouseCol = 4 And Me.grdBetriebe.MouseRow > 0 Then
         Else
             Exit Sub
         End If
@@ -320,7 +320,7 @@ Public Class frmErloese
 
     End Sub
     Private Sub grdWiesen_MouseClick(sender As Object, e As MouseEventArgs) Handles grdWiesen.MouseClick
-        If Me.grdWiesen.MouseCol = 4 And Me.grdWiesen.Row > 0 Then
+        If Me.grdWiesen.MouseCol = 4 And Me.grdWiesen.MouseRow > 0 Then
         Else
             Exit Sub
         End If
@@ -334,7 +334,7 @@ Public Class frmErloese
 
     End Sub
     Private Sub grdWiesenabschnitte_MouseClick(sender As Object, e As MouseEventArgs) Handles grdWiesenabschnitte.MouseClick
-        If Me.grdWiesenabschnitte.MouseCol = 4 And Me.grdWiesenabschnitte.Row > 0 Then
+        If Me.grdWiesenabschnitte.MouseCol = 4 And Me.grdWiesenabschnitte.MouseRow > 0 Then
         Else
             Exit Sub
         End If
