@@ -306,7 +306,7 @@ Public Class frmErntegang
 
     Private Sub grdWiesen_MouseClick(ByVal sender As Object, ByVal e As MouseEventArgs) Handles grdWiesen.MouseClick
         ' Column 2 holds the delete image. Row 0 is the header and cannot be removed.
-        If Me.grdWiesen.MouseCol = 2 And Me.grdWiesen.Row > 0 Then
+        If Me.grdWiesen.MouseCol = 2 And Me.grdWiesen.MouseRow > 0 Then
             If MsgBox("Wollen Sie die Zeile wirklich löschen?", vbQuestion + vbYesNo, "Löschen...") = vbYes Then Me.grdWiesen.RemoveItem(Me.grdWiesen.Row)
         End If
     End Sub
