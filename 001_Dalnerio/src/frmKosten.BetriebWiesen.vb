@@ -139,7 +139,7 @@ Partial Public Class frmKosten
 
     Private Sub grdBetriebskosten_MouseClick(sender As Object, e As MouseEventArgs) Handles grdBetriebskosten.MouseClick
         ' Column 5 carries the delete image. The row removed is the current grid row.
-        If grdBetriebskosten.MouseCol = 5 And grdBetriebskosten.Row > 0 Then
+        If grdBetriebskosten.MouseCol = 5 And grdBetriebskosten.MouseRow > 0 Then
             If MsgBox("Wollen Sie die Zeile wirklich löschen?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Löschen...") = MsgBoxResult.Yes Then
                 ' The database row is deleted first, while its Code can still be read from column
                 ' 0. After that the grid row is removed.
@@ -150,7 +150,7 @@ Partial Public Class frmKosten
     End Sub
 
     Private Sub grdWiesenkosten_MouseClick(sender As Object, e As MouseEventArgs) Handles grdWiesenkosten.MouseClick
-        If grdWiesenkosten.MouseCol = 5 And grdWiesenkosten.Row > 0 Then
+        If grdWiesenkosten.MouseCol = 5 And grdWiesenkosten.MouseRow > 0 Then
             If MsgBox("Wollen Sie die Zeile wirklich löschen?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Löschen...") = MsgBoxResult.Yes Then
                 conn.Execute("DELETE FROM jahrwiesenkosten WHERE Code = '" & EscapeSql(grdWiesenkosten(grdWiesenkosten.Row, 0)) & "'")
                 grdWiesenkosten.RemoveItem(grdWiesenkosten.Row)
@@ -159,7 +159,7 @@ Partial Public Class frmKosten
     End Sub
 
     Private Sub grdWiesenabkosten_MouseClick(sender As Object, e As MouseEventArgs) Handles grdWiesenabkosten.MouseClick
-        If grdWiesenabkosten.MouseCol = 5 And grdWiesenabkosten.Row > 0 Then
+        If grdWiesenabkosten.MouseCol = 5 And grdWiesenabkosten.MouseRow > 0 Then
             If MsgBox("Wollen Sie die Zeile wirklich löschen?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Löschen...") = MsgBoxResult.Yes Then
                 conn.Execute("DELETE FROM jahrwiesenabkosten WHERE Code = '" & EscapeSql(grdWiesenabkosten(grdWiesenabkosten.Row, 0)) & "'")
                 grdWiesenabkosten.RemoveItem(grdWiesenabkosten.Row)
@@ -169,7 +169,7 @@ Partial Public Class frmKosten
 
     Private Sub grdKategorie_MouseClick(sender As Object, e As MouseEventArgs) Handles grdKategorie.MouseClick
         ' In the category grid the delete image sits in column 2.
-        If grdKategorie.MouseCol = 2 And grdKategorie.Row > 0 Then
+        If grdKategorie.MouseCol = 2 And grdKategorie.MouseRow > 0 Then
             If MsgBox("Wollen Sie die Zeile wirklich löschen?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Löschen...") = MsgBoxResult.Yes Then
                 conn.Execute("DELETE FROM kostenkategorie WHERE Code = '" & EscapeSql(grdKategorie(grdKategorie.Row, 0)) & "'")
                 grdKategorie.RemoveItem(grdKategorie.Row)
