@@ -197,7 +197,7 @@ Partial Public Class frmKosten
     Private Sub grdMaterialkosten_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles grdMaterialkosten.MouseClick
         ' Column 5 carries the delete image set when the row was added; a click there deletes the
         ' row.
-        If grdMaterialkosten.MouseCol = 5 And grdMaterialkosten.Row > 0 Then
+        If grdMaterialkosten.MouseCol = 5 And grdMaterialkosten.MouseRow > 0 Then
             If MsgBox("Wollen Sie die Zeile wirklich löschen?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Löschen...") = MsgBoxResult.Yes Then
                 ' The record is found by its key in column 0; a row that was never saved has an
                 ' empty key and matches no record.
