@@ -157,7 +157,7 @@ Partial Public Class frmKosten
     Private Sub grdMittelkosten_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles grdMittelkosten.MouseClick
         ' Column 5 acts as the delete button here, and column 4 in the other two grids. Row 0 is
         ' the header, so it is excluded.
-        If grdMittelkosten.MouseCol = 5 And grdMittelkosten.Row > 0 Then
+        If grdMittelkosten.MouseCol = 5 And grdMittelkosten.MouseRow > 0 Then
             If MsgBox("Wollen Sie die Zeile wirklich löschen?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Löschen...") = MsgBoxResult.Yes Then
                 ' The record is deleted by its key first, and only then is the grid row removed.
                 conn.Execute("DELETE FROM jahrmittelkosten WHERE Code = '" & SqlText(grdMittelkosten.Item(grdMittelkosten.Row, 0)) & "'")
@@ -167,7 +167,7 @@ Partial Public Class frmKosten
     End Sub
 
     Private Sub grdMaschinenkosten_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles grdMaschinenkosten.MouseClick
-        If grdMaschinenkosten.MouseCol = 4 And grdMaschinenkosten.Row > 0 Then
+        If grdMaschinenkosten.MouseCol = 4 And grdMaschinenkosten.MouseRow > 0 Then
             If MsgBox("Wollen Sie die Zeile wirklich löschen?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Löschen...") = MsgBoxResult.Yes Then
                 conn.Execute("DELETE FROM jahrmaschinenkosten WHERE Code = '" & SqlText(grdMaschinenkosten.Item(grdMaschinenkosten.Row, 0)) & "'")
                 grdMaschinenkosten.RemoveItem(grdMaschinenkosten.Row)
@@ -176,7 +176,7 @@ Partial Public Class frmKosten
     End Sub
 
     Private Sub grdPersonenkosten_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles grdPersonenkosten.MouseClick
-        If grdPersonenkosten.MouseCol = 4 And grdPersonenkosten.Row > 0 Then
+        If grdPersonenkosten.MouseCol = 4 And grdPersonenkosten.MouseRow > 0 Then
             If MsgBox("Wollen Sie die Zeile wirklich löschen?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Löschen...") = MsgBoxResult.Yes Then
                 conn.Execute("DELETE FROM jahrpersonenkosten WHERE Code = '" & SqlText(grdPersonenkosten.Item(grdPersonenkosten.Row, 0)) & "'")
                 grdPersonenkosten.RemoveItem(grdPersonenkosten.Row)
