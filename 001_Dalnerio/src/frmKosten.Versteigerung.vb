@@ -3,7 +3,7 @@ Partial Public Class frmKosten
 
     Private Sub grdKategorieVersteigerung_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles grdKategorieVersteigerung.MouseClick
         ' Column 2 acts as the delete button; row 0 is never deleted.
-        If grdKategorieVersteigerung.MouseCol = 2 And grdKategorieVersteigerung.Row > 0 Then
+        If grdKategorieVersteigerung.MouseCol = 2 And grdKategorieVersteigerung.MouseRow > 0 Then
             If MsgBox("Wollen Sie die Zeile wirklich löschen?", vbYesNo + vbQuestion, "Löschen...") = vbYes Then
                 conn.Execute("DELETE FROM kostenversteigerungskategorie WHERE Code = '" & Replace(grdKategorieVersteigerung(grdKategorieVersteigerung.Row, 0) & "", "'", "''") & "'")
                 grdKategorieVersteigerung.RemoveItem(grdKategorieVersteigerung.Row)
@@ -43,7 +43,7 @@ Partial Public Class frmKosten
 
     Private Sub grdVersteigerung_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles grdVersteigerung.MouseClick
         ' Column 5 acts as the delete button; row 0 is never deleted.
-        If grdVersteigerung.MouseCol = 5 And grdVersteigerung.Row > 0 Then
+        If grdVersteigerung.MouseCol = 5 And grdVersteigerung.MouseRow > 0 Then
             If MsgBox("Wollen Sie die Zeile wirklich löschen?", vbYesNo + vbQuestion, "Löschen...") = vbYes Then
                 conn.Execute("DELETE FROM jahrversteigerungskosten WHERE Code = '" & Replace(grdVersteigerung(grdVersteigerung.Row, 0) & "", "'", "''") & "'")
                 grdVersteigerung.RemoveItem(grdVersteigerung.Row)
