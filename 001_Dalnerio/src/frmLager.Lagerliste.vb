@@ -377,7 +377,7 @@ Partial Class frmLager
 
         ' Column 7 is the delete-icon column filled in FindLagermittel. The delete matches on Code
         ' alone, which is unique once the GUID is set.
-        If grdLager.MouseCol = 7 And grdLager.Row > 0 Then
+        If grdLager.MouseCol = 7 And grdLager.MouseRow > 0 Then
             If MsgBox("Wollen Sie die Zeile wirklich löschen?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Löschen...") = MsgBoxResult.Yes Then
                 conn.Execute("DELETE FROM lager WHERE Code = '" & Replace(grdLager.Item(grdLager.Row, 0), "'", "''") & "'")
                 grdLager.RemoveItem(grdLager.Row)
