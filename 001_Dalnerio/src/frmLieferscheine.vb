@@ -101,7 +101,7 @@ Partial Public Class frmLieferscheine
     ''' Column 4 holds the delete image.
     ''' </summary>
     Private Sub grdWiesen_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles grdWiesen.MouseClick
-        If grdWiesen.MouseCol = 4 And grdWiesen.Row > 0 Then
+        If grdWiesen.MouseCol = 4 And grdWiesen.MouseRow > 0 Then
             If MsgBox("Wollen Sie die Zeile wirklich löschen?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "Löschen...") = MsgBoxResult.Yes Then
                 grdWiesen.RemoveItem(grdWiesen.Row)
                 bEdit = True
