@@ -362,7 +362,7 @@ Public Class frmMaschinen
         ' Column 11 holds the delete icon, and MsgBox returns 6 for Yes. The database row is
         ' deleted first, then the grid row. An unsaved row has an empty code, so its DELETE
         ' matches nothing.
-        If grdMaschinenSuche.MouseCol = 11 And grdMaschinenSuche.Row > 0 Then
+        If grdMaschinenSuche.MouseCol = 11 And grdMaschinenSuche.MouseRow > 0 Then
             If MsgBox("Wollen Sie die Zeile wirklich löschen?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Löschen...") = 6 Then
                 conn.Execute("DELETE FROM Maschinen WHERE Code = '" & Replace(grdMaschinenSuche.Item(grdMaschinenSuche.Row, 0), "'", "''") & "'")
                 grdMaschinenSuche.RemoveItem(grdMaschinenSuche.Row)
@@ -407,7 +407,7 @@ Public Class frmMaschinen
     Private Sub grdGeraeteart_MouseClick(sender As Object, e As MouseEventArgs) Handles grdGeraeteart.MouseClick
         ' Column 2 holds the delete icon. Deleting a type does not touch the machines that use its
         ' code.
-        If grdGeraeteart.MouseCol = 2 And grdGeraeteart.Row > 0 Then
+        If grdGeraeteart.MouseCol = 2 And grdGeraeteart.MouseRow > 0 Then
             If MsgBox("Wollen Sie die Zeile wirklich löschen?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Löschen...") = 6 Then
                 conn.Execute("DELETE FROM dwlgeraeteart WHERE Code = '" & Replace(grdGeraeteart.Item(grdGeraeteart.Row, 0), "'", "''") & "'")
                 grdGeraeteart.RemoveItem(grdGeraeteart.Row)
