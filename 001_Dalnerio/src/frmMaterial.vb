@@ -217,7 +217,7 @@ Public Class frmMaterial
 
     Private Sub grdMaterialart_MouseClick(sender As Object, e As MouseEventArgs) Handles grdMaterialart.MouseClick
         ' Column 3 is the delete column of the type grid.
-        If grdMaterialart.MouseCol = 3 And grdMaterialart.Row > 0 Then
+        If grdMaterialart.MouseCol = 3 And grdMaterialart.MouseRow > 0 Then
             If MsgBox("Wollen Sie die Zeile wirklich löschen?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Löschen...") = MsgBoxResult.Yes Then
                 CreateCommand("DELETE FROM Materialart WHERE Code = ?", CStr(grdMaterialart(grdMaterialart.Row, 0) & "")).Execute()
                 grdMaterialart.RemoveItem(grdMaterialart.Row)
@@ -229,7 +229,7 @@ Public Class frmMaterial
     Private Sub grdMaterialSuche_MouseClick(sender As Object, e As MouseEventArgs) Handles grdMaterialSuche.MouseClick
         ' Row 0 is the header and can never be deleted. The row that is deleted is the current
         ' row, identified by its Code in column 0.
-        If grdMaterialSuche.MouseCol = 5 And grdMaterialSuche.Row > 0 Then
+        If grdMaterialSuche.MouseCol = 5 And grdMaterialSuche.MouseRow > 0 Then
             If MsgBox("Wollen Sie die Zeile wirklich löschen?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Löschen...") = MsgBoxResult.Yes Then
                 CreateCommand("DELETE FROM Material WHERE Code = ?", CStr(grdMaterialSuche(grdMaterialSuche.Row, 0) & "")).Execute()
                 grdMaterialSuche.RemoveItem(grdMaterialSuche.Row)
