@@ -218,7 +218,7 @@ Public Class frmMateriallager
     Private Sub grdLager_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles grdLager.MouseClick
         ' Only a click in the image column of a data row deletes. The record is found by its GUID
         ' Code alone.
-        If grdLager.MouseCol = 7 And grdLager.Row > 0 Then
+        If grdLager.MouseCol = 7 And grdLager.MouseRow > 0 Then
             If MsgBox("Wollen Sie die Zeile wirklich löschen?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Löschen...") = vbYes Then
                 conn.Execute("DELETE FROM Materiallager WHERE Code = '" & SqlStr(grdLager(grdLager.Row, 0)) & "'")
                 grdLager.RemoveItem(grdLager.Row)
