@@ -91,7 +91,7 @@ Public Class frmMitteleinsatzgrund
 
     Private Sub grdMittelEinsatzgrund_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles grdMittelEinsatzgrund.MouseClick
         ' Column 2 holds the delete image. Row 0 is the header and never deleted.
-        If grdMittelEinsatzgrund.MouseCol = 2 And grdMittelEinsatzgrund.Row > 0 Then
+        If grdMittelEinsatzgrund.MouseCol = 2 And grdMittelEinsatzgrund.MouseRow > 0 Then
             If grdMittelEinsatzgrund.Rows.Count - 1 > 0 Then
                 ' Column 3 holds the code of the stored reason record.
                 conn.Execute("delete from buchungmitteleinsatzgrund where buchungsnr =" & SqlZahl(fBuchungen.txtBuchungsNr.Text) & " and wirtschaftsjahr =" & SqlZahl(fBuchungen.txtWirtschaftsjahr.Text) & " and code ='" & SqlText(grdMittelEinsatzgrund.Item(grdMittelEinsatzgrund.Row, 3)) & "'")
