@@ -396,7 +396,7 @@ Public Class frmOekologischeMassnahmen
     Private Sub grdMassnahme_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles grdMassnahme.MouseClick
         ' Column 2 carries the delete image set by AddDelPic. A click there removes only the grid
         ' row, and the database changes on the next save.
-        If grdMassnahme.MouseCol = 2 And grdMassnahme.Row > 0 Then
+        If grdMassnahme.MouseCol = 2 And grdMassnahme.MouseRow > 0 Then
             If MsgBox("Wollen Sie die Zeile wirklich löschen?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Löschen...") = MsgBoxResult.Yes Then
                 grdMassnahme.RemoveItem(grdMassnahme.Row)
             End If
@@ -405,7 +405,7 @@ Public Class frmOekologischeMassnahmen
     End Sub
 
     Private Sub grdWiesen_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles grdWiesen.MouseClick
-        If grdWiesen.MouseCol = 2 And grdWiesen.Row > 0 Then
+        If grdWiesen.MouseCol = 2 And grdWiesen.MouseRow > 0 Then
             If MsgBox("Wollen Sie die Zeile wirklich löschen?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Löschen...") = MsgBoxResult.Yes Then
                 grdWiesen.RemoveItem(grdWiesen.Row)
             End If
