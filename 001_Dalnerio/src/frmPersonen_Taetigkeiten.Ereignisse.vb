@@ -59,7 +59,7 @@ Partial Public Class frmPersonen_Taetigkeiten
     ''' Column 3 holds the delete image; the row goes from the table and the grid.
     ''' </summary>
     Private Function DeleteRow(ByVal grd As C1.Win.C1FlexGrid.C1FlexGrid, ByVal sTabelle As String) As Boolean
-        If grd.MouseCol = 3 And grd.Row > 0 Then
+        If grd.MouseCol = 3 And grd.MouseRow > 0 Then
             If MsgBox("Wollen Sie die Zeile wirklich löschen?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Löschen...") = MsgBoxResult.Yes Then
                 CreateTextCommand("DELETE FROM " & sTabelle & " WHERE Code = ?", IstNull(grd(grd.Row, 0))).Execute()
                 grd.RemoveItem(grd.Row)
