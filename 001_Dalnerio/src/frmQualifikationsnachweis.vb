@@ -466,7 +466,7 @@ Partial Public Class frmQualifikationsnachweis
 
         ' Column 6 holds the delete icon set by AddDelPic. The row removed is the grid's current
         ' row, and the deletion reaches the database only on the next save.
-        If grdweiterbildung.MouseCol = 6 And grdweiterbildung.Row > 0 Then
+        If grdweiterbildung.MouseCol = 6 And grdweiterbildung.MouseRow > 0 Then
 
             If MsgBox("Wollen Sie die Zeile wirklich löschen?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Löschen...") = MsgBoxResult.Yes Then
 
