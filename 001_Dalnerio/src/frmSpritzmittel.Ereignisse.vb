@@ -81,7 +81,7 @@ Partial Public Class frmSpritzmittel
 
     Private Sub grdMittelWirkstoffe_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles grdMittelWirkstoffe.MouseClick
         Dim cmd As New ADODB.Command
-        If grdMittelWirkstoffe.MouseCol = 4 And grdMittelWirkstoffe.Row > 0 Then
+        If grdMittelWirkstoffe.MouseCol = 4 And grdMittelWirkstoffe.MouseRow > 0 Then
             If MsgBox("Wollen Sie die Zeile wirklich löschen?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Löschen...") = MsgBoxResult.Yes Then
                 cmd.ActiveConnection = conn
                 cmd.CommandText = "DELETE FROM " & MittelWirkstoffTabelle() & " WHERE Code = ?"
@@ -123,7 +123,7 @@ Partial Public Class frmSpritzmittel
     End Sub
 
     Private Sub grdMittelEinsatzgrund_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles grdMittelEinsatzgrund.MouseClick
-        If grdMittelEinsatzgrund.MouseCol = 5 And grdMittelEinsatzgrund.Row > 0 Then
+        If grdMittelEinsatzgrund.MouseCol = 5 And grdMittelEinsatzgrund.MouseRow > 0 Then
             If MsgBox("Wollen Sie die Zeile wirklich löschen?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Löschen...") = MsgBoxResult.Yes Then
                 ParameterAbfrage("DELETE FROM MittelEinsatzgrund WHERE Code = ?", IstNull(grdMittelEinsatzgrund(grdMittelEinsatzgrund.Row, 0))).Execute()
                 grdMittelEinsatzgrund.RemoveItem(grdMittelEinsatzgrund.Row)
@@ -153,7 +153,7 @@ Partial Public Class frmSpritzmittel
 
     Private Sub grdEinsatzgrundSuche_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles grdEinsatzgrundSuche.MouseClick
         Dim cmd As New ADODB.Command
-        If grdEinsatzgrundSuche.MouseCol = 4 And grdEinsatzgrundSuche.Row > 0 Then
+        If grdEinsatzgrundSuche.MouseCol = 4 And grdEinsatzgrundSuche.MouseRow > 0 Then
             If MsgBox("Wollen Sie die Zeile wirklich löschen?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Löschen...") = MsgBoxResult.Yes Then
                 cmd.ActiveConnection = conn
                 cmd.CommandText = "DELETE FROM Einsatzgrund WHERE Code = ?"
