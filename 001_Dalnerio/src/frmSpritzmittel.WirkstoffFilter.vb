@@ -12,7 +12,7 @@ Partial Public Class frmSpritzmittel
 
         ' Column 8 acts as the delete column. Row 0 is the header, so only data rows can be
         ' deleted.
-        If grdWirkstoffgruppeSuche.MouseCol = 8 And grdWirkstoffgruppeSuche.Row > 0 Then
+        If grdWirkstoffgruppeSuche.MouseCol = 8 And grdWirkstoffgruppeSuche.MouseRow > 0 Then
 
             If MsgBox("Wollen Sie die Zeile wirklich löschen?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Löschen...") = MsgBoxResult.Yes Then
                 ' The code comes from column 0. Single quotes are doubled so the value stays
@@ -71,7 +71,7 @@ Partial Public Class frmSpritzmittel
 
 
         ' Column 14 acts as the delete column for substances.
-        If grdWirkstoffSuche.MouseCol = 14 And grdWirkstoffSuche.Row > 0 Then
+        If grdWirkstoffSuche.MouseCol = 14 And grdWirkstoffSuche.MouseRow > 0 Then
 
             If MsgBox("Wollen Sie den Wirkstoff " & grdWirkstoffSuche(grdWirkstoffSuche.Row, 1) & " wirklich löschen?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Löschen...") = MsgBoxResult.Yes Then
                 conn.Execute("DELETE FROM wirkstoffe WHERE Code = '" & Replace(CStr(grdWirkstoffSuche(grdWirkstoffSuche.Row, 0)), "'", "''") & "'")
