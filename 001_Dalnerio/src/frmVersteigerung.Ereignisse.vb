@@ -94,7 +94,7 @@ Partial Public Class frmVersteigerung
     ''' Column 4 holds the delete image.
     ''' </summary>
     Private Sub grdWiesen_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles grdWiesen.MouseClick
-        If grdWiesen.MouseCol = 4 And grdWiesen.Row > 0 Then
+        If grdWiesen.MouseCol = 4 And grdWiesen.MouseRow > 0 Then
             If MsgBox("Wollen Sie die Zeile wirklich löschen?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "Löschen...") = MsgBoxResult.Yes Then
                 grdWiesen.RemoveItem(grdWiesen.Row)
                 bEdit = True
@@ -111,7 +111,7 @@ Partial Public Class frmVersteigerung
     ''' Column 3 holds the delete image; the empty last row stays for the next entry.
     ''' </summary>
     Private Sub grdErloese_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles grdErloese.MouseClick
-        If grdErloese.MouseCol = 3 And grdErloese.Row > 0 And grdErloese.Row < grdErloese.Rows.Count - 1 Then
+        If grdErloese.MouseCol = 3 And grdErloese.MouseRow > 0 And grdErloese.Row < grdErloese.Rows.Count - 1 Then
             If MsgBox("Wollen Sie die Zeile wirklich löschen?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "Löschen...") = MsgBoxResult.Yes Then
                 grdErloese.RemoveItem(grdErloese.Row)
                 bEdit = True
