@@ -149,7 +149,7 @@ Partial Public Class frmWartungsplan
     End Sub
 
     Private Sub grdMainSpruehgeraet_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles grdMainSpruehgeraet.MouseClick
-        If grdMainSpruehgeraet.MouseCol = 4 And grdMainSpruehgeraet.Row > 0 Then
+        If grdMainSpruehgeraet.MouseCol = 4 And grdMainSpruehgeraet.MouseRow > 0 Then
 
             'hier nur dann löschen wenn vorab messagebox bestätigt, dass gelöscht werden soll !
             If MsgBox("Wollen Sie das Datum wirklich löschen?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Löschen...") = MsgBoxResult.Yes Then
@@ -164,7 +164,7 @@ Partial Public Class frmWartungsplan
     End Sub
 
     Private Sub grdSubSpruehgeraet_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles grdSubSpruehgeraet.MouseClick
-        If grdSubSpruehgeraet.MouseCol = 3 And grdSubSpruehgeraet.Row > 0 Then
+        If grdSubSpruehgeraet.MouseCol = 3 And grdSubSpruehgeraet.MouseRow > 0 Then
             If MsgBox("Wollen Sie die Zeile wirklich löschen?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Löschen...") = MsgBoxResult.Yes Then
                 grdSubSpruehgeraet.RemoveItem(grdSubSpruehgeraet.Row)
             End If
