@@ -70,7 +70,7 @@ Partial Public Class frmWartungsplan
 
         ' A click in column 4 clears the date in column 3 of the grid's current row; row 0 is the
         ' header and is never cleared.
-        If grdMainDuenger.MouseCol = 4 And grdMainDuenger.Row > 0 Then
+        If grdMainDuenger.MouseCol = 4 And grdMainDuenger.MouseRow > 0 Then
             Dim vbtn As Integer
             vbtn = MsgBox("Wollen Sie das Datum wirklich löschen?", vbQuestion + vbYesNo, "Löschen...")
             If vbtn = vbYes Then
@@ -85,7 +85,7 @@ Partial Public Class frmWartungsplan
 
         ' Same rule as the fertiliser grid; the title depends on which of the two modes is
         ' selected.
-        If grdMainFertigBeregnung.MouseCol = 4 And grdMainFertigBeregnung.Row > 0 Then
+        If grdMainFertigBeregnung.MouseCol = 4 And grdMainFertigBeregnung.MouseRow > 0 Then
             Dim vbtn As Integer
             vbtn = MsgBox("Wollen Sie das Datum wirklich löschen?", vbQuestion + vbYesNo, "Löschen...")
             If vbtn = vbYes Then
@@ -103,7 +103,7 @@ Partial Public Class frmWartungsplan
     Private Sub grdMainHerbizid_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles grdMainHerbizid.MouseClick
 
         ' Same rule as the fertiliser grid: column 4 clears column 3 of the current row.
-        If grdMainHerbizid.MouseCol = 4 And grdMainHerbizid.Row > 0 Then
+        If grdMainHerbizid.MouseCol = 4 And grdMainHerbizid.MouseRow > 0 Then
             Dim vbtn As Integer
             vbtn = MsgBox("Wollen Sie das Datum wirklich löschen?", vbQuestion + vbYesNo, "Löschen...")
             If vbtn = vbYes Then
@@ -269,7 +269,7 @@ Partial Public Class frmWartungsplan
 
         ' In the sub grids column 3 removes the whole current row rather than clearing a cell; the
         ' header row 0 is never removed.
-        If grdSubDuenger.MouseCol = 3 And grdSubDuenger.Row > 0 Then
+        If grdSubDuenger.MouseCol = 3 And grdSubDuenger.MouseRow > 0 Then
             Dim vbtn As Integer
             vbtn = MsgBox("Wollen Sie die Zeile wirklich löschen?", vbQuestion + vbYesNo, "Löschen...")
             If vbtn = vbYes Then
@@ -284,7 +284,7 @@ Partial Public Class frmWartungsplan
     Private Sub grdSubFertigBeregnung_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles grdSubFertigBeregnung.MouseClick
 
         ' Same rule as the fertiliser sub grid: column 3 removes the whole current row.
-        If grdSubFertigBeregnung.MouseCol = 3 And grdSubFertigBeregnung.Row > 0 Then
+        If grdSubFertigBeregnung.MouseCol = 3 And grdSubFertigBeregnung.MouseRow > 0 Then
             Dim vbtn As Integer
             vbtn = MsgBox("Wollen Sie die Zeile wirklich löschen?", vbQuestion + vbYesNo, "Löschen...")
             If vbtn = vbYes Then
@@ -298,7 +298,7 @@ Partial Public Class frmWartungsplan
     Private Sub grdSubHerbizid_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles grdSubHerbizid.MouseClick
 
         ' Same rule as the fertiliser sub grid: column 3 removes the whole current row.
-        If grdSubHerbizid.MouseCol = 3 And grdSubHerbizid.Row > 0 Then
+        If grdSubHerbizid.MouseCol = 3 And grdSubHerbizid.MouseRow > 0 Then
             Dim vbtn As Integer
             vbtn = MsgBox("Wollen Sie die Zeile wirklich löschen?", vbQuestion + vbYesNo, "Löschen...")
             If vbtn = vbYes Then
