@@ -323,7 +323,7 @@ Public Class frmWiesenabschnittgruppen
     Private Sub grdWiesen_MouseClick(sender As Object, e As MouseEventArgs) Handles grdWiesen.MouseClick
 
         ' Column 6 holds the delete icon. The click has already moved Row to the clicked line.
-        If grdWiesen.MouseCol = 6 And grdWiesen.Row > 0 Then
+        If grdWiesen.MouseCol = 6 And grdWiesen.MouseRow > 0 Then
             If MsgBox("Wollen Sie die Zeile wirklich löschen?", vbYesNo + vbQuestion, "Löschen...") = vbYes Then
                 grdWiesen.RemoveItem(grdWiesen.Row)
                 Call CalcWiesen()
