@@ -54,8 +54,8 @@ Partial Public Class frmGlobalGapDrucken
             saktuell = saktuell & " WHERE (Zaehlungen.Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (ZaehlungenPunkte.Datum BETWEEN datevalue('" & dtFilterVon.Value & "') AND datevalue('" & dtFilterBis.Value & "')) AND " & sWiesen
 
         Else
-            ' Style 104 reads dd.mm.yyyy, so the picker values must turn into text in that form.
-            saktuell = saktuell & " WHERE (Zaehlungen.Wirtschaftsjahr = " & nWirtschaftsJahr & ") and (ZaehlungenPunkte.Datum BETWEEN CONVERT(DATETIME,'" & dtFilterVon.Value & "', 104) AND CONVERT(DATETIME,'" & dtFilterBis.Value & "', 104)) AND " & sWiesen
+            ' Style 104 reads dd.mm.yyyy, so the picker dates are written in that form.
+            saktuell = saktuell & " WHERE (Zaehlungen.Wirtschaftsjahr = " & nWirtschaftsJahr & ") and (ZaehlungenPunkte.Datum BETWEEN CONVERT(DATETIME,'" & dtFilterVon.Value.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104) AND CONVERT(DATETIME,'" & dtFilterBis.Value.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104)) AND " & sWiesen
         End If
 
         mrs.Open(saktuell, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
