@@ -221,11 +221,11 @@ Partial Public Class frmGlobalGapDrucken
         sql &= " Wirkstoffe ON MittelWirkstoffe.WirkstoffNr = Wirkstoffe.Code)"
         If DalnerioMod.sAccess = 1 Then
             ' The dates are built from the DateTimePicker values converted to text by the current
-            ' culture. The SQL Server branch parses them with style 104 (dd.mm.yyyy). BETWEEN
+            ' culture. The SQL Server branch writes them as dd.mm.yyyy for style 104. BETWEEN
             ' includes both ends.
             sql &= " WHERE (Buchung.BuchungsartCode = '6' OR Buchung.BuchungsartCode ='1' OR Buchung.BuchungsartCode ='2') AND (Buchung.gap = " & DalnerioMod.IstTrue(gap) & ") AND (Wirkstoffe.WirkstoffgruppeCode = '5') AND (Mittel.Mittelart <> '5') AND (Buchung.Buchungsdatum BETWEEN datevalue('" & dtFilterVon.Value & "') AND datevalue('" & dtFilterBis.Value & "'))"
         Else
-            sql &= " WHERE (Buchung.BuchungsartCode = '6' OR Buchung.BuchungsartCode ='1' OR Buchung.BuchungsartCode ='2') AND (Buchung.gap = " & DalnerioMod.IstTrue(gap) & ") AND (Wirkstoffe.WirkstoffgruppeCode = '5') AND (Mittel.Mittelart <> '5') AND (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & dtFilterVon.Value & "', 104) AND CONVERT(DATETIME,'" & dtFilterBis.Value & "', 104))"
+            sql &= " WHERE (Buchung.BuchungsartCode = '6' OR Buchung.BuchungsartCode ='1' OR Buchung.BuchungsartCode ='2') AND (Buchung.gap = " & DalnerioMod.IstTrue(gap) & ") AND (Wirkstoffe.WirkstoffgruppeCode = '5') AND (Mittel.Mittelart <> '5') AND (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & dtFilterVon.Value.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104) AND CONVERT(DATETIME,'" & dtFilterBis.Value.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104))"
         End If
         sql &= " GROUP BY Wiesenabschnitte.Code, Wiesenabschnitte.Pflanzdatum, Wiesen.Wiesenname, Sorten.Sortenname, Betriebe.Firma, Wiesenabschnitte.Flaeche, "
         sql &= " Wiesenabschnitte.Bruttoflaeche, Wiesenabschnitte.Markflaeche"
