@@ -32,11 +32,11 @@ Partial Public Class frmGlobalGapDrucken
         sSql = sSql & " GROUP BY Massnahmen.Code, Massnahmen.Wirtschaftsjahr, Massnahmen.Erstellungsdatum, Massnahmen.Anwender, Massnahmen.Kommentar, Personen.VerbandCode"
 
         ' sAccess = 1 selects Access syntax. Otherwise CONVERT style 104 reads dd.mm.yyyy, so the
-        ' picker values must format day first under the current culture.
+        ' picker dates are written in that form.
         If sAccess = 1 Then
             sSql = sSql + " HAVING (Massnahmen.Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (Massnahmen.Erstellungsdatum BETWEEN datevalue('" & dtFilterVon.Value & "') AND datevalue('" & dtFilterBis.Value & "'))"
         Else
-            sSql = sSql + " HAVING (Massnahmen.Wirtschaftsjahr = " & nWirtschaftsJahr & ") and (Massnahmen.Erstellungsdatum BETWEEN CONVERT(DATETIME,'" & dtFilterVon.Value & "', 104) AND CONVERT(DATETIME,'" & dtFilterBis.Value & "', 104))"
+            sSql = sSql + " HAVING (Massnahmen.Wirtschaftsjahr = " & nWirtschaftsJahr & ") and (Massnahmen.Erstellungsdatum BETWEEN CONVERT(DATETIME,'" & dtFilterVon.Value.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104) AND CONVERT(DATETIME,'" & dtFilterBis.Value.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104))"
         End If
 
         rsOeko.Open(sSql, conn, 0, 2)
@@ -170,7 +170,7 @@ Partial Public Class frmGlobalGapDrucken
         If sAccess = 1 Then
             sSql = sSql + " HAVING (Erntegang.Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (Erntegang.Erstellungsdatum BETWEEN datevalue('" & dtFilterVon.Value & "') AND datevalue('" & dtFilterBis.Value & "'))"
         Else
-            sSql = sSql + " HAVING (Erntegang.Wirtschaftsjahr = " & nWirtschaftsJahr & ") and (Erntegang.Erstellungsdatum BETWEEN CONVERT(DATETIME,'" & dtFilterVon.Value & "', 104) AND CONVERT(DATETIME,'" & dtFilterBis.Value & "', 104))"
+            sSql = sSql + " HAVING (Erntegang.Wirtschaftsjahr = " & nWirtschaftsJahr & ") and (Erntegang.Erstellungsdatum BETWEEN CONVERT(DATETIME,'" & dtFilterVon.Value.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104) AND CONVERT(DATETIME,'" & dtFilterBis.Value.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104))"
         End If
 
         rsEga.Open(sSql, conn, 0, 2)
