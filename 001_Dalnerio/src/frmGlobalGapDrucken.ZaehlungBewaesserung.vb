@@ -104,7 +104,9 @@ Partial Public Class frmGlobalGapDrucken
             progbarGlobalgapSenden.Maximum = nMassnahmenCount
         End If
 
-        ' Tests the first record of the result. Any empty required field stops the whole send.
+        ' Tests every record of the result before any is built. Any empty required field stops the
+        ' whole send.
+        Do
         If IstNull(mrs.Fields("ZaehlMethode").Value) = "" Or IstNull(mrs.Fields("verbandcode").Value) = "" Or IstNull(mrs.Fields("zaehlungsart").Value) = "" Or IstNull(mrs.Fields("zaehlgrund").Value) = "" Or IstNull(mrs.Fields("zaehlergebnisart").Value) = "" Or IstNull(mrs.Fields("zaehleinheit").Value) = "" Or IstNull(mrs.Fields("Zaehlergebnis").Value) = "" Then
             Application.DoEvents()
             rchAnzeige.Text = "Bitte kontrollieren Sie die Auszählung vom " & mrs.Fields("Erstellungsdatum").Value & " dort wurde benötigte Daten nicht eingetragen z.b. Anwender, Zählgrund, Zählergebnis usw. !" & vbCrLf & rchAnzeige.Text & vbCrLf
@@ -113,6 +115,9 @@ Partial Public Class frmGlobalGapDrucken
             zaehlung_senden = False
             Exit Function
         End If
+            mrs.MoveNext()
+        Loop Until mrs.EOF
+        mrs.MoveFirst()
 
         ' nStart keeps the number of records not yet sent and drops by 75 per batch. Once fewer
         ' than 75 remain, normalstart becomes that remainder so the last, shorter batch is sent

@@ -729,6 +729,25 @@ Public Class frmGlobalGapDruckenTests
         Assert.Equal("1", zaehlung.Descendants.Single(Function(x) x.Name.LocalName = "Faktor").Value)
     End Sub
 
+    ' GARVIVO: a later count point left without its reason (blank in the count grid) stops the count send as
+    ' the first one would.
+    <Fact>
+    Public Sub LaterCountPointWithoutReasonStopsTheCountSend()
+        Mitglied("GARVIVO")
+        Dim sCode As String = CreateGUID()
+        conn.Execute("INSERT INTO Zaehlungen (Code, Wirtschaftsjahr, Anwender, ZaehlungsArt, ZaehlMethode) VALUES ('" & sCode & "', 2026, 'P1', '1', '1')")
+        conn.Execute("INSERT INTO ZaehlungenWiesenabschnitte (Code, Wirtschaftsjahr, WiesenabschnittCode) VALUES ('" & sCode & "', 2026, 'WAB1')")
+        For Each g In {"1", ""}
+            conn.Execute("INSERT INTO ZaehlungenPunkte (Code, Wirtschaftsjahr, Datum, Stunden, Zaehlergebnisart, Zaehlgrund, Zaehlergebnis, Zaehleinheit) VALUES ('" & sCode & "', 2026, '" & Format(Now.Date, "yyyy-MM-dd 00:00:00") & "', 4, '1', '" & g & "', 3, '1')")
+        Next
+        Using d As New Dialogs, f As frmGlobalGapDrucken = Open()
+            f.radKrankheiten.Checked = True
+            Senden(f, False)
+            Assert.Contains("Bitte kontrollieren Sie die Auszählung vom " & Now.Date, f.rchAnzeige.Text)
+            Assert.DoesNotContain(d.Seen, Function(s) s.Contains("Abgabe der Auszählungen des digitalen Betriebsheftes erfolgreich"))
+        End Using
+    End Sub
+
     ' --- Checks and prints: a product without association code, the group designer's year ---
 
     <Fact>
