@@ -186,17 +186,21 @@ Partial Public Class frmGlobalGapDrucken
 
         Dim rstDuenger As New ADODB.Recordset
 
+        Dim rdr As OleDbDataReader = Nothing
         Try
             ' The data binding must be set before Design so that the designer offers the fields of
             ' this query. The 60 kg per application query matches the one used in
             ' cmdPreviewDuenger_Click.
-            LLSpritz.SetDataBinding(DalnerioMod.GetDaten(sqlnaehrstoff))
+            rdr = DalnerioMod.GetDaten(sqlnaehrstoff)
+            LLSpritz.SetDataBinding(rdr)
             LLSpritz.Design(0, (Me.Handle), "", (LlProject.List), DalnerioMod.sAppPath & "\reports\SpritzheftDuengerKontrolle.lst", False)
 
         Catch eLL As ListLabelException
             ' Only List & Label exceptions are caught and shown. Database or other errors from
             ' GetDaten pass on to the caller.
             MessageBox.Show("Information: " + eLL.Message + Chr(13) + Chr(10), "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        Finally
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
     End Sub
 
@@ -279,11 +283,15 @@ Partial Public Class frmGlobalGapDrucken
         ' radErsteabgabe_CheckedChanged can reset.
         dquery = DalnerioMod.maxdosis_sql("pflproanw", "", dtFilterVon.Value, dtFilterBis.Value, "", 0, chkKontrollGap.Checked)
 
+        Dim rdr As OleDbDataReader = Nothing
         Try
-            LLSpritz.SetDataBinding(DalnerioMod.GetDaten(dquery))
+            rdr = DalnerioMod.GetDaten(dquery)
+            LLSpritz.SetDataBinding(rdr)
             LLSpritz.Design(0, (Me.Handle), "", (LlProject.List), DalnerioMod.sAppPath & "\reports\maxdosiskontrolleanwendung.lst", False)
         Catch eLL As ListLabelException
             MessageBox.Show("Information: " + eLL.Message + Chr(13) + Chr(10), "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        Finally
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
 
     End Sub
@@ -301,12 +309,16 @@ Partial Public Class frmGlobalGapDrucken
         dquery = DalnerioMod.maxdosis_sql("herbizid", "", dtFilterVon.Value, dtFilterBis.Value, "", 0, chkKontrollGap.Checked)
 
 
+        Dim rdr As OleDbDataReader = Nothing
         Try
-            LLSpritz.SetDataBinding(DalnerioMod.GetDaten(dquery))
+            rdr = DalnerioMod.GetDaten(dquery)
+            LLSpritz.SetDataBinding(rdr)
             LLSpritz.Design(0, (Me.Handle), "", (LlProject.List), DalnerioMod.sAppPath & "\reports\maxdosiskontrolleherbizid.lst", False)
 
         Catch eLL As ListLabelException
             MessageBox.Show("Information: " + eLL.Message + Chr(13) + Chr(10), "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        Finally
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
 
     End Sub
@@ -441,8 +453,10 @@ Partial Public Class frmGlobalGapDrucken
         ' into this query.
         dquery = "Select * from betriebe where code = '" & Replace(dBetriebcode, "'", "''") & "'"
 
+        Dim rdr As OleDbDataReader = Nothing
         Try
-            LLSpritz.SetDataBinding(DalnerioMod.GetDaten(dquery))
+            rdr = DalnerioMod.GetDaten(dquery)
+            LLSpritz.SetDataBinding(rdr)
             ' Spritzheft_Zusatz.lst is the same file cmdDesign_Deckblattzusatz_Click opens in the
             ' designer, so layout changes made there show up in this print.
             LLSpritz.Print(0, (LlProject.List), DalnerioMod.sAppPath & "\reports\Spritzheft_Zusatz.lst", False, CType(4096, LlPrintMode), CType(6, LlBoxType), Me.Handle, "Deckblatt Betriebsheft Zusatz", True, "")
@@ -450,6 +464,8 @@ Partial Public Class frmGlobalGapDrucken
 
         Catch eLL As ListLabelException
             MessageBox.Show("Information: " + eLL.Message + Chr(13) + Chr(10), "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        Finally
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
 
     End Sub
@@ -490,12 +506,16 @@ Partial Public Class frmGlobalGapDrucken
         dquery = "Select * from betriebe where code = '" & Replace(dBetriebcode, "'", "''") & "'"
 
 
+        Dim rdr As OleDbDataReader = Nothing
         Try
-            LLSpritz.SetDataBinding(DalnerioMod.GetDaten(dquery))
+            rdr = DalnerioMod.GetDaten(dquery)
+            LLSpritz.SetDataBinding(rdr)
             LLSpritz.Design(0, (Me.Handle), "Deckblatt Betriebsheft", (LlProject.List), DalnerioMod.sAppPath & "\reports\Spritzheft_Zusatz.lst", False)
 
         Catch eLL As ListLabelException
             MessageBox.Show("Information: " + eLL.Message + Chr(13) + Chr(10), "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        Finally
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
 
     End Sub
@@ -531,11 +551,15 @@ Partial Public Class frmGlobalGapDrucken
         dsql = dsql & " ORDER BY Wiesen.Wiesenname, Sorten.Sortenname"
 
 
+        Dim rdr As OleDbDataReader = Nothing
         Try
-            LLSpritz.SetDataBinding(DalnerioMod.GetDaten(dsql))
+            rdr = DalnerioMod.GetDaten(dsql)
+            LLSpritz.SetDataBinding(rdr)
             LLSpritz.Design(0, (Me.Handle), "", (LlProject.List), DalnerioMod.sAppPath & "\reports\wirkstoffeinsatzkontrolle.lst", False)
         Catch eLL As ListLabelException
             MessageBox.Show("Information: " + eLL.Message + Chr(13) + Chr(10), "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        Finally
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
 
 
