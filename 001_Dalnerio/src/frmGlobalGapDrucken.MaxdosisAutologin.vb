@@ -11,6 +11,7 @@ Partial Public Class frmGlobalGapDrucken
         Dim strSQL As String = ""
         Dim rsData As New ADODB.Recordset
         Dim rsCursor As New ADODB.Recordset
+        Dim rdr As OleDb.OleDbDataReader = Nothing
 
         Dim meldung As String = ""
 
@@ -40,12 +41,15 @@ Partial Public Class frmGlobalGapDrucken
             Try
                 ' GetDaten runs the same SQL again, so the report sees its own result set rather
                 ' than this forward-only cursor.
-                LLSpritz.SetDataBinding(GetDaten(strSQL))
+                rdr = GetDaten(strSQL)
+                LLSpritz.SetDataBinding(rdr)
                 ' This first report uses MultipleJobs mode, while the later checks print in
                 ' Preview mode.
                 LLSpritz.Print(0, evrilix.ListLabel13.LlProject.List, sAppPath & "\reports\maxdosiskontrolleanwendung.lst", False, evrilix.ListLabel13.LlPrintMode.MultipleJobs, evrilix.ListLabel13.LlBoxType.StandardWait, Me.Handle, "MaxDosisKonrolle pro Anwendung", False, "")
             Catch ex As evrilix.ListLabel13.ListLabelException
                 MessageBox.Show("Information: " & ex.Message & vbCrLf & ex.StackTrace & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Finally
+                If rdr IsNot Nothing Then rdr.Close()
             End Try
             rsData.Close()
             Me.Cursor = Cursors.Default
@@ -66,10 +70,13 @@ Partial Public Class frmGlobalGapDrucken
             Me.Cursor = Cursors.Default
         Else
             Try
-                LLSpritz.SetDataBinding(GetDaten(strSQL))
+                rdr = GetDaten(strSQL)
+                LLSpritz.SetDataBinding(rdr)
                 LLSpritz.Print(0, evrilix.ListLabel13.LlProject.List, sAppPath & "\reports\maxdosiskontrolle.lst", False, evrilix.ListLabel13.LlPrintMode.Preview, evrilix.ListLabel13.LlBoxType.StandardWait, Me.Handle, "MaxDosisKonrolle", False, "")
             Catch ex As evrilix.ListLabel13.ListLabelException
                 MessageBox.Show("Information: " & ex.Message & vbCrLf & ex.StackTrace & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Finally
+                If rdr IsNot Nothing Then rdr.Close()
             End Try
             rsData.Close()
             Me.Cursor = Cursors.Default
@@ -132,10 +139,13 @@ Partial Public Class frmGlobalGapDrucken
             Me.Cursor = Cursors.Default
         Else
             Try
-                LLSpritz.SetDataBinding(GetDaten(strSQL))
+                rdr = GetDaten(strSQL)
+                LLSpritz.SetDataBinding(rdr)
                 LLSpritz.Print(0, evrilix.ListLabel13.LlProject.List, sAppPath & "\reports\maxdosisEinsaetze.lst", False, evrilix.ListLabel13.LlPrintMode.Preview, evrilix.ListLabel13.LlBoxType.StandardWait, Me.Handle, "MaxDosisKonrolle", False, "")
             Catch ex As evrilix.ListLabel13.ListLabelException
                 MessageBox.Show("Information: " & ex.Message & vbCrLf & ex.StackTrace & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Finally
+                If rdr IsNot Nothing Then rdr.Close()
             End Try
             rsData.Close()
             Me.Cursor = Cursors.Default
@@ -156,10 +166,13 @@ Partial Public Class frmGlobalGapDrucken
             Me.Cursor = Cursors.Default
         Else
             Try
-                LLSpritz.SetDataBinding(GetDaten(strSQL))
+                rdr = GetDaten(strSQL)
+                LLSpritz.SetDataBinding(rdr)
                 LLSpritz.Print(0, evrilix.ListLabel13.LlProject.List, sAppPath & "\reports\maxdosiskontrolleherbizid.lst", False, evrilix.ListLabel13.LlPrintMode.Preview, evrilix.ListLabel13.LlBoxType.StandardWait, Me.Handle, "MaxDosisKonrolle", False, "")
             Catch ex As evrilix.ListLabel13.ListLabelException
                 MessageBox.Show("Information: " & ex.Message & vbCrLf & ex.StackTrace & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Finally
+                If rdr IsNot Nothing Then rdr.Close()
             End Try
             rsData.Close()
             Me.Cursor = Cursors.Default
@@ -180,11 +193,15 @@ Partial Public Class frmGlobalGapDrucken
         Dim strSQL As String = ""
 
         strSQL = maxdosis_sql("pfl", "", dtFilterVon.Value, dtFilterBis.Value, "", 0, chkKontrollGap.Checked)
+        Dim rdr As OleDb.OleDbDataReader = Nothing
         Try
-            LLSpritz.SetDataBinding(GetDaten(strSQL))
+            rdr = GetDaten(strSQL)
+            LLSpritz.SetDataBinding(rdr)
             LLSpritz.Design(0, Me.Handle, "", evrilix.ListLabel13.LlProject.List, sAppPath & "\reports\maxdosiskontrolle.lst", False)
         Catch ex As evrilix.ListLabel13.ListLabelException
             MessageBox.Show("Information: " & ex.Message & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        Finally
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
     End Sub
 
