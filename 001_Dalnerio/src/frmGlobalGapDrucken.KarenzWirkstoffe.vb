@@ -32,14 +32,18 @@ Partial Public Class frmGlobalGapDrucken
         ' allowed harvest day falls exactly on Erntebeginn.
         strsql = strsql & " (dateadd('d', Mittel.Karenzzeit + 1, Buchung.Buchungsdatum) >= cdate(BluehErnteBeginn.Erntebeginn)) AND (BluehErnteBeginn.Erntebeginn <> '')"
         strsql = strsql & " order by wiesen.wiesenname, sorten.sortenname, wiesenabschnitte.pflanzdatum"
+        Dim rdr As OleDb.OleDbDataReader = Nothing
         Try
             ' Binding the query before Design gives the designer the query's columns as fields.
             ' Column names must stay in step with the .lst project.
-            LLSpritz.SetDataBinding(GetDaten(strsql))
+            rdr = GetDaten(strsql)
+            LLSpritz.SetDataBinding(rdr)
             LLSpritz.Design(0, Me.Handle, "", LlProject.List, sAppPath & "\reports\Karenzzeitkontrolle.lst", False)
         Catch ex As ListLabelException
             MessageBox.Show("Information: " & ex.Message & Chr(13) & Chr(10), "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
 
+        Finally
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
 
     End Sub
@@ -122,15 +126,19 @@ Partial Public Class frmGlobalGapDrucken
             Exit Sub
         Else
             rs.Close()
+            Dim rdr As OleDb.OleDbDataReader = Nothing
             Try
                 ' This binding runs the query again. Rows booked between the emptiness test and
                 ' this point would also appear in the report.
-                LLSpritz.SetDataBinding(GetDaten(strSQL))
+                rdr = GetDaten(strSQL)
+                LLSpritz.SetDataBinding(rdr)
 
                 LLSpritz.Print(0, LlProject.List, sAppPath & "\reports\karenzzeitkontrolle.lst", False, CType(4096, LlPrintMode), CType(6, LlBoxType), Me.Handle, "Karenzzeitkontrolle Pflanzenschutz", False, "")
 
             Catch ll
                 MessageBox.Show("Information: " & ll.Message & Chr(13) & Chr(10), "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Finally
+                If rdr IsNot Nothing Then rdr.Close()
             End Try
         End If
     End Sub
@@ -263,12 +271,16 @@ Partial Public Class frmGlobalGapDrucken
         strsql = checkMittelzulassung(True, "")
         ' An empty SQL string from checkMittelzulassung means no approval report is printed.
         If Not strsql = "" Then
+            Dim rdr As OleDb.OleDbDataReader = Nothing
             Try
-                LLSpritz.SetDataBinding(GetDaten(strsql))
+                rdr = GetDaten(strsql)
+                LLSpritz.SetDataBinding(rdr)
                 LLSpritz.Print(0, LlProject.List, sAppPath & "\reports\mittelzulassungskontrolle.lst", False, LlPrintMode.Preview, CType(6, LlBoxType), Me.Handle, "Zulassung Pflanzenschutz", False, "")
 
             Catch ll
                 MessageBox.Show("Information: " & ll.Message & Chr(13) & Chr(10), "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Finally
+                If rdr IsNot Nothing Then rdr.Close()
             End Try
         End If
     End Sub
@@ -291,11 +303,15 @@ Partial Public Class frmGlobalGapDrucken
         ' maxbehandlung 3 with four bookings on the same section gives Einsatz 4, which is listed.
         strSQL = strSQL & " HAVING (COUNT(BuchungMittel.Code) > Mittel.maxbehandlung)"
         strSQL = strSQL & " ORDER BY BuchungWiesenabschnitte.WiesenabschnittCode, Mittel.Bezeichnung"
+        Dim rdr As OleDb.OleDbDataReader = Nothing
         Try
-            LLSpritz.SetDataBinding(GetDaten(strSQL))
+            rdr = GetDaten(strSQL)
+            LLSpritz.SetDataBinding(rdr)
             LLSpritz.Design(0, Me.Handle, "", LlProject.List, sAppPath & "\reports\wirkstoffkontrolle.lst", False)
         Catch ex As ListLabelException
             MessageBox.Show("Information: " & ex.Message & Chr(13) & Chr(10), "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        Finally
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
     End Sub
 
@@ -356,11 +372,15 @@ Partial Public Class frmGlobalGapDrucken
         strsql = strsql & " ORDER BY BuchungWiesenabschnitte.WiesenabschnittCode, Mittel.Bezeichnung"
 
 
+        Dim rdr As OleDb.OleDbDataReader = Nothing
         Try
-            LLSpritz.SetDataBinding(GetDaten(strsql))
+            rdr = GetDaten(strsql)
+            LLSpritz.SetDataBinding(rdr)
             LLSpritz.Design(0, Me.Handle, "", LlProject.List, sAppPath & "\reports\wirkstoffgruppenkontrolle.lst", False)
         Catch ex As ListLabelException
             MessageBox.Show("Information: " & ex.Message & Chr(13) & Chr(10), "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        Finally
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
     End Sub
 
