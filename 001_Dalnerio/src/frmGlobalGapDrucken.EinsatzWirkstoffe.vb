@@ -72,14 +72,18 @@ Partial Public Class frmGlobalGapDrucken
         Strsql = Strsql & " WHERE(ReferenzMittel > MaxDosisMittel)"
 
 
+        Dim rdr As OleDb.OleDbDataReader = Nothing
         Try
-            LLSpritz.SetDataBinding(GetDaten(Strsql))
+            rdr = GetDaten(Strsql)
+            LLSpritz.SetDataBinding(rdr)
             LLSpritz.Design(0, Me.Handle, "", evrilix.ListLabel13.LlProject.List, sAppPath & "\reports\maxdosiskontrollemittelbruehe.lst", False)
         Catch ex As evrilix.ListLabel13.ListLabelException
             ' Only List & Label errors are caught and shown. Any other exception leaves the
             ' handler unhandled.
             MessageBox.Show("Information: " & ex.Message & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
             Return
+        Finally
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
     End Sub
 
@@ -153,14 +157,18 @@ Partial Public Class frmGlobalGapDrucken
             rs.Close()
         Else
             rs.Close()
+            Dim rdr As OleDb.OleDbDataReader = Nothing
             Try
-                LLSpritz.SetDataBinding(GetDaten(Strsql))
+                rdr = GetDaten(Strsql)
+                LLSpritz.SetDataBinding(rdr)
                 ' The report is shown as a preview with the given window title, not sent straight
                 ' to a printer.
                 LLSpritz.Print(0, evrilix.ListLabel13.LlProject.List, sAppPath & "\reports\wirkstoffeeinsatz.lst", False, evrilix.ListLabel13.LlPrintMode.Preview, evrilix.ListLabel13.LlBoxType.StandardWait, Me.Handle, "Kontrolle Wirkstoffeinsätze", False, "")
             Catch ex As evrilix.ListLabel13.ListLabelException
                 MessageBox.Show("Information: " & ex.Message & vbCrLf & ex.StackTrace & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Return
+            Finally
+                If rdr IsNot Nothing Then rdr.Close()
             End Try
             Exit Sub
         End If
@@ -223,12 +231,16 @@ Partial Public Class frmGlobalGapDrucken
         Strsql = Strsql & " wirkstoffcode = '2546')"
         Strsql = Strsql & " GROUP BY Code, Jahr, Wiese, Sorte"
 
+        Dim rdr As OleDb.OleDbDataReader = Nothing
         Try
-            LLSpritz.SetDataBinding(GetDaten(Strsql))
+            rdr = GetDaten(Strsql)
+            LLSpritz.SetDataBinding(rdr)
             LLSpritz.Design(0, Me.Handle, "", evrilix.ListLabel13.LlProject.List, sAppPath & "\reports\wirkstoffeeinsatz.lst", False)
         Catch ex As evrilix.ListLabel13.ListLabelException
             MessageBox.Show("Information: " & ex.Message & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
             Return
+        Finally
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
     End Sub
 
@@ -285,12 +297,16 @@ Partial Public Class frmGlobalGapDrucken
         Strsql = Strsql & " FROM MengenCheck"
         Strsql = Strsql & " GROUP BY Code, Jahr, Wiese, Sorte, wirkstoff, handelsname"
 
+        Dim rdr As OleDb.OleDbDataReader = Nothing
         Try
-            LLSpritz.SetDataBinding(GetDaten(Strsql))
+            rdr = GetDaten(Strsql)
+            LLSpritz.SetDataBinding(rdr)
             LLSpritz.Design(0, Me.Handle, "", evrilix.ListLabel13.LlProject.List, sAppPath & "\reports\wirkstoffeeinsatzalles.lst", False)
         Catch ex As evrilix.ListLabel13.ListLabelException
             MessageBox.Show("Information: " & ex.Message & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
             Return
+        Finally
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
     End Sub
 
