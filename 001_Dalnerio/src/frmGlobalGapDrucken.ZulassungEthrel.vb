@@ -125,12 +125,16 @@ Partial Public Class frmGlobalGapDrucken
         ' An empty SQL string skips the designer entirely.
         svSQL = checkMittelzulassung(chkKontrollGap.Checked, "")
         If Not svSQL = "" Then
+            Dim rdr As OleDbDataReader = Nothing
             Try
                 'Fill the listlabel object with the data in the recordset
-                LLSpritz.SetDataBinding(GetDaten(svSQL))
+                rdr = GetDaten(svSQL)
+                LLSpritz.SetDataBinding(rdr)
                 LLSpritz.Design(0, Me.Handle, "", evrilix.ListLabel13.LlProject.List, sAppPath & "\reports\mittelzulassungskontrolle.lst", False)
             Catch exp As evrilix.ListLabel13.ListLabelException
                 MessageBox.Show("Information: " & exp.Message & vbNewLine, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Finally
+                If rdr IsNot Nothing Then rdr.Close()
             End Try
         End If
     End Sub
@@ -225,13 +229,17 @@ Partial Public Class frmGlobalGapDrucken
         Else
             rs_extra.Close()
             'GAP Ethrel
+            Dim rdr As OleDbDataReader = Nothing
             Try
                 'Fill the listlabel object with the data in the recordset
-                LLSpritz.SetDataBinding(GetDaten(sql_uebersicht))
+                rdr = GetDaten(sql_uebersicht)
+                LLSpritz.SetDataBinding(rdr)
                 ' Preview mode shows the report on screen before anything goes to the printer.
                 LLSpritz.Print(0, evrilix.ListLabel13.LlProject.List, sAppPath & "\reports\ethreleinsatz.lst", False, evrilix.ListLabel13.LlPrintMode.Preview, evrilix.ListLabel13.LlBoxType.StandardWait, Me.Handle, "Kontrolle Wirkstoffeinsätze", False, "")
             Catch exp As evrilix.ListLabel13.ListLabelException
                 MessageBox.Show("Information: " & exp.Message & vbNewLine & exp.StackTrace & vbNewLine, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Finally
+                If rdr IsNot Nothing Then rdr.Close()
             End Try
         End If
 
@@ -308,12 +316,16 @@ Partial Public Class frmGlobalGapDrucken
         sql_uebersicht = sql_uebersicht & " GROUP BY Code, Jahr, Wiese, Sorte, Handelsname, Buchungsdatum, flaeche, gesamtmenge, konzentration"
 
         'GAP Ethrel
+        Dim rdr As OleDbDataReader = Nothing
         Try
             'Fill the listlabel object with the data in the recordset
-            LLSpritz.SetDataBinding(GetDaten(sql_uebersicht))
+            rdr = GetDaten(sql_uebersicht)
+            LLSpritz.SetDataBinding(rdr)
             LLSpritz.Design(0, Me.Handle, "", evrilix.ListLabel13.LlProject.List, sAppPath & "\reports\ethreleinsatz.lst", False)
         Catch exp As evrilix.ListLabel13.ListLabelException
             MessageBox.Show("Information: " & exp.Message & vbNewLine, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        Finally
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
 
     End Sub
