@@ -110,11 +110,15 @@ Partial Public Class frmGlobalGapDrucken
             msg &= "Keine Herbizidbehandlungen vorhanden !"
             rsWirkstoffe.Close()
         Else
+            Dim rdr As OleDb.OleDbDataReader = Nothing
             Try
-                Me.LLSpritz.SetDataBinding(DalnerioMod.GetDaten(sql))
+                rdr = DalnerioMod.GetDaten(sql)
+                Me.LLSpritz.SetDataBinding(rdr)
                 Me.LLSpritz.Print(0, evrilix.ListLabel13.LlProject.List, DalnerioMod.sAppPath & "\reports\einsatzherbizide.lst", False, evrilix.ListLabel13.LlPrintMode.Preview, evrilix.ListLabel13.LlBoxType.StandardWait, Me.Handle, "Einsatz Herbizide/Ha", False, "")
             Catch ex As evrilix.ListLabel13.ListLabelException
                 MessageBox.Show("Information: " & ex.Message & vbCrLf & ex.StackTrace & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Finally
+                If rdr IsNot Nothing Then rdr.Close()
             End Try
             rsWirkstoffe.Close()
             ' The method leaves here once the preview is shown, so msg is displayed only when
@@ -150,11 +154,15 @@ Partial Public Class frmGlobalGapDrucken
             msg &= "Keine Überschreitungen der Maximalmenge Jahr/Ha der Wirkstoffgruppen !"
             rsWirkstoffe.Close()
         Else
+            Dim rdr As OleDb.OleDbDataReader = Nothing
             Try
-                Me.LLSpritz.SetDataBinding(DalnerioMod.GetDaten(sql))
+                rdr = DalnerioMod.GetDaten(sql)
+                Me.LLSpritz.SetDataBinding(rdr)
                 Me.LLSpritz.Print(0, evrilix.ListLabel13.LlProject.List, DalnerioMod.sAppPath & "\reports\wirkstoffgruppeeinsatz.lst", False, evrilix.ListLabel13.LlPrintMode.Preview, evrilix.ListLabel13.LlBoxType.StandardWait, Me.Handle, "Kontrolle Maximalmenge Jahr/Ha der Wirkstoffgruppen", False, "")
             Catch ex As evrilix.ListLabel13.ListLabelException
                 MessageBox.Show("Information: " & ex.Message & vbCrLf & ex.StackTrace & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Finally
+                If rdr IsNot Nothing Then rdr.Close()
             End Try
             rsWirkstoffe.Close()
             Exit Sub
@@ -272,12 +280,16 @@ Partial Public Class frmGlobalGapDrucken
         ' sources feed one layout.
         sql = DalnerioMod.wirkgruppeMengeJahr(chkKontrollGap.Checked, True)
 
+        Dim rdr As OleDb.OleDbDataReader = Nothing
         Try
-            Me.LLSpritz.SetDataBinding(DalnerioMod.GetDaten(sql))
+            rdr = DalnerioMod.GetDaten(sql)
+            Me.LLSpritz.SetDataBinding(rdr)
             Me.LLSpritz.Design(0, Me.Handle, "", evrilix.ListLabel13.LlProject.List, DalnerioMod.sAppPath & "\reports\wirkstoffgruppeeinsatz.lst", False)
         Catch ex As evrilix.ListLabel13.ListLabelException
             MessageBox.Show("Information: " & ex.Message & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
 
+        Finally
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
 
     End Sub
