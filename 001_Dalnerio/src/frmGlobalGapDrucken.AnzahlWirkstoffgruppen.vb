@@ -78,11 +78,15 @@ Partial Public Class frmGlobalGapDrucken
         rs.Open(strSql, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockOptimistic)
         If Not rs.EOF And Not rs.BOF Then
 
+            Dim rdr As OleDb.OleDbDataReader = Nothing
             Try
-                LLSpritz.SetDataBinding(GetDaten(strSql))
+                rdr = GetDaten(strSql)
+                LLSpritz.SetDataBinding(rdr)
                 LLSpritz.Print(0, LlProject.List, sAppPath & "\reports\wirkstoffgruppeneinsatzalles.lst", False, LlPrintMode.Preview, LlBoxType.StandardWait, Me.Handle, "Kontrolle Wirkstoffgruppeneinsätze", False, "")
             Catch ex As evrilix.ListLabel13.ListLabelException
                 MessageBox.Show("Information: " & ex.Message & vbCrLf & ex.StackTrace & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Finally
+                If rdr IsNot Nothing Then rdr.Close()
             End Try
 
         Else
@@ -153,11 +157,15 @@ Partial Public Class frmGlobalGapDrucken
         If Not rs.EOF And Not rs.BOF Then
 
 
+            Dim rdr As OleDb.OleDbDataReader = Nothing
             Try
-                LLSpritz.SetDataBinding(GetDaten(strSql))
+                rdr = GetDaten(strSql)
+                LLSpritz.SetDataBinding(rdr)
                 LLSpritz.Design(0, Me.Handle, "", LlProject.List, sAppPath & "\reports\wirkstoffgruppeneinsatzalles.lst", False)
             Catch ex As evrilix.ListLabel13.ListLabelException
                 MessageBox.Show("Information: " & ex.Message & vbCrLf & ex.StackTrace & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Finally
+                If rdr IsNot Nothing Then rdr.Close()
             End Try
         End If
 
@@ -262,11 +270,15 @@ Partial Public Class frmGlobalGapDrucken
         strSql = strSql & " GROUP BY MengenCheck.Code, MengenCheck.Jahr, MengenCheck.Wiese, MengenCheck.Sorte, MengenCheck.Flaeche, MengenCheck.wirkstoff, " & _
                  " Wirkstoffe.MaxDosis / 1000"
         strSql = strSql & " ORDER BY MengenCheck.Code"
+        Dim rdr As OleDb.OleDbDataReader = Nothing
         Try
-            LLSpritz.SetDataBinding(GetDaten(strSql))
+            rdr = GetDaten(strSql)
+            LLSpritz.SetDataBinding(rdr)
             LLSpritz.Design(0, Me.Handle, "", LlProject.List, sAppPath & "\reports\einsatzherbizide.lst", False)
         Catch ex As evrilix.ListLabel13.ListLabelException
             MessageBox.Show("Information: " & ex.Message & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        Finally
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
 
 
