@@ -128,11 +128,15 @@ Partial Public Class frmGlobalGapDrucken
             Exit Sub
         End If
         rs.Close()
+        Dim rdr As OleDb.OleDbDataReader = Nothing
         Try
-            LLSpritz.SetDataBinding(GetDaten(sSql))
+            rdr = GetDaten(sSql)
+            LLSpritz.SetDataBinding(rdr)
             Call LLSpritz.Print(0, LlProject.List, sAppPath & "\reports\" & "SpritzheftDuengerKontrolle.lst", False, LlPrintMode.Preview, LlBoxType.StandardWait, MyBase.Handle, "Duengerkontrolle", False, "")
         Catch ex As ListLabelException
             MessageBox.Show("Information: " & ex.Message & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        Finally
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
     End Sub
 
@@ -340,11 +344,15 @@ Partial Public Class frmGlobalGapDrucken
             meldung &= "Keine Überschreitungen der Mittelmaximaldosis/Hl vorhanden !"
             rs.Close()
         Else
+            Dim rdr As OleDb.OleDbDataReader = Nothing
             Try
-                LLSpritz.SetDataBinding(GetDaten(sSql))
+                rdr = GetDaten(sSql)
+                LLSpritz.SetDataBinding(rdr)
                 Call LLSpritz.Print(0, LlProject.List, sAppPath & "\reports\" & "maxdosiskontrollemittelbruehe.lst", False, LlPrintMode.Preview, LlBoxType.StandardWait, MyBase.Handle, "MaxDosisKonrolle/Hl Mittel", False, "")
             Catch ex As ListLabelException
                 MessageBox.Show("Information: " & ex.Message & vbCrLf & ex.StackTrace & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Finally
+                If rdr IsNot Nothing Then rdr.Close()
             End Try
             rs.Close()
             ' Leaves after the preview, so meldung is only ever set when nothing exceeds the
