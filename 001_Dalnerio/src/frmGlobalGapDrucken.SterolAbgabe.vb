@@ -81,13 +81,17 @@ Partial Public Class frmGlobalGapDrucken
         Else
             rssteroleinsatz.Close()
 
+            Dim rdr As OleDb.OleDbDataReader = Nothing
             Try
-                LLSpritz.SetDataBinding(GetDaten(sSQL))
+                rdr = GetDaten(sSQL)
+                LLSpritz.SetDataBinding(rdr)
                 ' Opens a preview owned by this form. List & Label errors are reported in a
                 ' message box, and the handler returns without the no-data message.
                 LLSpritz.Print(0, evrilix.ListLabel13.LlProject.List, sAppPath & "\reports\steroleinsatz.lst", False, evrilix.ListLabel13.LlPrintMode.Preview, evrilix.ListLabel13.LlBoxType.StandardWait, Me.Handle, "Kontrolle SSH")
             Catch Ex As evrilix.ListLabel13.ListLabelException
                 MessageBox.Show("Information: " & Ex.Message & vbNewLine & Ex.StackTrace & vbNewLine, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Finally
+                If rdr IsNot Nothing Then rdr.Close()
             End Try
 
             Exit Sub
@@ -149,11 +153,15 @@ Partial Public Class frmGlobalGapDrucken
         sSQL = sSQL & " GROUP BY Code, Jahr, Wiese, Sorte, wirkstoff"
         ' The designer opens even when the query returns no rows, so the layout can be edited
         ' without data.
+        Dim rdr As OleDb.OleDbDataReader = Nothing
         Try
-            LLSpritz.SetDataBinding(GetDaten(sSQL))
+            rdr = GetDaten(sSQL)
+            LLSpritz.SetDataBinding(rdr)
             LLSpritz.Design(0, Me.Handle, "", evrilix.ListLabel13.LlProject.List, sAppPath & "\reports\steroleinsatz.lst", False)
         Catch Ex As evrilix.ListLabel13.ListLabelException
             MessageBox.Show("Information: " & Ex.Message & vbNewLine, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        Finally
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
 
 
