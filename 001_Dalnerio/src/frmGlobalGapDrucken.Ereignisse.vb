@@ -71,8 +71,10 @@ Partial Public Class frmGlobalGapDrucken
         Next
         If sWhereFilter <> "" Then sWhereFilter = " and (" & Mid(sWhereFilter, 1, sWhereFilter.Length - 4) & ")"
 
+        Dim rdr As OleDb.OleDbDataReader = Nothing
         Try
-            LLSpritz.SetDataBinding(GetDaten(GetSqlString(sWhereQNr, sWhereFilter, IstNullB(chkAusdruckSortierung.Checked))))
+            rdr = GetDaten(GetSqlString(sWhereQNr, sWhereFilter, IstNullB(chkAusdruckSortierung.Checked)))
+            LLSpritz.SetDataBinding(rdr)
             If sender Is cmdDesign Or sender Is cmdDesignDetail Then
                 LLSpritz.Design(0, Me.Handle, "Spritzheft", evrilix.ListLabel13.LlProject.List, sProjekt, False)
             Else
@@ -80,6 +82,8 @@ Partial Public Class frmGlobalGapDrucken
             End If
         Catch ex As evrilix.ListLabel13.ListLabelException
             MessageBox.Show("Information: " & ex.Message & vbNewLine, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        Finally
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
     End Sub
 
@@ -97,8 +101,10 @@ Partial Public Class frmGlobalGapDrucken
             Exit Sub
         End If
         mytxtInfo = cboBetrieb.SelectedItem
+        Dim rdr As OleDb.OleDbDataReader = Nothing
         Try
-            LLSpritz.SetDataBinding(GetDaten("Select * from betriebe where code = '" & Replace(mytxtInfo.mysData, "'", "''") & "'"))
+            rdr = GetDaten("Select * from betriebe where code = '" & Replace(mytxtInfo.mysData, "'", "''") & "'")
+            LLSpritz.SetDataBinding(rdr)
             If sender Is cmdDesign_Deckblatt Then
                 LLSpritz.Design(0, Me.Handle, "Deckblatt Betriebsheft", evrilix.ListLabel13.LlProject.List, sProjekt, False)
             Else
@@ -106,6 +112,8 @@ Partial Public Class frmGlobalGapDrucken
             End If
         Catch eLL As evrilix.ListLabel13.ListLabelException
             MessageBox.Show("Information: " & eLL.Message & vbNewLine, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        Finally
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
     End Sub
 
