@@ -291,10 +291,12 @@ MsgBoxStyle.Exclamation, "Benutzerdaten")
         'GetSQLStr holen
         sSQL = GetSQLStrErntebeginn(sWhereQNr, sWhereFilter, sortieren)
 
+        Dim rdr As OleDb.OleDbDataReader = Nothing
         Try
             ' Only ListLabelException is caught here. Errors from building or running the query
             ' reach the caller.
-            LLSpritz.SetDataBinding(GetDaten(sSQL))
+            rdr = GetDaten(sSQL)
+            LLSpritz.SetDataBinding(rdr)
 
             LLSpritz.Print(0, LlProject.List, sAppPath & "\reports\ErstmoeglicherErntebeginn.lst", False,
                            LlPrintMode.Preview, LlBoxType.StandardWait, Me.Handle,
@@ -304,6 +306,8 @@ MsgBoxStyle.Exclamation, "Benutzerdaten")
             MessageBox.Show("Information: " & ex.Message & vbNewLine, "Information", _
                 MessageBoxButtons.OK, MessageBoxIcon.Information)
 
+        Finally
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
     End Sub
     ''' <summary>
@@ -364,8 +368,10 @@ MsgBoxStyle.Exclamation, "Benutzerdaten")
         sSQL = GetSQLStrErntebeginn(sWhereQNr, sWhereFilter, sortieren)
 
 
+        Dim rdr As OleDb.OleDbDataReader = Nothing
         Try
-            LLSpritz.SetDataBinding(GetDaten(sSQL))
+            rdr = GetDaten(sSQL)
+            LLSpritz.SetDataBinding(rdr)
 
             LLSpritz.Design(0, Me.Handle, "", LlProject.List,
                             sAppPath & "\reports\ErstmoeglicherErntebeginn.lst", False)
@@ -374,6 +380,8 @@ MsgBoxStyle.Exclamation, "Benutzerdaten")
             MessageBox.Show("Information: " & ex.Message & vbNewLine, "Information",
                             MessageBoxButtons.OK, MessageBoxIcon.Information)
 
+        Finally
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
     End Sub
     Private Sub cmdErnteBluehOpen_Click(sender As Object, e As EventArgs) Handles cmdErnteBluehOpen.Click
