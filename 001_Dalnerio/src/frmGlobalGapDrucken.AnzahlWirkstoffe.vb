@@ -140,8 +140,10 @@ Partial Public Class frmGlobalGapDrucken
         ' same query.
         rs1.Open(strSQL, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         If rs1.EOF = False And rs1.BOF = False Then
+            Dim rdr As OleDb.OleDbDataReader = Nothing
             Try
-                Me.LLSpritz.SetDataBinding(DalnerioMod.GetDaten(strSQL))
+                rdr = DalnerioMod.GetDaten(strSQL)
+                Me.LLSpritz.SetDataBinding(rdr)
                 ' Each mode has its own layout file under the application's reports folder.
                 If (sqlselect <> "") Then
                     LLSpritz.Print(0, LlProject.List, sAppPath & "\reports\ethreleinsatz.lst", False, LlPrintMode.Preview, LlBoxType.StandardWait, Me.Handle, "Kontrolle Wirkstoffeinsätze", False, "")
@@ -150,6 +152,8 @@ Partial Public Class frmGlobalGapDrucken
                 End If
             Catch Ex As ListLabelException
                 MessageBox.Show("Information: " & Ex.Message & vbCrLf & Ex.StackTrace & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Finally
+                If rdr IsNot Nothing Then rdr.Close()
             End Try
         Else
             MsgBox("Es wurden keine Wirkstoffeinsätze gefunden !", MsgBoxStyle.Information, "Wirkstoffeinsätze")
