@@ -93,12 +93,12 @@ Partial Module DalnerioMod
                 " AND (Buchungsdatum BETWEEN datevalue('" & DatumVon & "')" & _
                 " AND datevalue('" & DatumBis & "'))"
         Else
-            ' Style 104 parses dd.mm.yyyy. The Date values are turned into text with the current
-            ' culture's format, so that format must match for the period to be read correctly. The
-            ' Access branch relies on datevalue reading the same text.
+            ' Style 104 parses dd.mm.yyyy, so the Date values are written in that form, without
+            ' a time of day. The Access branch hands datevalue their text under the current
+            ' culture.
             sSQL = sSQL & " HAVING (Wiesenabschnitte.Meereshoehe BETWEEN 0 AND 500)" & _
-                " AND (Buchungsdatum BETWEEN CONVERT(DATETIME,'" & DatumVon & "', 104)" & _
-                " AND CONVERT(DATETIME,'" & DatumBis & "', 104))"
+                " AND (Buchungsdatum BETWEEN CONVERT(DATETIME,'" & DatumVon.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104)" & _
+                " AND CONVERT(DATETIME,'" & DatumBis.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104))"
         End If
         sSQL = sSQL & " ORDER BY Wiesen.Wiesenname, Sorten.Sortenname"
         If bZone Then rwiesenabschnitte.Open(sSQL, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
@@ -163,8 +163,8 @@ Partial Module DalnerioMod
                 " AND datevalue('" & DatumBis & "'))"
         Else
             sSQL = sSQL & " HAVING (Wiesenabschnitte.Meereshoehe BETWEEN 500 AND 800)" & _
-                " AND (Buchungsdatum BETWEEN CONVERT(DATETIME,'" & DatumVon & "', 104)" & _
-                " AND CONVERT(DATETIME,'" & DatumBis & "', 104))"
+                " AND (Buchungsdatum BETWEEN CONVERT(DATETIME,'" & DatumVon.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104)" & _
+                " AND CONVERT(DATETIME,'" & DatumBis.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104))"
         End If
         sSQL = sSQL & " ORDER BY Wiesen.Wiesenname, Sorten.Sortenname"
         If bZone Then rwiesenabschnitte.Open(sSQL, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
@@ -221,8 +221,8 @@ Partial Module DalnerioMod
                 " AND datevalue('" & DatumBis & "'))"
         Else
             sSQL = sSQL & " HAVING (Wiesenabschnitte.Meereshoehe BETWEEN 500 AND 750)" & _
-                " AND (Buchungsdatum BETWEEN CONVERT(DATETIME,'" & DatumVon & "', 104)" & _
-                " AND CONVERT(DATETIME,'" & DatumBis & "', 104))"
+                " AND (Buchungsdatum BETWEEN CONVERT(DATETIME,'" & DatumVon.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104)" & _
+                " AND CONVERT(DATETIME,'" & DatumBis.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104))"
         End If
         sSQL = sSQL & " ORDER BY Wiesen.Wiesenname, Sorten.Sortenname"
         If bZone Then rwiesenabschnitte.Open(sSQL, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
@@ -280,8 +280,8 @@ Partial Module DalnerioMod
                 " AND datevalue('" & DatumBis & "'))"
         Else
             sSQL = sSQL & " HAVING (Wiesenabschnitte.Meereshoehe BETWEEN 750 AND 2000)" & _
-                " AND (Buchungsdatum BETWEEN CONVERT(DATETIME,'" & DatumVon & "', 104)" & _
-                " AND CONVERT(DATETIME,'" & DatumBis & "', 104))"
+                " AND (Buchungsdatum BETWEEN CONVERT(DATETIME,'" & DatumVon.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104)" & _
+                " AND CONVERT(DATETIME,'" & DatumBis.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104))"
         End If
         sSQL = sSQL & " ORDER BY Wiesen.Wiesenname, Sorten.Sortenname"
         If bZone Then rwiesenabschnitte.Open(sSQL, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
@@ -336,8 +336,8 @@ Partial Module DalnerioMod
                 " AND datevalue('" & DatumBis & "'))"
         Else
             sSQL = sSQL & " HAVING (Wiesenabschnitte.Meereshoehe BETWEEN 800 AND 1000)" & _
-                " AND (Buchungsdatum BETWEEN CONVERT(DATETIME,'" & DatumVon & "', 104)" & _
-                " AND CONVERT(DATETIME,'" & DatumBis & "', 104))"
+                " AND (Buchungsdatum BETWEEN CONVERT(DATETIME,'" & DatumVon.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104)" & _
+                " AND CONVERT(DATETIME,'" & DatumBis.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104))"
         End If
         sSQL = sSQL & " ORDER BY Wiesen.Wiesenname, Sorten.Sortenname"
         If bZone Then rwiesenabschnitte.Open(sSQL, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
@@ -391,8 +391,8 @@ Partial Module DalnerioMod
                 " AND datevalue('" & DatumBis & "'))"
         Else
             sSQL = sSQL & " HAVING (Wiesenabschnitte.Meereshoehe BETWEEN 1000 AND 2000)" & _
-                " AND (Buchungsdatum BETWEEN CONVERT(DATETIME,'" & DatumVon & "', 104)" & _
-                " AND CONVERT(DATETIME,'" & DatumBis & "', 104))"
+                " AND (Buchungsdatum BETWEEN CONVERT(DATETIME,'" & DatumVon.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104)" & _
+                " AND CONVERT(DATETIME,'" & DatumBis.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104))"
         End If
         sSQL = sSQL & " ORDER BY Wiesen.Wiesenname, Sorten.Sortenname"
         If bZone Then rwiesenabschnitte.Open(sSQL, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
