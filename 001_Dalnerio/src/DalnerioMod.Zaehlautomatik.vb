@@ -62,8 +62,8 @@ Partial Module DalnerioMod
         If sAccess = 1 Then
             strsql = strsql + " and (Buchung.Buchungsdatum BETWEEN datevalue('" & dstartdate & "') AND datevalue('" & checkselect & "'))"
         Else
-            ' Style 104 reads the string as dd.mm.yyyy, matching the dotted dates used here.
-            strsql = strsql + " and (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & dstartdate & "', 104) AND CONVERT(DATETIME,'" & checkselect & "', 104))"
+            ' Style 104 reads the string as dd.mm.yyyy, so both dates are written in that form.
+            strsql = strsql + " and (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & dstartdate.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104) AND CONVERT(DATETIME,'" & checkselect.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104))"
         End If
 
         ' Newest first, so the first row supplies the area written to gesamtflaeche and used for
