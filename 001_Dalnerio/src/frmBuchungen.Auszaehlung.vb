@@ -280,9 +280,9 @@ Partial Public Class frmBuchungen
         If sAccess = 1 Then
             sSql = sSql & " WHERE (Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (Buchungsdatum BETWEEN datevalue('" & dtFilterVon.Value & "') AND datevalue('" & dtFilterBis.Value & "'))"
         Else
-            ' The dates are embedded as text in the current culture's format. Style 104 reads them
-            ' as dd.mm.yyyy, so this depends on a culture that writes dates that way.
-            sSql = sSql & " WHERE (Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & dtFilterVon.Value & "', 104) AND CONVERT(DATETIME,'" & dtFilterBis.Value & "', 104))"
+            ' Style 104 reads the dates as dd.mm.yyyy, so they are embedded as text in that form,
+            ' without the pickers' time of day.
+            sSql = sSql & " WHERE (Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & dtFilterVon.Value.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104) AND CONVERT(DATETIME,'" & dtFilterBis.Value.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104))"
         End If
         ' Doubling single quotes keeps the method code inside its string literal.
         If scode <> "" Then sSql = sSql & " AND (Ausbringungcode = '" & Replace(scode, "'", "''") & "')"
