@@ -197,11 +197,11 @@ Partial Public Class frmBuchungen
         sSQL = sSQL & " GROUP BY Buchung.Code, Buchung.Buchungsdatum, Buchung.Buchungsnr, Buchung.BuchungsartCode, Buchung.Vermerk, Buchung.Wirtschaftsjahr"
         If sAccess = 1 Then
             ' Access compares through datevalue on the date text. SQL Server reads it with style
-            ' 104 (dd.mm.yyyy), so StartDate and dtFilterBis must render in that format.
+            ' 104 (dd.mm.yyyy), so there StartDate and dtFilterBis are written in that format.
             sSQL = sSQL & " HAVING(Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (Buchungsdatum BETWEEN datevalue('" & StartDate & "') AND datevalue('" & dtFilterBis.Value & "')) "
 
         Else
-            sSQL = sSQL & " HAVING(Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & StartDate & "', 104) AND CONVERT(DATETIME,'" & dtFilterBis.Value & "', 104))"
+            sSQL = sSQL & " HAVING(Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & StartDate.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104) AND CONVERT(DATETIME,'" & dtFilterBis.Value.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104))"
 
         End If
         sSQL = sSQL & " ORDER BY Buchung.Buchungsnr"
