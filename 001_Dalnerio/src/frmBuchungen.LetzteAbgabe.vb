@@ -124,9 +124,9 @@ Partial Public Class frmBuchungen
             ' inclusive, so bookings on the submission date itself are listed again.
             sSQLABV = sSQLABV & " HAVING(Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (Buchungsdatum BETWEEN datevalue('" & dAbgabedatum & "') AND datevalue('" & dtFilterBis.Value & "')) "
         Else
-            ' Style 104 reads the text as day.month.year, so the string form of both dates must
-            ' follow that order for the range to match.
-            sSQLABV = sSQLABV & " HAVING(Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & dAbgabedatum & "', 104) AND CONVERT(DATETIME,'" & dtFilterBis.Value & "', 104))"
+            ' Style 104 reads the text as day.month.year, so both dates are written in that
+            ' form, whatever the current culture, for the range to match.
+            sSQLABV = sSQLABV & " HAVING(Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & dAbgabedatum.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104) AND CONVERT(DATETIME,'" & dtFilterBis.Value.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104))"
         End If
         sSQLABV = sSQLABV & " ORDER BY Buchung.Buchungsnr"
 
