@@ -274,9 +274,9 @@ Partial Public Class frmBuchungen
             sSql = sSql & " WHERE " & sPerson & "AND" & sMittel & "AND" & sMaschine & "AND" & sGeoCode & "AND"
             sSql = sSql & sTaetigkeit & " And " & sBetrieb
             sSql = sSql & " GROUP BY Buchung.Buchungsnr, Buchung.Buchungsartcode, Buchung.Wirtschaftsjahr, Buchung.konzentration, Buchung.Buchungsdatum, Buchung.Vermerk, Buchung.Code"
-            ' CONVERT style 104 reads day.month.year text, so this only matches when the culture
-            ' writes the picker values in that order.
-            sSql = sSql & " HAVING (Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & dtFilterVon.Value & "', 104) AND CONVERT(DATETIME, '" & dtFilterBis.Value & "', 104))"
+            ' CONVERT style 104 reads day.month.year text, so the picker values are written in
+            ' that form, without their time of day.
+            sSql = sSql & " HAVING (Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & dtFilterVon.Value.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104) AND CONVERT(DATETIME, '" & dtFilterBis.Value.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104))"
             sSql = sSql & sOrderby
 
         End If
