@@ -233,9 +233,9 @@ Partial Public Class frmBuchungen
             ' bookings of that year are listed whatever booking is open.
             strSQL = strSQL & " HAVING(Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (Buchungsdatum BETWEEN datevalue('" & dtFilterVon.Value & "') AND datevalue('" & dtFilterBis.Value & "')) "
         Else
-            ' The dates are concatenated in the current culture's format, and CONVERT style 104
-            ' reads dd.mm.yyyy, so this branch expects a German-style date string.
-            strSQL = strSQL & " HAVING(Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & dtFilterVon.Value & "', 104) AND CONVERT(DATETIME,'" & dtFilterBis.Value & "', 104))"
+            ' CONVERT style 104 reads dd.mm.yyyy, so the dates are concatenated in that form,
+            ' whatever the current culture, and without the pickers' time of day.
+            strSQL = strSQL & " HAVING(Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & dtFilterVon.Value.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104) AND CONVERT(DATETIME,'" & dtFilterBis.Value.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104))"
         End If
 
         strSQL = strSQL & " ORDER BY Buchung.Buchungsdatum DESC, Buchung.Buchungsnr DESC"
@@ -370,7 +370,7 @@ Partial Public Class frmBuchungen
         If sAccess = 1 Then
             strSQL = strSQL & " HAVING(Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (Buchungsdatum BETWEEN datevalue('" & dtFilterVon.Value & "') AND datevalue('" & dtFilterBis.Value & "')) "
         Else
-            strSQL = strSQL & " HAVING(Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & dtFilterVon.Value & "', 104) AND CONVERT(DATETIME,'" & dtFilterBis.Value & "', 104))"
+            strSQL = strSQL & " HAVING(Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & dtFilterVon.Value.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104) AND CONVERT(DATETIME,'" & dtFilterBis.Value.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104))"
         End If
 
         strSQL = strSQL & " ORDER BY Buchung.Buchungsdatum DESC, Buchung.Buchungsnr DESC"
