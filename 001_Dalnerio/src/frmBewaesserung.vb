@@ -412,12 +412,14 @@ Public Class frmBewaesserung
 
             dsDaten = getdatendataset(sSql, sbetrieb)
         End If
+        Dim rdr As OleDbDataReader = Nothing
         Try
             If sVerband = "VOG" Then
 
                 Me.LL.SetDataBinding(dsDaten)
             ElseIf sVerband = "GARVIVO" Then
-                Me.LL.SetDataBinding((GetDaten(sSql)))
+                rdr = GetDaten(sSql)
+                Me.LL.SetDataBinding(rdr)
             End If
             ' Only GARVIVO opens a reader above, so an empty Verband leaves none open.
             If sVerband = "" Then
@@ -433,6 +435,8 @@ Public Class frmBewaesserung
         Catch ex As evrilix.ListLabel13.ListLabelException
             MessageBox.Show("Information: " & ex.Message & vbNewLine, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
             Exit Try
+        Finally
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
 
     End Sub
@@ -566,12 +570,14 @@ Public Class frmBewaesserung
 
             dsDaten = getdatendataset(sSql, sbetrieb)
         End If
+        Dim rdr As OleDbDataReader = Nothing
         Try
             If sVerband = "VOG" Then
 
                 Me.LL.SetDataBinding(dsDaten)
             ElseIf sVerband = "GARVIVO" Then
-                Me.LL.SetDataBinding((GetDaten(sSql)))
+                rdr = GetDaten(sSql)
+                Me.LL.SetDataBinding(rdr)
             End If
 
             If sVerband = "" Then
@@ -588,6 +594,8 @@ Public Class frmBewaesserung
         Catch ex As evrilix.ListLabel13.ListLabelException
             MessageBox.Show("Information: " & ex.Message & vbNewLine, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
             Exit Try
+        Finally
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
     End Sub
 
@@ -913,11 +921,13 @@ Public Class frmBewaesserung
         If sVerband = "VOG" Then
             dsDaten = getdatendataset(sSql, sbetrieb)
         End If
+        Dim rdr As OleDbDataReader = Nothing
         Try
             If sVerband = "VOG" Then
                 Me.LLWiese.SetDataBinding(dsDaten)
             ElseIf sVerband = "GARVIVO" Then
-                Me.LLWiese.SetDataBinding((GetDaten(sSql)))
+                rdr = GetDaten(sSql)
+                Me.LLWiese.SetDataBinding(rdr)
             End If
 
 
@@ -934,6 +944,8 @@ Public Class frmBewaesserung
         Catch ex As evrilix.ListLabel13.ListLabelException
             MessageBox.Show("Information: " & ex.Message & vbNewLine, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
             Exit Try
+        Finally
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
 
     End Sub
@@ -1001,11 +1013,13 @@ Public Class frmBewaesserung
         If sVerband = "VOG" Then
             dsDaten = getdatendataset(sSql, sbetrieb)
         End If
+        Dim rdr As OleDbDataReader = Nothing
         Try
             If sVerband = "VOG" Then
                 Me.LLWiese.SetDataBinding(dsDaten)
             ElseIf sVerband = "GARVIVO" Then
-                Me.LLWiese.SetDataBinding((GetDaten(sSql)))
+                rdr = GetDaten(sSql)
+                Me.LLWiese.SetDataBinding(rdr)
             End If
 
 
@@ -1022,6 +1036,8 @@ Public Class frmBewaesserung
         Catch ex As evrilix.ListLabel13.ListLabelException
             MessageBox.Show("Information: " & ex.Message & vbNewLine, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
             Exit Try
+        Finally
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
 
     End Sub
@@ -1088,11 +1104,13 @@ Public Class frmBewaesserung
         If sVerband = "VOG" Then
             dsDaten = getdatendataset(sSql, sbetrieb)
         End If
+        Dim rdr As OleDbDataReader = Nothing
         Try
             If sVerband = "VOG" Then
                 Me.LLWiese.SetDataBinding(dsDaten)
             ElseIf sVerband = "GARVIVO" Then
-                Me.LLWiese.SetDataBinding((GetDaten(sSql)))
+                rdr = GetDaten(sSql)
+                Me.LLWiese.SetDataBinding(rdr)
             End If
 
 
@@ -1109,6 +1127,8 @@ Public Class frmBewaesserung
         Catch ex As evrilix.ListLabel13.ListLabelException
             MessageBox.Show("Information: " & ex.Message & vbNewLine, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
             Exit Try
+        Finally
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
 
     End Sub
