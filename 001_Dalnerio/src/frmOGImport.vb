@@ -450,13 +450,15 @@ Public Class frmOGImport
             strSql += " HAVING (Wirtschaftsjahr = " & njahr & ")"
         End If
 
+        Dim rdr As OleDb.OleDbDataReader = Nothing
         ' Text print picks its report by grouping. Types 2 to 4 each use one graphic report, and
         ' cboAusdruck_SelectedIndexChanged forces no grouping for them.
         If strAusdruck = "1" Then
 
 
             Try
-                LL.SetDataBinding(GetDaten(strSql))
+                rdr = GetDaten(strSql)
+                LL.SetDataBinding(rdr)
                 If radKeine.Checked Then
                     LL.Print(0, LlProject.List, sAppPath & "\reports\" & "Endabrechnung" & ".lst", False, CType(4096, LlPrintMode), LlBoxType.StandardWait, Me.Handle, "Endabrechnung", True)
                 ElseIf radLieferschein.Checked Then
@@ -470,33 +472,44 @@ Public Class frmOGImport
                 ' Only List & Label exceptions are caught and shown as information; any other
                 ' exception passes on.
                 System.Windows.Forms.MessageBox.Show("Information: " & ex.Message & vbCrLf, "Information", System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Information)
+            Finally
+                If rdr IsNot Nothing Then rdr.Close()
             End Try
 
         ElseIf strAusdruck = "2" Then
             Try
-                LL.SetDataBinding(GetDaten(strSql))
+                rdr = GetDaten(strSql)
+                LL.SetDataBinding(rdr)
 
                 LL.Print(0, LlProject.List, sAppPath & "\reports\EndabrechnungGrafischSorten.lst", False, CType(4096, LlPrintMode), LlBoxType.StandardWait, Me.Handle, "Endabrechnung Grafisch Sorten", True)
             Catch ex As ListLabelException
                 System.Windows.Forms.MessageBox.Show("Information: " & ex.Message & vbCrLf, "Information", System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Information)
+            Finally
+                If rdr IsNot Nothing Then rdr.Close()
             End Try
         ElseIf strAusdruck = "3" Then
 
             Try
-                LL.SetDataBinding(GetDaten(strSql))
+                rdr = GetDaten(strSql)
+                LL.SetDataBinding(rdr)
 
                 LL.Print(0, LlProject.List, sAppPath & "\reports\EndabrechnungGrafischWiesen.lst", False, CType(4096, LlPrintMode), LlBoxType.StandardWait, Me.Handle, "Endabrechnung Grafisch Wiesen", True)
             Catch ex As ListLabelException
                 System.Windows.Forms.MessageBox.Show("Information: " & ex.Message & vbCrLf, "Information", System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Information)
+            Finally
+                If rdr IsNot Nothing Then rdr.Close()
             End Try
         ElseIf strAusdruck = "4" Then
             Try
-                LL.SetDataBinding(GetDaten(strSql))
+                rdr = GetDaten(strSql)
+                LL.SetDataBinding(rdr)
 
                 LL.Print(0, LlProject.List, sAppPath & "\reports\EndabrechnungGrafischWiesenSorten.lst", False, CType(4096, LlPrintMode), LlBoxType.StandardWait, Me.Handle, "Endabrechnung Grafisch Wiesen/Sorten", True)
             Catch ex As ListLabelException
 
                 System.Windows.Forms.MessageBox.Show("Information: " & ex.Message & vbCrLf, "Information", System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Information)
+            Finally
+                If rdr IsNot Nothing Then rdr.Close()
             End Try
         End If
 
@@ -547,9 +560,11 @@ Public Class frmOGImport
             strSql += " GROUP BY Wirtschaftsjahr, Sorte, Sortebez, Wiese"
             strSql += " HAVING(Wirtschaftsjahr = " & njahr & ")"
         End If
+        Dim rdr As OleDb.OleDbDataReader = Nothing
         ' Only List & Label exceptions are caught, and they are shown in a message.
         Try
-            LL.SetDataBinding(GetDaten(strSql))
+            rdr = GetDaten(strSql)
+            LL.SetDataBinding(rdr)
 
             If radKeine.Checked Then
                 LL.Design(0, Me.Handle, "Endabrechnung", LlProject.List, sAppPath & "\reports\" & "Endabrechnung" & ".lst", False)
@@ -563,6 +578,8 @@ Public Class frmOGImport
 
         Catch ex As ListLabelException
             MessageBox.Show("Information: " & ex.Message & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        Finally
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
 
     End Sub
@@ -1043,30 +1060,40 @@ Public Class frmOGImport
         ' branch here, so nothing opens for it.
         strSql = "Select * from endabrechnung where wirtschaftsjahr =" & nWirtschaftsJahr & " order by  Wiese, Datum, Sortebez, Lieferschein, Klasse1"
 
+        Dim rdr As OleDb.OleDbDataReader = Nothing
         If strAusdruck = 2 Then
             Try
-                LL.SetDataBinding(GetDaten(strSql))
+                rdr = GetDaten(strSql)
+                LL.SetDataBinding(rdr)
 
                 LL.Design(0, Me.Handle, "Endabrechnung Grafisch", LlProject.List, sAppPath & "\reports\" & "EndabrechnungGrafischSorten" & ".lst", False)
             Catch ex As ListLabelException
                 MessageBox.Show("Information: " & ex.Message & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Finally
+                If rdr IsNot Nothing Then rdr.Close()
             End Try
         ElseIf strAusdruck = 3 Then
 
             Try
-                LL.SetDataBinding(GetDaten(strSql))
+                rdr = GetDaten(strSql)
+                LL.SetDataBinding(rdr)
 
                 LL.Design(0, Me.Handle, "Endabrechnung Grafisch", LlProject.List, sAppPath & "\reports\" & "EndabrechnungGrafischWiesen" & ".lst", False)
             Catch ex As ListLabelException
                 MessageBox.Show("Information: " & ex.Message & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Finally
+                If rdr IsNot Nothing Then rdr.Close()
             End Try
         ElseIf strAusdruck = 4 Then
             Try
-                LL.SetDataBinding(GetDaten(strSql))
+                rdr = GetDaten(strSql)
+                LL.SetDataBinding(rdr)
 
                 LL.Design(0, Me.Handle, "Endabrechnung Grafisch", LlProject.List, sAppPath & "\reports\" & "EndabrechnungGrafischWiesenSorten" & ".lst", False)
             Catch ex As ListLabelException
                 MessageBox.Show("Information: " & ex.Message & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Finally
+                If rdr IsNot Nothing Then rdr.Close()
             End Try
         End If
 
