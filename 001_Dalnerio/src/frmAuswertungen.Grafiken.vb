@@ -130,14 +130,18 @@ Partial Public Class frmAuswertungen
         frmBitteWarten.ShowDialog()
 
 
+        Dim rdr As OleDb.OleDbDataReader = Nothing
         ' Only ListLabelException is caught; any other exception type raised while loading the
         ' data leaves the click handler.
         Try
-            LL.SetDataBinding(GetDaten(sDaten))
+            rdr = GetDaten(sDaten)
+            LL.SetDataBinding(rdr)
             LL.Print(0, evrilix.ListLabel13.LlProject.List, sAppPath & "\reports\AuswertungenLieferscheineGrafik.lst", False, CType(4096, evrilix.ListLabel13.LlPrintMode), CType(6, evrilix.ListLabel13.LlBoxType), Me.Handle, "Grafische Auswertungen Lieferschein", True, "")
 
         Catch ex As evrilix.ListLabel13.ListLabelException
             MessageBox.Show("Information: " & ex.Message & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        Finally
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
 
     End Sub
@@ -204,13 +208,17 @@ Partial Public Class frmAuswertungen
         frmBitteWarten.ShowDialog()
 
 
+        Dim rdr As OleDb.OleDbDataReader = Nothing
         Try
-            LL.SetDataBinding(GetDaten(sDaten))
+            rdr = GetDaten(sDaten)
+            LL.SetDataBinding(rdr)
             ' The designer is bound to the same data as the preview, so it offers the same fields.
             LL.Design(0, Me.Handle, "Test", evrilix.ListLabel13.LlProject.List, sAppPath & "\reports\AuswertungenLieferscheineGrafik.lst", False)
 
         Catch ex As evrilix.ListLabel13.ListLabelException
             MessageBox.Show("Information: " & ex.Message & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        Finally
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
     End Sub
 
@@ -230,11 +238,15 @@ Partial Public Class frmAuswertungen
         ' Integer, so concatenating it needs no quoting.
         sGrafik = sGrafik & " HAVING(BuchungPersonen.Wirtschaftsjahr = " & Wnr & ")"
 
+        Dim rdr As OleDb.OleDbDataReader = Nothing
         Try
-            LL.SetDataBinding(GetDaten(sGrafik))
+            rdr = GetDaten(sGrafik)
+            LL.SetDataBinding(rdr)
             LL.Print(0, evrilix.ListLabel13.LlProject.List, sAppPath & "\reports\AuswertungenPersonenGrafik.lst", False, CType(4096, evrilix.ListLabel13.LlPrintMode), CType(6, evrilix.ListLabel13.LlBoxType), Me.Handle, "Grafische Auswertungen Personen", True, "")
         Catch ex As evrilix.ListLabel13.ListLabelException
             MessageBox.Show("Information: " & ex.Message & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        Finally
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
 
     End Sub
@@ -250,14 +262,18 @@ Partial Public Class frmAuswertungen
         sGrafik += " GROUP BY BuchungPersonen.Wirtschaftsjahr, Personen.Vorname, Personen.Nachname, JahrPersonenKosten.NormalLohn"
         sGrafik = sGrafik & " HAVING(BuchungPersonen.Wirtschaftsjahr = " & Wnr & ")"
 
+        Dim rdr As OleDb.OleDbDataReader = Nothing
         Try
-            LL.SetDataBinding(GetDaten(sGrafik))
+            rdr = GetDaten(sGrafik)
+            LL.SetDataBinding(rdr)
             ' The binding uses the same query as the staff preview, so the designer works on the
             ' same columns.
             LL.Design(0, Me.Handle, "Auswertungen Personen Grafik Design", evrilix.ListLabel13.LlProject.List, sAppPath & "\reports\AuswertungenPersonenGrafik.lst", False)
 
         Catch ex As evrilix.ListLabel13.ListLabelException
             MessageBox.Show("Information: " & ex.Message & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        Finally
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
     End Sub
 
@@ -274,12 +290,16 @@ Partial Public Class frmAuswertungen
         sGrafik += " GROUP BY BuchungMaschinen.Wirtschaftsjahr, Maschinen.Bezeichnung, JahrMaschinenKosten.Kosten_Fix"
         sGrafik = sGrafik & " HAVING(BuchungMaschinen.Wirtschaftsjahr = " & Wnr & ")"
 
+        Dim rdr As OleDb.OleDbDataReader = Nothing
         Try
-            LL.SetDataBinding(GetDaten(sGrafik))
+            rdr = GetDaten(sGrafik)
+            LL.SetDataBinding(rdr)
             LL.Design(0, Me.Handle, "Auswertungen Maschinen Grafik Design", evrilix.ListLabel13.LlProject.List, sAppPath & "\reports\AuswertungenMaschinenGrafik.lst", False)
 
         Catch ex As evrilix.ListLabel13.ListLabelException
             MessageBox.Show("Information: " & ex.Message & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        Finally
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
     End Sub
 
@@ -294,11 +314,15 @@ Partial Public Class frmAuswertungen
         sGrafik += " GROUP BY BuchungMaschinen.Wirtschaftsjahr, Maschinen.Bezeichnung, JahrMaschinenKosten.Kosten_Fix"
         sGrafik = sGrafik & " HAVING(BuchungMaschinen.Wirtschaftsjahr = " & Wnr & ")"
 
+        Dim rdr As OleDb.OleDbDataReader = Nothing
         Try
-            LL.SetDataBinding(GetDaten(sGrafik))
+            rdr = GetDaten(sGrafik)
+            LL.SetDataBinding(rdr)
             LL.Print(0, evrilix.ListLabel13.LlProject.List, sAppPath & "\reports\AuswertungenMaschinenGrafik.lst", False, CType(4096, evrilix.ListLabel13.LlPrintMode), CType(6, evrilix.ListLabel13.LlBoxType), Me.Handle, "Grafische Auswertungen Maschinen", True, "")
         Catch ex As evrilix.ListLabel13.ListLabelException
             MessageBox.Show("Information: " & ex.Message & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        Finally
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
     End Sub
 
@@ -315,12 +339,16 @@ Partial Public Class frmAuswertungen
         sGrafik += " GROUP BY BuchungMittel.Wirtschaftsjahr, Mittel.Bezeichnung, JahrMittelKosten.Preis"
         sGrafik = sGrafik & " HAVING(BuchungMittel.Wirtschaftsjahr = " & Wnr & ")"
 
+        Dim rdr As OleDb.OleDbDataReader = Nothing
         Try
-            LL.SetDataBinding(GetDaten(sGrafik))
+            rdr = GetDaten(sGrafik)
+            LL.SetDataBinding(rdr)
             LL.Design(0, Me.Handle, "Auswertungen Mittel Grafik Design", evrilix.ListLabel13.LlProject.List, sAppPath & "\reports\AuswertungenMittelGrafik.lst", False)
 
         Catch ex As evrilix.ListLabel13.ListLabelException
             MessageBox.Show("Information: " & ex.Message & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        Finally
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
 
     End Sub
@@ -335,11 +363,15 @@ Partial Public Class frmAuswertungen
         sGrafik += " BuchungMittel.Wirtschaftsjahr = JahrMittelKosten.Wirtschaftsjahr)"
         sGrafik += " GROUP BY BuchungMittel.Wirtschaftsjahr, Mittel.Bezeichnung, JahrMittelKosten.Preis"
         sGrafik = sGrafik & " HAVING(BuchungMittel.Wirtschaftsjahr = " & Wnr & ")"
+        Dim rdr As OleDb.OleDbDataReader = Nothing
         Try
-            LL.SetDataBinding(GetDaten(sGrafik))
+            rdr = GetDaten(sGrafik)
+            LL.SetDataBinding(rdr)
             LL.Print(0, evrilix.ListLabel13.LlProject.List, sAppPath & "\reports\AuswertungenMittelGrafik.lst", False, CType(4096, evrilix.ListLabel13.LlPrintMode), CType(6, evrilix.ListLabel13.LlBoxType), Me.Handle, "Grafische Auswertungen Mittel", True, "")
         Catch ex As evrilix.ListLabel13.ListLabelException
             MessageBox.Show("Information: " & ex.Message & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        Finally
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
     End Sub
 
