@@ -124,13 +124,17 @@ Partial Public Class frmAuswertungen
         LFSQLCode = selc
         sSql = GetSqlStringErnte(selc, a)
 
+        Dim rdr As OleDbDataReader = Nothing
         Try
             ' Only ListLabelException is caught. Errors from GetDaten or anything else reach the
             ' caller.
-            LL.SetDataBinding(DalnerioMod.GetDaten(sSql))
+            rdr = DalnerioMod.GetDaten(sSql)
+            LL.SetDataBinding(rdr)
             LL.Print(0, LlProject.List, DalnerioMod.sAppPath & "\reports\AuswertungenErnte.lst", False, CType(4096, LlPrintMode), LlBoxType.StandardWait, Me.Handle, "Auswertungen Ernte", True, "")
         Catch ex As ListLabelException
             MessageBox.Show("Information: " & ex.Message & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        Finally
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
     End Sub
     ''' <summary>
@@ -228,11 +232,15 @@ Partial Public Class frmAuswertungen
         LFSQLCode = selc
         sSql = GetSqlStringErnte(selc, a)
 
+        Dim rdr As OleDbDataReader = Nothing
         Try
-            LL.SetDataBinding(DalnerioMod.GetDaten(sSql))
+            rdr = DalnerioMod.GetDaten(sSql)
+            LL.SetDataBinding(rdr)
             LL.Design(0, Me.Handle, "Design", LlProject.List, DalnerioMod.sAppPath & "\reports\AuswertungenErnte.lst", False)
         Catch ex As ListLabelException
             MessageBox.Show("Information: " & ex.Message & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        Finally
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
     End Sub
 
@@ -391,13 +399,17 @@ Partial Public Class frmAuswertungen
         ' afterwards.
         frmBitteWarten.ShowDialog()
 
+        Dim rdr As OleDbDataReader = Nothing
         Try
 
-            LL.SetDataBinding(DalnerioMod.GetDaten(sSql))
+            rdr = DalnerioMod.GetDaten(sSql)
+            LL.SetDataBinding(rdr)
             LL.Print(0, LlProject.List, DalnerioMod.sAppPath & "\reports\AuswertungenKostenWiesenab.lst", False, LlPrintMode.Normal, LlBoxType.StandardWait, Me.Handle, "Kostenrechnung Wiesenabschnitte", True, "")
 
         Catch ex As ListLabelException
             MessageBox.Show("Information: " & ex.Message & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        Finally
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
     End Sub
 
