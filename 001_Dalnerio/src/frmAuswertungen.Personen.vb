@@ -229,10 +229,12 @@ Partial Public Class frmAuswertungen
 
         Gruppierung = GetSqlString(strSQL, Grp)
 
+        Dim rdr As OleDb.OleDbDataReader = Nothing
         Try
             ' Data must be bound before Print. Only ListLabelException is caught; any other error
             ' propagates.
-            LL.SetDataBinding(GetDaten(Gruppierung))
+            rdr = GetDaten(Gruppierung)
+            LL.SetDataBinding(rdr)
             If radWiesenabPersonen.Checked = True Then
                 LL.Print(0, LlProject.List, sAppPath & "\reports\AuswertungenPersonen.lst", False, LlPrintMode.Normal, LlBoxType.StandardWait, Me.Handle, "Auswertungen Personen", True, "")
             Else
@@ -249,6 +251,8 @@ Partial Public Class frmAuswertungen
 
         Catch ex As ListLabelException
             MessageBox.Show("Information: " & ex.Message & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        Finally
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
 
     End Sub
@@ -333,8 +337,10 @@ Partial Public Class frmAuswertungen
 
         Gruppierung = GetSqlString(strSQL, Grp)
 
+        Dim rdr As OleDb.OleDbDataReader = Nothing
         Try
-            LL.SetDataBinding(GetDaten(Gruppierung))
+            rdr = GetDaten(Gruppierung)
+            LL.SetDataBinding(rdr)
             If radWiesenabPersonen.Checked = True Then
                 ' Same layouts as printing, but in preview mode.
                 LL.Print(0, LlProject.List, sAppPath & "\reports\AuswertungenPersonen.lst", False, LlPrintMode.Preview, LlBoxType.StandardWait, Me.Handle, "Auswertungen Personen", True, "")
@@ -352,6 +358,8 @@ Partial Public Class frmAuswertungen
 
         Catch ex As ListLabelException
             MessageBox.Show("Information: " & ex.Message & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        Finally
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
     End Sub
 End Class
