@@ -272,11 +272,13 @@ Partial Public Class frmAuswertungen
         LFSQLCode = strFloskel
         strSQL = GetSqlStringLieferscheine(strFloskel, iSort)
 
+        Dim rdr As OleDb.OleDbDataReader = Nothing
         ' Only ListLabelException is caught and shown as information. Errors from building the
         ' data source propagate.
         Try
             'Datenquelle mitgeben
-            LL.SetDataBinding(GetDaten(strSQL))
+            rdr = GetDaten(strSQL)
+            LL.SetDataBinding(rdr)
 
             'Design anzeigen
             If radLFKeine.Checked Then
@@ -288,6 +290,8 @@ Partial Public Class frmAuswertungen
             End If
         Catch ex As evrilix.ListLabel13.ListLabelException
             MessageBox.Show("Information: " & ex.Message & Chr(13) & Chr(10), "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        Finally
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
     End Sub
 
@@ -406,9 +410,11 @@ Partial Public Class frmAuswertungen
         LFSQLCode = strFloskel
         strSQL = GetSqlStringLieferscheine(strFloskel, iSort)
 
+        Dim rdr As OleDb.OleDbDataReader = Nothing
         Try
             'Datenquelle mitgeben
-            LL.SetDataBinding(GetDaten(strSQL))
+            rdr = GetDaten(strSQL)
+            LL.SetDataBinding(rdr)
 
             ' Report file and grouping follow the same radio button as iSort. Changing one without
             ' the other gives a layout that does not fit the data.
@@ -421,6 +427,8 @@ Partial Public Class frmAuswertungen
             End If
         Catch ex As evrilix.ListLabel13.ListLabelException
             MessageBox.Show("Information: " & ex.Message & Chr(13) & Chr(10), "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        Finally
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
     End Sub
 
