@@ -359,14 +359,18 @@ Partial Public Class frmAuswertungen
         sBitteWarten = "Bitte haben Sie einen Moment Geduld ! " & vbCrLf & "Die Daten für Ihre Auswertung werden gerade bereitgestellt !"
         ' The wait dialog is modal. Binding and preview start only after it closes.
         frmBitteWarten.ShowDialog()
+        Dim rdr As OleDb.OleDbDataReader = Nothing
         Try
-            LL.SetDataBinding(GetDaten(sSelectedhl))
+            rdr = GetDaten(sSelectedhl)
+            LL.SetDataBinding(rdr)
             ' The design button opens the same report in the designer.
             If sender Is cmdKostenDesign Then LL.Design(0, Me.Handle, "Kostenrechnung Wiesenabschnitte", LlProject.List, sAppPath & "\reports\AuswertungenKostenWiesenab.lst", False) : Exit Try
             ' Unlike the booking report, this opens in preview mode.
             LL.Print(0, LlProject.List, sAppPath & "\reports\AuswertungenKostenWiesenab.lst", False, LlPrintMode.Preview, LlBoxType.StandardWait, Me.Handle, "Kostenrechnung Wiesenabschnitte", False, "")
         Catch ex As ListLabelException
             MessageBox.Show("Information: " & ex.Message & ControlChars.CrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        Finally
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
 
     End Sub
