@@ -351,10 +351,12 @@ Partial Public Class frmAuswertungen
             Exit Sub
         End If
 
+        Dim rdr As OleDb.OleDbDataReader = Nothing
         ' Only List & Label errors are caught and shown as information. Errors from GetDaten or
         ' from building the SQL propagate to the caller.
         Try
-            LL.SetDataBinding(GetDaten(ResultString))
+            rdr = GetDaten(ResultString)
+            LL.SetDataBinding(rdr)
             ' The layout file is looked up under the reports folder below sAppPath.
             LL.Print(0, evrilix.ListLabel13.LlProject.List, sAppPath & "\reports\AuswertungenVersteigerung.lst", False, _
                         evrilix.ListLabel13.LlPrintMode.Preview, evrilix.ListLabel13.LlBoxType.StandardWait, _
@@ -362,6 +364,8 @@ Partial Public Class frmAuswertungen
         Catch l As evrilix.ListLabel13.ListLabelException
             MessageBox.Show("Information: " & l.Message & vbNewLine, "Information", _
                             MessageBoxButtons.OK, MessageBoxIcon.Information)
+        Finally
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
     End Sub
 End Class
