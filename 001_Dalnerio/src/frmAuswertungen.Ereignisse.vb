@@ -121,8 +121,10 @@ Partial Public Class frmAuswertungen
     Private Sub Auswertung(ByVal sender As Object, ByVal sSql As String, ByVal sProjekt As String, ByVal sTitel As String)
         Dim sName As String = CType(sender, Control).Name
         sProjekt = sAppPath & "\reports\" & sProjekt & ".lst"
+        Dim rdr As OleDb.OleDbDataReader = Nothing
         Try
-            LL.SetDataBinding(GetDaten(sSql))
+            rdr = GetDaten(sSql)
+            LL.SetDataBinding(rdr)
             If sName.EndsWith("Design") Or sName.EndsWith("DesignGrafik") Then
                 LL.Design(0, Me.Handle, sTitel, evrilix.ListLabel13.LlProject.List, sProjekt, False)
             Else
@@ -130,6 +132,8 @@ Partial Public Class frmAuswertungen
             End If
         Catch ex As evrilix.ListLabel13.ListLabelException
             MessageBox.Show("Information: " & ex.Message & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        Finally
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
     End Sub
 
