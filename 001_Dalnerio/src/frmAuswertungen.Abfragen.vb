@@ -316,9 +316,11 @@ Partial Public Class frmAuswertungen
 
         sSql = GetSqlString(sWHERECode, sOption)
 
+        Dim rdr As OleDb.OleDbDataReader = Nothing
         Try
             ' The data is bound before Design opens, so the designer sees the query's fields.
-            LL.SetDataBinding(DalnerioMod.GetDaten(sSql))
+            rdr = DalnerioMod.GetDaten(sSql)
+            LL.SetDataBinding(rdr)
             If radWiesenabPersonen.Checked = True Then
                 LL.Design(0, Me.Handle, "Test", LlProject.List, DalnerioMod.sAppPath & "\reports\AuswertungenPersonen.lst", False)
             ElseIf radWiesenPersonen.Checked = True Then
@@ -332,6 +334,8 @@ Partial Public Class frmAuswertungen
         Catch lle As ListLabelException
             ' Only List & Label errors are caught. Data or SQL errors from GetDaten propagate.
             MessageBox.Show("Information: " & lle.Message & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        Finally
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
         Exit Sub
 
