@@ -162,10 +162,10 @@ Partial Public Class frmWiesen
             xSQL = xSQL & " Wiesenabschnitte ON Wiesen.Code = Wiesenabschnitte.WiesenCode)"
             xSQL = xSQL & " ORDER BY Wiesen.Wiesenname"
         Else
-            ' Any unrecognised status combines the name search with gap = -1.
+            ' Any unrecognised status combines the name search with gap set.
             xSQL = "SELECT wiesenabschnitte.code, Wiesenabschnitte.bemerkung, Wiesen.Wiesenname, Sorten.Sortenname, Wiesenabschnitte.markflaeche, Wiesenabschnitte.Pflanzdatum, Wiesenabschnitte.Flaeche, Wiesenabschnitte.bruttoFlaeche"
             xSQL = xSQL & " FROM Wiesen, Wiesenabschnitte, Sorten"
-            xSQL = xSQL & " WHERE Wiesen.Code = Wiesenabschnitte.WiesenCode AND Wiesenabschnitte.SortenCode = Sorten.Code AND wiesenabschnitte.aktiv = " & AktivParam & " and Wiesen.Wiesenname LIKE '%" & Replace(txtSucheWiesenabschnitt.Text, "'", "''") & "%' and wiesenabschnitte.gap = -1"
+            xSQL = xSQL & " WHERE Wiesen.Code = Wiesenabschnitte.WiesenCode AND Wiesenabschnitte.SortenCode = Sorten.Code AND wiesenabschnitte.aktiv = " & AktivParam & " and Wiesen.Wiesenname LIKE '%" & Replace(txtSucheWiesenabschnitt.Text, "'", "''") & "%' and wiesenabschnitte.gap = " & IstTrue(-1)
             xSQL = xSQL & " ORDER BY Wiesen.Wiesenname, Sorten.Sortenname"
         End If
 
