@@ -348,8 +348,8 @@ Partial Class frmLager
             If Not rs.EOF And Not rs.BOF Then
                 sEinheit = IstNull(rs.Fields("einheitnr").Value)
                 grdLager.Item(grdLager.Row, 2) = sEinheit
-                rs.Close()
             End If
+            rs.Close()
 
 
             ' The row is looked up by its code and the selected farm. With no match a new record
