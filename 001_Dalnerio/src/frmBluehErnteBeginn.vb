@@ -498,14 +498,18 @@ Public Class frmBluehErnteBeginn
         strSQL += " Wiesen ON Wiesenabschnitte.WiesenCode = Wiesen.Code)"
         strSQL += " WHERE(BluehErnteBeginn.Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (Wiesenabschnitte.BetriebsCode like '" & SqlText(strBetrieb) & "') AND (Kulturen.Code like '" & SqlText(myKulturen) & "')"
         strSQL += " Order by Wiesen.Wiesenname, Sorten.Sortenname, wiesenabschnitte.pflanzdatum"
+        Dim rdr As OleDb.OleDbDataReader = Nothing
         Try
 
 
-            LL.SetDataBinding(GetDaten(strSQL))
+            rdr = GetDaten(strSQL)
+            LL.SetDataBinding(rdr)
             LL.Print(0, LlProject.List, sAppPath & "\reports\BluehErnteBeginn.lst", False, CType(4096, LlPrintMode), CType(6, LlBoxType), Me.Handle, "Ernte/Blühbeginn", True, "")
         Catch odbcex As ListLabelException
             MessageBox.Show("Information: " & odbcex.Message & vbNewLine, "Information",
               MessageBoxButtons.OK, MessageBoxIcon.Information)
+        Finally
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
 
     End Sub
@@ -564,12 +568,16 @@ Public Class frmBluehErnteBeginn
         strSQL += " WHERE(BluehErnteBeginn.Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (Wiesenabschnitte.BetriebsCode like '" & SqlText(strBetrieb) & "')"
         strSQL += " Order by Wiesen.Wiesenname, Sorten.Sortenname, wiesenabschnitte.pflanzdatum"
 
+        Dim rdr As OleDb.OleDbDataReader = Nothing
         Try
-            LL.SetDataBinding(GetDaten(strSQL))
+            rdr = GetDaten(strSQL)
+            LL.SetDataBinding(rdr)
             LL.Design(0, Me.Handle, "Blüh/Ernte Beginn", LlProject.List, sAppPath & "\reports\BluehErnteBeginn.lst", False)
         Catch odbcex As ListLabelException
             MessageBox.Show("Information: " & odbcex.Message & vbNewLine, "Information",
                             MessageBoxButtons.OK, MessageBoxIcon.Information)
+        Finally
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
     End Sub
 
