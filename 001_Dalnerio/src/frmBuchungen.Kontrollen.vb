@@ -73,12 +73,16 @@ Partial Public Class frmBuchungen
             RSmittel.Close()
         Else
             RSmittel.Close()
+            Dim rdr As OleDb.OleDbDataReader = Nothing
             Try
                 'Datenbindung herstellen und Vorschau anzeigen
-                LLSpritz.SetDataBinding(GetDaten(sqlstring)) 'Über interfaces
+                rdr = GetDaten(sqlstring)
+                LLSpritz.SetDataBinding(rdr) 'Über interfaces
                 LLSpritz.Print(0, evrilix.ListLabel13.LlProject.List, sAppPath & "\reports\karenzzeitkontrolle.lst", False, evrilix.ListLabel13.LlPrintMode.Preview, evrilix.ListLabel13.LlBoxType.StandardWait, Me.Handle, "Karenzzeitkontrolle Pflanzenschutz", False, "")
             Catch ex As evrilix.ListLabel13.ListLabelException
                 MessageBox.Show("Information: " & ex.Message & Chr(13) & Chr(10), "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Finally
+                If rdr IsNot Nothing Then rdr.Close()
             End Try
         End If
     End Sub
@@ -122,12 +126,16 @@ Partial Public Class frmBuchungen
             RSmittel.Close()
         Else
             RSmittel.Close()
+            Dim rdr As OleDb.OleDbDataReader = Nothing
             Try
                 'Datenbindung herstellen und Vorschau anzeigen
-                LLSpritz.SetDataBinding(GetDaten(sSQL_Mittel)) 'Über interfaces
+                rdr = GetDaten(sSQL_Mittel)
+                LLSpritz.SetDataBinding(rdr) 'Über interfaces
                 LLSpritz.Print(0, evrilix.ListLabel13.LlProject.List, sAppPath & "\reports\wirkstoffkontrolle.lst", False, evrilix.ListLabel13.LlPrintMode.Preview, evrilix.ListLabel13.LlBoxType.StandardWait, Me.Handle, "Karenzzeitkontrolle Pflanzenschutz", False, "")
             Catch ex As evrilix.ListLabel13.ListLabelException
                 MessageBox.Show("Information: " & ex.Message & Chr(13) & Chr(10), "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Finally
+                If rdr IsNot Nothing Then rdr.Close()
             End Try
         End If
     End Sub
@@ -137,12 +145,16 @@ Partial Public Class frmBuchungen
         ' An empty result shows nothing at all, not even an all-clear message.
         sSQL_Mittel = CStr(checkMittelzulassung(True, ""))
         If sSQL_Mittel <> "" Then
+            Dim rdr As OleDb.OleDbDataReader = Nothing
             Try
                 'Datenbindung herstellen und Vorschau anzeigen
-                LLSpritz.SetDataBinding(GetDaten(sSQL_Mittel)) 'Über interfaces
+                rdr = GetDaten(sSQL_Mittel)
+                LLSpritz.SetDataBinding(rdr) 'Über interfaces
                 LLSpritz.Print(0, evrilix.ListLabel13.LlProject.List, sAppPath & "\reports\mittelzulassungskontrolle.lst", False, evrilix.ListLabel13.LlPrintMode.Preview, evrilix.ListLabel13.LlBoxType.StandardWait, Me.Handle, "Zulassung Pflanzenschutz", False, "")
             Catch ex As evrilix.ListLabel13.ListLabelException
                 MessageBox.Show("Information: " & ex.Message & Chr(13) & Chr(10), "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Finally
+                If rdr IsNot Nothing Then rdr.Close()
             End Try
         End If
     End Sub
@@ -173,12 +185,16 @@ Partial Public Class frmBuchungen
         ' The report preview opens even when the query returns no rows, because there is no empty
         ' check here.
         sSQL_Duengerkontrolle = duengerkontroll("", 0, chkGap.Checked)
+        Dim rdr As OleDb.OleDbDataReader = Nothing
         Try
             'Datenbindung herstellen und Vorschau anzeigen
-            LLSpritz.SetDataBinding(GetDaten(sSQL_Duengerkontrolle)) 'Über interfaces
+            rdr = GetDaten(sSQL_Duengerkontrolle)
+            LLSpritz.SetDataBinding(rdr) 'Über interfaces
             LLSpritz.Print(0, evrilix.ListLabel13.LlProject.List, sAppPath & "\reports\SpritzheftDuengerKontrolle.lst", False, evrilix.ListLabel13.LlPrintMode.Preview, evrilix.ListLabel13.LlBoxType.StandardWait, Me.Handle, "Duengerkontrolle", False, "")
         Catch ex As evrilix.ListLabel13.ListLabelException
             MessageBox.Show("Information: " & ex.Message & Chr(13) & Chr(10), "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        Finally
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
     End Sub
 
@@ -208,12 +224,16 @@ Partial Public Class frmBuchungen
         ' above.
         sSQL_Mittel = sSQL_Mittel & " HAVING (Mittel.Zulassungsstatus = '8' OR Mittel.Zulassungsstatus = '9' OR Mittel.Zulassungsstatus = '10')"
         sSQL_Mittel = sSQL_Mittel & " ORDER BY Wiesen.Wiesenname, Sorten.Sortenname, Mittel.Bezeichnung"
+        Dim rdr As OleDb.OleDbDataReader = Nothing
         Try
             'Datenbindung herstellen und Vorschau anzeigen
-            LLSpritz.SetDataBinding(GetDaten(sSQL_Mittel)) 'Über interfaces
+            rdr = GetDaten(sSQL_Mittel)
+            LLSpritz.SetDataBinding(rdr) 'Über interfaces
             LLSpritz.Design(0, Me.Handle, "", evrilix.ListLabel13.LlProject.List, sAppPath & "\reports\mittelzulassungskontrolle.lst", False)
         Catch ex As evrilix.ListLabel13.ListLabelException
             MessageBox.Show("Information: " & ex.Message & Chr(13) & Chr(10), "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        Finally
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
     End Sub
 
@@ -381,12 +401,16 @@ Partial Public Class frmBuchungen
             sMaxDosis = "Keine Überschreitungen der Maximaldosis pro Anwendung/Ha bei den Behandlungen vorhanden !" & Chr(13) & Chr(10)
             RSmittel.Close()
         Else
+            Dim rdr As OleDb.OleDbDataReader = Nothing
             Try
                 'Datenbindung herstellen und Vorschau anzeigen
-                LLSpritz.SetDataBinding(GetDaten(sSQL_Mittel)) 'Über interfaces
+                rdr = GetDaten(sSQL_Mittel)
+                LLSpritz.SetDataBinding(rdr) 'Über interfaces
                 LLSpritz.Print(0, evrilix.ListLabel13.LlProject.List, sAppPath & "\reports\maxdosiskontrolleanwendung.lst", False, evrilix.ListLabel13.LlPrintMode.Preview, evrilix.ListLabel13.LlBoxType.StandardWait, Me.Handle, "MaxDosisKonrolle pro Anwendung", False, "")
             Catch ex As evrilix.ListLabel13.ListLabelException
                 MessageBox.Show("Information: " & ex.Message & Chr(13) & Chr(10) & ex.StackTrace & Chr(13) & Chr(10), "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Finally
+                If rdr IsNot Nothing Then rdr.Close()
             End Try
             ' Here the recordset stays open while the preview runs and is closed only afterwards.
             RSmittel.Close()
