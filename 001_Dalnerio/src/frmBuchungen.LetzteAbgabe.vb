@@ -224,11 +224,15 @@ Partial Public Class frmBuchungen
             ' The report filters by nWirtschaftsJahr, while the existence check above uses the
             ' year typed into txtWirtschaftsjahr.
             strselection = strselection & " WHERE (Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (Buchung.Buchungsnr = " & nBuchungsNr & ")"
+            Dim rdr As OleDb.OleDbDataReader = Nothing
             Try
-                llPFL.SetDataBinding(GetDaten(strselection))
+                rdr = GetDaten(strselection)
+                llPFL.SetDataBinding(rdr)
                 llPFL.Print(0, LlProject.List, sAppPath & "\reports\Pflanweisung_" & If(sender Is PflanzenschutzanweisungDruckenToolStripMenuItem, "GARVIVO", "VOG") & ".lst", False, LlPrintMode.MultipleJobs, LlBoxType.StandardWait, Me.Handle, "Arbeitsauftrag", True, "")
 
             Catch ex As ListLabelException
+            Finally
+                If rdr IsNot Nothing Then rdr.Close()
             End Try
 
         End If
@@ -263,8 +267,10 @@ Partial Public Class frmBuchungen
             strselection = strselection & " Sorten ON Wiesenabschnitte.SortenCode = Sorten.Code)"
 
             strselection = strselection & " WHERE (Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (Buchung.Buchungsnr = " & nBuchungsNr & ")"
+            Dim rdr As OleDb.OleDbDataReader = Nothing
             Try
-                llPFL.SetDataBinding(GetDaten(strselection))
+                rdr = GetDaten(strselection)
+                llPFL.SetDataBinding(rdr)
 
                 ' This designs Pflanweisung_GARVIVO.lst, the GARVIVO printout. The VOG printout uses
                 ' Pflanweisung_VOG.lst, so layout changes made here do not reach that one.
@@ -274,6 +280,8 @@ Partial Public Class frmBuchungen
             Catch ex As ListLabelException
                 MessageBox.Show("Information: " & ex.Message & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
 
+            Finally
+                If rdr IsNot Nothing Then rdr.Close()
             End Try
         End If
 
@@ -381,13 +389,17 @@ Partial Public Class frmBuchungen
             rs.Close()
         Else
 
+            Dim rdr As OleDb.OleDbDataReader = Nothing
             Try
                 ' The same SQL is run again through GetDaten to feed the report.
-                LLSpritz.SetDataBinding(GetDaten(strSqlString))
+                rdr = GetDaten(strSqlString)
+                LLSpritz.SetDataBinding(rdr)
                 ' Preview mode shows the report on screen instead of sending it to the printer.
                 LLSpritz.Print(0, LlProject.List, sAppPath & "\reports\maxdosiskontrolle.lst", False, LlPrintMode.Preview, LlBoxType.StandardWait, Me.Handle, "MaxDosisKonrolle", False, "")
             Catch lle As ListLabelException
                 MessageBox.Show("Information: " & lle.Message & vbNewLine & lle.StackTrace & vbNewLine, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Finally
+                If rdr IsNot Nothing Then rdr.Close()
             End Try
             rs.Close()
             ' Leaving here skips the message box, which is meant only for the case with no
