@@ -80,14 +80,18 @@ Partial Public Class frmBuchungen
             sResult = sResult & "Keine Überschreitungen der Wirkstoffmaximaldosis/Ha vorhanden !"
             rstKontrolle.Close()
         Else
+            Dim rdr As OleDb.OleDbDataReader = Nothing
             Try
                 ' GetDaten runs the same query again for the report; rstKontrolle here only tells
                 ' whether any excess exists.
-                LLSpritz.SetDataBinding(GetDaten(sMengen))
+                rdr = GetDaten(sMengen)
+                LLSpritz.SetDataBinding(rdr)
                 LLSpritz.Print(0, 2, sAppPath & "\reports\maxdosiskontrollewirkstoff.lst", False, 512, 6, Me.Handle, "MaxDosisKonrolle Wirkstoffe", False, "")
             Catch ex As ListLabelException
                 MessageBox.Show("Information: " & ex.Message & Chr(13) & Chr(10) & ex.StackTrace & Chr(13) & Chr(10), "Information",
                                     MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Finally
+                If rdr IsNot Nothing Then rdr.Close()
             End Try
             rstKontrolle.Close()
         End If
@@ -141,12 +145,16 @@ Partial Public Class frmBuchungen
             sResult = sResult & "Keine Überschreitungen der Mittelmaximaldosis/Hl vorhanden !"
             rstKontrolle.Close()
         Else
+            Dim rdr As OleDb.OleDbDataReader = Nothing
             Try
-                LLSpritz.SetDataBinding(GetDaten(sMengen))
+                rdr = GetDaten(sMengen)
+                LLSpritz.SetDataBinding(rdr)
                 LLSpritz.Print(0, 2, sAppPath & "\reports\maxdosiskontrollemittelbruehe.lst", False, 512, 6, Me.Handle, "MaxDosisKonrolle/Hl Mittel", False, "")
             Catch ex As ListLabelException
                 MessageBox.Show("Information: " & ex.Message & Chr(13) & Chr(10) & ex.StackTrace & Chr(13) & Chr(10), "Information",
                                     MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Finally
+                If rdr IsNot Nothing Then rdr.Close()
             End Try
             rstKontrolle.Close()
             ' The message below is only reached when no excess was found.
