@@ -22,14 +22,18 @@ Partial Public Class frmBuchungen
             rs.Close()
         Else
 
+            Dim rdr As OleDb.OleDbDataReader = Nothing
             Try
-                LLSpritz.SetDataBinding(GetDaten(sql))
+                rdr = GetDaten(sql)
+                LLSpritz.SetDataBinding(rdr)
                 ' 0 Or LlPrintMode.Preview is just Preview, so the report opens in the preview
                 ' window.
                 LLSpritz.Print(0, LlProject.List, sAppPath & "\reports\maxdosiskontrolleherbizid.lst", 0, 0 Or LlPrintMode.Preview, LlBoxType.StandardWait, Me.Handle, "MaxDosisKonrolle", 0)
             Catch ex As ListLabelException
                 Dim s As String = "Information: " & ex.Message & vbCrLf & ex.StackTrace & vbCrLf
                 MessageBox.Show(s, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Finally
+                If rdr IsNot Nothing Then rdr.Close()
             End Try
 
             rs.Close()
