@@ -265,27 +265,35 @@ Public Class frmMateriallager
 
     Private Sub cmdPreview_Click(sender As System.Object, e As System.EventArgs) Handles cmdPreview.Click
 
+        Dim rdr As OleDbDataReader = Nothing
         Try
             ' Set the data source 
-            LLlager.SetDataBinding(InitDataReader())
+            rdr = InitDataReader()
+            LLlager.SetDataBinding(rdr)
 
             ' Start List & Label preview 
             LLlager.Print(0, evrilix.ListLabel13.LlProject.List, sAppPath & "\reports\Materiallager.lst", False, evrilix.ListLabel13.LlPrintMode.Preview, evrilix.ListLabel13.LlBoxType.StandardWait, Me.Handle, "Materiallagerausdruck", False, "")
         Catch Ex As evrilix.ListLabel13.ListLabelException
             MessageBox.Show("Information: " & Ex.Message & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        Finally
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
 
     End Sub
 
     Private Sub cmdPrint_Click(sender As System.Object, e As System.EventArgs) Handles cmdPrint.Click
+        Dim rdr As OleDbDataReader = Nothing
         Try
             ' Set the data source 
-            LLlager.SetDataBinding(InitDataReader())
+            rdr = InitDataReader()
+            LLlager.SetDataBinding(rdr)
 
             'Start List & Label printing 
             LLlager.Print(0, evrilix.ListLabel13.LlProject.List, sAppPath & "\reports\materiallager.lst", False, evrilix.ListLabel13.LlPrintMode.Normal, evrilix.ListLabel13.LlBoxType.StandardWait, Me.Handle, "Materiallagerausdruck", True, "")
         Catch Ex As evrilix.ListLabel13.ListLabelException
             MessageBox.Show("Information: " & Ex.Message & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        Finally
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
     End Sub
 
@@ -795,13 +803,17 @@ Public Class frmMateriallager
     End Sub
 
     Private Sub DesignToolStripMenuItem_Click(sender As Object, e As System.EventArgs) Handles DesignToolStripMenuItem.Click
+        Dim rdr As OleDbDataReader = Nothing
         Try
             ' Set the data source 
-            LLlager.SetDataBinding(InitDataReader())
+            rdr = InitDataReader()
+            LLlager.SetDataBinding(rdr)
 
             LLlager.Design(0, Me.Handle, "", evrilix.ListLabel13.LlProject.List, sAppPath & "\reports\materiallager.lst", False)
         Catch Ex As evrilix.ListLabel13.ListLabelException
             MessageBox.Show("Information: " & Ex.Message & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        Finally
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
 
     End Sub
