@@ -124,20 +124,28 @@ Partial Public Class frmPersonen_Taetigkeiten
     End Function
 
     Private Sub cmdPrintListe_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdPrintListe.Click
+        Dim rdr As OleDb.OleDbDataReader = Nothing
         Try
-            LL.SetDataBinding(PersonenListe())
+            rdr = PersonenListe()
+            LL.SetDataBinding(rdr)
             LL.Print(0, evrilix.ListLabel13.LlProject.List, sAppPath & "\reports\Personen.lst", False, evrilix.ListLabel13.LlPrintMode.Preview, evrilix.ListLabel13.LlBoxType.StandardWait, Me.Handle, "Aktive Personen", False, "")
         Catch ex As evrilix.ListLabel13.ListLabelException
             MessageBox.Show("Information: " & ex.Message & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        Finally
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
     End Sub
 
     Private Sub cmdDesignListe_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdDesignListe.Click
+        Dim rdr As OleDb.OleDbDataReader = Nothing
         Try
-            LL.SetDataBinding(PersonenListe())
+            rdr = PersonenListe()
+            LL.SetDataBinding(rdr)
             LL.Design(0, Me.Handle, "Aktive Personen", evrilix.ListLabel13.LlProject.List, sAppPath & "\reports\Personen.lst", False)
         Catch ex As evrilix.ListLabel13.ListLabelException
             MessageBox.Show("Information: " & ex.Message & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        Finally
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
     End Sub
 
