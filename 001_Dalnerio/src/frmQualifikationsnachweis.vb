@@ -526,9 +526,11 @@ Partial Public Class frmQualifikationsnachweis
 
         End If
 
+        Dim rdr As OleDb.OleDbDataReader = Nothing
         Try
 
-            LL.SetDataBinding(InitDataReader(sCode))
+            rdr = InitDataReader(sCode)
+            LL.SetDataBinding(rdr)
 
             ' Only the exact value "GARVIVO" selects the plain project file; every other non-empty
             ' Verband uses the _VOG file.
@@ -541,13 +543,17 @@ Partial Public Class frmQualifikationsnachweis
 
         Catch ex As ListLabelException
 
+        Finally
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
 
         ' A second reader is opened because the first was consumed by the first report. A
         ' ListLabelException from the first report is swallowed, so the second report is still
         ' shown.
+        Dim rdr2 As OleDb.OleDbDataReader = Nothing
         Try
-            LL.SetDataBinding(InitDataReader(sCode))
+            rdr2 = InitDataReader(sCode)
+            LL.SetDataBinding(rdr2)
 
             If sVerband = "GARVIVO" Then
                 LL.Print(0, LlProject.List, sAppPath & "\reports\Qualifikationsnachweisweiterbildung.lst", False, LlPrintMode.Preview, LlBoxType.StandardWait, Me.Handle, "Weiterbildungsnachweis", False, "")
@@ -558,6 +564,8 @@ Partial Public Class frmQualifikationsnachweis
 
         Catch ex As ListLabelException
 
+        Finally
+            If rdr2 IsNot Nothing Then rdr2.Close()
         End Try
 
     End Sub
@@ -651,9 +659,11 @@ Partial Public Class frmQualifikationsnachweis
 
         End If
 
+        Dim rdr As OleDb.OleDbDataReader = Nothing
         Try
 
-            LL.SetDataBinding(InitDataReader(sCode))
+            rdr = InitDataReader(sCode)
+            LL.SetDataBinding(rdr)
 
             If sVerband = "GARVIVO" Then
                 LL.Print(0, LlProject.List, sAppPath & "\reports\Qualifikationsnachweis.lst", False, LlPrintMode.Normal, LlBoxType.StandardWait, Me.Handle, "Qualifikationsnachweis", False, "")
@@ -663,10 +673,14 @@ Partial Public Class frmQualifikationsnachweis
 
         Catch ex As ListLabelException
 
+        Finally
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
 
+        Dim rdr2 As OleDb.OleDbDataReader = Nothing
         Try
-            LL.SetDataBinding(InitDataReader(sCode))
+            rdr2 = InitDataReader(sCode)
+            LL.SetDataBinding(rdr2)
 
             If sVerband = "GARVIVO" Then
                 LL.Print(0, LlProject.List, sAppPath & "\reports\Qualifikationsnachweisweiterbildung.lst", False, LlPrintMode.Normal, LlBoxType.StandardWait, Me.Handle, "Weiterbildungsnachweis", False, "")
@@ -676,6 +690,8 @@ Partial Public Class frmQualifikationsnachweis
 
         Catch ex As ListLabelException
 
+        Finally
+            If rdr2 IsNot Nothing Then rdr2.Close()
         End Try
 
     End Sub
@@ -734,9 +750,11 @@ Partial Public Class frmQualifikationsnachweis
 
         End If
 
+        Dim rdr As OleDb.OleDbDataReader = Nothing
         Try
 
-            LL.SetDataBinding(InitDataReader(sCode))
+            rdr = InitDataReader(sCode)
+            LL.SetDataBinding(rdr)
 
             If sVerband = "GARVIVO" Then
                 LL.Design(0, Me.Handle, "", LlProject.List, sAppPath & "\reports\Qualifikationsnachweis.lst", False)
@@ -748,6 +766,8 @@ Partial Public Class frmQualifikationsnachweis
             MessageBox.Show("Information: " & ex.Message & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
 
 
+        Finally
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
 
     End Sub
@@ -912,9 +932,11 @@ Partial Public Class frmQualifikationsnachweis
 
         End If
 
+        Dim rdr As OleDb.OleDbDataReader = Nothing
         Try
 
-            LL.SetDataBinding(InitDataReader(sCode))
+            rdr = InitDataReader(sCode)
+            LL.SetDataBinding(rdr)
 
             If sVerband = "GARVIVO" Then
                 LL.Design(0, Me.Handle, "", LlProject.List, sAppPath & "\reports\Qualifikationsnachweisweiterbildung.lst", False)
@@ -926,6 +948,8 @@ Partial Public Class frmQualifikationsnachweis
             MessageBox.Show("Information: " & ex.Message & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
 
 
+        Finally
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
 
     End Sub
