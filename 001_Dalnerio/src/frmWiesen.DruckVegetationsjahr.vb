@@ -77,14 +77,18 @@ Partial Public Class frmWiesen
             wiesenabshnitte.Append(" dwlPflanzsystem ON Wiesenabschnitte.Pflanzsystem = dwlPflanzsystem.Code) LEFT OUTER JOIN")
             wiesenabshnitte.Append(" dwlBewaesserung ON Wiesenabschnitte.Bewaesserungsart = dwlBewaesserung.BewaesserungCode) where (wiesenabschnitte.aktiv = " & Aktiv & ") and  " & KulturCode & " order by Betriebe.firma, wiesenabschnitte.verbandcode")
         End If
+        Dim rdr As OleDb.OleDbDataReader = Nothing
         Try
 
-            LL.SetDataBinding(GetDaten(wiesenabshnitte.ToString))
+            rdr = GetDaten(wiesenabshnitte.ToString)
+            LL.SetDataBinding(rdr)
             LL.Print(0, evrilix.ListLabel13.LlProject.List, sAppPath & "\reports\Katasterdaten.lst", False, CType(4096, evrilix.ListLabel13.LlPrintMode), CType(6, evrilix.ListLabel13.LlBoxType), Me.Handle, "Katasterdaten", True, "")
 
         Catch ex As evrilix.ListLabel13.ListLabelException
             System.Windows.Forms.MessageBox.Show("Information: " & ex.Message & vbCrLf, "Information", _
             System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Information)
+        Finally
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
 
     End Sub
@@ -120,13 +124,17 @@ Partial Public Class frmWiesen
         ' Unlike the print query, this one also requires gap to equal the active value.
         strSQL = strSQL & " dwlBewaesserung ON Wiesenabschnitte.Bewaesserungsart = dwlBewaesserung.BewaesserungCode) where wiesenabschnitte.aktiv = " & Aktiv & " and wiesenabschnitte.gap = " & Aktiv & " order by wiesen.wiesenname"
 
+        Dim rdr As OleDb.OleDbDataReader = Nothing
         Try
 
-            LL.SetDataBinding(GetDaten(strSQL))
+            rdr = GetDaten(strSQL)
+            LL.SetDataBinding(rdr)
             LL.Design(0, Me.Handle, "Test", evrilix.ListLabel13.LlProject.List, sAppPath & "\reports\Katasterdaten.lst", False)
 
         Catch ex As evrilix.ListLabel13.ListLabelException
             MessageBox.Show("Information: " & ex.Message & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        Finally
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
 
     End Sub
