@@ -80,15 +80,19 @@ Partial Public Class frmWiesen
             Sql &= " dwlPflanzsystem ON Wiesenabschnitte.Pflanzsystem = dwlPflanzsystem.Code) LEFT OUTER JOIN"
             Sql &= " dwlBewaesserung ON Wiesenabschnitte.Bewaesserungsart = dwlBewaesserung.BewaesserungCode) where (wiesenabschnitte.aktiv = " & iAktiv & ") and  " & sFilter & " order by Betriebe.firma, wiesenabschnitte.verbandcode"
         End If
+        Dim rdr As OleDb.OleDbDataReader = Nothing
         Try
             ' Print and design share KatasterdatenBruehe.lst. A report field must therefore exist
             ' in every query bound to it.
-            LL.SetDataBinding(GetDaten(Sql))
+            rdr = GetDaten(Sql)
+            LL.SetDataBinding(rdr)
             LL.Print(0, evrilix.ListLabel13.LlProject.List, sAppPath & "\reports\KatasterdatenBruehe.lst", False, CType(4096, evrilix.ListLabel13.LlPrintMode), evrilix.ListLabel13.LlBoxType.StandardWait, Me.Handle, "Ausdruck Katasterdaten Brühe", True, "")
         Catch mye As evrilix.ListLabel13.ListLabelException
             ' Only ListLabelException is caught and shown. Any other exception leaves this
             ' handler.
             MessageBox.Show("Information: " & mye.Message & Chr(13) & Chr(10), "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        Finally
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
 
     End Sub
@@ -118,11 +122,15 @@ Partial Public Class frmWiesen
         ' Unlike printing, the designer data is also restricted by gap, using the same true value
         ' as aktiv, and is sorted by plot name.
         aktivsql &= " dwlBewaesserung ON Wiesenabschnitte.Bewaesserungsart = dwlBewaesserung.BewaesserungCode) where wiesenabschnitte.aktiv = " & iOffene & " and wiesenabschnitte.gap = " & iOffene & " order by wiesen.wiesenname"
+        Dim rdr As OleDb.OleDbDataReader = Nothing
         Try
-            LL.SetDataBinding(GetDaten(aktivsql))
+            rdr = GetDaten(aktivsql)
+            LL.SetDataBinding(rdr)
             LL.Design(0, Me.Handle, "Test", evrilix.ListLabel13.LlProject.List, sAppPath & "\reports\KatasterdatenBruehe.lst", False)
         Catch myE As evrilix.ListLabel13.ListLabelException
             MessageBox.Show("Information: " & myE.Message & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        Finally
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
     End Sub
 End Class
