@@ -873,6 +873,7 @@ Public Class frmduengeplan
 
         cCode = lblcode.Text
 
+        Dim rdr As OleDbDataReader = Nothing
         Try
             ' The data binding is set after the Verband check and only for a known report, so no
             ' reader is opened when no report is shown.
@@ -881,7 +882,7 @@ Public Class frmduengeplan
                 cboBetrieb.Focus()
                 Exit Sub
             End If
-            If bVerband = "GARVIVO" Or bVerband = "VOG" Then LL.SetDataBinding(InitDataReader(cCode))
+            If bVerband = "GARVIVO" Or bVerband = "VOG" Then rdr = InitDataReader(cCode) : LL.SetDataBinding(rdr)
 
             ' Only "GARVIVO" and "VOG" choose a report. Any other non-empty Verband does nothing and
             ' shows no message. Print and Design follow the same rule.
@@ -893,6 +894,8 @@ Public Class frmduengeplan
             End If
         Catch exc As evrilix.ListLabel13.ListLabelException
             MessageBox.Show(("Information: " + (exc.Message + vbCrLf)), "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        Finally
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
     End Sub
 
@@ -947,7 +950,7 @@ Public Class frmduengeplan
         DBconnection = New OleDbConnection(connstr)
         DBconnection.Open()
         DBcommand = New OleDbCommand(strSQL, DBconnection)
-        ' CloseConnection ties the OleDb connection to the reader, so it closes when List & Label
+        ' CloseConnection ties the OleDb connection to the reader, so it closes when the caller
         ' closes the reader.
         Return DBcommand.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
@@ -978,13 +981,14 @@ Public Class frmduengeplan
 
         cCode = lblcode.Text
 
+        Dim rdr As OleDbDataReader = Nothing
         Try
             If bVerband = "" Then
                 MsgBox("Dem ausgewählten Betrieb wurde keine Genossenschaft zugewiesen !", MsgBoxStyle.Information, "Betrieb")
                 cboBetrieb.Focus()
                 Exit Sub
             End If
-            If bVerband = "GARVIVO" Or bVerband = "VOG" Then LL.SetDataBinding(InitDataReader(cCode))
+            If bVerband = "GARVIVO" Or bVerband = "VOG" Then rdr = InitDataReader(cCode) : LL.SetDataBinding(rdr)
 
             If bVerband = "GARVIVO" Then
                 LL.Print(0, LlProject.List, sAppPath & "\reports\Duengeplan_GARVIVO.lst", False, LlPrintMode.Normal, LlBoxType.StandardWait, Me.Handle, "Wartungsplan", True, "")
@@ -993,6 +997,8 @@ Public Class frmduengeplan
             End If
         Catch exc As evrilix.ListLabel13.ListLabelException
             MessageBox.Show(("Information: " + (exc.Message + vbCrLf)), "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        Finally
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
     End Sub
 
@@ -1032,13 +1038,14 @@ Public Class frmduengeplan
 
         cCode = lblcode.Text
 
+        Dim rdr As OleDbDataReader = Nothing
         Try
             If bVerband = "" Then
                 MsgBox("Dem ausgewählten Betrieb wurde keine Genossenschaft zugewiesen !", MsgBoxStyle.Information, "Betrieb")
                 cboBetrieb.Focus()
                 Exit Sub
             End If
-            If bVerband = "GARVIVO" Or bVerband = "VOG" Then LL.SetDataBinding(InitDataReader(cCode))
+            If bVerband = "GARVIVO" Or bVerband = "VOG" Then rdr = InitDataReader(cCode) : LL.SetDataBinding(rdr)
 
             If bVerband = "GARVIVO" Then
                 LL.Design(0, Me.Handle, "", LlProject.List, sAppPath & "\reports\Duengeplan_GARVIVO.lst", False)
@@ -1047,6 +1054,8 @@ Public Class frmduengeplan
             End If
         Catch exc As evrilix.ListLabel13.ListLabelException
             MessageBox.Show(("Information: " + (exc.Message + vbCrLf)), "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        Finally
+            If rdr IsNot Nothing Then rdr.Close()
         End Try
     End Sub
 
