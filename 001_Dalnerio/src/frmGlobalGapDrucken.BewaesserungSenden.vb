@@ -148,14 +148,14 @@ Partial Public Class frmGlobalGapDrucken
         ' Each row is checked for a missing irrigation type or association code before it is
         ' built.
         Do
-        If IstNull(rst.Fields("BewaesserungArt").Value) = "" Or IstNull(rst.Fields("verbandcode").Value) = "" Then
-            Application.DoEvents()
-            rchAnzeige.Text = "Bitte kontrollieren Sie die Bewässerung vom " & rst.Fields("Erstellungsdatum").Value & " dort wurden benötigte Daten nicht eingetragen z.b. Anwender, Bewässerungsart usw. !" & vbNewLine & rchAnzeige.Text & vbNewLine
-            MsgBox("Bitte kontrollieren Sie die Bewässerung vom " & rst.Fields("Erstellungsdatum").Value & " dort wurden benötigte Daten nicht eingetragen z.b. Anwender, Bewässerungsart usw. !", MsgBoxStyle.Critical, "Fehlende Daten bei der Bewässerung")
-            Thread.Sleep(3000)
-            rst.Close()
-            Return False
-        End If
+            If IstNull(rst.Fields("BewaesserungArt").Value) = "" Or IstNull(rst.Fields("verbandcode").Value) = "" Then
+                Application.DoEvents()
+                rchAnzeige.Text = "Bitte kontrollieren Sie die Bewässerung vom " & rst.Fields("Erstellungsdatum").Value & " dort wurden benötigte Daten nicht eingetragen z.b. Anwender, Bewässerungsart usw. !" & vbNewLine & rchAnzeige.Text & vbNewLine
+                MsgBox("Bitte kontrollieren Sie die Bewässerung vom " & rst.Fields("Erstellungsdatum").Value & " dort wurden benötigte Daten nicht eingetragen z.b. Anwender, Bewässerungsart usw. !", MsgBoxStyle.Critical, "Fehlende Daten bei der Bewässerung")
+                Thread.Sleep(3000)
+                rst.Close()
+                Return False
+            End If
             sSendString = sSendString & bewaesserungschicken(rst.Fields("Wirtschaftsjahr").Value, rst.Fields("code").Value, verband, sSession, rst.Fields("Erstellungsdatum").Value, IstNull(rst.Fields("BewaesserungArt").Value), IstNullN(rst.Fields("dauerstunden").Value), IstNull(rst.Fields("verbandcode").Value), sCode, sWiesen, bcode, IstNullN(rst.Fields("menge").Value), IstNullB(rst.Fields("frostberegnung").Value), bLarge, IstNull(rst.Fields("Methode").Value))
             rst.MoveNext()
             progbarGlobalgapSenden.Value = progbarGlobalgapSenden.Value + 1

@@ -107,14 +107,14 @@ Partial Public Class frmGlobalGapDrucken
         ' Tests every record of the result before any is built. Any empty required field stops the
         ' whole send.
         Do
-        If IstNull(mrs.Fields("ZaehlMethode").Value) = "" Or IstNull(mrs.Fields("verbandcode").Value) = "" Or IstNull(mrs.Fields("zaehlungsart").Value) = "" Or IstNull(mrs.Fields("zaehlgrund").Value) = "" Or IstNull(mrs.Fields("zaehlergebnisart").Value) = "" Or IstNull(mrs.Fields("zaehleinheit").Value) = "" Or IstNull(mrs.Fields("Zaehlergebnis").Value) = "" Then
-            Application.DoEvents()
-            rchAnzeige.Text = "Bitte kontrollieren Sie die Auszählung vom " & mrs.Fields("Erstellungsdatum").Value & " dort wurde benötigte Daten nicht eingetragen z.b. Anwender, Zählgrund, Zählergebnis usw. !" & vbCrLf & rchAnzeige.Text & vbCrLf
-            System.Threading.Thread.Sleep(3000)
-            mrs.Close()
-            zaehlung_senden = False
-            Exit Function
-        End If
+            If IstNull(mrs.Fields("ZaehlMethode").Value) = "" Or IstNull(mrs.Fields("verbandcode").Value) = "" Or IstNull(mrs.Fields("zaehlungsart").Value) = "" Or IstNull(mrs.Fields("zaehlgrund").Value) = "" Or IstNull(mrs.Fields("zaehlergebnisart").Value) = "" Or IstNull(mrs.Fields("zaehleinheit").Value) = "" Or IstNull(mrs.Fields("Zaehlergebnis").Value) = "" Then
+                Application.DoEvents()
+                rchAnzeige.Text = "Bitte kontrollieren Sie die Auszählung vom " & mrs.Fields("Erstellungsdatum").Value & " dort wurde benötigte Daten nicht eingetragen z.b. Anwender, Zählgrund, Zählergebnis usw. !" & vbCrLf & rchAnzeige.Text & vbCrLf
+                System.Threading.Thread.Sleep(3000)
+                mrs.Close()
+                zaehlung_senden = False
+                Exit Function
+            End If
             mrs.MoveNext()
         Loop Until mrs.EOF
         mrs.MoveFirst()
