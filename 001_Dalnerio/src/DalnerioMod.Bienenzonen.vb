@@ -97,8 +97,8 @@ Partial Module DalnerioMod
             ' a time of day. The Access branch hands datevalue their text under the current
             ' culture.
             sSQL = sSQL & " HAVING (Wiesenabschnitte.Meereshoehe BETWEEN 0 AND 500)" & _
-                " AND (Buchungsdatum BETWEEN CONVERT(DATETIME,'" & DatumVon.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104)" & _
-                " AND CONVERT(DATETIME,'" & DatumBis.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104))"
+                " AND (Buchungsdatum BETWEEN CONVERT(DATETIME,'" & IstFormatDate(DatumVon) & "', 104)" & _
+                " AND CONVERT(DATETIME,'" & IstFormatDate(DatumBis) & "', 104))"
         End If
         sSQL = sSQL & " ORDER BY Wiesen.Wiesenname, Sorten.Sortenname"
         If bZone Then rwiesenabschnitte.Open(sSQL, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
@@ -163,8 +163,8 @@ Partial Module DalnerioMod
                 " AND datevalue('" & DatumBis & "'))"
         Else
             sSQL = sSQL & " HAVING (Wiesenabschnitte.Meereshoehe BETWEEN 500 AND 800)" & _
-                " AND (Buchungsdatum BETWEEN CONVERT(DATETIME,'" & DatumVon.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104)" & _
-                " AND CONVERT(DATETIME,'" & DatumBis.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104))"
+                " AND (Buchungsdatum BETWEEN CONVERT(DATETIME,'" & IstFormatDate(DatumVon) & "', 104)" & _
+                " AND CONVERT(DATETIME,'" & IstFormatDate(DatumBis) & "', 104))"
         End If
         sSQL = sSQL & " ORDER BY Wiesen.Wiesenname, Sorten.Sortenname"
         If bZone Then rwiesenabschnitte.Open(sSQL, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
@@ -221,8 +221,8 @@ Partial Module DalnerioMod
                 " AND datevalue('" & DatumBis & "'))"
         Else
             sSQL = sSQL & " HAVING (Wiesenabschnitte.Meereshoehe BETWEEN 500 AND 750)" & _
-                " AND (Buchungsdatum BETWEEN CONVERT(DATETIME,'" & DatumVon.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104)" & _
-                " AND CONVERT(DATETIME,'" & DatumBis.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104))"
+                " AND (Buchungsdatum BETWEEN CONVERT(DATETIME,'" & IstFormatDate(DatumVon) & "', 104)" & _
+                " AND CONVERT(DATETIME,'" & IstFormatDate(DatumBis) & "', 104))"
         End If
         sSQL = sSQL & " ORDER BY Wiesen.Wiesenname, Sorten.Sortenname"
         If bZone Then rwiesenabschnitte.Open(sSQL, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
@@ -280,8 +280,8 @@ Partial Module DalnerioMod
                 " AND datevalue('" & DatumBis & "'))"
         Else
             sSQL = sSQL & " HAVING (Wiesenabschnitte.Meereshoehe BETWEEN 750 AND 2000)" & _
-                " AND (Buchungsdatum BETWEEN CONVERT(DATETIME,'" & DatumVon.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104)" & _
-                " AND CONVERT(DATETIME,'" & DatumBis.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104))"
+                " AND (Buchungsdatum BETWEEN CONVERT(DATETIME,'" & IstFormatDate(DatumVon) & "', 104)" & _
+                " AND CONVERT(DATETIME,'" & IstFormatDate(DatumBis) & "', 104))"
         End If
         sSQL = sSQL & " ORDER BY Wiesen.Wiesenname, Sorten.Sortenname"
         If bZone Then rwiesenabschnitte.Open(sSQL, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
@@ -336,8 +336,8 @@ Partial Module DalnerioMod
                 " AND datevalue('" & DatumBis & "'))"
         Else
             sSQL = sSQL & " HAVING (Wiesenabschnitte.Meereshoehe BETWEEN 800 AND 1000)" & _
-                " AND (Buchungsdatum BETWEEN CONVERT(DATETIME,'" & DatumVon.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104)" & _
-                " AND CONVERT(DATETIME,'" & DatumBis.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104))"
+                " AND (Buchungsdatum BETWEEN CONVERT(DATETIME,'" & IstFormatDate(DatumVon) & "', 104)" & _
+                " AND CONVERT(DATETIME,'" & IstFormatDate(DatumBis) & "', 104))"
         End If
         sSQL = sSQL & " ORDER BY Wiesen.Wiesenname, Sorten.Sortenname"
         If bZone Then rwiesenabschnitte.Open(sSQL, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
@@ -391,8 +391,8 @@ Partial Module DalnerioMod
                 " AND datevalue('" & DatumBis & "'))"
         Else
             sSQL = sSQL & " HAVING (Wiesenabschnitte.Meereshoehe BETWEEN 1000 AND 2000)" & _
-                " AND (Buchungsdatum BETWEEN CONVERT(DATETIME,'" & DatumVon.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104)" & _
-                " AND CONVERT(DATETIME,'" & DatumBis.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104))"
+                " AND (Buchungsdatum BETWEEN CONVERT(DATETIME,'" & IstFormatDate(DatumVon) & "', 104)" & _
+                " AND CONVERT(DATETIME,'" & IstFormatDate(DatumBis) & "', 104))"
         End If
         sSQL = sSQL & " ORDER BY Wiesen.Wiesenname, Sorten.Sortenname"
         If bZone Then rwiesenabschnitte.Open(sSQL, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)

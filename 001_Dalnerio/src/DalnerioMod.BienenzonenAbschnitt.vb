@@ -93,7 +93,7 @@ Partial Module DalnerioMod
         Else
             ' Style 104 reads day.month.year with dots, so both Dates are written in that form,
             ' without a time of day, whatever the current culture's format is.
-            db_edit1txt = db_edit1txt & " HAVING (Wiesenabschnitte.Meereshoehe BETWEEN 0 AND 500) AND (Buchungsdatum BETWEEN CONVERT(DATETIME,'" & bienezoneStart.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104) AND CONVERT(DATETIME,'" & bienezoneEnd.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104))"
+            db_edit1txt = db_edit1txt & " HAVING (Wiesenabschnitte.Meereshoehe BETWEEN 0 AND 500) AND (Buchungsdatum BETWEEN CONVERT(DATETIME,'" & IstFormatDate(bienezoneStart) & "', 104) AND CONVERT(DATETIME,'" & IstFormatDate(bienezoneEnd) & "', 104))"
         End If
         ' Quotes in wabcode are doubled so the value stays inside the string literal. Filtering in
         ' HAVING works here because WiesenabschnittCode is a grouped column.
@@ -158,7 +158,7 @@ Partial Module DalnerioMod
             ' those altitudes are checked by two zones.
             db_edit1txt = db_edit1txt & " HAVING (Wiesenabschnitte.Meereshoehe BETWEEN val(500) AND val(750)) AND (Buchungsdatum BETWEEN datevalue('" & bienezoneStart & "') AND datevalue('" & bienezoneEnd & "'))"
         Else
-            db_edit1txt = db_edit1txt & " HAVING (Wiesenabschnitte.Meereshoehe BETWEEN 500 AND 750) AND (Buchungsdatum BETWEEN CONVERT(DATETIME,'" & bienezoneStart.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104) AND CONVERT(DATETIME,'" & bienezoneEnd.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104))"
+            db_edit1txt = db_edit1txt & " HAVING (Wiesenabschnitte.Meereshoehe BETWEEN 500 AND 750) AND (Buchungsdatum BETWEEN CONVERT(DATETIME,'" & IstFormatDate(bienezoneStart) & "', 104) AND CONVERT(DATETIME,'" & IstFormatDate(bienezoneEnd) & "', 104))"
         End If
         db_edit1txt = db_edit1txt & " AND (BuchungWiesenabschnitte.WiesenabschnittCode = '" & Replace(wabcode, "'", "''") & "')"
         db_edit1txt = db_edit1txt & " ORDER BY Wiesen.Wiesenname, Sorten.Sortenname"
@@ -212,7 +212,7 @@ Partial Module DalnerioMod
             ' Despite the label "über 750m", the range ends at 2000 m.
             db_edit1txt = db_edit1txt & " HAVING (Wiesenabschnitte.Meereshoehe BETWEEN val(750) AND val(2000)) AND (Buchungsdatum BETWEEN datevalue('" & bienezoneStart & "') AND datevalue('" & bienezoneEnd & "'))"
         Else
-            db_edit1txt = db_edit1txt & " HAVING (Wiesenabschnitte.Meereshoehe BETWEEN 750 AND 2000) AND (Buchungsdatum BETWEEN CONVERT(DATETIME,'" & bienezoneStart.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104) AND CONVERT(DATETIME,'" & bienezoneEnd.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104))"
+            db_edit1txt = db_edit1txt & " HAVING (Wiesenabschnitte.Meereshoehe BETWEEN 750 AND 2000) AND (Buchungsdatum BETWEEN CONVERT(DATETIME,'" & IstFormatDate(bienezoneStart) & "', 104) AND CONVERT(DATETIME,'" & IstFormatDate(bienezoneEnd) & "', 104))"
         End If
         db_edit1txt = db_edit1txt & " AND (BuchungWiesenabschnitte.WiesenabschnittCode = '" & Replace(wabcode, "'", "''") & "')"
         db_edit1txt = db_edit1txt & " ORDER BY Wiesen.Wiesenname, Sorten.Sortenname"
@@ -269,7 +269,7 @@ Partial Module DalnerioMod
             ' one at 1000 m falls in zones 4 and 6.
             db_edit1txt = db_edit1txt & " HAVING (Wiesenabschnitte.Meereshoehe BETWEEN val(800) AND val(1000)) AND (Buchungsdatum BETWEEN datevalue('" & bienezoneStart & "') AND datevalue('" & bienezoneEnd & "'))"
         Else
-            db_edit1txt = db_edit1txt & " HAVING (Wiesenabschnitte.Meereshoehe BETWEEN 800 AND 1000) AND (Buchungsdatum BETWEEN CONVERT(DATETIME,'" & bienezoneStart.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104) AND CONVERT(DATETIME,'" & bienezoneEnd.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104))"
+            db_edit1txt = db_edit1txt & " HAVING (Wiesenabschnitte.Meereshoehe BETWEEN 800 AND 1000) AND (Buchungsdatum BETWEEN CONVERT(DATETIME,'" & IstFormatDate(bienezoneStart) & "', 104) AND CONVERT(DATETIME,'" & IstFormatDate(bienezoneEnd) & "', 104))"
         End If
         db_edit1txt = db_edit1txt & " AND (BuchungWiesenabschnitte.WiesenabschnittCode = '" & Replace(wabcode, "'", "''") & "')"
         db_edit1txt = db_edit1txt & " ORDER BY Wiesen.Wiesenname, Sorten.Sortenname"
@@ -324,7 +324,7 @@ Partial Module DalnerioMod
             ' altitude.
             db_edit1txt = db_edit1txt & " HAVING (Wiesenabschnitte.Meereshoehe BETWEEN val(500) AND val(800)) AND (Buchungsdatum BETWEEN datevalue('" & bienezoneStart & "') AND datevalue('" & bienezoneEnd & "'))"
         Else
-            db_edit1txt = db_edit1txt & " HAVING (Wiesenabschnitte.Meereshoehe BETWEEN 500 AND 800) AND (Buchungsdatum BETWEEN CONVERT(DATETIME,'" & bienezoneStart.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104) AND CONVERT(DATETIME,'" & bienezoneEnd.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104))"
+            db_edit1txt = db_edit1txt & " HAVING (Wiesenabschnitte.Meereshoehe BETWEEN 500 AND 800) AND (Buchungsdatum BETWEEN CONVERT(DATETIME,'" & IstFormatDate(bienezoneStart) & "', 104) AND CONVERT(DATETIME,'" & IstFormatDate(bienezoneEnd) & "', 104))"
         End If
         db_edit1txt = db_edit1txt & " AND (BuchungWiesenabschnitte.WiesenabschnittCode = '" & Replace(wabcode, "'", "''") & "')"
         db_edit1txt = db_edit1txt & " ORDER BY Wiesen.Wiesenname, Sorten.Sortenname"
@@ -377,7 +377,7 @@ Partial Module DalnerioMod
         If sAccess = 1 Then
             db_edit1txt = db_edit1txt & " HAVING (Wiesenabschnitte.Meereshoehe BETWEEN val(1000) AND val(2000)) AND (Buchungsdatum BETWEEN datevalue('" & bienezoneStart & "') AND datevalue('" & bienezoneEnd & "'))"
         Else
-            db_edit1txt = db_edit1txt & " HAVING (Wiesenabschnitte.Meereshoehe BETWEEN 1000 AND 2000) AND (Buchungsdatum BETWEEN CONVERT(DATETIME,'" & bienezoneStart.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104) AND CONVERT(DATETIME,'" & bienezoneEnd.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104))"
+            db_edit1txt = db_edit1txt & " HAVING (Wiesenabschnitte.Meereshoehe BETWEEN 1000 AND 2000) AND (Buchungsdatum BETWEEN CONVERT(DATETIME,'" & IstFormatDate(bienezoneStart) & "', 104) AND CONVERT(DATETIME,'" & IstFormatDate(bienezoneEnd) & "', 104))"
         End If
         db_edit1txt = db_edit1txt & " AND (BuchungWiesenabschnitte.WiesenabschnittCode = '" & Replace(wabcode, "'", "''") & "')"
         db_edit1txt = db_edit1txt & " ORDER BY Wiesen.Wiesenname, Sorten.Sortenname"

@@ -31,7 +31,7 @@ Partial Friend Module DalnerioMod
             If sAccess = 1 Then
                 sl = sl & " WHERE (Buchung.Buchungsdatum > datevalue('" & dVogAbgabedatum & "'))"
             Else
-                sl = sl & " WHERE (Buchung.Buchungsdatum > CONVERT(DATETIME,'" & dVogAbgabedatum.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104))"
+                sl = sl & " WHERE (Buchung.Buchungsdatum > CONVERT(DATETIME,'" & IstFormatDate(dVogAbgabedatum) & "', 104))"
             End If
             sl = sl & " AND (BuchungMittelEinsatzgrund.Wirtschaftsjahr = " & CStr(nWirtschaftsJahr) & ") AND "
             sl = sl & " (BuchungMittelEinsatzgrund.Mittelcode = '" & Replace(scode, "'", "''") & "') AND (BuchungMittelEinsatzgrund.EinsatzgrundVerbandCode IS NOT NULL AND"
@@ -86,7 +86,7 @@ Auto51:
             If sAccess = 1 Then
                 sl = sl & " WHERE (Buchung.Buchungsdatum > datevalue('" & dVogAbgabedatum & "'))"
             Else
-                sl = sl & " WHERE (Buchung.Buchungsdatum > CONVERT(DATETIME,'" & dVogAbgabedatum.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104))"
+                sl = sl & " WHERE (Buchung.Buchungsdatum > CONVERT(DATETIME,'" & IstFormatDate(dVogAbgabedatum) & "', 104))"
             End If
             sl = sl & " AND (BuchungMittelEinsatzgrund.Wirtschaftsjahr = " & CStr(nWirtschaftsJahr) & ") AND "
             sl = sl & " (BuchungMittelEinsatzgrund.Mittelcode = '" & Replace(scode, "'", "''") & "') AND (BuchungMittelEinsatzgrund.EinsatzgrundVerbandCode IS NULL OR BuchungMittelEinsatzgrund.EinsatzgrundVerbandCode = '')"
@@ -136,7 +136,7 @@ Auto53:
             If sAccess = 1 Then
                 sl = sl & " WHERE (Buchung.Buchungsdatum > datevalue('" & dVogAbgabedatum & "'))"
             Else
-                sl = sl & " WHERE (Buchung.Buchungsdatum > CONVERT(DATETIME,'" & dVogAbgabedatum.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104))"
+                sl = sl & " WHERE (Buchung.Buchungsdatum > CONVERT(DATETIME,'" & IstFormatDate(dVogAbgabedatum) & "', 104))"
             End If
             sl = sl & " AND (BuchungMittel.Wirtschaftsjahr = " & CStr(nWirtschaftsJahr) & ") AND (BuchungMittel.Mittelcode = '" & Replace(scode, "'", "''") & "')"
         End If

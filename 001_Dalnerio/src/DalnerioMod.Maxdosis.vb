@@ -60,7 +60,7 @@ Partial Module DalnerioMod
                 ' Style 104 parses dd.mm.yyyy, so fvon and fbis are written in that form. The Access
                 ' branch hands datevalue their text under the current culture. BETWEEN includes both
                 ' end dates.
-                sql = sql & " WHERE (Buchung.BuchungsartCode = '2' OR Buchung.BuchungsartCode ='1') AND (Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (Buchung.gap = " & IstTrue(gap) & ") and (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & fvon.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104) AND CONVERT(DATETIME,'" & fbis.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104)) " & smcode
+                sql = sql & " WHERE (Buchung.BuchungsartCode = '2' OR Buchung.BuchungsartCode ='1') AND (Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (Buchung.gap = " & IstTrue(gap) & ") and (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & IstFormatDate(fvon) & "', 104) AND CONVERT(DATETIME,'" & IstFormatDate(fbis) & "', 104)) " & smcode
             End If
             sql = sql & " GROUP BY Wiesenabschnitte.Code, Wiesenabschnitte.Pflanzdatum, Wiesen.Wiesenname, Sorten.Sortenname, Mittel.Bezeichnung, Mittel.MaxDosis,"
             sql = sql & " Betriebe.Firma, Wiesenabschnitte.Flaeche, Wiesenabschnitte.Bruttoflaeche, Wiesenabschnitte.Markflaeche, BuchungMittel.Einheit, Wiesenabschnitte.WiesenCode, Wiesenabschnitte.SortenCode"
@@ -91,7 +91,7 @@ Partial Module DalnerioMod
             If sAccess = 1 Then
                 sql = sql & " WHERE (Buchung.BuchungsartCode = '2' OR Buchung.BuchungsartCode ='1') AND (Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (Buchung.gap = " & IstTrue(gap) & ") AND (Buchung.Buchungsdatum BETWEEN datevalue('" & fvon & "') AND datevalue('" & fbis & "')) " & smcode
             Else
-                sql = sql & " WHERE (Buchung.BuchungsartCode = '2' OR Buchung.BuchungsartCode ='1') AND (Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (Buchung.gap = " & IstTrue(gap) & ") AND (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & fvon.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104) AND CONVERT(DATETIME,'" & fbis.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104)) " & smcode
+                sql = sql & " WHERE (Buchung.BuchungsartCode = '2' OR Buchung.BuchungsartCode ='1') AND (Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (Buchung.gap = " & IstTrue(gap) & ") AND (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & IstFormatDate(fvon) & "', 104) AND CONVERT(DATETIME,'" & IstFormatDate(fbis) & "', 104)) " & smcode
             End If
             ' A buchnr of 0 means all bookings, and any other value restricts the rows to that
             ' booking number. The pfl, herbizid and wirkstoffmaxdosis branches do not use buchnr.
@@ -124,7 +124,7 @@ Partial Module DalnerioMod
             If sAccess = 1 Then
                 sql = sql & " WHERE (Buchung.BuchungsartCode = '2' OR Buchung.BuchungsartCode ='1') AND (Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (Buchung.gap = " & IstTrue(gap) & ") AND (Buchung.Buchungsdatum BETWEEN datevalue('" & fvon & "') AND datevalue('" & fbis & "')) " & smcode
             Else
-                sql = sql & " WHERE (Buchung.BuchungsartCode = '2' OR Buchung.BuchungsartCode ='1') AND (Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (Buchung.gap = " & IstTrue(gap) & ") AND (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & fvon.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104) AND CONVERT(DATETIME,'" & fbis.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104)) " & smcode
+                sql = sql & " WHERE (Buchung.BuchungsartCode = '2' OR Buchung.BuchungsartCode ='1') AND (Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (Buchung.gap = " & IstTrue(gap) & ") AND (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & IstFormatDate(fvon) & "', 104) AND CONVERT(DATETIME,'" & IstFormatDate(fbis) & "', 104)) " & smcode
             End If
             If buchnr <> 0 Then sql = sql & " and Buchung.Buchungsnr = " & buchnr
             sql = sql & " GROUP BY Wiesenabschnitte.Code, Wiesenabschnitte.Pflanzdatum, Wiesen.Wiesenname, Sorten.Sortenname, Mittel.Bezeichnung, Mittel.MaxDosisProAnw, "
@@ -159,7 +159,7 @@ Partial Module DalnerioMod
             If sAccess = 1 Then
                 sql = sql & " WHERE (Buchung.BuchungsartCode = '6' OR Buchung.BuchungsartCode ='1') AND (Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (Buchung.gap = " & IstTrue(gap) & ") and (Buchung.Buchungsdatum BETWEEN datevalue('" & fvon & "') AND datevalue('" & fbis & "')) " & smcode
             Else
-                sql = sql & " WHERE (Buchung.BuchungsartCode = '6' OR Buchung.BuchungsartCode ='1') AND (Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (Buchung.gap = " & IstTrue(gap) & ") and (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & fvon.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104) AND CONVERT(DATETIME,'" & fbis.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104)) " & smcode
+                sql = sql & " WHERE (Buchung.BuchungsartCode = '6' OR Buchung.BuchungsartCode ='1') AND (Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (Buchung.gap = " & IstTrue(gap) & ") and (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & IstFormatDate(fvon) & "', 104) AND CONVERT(DATETIME,'" & IstFormatDate(fbis) & "', 104)) " & smcode
             End If
             sql = sql & " GROUP BY Wiesenabschnitte.Code, Wiesenabschnitte.Pflanzdatum, Wiesen.Wiesenname, Sorten.Sortenname, Mittel.Bezeichnung, Mittel.MaxDosis,"
             sql = sql & " Betriebe.Firma, BuchungWiesenabschnitte.Flaeche, Wiesenabschnitte.Bruttoflaeche, Wiesenabschnitte.Markflaeche, BuchungMittel.Einheit, Wiesenabschnitte.WiesenCode, Wiesenabschnitte.SortenCode"
@@ -189,7 +189,7 @@ Partial Module DalnerioMod
             If sAccess = 1 Then
                 sql = sql & " WHERE (Buchung.BuchungsartCode = '6' OR Buchung.BuchungsartCode = '2' OR Buchung.BuchungsartCode ='1') AND (Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (Buchung.gap = " & IstTrue(gap) & ") AND (Buchung.Buchungsdatum BETWEEN datevalue('" & fvon & "') AND datevalue('" & fbis & "')) " & smcode
             Else
-                sql = sql & " WHERE (Buchung.BuchungsartCode = '6' OR Buchung.BuchungsartCode = '2' OR Buchung.BuchungsartCode ='1') AND (Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (Buchung.gap = " & IstTrue(gap) & ") AND (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & fvon.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104) AND CONVERT(DATETIME,'" & fbis.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104)) " & smcode
+                sql = sql & " WHERE (Buchung.BuchungsartCode = '6' OR Buchung.BuchungsartCode = '2' OR Buchung.BuchungsartCode ='1') AND (Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (Buchung.gap = " & IstTrue(gap) & ") AND (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & IstFormatDate(fvon) & "', 104) AND CONVERT(DATETIME,'" & IstFormatDate(fbis) & "', 104)) " & smcode
             End If
             If buchnr <> 0 Then sql = sql & " and Buchung.Buchungsnr = " & buchnr
             sql = sql & " GROUP BY Wiesenabschnitte.Code, Wiesenabschnitte.Pflanzdatum, Wiesen.Wiesenname, Sorten.Sortenname, Mittel.Bezeichnung, Mittel.MaxDosisProAnw, "
@@ -237,7 +237,7 @@ Partial Module DalnerioMod
             If sAccess = 1 Then
                 sql = sql & " WHERE (Buchung.BuchungsartCode = '6' OR Buchung.BuchungsartCode ='1' OR Buchung.BuchungsartCode ='2') AND (Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (Buchung.gap = " & IstTrue(gap) & ") and (Buchung.Buchungsdatum BETWEEN datevalue('" & fvon & "') AND datevalue('" & fbis & "')) " & smcode
             Else
-                sql = sql & " WHERE (Buchung.BuchungsartCode = '6' OR Buchung.BuchungsartCode ='1' OR Buchung.BuchungsartCode ='2') AND (Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (Buchung.gap = " & IstTrue(gap) & ") and (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & fvon.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104) AND CONVERT(DATETIME,'" & fbis.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104)) " & smcode
+                sql = sql & " WHERE (Buchung.BuchungsartCode = '6' OR Buchung.BuchungsartCode ='1' OR Buchung.BuchungsartCode ='2') AND (Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (Buchung.gap = " & IstTrue(gap) & ") and (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & IstFormatDate(fvon) & "', 104) AND CONVERT(DATETIME,'" & IstFormatDate(fbis) & "', 104)) " & smcode
             End If
             sql = sql & " GROUP BY Wiesenabschnitte.Code, Wiesenabschnitte.Pflanzdatum, Wiesen.Wiesenname, Sorten.Sortenname, Mittel.Bezeichnung, Mittel.MaxDosis,"
             sql = sql & " Betriebe.Firma, BuchungWiesenabschnitte.Flaeche, Wiesenabschnitte.Bruttoflaeche, Wiesenabschnitte.Markflaeche, BuchungMittel.Einheit, Wiesenabschnitte.WiesenCode, Wiesenabschnitte.SortenCode, BuchungMittel.Menge_hl, BuchungWiesenabschnitte.hl,"
@@ -301,7 +301,7 @@ Partial Module DalnerioMod
             If sAccess = 1 Then
                 sql = sql & " WHERE (Buchung.BuchungsartCode = '6' OR Buchung.BuchungsartCode ='1' OR Buchung.BuchungsartCode ='2') AND (Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (Buchung.gap = " & IstTrue(gap) & ") and (Buchung.Buchungsdatum BETWEEN datevalue('" & fvon & "') AND datevalue('" & fbis & "')) " & smcode
             Else
-                sql = sql & " WHERE (Buchung.BuchungsartCode = '6' OR Buchung.BuchungsartCode ='1' OR Buchung.BuchungsartCode ='2') AND (Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (Buchung.gap = " & IstTrue(gap) & ") and (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & fvon.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104) AND CONVERT(DATETIME,'" & fbis.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104)) " & smcode
+                sql = sql & " WHERE (Buchung.BuchungsartCode = '6' OR Buchung.BuchungsartCode ='1' OR Buchung.BuchungsartCode ='2') AND (Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (Buchung.gap = " & IstTrue(gap) & ") and (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & IstFormatDate(fvon) & "', 104) AND CONVERT(DATETIME,'" & IstFormatDate(fbis) & "', 104)) " & smcode
             End If
             If buchnr <> 0 Then sql = sql & " and Buchung.Buchungsnr = " & buchnr
             sql = sql & " GROUP BY Wiesenabschnitte.Code, Wiesenabschnitte.Pflanzdatum, Wiesen.Wiesenname, Sorten.Sortenname, Mittel.Bezeichnung,"
@@ -337,7 +337,7 @@ Partial Module DalnerioMod
             If sAccess = 1 Then
                 sql = sql & " WHERE (Buchung.BuchungsartCode = '6' OR Buchung.BuchungsartCode ='1' OR Buchung.BuchungsartCode ='2') AND (Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (Buchung.gap = " & IstTrue(gap) & ") and (Buchung.Buchungsdatum BETWEEN datevalue('" & fvon & "') AND datevalue('" & fbis & "')) " & smcode
             Else
-                sql = sql & " WHERE (Buchung.BuchungsartCode = '6' OR Buchung.BuchungsartCode ='1' OR Buchung.BuchungsartCode ='2') AND (Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (Buchung.gap = " & IstTrue(gap) & ") and (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & fvon.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104) AND CONVERT(DATETIME,'" & fbis.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104)) " & smcode
+                sql = sql & " WHERE (Buchung.BuchungsartCode = '6' OR Buchung.BuchungsartCode ='1' OR Buchung.BuchungsartCode ='2') AND (Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (Buchung.gap = " & IstTrue(gap) & ") and (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & IstFormatDate(fvon) & "', 104) AND CONVERT(DATETIME,'" & IstFormatDate(fbis) & "', 104)) " & smcode
             End If
             If buchnr <> 0 Then sql = sql & " and Buchung.Buchungsnr = " & buchnr
             sql = sql & " GROUP BY Wiesenabschnitte.Code, Wiesenabschnitte.Pflanzdatum, Wiesen.Wiesenname, Sorten.Sortenname, Mittel.Bezeichnung, Betriebe.Firma,"

@@ -55,7 +55,7 @@ Partial Module DalnerioMod
         If sAccess = 1 Then
             sSql &= " WHERE(BuchungMittel.Wirtschaftsjahr = " & CStr(nWirtschaftsJahr) & ") and (Buchung.Buchungsdatum BETWEEN datevalue('" & dtstart & "') AND datevalue('" & dtend & "')) AND"
         Else
-            sSql &= " WHERE(BuchungMittel.Wirtschaftsjahr = " & CStr(nWirtschaftsJahr) & ") and (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & dtstart.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104) AND CONVERT(DATETIME,'" & dtend.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104)) AND"
+            sSql &= " WHERE(BuchungMittel.Wirtschaftsjahr = " & CStr(nWirtschaftsJahr) & ") and (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & IstFormatDate(dtstart) & "', 104) AND CONVERT(DATETIME,'" & IstFormatDate(dtend) & "', 104)) AND"
         End If
         sSql &= " (Buchung.BuchungsartCode = '2' OR Buchung.BuchungsartCode = '5' OR Buchung.BuchungsartCode = '6' OR Buchung.BuchungsartCode = '7')"
         sSql &= " GROUP BY Mittel.Bezeichnung, Mittel.Mittelart, Mittel.Einheitnr, Mittel.Handelsregisternr"

@@ -63,7 +63,7 @@ Partial Module DalnerioMod
             strsql = strsql + " and (Buchung.Buchungsdatum BETWEEN datevalue('" & dstartdate & "') AND datevalue('" & checkselect & "'))"
         Else
             ' Style 104 reads the string as dd.mm.yyyy, so both dates are written in that form.
-            strsql = strsql + " and (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & dstartdate.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104) AND CONVERT(DATETIME,'" & checkselect.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104))"
+            strsql = strsql + " and (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & IstFormatDate(dstartdate) & "', 104) AND CONVERT(DATETIME,'" & IstFormatDate(checkselect) & "', 104))"
         End If
 
         ' Newest first, so the first row supplies the area written to gesamtflaeche and used for

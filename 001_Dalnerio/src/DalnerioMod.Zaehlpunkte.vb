@@ -96,7 +96,7 @@ Partial Module DalnerioMod
         If sAccess = 1 Then
             sql = "select * from zaehlungenpunkte where wirtschaftsjahr =" & nWirtschaftsJahr & " and zaehlgrund ='" & Replace(einsatzgrundcode, "'", "''") & "' and code ='" & Replace(guid, "'", "''") & "' and (datum between datevalue('" & datumToBuchung & "') AND datevalue('" & datumToBuchung & "'))"
         Else
-            sql = "select * from zaehlungenpunkte where wirtschaftsjahr =" & nWirtschaftsJahr & " and zaehlgrund ='" & Replace(einsatzgrundcode, "'", "''") & "' and code ='" & Replace(guid, "'", "''") & "' and (datum between  CONVERT(DATETIME,'" & datumToBuchung.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104) AND CONVERT(DATETIME,'" & datumToBuchung.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104)) "
+            sql = "select * from zaehlungenpunkte where wirtschaftsjahr =" & nWirtschaftsJahr & " and zaehlgrund ='" & Replace(einsatzgrundcode, "'", "''") & "' and code ='" & Replace(guid, "'", "''") & "' and (datum between  CONVERT(DATETIME,'" & IstFormatDate(datumToBuchung) & "', 104) AND CONVERT(DATETIME,'" & IstFormatDate(datumToBuchung) & "', 104)) "
         End If
         rsAP.Open(sql, conn, 2, 3)
         If rsAP.EOF And rsAP.BOF Then

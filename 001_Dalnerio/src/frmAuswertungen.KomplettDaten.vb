@@ -71,7 +71,7 @@ Partial Public Class frmAuswertungen
         Else
             ' Style 104 parses dd.mm.yyyy, so the Dates are written in that form, whatever the
             ' current culture. BETWEEN includes both bounds.
-            sqlstringz1 &= " WHERE (Buchung.Wirtschaftsjahr between " & Wnr & " and " & Wnr2 & ") and (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & dStartdate.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104) AND CONVERT(DATETIME, '" & dEnddate.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104))"
+            sqlstringz1 &= " WHERE (Buchung.Wirtschaftsjahr between " & Wnr & " and " & Wnr2 & ") and (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & IstFormatDate(dStartdate) & "', 104) AND CONVERT(DATETIME, '" & IstFormatDate(dEnddate) & "', 104))"
         End If
 
         ' Grouping by every selected column collapses identical rows. Two booking lines with the
@@ -114,7 +114,7 @@ Partial Public Class frmAuswertungen
         If sAccess = 1 Then
             sqlstringz2 &= " WHERE (Buchung.Wirtschaftsjahr between " & Wnr & " and " & Wnr2 & ") and (Buchung.Buchungsdatum BETWEEN datevalue('" & dStartdate & "') AND datevalue('" & dEnddate & "'))"
         Else
-            sqlstringz2 &= " WHERE (Buchung.Wirtschaftsjahr between " & Wnr & " and " & Wnr2 & ") and (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & dStartdate.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104) AND CONVERT(DATETIME, '" & dEnddate.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104))"
+            sqlstringz2 &= " WHERE (Buchung.Wirtschaftsjahr between " & Wnr & " and " & Wnr2 & ") and (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & IstFormatDate(dStartdate) & "', 104) AND CONVERT(DATETIME, '" & IstFormatDate(dEnddate) & "', 104))"
         End If
 
         sqlstringz2 &= " GROUP BY BuchungWiesenabschnitte.WiesenabschnittCode, Buchung.Gesamtflaeche, BuchungWiesenabschnitte.Flaeche, Buchung.Buchungsdatum,"
@@ -147,7 +147,7 @@ Partial Public Class frmAuswertungen
         If sAccess = 1 Then
             sqlstringz4 &= " WHERE (Buchung.Wirtschaftsjahr between " & Wnr & " and " & Wnr2 & ") and (Buchung.Buchungsdatum BETWEEN datevalue('" & dStartdate & "') AND datevalue('" & dEnddate & "'))"
         Else
-            sqlstringz4 &= " WHERE (Buchung.Wirtschaftsjahr between " & Wnr & " and " & Wnr2 & ") and (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & dStartdate.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104) AND CONVERT(DATETIME, '" & dEnddate.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104))"
+            sqlstringz4 &= " WHERE (Buchung.Wirtschaftsjahr between " & Wnr & " and " & Wnr2 & ") and (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & IstFormatDate(dStartdate) & "', 104) AND CONVERT(DATETIME, '" & IstFormatDate(dEnddate) & "', 104))"
         End If
 
         sqlstringz4 &= " GROUP BY BuchungWiesenabschnitte.WiesenabschnittCode, Buchung.Gesamtflaeche, Buchung.Gesamthl, BuchungWiesenabschnitte.Flaeche, Buchung.Buchungsdatum,"
@@ -182,7 +182,7 @@ Partial Public Class frmAuswertungen
         If sAccess = 1 Then
             sqlstringz3 &= " WHERE (Buchung.Wirtschaftsjahr between " & Wnr & " and " & Wnr2 & ") and (Buchung.Buchungsdatum BETWEEN datevalue('" & dStartdate & "') AND datevalue('" & dEnddate & "'))"
         Else
-            sqlstringz3 &= " WHERE (Buchung.Wirtschaftsjahr between " & Wnr & " and " & Wnr2 & ") and (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & dStartdate.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104) AND CONVERT(DATETIME, '" & dEnddate.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104))"
+            sqlstringz3 &= " WHERE (Buchung.Wirtschaftsjahr between " & Wnr & " and " & Wnr2 & ") and (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & IstFormatDate(dStartdate) & "', 104) AND CONVERT(DATETIME, '" & IstFormatDate(dEnddate) & "', 104))"
         End If
 
         sqlstringz3 &= " GROUP BY BuchungWiesenabschnitte.WiesenabschnittCode, Buchung.Gesamtflaeche, Buchung.Gesamthl, BuchungWiesenabschnitte.Flaeche, Buchung.Buchungsdatum,"

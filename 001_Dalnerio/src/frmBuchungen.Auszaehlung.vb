@@ -282,7 +282,7 @@ Partial Public Class frmBuchungen
         Else
             ' Style 104 reads the dates as dd.mm.yyyy, so they are embedded as text in that form,
             ' without the pickers' time of day.
-            sSql = sSql & " WHERE (Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & dtFilterVon.Value.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104) AND CONVERT(DATETIME,'" & dtFilterBis.Value.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104))"
+            sSql = sSql & " WHERE (Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & IstFormatDate(dtFilterVon.Value) & "', 104) AND CONVERT(DATETIME,'" & IstFormatDate(dtFilterBis.Value) & "', 104))"
         End If
         ' Doubling single quotes keeps the method code inside its string literal.
         If scode <> "" Then sSql = sSql & " AND (Ausbringungcode = '" & Replace(scode, "'", "''") & "')"

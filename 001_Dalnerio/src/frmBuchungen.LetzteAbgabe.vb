@@ -126,7 +126,7 @@ Partial Public Class frmBuchungen
         Else
             ' Style 104 reads the text as day.month.year, so both dates are written in that
             ' form, whatever the current culture, for the range to match.
-            sSQLABV = sSQLABV & " HAVING(Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & dAbgabedatum.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104) AND CONVERT(DATETIME,'" & dtFilterBis.Value.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104))"
+            sSQLABV = sSQLABV & " HAVING(Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & IstFormatDate(dAbgabedatum) & "', 104) AND CONVERT(DATETIME,'" & IstFormatDate(dtFilterBis.Value) & "', 104))"
         End If
         sSQLABV = sSQLABV & " ORDER BY Buchung.Buchungsnr"
 

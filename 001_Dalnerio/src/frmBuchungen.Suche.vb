@@ -276,7 +276,7 @@ Partial Public Class frmBuchungen
             sSql = sSql & " GROUP BY Buchung.Buchungsnr, Buchung.Buchungsartcode, Buchung.Wirtschaftsjahr, Buchung.konzentration, Buchung.Buchungsdatum, Buchung.Vermerk, Buchung.Code"
             ' CONVERT style 104 reads day.month.year text, so the picker values are written in
             ' that form, without their time of day.
-            sSql = sSql & " HAVING (Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & dtFilterVon.Value.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104) AND CONVERT(DATETIME, '" & dtFilterBis.Value.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104))"
+            sSql = sSql & " HAVING (Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & IstFormatDate(dtFilterVon.Value) & "', 104) AND CONVERT(DATETIME, '" & IstFormatDate(dtFilterBis.Value) & "', 104))"
             sSql = sSql & sOrderby
 
         End If

@@ -94,9 +94,9 @@ Partial Public Class frmGlobalGapDrucken
             ' Access takes the date text through datevalue instead of CONVERT.
             sQuery = sQuery & " WHERE (Bewaesserungen.Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (Bewaesserungen.Erstellungsdatum BETWEEN datevalue('" & dtFilterVon.Value & "') AND datevalue('" & dtFilterBis.Value & "'))"
         Else
-            ' Style 104 reads dd.mm.yyyy, so the picker dates are written in that form with the
-            ' invariant culture for SQL Server.
-            sQuery = sQuery & " WHERE (Bewaesserungen.Wirtschaftsjahr = " & nWirtschaftsJahr & ") and (Bewaesserungen.Erstellungsdatum BETWEEN CONVERT(DATETIME,'" & dtFilterVon.Value.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104) AND CONVERT(DATETIME,'" & dtFilterBis.Value.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104))"
+            ' Style 104 reads dd.mm.yyyy, so the picker dates are written in that form for SQL
+            ' Server.
+            sQuery = sQuery & " WHERE (Bewaesserungen.Wirtschaftsjahr = " & nWirtschaftsJahr & ") and (Bewaesserungen.Erstellungsdatum BETWEEN CONVERT(DATETIME,'" & IstFormatDate(dtFilterVon.Value) & "', 104) AND CONVERT(DATETIME,'" & IstFormatDate(dtFilterBis.Value) & "', 104))"
         End If
         rst.Open(sQuery, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
 

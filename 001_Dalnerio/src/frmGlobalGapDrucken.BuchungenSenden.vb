@@ -53,7 +53,7 @@ Partial Public Class frmGlobalGapDrucken
             Else
                 ' Style 104 reads the date text as dd.mm.yyyy, so the picker dates are written in
                 ' that form. The Access branch above reads them with DATEVALUE instead.
-                sql = sql & " HAVING (Buchung.BuchungsartCode ='2' or Buchung.BuchungsartCode ='7') and (Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") and (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & dtFilterVon.Value.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104) AND CONVERT(DATETIME,'" & dtFilterBis.Value.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104))"
+                sql = sql & " HAVING (Buchung.BuchungsartCode ='2' or Buchung.BuchungsartCode ='7') and (Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") and (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & IstFormatDate(dtFilterVon.Value) & "', 104) AND CONVERT(DATETIME,'" & IstFormatDate(dtFilterBis.Value) & "', 104))"
             End If
             sql = sql & " ORDER BY Buchung.Wirtschaftsjahr, Buchung.Buchungsnr"
 
@@ -74,7 +74,7 @@ Partial Public Class frmGlobalGapDrucken
             If sAccess = 1 Then
                 sql = sql & " HAVING (Buchung.BuchungsartCode ='6') and (Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") and (Buchung.Buchungsdatum BETWEEN datevalue('" & dtFilterVon.Value & "') AND datevalue('" & dtFilterBis.Value & "'))"
             Else
-                sql = sql & " HAVING (Buchung.BuchungsartCode ='6') and (Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") and (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & dtFilterVon.Value.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104) AND CONVERT(DATETIME,'" & dtFilterBis.Value.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104))"
+                sql = sql & " HAVING (Buchung.BuchungsartCode ='6') and (Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") and (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & IstFormatDate(dtFilterVon.Value) & "', 104) AND CONVERT(DATETIME,'" & IstFormatDate(dtFilterBis.Value) & "', 104))"
             End If
             sql = sql & " ORDER BY Buchung.Wirtschaftsjahr, Buchung.Buchungsnr"
 
@@ -95,7 +95,7 @@ Partial Public Class frmGlobalGapDrucken
             If sAccess = 1 Then
                 sql = sql & " HAVING (Buchung.BuchungsartCode ='5') and (Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") and (Buchung.Buchungsdatum BETWEEN datevalue('" & dtFilterVon.Value & "') AND datevalue('" & dtFilterBis.Value & "'))"
             Else
-                sql = sql & " HAVING (Buchung.BuchungsartCode ='5') and (Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") and (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & dtFilterVon.Value.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104) AND CONVERT(DATETIME,'" & dtFilterBis.Value.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104))"
+                sql = sql & " HAVING (Buchung.BuchungsartCode ='5') and (Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") and (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & IstFormatDate(dtFilterVon.Value) & "', 104) AND CONVERT(DATETIME,'" & IstFormatDate(dtFilterBis.Value) & "', 104))"
             End If
             sql = sql & " ORDER BY Buchung.Wirtschaftsjahr, Buchung.Buchungsnr"
 
@@ -116,7 +116,7 @@ Partial Public Class frmGlobalGapDrucken
             If sAccess = 1 Then
                 sql = sql & " HAVING (Buchung.BuchungsartCode ='8') and (Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") and (Buchung.Buchungsdatum BETWEEN datevalue('" & dtFilterVon.Value & "') AND datevalue('" & dtFilterBis.Value & "'))"
             Else
-                sql = sql & " HAVING (Buchung.BuchungsartCode ='8') and (Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") and (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & dtFilterVon.Value.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104) AND CONVERT(DATETIME,'" & dtFilterBis.Value.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104))"
+                sql = sql & " HAVING (Buchung.BuchungsartCode ='8') and (Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") and (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & IstFormatDate(dtFilterVon.Value) & "', 104) AND CONVERT(DATETIME,'" & IstFormatDate(dtFilterBis.Value) & "', 104))"
             End If
             sql = sql & " ORDER BY Buchung.Wirtschaftsjahr, Buchung.Buchungsnr"
         End If

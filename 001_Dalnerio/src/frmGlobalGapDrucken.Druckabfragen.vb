@@ -31,8 +31,8 @@ Partial Public Class frmGlobalGapDrucken
         ' ends of the range.
         dStartdate = dtFilterVon.Value
         dEnddate = dtFilterBis.Value
-        Dim sStartSql As String = dtFilterVon.Value.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture)
-        Dim sEndSql As String = dtFilterBis.Value.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture)
+        Dim sStartSql As String = IstFormatDate(dtFilterVon.Value)
+        Dim sEndSql As String = IstFormatDate(dtFilterBis.Value)
         ' The branches are tested in this order, and only the first checked button is used.
         If radPfl.Checked = True Then 'Pflanzenschutz
 
@@ -88,7 +88,7 @@ Partial Public Class frmGlobalGapDrucken
                 SQL = SQL & " HAVING (Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") and (Buchung.Buchungsdatum BETWEEN datevalue('" & dStartdate & "') AND datevalue('" & dEnddate & "')) AND " & sCode & sScode
             Else
                 ' CONVERT style 104 reads the text as dd.mm.yyyy, so the dates are written in that
-                ' form with the invariant culture. The Access branch passes the dates as text to
+                ' form by IstFormatDate. The Access branch passes the dates as text to
                 ' datevalue instead.
                 SQL = SQL & " HAVING (Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") and (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & sStartSql & "', 104) AND CONVERT(DATETIME,'" & sEndSql & "', 104)) AND " & sCode & sScode
             End If

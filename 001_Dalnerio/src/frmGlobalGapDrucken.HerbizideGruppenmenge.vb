@@ -233,7 +233,7 @@ Partial Public Class frmGlobalGapDrucken
             ' includes both ends.
             sql &= " WHERE (Buchung.BuchungsartCode = '6' OR Buchung.BuchungsartCode ='1' OR Buchung.BuchungsartCode ='2') AND (Buchung.gap = " & DalnerioMod.IstTrue(gap) & ") AND (Wirkstoffe.WirkstoffgruppeCode = '5') AND (Mittel.Mittelart <> '5') AND (Buchung.Buchungsdatum BETWEEN datevalue('" & dtFilterVon.Value & "') AND datevalue('" & dtFilterBis.Value & "'))"
         Else
-            sql &= " WHERE (Buchung.BuchungsartCode = '6' OR Buchung.BuchungsartCode ='1' OR Buchung.BuchungsartCode ='2') AND (Buchung.gap = " & DalnerioMod.IstTrue(gap) & ") AND (Wirkstoffe.WirkstoffgruppeCode = '5') AND (Mittel.Mittelart <> '5') AND (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & dtFilterVon.Value.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104) AND CONVERT(DATETIME,'" & dtFilterBis.Value.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104))"
+            sql &= " WHERE (Buchung.BuchungsartCode = '6' OR Buchung.BuchungsartCode ='1' OR Buchung.BuchungsartCode ='2') AND (Buchung.gap = " & DalnerioMod.IstTrue(gap) & ") AND (Wirkstoffe.WirkstoffgruppeCode = '5') AND (Mittel.Mittelart <> '5') AND (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & IstFormatDate(dtFilterVon.Value) & "', 104) AND CONVERT(DATETIME,'" & IstFormatDate(dtFilterBis.Value) & "', 104))"
         End If
         sql &= " GROUP BY Wiesenabschnitte.Code, Wiesenabschnitte.Pflanzdatum, Wiesen.Wiesenname, Sorten.Sortenname, Betriebe.Firma, Wiesenabschnitte.Flaeche, "
         sql &= " Wiesenabschnitte.Bruttoflaeche, Wiesenabschnitte.Markflaeche"

@@ -36,7 +36,7 @@ Partial Public Class frmGlobalGapDrucken
         If sAccess = 1 Then
             sSql = sSql + " HAVING (Massnahmen.Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (Massnahmen.Erstellungsdatum BETWEEN datevalue('" & dtFilterVon.Value & "') AND datevalue('" & dtFilterBis.Value & "'))"
         Else
-            sSql = sSql + " HAVING (Massnahmen.Wirtschaftsjahr = " & nWirtschaftsJahr & ") and (Massnahmen.Erstellungsdatum BETWEEN CONVERT(DATETIME,'" & dtFilterVon.Value.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104) AND CONVERT(DATETIME,'" & dtFilterBis.Value.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104))"
+            sSql = sSql + " HAVING (Massnahmen.Wirtschaftsjahr = " & nWirtschaftsJahr & ") and (Massnahmen.Erstellungsdatum BETWEEN CONVERT(DATETIME,'" & IstFormatDate(dtFilterVon.Value) & "', 104) AND CONVERT(DATETIME,'" & IstFormatDate(dtFilterBis.Value) & "', 104))"
         End If
 
         rsOeko.Open(sSql, conn, 0, 2)
@@ -170,7 +170,7 @@ Partial Public Class frmGlobalGapDrucken
         If sAccess = 1 Then
             sSql = sSql + " HAVING (Erntegang.Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (Erntegang.Erstellungsdatum BETWEEN datevalue('" & dtFilterVon.Value & "') AND datevalue('" & dtFilterBis.Value & "'))"
         Else
-            sSql = sSql + " HAVING (Erntegang.Wirtschaftsjahr = " & nWirtschaftsJahr & ") and (Erntegang.Erstellungsdatum BETWEEN CONVERT(DATETIME,'" & dtFilterVon.Value.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104) AND CONVERT(DATETIME,'" & dtFilterBis.Value.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104))"
+            sSql = sSql + " HAVING (Erntegang.Wirtschaftsjahr = " & nWirtschaftsJahr & ") and (Erntegang.Erstellungsdatum BETWEEN CONVERT(DATETIME,'" & IstFormatDate(dtFilterVon.Value) & "', 104) AND CONVERT(DATETIME,'" & IstFormatDate(dtFilterBis.Value) & "', 104))"
         End If
 
         rsEga.Open(sSql, conn, 0, 2)

@@ -517,7 +517,7 @@ Partial Public Class frmGlobalGapDrucken
         Else
             ' SQL Server style 104 parses dd.mm.yyyy, so the date picker values are written in
             ' that form.
-            strSuch = strSuch & " HAVING(Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & Me.dtFilterVon.Value.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104) AND CONVERT(DATETIME,'" & Me.dtFilterBis.Value.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104))"
+            strSuch = strSuch & " HAVING(Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & IstFormatDate(Me.dtFilterVon.Value) & "', 104) AND CONVERT(DATETIME,'" & IstFormatDate(Me.dtFilterBis.Value) & "', 104))"
         End If
 
         rs.Open(strSuch, conn, 0, 1)
@@ -566,7 +566,7 @@ Partial Public Class frmGlobalGapDrucken
         If sAccess = 1 Then
             strSuch = strSuch & " HAVING(Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (Buchung.Buchungsdatum BETWEEN datevalue('" & Me.dtFilterVon.Value & "') AND datevalue('" & Me.dtFilterBis.Value & "'))"
         Else
-            strSuch = strSuch & " HAVING(Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & Me.dtFilterVon.Value.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104) AND CONVERT(DATETIME,'" & Me.dtFilterBis.Value.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104))"
+            strSuch = strSuch & " HAVING(Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & IstFormatDate(Me.dtFilterVon.Value) & "', 104) AND CONVERT(DATETIME,'" & IstFormatDate(Me.dtFilterBis.Value) & "', 104))"
         End If
 
         rs.Open(strSuch, conn, 0, 1)

@@ -55,7 +55,7 @@ Partial Public Class frmGlobalGapDrucken
 
         Else
             ' Style 104 reads dd.mm.yyyy, so the picker dates are written in that form.
-            saktuell = saktuell & " WHERE (Zaehlungen.Wirtschaftsjahr = " & nWirtschaftsJahr & ") and (ZaehlungenPunkte.Datum BETWEEN CONVERT(DATETIME,'" & dtFilterVon.Value.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104) AND CONVERT(DATETIME,'" & dtFilterBis.Value.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104)) AND " & sWiesen
+            saktuell = saktuell & " WHERE (Zaehlungen.Wirtschaftsjahr = " & nWirtschaftsJahr & ") and (ZaehlungenPunkte.Datum BETWEEN CONVERT(DATETIME,'" & IstFormatDate(dtFilterVon.Value) & "', 104) AND CONVERT(DATETIME,'" & IstFormatDate(dtFilterBis.Value) & "', 104)) AND " & sWiesen
         End If
 
         mrs.Open(saktuell, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)

@@ -347,7 +347,7 @@ Partial Public Class frmGlobalGapDrucken
         If sAccess = 1 Then
             sql = sql & " WHERE (Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (Buchung.gap = " & IstTrue(gap) & ") and (Buchung.Buchungsdatum BETWEEN datevalue('" & fvon & "') AND datevalue('" & fbis & "')) AND " & smcode
         Else
-            sql = sql & " WHERE (Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (Buchung.gap = " & IstTrue(gap) & ") and (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & fvon.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104) AND CONVERT(DATETIME,'" & fbis.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104)) AND " & smcode
+            sql = sql & " WHERE (Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (Buchung.gap = " & IstTrue(gap) & ") and (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & IstFormatDate(fvon) & "', 104) AND CONVERT(DATETIME,'" & IstFormatDate(fbis) & "', 104)) AND " & smcode
         End If
         sql = sql & " GROUP BY Wiesenabschnitte.Code, Mittel.MittelcodeVB"
         Return sql

@@ -21,7 +21,7 @@ Partial Public Class frmLager
                     ' format with style 104.
                     ssql = ssql & " WHERE (Wareneinkauf.Lieferscheindatum BETWEEN datevalue('" & dStartdate & "') AND datevalue('" & dEnddate & "'))"
                 Else
-                    ssql = ssql & " WHERE (Wareneinkauf.Lieferscheindatum BETWEEN CONVERT(DATETIME,'" & dStartdate.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104) AND CONVERT(DATETIME,'" & dEnddate.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104))"
+                    ssql = ssql & " WHERE (Wareneinkauf.Lieferscheindatum BETWEEN CONVERT(DATETIME,'" & IstFormatDate(dStartdate) & "', 104) AND CONVERT(DATETIME,'" & IstFormatDate(dEnddate) & "', 104))"
                 End If
 
                 ssql = ssql & " GROUP BY Wareneinkauf.Mittelnr, Wareneinkauf.Wirtschaftsjahr, Mittel.Bezeichnung"
@@ -38,7 +38,7 @@ Partial Public Class frmLager
                 If sAccess = 1 Then
                     ssql = ssql & " WHERE (Wareneinkauf.Lieferscheindatum BETWEEN datevalue('" & dStartdate & "') AND datevalue('" & dEnddate & "'))"
                 Else
-                    ssql = ssql & " WHERE (Wareneinkauf.Lieferscheindatum BETWEEN CONVERT(DATETIME,'" & dStartdate.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104) AND CONVERT(DATETIME,'" & dEnddate.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104))"
+                    ssql = ssql & " WHERE (Wareneinkauf.Lieferscheindatum BETWEEN CONVERT(DATETIME,'" & IstFormatDate(dStartdate) & "', 104) AND CONVERT(DATETIME,'" & IstFormatDate(dEnddate) & "', 104))"
                 End If
 
                 ssql = ssql & " GROUP BY Wareneinkauf.Mittelnr, Mittel.Bezeichnung"
@@ -55,7 +55,7 @@ Partial Public Class frmLager
                 If sAccess = 1 Then
                     ssql = ssql & " WHERE (Wareneinkauf.Lieferscheindatum BETWEEN datevalue('" & dStartdate & "') AND datevalue('" & dEnddate & "'))"
                 Else
-                    ssql = ssql & " WHERE (Wareneinkauf.Lieferscheindatum BETWEEN CONVERT(DATETIME,'" & dStartdate.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104) AND CONVERT(DATETIME,'" & dEnddate.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104))"
+                    ssql = ssql & " WHERE (Wareneinkauf.Lieferscheindatum BETWEEN CONVERT(DATETIME,'" & IstFormatDate(dStartdate) & "', 104) AND CONVERT(DATETIME,'" & IstFormatDate(dEnddate) & "', 104))"
                 End If
 
                 ssql = ssql & " GROUP BY Wareneinkauf.Mittelnr, Wareneinkauf.Wirtschaftsjahr, Mittel.Bezeichnung, Wareneinkauf.BetriebsCode"
@@ -70,7 +70,7 @@ Partial Public Class frmLager
                 If sAccess = 1 Then
                     ssql = ssql & " WHERE (Wareneinkauf.Lieferscheindatum BETWEEN datevalue('" & dStartdate & "') AND datevalue('" & dEnddate & "'))"
                 Else
-                    ssql = ssql & " WHERE (Wareneinkauf.Lieferscheindatum BETWEEN CONVERT(DATETIME,'" & dStartdate.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104) AND CONVERT(DATETIME,'" & dEnddate.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104))"
+                    ssql = ssql & " WHERE (Wareneinkauf.Lieferscheindatum BETWEEN CONVERT(DATETIME,'" & IstFormatDate(dStartdate) & "', 104) AND CONVERT(DATETIME,'" & IstFormatDate(dEnddate) & "', 104))"
                 End If
 
                 ssql = ssql & " GROUP BY Wareneinkauf.Mittelnr, Mittel.Bezeichnung, Wareneinkauf.BetriebsCode"

@@ -90,7 +90,7 @@ Partial Public Class frmLager
                 Else
                     ' Style 104 parses dd.mm.yyyy, so the dates are written in that form. The Access
                     ' branch hands datevalue their text under the current culture.
-                    sAnzeige = sAnzeige & " WHERE (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & dStartdate.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104) AND CONVERT(DATETIME,'" & dEnddate.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104)) and Buchungsartcode <> '1' and " & sBetrieb1
+                    sAnzeige = sAnzeige & " WHERE (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & IstFormatDate(dStartdate) & "', 104) AND CONVERT(DATETIME,'" & IstFormatDate(dEnddate) & "', 104)) and Buchungsartcode <> '1' and " & sBetrieb1
                 End If
                 sAnzeige = sAnzeige & " GROUP BY BuchungMittel.Wirtschaftsjahr, BuchungMittel.Mittelcode"
                 sAnzeige = sAnzeige & " HAVING (BuchungMittel.Wirtschaftsjahr = " & nJahr & ")"
@@ -104,7 +104,7 @@ Partial Public Class frmLager
                 If sAccess = 1 Then
                     sAnzeige = sAnzeige & " WHERE (Buchung.Buchungsdatum BETWEEN datevalue('" & dStartdate & "') AND datevalue('" & dEnddate & "')) and Buchungsartcode <> '1' and " & sBetrieb1
                 Else
-                    sAnzeige = sAnzeige & " WHERE (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & dStartdate.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104) AND CONVERT(DATETIME,'" & dEnddate.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104)) and Buchungsartcode <> '1' and " & sBetrieb1
+                    sAnzeige = sAnzeige & " WHERE (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & IstFormatDate(dStartdate) & "', 104) AND CONVERT(DATETIME,'" & IstFormatDate(dEnddate) & "', 104)) and Buchungsartcode <> '1' and " & sBetrieb1
                 End If
                 sAnzeige = sAnzeige & " GROUP BY BuchungMittel.Mittelcode"
             End If
@@ -151,7 +151,7 @@ Partial Public Class frmLager
                 If sAccess = 1 Then
                     sAnzeige = sAnzeige & " WHERE (Wareneinkauf.Lieferscheindatum BETWEEN datevalue('" & dStartdate & "') AND datevalue('" & dEnddate & "')) and " & sBetrieb1
                 Else
-                    sAnzeige = sAnzeige & " WHERE (Wareneinkauf.Lieferscheindatum BETWEEN CONVERT(DATETIME,'" & dStartdate.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104) AND CONVERT(DATETIME,'" & dEnddate.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104)) and " & sBetrieb1
+                    sAnzeige = sAnzeige & " WHERE (Wareneinkauf.Lieferscheindatum BETWEEN CONVERT(DATETIME,'" & IstFormatDate(dStartdate) & "', 104) AND CONVERT(DATETIME,'" & IstFormatDate(dEnddate) & "', 104)) and " & sBetrieb1
                 End If
                 sAnzeige = sAnzeige & " GROUP BY Wareneinkauf.Mittelnr, Wareneinkauf.Wirtschaftsjahr, Mittel.Bezeichnung"
                 sAnzeige = sAnzeige & " HAVING (Wareneinkauf.Wirtschaftsjahr = " & nJahr & ")"
@@ -163,7 +163,7 @@ Partial Public Class frmLager
                 If sAccess = 1 Then
                     sAnzeige = sAnzeige & " WHERE (Wareneinkauf.Lieferscheindatum BETWEEN datevalue('" & dStartdate & "') AND datevalue('" & dEnddate & "')) and " & sBetrieb1
                 Else
-                    sAnzeige = sAnzeige & " WHERE (Wareneinkauf.Lieferscheindatum BETWEEN CONVERT(DATETIME,'" & dStartdate.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104) AND CONVERT(DATETIME,'" & dEnddate.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104)) and " & sBetrieb1
+                    sAnzeige = sAnzeige & " WHERE (Wareneinkauf.Lieferscheindatum BETWEEN CONVERT(DATETIME,'" & IstFormatDate(dStartdate) & "', 104) AND CONVERT(DATETIME,'" & IstFormatDate(dEnddate) & "', 104)) and " & sBetrieb1
                 End If
                 sAnzeige = sAnzeige & " GROUP BY Wareneinkauf.Mittelnr, Mittel.Bezeichnung"
             End If
@@ -263,7 +263,7 @@ Partial Public Class frmLager
                 If sAccess = 1 Then
                     sVerbrauch = sVerbrauch & " WHERE (Buchung.Buchungsdatum BETWEEN datevalue('" & dStartdate & "') AND datevalue('" & dEnddate & "')) and Buchungsartcode <> '1'"
                 Else
-                    sVerbrauch = sVerbrauch & " WHERE (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & dStartdate.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104) AND CONVERT(DATETIME,'" & dEnddate.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104)) and Buchungsartcode <> '1'"
+                    sVerbrauch = sVerbrauch & " WHERE (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & IstFormatDate(dStartdate) & "', 104) AND CONVERT(DATETIME,'" & IstFormatDate(dEnddate) & "', 104)) and Buchungsartcode <> '1'"
                 End If
                 sVerbrauch = sVerbrauch & " GROUP BY BuchungMittel.Wirtschaftsjahr, BuchungMittel.Mittelcode"
                 sVerbrauch = sVerbrauch & " HAVING (BuchungMittel.Wirtschaftsjahr = " & nJahr & ")"
@@ -273,7 +273,7 @@ Partial Public Class frmLager
                 If sAccess = 1 Then
                     sVerbrauch = sVerbrauch & " WHERE (Buchung.Buchungsdatum BETWEEN datevalue('" & dStartdate & "') AND datevalue('" & dEnddate & "')) and Buchungsartcode <> '1'"
                 Else
-                    sVerbrauch = sVerbrauch & " WHERE (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & dStartdate.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104) AND CONVERT(DATETIME,'" & dEnddate.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104)) and Buchungsartcode <> '1'"
+                    sVerbrauch = sVerbrauch & " WHERE (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & IstFormatDate(dStartdate) & "', 104) AND CONVERT(DATETIME,'" & IstFormatDate(dEnddate) & "', 104)) and Buchungsartcode <> '1'"
                 End If
                 sVerbrauch = sVerbrauch & " GROUP BY BuchungMittel.Mittelcode"
             End If
@@ -291,7 +291,7 @@ Partial Public Class frmLager
                 If sAccess = 1 Then
                     sVerbrauch = sVerbrauch & " WHERE (Buchung.Buchungsdatum BETWEEN datevalue('" & dStartdate & "') AND datevalue('" & dEnddate & "')) and Buchungsartcode <> '1'"
                 Else
-                    sVerbrauch = sVerbrauch & " WHERE (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & dStartdate.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104) AND CONVERT(DATETIME,'" & dEnddate.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104)) and Buchungsartcode <> '1'"
+                    sVerbrauch = sVerbrauch & " WHERE (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & IstFormatDate(dStartdate) & "', 104) AND CONVERT(DATETIME,'" & IstFormatDate(dEnddate) & "', 104)) and Buchungsartcode <> '1'"
                 End If
                 sVerbrauch = sVerbrauch & " GROUP BY BuchungMittel.Wirtschaftsjahr, BuchungMittel.Mittelcode, Wiesenabschnitte.BetriebsCode"
                 ' The farm filter sits in HAVING because BetriebsCode is a grouping column. Only
@@ -308,7 +308,7 @@ Partial Public Class frmLager
                 If sAccess = 1 Then
                     sVerbrauch = sVerbrauch & " WHERE (Buchung.Buchungsdatum BETWEEN datevalue('" & dStartdate & "') AND datevalue('" & dEnddate & "')) and Buchungsartcode <> '1'"
                 Else
-                    sVerbrauch = sVerbrauch & " WHERE (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & dStartdate.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104) AND CONVERT(DATETIME,'" & dEnddate.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104)) and Buchungsartcode <> '1'"
+                    sVerbrauch = sVerbrauch & " WHERE (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & IstFormatDate(dStartdate) & "', 104) AND CONVERT(DATETIME,'" & IstFormatDate(dEnddate) & "', 104)) and Buchungsartcode <> '1'"
                 End If
                 sVerbrauch = sVerbrauch & " GROUP BY BuchungMittel.Mittelcode, Wiesenabschnitte.BetriebsCode"
                 ' Like the year-free all-farm variant, this one sums bookings from every

@@ -362,7 +362,7 @@ Public Class frmMateriallager
             Else
                 ' Style 104 parses dd.mm.yyyy, so dStartdate and dEnddate are written in that form,
                 ' whatever the current culture.
-                sSQl = sSQl & " WHERE (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & dStartdate.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104) AND CONVERT(DATETIME,'" & dEnddate.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104)) and Buchungsartcode <> " & "'" & "1" & "'" & " and " & sstmp
+                sSQl = sSQl & " WHERE (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & IstFormatDate(dStartdate) & "', 104) AND CONVERT(DATETIME,'" & IstFormatDate(dEnddate) & "', 104)) and Buchungsartcode <> " & "'" & "1" & "'" & " and " & sstmp
             End If
             sSQl = sSQl & " GROUP BY Buchungmaterial.Wirtschaftsjahr, Buchungmaterial.Materialcode"
             ' Only bookings of the current fiscal year count, even when the date range spans more.
@@ -403,7 +403,7 @@ Public Class frmMateriallager
             If sAccess = 1 Then
                 sSQl = sSQl & " WHERE (WareneinkaufMaterial.Lieferscheindatum BETWEEN datevalue('" & dStartdate & "') AND datevalue('" & dEnddate & "')) and " & sstmp
             Else
-                sSQl = sSQl & " WHERE (WareneinkaufMaterial.Lieferscheindatum BETWEEN CONVERT(DATETIME,'" & dStartdate.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104) AND CONVERT(DATETIME,'" & dEnddate.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104)) and " & sstmp
+                sSQl = sSQl & " WHERE (WareneinkaufMaterial.Lieferscheindatum BETWEEN CONVERT(DATETIME,'" & IstFormatDate(dStartdate) & "', 104) AND CONVERT(DATETIME,'" & IstFormatDate(dEnddate) & "', 104)) and " & sstmp
             End If
             sSQl = sSQl & " GROUP BY WareneinkaufMaterial.Materialnr, WareneinkaufMaterial.Wirtschaftsjahr, Material.Bezeichnung"
             sSQl = sSQl & " HAVING (WareneinkaufMaterial.Wirtschaftsjahr = " & nWirtschaftsJahr & ")"
@@ -497,7 +497,7 @@ Public Class frmMateriallager
             If sAccess = 1 Then
                 sSQl = sSQl & " WHERE (Buchung.Buchungsdatum BETWEEN datevalue('" & dStartdate & "') AND datevalue('" & dEnddate & "')) and Buchungsartcode <> " & "'" & "1" & "'"
             Else
-                sSQl = sSQl & " WHERE (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & dStartdate.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104) AND CONVERT(DATETIME,'" & dEnddate.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104)) and Buchungsartcode <> " & "'" & "1" & "'"
+                sSQl = sSQl & " WHERE (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & IstFormatDate(dStartdate) & "', 104) AND CONVERT(DATETIME,'" & IstFormatDate(dEnddate) & "', 104)) and Buchungsartcode <> " & "'" & "1" & "'"
             End If
             sSQl = sSQl & " GROUP BY BuchungMaterial.Wirtschaftsjahr, BuchungMaterial.Materialcode"
             sSQl = sSQl & " HAVING (BuchungMaterial.Wirtschaftsjahr = " & nWirtschaftsJahr & ")"
@@ -518,7 +518,7 @@ Public Class frmMateriallager
             If sAccess = 1 Then
                 sSQl = sSQl & " WHERE (Buchung.Buchungsdatum BETWEEN datevalue('" & dStartdate & "') AND datevalue('" & dEnddate & "')) and Buchungsartcode <> " & "'" & "1" & "'"
             Else
-                sSQl = sSQl & " WHERE (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & dStartdate.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104) AND CONVERT(DATETIME,'" & dEnddate.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104)) and Buchungsartcode <> " & "'" & "1" & "'"
+                sSQl = sSQl & " WHERE (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & IstFormatDate(dStartdate) & "', 104) AND CONVERT(DATETIME,'" & IstFormatDate(dEnddate) & "', 104)) and Buchungsartcode <> " & "'" & "1" & "'"
             End If
             sSQl = sSQl & " GROUP BY BuchungMaterial.Wirtschaftsjahr, BuchungMaterial.Materialcode, Wiesenabschnitte.BetriebsCode"
             sSQl = sSQl & " HAVING (BuchungMaterial.Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (Wiesenabschnitte.BetriebsCode = '" & SqlStr(scode) & "')"
@@ -539,7 +539,7 @@ Public Class frmMateriallager
             If sAccess = 1 Then
                 sSQl = sSQl & " WHERE (WareneinkaufMaterial.Lieferscheindatum BETWEEN datevalue('" & dStartdate & "') AND datevalue('" & dEnddate & "'))"
             Else
-                sSQl = sSQl & " WHERE (WareneinkaufMaterial.Lieferscheindatum BETWEEN CONVERT(DATETIME,'" & dStartdate.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104) AND CONVERT(DATETIME,'" & dEnddate.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104))"
+                sSQl = sSQl & " WHERE (WareneinkaufMaterial.Lieferscheindatum BETWEEN CONVERT(DATETIME,'" & IstFormatDate(dStartdate) & "', 104) AND CONVERT(DATETIME,'" & IstFormatDate(dEnddate) & "', 104))"
             End If
 
             sSQl = sSQl & " GROUP BY WareneinkaufMaterial.Materialnr, WareneinkaufMaterial.Wirtschaftsjahr, Material.Bezeichnung"
@@ -553,7 +553,7 @@ Public Class frmMateriallager
             If sAccess = 1 Then
                 sSQl = sSQl & " WHERE (WareneinkaufMaterial.Lieferscheindatum BETWEEN datevalue('" & dStartdate & "') AND datevalue('" & dEnddate & "'))"
             Else
-                sSQl = sSQl & " WHERE (WareneinkaufMaterial.Lieferscheindatum BETWEEN CONVERT(DATETIME,'" & dStartdate.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104) AND CONVERT(DATETIME,'" & dEnddate.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104))"
+                sSQl = sSQl & " WHERE (WareneinkaufMaterial.Lieferscheindatum BETWEEN CONVERT(DATETIME,'" & IstFormatDate(dStartdate) & "', 104) AND CONVERT(DATETIME,'" & IstFormatDate(dEnddate) & "', 104))"
             End If
             sSQl = sSQl & " GROUP BY WareneinkaufMaterial.Materialnr, WareneinkaufMaterial.Wirtschaftsjahr, Material.Bezeichnung, WareneinkaufMaterial.BetriebsCode"
             sSQl = sSQl & " HAVING (WareneinkaufMaterial.Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (WareneinkaufMaterial.BetriebsCode = '" & SqlStr(scode) & "')"

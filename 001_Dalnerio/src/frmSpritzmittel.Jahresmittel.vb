@@ -249,7 +249,7 @@ Partial Public Class frmSpritzmittel
         If sAccess = 1 Then 'access
             sSQL = sSQL & " AND (Buchung.Buchungsdatum > datevalue('" & dVogAbgabedatum & "'))"
         Else 'sql 
-            sSQL = sSQL & " AND (Buchung.Buchungsdatum > CONVERT(DATETIME,'" & dVogAbgabedatum.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104))"
+            sSQL = sSQL & " AND (Buchung.Buchungsdatum > CONVERT(DATETIME,'" & IstFormatDate(dVogAbgabedatum) & "', 104))"
 
         End If
 

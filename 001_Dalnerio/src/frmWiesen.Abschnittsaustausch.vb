@@ -214,7 +214,7 @@ Partial Public Class frmWiesen
         If sAccess = 1 Then
             sSelectBuchung += " WHERE (BuchungWiesenabschnitte.WiesenabschnittCode = '" & Replace(bisherigewa, "'", "''") & "') AND (Buchung.Buchungsdatum BETWEEN datevalue('" & dtStartdatum.Value & "') AND datevalue('" & dtEnddatum.Value & "')) AND (Buchung.wirtschaftsjahr =" & nWirtschaftsJahr & ")"
         Else
-            sSelectBuchung += " WHERE (BuchungWiesenabschnitte.WiesenabschnittCode = '" & Replace(bisherigewa, "'", "''") & "') AND (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & dtStartdatum.Value.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104) AND CONVERT(DATETIME,'" & dtEnddatum.Value.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104)) AND (Buchung.wirtschaftsjahr =" & nWirtschaftsJahr & ")"
+            sSelectBuchung += " WHERE (BuchungWiesenabschnitte.WiesenabschnittCode = '" & Replace(bisherigewa, "'", "''") & "') AND (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & IstFormatDate(dtStartdatum.Value) & "', 104) AND CONVERT(DATETIME,'" & IstFormatDate(dtEnddatum.Value) & "', 104)) AND (Buchung.wirtschaftsjahr =" & nWirtschaftsJahr & ")"
 
         End If
 
@@ -249,7 +249,7 @@ Partial Public Class frmWiesen
         If sAccess = 1 Then
             sSelectBuchung += " WHERE (BuchungsartCode  = '2' or BuchungsartCode  ='6') AND (Buchung.Buchungsdatum BETWEEN datevalue('" & dtStartdatum.Value & "') AND datevalue('" & dtEnddatum.Value & "')) AND (wirtschaftsjahr =" & nWirtschaftsJahr & ")"
         Else
-            sSelectBuchung += " WHERE (BuchungsartCode  = '2' or BuchungsartCode  ='6') AND (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & dtStartdatum.Value.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104) AND CONVERT(DATETIME,'" & dtEnddatum.Value.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104)) AND (wirtschaftsjahr =" & nWirtschaftsJahr & ")"
+            sSelectBuchung += " WHERE (BuchungsartCode  = '2' or BuchungsartCode  ='6') AND (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & IstFormatDate(dtStartdatum.Value) & "', 104) AND CONVERT(DATETIME,'" & IstFormatDate(dtEnddatum.Value) & "', 104)) AND (wirtschaftsjahr =" & nWirtschaftsJahr & ")"
 
         End If
         rsdata.Open(sSelectBuchung, conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockPessimistic)
@@ -267,7 +267,7 @@ Partial Public Class frmWiesen
         If sAccess = 1 Then
             sSelectBuchung += " WHERE (gesamthl > 0) and (BuchungsartCode  <> '8' and BuchungsartCode  <> '3' and BuchungsartCode  <> '4') AND (Buchung.Buchungsdatum BETWEEN datevalue('" & dtStartdatum.Value & "')  AND datevalue('" & dtEnddatum.Value & "')) AND (wirtschaftsjahr =" & nWirtschaftsJahr & ")"
         Else
-            sSelectBuchung += " WHERE (gesamthl > 0) and (BuchungsartCode  <> '8' and BuchungsartCode  <> '3' and BuchungsartCode  <> '4') AND (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & dtStartdatum.Value.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104) AND CONVERT(DATETIME,'" & dtEnddatum.Value.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104)) AND (wirtschaftsjahr =" & nWirtschaftsJahr & ")"
+            sSelectBuchung += " WHERE (gesamthl > 0) and (BuchungsartCode  <> '8' and BuchungsartCode  <> '3' and BuchungsartCode  <> '4') AND (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & IstFormatDate(dtStartdatum.Value) & "', 104) AND CONVERT(DATETIME,'" & IstFormatDate(dtEnddatum.Value) & "', 104)) AND (wirtschaftsjahr =" & nWirtschaftsJahr & ")"
 
         End If
         rsdata.Open(sSelectBuchung, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
@@ -284,7 +284,7 @@ Partial Public Class frmWiesen
         If sAccess = 1 Then
             sSelectBuchung += " WHERE (BuchungsartCode  = '2' or BuchungsartCode  = '5' or BuchungsartCode  = '6' or BuchungsartCode  = '7' or BuchungsartCode  = '8') AND (Buchung.Buchungsdatum BETWEEN datevalue('" & dtStartdatum.Value & "')  AND datevalue('" & dtEnddatum.Value & "')) AND (wirtschaftsjahr =" & nWirtschaftsJahr & ")"
         Else
-            sSelectBuchung += " WHERE (BuchungsartCode  = '2' or BuchungsartCode  = '5' or BuchungsartCode  = '6' or BuchungsartCode  = '7' or BuchungsartCode  = '8') AND (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & dtStartdatum.Value.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104) AND CONVERT(DATETIME,'" & dtEnddatum.Value.ToString("dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture) & "', 104)) AND (wirtschaftsjahr =" & nWirtschaftsJahr & ")"
+            sSelectBuchung += " WHERE (BuchungsartCode  = '2' or BuchungsartCode  = '5' or BuchungsartCode  = '6' or BuchungsartCode  = '7' or BuchungsartCode  = '8') AND (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & IstFormatDate(dtStartdatum.Value) & "', 104) AND CONVERT(DATETIME,'" & IstFormatDate(dtEnddatum.Value) & "', 104)) AND (wirtschaftsjahr =" & nWirtschaftsJahr & ")"
 
         End If
         rsdata.Open(sSelectBuchung, conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockPessimistic)
