@@ -559,25 +559,6 @@ Public Class frmWiesenTests
     End Sub
 
     <Fact>
-    Public Sub SectionRemovedFromTheDownloadedListIsNotReportedAsAdded()
-        TestRun.Open()
-        CadastralFarm()
-        CadastralDownload()
-        bDigitalesSpritzheft = True
-        Using d As New Dialogs, f As frmWiesen = Open()
-            f.tabMain.SelectedTab = f.tabOnlineSenden
-            f.docMainDigital.SelectedTab = f.tabVergleich
-            ClickCell(f.grdVergleichDownload, 1, 1)
-            f.WiesenabschnittAusListeLöschenToolStripMenuItem.PerformClick()
-            f.tabMain.SelectedTab = f.tabAbschnitte
-            ChooseCode(f.cboWiesenabZuordnung, "67-175-3")
-            ClickOnTab(f.cmdWiesenabAdd)
-            Assert.Contains(d.Seen, Function(s) s.Contains("wurde nicht hinzugefügt"))
-            Assert.DoesNotContain(d.Seen, Function(s) s.Contains("erfolgreich hinzugefügt"))
-        End Using
-    End Sub
-
-    <Fact>
     Public Sub DownloadedSectionsAreImportedOverTheOwnOnes()
         TestRun.Open()
         CadastralFarm()
@@ -688,7 +669,7 @@ Public Class frmWiesenTests
     End Sub
 
     <Fact>
-    Public Sub MarkedSectionIsRemovedFromTheDownloadedList()
+    Public Sub MarkedSectionIsRemovedFromTheDownloadedListAndIsNoLongerAdded()
         TestRun.Open()
         CadastralFarm()
         CadastralDownload()
@@ -700,6 +681,11 @@ Public Class frmWiesenTests
             f.WiesenabschnittAusListeLöschenToolStripMenuItem.PerformClick()
             Assert.Equal("67-175-1", TestRun.Scalar("SELECT group_concat(Code) FROM dwlwiesenabschnitte"))
             Assert.Equal(1, f.grdVergleichDownload.Rows.Count - 1)
+            f.tabMain.SelectedTab = f.tabAbschnitte
+            ChooseCode(f.cboWiesenabZuordnung, "67-175-3")
+            ClickOnTab(f.cmdWiesenabAdd)
+            Assert.Contains(d.Seen, Function(s) s.Contains("wurde nicht hinzugefügt"))
+            Assert.DoesNotContain(d.Seen, Function(s) s.Contains("erfolgreich hinzugefügt"))
         End Using
     End Sub
 
