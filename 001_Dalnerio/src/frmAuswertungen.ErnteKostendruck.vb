@@ -130,7 +130,7 @@ Partial Public Class frmAuswertungen
             ' caller.
             rdr = DalnerioMod.GetDaten(sSql)
             LL.SetDataBinding(rdr)
-            LL.Print(0, LlProject.List, DalnerioMod.sAppPath & "\reports\AuswertungenErnte.lst", False, CType(4096, LlPrintMode), LlBoxType.StandardWait, Me.Handle, "Auswertungen Ernte", True, "")
+            LL.Print(0, LlProject.List, DalnerioMod.sAppPath & "\reports\AuswertungenErnte.lst", False, LlPrintMode.Preview, LlBoxType.StandardWait, Me.Handle, "Auswertungen Ernte", True, "")
         Catch ex As ListLabelException
             MessageBox.Show("Information: " & ex.Message & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
         Finally

@@ -428,9 +428,9 @@ Public Class frmBewaesserung
                 Exit Sub
             End If
             If sVerband = "GARVIVO" Then
-                Me.LL.Print(0, LlProject.List, sAppPath & "\reports\Bewaesserung.lst", False, CType(4096, LlPrintMode), CType(6, LlBoxType), Me.Handle, "Bewässerungs- und Niederschlagsmengen", True, "")
+                Me.LL.Print(0, LlProject.List, sAppPath & "\reports\Bewaesserung.lst", False, LlPrintMode.Preview, CType(6, LlBoxType), Me.Handle, "Bewässerungs- und Niederschlagsmengen", True, "")
             ElseIf sVerband = "VOG" Then
-                Me.LL.Print(0, LlProject.List, sAppPath & "\reports\Bewaesserung_vog.lst", False, CType(4096, LlPrintMode), CType(6, LlBoxType), Me.Handle, "Bewässerungs- und Niederschlagsmengen", True, "")
+                Me.LL.Print(0, LlProject.List, sAppPath & "\reports\Bewaesserung_vog.lst", False, LlPrintMode.Preview, CType(6, LlBoxType), Me.Handle, "Bewässerungs- und Niederschlagsmengen", True, "")
             End If
         Catch ex As evrilix.ListLabel13.ListLabelException
             MessageBox.Show("Information: " & ex.Message & vbNewLine, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -1120,9 +1120,9 @@ Public Class frmBewaesserung
                 Exit Sub
             End If
             If sVerband = "GARVIVO" Then
-                Me.LLWiese.Print(0, LlProject.List, sAppPath & "\reports\Bewaesserung_wiese.lst", False, CType(4096, LlPrintMode), CType(6, LlBoxType), Me.Handle, "Bewässerungs- und Niederschlagsmengen", True, "")
+                Me.LLWiese.Print(0, LlProject.List, sAppPath & "\reports\Bewaesserung_wiese.lst", False, LlPrintMode.Preview, CType(6, LlBoxType), Me.Handle, "Bewässerungs- und Niederschlagsmengen", True, "")
             ElseIf sVerband = "VOG" Then
-                Me.LLWiese.Print(0, LlProject.List, sAppPath & "\reports\Bewaesserung_wiese_vog.lst", False, CType(4096, LlPrintMode), CType(6, LlBoxType), Me.Handle, "Bewässerungs- und Niederschlagsmengen", True, "")
+                Me.LLWiese.Print(0, LlProject.List, sAppPath & "\reports\Bewaesserung_wiese_vog.lst", False, LlPrintMode.Preview, CType(6, LlBoxType), Me.Handle, "Bewässerungs- und Niederschlagsmengen", True, "")
             End If
         Catch ex As evrilix.ListLabel13.ListLabelException
             MessageBox.Show("Information: " & ex.Message & vbNewLine, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)

@@ -504,7 +504,7 @@ Public Class frmBluehErnteBeginn
 
             rdr = GetDaten(strSQL)
             LL.SetDataBinding(rdr)
-            LL.Print(0, LlProject.List, sAppPath & "\reports\BluehErnteBeginn.lst", False, CType(4096, LlPrintMode), CType(6, LlBoxType), Me.Handle, "Ernte/Blühbeginn", True, "")
+            LL.Print(0, LlProject.List, sAppPath & "\reports\BluehErnteBeginn.lst", False, LlPrintMode.Preview, CType(6, LlBoxType), Me.Handle, "Ernte/Blühbeginn", True, "")
         Catch odbcex As ListLabelException
             MessageBox.Show("Information: " & odbcex.Message & vbNewLine, "Information",
               MessageBoxButtons.OK, MessageBoxIcon.Information)

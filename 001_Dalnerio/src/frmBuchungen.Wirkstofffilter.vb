@@ -73,7 +73,7 @@ Partial Public Class frmBuchungen
 
         Try
             LL.DataSource = getdatenaauftrag()
-            LL.Print(0, LlProject.List, sAppPath & "\reports\Arbeitsauftragklein.lst", 0, CType(4096, LlPrintMode), LlBoxType.StandardWait, Me.Handle, "Arbeitsauftrag", 1)
+            LL.Print(0, LlProject.List, sAppPath & "\reports\Arbeitsauftragklein.lst", 0, LlPrintMode.Preview, LlBoxType.StandardWait, Me.Handle, "Arbeitsauftrag", 1)
         Catch ex As ListLabelException
         End Try
 

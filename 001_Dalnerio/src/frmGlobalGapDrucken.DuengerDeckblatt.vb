@@ -459,7 +459,7 @@ Partial Public Class frmGlobalGapDrucken
             LLSpritz.SetDataBinding(rdr)
             ' Spritzheft_Zusatz.lst is the same file cmdDesign_Deckblattzusatz_Click opens in the
             ' designer, so layout changes made there show up in this print.
-            LLSpritz.Print(0, (LlProject.List), DalnerioMod.sAppPath & "\reports\Spritzheft_Zusatz.lst", False, CType(4096, LlPrintMode), CType(6, LlBoxType), Me.Handle, "Deckblatt Betriebsheft Zusatz", True, "")
+            LLSpritz.Print(0, (LlProject.List), DalnerioMod.sAppPath & "\reports\Spritzheft_Zusatz.lst", False, LlPrintMode.Preview, CType(6, LlBoxType), Me.Handle, "Deckblatt Betriebsheft Zusatz", True, "")
 
 
         Catch eLL As ListLabelException

@@ -133,7 +133,7 @@ Partial Public Class frmGlobalGapDrucken
                 rdr = GetDaten(strSQL)
                 LLSpritz.SetDataBinding(rdr)
 
-                LLSpritz.Print(0, LlProject.List, sAppPath & "\reports\karenzzeitkontrolle.lst", False, CType(4096, LlPrintMode), CType(6, LlBoxType), Me.Handle, "Karenzzeitkontrolle Pflanzenschutz", False, "")
+                LLSpritz.Print(0, LlProject.List, sAppPath & "\reports\karenzzeitkontrolle.lst", False, LlPrintMode.Preview, CType(6, LlBoxType), Me.Handle, "Karenzzeitkontrolle Pflanzenschutz", False, "")
 
             Catch ll
                 MessageBox.Show("Information: " & ll.Message & Chr(13) & Chr(10), "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)

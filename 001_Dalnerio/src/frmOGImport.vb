@@ -460,12 +460,12 @@ Public Class frmOGImport
                 rdr = GetDaten(strSql)
                 LL.SetDataBinding(rdr)
                 If radKeine.Checked Then
-                    LL.Print(0, LlProject.List, sAppPath & "\reports\" & "Endabrechnung" & ".lst", False, CType(4096, LlPrintMode), LlBoxType.StandardWait, Me.Handle, "Endabrechnung", True)
+                    LL.Print(0, LlProject.List, sAppPath & "\reports\" & "Endabrechnung" & ".lst", False, LlPrintMode.Preview, LlBoxType.StandardWait, Me.Handle, "Endabrechnung", True)
                 ElseIf radLieferschein.Checked Then
-                    LL.Print(0, LlProject.List, sAppPath & "\reports\" & "EndabrechnungGrpLF" & ".lst", False, CType(4096, LlPrintMode), LlBoxType.StandardWait, Me.Handle, "Endabrechnung gruppiert nach Lieferschein", True)
+                    LL.Print(0, LlProject.List, sAppPath & "\reports\" & "EndabrechnungGrpLF" & ".lst", False, LlPrintMode.Preview, LlBoxType.StandardWait, Me.Handle, "Endabrechnung gruppiert nach Lieferschein", True)
 
                 ElseIf radTotale.Checked Then
-                    LL.Print(0, LlProject.List, sAppPath & "\reports\" & "EndabrechnungGrpTotale" & ".lst", False, CType(4096, LlPrintMode), LlBoxType.StandardWait, Me.Handle, "Endabrechnung gruppiert nach Totale", True)
+                    LL.Print(0, LlProject.List, sAppPath & "\reports\" & "EndabrechnungGrpTotale" & ".lst", False, LlPrintMode.Preview, LlBoxType.StandardWait, Me.Handle, "Endabrechnung gruppiert nach Totale", True)
                 End If
 
             Catch ex As ListLabelException
@@ -481,7 +481,7 @@ Public Class frmOGImport
                 rdr = GetDaten(strSql)
                 LL.SetDataBinding(rdr)
 
-                LL.Print(0, LlProject.List, sAppPath & "\reports\EndabrechnungGrafischSorten.lst", False, CType(4096, LlPrintMode), LlBoxType.StandardWait, Me.Handle, "Endabrechnung Grafisch Sorten", True)
+                LL.Print(0, LlProject.List, sAppPath & "\reports\EndabrechnungGrafischSorten.lst", False, LlPrintMode.Preview, LlBoxType.StandardWait, Me.Handle, "Endabrechnung Grafisch Sorten", True)
             Catch ex As ListLabelException
                 System.Windows.Forms.MessageBox.Show("Information: " & ex.Message & vbCrLf, "Information", System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Information)
             Finally
@@ -493,7 +493,7 @@ Public Class frmOGImport
                 rdr = GetDaten(strSql)
                 LL.SetDataBinding(rdr)
 
-                LL.Print(0, LlProject.List, sAppPath & "\reports\EndabrechnungGrafischWiesen.lst", False, CType(4096, LlPrintMode), LlBoxType.StandardWait, Me.Handle, "Endabrechnung Grafisch Wiesen", True)
+                LL.Print(0, LlProject.List, sAppPath & "\reports\EndabrechnungGrafischWiesen.lst", False, LlPrintMode.Preview, LlBoxType.StandardWait, Me.Handle, "Endabrechnung Grafisch Wiesen", True)
             Catch ex As ListLabelException
                 System.Windows.Forms.MessageBox.Show("Information: " & ex.Message & vbCrLf, "Information", System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Information)
             Finally
@@ -504,7 +504,7 @@ Public Class frmOGImport
                 rdr = GetDaten(strSql)
                 LL.SetDataBinding(rdr)
 
-                LL.Print(0, LlProject.List, sAppPath & "\reports\EndabrechnungGrafischWiesenSorten.lst", False, CType(4096, LlPrintMode), LlBoxType.StandardWait, Me.Handle, "Endabrechnung Grafisch Wiesen/Sorten", True)
+                LL.Print(0, LlProject.List, sAppPath & "\reports\EndabrechnungGrafischWiesenSorten.lst", False, LlPrintMode.Preview, LlBoxType.StandardWait, Me.Handle, "Endabrechnung Grafisch Wiesen/Sorten", True)
             Catch ex As ListLabelException
 
                 System.Windows.Forms.MessageBox.Show("Information: " & ex.Message & vbCrLf, "Information", System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Information)

@@ -422,7 +422,7 @@ Public Class frmOekologischeMassnahmen
 
             LL.DataSource = getdaten() ' daten für label
             LL.Print(0, evrilix.ListLabel13.LlProject.List, sAppPath & "\reports\OekologischeMassnahmen.lst", _
-                 False, CType(512, LlPrintMode), CType(6, LlBoxType), Me.Handle, "Ökologische Massnahmen", False, "")
+                 False, LlPrintMode.PrintModeDisplay, CType(6, LlBoxType), Me.Handle, "Ökologische Massnahmen", False, "")
         Catch ex As ListLabelException
             MessageBox.Show("Information: " + ex.Message + Chr(13) + Chr(10), _
                "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -520,7 +520,7 @@ Public Class frmOekologischeMassnahmen
 
             LL.DataSource = getdaten() ' daten für label
             LL.Print(0, evrilix.ListLabel13.LlProject.List, sAppPath & "\reports\OekologischeMassnahmen.lst", _
-                 False, CType(256, LlPrintMode), CType(6, LlBoxType), Me.Handle, "Ökologische Massnahmen", True, "")
+                 False, LlPrintMode.PrintModePrinter, CType(6, LlBoxType), Me.Handle, "Ökologische Massnahmen", True, "")
 
         Catch ex As ListLabelException
             MessageBox.Show("Information: " + ex.Message + Chr(13) + Chr(10), _
