@@ -44,7 +44,7 @@ Partial Public Class frmBuchungen
             ' The loaded values are also held in the sTag fields, separate from what the controls
             ' show later.
             sTagDate = IstNullD(recBuchung.Fields("Buchungsdatum").Value)
-            sTagUhrzeit = IstNullD(recBuchung.Fields("Buchungsuhrzeit").Value)
+            sTagUhrzeit = IstNullD(dtBuchungsUhrzeit.Value)
 
             SetText(txtSpritzVermerk, IstNull(recBuchung.Fields("Spritzvermerk").Value))
             SetText(txtVermerk, IstNull(recBuchung.Fields("Vermerk").Value))
