@@ -156,7 +156,7 @@ namespace evrilix.ListLabel13
             Marshal.StructureToPtr(rc,ptr,false);
             CtlJobOpen();
             // The pointer travels as Int32 because the import declares pRC as int.
-            CtlPaintPushButtonBMP(hdc,Convert.ToInt32(iconId),0,ptr.ToInt32(),true);
+            CtlPaintPushButtonBMP(hdc,iconId,0,ptr.ToInt32(),true);
             // The HDC has to be released before any further GDI+ call on this Graphics, and before
             // the buffer is freed.
             graphics.ReleaseHdc(hdc);

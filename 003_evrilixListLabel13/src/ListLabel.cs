@@ -2596,7 +2596,7 @@ namespace evrilix.ListLabel13
         [LlCategory(CategoryDesigner)]
         public Boolean AddVarsToFields
         {
-            get { return (int)Core.LlGetOption(LlOption.AddVarsToFields) == 1; }
+            get { return Core.LlGetOption(LlOption.AddVarsToFields) == 1; }
             set { Core.LlSetOption(LlOption.AddVarsToFields, Convert.ToInt32(value)); }
         }
 
@@ -2609,7 +2609,7 @@ namespace evrilix.ListLabel13
         [DefaultValue(true)]
         public Boolean AutoMultipage
         {
-            get { return ((int)Core.LlGetOption(LlOption.AutoMultiPage) == 1) ? true : false; }
+            get { return (Core.LlGetOption(LlOption.AutoMultiPage) == 1) ? true : false; }
             set { Core.LlSetOption(LlOption.AutoMultiPage, Convert.ToInt32(value)); }
         }
 
@@ -2623,7 +2623,7 @@ namespace evrilix.ListLabel13
         {
             // Only the low byte is checked, and the setter writes -1 for true, so any nonzero low
             // byte reads as true.
-            get { return ((int)Core.LlGetOption(LlOption.CompressStorage) & (int)0xff) == 0 ? false : true; }
+            get { return (Core.LlGetOption(LlOption.CompressStorage) & 0xff) == 0 ? false : true; }
             set { Core.LlSetOption(LlOption.CompressStorage, value ? -1 : 0); }
         }
 
@@ -2636,7 +2636,7 @@ namespace evrilix.ListLabel13
         [Description("CR-LF combinations in field and variable contents are changed to LF. This setting prevents doubled line feeds.")]
         public Boolean ConvertCRLF
         {
-            get { return ((int)Core.LlGetOption(LlOption.ConvertCRLF) == 1) ? true : false; }
+            get { return (Core.LlGetOption(LlOption.ConvertCRLF) == 1) ? true : false; }
             set { Core.LlSetOption(LlOption.ConvertCRLF, Convert.ToInt32(value)); }
         }
 
@@ -2649,7 +2649,7 @@ namespace evrilix.ListLabel13
         [Description("If this property is set to TRUE, informations about the creation are being added to the project file. This information contains e.g. the date and List & Label DLL version info.")]
         public Boolean CreateInfo
         {
-            get { return ((int)Core.LlGetOption(LlOption.SetCreationInfo) == 1) ? true : false; }
+            get { return (Core.LlGetOption(LlOption.SetCreationInfo) == 1) ? true : false; }
             set { Core.LlSetOption(LlOption.SetCreationInfo, Convert.ToInt32(value)); }
         }
 
@@ -2661,7 +2661,7 @@ namespace evrilix.ListLabel13
         [Description("If this property is set to TRUE the header of a table will only be printed if data for the table is supplied.")]
         public Boolean DelayTableHeader
         {
-            get { return ((int)Core.LlGetOption(LlOption.DelayTableHeader) == 1) ? true : false; }
+            get { return (Core.LlGetOption(LlOption.DelayTableHeader) == 1) ? true : false; }
             set { Core.LlSetOption(LlOption.DelayTableHeader, Convert.ToInt32(value)); }
         }
 
@@ -2674,7 +2674,7 @@ namespace evrilix.ListLabel13
         [Description("Sets the resolution for the temporary metafile, which is created during print to preview, printer or file, to 1/n mm.")]
         public int EMFResolution
         {
-            get { return ((int)Core.LlGetOption(LlOption.EmfResolution)); }
+            get { return Core.LlGetOption(LlOption.EmfResolution); }
             set { Core.LlSetOption(LlOption.EmfResolution, value); }
         }
 
@@ -2686,7 +2686,7 @@ namespace evrilix.ListLabel13
         [DefaultValue(164)]
         public int ExpressionSeparator
         {
-            get { return ((int)Core.LlGetOption(LlOption.ExpressionSeparatorRepresentationCode)); }
+            get { return Core.LlGetOption(LlOption.ExpressionSeparatorRepresentationCode); }
             set { Core.LlSetOption(LlOption.ExpressionSeparatorRepresentationCode, value); }
         }
 
@@ -2698,7 +2698,7 @@ namespace evrilix.ListLabel13
         [DefaultValue(true)]
         public Boolean HelpAvailable
         {
-            get { return ((int)Core.LlGetOption(LlOption.HelpAvailable) == 1) ? true : false; }
+            get { return (Core.LlGetOption(LlOption.HelpAvailable) == 1) ? true : false; }
             set { Core.LlSetOption(LlOption.HelpAvailable, Convert.ToInt32(value)); }
         }
 
@@ -2710,7 +2710,7 @@ namespace evrilix.ListLabel13
         [DefaultValue(true)]
         public Boolean IncludeFontDescent
         {
-            get { return ((int)Core.LlGetOption(LlOption.IncludeFontDescent) == 1) ? true : false; }
+            get { return (Core.LlGetOption(LlOption.IncludeFontDescent) == 1) ? true : false; }
             set { Core.LlSetOption(LlOption.IncludeFontDescent, Convert.ToInt32(value)); }
         }
 
@@ -2723,7 +2723,7 @@ namespace evrilix.ListLabel13
         [DefaultValue(false)]
         public Boolean InterCharSpacing
         {
-            get { return ((int)Core.LlGetOption(LlOption.InterCharSpacing) == 1) ? true : false; }
+            get { return (Core.LlGetOption(LlOption.InterCharSpacing) == 1) ? true : false; }
             set { Core.LlSetOption(LlOption.InterCharSpacing, Convert.ToInt32(value)); }
         }
 
@@ -2735,7 +2735,7 @@ namespace evrilix.ListLabel13
         [Description("Character code of the character that represents a 'line break lock' in the designer. This value might have to be set when using List & Label in foreign languages or character sets.")]
         public int LockNextChar
         {
-            get { return ((int)Core.LlGetOption(LlOption.LockNextCharRepresentationCode)); }
+            get { return Core.LlGetOption(LlOption.LockNextCharRepresentationCode); }
             set { Core.LlSetOption(LlOption.LockNextCharRepresentationCode, value); }
         }
 
@@ -2777,7 +2777,7 @@ namespace evrilix.ListLabel13
         [DefaultValue(true)]
         public bool MultipleTableLines
         {
-            get { return (int)Core.LlGetOption(LlOption.MultipleTableLines) == 1; }
+            get { return Core.LlGetOption(LlOption.MultipleTableLines) == 1; }
             set { Core.LlSetOption(LlOption.MultipleTableLines, Convert.ToInt32(value)); }
         }
 
@@ -2801,7 +2801,7 @@ namespace evrilix.ListLabel13
         [DefaultValue(false)]
         public bool NoNoTableCheck
         {
-            get { return (int)Core.LlGetOption(LlOption.NoNoTableCheck) == 1; }
+            get { return Core.LlGetOption(LlOption.NoNoTableCheck) == 1; }
             set { Core.LlSetOption(LlOption.NoNoTableCheck, Convert.ToInt32(value)); }
         }
 
@@ -2814,7 +2814,7 @@ namespace evrilix.ListLabel13
         [DefaultValue(false)]
         public bool NoParameterCheck
         {
-            get { return (int)Core.LlGetOption(LlOption.NoParameterCheck) == 1; }
+            get { return Core.LlGetOption(LlOption.NoParameterCheck) == 1; }
             set { Core.LlSetOption(LlOption.NoParameterCheck, Convert.ToInt32(value)); }
         }
 
@@ -2826,7 +2826,7 @@ namespace evrilix.ListLabel13
         [Description("Explorer style shell dialogs are used.")]
         public Boolean OfnDialogExplorer
         {
-            get { return ((int)Core.LlGetOption(LlOption.OpenFileDialog_Explorer) == 1) ? true : false; }
+            get { return (Core.LlGetOption(LlOption.OpenFileDialog_Explorer) == 1) ? true : false; }
             set { Core.LlSetOption(LlOption.OpenFileDialog_Explorer, Convert.ToInt32(value)); }
         }
 
@@ -2838,7 +2838,7 @@ namespace evrilix.ListLabel13
         [Description("This option is used to select the representation character for the 'phantom space'. A 'phantom space' is used to mark the position in a word where a line break may occur. This value might have to be set when using List & Label in foreign languages or character sets.")]
         public int PhantomSpace
         {
-            get { return ((int)Core.LlGetOption(LlOption.PhantomspaceRepresentationCode)); }
+            get { return Core.LlGetOption(LlOption.PhantomspaceRepresentationCode); }
             set { Core.LlSetOption(LlOption.PhantomspaceRepresentationCode, value); }
         }
 
@@ -2876,7 +2876,7 @@ namespace evrilix.ListLabel13
         [DefaultValue(100)]
         public int PreviewZoom
         {
-            get { return ((int)Core.LlGetOption(LlOption.Preview_Zoom_Percent)); }
+            get { return Core.LlGetOption(LlOption.Preview_Zoom_Percent); }
             set { Core.LlSetOption(LlOption.Preview_Zoom_Percent, value); }
         }
 
@@ -2888,7 +2888,7 @@ namespace evrilix.ListLabel13
         [Description("Fields and variables are ordered alphabetically in the selection dialogs.")]
         public Boolean SortVariables
         {
-            get { return ((int)Core.LlGetOption(LlOption.SortVariables) == 1) ? true : false; }
+            get { return (Core.LlGetOption(LlOption.SortVariables) == 1) ? true : false; }
             set { Core.LlSetOption(LlOption.SortVariables, Convert.ToInt32(value)); }
         }
 
@@ -2901,7 +2901,7 @@ namespace evrilix.ListLabel13
         [Description("If set to TRUE, multiple blanks in text are optimized. The property affects only texts created afterwards.")]
         public Boolean SpaceOptimization
         {
-            get { return ((int)Core.LlGetOption(LlOption.SpaceOptimization) == 1) ? true : false; }
+            get { return (Core.LlGetOption(LlOption.SpaceOptimization) == 1) ? true : false; }
             set { Core.LlSetOption(LlOption.SpaceOptimization, Convert.ToInt32(value)); }
         }
 
@@ -2925,7 +2925,7 @@ namespace evrilix.ListLabel13
         [Description("Determines whether the 'page break' check box is shown and can be checked by the user.")]
         public Boolean SupportPageBreak
         {
-            get { return ((int)Core.LlGetOption(LlOption.SupportPagebreak) == 1) ? true : false; }
+            get { return (Core.LlGetOption(LlOption.SupportPagebreak) == 1) ? true : false; }
             set { Core.LlSetOption(LlOption.SupportPagebreak, Convert.ToInt32(value)); }
         }
 
@@ -2949,7 +2949,7 @@ namespace evrilix.ListLabel13
         [Description("This property sets the char representing the tab.")]
         public int Tab
         {
-            get { return ((int)Core.LlGetOption(LlOption.TabRepresentationCode)); }
+            get { return Core.LlGetOption(LlOption.TabRepresentationCode); }
             set { Core.LlSetOption(LlOption.TabRepresentationCode, value); }
         }
 
@@ -2973,7 +2973,7 @@ namespace evrilix.ListLabel13
         [DefaultValue(1)]
         public int TextQuote
         {
-            get { return ((int)Core.LlGetOption(LlOption.TextquoteRepresentationCode)); }
+            get { return Core.LlGetOption(LlOption.TextquoteRepresentationCode); }
             set { Core.LlSetOption(LlOption.TextquoteRepresentationCode, value); }
         }
 
@@ -2985,7 +2985,7 @@ namespace evrilix.ListLabel13
         [DefaultValue(false)]
         public bool UseBarcodeSizes
         {
-            get { return (int)Core.LlGetOption(LlOption.UseBarcodeSizes) == 1; }
+            get { return Core.LlGetOption(LlOption.UseBarcodeSizes) == 1; }
             set { Core.LlSetOption(LlOption.UseBarcodeSizes, Convert.ToInt32(value)); }
         }
 
@@ -2998,7 +2998,7 @@ namespace evrilix.ListLabel13
         [LlCategory(CategoryDesigner)]
         public bool UseChartFields
         {
-            get { return (int)Core.LlGetOption(LlOption.UseChartFields) == 1; }
+            get { return Core.LlGetOption(LlOption.UseChartFields) == 1; }
             set { Core.LlSetOption(LlOption.UseChartFields, Convert.ToInt32(value)); }
         }
 
@@ -3010,7 +3010,7 @@ namespace evrilix.ListLabel13
         [LlCategory(CategoryPrint)]
         public bool UseHostprinter
         {
-            get { return (int)Core.LlGetOption(LlOption.UseHostprinter) == 1; }
+            get { return Core.LlGetOption(LlOption.UseHostprinter) == 1; }
             set { Core.LlSetOption(LlOption.UseHostprinter, Convert.ToInt32(value)); }
         }
 
@@ -3022,7 +3022,7 @@ namespace evrilix.ListLabel13
         [Description("If set to TRUE, variable and field names are treated case sensitive.")]
         public Boolean VarsCaseSensitive
         {
-            get { return ((int)Core.LlGetOption(LlOption.VarsCaseSensitive) == 1) ? true : false; }
+            get { return (Core.LlGetOption(LlOption.VarsCaseSensitive) == 1) ? true : false; }
             set { Core.LlSetOption(LlOption.VarsCaseSensitive, Convert.ToInt32(value)); }
         }
 
@@ -3034,7 +3034,7 @@ namespace evrilix.ListLabel13
         [Description("Symbol-characters in variable- and fieldnames are transformed automatically to underscores \"_\".")]
         public Boolean XlatVarNames
         {
-            get { return ((int)Core.LlGetOption(LlOption.XlatVarnames) == 1) ? true : false; }
+            get { return (Core.LlGetOption(LlOption.XlatVarnames) == 1) ? true : false; }
             set { Core.LlSetOption(LlOption.XlatVarnames, Convert.ToInt32(value)); }
         }
 
@@ -3047,7 +3047,7 @@ namespace evrilix.ListLabel13
         [Description("Suppress spooler supervision for print out.")]
         public bool NoPrintJobSupervision
         {
-            get { return (int)Core.LlGetOption(LlOption.NoPrintJobSupervision) == 1; }
+            get { return Core.LlGetOption(LlOption.NoPrintJobSupervision) == 1; }
             set { Core.LlSetOption(LlOption.NoPrintJobSupervision, Convert.ToInt32(value)); }
         }
 
@@ -3079,7 +3079,7 @@ namespace evrilix.ListLabel13
         [Description("If set to True, a preview will be displayed as soon as the first page is printed.")]
         public Boolean IncrementalPreview
         {
-            get { return ((int)Core.LlGetOption(LlOption.IncrementalPreview) == 1) ? true : false; }
+            get { return (Core.LlGetOption(LlOption.IncrementalPreview) == 1) ? true : false; }
             set
             {
                 Core.LlSetOption(LlOption.IncrementalPreview, Convert.ToInt32(value));
@@ -4734,7 +4734,7 @@ namespace evrilix.ListLabel13
                         break;
                     }
 
-                    e.ReturnValue = (int)worker.GetThreadState();
+                    e.ReturnValue = worker.GetThreadState();
 
                     break;
             }
