@@ -83,8 +83,7 @@ namespace evrilix.ListLabel13
 
             // SelectedItem is a boxed int when an icon is picked. When nothing is selected it is
             // null, and that null becomes the returned value.
-            value = control.SelectedItem;
-            return value;
+            return control.SelectedItem;
         }
 
         /// <summary>

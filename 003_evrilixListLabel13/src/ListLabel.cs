@@ -596,11 +596,10 @@ namespace evrilix.ListLabel13
             // 25121999 gives day 25, month 12, year 1999. The fraction is rounded away by the
             // format.
             string szJulian = myDate.ToString("00000000");
-            DateTime cDate = new DateTime(
+            return new DateTime(
             int.Parse(szJulian.Substring(4, 4)),
             int.Parse(szJulian.Substring(2, 2)),
             int.Parse(szJulian.Substring(0, 2)));
-            return cDate;
         }
 
         /// <summary>
@@ -2856,8 +2855,7 @@ namespace evrilix.ListLabel13
                 int nTop = Core.LlGetOption(LlOption.Preview_RectTop);
                 int nWidth = Core.LlGetOption(LlOption.Preview_RectWidth);
                 int nHeight = Core.LlGetOption(LlOption.Preview_RectHeight);
-                Rectangle rect = new Rectangle(nLeft, nTop, nWidth, nHeight);
-                return rect;
+                return new Rectangle(nLeft, nTop, nWidth, nHeight);
             }
             set
             {
@@ -4283,8 +4281,7 @@ namespace evrilix.ListLabel13
                     }
                     else
                     {
-                        DataTable dt2 = dr.ChildTable;
-                        DataView dv = m_oDataViewManager.CreateDataView(dt2);
+                        DataView dv = m_oDataViewManager.CreateDataView(dr.ChildTable);
                         if (dv.Count > 0)
                             DefineData(dv[0].Row, 1);
                         else

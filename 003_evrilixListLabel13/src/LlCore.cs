@@ -1362,8 +1362,7 @@ namespace evrilix.ListLabel13
             {
                 // Only a native result of exactly 1 counts as used. Error codes are stored as
                 // false.
-                bool blnBuffer = (_LlPrintIsVariableUsed(m_hJob, name) == 1);
-                this.m_UsedVariablesCache.Add(name, blnBuffer);
+                this.m_UsedVariablesCache.Add(name, _LlPrintIsVariableUsed(m_hJob, name) == 1);
             }
 
             return (bool)this.m_UsedVariablesCache[name];
@@ -1386,8 +1385,7 @@ namespace evrilix.ListLabel13
 
             if (!this.m_UsedFieldsCache.Contains(name))
             {
-                bool blnBuffer = (_LlPrintIsFieldUsed(m_hJob, name) == 1);
-                this.m_UsedFieldsCache.Add(name, blnBuffer);
+                this.m_UsedFieldsCache.Add(name, _LlPrintIsFieldUsed(m_hJob, name) == 1);
             }
             return (bool)this.m_UsedFieldsCache[name];
         }
@@ -2026,8 +2024,7 @@ namespace evrilix.ListLabel13
 
             if (!this.m_UsedChartFieldsCache.Contains(name))
             {
-                bool blnBuffer = (_LlPrintIsChartFieldUsed(m_hJob, name) == 1);
-                this.m_UsedChartFieldsCache.Add(name, blnBuffer);
+                this.m_UsedChartFieldsCache.Add(name, _LlPrintIsChartFieldUsed(m_hJob, name) == 1);
             }
 
             return (bool)this.m_UsedChartFieldsCache[name];
@@ -2701,8 +2698,7 @@ namespace evrilix.ListLabel13
         /// <param name="projectFile">Project file to save</param>
         public void LlProjectSave(string projectFile)
         {
-            int iReturn = _LlProjectSave(m_hJob, projectFile);
-            LLException.CheckReturn(iReturn);
+            LLException.CheckReturn(_LlProjectSave(m_hJob, projectFile));
         }
 
         [DllImport("cmll13.dll", ExactSpelling = true, EntryPoint = "_LlProjectSaveA@8")]

@@ -30,8 +30,7 @@ namespace evrilix.ListLabel13.Dom
                 // A generic wrapper is built first only to read the type. It is then replaced by a
                 // typed wrapper over a fresh handle for the same index.
                 tmpObject = new ListLabelDomObjectBase(string.Empty, DomItem[i]);
-                string t = tmpObject.ObjectType;
-                switch (t)
+                switch (tmpObject.ObjectType)
                 {
                     case "Line" :
                         tmpObject = new ListLabelDomObjectLine(DomItem[i]);

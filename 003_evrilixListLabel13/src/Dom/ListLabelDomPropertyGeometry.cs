@@ -136,8 +136,7 @@ namespace evrilix.ListLabel13.Dom
             try
             {
                 // Non-numeric or empty strings throw FormatException, which is not caught here.
-                Size s = new Size(Convert.ToInt32(this.Horizontal), Convert.ToInt32(this.Vertical));
-                return s;
+                return new Size(Convert.ToInt32(this.Horizontal), Convert.ToInt32(this.Vertical));
             }
             catch (System.InvalidCastException)
             {
@@ -183,8 +182,7 @@ namespace evrilix.ListLabel13.Dom
             try
             {
                 // Same conversion as ListLabelDomPropertySize.Get; only the setters are missing.
-                Size s = new Size(Convert.ToInt32(this.Horizontal), Convert.ToInt32(this.Vertical));
-                return s;
+                return new Size(Convert.ToInt32(this.Horizontal), Convert.ToInt32(this.Vertical));
             }
             catch (System.InvalidCastException)
             {
