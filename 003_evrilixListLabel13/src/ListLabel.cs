@@ -1828,7 +1828,7 @@ namespace evrilix.ListLabel13
                           LlBoxType boxType, IntPtr windowHandle,
                           string dialogTitle, bool showPrintOptions, string tempPath)
         {
-            bool EndOfJob = false;
+            bool PageFull = false;
             bool oldIncrementalPreview = IncrementalPreview;
             bool resetProjectState = false;
             Int32 ProgressPercent = 0;  // Must be an Int32!!!
@@ -2058,15 +2058,15 @@ namespace evrilix.ListLabel13
             }
             else
             {
-                // DebugMode is set when LlPrintFields returns -998. The next pass then reprints
+                // ReprintRow is set when LlPrintFields returns -998. The next pass then reprints
                 // the same row without asking the handler for new data.
-                bool DebugMode = false;
+                bool ReprintRow = false;
 
                 // The outer loop starts a page with variables, and the inner loop feeds rows until
                 // the last record or a -998 result.
-                while (((DebugMode && IsLastRecord && !EndOfJob) || (!IsLastRecord && !EndOfJob)))
+                while (((ReprintRow && IsLastRecord && !PageFull) || (!IsLastRecord && !PageFull)))
                 {
-                    if (!DebugMode)
+                    if (!ReprintRow)
                     {
                         // OnDefineVariables
                         e = new DefineElementsEventArgs(userData, false, ProgressPercent, IsLastRecord, false);
@@ -2079,7 +2079,7 @@ namespace evrilix.ListLabel13
                         IsLastRecord = e.IsLastRecord;
                     }
 
-                    EndOfJob = false;
+                    PageFull = false;
 
                     try
                     {
@@ -2103,9 +2103,9 @@ namespace evrilix.ListLabel13
                         break;
                     }
 
-                    while (((DebugMode && IsLastRecord && !EndOfJob) || (!IsLastRecord && !EndOfJob)))
+                    while (((ReprintRow && IsLastRecord && !PageFull) || (!IsLastRecord && !PageFull)))
                     {
-                        if (!DebugMode)
+                        if (!ReprintRow)
                         {
                             // OnDefineFields
                             e = new DefineElementsEventArgs(userData, false, ProgressPercent, IsLastRecord, resetProjectState);
@@ -2138,9 +2138,9 @@ namespace evrilix.ListLabel13
                         Core.LlPrintSetBoxText(szPrintInfo, ProgressPercent);
 
                         // LlPrintFields
-                        EndOfJob = (Core.LlPrintFields() == -998);
+                        PageFull = (Core.LlPrintFields() == -998);
 
-                        if (!DebugMode)
+                        if (!ReprintRow)
                         {
                             try
                             {
@@ -2154,14 +2154,14 @@ namespace evrilix.ListLabel13
                             }
                         }
 
-                        if (EndOfJob)
+                        if (PageFull)
                         {
-                            DebugMode = true;
-                            EndOfJob = false;
+                            ReprintRow = true;
+                            PageFull = false;
                             break;
                         }
                         else
-                            DebugMode = false;
+                            ReprintRow = false;
 
                         // When the handler asks for a reset and more records follow, the table is
                         // closed, the project state reset, new variables defined and LlPrint
