@@ -1558,7 +1558,7 @@ namespace evrilix.ListLabel13
             ProgressPercent = e.ProgressPercent;
             IsLastRecord = e.IsLastRecord;
 
-            object temp = PreviewControl;
+            object oldPreviewControl = PreviewControl;
             
            
             // A data reader can only be read forward once, so no designer-print core is set up for
@@ -1586,7 +1586,7 @@ namespace evrilix.ListLabel13
             {
                 coreForDesignerPrint.Dispose();
                 coreForDesignerPrint = null;
-                PreviewControl = temp;
+                PreviewControl = oldPreviewControl;
                 DesignerPrintJob -= AutoDesignerPrintJobHandler;
             }
 
@@ -3779,26 +3779,26 @@ namespace evrilix.ListLabel13
             bool noSubRows = true;
             if (DetailSource != null)
             {
-                LlDataSourceEnumerator dr1 = (LlDataSourceEnumerator)DetailSource.GetEnumerator();
-                bool moreRecordsLeft = dr1.MoveNext(); // can be overridden by event
+                LlDataSourceEnumerator detailEnumerator = (LlDataSourceEnumerator)DetailSource.GetEnumerator();
+                bool moreRecordsLeft = detailEnumerator.MoveNext(); // can be overridden by event
 
                 //all subrows
                 while (moreRecordsLeft)
                 {
-                    DefineRecord(isDesignMode, true, (LlDataRecord)dr1.Current, progressPercent);
-                    LlDataSource ChildRows = ((LlDataRecord)dr1.Current).GetChildRows();
+                    DefineRecord(isDesignMode, true, (LlDataRecord)detailEnumerator.Current, progressPercent);
+                    LlDataSource ChildRows = ((LlDataRecord)detailEnumerator.Current).GetChildRows();
                     if (ChildRows != null && ChildRows.GetEnumerator().MoveNext())
                         noSubRows = false;
 
-                    moreRecordsLeft = dr1.MoveNext(); // can be overridden by event
+                    moreRecordsLeft = detailEnumerator.MoveNext(); // can be overridden by event
                 }
 
                 // single subrows
-                dr1 = (LlDataSourceEnumerator)DetailSource.GetEnumerator();
-                moreRecordsLeft = dr1.MoveNext(); // can be overridden by event
+                detailEnumerator = (LlDataSourceEnumerator)DetailSource.GetEnumerator();
+                moreRecordsLeft = detailEnumerator.MoveNext(); // can be overridden by event
                 while (moreRecordsLeft)
                 {
-                    LlDataRecord dr = (LlDataRecord)dr1.Current;
+                    LlDataRecord dr = (LlDataRecord)detailEnumerator.Current;
                     // find out how many sub sub rows we have
                     LlDataSource ChildRows = dr.GetChildRows();
                     if (ChildRows != null)
@@ -3806,9 +3806,9 @@ namespace evrilix.ListLabel13
                         RecursivelyDefineDetailRows(isDesignMode, asFields, progressPercent, ChildRows);
                     }
 
-                    DefineRecord(isDesignMode, true, (LlDataRecord)dr1.Current, progressPercent);
+                    DefineRecord(isDesignMode, true, (LlDataRecord)detailEnumerator.Current, progressPercent);
 
-                    moreRecordsLeft = dr1.MoveNext(); // can be overridden by event
+                    moreRecordsLeft = detailEnumerator.MoveNext(); // can be overridden by event
 
                     // The last detail row is not printed here. The caller's LlPrintFields prints
                     // it.
@@ -4339,7 +4339,7 @@ namespace evrilix.ListLabel13
             projectType = projectType & ~LlProject.FileAlsoNew;
 
 
-            var temp = PreviewControl;
+            var oldPreviewControl = PreviewControl;
             PreviewControl = "LLDesignerPreview";
             coreForDesignerPrint = new LlCore(this);
             DesignerPrintJob += AutoDesignerPrintJobHandler;
@@ -4354,7 +4354,7 @@ namespace evrilix.ListLabel13
 
             // The preview control is restored, the designer-print core disposed and the handler
             // removed, in that order, after the designer closes.
-            PreviewControl = temp;
+            PreviewControl = oldPreviewControl;
 
             coreForDesignerPrint.Dispose();
             coreForDesignerPrint = null;
