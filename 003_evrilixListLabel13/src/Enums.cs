@@ -2,8 +2,8 @@ using System;
 
 // Enumerations and constants of the wrapper. The numbers are the wrapper's own; the native
 // stand-in in stubs/cmll13 uses the same ones where it has to tell values apart (print modes,
-// print options, field types, error codes). Raw numbers the program passes (e.g. 256, 512, 4096
-// as LlPrintMode) are given their member here.
+// print options, field types, error codes). The print modes the program uses (256, 512, 4096)
+// have their member here.
 
 namespace evrilix.ListLabel13
 {

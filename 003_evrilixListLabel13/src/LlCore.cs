@@ -560,8 +560,8 @@ namespace evrilix.ListLabel13
                 // release all registered actions at end of designing
                 if (this.m_Parent != null)
                 {
-                    // The meaning of this all-zero call comes from the existing "release all
-                    // registered actions" comment. It runs before the LLX base is removed.
+                    // An all-zero add-action call does the release. It runs before the LLX base is
+                    // removed.
                     this.m_Parent.Core.LlDesignerAddAction(0, 0, string.Empty, string.Empty, string.Empty, 0, 0);
                     this.m_Parent.RemoveLLXBase();
                 }
