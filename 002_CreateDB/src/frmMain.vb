@@ -230,8 +230,8 @@ Public Class frmMain
     End Function
     ' Sämtliche Datenbankverbindungen werden geschlossen
     Private Sub frmMain_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
-        ' 1 is adStateOpen; only an open connection is closed.
-        If conn.State = 1 Then
+        ' Only an open connection is closed.
+        If conn.State = ADODB.ObjectStateEnum.adStateOpen Then
             conn.Close()
         End If
     End Sub

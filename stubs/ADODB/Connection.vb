@@ -50,10 +50,9 @@ Public Class Connection
         End Set
     End Property
 
-    ' adStateClosed = 0, adStateOpen = 1
     Public ReadOnly Property State() As Integer
         Get
-            Return If(Db Is Nothing, 0, 1)
+            Return If(Db Is Nothing, ObjectStateEnum.adStateClosed, ObjectStateEnum.adStateOpen)
         End Get
     End Property
 

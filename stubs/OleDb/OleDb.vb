@@ -20,7 +20,7 @@ Namespace Global.System.Data.OleDb
         End Sub
 
         Public Sub Close()
-            If Connection.State = 1 Then Connection.Close()
+            If Connection.State = ADODB.ObjectStateEnum.adStateOpen Then Connection.Close()
         End Sub
     End Class
 
@@ -96,7 +96,7 @@ Namespace Global.System.Data.OleDb
         ' connection is opened for this and closed again.
         Public Function Fill(ByVal dataTable As DataTable) As Integer
             Dim conn = _selectCommand.Connection
-            Dim opened = conn.Connection.State = 0
+            Dim opened = conn.Connection.State = ADODB.ObjectStateEnum.adStateClosed
             If opened Then conn.Open()
             Dim reader = _selectCommand.ExecuteReader
             Try
