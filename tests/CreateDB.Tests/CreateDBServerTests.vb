@@ -2,7 +2,7 @@ Option Strict Off
 Option Explicit On
 
 ''' <summary>
-''' CDB-02..06: CreateDB in SQL Server mode as a user starts it (daten.ini "Access: 0" with server
+''' CreateDB in SQL Server mode as a user starts it (daten.ini "Access: 0" with server
 ''' and login, dbconfig.ini in the home folder naming the database Hof1), its buttons pressed on
 ''' the real form. The server's databases are the files &lt;db&gt;.mdf in DALNERIO_SQLSERVER_DIR.
 ''' </summary>

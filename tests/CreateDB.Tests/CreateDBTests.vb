@@ -4,7 +4,7 @@ Option Explicit On
 Imports Mono.Data.Sqlite
 
 ''' <summary>
-''' CDB-01: CreateDB started in Access mode on a new empty Dalnerio.mdb creates every table of
+''' CreateDB started in Access mode on a new empty Dalnerio.mdb creates every table of
 ''' LVW.CDB, fills the rows of LVW.fill and ends by itself.
 ''' </summary>
 Public Class CreateDBTests
