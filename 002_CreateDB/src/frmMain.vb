@@ -295,18 +295,18 @@ Public Class frmMain
     'Zaehlungenwiesenabschnitte
     Private Sub CalcFlaecheAuszaehlung()
         ' Only counts with no area or an area of 0 are recalculated; existing areas are kept.
-        Dim rstdelete As New ADODB.Recordset
+        Dim rstauszaehlung As New ADODB.Recordset
 
         'Berichtigung FL
-        rstdelete.Open("Select * from zaehlungen WHERE (gesamtflaeche IS NULL) OR (gesamtflaeche = 0)", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
-        If rstdelete.EOF = False And rstdelete.BOF = False Then
+        rstauszaehlung.Open("Select * from zaehlungen WHERE (gesamtflaeche IS NULL) OR (gesamtflaeche = 0)", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
+        If rstauszaehlung.EOF = False And rstauszaehlung.BOF = False Then
             Do
-                rstdelete.Fields("gesamtflaeche").Value = CalcGesamtflaecheAuszahelung(rstdelete.Fields("code").Value, rstdelete.Fields("Wirtschaftsjahr").Value)
-                rstdelete.Update()
-                rstdelete.MoveNext()
-            Loop Until rstdelete.EOF = True
+                rstauszaehlung.Fields("gesamtflaeche").Value = CalcGesamtflaecheAuszahelung(rstauszaehlung.Fields("code").Value, rstauszaehlung.Fields("Wirtschaftsjahr").Value)
+                rstauszaehlung.Update()
+                rstauszaehlung.MoveNext()
+            Loop Until rstauszaehlung.EOF = True
         End If
-        rstdelete.Close()
+        rstauszaehlung.Close()
     End Sub
     ''' <summary>
     ''' Total area of all meadow sections linked to one count and year, summed in one query over an
