@@ -712,7 +712,7 @@ Public Class frmMain
     End Function
     Private Sub UpdateAuswertungLieferscheineGrafik()
         Dim rstupdate As New ADODB.Recordset
-        Dim rstupdatedel As New ADODB.Recordset
+        Dim rstsorten As New ADODB.Recordset
         Dim sSql As String = ""
 
         sSql = "SELECT Sorten.Sortenname, sorten.Code, SUM(Wiesenabschnitte.Pflanzmenge) AS Gesamtmenge"
@@ -727,18 +727,18 @@ Public Class frmMain
         conn.Execute("Delete * from auswertunglieferscheinegrafik")
 
         rstupdate.Open("select * from auswertunglieferscheinegrafik", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
-        rstupdatedel.Open(sSql, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
-        If rstupdatedel.EOF = False And rstupdatedel.BOF = False Then
+        rstsorten.Open(sSql, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
+        If rstsorten.EOF = False And rstsorten.BOF = False Then
             Do
                 rstupdate.AddNew()
-                rstupdate.Fields("Code").Value = rstupdatedel.Fields("code").Value
-                rstupdate.Fields("sorte").Value = rstupdatedel.Fields("Sortenname").Value
-                rstupdate.Fields("pflanzmenge").Value = CInt(IstNullN(rstupdatedel.Fields("gesamtmenge").Value))
+                rstupdate.Fields("Code").Value = rstsorten.Fields("code").Value
+                rstupdate.Fields("sorte").Value = rstsorten.Fields("Sortenname").Value
+                rstupdate.Fields("pflanzmenge").Value = CInt(IstNullN(rstsorten.Fields("gesamtmenge").Value))
                 rstupdate.Update()
-                rstupdatedel.MoveNext()
-            Loop Until rstupdatedel.EOF = True
+                rstsorten.MoveNext()
+            Loop Until rstsorten.EOF = True
         End If
-        rstupdatedel.Close()
+        rstsorten.Close()
         rstupdate.Close()
     End Sub
     Private Sub UpdateDB()
