@@ -383,7 +383,7 @@ Public Class frmMain
     ''' </summary>
     Private Sub InsertKonzentration(ByVal sCode As Integer, ByVal wnr As Integer)
         Dim rstkoz As New ADODB.Recordset
-        Dim iZeie As Integer = 0
+        Dim iKonzentration As Integer = 0
 
         Dim sCodescript As String = ""
         sCodescript = "SELECT Buchungmittel.Konzentration"
@@ -396,15 +396,15 @@ Public Class frmMain
             ' Takes the concentration of the first Mittel row returned, and NULL or empty counts
             ' as 1. Without Mittel rows the booking gets 0.
             If IstNull(rstkoz.Fields("konzentration").Value) = "" Then
-                iZeie = 1
+                iKonzentration = 1
             Else
-                iZeie = IstNull(rstkoz.Fields("konzentration").Value)
+                iKonzentration = IstNull(rstkoz.Fields("konzentration").Value)
             End If
         End If
         rstkoz.Close()
         rstkoz.Open("Select * from buchung where buchungsnr =" & sCode & " and wirtschaftsjahr =" & wnr, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         If rstkoz.EOF = False And rstkoz.BOF = False Then
-            rstkoz.Fields("Konzentration").Value = iZeie
+            rstkoz.Fields("Konzentration").Value = iKonzentration
             rstkoz.Update()
         End If
         rstkoz.Close()
