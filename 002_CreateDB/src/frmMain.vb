@@ -314,7 +314,7 @@ Public Class frmMain
     ''' </summary>
     Private Function CalcGesamtflaecheAuszahelung(ByVal sCode As String, ByVal wnr As Integer) As Single
         Dim rstrecalcfl As New ADODB.Recordset
-        Dim sGesmat As Single = 0
+        Dim sGesamt As Single = 0
         Dim scodewiesenabschnitte As String = ""
         Dim sWecodecode As String = ""
 
@@ -335,10 +335,10 @@ Public Class frmMain
         rstrecalcfl.Open(scodewiesenabschnitte, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         If rstrecalcfl.EOF = False And rstrecalcfl.BOF = False Then
 
-            sGesmat = rstrecalcfl.Fields("gflaeche").Value
+            sGesamt = rstrecalcfl.Fields("gflaeche").Value
         End If
         rstrecalcfl.Close()
-        CalcGesamtflaecheAuszahelung = sGesmat
+        CalcGesamtflaecheAuszahelung = sGesamt
     End Function
 
     Private Sub CopyKonz()
@@ -616,19 +616,19 @@ Public Class frmMain
     End Sub
     Private Function CalcGesamtflaeche(ByVal sCode As Integer, ByVal wnr As Integer) As Single
         Dim rstrecalcfl As New ADODB.Recordset
-        Dim sGesmat As Single = 0
+        Dim sGesamt As Single = 0
 
         rstrecalcfl.Open("SELECT flaeche FROM buchungwiesenabschnitte where buchungsnr =" & sCode & " and wirtschaftsjahr = " & wnr, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         If rstrecalcfl.EOF = False And rstrecalcfl.BOF = False Then
             Do
-                sGesmat += rstrecalcfl.Fields("flaeche").Value
+                sGesamt += rstrecalcfl.Fields("flaeche").Value
 
 
                 rstrecalcfl.MoveNext()
             Loop Until rstrecalcfl.EOF = True
         End If
         rstrecalcfl.Close()
-        CalcGesamtflaeche = sGesmat
+        CalcGesamtflaeche = sGesamt
     End Function
 
     Private Sub savebuchunghl()
