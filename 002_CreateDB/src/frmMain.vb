@@ -51,7 +51,6 @@ Public Class frmMain
         Dim iniini As New IniFile
         Dim rstimp As New ADODB.Recordset
         Dim Ini As New IniFile
-        Dim scomp As String = ""
         Dim sHome As String = ""
         Dim sAppdata As String = ""
         iniini.FileName = "c:\Dalnerio\daten.ini"
@@ -70,8 +69,7 @@ Public Class frmMain
             ' is fixed under the home drive.
             sHome = System.Environment.GetEnvironmentVariable("HOMEDRIVE") & System.Environment.GetEnvironmentVariable("HOMEPATH")
             sAppdata = System.Environment.GetEnvironmentVariable("HOMEDRIVE") & "\dalnerio\datenbanken"
-            scomp = sHome & "\dbconfig.ini"
-            Ini.FileName = scomp
+            Ini.FileName = sHome & "\dbconfig.ini"
             sDbname = Ini.ReadString("Server", "Dbname:")
         Else
             sDbname = "Dalnerio"
@@ -413,15 +411,13 @@ Public Class frmMain
 
     Private Sub CreateDB()
         Dim Ini As New IniFile
-        Dim scomp As String = ""
         Dim sHome As String = ""
         Dim sAppdata As String = ""
         ' Reread the name so the button path also uses the current dbconfig.ini.
         If sAccess <> 1 Then
             sHome = System.Environment.GetEnvironmentVariable("HOMEDRIVE") & System.Environment.GetEnvironmentVariable("HOMEPATH")
             sAppdata = System.Environment.GetEnvironmentVariable("HOMEDRIVE") & "\dalnerio\datenbanken"
-            scomp = sHome & "\dbconfig.ini"
-            Ini.FileName = scomp
+            Ini.FileName = sHome & "\dbconfig.ini"
             sDbname = Ini.ReadString("Server", "Dbname:")
         End If
         Try
