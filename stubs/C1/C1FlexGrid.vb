@@ -854,7 +854,7 @@ Namespace C1.Win.C1FlexGrid
             If SelectionMode = SelectionModeEnum.ListBox Then MarkRows(row1, row2, True)
         End Sub
 
-        ' In ListBox mode: marks the data rows from r1 to r2, unmarking the others unless keep.
+        ' In ListBox mode: marks the data rows from r1 to r2, unmarking the others when only is set.
         Private Sub MarkRows(ByVal r1 As Integer, ByVal r2 As Integer, ByVal only As Boolean)
             For i As Integer = 0 To _rows.Count - 1
                 Dim inside As Boolean = i >= _rows.Fixed AndAlso i >= Math.Min(r1, r2) AndAlso i <= Math.Max(r1, r2)
