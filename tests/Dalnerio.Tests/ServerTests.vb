@@ -121,7 +121,7 @@ Public Class ServerTests
         End Using
     End Sub
 
-    ' WI-13, VOG branch: the association's lists, split-coded values and farm lookups land in the dwl tables,
+    ' Cadastral data for a VOG farm: the association's lists, split-coded values and farm lookups land in the dwl tables,
     ' also with a login whose user and password hold characters that the address encodes.
     <Fact>
     Public Sub CadastralDataIsDownloadedFromTheAssociation()
@@ -140,7 +140,7 @@ Public Class ServerTests
         Assert.Equal("Tropfbewässerung", Scalar("SELECT BewaesserungArt FROM dwlBewaesserung WHERE BewaesserungCode = 'T'"))
     End Sub
 
-    ' SM-11: products, fertilisers and their master data downloaded with the standard farm's login;
+    ' Products, fertilisers and their master data downloaded with the standard farm's login;
     ' the insert list offers the downloaded products at once, the unit list the units it brought and
     ' each product use once, and the units window opens from the main window's menu (the import's
     ' window is gone).
@@ -198,7 +198,7 @@ Public Class ServerTests
         Assert.Equal("Obsthof Sonnleiten", Scalar("SELECT Name FROM dwlBetriebe WHERE Code = '67-175'"))
     End Sub
 
-    ' DU-06 and DU-07: a soil fertiliser of the positive list takes its nutrients from the
+    ' A soil fertiliser of the positive list takes its nutrients from the
     ' association's addressed object (collections Naehrstoff, Hersteller), inserted and updated.
     <Fact>
     Public Sub FertiliserOfThePositiveListGetsItsNutrients()
@@ -283,7 +283,7 @@ Public Class ServerTests
         conn.Execute("INSERT INTO BuchungPersonen (Code, Buchungsnr, Wirtschaftsjahr, Personencode) VALUES ('BP1', 1, 2026, 'P1')")
     End Sub
 
-    ' GG-04 and GG-09: the treatment sent with the logbook comes back among the measures fetched.
+    ' The treatment sent with the logbook comes back among the measures fetched.
     <Fact>
     Public Sub LogbookSentComesBackAsTheMeasuresSent()
         TestRun.Open()
@@ -309,7 +309,7 @@ Public Class ServerTests
         Assert.Equal(5.0, Scalar("SELECT bruehmenge FROM getmassnahme WHERE code = '12026'"))
     End Sub
 
-    ' GG-04: without a herbicide treatment in the period the send asks whether to report none done;
+    ' Without a herbicide treatment in the period the send asks whether to report none done;
     ' No reports nothing.
     <Fact>
     Public Sub NoTreatmentsFoundAreNotReportedWhenAnsweredNo()
@@ -338,7 +338,7 @@ Public Class ServerTests
         conn.Execute("INSERT INTO BluehErnteBeginn (Code, Wirtschaftsjahr, WiesenabschnittCode, Bluehbeginn, Bluehende, Erntebeginn, SchaetzungEff, KeineErnte) VALUES ('" & CreateGUID() & "', 2026, 'WAB1', '10.04.2026', '25.04.2026', '01.09.2026', '30', 0)")
     End Sub
 
-    ' GG-04 for VOG: a prepared logbook file sent first (chkJsonImport), then the second submission
+    ' The logbook send for VOG: a prepared logbook file sent first (chkJsonImport), then the second submission
     ' sends what the association holds of it (sAwsUrlGet) together with the treatment since.
     <Fact>
     Public Sub SecondSubmissionTakesWhatTheAssociationHolds()
@@ -370,7 +370,7 @@ Public Class ServerTests
         Assert.Contains("1_67-175", sHeld)
     End Sub
 
-    ' MAIN-06 and MAIN-08 run in a process of their own (TestRun.Alone): the update ends the
+    ' The program update and the remote support run in a process of their own (TestRun.Alone): the update ends the
     ' program, and what the downloaded program says is seen in its output.
     Public Shared Sub UpdateJob()
         TestRun.Open()
@@ -404,7 +404,7 @@ Public Class ServerTests
         Assert.Equal(0, nExit)
     End Sub
 
-    ' MAIN-03: Tools > Datenbankupdate applies the schema it downloads (the files beside the
+    ' Tools > Datenbankupdate applies the schema it downloads (the files beside the
     ' program are kept and put back: the download replaces them).
     <Fact>
     Public Sub DatenbankupdateAppliesTheDownloadedSchema()

@@ -79,7 +79,7 @@ Public Class frmGlobalGapDruckenTests
         End Using
     End Sub
 
-    ' --- The checks and prints before sending (GG-03, GG-11..GG-31) ---
+    ' --- The checks and prints before sending ---
 
     ''' <summary>Farm B1 (GARVIVO member) with Gap section WAB1 (Leitenacker/Gala 2015, 5000 m², 400 m) and two
     ''' products: Score (substance 2444 Difenoconazol, group 3 Triazole, max. one use) and Cuprozin (2486 copper,
@@ -554,7 +554,7 @@ Public Class frmGlobalGapDruckenTests
         End Using
     End Sub
 
-    ' GG-04, GG-10: what the send and the portal login check before they reach the association.
+    ' What the send and the portal login check before they reach the association.
     <Fact>
     Public Sub SendAndPortalLoginWantTheSubmissionTimeAndTheFarmsLogbookUser()
         Spritzungen()

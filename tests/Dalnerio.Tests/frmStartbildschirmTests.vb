@@ -18,7 +18,7 @@ Public Class frmStartbildschirmTests
         Assert.False(FormIsLoaded("frmStartbildschirm"))
     End Sub
 
-    ' MAIN-10: the tray's "Dalnerio 2.0 Info" shows the name and version that the splash shows.
+    ' The tray's "Dalnerio 2.0 Info" shows the name and version that the splash shows.
     <Fact>
     Public Sub TrayInfoShowsTheSplashScreensNameAndVersion()
         TestRun.Open()
