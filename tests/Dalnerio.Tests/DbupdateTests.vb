@@ -7,7 +7,7 @@ Option Explicit On
 Public Class DbupdateTests
     Private Shared Function HasTable(ByVal c As Connection, ByVal sTable As String) As Boolean
         Dim rs As New Recordset
-        rs.Open("SELECT COUNT(*) FROM sqlite_master WHERE type = 'table' AND name = '" & sTable & "'", c, 0, 1)
+        rs.Open("SELECT COUNT(*) FROM sqlite_master WHERE type = 'table' AND name = '" & sTable & "'", c, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
         HasTable = rs.Fields(0).Value = 1
         rs.Close()
     End Function
@@ -51,7 +51,7 @@ Public Class DbupdateTests
             dbupdate("")
             Assert.Empty(d.Seen)
         End Using
-        Assert.Equal(0, conn.State)
+        Assert.Equal(ObjectStateEnum.adStateClosed, conn.State)
         Connection_Open("Backup")
         Assert.True(HasTable(conn, "Lieferanten"))
     End Sub

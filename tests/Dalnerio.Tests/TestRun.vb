@@ -17,7 +17,7 @@ Public Module TestRun
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
             f.Dispose()
         Next
-        If conn.State <> 0 Then conn.Close()
+        If conn.State <> ObjectStateEnum.adStateClosed Then conn.Close()
         sAppPath = sRun
         Connection_Open("Backup")
         conn.Execute("INSERT INTO Einstellungen (Wirtschaftsjahr, showassistent) VALUES (" & nJahr & ", -1)")

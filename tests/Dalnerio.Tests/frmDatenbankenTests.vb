@@ -59,7 +59,7 @@ Public Class frmDatenbankenTests
         Assert.True(File.Exists(Path.Combine(sRun, "backup", "Dalneriobackup.mdb")))
         c.Open("Provider = Microsoft.Jet.OLEDB.4.0;Data Source = " & Path.Combine(sRun, "Hof.mdb"))
         Dim rs As New Recordset
-        rs.Open("SELECT (SELECT group_concat(wirtschaftsjahr) FROM Einstellungen) || '|' || (SELECT COUNT(*) FROM Tatigkeiten) || '|' || (SELECT group_concat(Code) FROM (SELECT Code FROM Maschinen UNION ALL SELECT Code FROM Personen UNION ALL SELECT Code FROM Mittel UNION ALL SELECT Code FROM Betriebe UNION ALL SELECT Code FROM Wiesenabschnitte UNION ALL SELECT Code FROM Wiesen UNION ALL SELECT Code FROM MittelWirkstoffe UNION ALL SELECT Code FROM MittelNaehrstoffe UNION ALL SELECT Code FROM MittelEinsatzgrund))", c, 0, 1)
+        rs.Open("SELECT (SELECT group_concat(wirtschaftsjahr) FROM Einstellungen) || '|' || (SELECT COUNT(*) FROM Tatigkeiten) || '|' || (SELECT group_concat(Code) FROM (SELECT Code FROM Maschinen UNION ALL SELECT Code FROM Personen UNION ALL SELECT Code FROM Mittel UNION ALL SELECT Code FROM Betriebe UNION ALL SELECT Code FROM Wiesenabschnitte UNION ALL SELECT Code FROM Wiesen UNION ALL SELECT Code FROM MittelWirkstoffe UNION ALL SELECT Code FROM MittelNaehrstoffe UNION ALL SELECT Code FROM MittelEinsatzgrund))", c, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
         Assert.Equal("2026|12|M1,P1,12,B1,W1,WI,MittelWirkstoffe1,MittelWirkstoffe2,MittelNaehrstoffe1,MittelNaehrstoffe2,MittelEinsatzgrund1,MittelEinsatzgrund2", rs.Fields(0).Value)
         rs.Close()
         c.Close()
@@ -71,7 +71,7 @@ Public Class frmDatenbankenTests
         Using d As New Dialogs, f As frmDatenbanken = Open()
             f.cmdSelect.PerformClick()
             Assert.Contains("Datenbankauswahl: Bitte wählen Sie eine Datenbank !", d.Seen)
-            Assert.Equal(1, conn.State)
+            Assert.Equal(ObjectStateEnum.adStateOpen, conn.State)
         End Using
     End Sub
 

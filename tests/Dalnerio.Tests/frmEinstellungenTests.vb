@@ -142,7 +142,7 @@ Public Class frmEinstellungenTests
         Dim c As New Connection
         c.Open("Provider = Microsoft.Jet.OLEDB.4.0;Data Source = " & sOld)
         Dim rs As New Recordset
-        rs.Open("SELECT group_concat(Buchungsnr, ',') FROM (SELECT Buchungsnr FROM tblBuchung ORDER BY BuchungsID)", c, 0, 1)
+        rs.Open("SELECT group_concat(Buchungsnr, ',') FROM (SELECT Buchungsnr FROM tblBuchung ORDER BY BuchungsID)", c, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
         Assert.Equal("2,1,4", rs.Fields(0).Value)
         rs.Close()
         c.Close()
@@ -352,7 +352,7 @@ Public Class frmEinstellungenTests
             Raise(f.lblBuchungsarteinstellen, "OnDoubleClick", EventArgs.Empty)
             Assert.True(f.cmdConnectionOpen.Visible)
             ClickOnTab(f.cmdConnectionClose)
-            Assert.Equal(0, conn.State)
+            Assert.Equal(ObjectStateEnum.adStateClosed, conn.State)
         End Using
     End Sub
 
