@@ -853,17 +853,17 @@ Public Class frmBuchungenTests
         Using d As New Dialogs, b As frmBuchungen = Open()
             b.cmdNew.PerformClick()
             b.SetWiesen("WA1" & vbLf, 0, 8, "8" & vbLf)
-            Dim nGefunden As String = ""
+            Dim sGefunden As String = ""
             WhenShown(Of frmDiaMittel)(Sub(f)
                                           f.txtSucheMittel.Text = "Del"
                                           f.cmdSucheMittel.PerformClick()
-                                          nGefunden = f.lblMittelCount.Text
+                                          sGefunden = f.lblMittelCount.Text
                                           ClickCell(f.grdMittel, 1, 1)
                                           f.cboEinsatz.SelectedIndex = 1
                                           f.cmdSetData.PerformClick()
                                       End Sub)
             b.cmdShowDiaMittelMaterial.PerformClick()
-            Assert.Equal("1 Mittel/Dünger vorhanden", nGefunden)
+            Assert.Equal("1 Mittel/Dünger vorhanden", sGefunden)
             Assert.Equal({"M1", "Schorf"}, {b.grdMittel(1, 1), b.grdMittel(1, 10)})
             Assert.Equal(0.4, Math.Round(CDbl(b.grdMittel(1, 7)), 3))
         End Using
