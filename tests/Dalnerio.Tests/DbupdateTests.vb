@@ -44,7 +44,7 @@ Public Class DbupdateTests
 
     <Fact>
     Public Sub TheStartUpdateMendsTheDatabaseBeforeItIsOpened()
-        Dim sRun = TestRun.Open()
+        TestRun.Open()
         conn.Execute("DROP TABLE Lieferanten")
         conn.Close()
         Using d As New Dialogs

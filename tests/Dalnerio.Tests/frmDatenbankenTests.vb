@@ -67,7 +67,7 @@ Public Class frmDatenbankenTests
 
     <Fact>
     Public Sub LoadingAFarmWithoutChoosingOneIsRefused()
-        Dim sRun = TestRun.Open()
+        TestRun.Open()
         Using d As New Dialogs, f As frmDatenbanken = Open()
             f.cmdSelect.PerformClick()
             Assert.Contains("Datenbankauswahl: Bitte wählen Sie eine Datenbank !", d.Seen)
