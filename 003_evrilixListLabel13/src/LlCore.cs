@@ -619,9 +619,8 @@ namespace evrilix.ListLabel13
             StringBuilder s = new StringBuilder(formulaText, m_BufferSize);
             int rtVar = _LlDlgEditLineEx(m_hJob, handle, s, s.Capacity, returnType, title, useFields, 0);
 
-            // This restore does not run if the native call throws before it. The native call
-            // returns a code, so the restore always runs. CheckReturn comes only after this
-            // restore.
+            // The option is put back before CheckReturn, so an error code from the editor still
+            // restores it.
             if (useFields)
                 this.LlSetOption(LlOption.AddVarsToFields, oldValue);
 
