@@ -161,7 +161,7 @@ Partial Public Class frmMain
     ''' Each menu handler keeps one instance per window. It creates an MDI child when none is found,
     ''' or else brings the existing one to the front.
     ''' </summary>
-    Private Sub KloneSortneToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles KulturKloneSortenToolStripMenuItem.Click
+    Private Sub KulturKloneSortenToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles KulturKloneSortenToolStripMenuItem.Click
         ' The name passed to FindForms is not the class name (frmKloneSorten). It has to be the
         ' name FindForms matches for this window, or every click opens another copy.
         If FindForms("frmKlone") = False Then
@@ -183,7 +183,7 @@ Partial Public Class frmMain
         End If
     End Sub
 
-    Private Sub mnuWiesen_Click(sender As System.Object, e As System.EventArgs) Handles WiesenAbschnitteToolStripMenuItem.Click
+    Private Sub WiesenAbschnitteToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles WiesenAbschnitteToolStripMenuItem.Click
         If DalnerioMod.FindForms("frmWiesen") = False Then
             fWiesen = New frmWiesen
             fWiesen.MdiParent = Me
