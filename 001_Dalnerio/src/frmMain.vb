@@ -204,13 +204,13 @@ Partial Public Class frmMain
         AppContext.SetSwitch("Switch.System.Net.DontEnableSystemDefaultTlsVersions", False)
 
         ' Fügen Sie Initialisierungen nach dem InitializeComponent()-Aufruf hinzu.
-        Dim recPreis As New ADODB.Recordset
-        Dim bKeineDaten As Boolean
-        bKeineDaten = True
+        Dim recEinstellungen As New ADODB.Recordset
+        Dim bAssistentErledigt As Boolean
+        bAssistentErledigt = True
         Dim objINI As IniFile
-        Dim sVersion As String
+        Dim sNachrichtencenter As String
         Dim sPfad As String
-        sVersion = ""
+        sNachrichtencenter = ""
         sPfad = ""
         Dim sNetInfoArray As ArrayList
 
@@ -220,7 +220,7 @@ Partial Public Class frmMain
         objINI.FileName = sLocalPath & "Daten.ini"
 
         sPfad = objINI.ReadString("Server", "Dbpath:")
-        sVersion = objINI.ReadString("Update", "Nachrichtencenter:")
+        sNachrichtencenter = objINI.ReadString("Update", "Nachrichtencenter:")
         ' Defaults to "1" when the ini has no entry. With 0, Load hides the admin menus and the
         ' title shows the DB name instead of the path.
         sAccess = objINI.ReadString("Server", "Access:", "1")
@@ -249,7 +249,7 @@ Partial Public Class frmMain
         End If
 
         ' The database update runs before the connection is opened below.
-        If sVersion = "1" Then
+        If sNachrichtencenter = "1" Then
             dbupdate("")
         End If
 
@@ -257,39 +257,39 @@ Partial Public Class frmMain
 
         ' A one-time reset of mittelhinweise, done only for this product version when the
         ' Nachrichtencenter flag is "1".
-        If sVersion = "1" And Application.ProductVersion = "2.1.5.0" Then
-            recPreis.Open("SELECT * FROM Einstellungen", conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
-            If (Not recPreis.EOF And Not recPreis.BOF) Then
-                recPreis.Fields.Item("mittelhinweise").Value = False
-                recPreis.Update()
+        If sNachrichtencenter = "1" And Application.ProductVersion = "2.1.5.0" Then
+            recEinstellungen.Open("SELECT * FROM Einstellungen", conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
+            If (Not recEinstellungen.EOF And Not recEinstellungen.BOF) Then
+                recEinstellungen.Fields.Item("mittelhinweise").Value = False
+                recEinstellungen.Update()
             End If
-            recPreis.Close()
+            recEinstellungen.Close()
         End If
 
-        recPreis.Open("SELECT * FROM Einstellungen", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
-        If (Not recPreis.EOF And Not recPreis.BOF) Then
-            bMultidb = DalnerioMod.IstNullB(recPreis.Fields.Item("multidb").Value)
+        recEinstellungen.Open("SELECT * FROM Einstellungen", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
+        If (Not recEinstellungen.EOF And Not recEinstellungen.BOF) Then
+            bMultidb = DalnerioMod.IstNullB(recEinstellungen.Fields.Item("multidb").Value)
         End If
 
-        recPreis.Close()
+        recEinstellungen.Close()
 
-        recPreis.Open("SELECT showassistent, wirtschaftsjahr FROM Einstellungen", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
-        ' An empty Einstellungen table gets a first row with the current year. bKeineDaten False
-        ' then opens the setup wizard below.
-        If recPreis.EOF And recPreis.BOF Then
-            recPreis.AddNew()
-            recPreis.Fields.Item("Wirtschaftsjahr").Value = Year(Now)
-            recPreis.Update()
+        recEinstellungen.Open("SELECT showassistent, wirtschaftsjahr FROM Einstellungen", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
+        ' An empty Einstellungen table gets a first row with the current year. bAssistentErledigt
+        ' False then opens the setup wizard below.
+        If recEinstellungen.EOF And recEinstellungen.BOF Then
+            recEinstellungen.AddNew()
+            recEinstellungen.Fields.Item("Wirtschaftsjahr").Value = Year(Now)
+            recEinstellungen.Update()
             nWirtschaftsJahr = Year(Now)
-            bKeineDaten = False
+            bAssistentErledigt = False
         Else
             ' Otherwise the wizard opens only when showassistent maps to False.
-            bKeineDaten = DalnerioMod.IstNullB(recPreis.Fields.Item("showassistent").Value)
-            nWirtschaftsJahr = DalnerioMod.IstNull(recPreis.Fields.Item("Wirtschaftsjahr").Value)
+            bAssistentErledigt = DalnerioMod.IstNullB(recEinstellungen.Fields.Item("showassistent").Value)
+            nWirtschaftsJahr = DalnerioMod.IstNull(recEinstellungen.Fields.Item("Wirtschaftsjahr").Value)
         End If
-        recPreis.Close()
+        recEinstellungen.Close()
 
-        If bKeineDaten = False Then
+        If bAssistentErledigt = False Then
             If FindForms("frmassistent") = False Then
                 fAssistent = New frmAssistent
                 fAssistent.MdiParent = Me
