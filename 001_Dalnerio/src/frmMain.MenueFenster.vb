@@ -166,10 +166,8 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub DatenbankUploadFürKontrolleToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles DatenbankUploadFürKontrolleToolStripMenuItem.Click
-        Dim sGuid As String
         ' Each upload creates a new GUID and passes it to DatenUploadKontrolle.
-        sGuid = CreateGUID()
-        DatenUploadKontrolle(sGuid)
+        DatenUploadKontrolle(CreateGUID())
     End Sub
 
     Private Sub DatenbankDownloadNachKontrolleToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles DatenbankDownloadNachKontrolleToolStripMenuItem.Click

@@ -212,10 +212,8 @@ Partial Public Class frmMain
         Dim sPfad As String
         sNachrichtencenter = ""
         sPfad = ""
-        Dim sNetInfoArray As ArrayList
 
         objINI = New IniFile
-        sNetInfoArray = New ArrayList
 
         objINI.FileName = sLocalPath & "Daten.ini"
 
@@ -314,13 +312,10 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub tsBuchungen_Click(sender As System.Object, e As System.EventArgs) Handles tsBuchungen.Click
-        Dim bValueMittel As Boolean
-
         ' MittelCodeKontrolle runs only when a new window would be opened. An already open window
         ' is brought forward without this check. If the check fails, nothing is opened.
         If FindForms("frmBuchungen") = False Then
-            bValueMittel = MittelCodeKontrolle()
-            If bValueMittel = False Then Exit Sub
+            If MittelCodeKontrolle() = False Then Exit Sub
             fBuchungen = New frmBuchungen
             fBuchungen.MdiParent = Me
             fBuchungen.Show()
@@ -440,12 +435,9 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub LagerToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles LagerToolStripMenuItem.Click
-        Dim bValueMittel As Boolean
-
         ' Uses the same MittelCodeKontrolle gate as the bookings window.
         If (DalnerioMod.FindForms("frmLager") = False) Then
-            bValueMittel = MittelCodeKontrolle()
-            If bValueMittel = False Then Exit Sub
+            If MittelCodeKontrolle() = False Then Exit Sub
             fLager = New frmLager
             fLager.MdiParent = Me
             fLager.Show()
