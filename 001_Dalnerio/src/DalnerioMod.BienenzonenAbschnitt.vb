@@ -31,7 +31,7 @@ Partial Module DalnerioMod
         Dim bZone As Boolean
         ' Zone periods come from bienenzonen by code. When no row exists, that zone is not
         ' checked, whatever d1start/d1end hold.
-        der_rs.Open("select * from bienenzonen where code='1'", conn, 0, LockTypeEnum.adLockOptimistic)
+        der_rs.Open("select * from bienenzonen where code='1'", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockOptimistic)
         bZone = Not der_rs.EOF And Not der_rs.BOF
         Try
         If bZone Then
@@ -99,8 +99,8 @@ Partial Module DalnerioMod
         ' HAVING works here because WiesenabschnittCode is a grouped column.
         db_edit1txt = db_edit1txt & " AND (BuchungWiesenabschnitte.WiesenabschnittCode = '" & Replace(wabcode, "'", "''") & "')"
         db_edit1txt = db_edit1txt & " ORDER BY Wiesen.Wiesenname, Sorten.Sortenname"
-        ' Opened with cursor type 0 (forward-only), so the loop can only advance with MoveNext.
-        If bZone Then buchungen.Open(db_edit1txt, conn, 0, LockTypeEnum.adLockPessimistic)
+        ' Opened forward-only, so the loop can only advance with MoveNext.
+        If bZone Then buchungen.Open(db_edit1txt, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
         ' An empty result has both EOF and BOF set, and the zone then adds nothing.
         If bZone AndAlso Not buchungen.EOF AndAlso Not buchungen.BOF Then
             Do Until buchungen.EOF
@@ -114,7 +114,7 @@ Partial Module DalnerioMod
         End If
         ' Closed before the next zone reuses the same object.
         If bZone Then buchungen.Close()
-        der_rs.Open("select * from bienenzonen where code='2'", conn, 0, LockTypeEnum.adLockOptimistic)
+        der_rs.Open("select * from bienenzonen where code='2'", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockOptimistic)
         bZone = Not der_rs.EOF And Not der_rs.BOF
         Try
         If bZone Then
@@ -162,7 +162,7 @@ Partial Module DalnerioMod
         End If
         db_edit1txt = db_edit1txt & " AND (BuchungWiesenabschnitte.WiesenabschnittCode = '" & Replace(wabcode, "'", "''") & "')"
         db_edit1txt = db_edit1txt & " ORDER BY Wiesen.Wiesenname, Sorten.Sortenname"
-        If bZone Then buchungen.Open(db_edit1txt, conn, 0, LockTypeEnum.adLockPessimistic)
+        If bZone Then buchungen.Open(db_edit1txt, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
         If bZone AndAlso Not buchungen.EOF AndAlso Not buchungen.BOF Then
             Do Until buchungen.EOF
                 fehler = fehler & " " & "Falscher Zeitraum - Zone 500-750 m: Einsatz am " & buchungen.Fields("Buchungsdatum").Value & " - Zonenverbot vom: " & bienezoneStart & " - " & bienezoneEnd & " - " & buchungen.Fields("Bezeichnung").Value & " - " & buchungen.Fields("wirkstoff").Value & ": " & buchungen.Fields("wiesenname").Value & " " & buchungen.Fields("sortenname").Value & " " & buchungen.Fields("pflanzdatum").Value & vbCrLf
@@ -170,7 +170,7 @@ Partial Module DalnerioMod
             Loop
         End If
         If bZone Then buchungen.Close()
-        der_rs.Open("select * from bienenzonen where code='3'", conn, 0, LockTypeEnum.adLockOptimistic)
+        der_rs.Open("select * from bienenzonen where code='3'", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockOptimistic)
         bZone = Not der_rs.EOF And Not der_rs.BOF
         Try
         If bZone Then
@@ -216,7 +216,7 @@ Partial Module DalnerioMod
         End If
         db_edit1txt = db_edit1txt & " AND (BuchungWiesenabschnitte.WiesenabschnittCode = '" & Replace(wabcode, "'", "''") & "')"
         db_edit1txt = db_edit1txt & " ORDER BY Wiesen.Wiesenname, Sorten.Sortenname"
-        If bZone Then buchungen.Open(db_edit1txt, conn, 0, LockTypeEnum.adLockPessimistic)
+        If bZone Then buchungen.Open(db_edit1txt, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
         If bZone AndAlso Not buchungen.EOF AndAlso Not buchungen.BOF Then
             Do Until buchungen.EOF
                 fehler = fehler & " " & "Falscher Zeitraum - Zone über 750m VOG: Einsatz am " & buchungen.Fields("Buchungsdatum").Value & " - Zonenverbot vom: " & bienezoneStart & " - " & bienezoneEnd & " - " & buchungen.Fields("Bezeichnung").Value & " - " & buchungen.Fields("wirkstoff").Value & ": " & buchungen.Fields("wiesenname").Value & " " & buchungen.Fields("sortenname").Value & " " & buchungen.Fields("pflanzdatum").Value & vbCrLf
@@ -224,7 +224,7 @@ Partial Module DalnerioMod
             Loop
         End If
         If bZone Then buchungen.Close()
-        der_rs.Open("select * from bienenzonen where code='4'", conn, 0, LockTypeEnum.adLockOptimistic)
+        der_rs.Open("select * from bienenzonen where code='4'", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockOptimistic)
         bZone = Not der_rs.EOF And Not der_rs.BOF
         Try
         If bZone Then
@@ -273,7 +273,7 @@ Partial Module DalnerioMod
         End If
         db_edit1txt = db_edit1txt & " AND (BuchungWiesenabschnitte.WiesenabschnittCode = '" & Replace(wabcode, "'", "''") & "')"
         db_edit1txt = db_edit1txt & " ORDER BY Wiesen.Wiesenname, Sorten.Sortenname"
-        If bZone Then buchungen.Open(db_edit1txt, conn, 0, LockTypeEnum.adLockPessimistic)
+        If bZone Then buchungen.Open(db_edit1txt, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
         If bZone AndAlso Not buchungen.EOF AndAlso Not buchungen.BOF Then
             Do Until buchungen.EOF
                 fehler = fehler & " " & "Falscher Zeitraum -  Zone 800m-1000m GARVIVO: Einsatz am " & buchungen.Fields("Buchungsdatum").Value & " - Zonenverbot vom: " & bienezoneStart & " - " & bienezoneEnd & " - " & buchungen.Fields("Bezeichnung").Value & " - " & buchungen.Fields("wirkstoff").Value & ": " & buchungen.Fields("wiesenname").Value & " " & buchungen.Fields("sortenname").Value & " " & buchungen.Fields("pflanzdatum").Value & vbCrLf
@@ -281,7 +281,7 @@ Partial Module DalnerioMod
             Loop
         End If
         If bZone Then buchungen.Close()
-        der_rs.Open("select * from bienenzonen where code='5'", conn, 0, LockTypeEnum.adLockOptimistic)
+        der_rs.Open("select * from bienenzonen where code='5'", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockOptimistic)
         bZone = Not der_rs.EOF And Not der_rs.BOF
         Try
         If bZone Then
@@ -328,7 +328,7 @@ Partial Module DalnerioMod
         End If
         db_edit1txt = db_edit1txt & " AND (BuchungWiesenabschnitte.WiesenabschnittCode = '" & Replace(wabcode, "'", "''") & "')"
         db_edit1txt = db_edit1txt & " ORDER BY Wiesen.Wiesenname, Sorten.Sortenname"
-        If bZone Then buchungen.Open(db_edit1txt, conn, 0, LockTypeEnum.adLockPessimistic)
+        If bZone Then buchungen.Open(db_edit1txt, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
         If bZone AndAlso Not buchungen.EOF AndAlso Not buchungen.BOF Then
             Do Until buchungen.EOF
                 fehler = fehler & " " & "Falscher Zeitraum -  Zone 500m-800m GARVIVO: Einsatz am " & buchungen.Fields("Buchungsdatum").Value & " - Zonenverbot vom: " & bienezoneStart & " - " & bienezoneEnd & " - " & buchungen.Fields("Bezeichnung").Value & " - " & buchungen.Fields("wirkstoff").Value & ": " & buchungen.Fields("wiesenname").Value & " " & buchungen.Fields("sortenname").Value & " " & buchungen.Fields("pflanzdatum").Value & vbCrLf
@@ -336,7 +336,7 @@ Partial Module DalnerioMod
             Loop
         End If
         If bZone Then buchungen.Close()
-        der_rs.Open("select * from bienenzonen where code='6'", conn, 0, LockTypeEnum.adLockOptimistic)
+        der_rs.Open("select * from bienenzonen where code='6'", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockOptimistic)
         bZone = Not der_rs.EOF And Not der_rs.BOF
         Try
         If bZone Then
@@ -381,7 +381,7 @@ Partial Module DalnerioMod
         End If
         db_edit1txt = db_edit1txt & " AND (BuchungWiesenabschnitte.WiesenabschnittCode = '" & Replace(wabcode, "'", "''") & "')"
         db_edit1txt = db_edit1txt & " ORDER BY Wiesen.Wiesenname, Sorten.Sortenname"
-        If bZone Then buchungen.Open(db_edit1txt, conn, 0, LockTypeEnum.adLockPessimistic)
+        If bZone Then buchungen.Open(db_edit1txt, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
         If bZone AndAlso Not buchungen.EOF AndAlso Not buchungen.BOF Then
             Do Until buchungen.EOF
                 fehler = fehler & " " & "Falscher Zeitraum -  Zone über 1000m GARVIVO: Einsatz am " & buchungen.Fields("Buchungsdatum").Value & " - Zonenverbot vom: " & bienezoneStart & " - " & bienezoneEnd & " - " & buchungen.Fields("Bezeichnung").Value & " - " & buchungen.Fields("wirkstoff").Value & ": " & buchungen.Fields("wiesenname").Value & " " & buchungen.Fields("sortenname").Value & " " & buchungen.Fields("pflanzdatum").Value & vbCrLf

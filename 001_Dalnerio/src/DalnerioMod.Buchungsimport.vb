@@ -60,7 +60,7 @@ Partial Module DalnerioMod
 
         ' Source rows are read forward only and read-only. Writes go through conn, the main
         ' database.
-        rs.Open("SELECT * FROM buchung " & listword, con_temp, 0, 1)
+        rs.Open("SELECT * FROM buchung " & listword, con_temp, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
         rs1 = New ADODB.Recordset
         Dim listvar As String = ""
 
@@ -78,7 +78,7 @@ Partial Module DalnerioMod
                 ' The booking is matched in the main database by number and date, then updated in
                 ' place, or added when absent. With several matches only the first is overwritten.
                 ' The source date goes back in as text and is parsed by DateValue.
-                rsBuchung.Open("SELECT * FROM Buchung where buchungsnr =" & NumLiteral(rs.Fields("buchungsnr").Value) & " and buchungsdatum =  datevalue('" & Replace(rs.Fields("buchungsdatum").Value & "", "'", "''") & "')", conn, 0, 2)
+                rsBuchung.Open("SELECT * FROM Buchung where buchungsnr =" & NumLiteral(rs.Fields("buchungsnr").Value) & " and buchungsdatum =  datevalue('" & Replace(rs.Fields("buchungsdatum").Value & "", "'", "''") & "')", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
 
                 If rsBuchung.EOF And rsBuchung.BOF Then
 
@@ -116,7 +116,7 @@ Partial Module DalnerioMod
 
                 ' Child rows are matched to the booking by number and season, not by date. So
                 ' every child row in the exchange file with this number and season is copied.
-                rsBuchung.Open("SELECT * FROM Buchungwiesenabschnitte where buchungsnr =" & NumLiteral(rs.Fields("buchungsnr").Value) & " and wirtschaftsjahr =" & NumLiteral(rs.Fields("wirtschaftsjahr").Value), con_temp, 0, 2)
+                rsBuchung.Open("SELECT * FROM Buchungwiesenabschnitte where buchungsnr =" & NumLiteral(rs.Fields("buchungsnr").Value) & " and wirtschaftsjahr =" & NumLiteral(rs.Fields("wirtschaftsjahr").Value), con_temp, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
 
                 If Not rsBuchung.EOF And Not rsBuchung.BOF Then
                     Do
@@ -129,7 +129,7 @@ Partial Module DalnerioMod
                                            " AND wirtschaftsjahr =" & NumLiteral(rsBuchung.Fields("wirtschaftsjahr").Value) &
                                            " And wiesenabschnittcode ='" &
                                            Replace(rsBuchung.Fields("wiesenabschnittcode").Value & "", "'", "''") &
-                                           "'", conn, 0, 2)
+                                           "'", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
 
                         If rsz1.EOF And rsz1.BOF Then
                             rsz1.AddNew()
@@ -162,7 +162,7 @@ Partial Module DalnerioMod
                 rsBuchung.Close()
 
                 'Buchung Personen import
-                rsBuchung.Open("SELECT * FROM BuchungPersonen where buchungsnr =" & NumLiteral(rs.Fields("buchungsnr").Value) & " and wirtschaftsjahr =" & NumLiteral(rs.Fields("wirtschaftsjahr").Value), con_temp, 0, 2)
+                rsBuchung.Open("SELECT * FROM BuchungPersonen where buchungsnr =" & NumLiteral(rs.Fields("buchungsnr").Value) & " and wirtschaftsjahr =" & NumLiteral(rs.Fields("wirtschaftsjahr").Value), con_temp, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
 
 
                 If Not rsBuchung.EOF And Not rsBuchung.BOF Then
@@ -174,7 +174,7 @@ Partial Module DalnerioMod
                                            " AND wirtschaftsjahr =" & NumLiteral(rsBuchung.Fields("wirtschaftsjahr").Value) &
                                            " And PersonenCode ='" &
                                            Replace(rsBuchung.Fields("PersonenCode").Value & "", "'", "''") &
-                                           "'", conn, 0, 2)
+                                           "'", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
 
                         If rsz1.EOF And rsz1.BOF Then
                             rsz1.AddNew()
@@ -201,7 +201,7 @@ Partial Module DalnerioMod
                 rsBuchung.Close()
 
                 'Buchung Maschinen import
-                rsBuchung.Open("SELECT * FROM BuchungMaschinen where buchungsnr =" & NumLiteral(rs.Fields("buchungsnr").Value) & " and wirtschaftsjahr =" & NumLiteral(rs.Fields("wirtschaftsjahr").Value), con_temp, 0, 2)
+                rsBuchung.Open("SELECT * FROM BuchungMaschinen where buchungsnr =" & NumLiteral(rs.Fields("buchungsnr").Value) & " and wirtschaftsjahr =" & NumLiteral(rs.Fields("wirtschaftsjahr").Value), con_temp, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
 
                 If Not rsBuchung.EOF And Not rsBuchung.BOF Then
 
@@ -212,7 +212,7 @@ Partial Module DalnerioMod
                                            " AND wirtschaftsjahr =" & NumLiteral(rsBuchung.Fields("wirtschaftsjahr").Value) &
                                            " And Maschinencode ='" &
                                            Replace(rsBuchung.Fields("Maschinencode").Value & "", "'", "''") &
-                                           "'", conn, 0, 2)
+                                           "'", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
 
                         If rsz1.EOF And rsz1.BOF Then
                             rsz1.AddNew()
@@ -239,7 +239,7 @@ Partial Module DalnerioMod
                 'Buchung Mittel import
                 rsBuchung.Close()
 
-                rsBuchung.Open("SELECT * FROM BuchungMittel where buchungsnr =" & NumLiteral(rs.Fields("buchungsnr").Value) & " and wirtschaftsjahr =" & NumLiteral(rs.Fields("wirtschaftsjahr").Value), con_temp, 0, 2)
+                rsBuchung.Open("SELECT * FROM BuchungMittel where buchungsnr =" & NumLiteral(rs.Fields("buchungsnr").Value) & " and wirtschaftsjahr =" & NumLiteral(rs.Fields("wirtschaftsjahr").Value), con_temp, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
 
 
                 If Not rsBuchung.EOF And Not rsBuchung.BOF Then
@@ -251,7 +251,7 @@ Partial Module DalnerioMod
                                            " AND wirtschaftsjahr =" & NumLiteral(rsBuchung.Fields("wirtschaftsjahr").Value) &
                                            " And Mittelcode ='" &
                                            Replace(rsBuchung.Fields("Mittelcode").Value & "", "'", "''") &
-                                           "'", conn, 0, 2)
+                                           "'", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
 
                         If rsz1.EOF And rsz1.BOF Then
                             rsz1.AddNew()
@@ -290,10 +290,10 @@ Partial Module DalnerioMod
                         ' products are copied from the exchange file. Products already present are
                         ' never updated. If the exchange file also lacks the product, nothing is
                         ' copied and the booking line stays as written.
-                        rsz1.Open("Select * from Mittel where code='" & Replace(rsBuchung.Fields("mittelcode").Value & "", "'", "''") & "'", conn, 0, 3)
+                        rsz1.Open("Select * from Mittel where code='" & Replace(rsBuchung.Fields("mittelcode").Value & "", "'", "''") & "'", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockOptimistic)
 
                         If rsz1.EOF And rsz1.BOF Then
-                            rs3.Open("Select * from mittel where code='" & Replace(rsBuchung.Fields("mittelcode").Value & "", "'", "''") & "'", con_temp, 0, 3)
+                            rs3.Open("Select * from mittel where code='" & Replace(rsBuchung.Fields("mittelcode").Value & "", "'", "''") & "'", con_temp, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockOptimistic)
                             If Not rs3.EOF And Not rs3.BOF Then
                                 rsz1.AddNew()
                                 rsz1.Fields("Code").Value = rs3.Fields("code").Value
@@ -361,7 +361,7 @@ Partial Module DalnerioMod
                 ' Material lines are only imported when sart is "ALL". "GAP" and every other value
                 ' skip them.
                 If sart = "ALL" Then
-                    rsBuchung.Open("SELECT * FROM BuchungMaterial where buchungsnr =" & NumLiteral(rs.Fields("buchungsnr").Value) & " and wirtschaftsjahr =" & NumLiteral(rs.Fields("wirtschaftsjahr").Value), con_temp, 0, 2)
+                    rsBuchung.Open("SELECT * FROM BuchungMaterial where buchungsnr =" & NumLiteral(rs.Fields("buchungsnr").Value) & " and wirtschaftsjahr =" & NumLiteral(rs.Fields("wirtschaftsjahr").Value), con_temp, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
 
 
                     If Not rsBuchung.EOF And Not rsBuchung.BOF Then
@@ -373,7 +373,7 @@ Partial Module DalnerioMod
                                     " AND wirtschaftsjahr =" & NumLiteral(rsBuchung.Fields("wirtschaftsjahr").Value) &
                                     " And Materialcode ='" &
                                     Replace(rsBuchung.Fields("Materialcode").Value & "", "'", "''") &
-                                    "'", conn, 0, 2)
+                                    "'", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
 
                             If rsz1.EOF And rsz1.BOF Then
                                 rsz1.AddNew()
@@ -403,7 +403,7 @@ Partial Module DalnerioMod
 
                 'BuchungMittelEinsatzgrund
 
-                rsBuchung.Open("SELECT * FROM BuchungMittelEinsatzgrund where buchungsnr =" & NumLiteral(rs.Fields("buchungsnr").Value) & " and wirtschaftsjahr =" & NumLiteral(rs.Fields("wirtschaftsjahr").Value), con_temp, 0, 2)
+                rsBuchung.Open("SELECT * FROM BuchungMittelEinsatzgrund where buchungsnr =" & NumLiteral(rs.Fields("buchungsnr").Value) & " and wirtschaftsjahr =" & NumLiteral(rs.Fields("wirtschaftsjahr").Value), con_temp, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
 
 
                 If Not rsBuchung.EOF And Not rsBuchung.BOF Then
@@ -412,7 +412,7 @@ Partial Module DalnerioMod
 
 
                         ' Reasons are matched by booking number, season, product code and reason code.
-                        rsz1.Open(ParameterAbfrage("SELECT * FROM BuchungMittelEinsatzgrund WHERE BuchungsNr =" & NumLiteral(IstNull(rsBuchung.Fields("Buchungsnr").Value)) & " AND wirtschaftsjahr =" & NumLiteral(rsBuchung.Fields("wirtschaftsjahr").Value) & " And Mittelcode ='" & Replace(rsBuchung.Fields("Mittelcode").Value & "", "'", "''") & "' And einsatzgrundcode = ?", IstNull(rsBuchung.Fields("einsatzgrundcode").Value)), , 0, 2)
+                        rsz1.Open(ParameterAbfrage("SELECT * FROM BuchungMittelEinsatzgrund WHERE BuchungsNr =" & NumLiteral(IstNull(rsBuchung.Fields("Buchungsnr").Value)) & " AND wirtschaftsjahr =" & NumLiteral(rsBuchung.Fields("wirtschaftsjahr").Value) & " And Mittelcode ='" & Replace(rsBuchung.Fields("Mittelcode").Value & "", "'", "''") & "' And einsatzgrundcode = ?", IstNull(rsBuchung.Fields("einsatzgrundcode").Value)), , ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
 
                         If rsz1.EOF And rsz1.BOF Then
                             rsz1.AddNew()
@@ -443,7 +443,7 @@ Partial Module DalnerioMod
                 ' so it repeats for every imported booking with the same result. If no booking
                 ' passes the filter, harvest runs stay untouched. If the exchange file has none
                 ' for the season, the main database is left with none.
-                rsBuchung.Open("select * from Erntegang where wirtschaftsjahr=" & nWirtschaftsJahr, con_temp, 0, 3)
+                rsBuchung.Open("select * from Erntegang where wirtschaftsjahr=" & nWirtschaftsJahr, con_temp, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockOptimistic)
                 If Not rsBuchung.EOF And Not rsBuchung.BOF Then
 
                     Do
@@ -452,7 +452,7 @@ Partial Module DalnerioMod
                         ' The select only supplies a writable recordset for AddNew, with a dynamic
                         ' cursor and optimistic locking. It is reopened for every row because it
                         ' is closed after each insert.
-                        rsz1.Open("select * from Erntegang where wirtschaftsjahr =" & nWirtschaftsJahr, conn, 2, 3)
+                        rsz1.Open("select * from Erntegang where wirtschaftsjahr =" & nWirtschaftsJahr, conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
                         rsz1.AddNew()
                         rsz1.Fields("Code").Value = rsBuchung.Fields("code").Value
                         rsz1.Fields("Wirtschaftsjahr").Value = rsBuchung.Fields("Wirtschaftsjahr").Value
@@ -473,7 +473,7 @@ Partial Module DalnerioMod
                 ' season, once per imported booking.
                 conn.Execute("Delete from erntegangwiesenabschnitte where wirtschaftsjahr = " & nWirtschaftsJahr)
 
-                rsBuchung.Open("select * from erntegangwiesenabschnitte where wirtschaftsjahr=" & nWirtschaftsJahr, con_temp, 0, 3)
+                rsBuchung.Open("select * from erntegangwiesenabschnitte where wirtschaftsjahr=" & nWirtschaftsJahr, con_temp, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockOptimistic)
 
 
                 If Not rsBuchung.EOF And Not rsBuchung.BOF Then
@@ -481,7 +481,7 @@ Partial Module DalnerioMod
                     Do
 
 
-                        rsz1.Open("select * from erntegangwiesenabschnitte where wirtschaftsjahr =" & nWirtschaftsJahr, conn, 2, 3)
+                        rsz1.Open("select * from erntegangwiesenabschnitte where wirtschaftsjahr =" & nWirtschaftsJahr, conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
 
                         rsz1.AddNew()
                         rsz1.Fields("Code").Value = rsBuchung.Fields("code").Value
@@ -512,7 +512,7 @@ Partial Module DalnerioMod
         listword = "WHERE (Wirtschaftsjahr = " & nWirtschaftsJahr & ") and (Erstellungsdatum > datevalue('" & fromDate & "'))"
         ' Irrigation ignores sart. It always takes every record of the season created strictly
         ' after fromDate.
-        rs.Open("SELECT * FROM Bewaesserungen " & listword, con_temp, 0, 1)
+        rs.Open("SELECT * FROM Bewaesserungen " & listword, con_temp, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
         If Not rs.EOF And Not rs.BOF Then
 
             Do
@@ -520,7 +520,7 @@ Partial Module DalnerioMod
                     ' Irrigation records are matched in the main database by code and creation
                     ' date, then updated or added. With several matches only the first is
                     ' overwritten.
-                    rsBuchung.Open("SELECT * FROM Bewaesserungen where code ='" & Replace(rs.Fields("code").Value & "", "'", "''") & "' and erstellungsdatum =  datevalue('" & Replace(rs.Fields("erstellungsdatum").Value & "", "'", "''") & "')", conn, 0, 2)
+                    rsBuchung.Open("SELECT * FROM Bewaesserungen where code ='" & Replace(rs.Fields("code").Value & "", "'", "''") & "' and erstellungsdatum =  datevalue('" & Replace(rs.Fields("erstellungsdatum").Value & "", "'", "''") & "')", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
 
                     If rsBuchung.EOF And rsBuchung.BOF Then
                         rsBuchung.AddNew()
@@ -543,7 +543,7 @@ Partial Module DalnerioMod
 
                 ' Plot rows of an irrigation record are matched by code and season only. They are
                 ' upserted by plot code and never deleted from the main database.
-                rsBuchung.Open("SELECT * FROM BewaesserungenWiesenabschnitte where code ='" & Replace(rs.Fields("code").Value & "", "'", "''") & "' and wirtschaftsjahr =" & NumLiteral(rs.Fields("wirtschaftsjahr").Value), con_temp, 0, 2)
+                rsBuchung.Open("SELECT * FROM BewaesserungenWiesenabschnitte where code ='" & Replace(rs.Fields("code").Value & "", "'", "''") & "' and wirtschaftsjahr =" & NumLiteral(rs.Fields("wirtschaftsjahr").Value), con_temp, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
 
                 If Not rsBuchung.EOF And Not rsBuchung.BOF Then
                     Do
@@ -554,7 +554,7 @@ Partial Module DalnerioMod
                                  "' AND wirtschaftsjahr =" & NumLiteral(rsBuchung.Fields("wirtschaftsjahr").Value) &
                                  " And wiesenabschnittcode ='" &
                                  Replace(rsBuchung.Fields("wiesenabschnittcode").Value & "", "'", "''") &
-                                 "'", conn, 0, 2)
+                                 "'", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
 
                         If rsz1.EOF And rsz1.BOF Then
                             rsz1.AddNew()

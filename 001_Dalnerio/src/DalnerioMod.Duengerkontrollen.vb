@@ -190,8 +190,8 @@ Partial Module DalnerioMod
         If sAccess = 1 Then mask = -1 Else mask = 1
 
         If MsgBox("Wenn Sie auf 'JA' klicken wird die Referenzfläche aller Wiesenabschnitte festgelegt, es wird immer die grössere Fläche genommen, also Bruttofläche falls diese grösser ist als die Nettofläche und umgekehrt !", MsgBoxStyle.Information + MsgBoxStyle.YesNo, "Festlegen Referenzfläche") = MsgBoxResult.Yes Then
-            ' Cursor 2 is dynamic and lock 3 is optimistic, which the in-place Update needs.
-            rs.Open("Select * from wiesenabschnitte where flaeche > 0 and aktiv = " & mask, Conn, 2, 3)
+            ' The in-place Update needs the dynamic cursor with optimistic locking.
+            rs.Open("Select * from wiesenabschnitte where flaeche > 0 and aktiv = " & mask, Conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
             If Not rs.EOF And Not rs.BOF Then
                 Do
                     If rs.Fields("flaeche").Value < rs.Fields("bruttoflaeche").Value Then
@@ -220,7 +220,7 @@ Partial Module DalnerioMod
         Dim rs As New ADODB.Recordset
         Dim cnt As Integer = 0
 
-        rs.Open("Select * from wiesenabschnitte where flaeche > 0 and aktiv = " & IstTrue(-1), Conn, 0, 2)
+        rs.Open("Select * from wiesenabschnitte where flaeche > 0 and aktiv = " & IstTrue(-1), Conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         If Not rs.EOF And Not rs.BOF Then
             Do
                 ' A marked plot uses its gross area, any other plot its net area. This must match
@@ -238,7 +238,7 @@ Partial Module DalnerioMod
 
         ' Totals are rewritten only after every plot area has been copied. The nutrient queries
         ' divide by GesamtFlaeche, so the two steps must stay in this order.
-        rs.Open("Select * from Buchung WHERE (BuchungsartCode  = '2' or BuchungsartCode  = '5' or BuchungsartCode  = '6' or BuchungsartCode  = '7' or BuchungsartCode  = '8') and Wirtschaftsjahr = " & nWirtschaftsJahr, Conn, 0, 2)
+        rs.Open("Select * from Buchung WHERE (BuchungsartCode  = '2' or BuchungsartCode  = '5' or BuchungsartCode  = '6' or BuchungsartCode  = '7' or BuchungsartCode  = '8') and Wirtschaftsjahr = " & nWirtschaftsJahr, Conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         If Not rs.EOF And Not rs.BOF Then
             Do
                 rs.Fields("gesamtflaeche").Value = CalcGesamtflaeche(rs.Fields("buchungsnr").Value, rs.Fields("Wirtschaftsjahr").Value)
@@ -261,7 +261,7 @@ Partial Module DalnerioMod
         Dim rs As New ADODB.Recordset
 
         ' Single quotes are doubled so the code stays a valid SQL string literal.
-        rs.Open("select * from buchungwiesenabschnitte where wiesenabschnittcode ='" & Replace(code, "'", "''") & "' and wirtschaftsjahr =" & nWirtschaftsJahr, Conn, 0, 2)
+        rs.Open("select * from buchungwiesenabschnitte where wiesenabschnittcode ='" & Replace(code, "'", "''") & "' and wirtschaftsjahr =" & nWirtschaftsJahr, Conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         If Not rs.EOF And Not rs.BOF Then
             Do
                 rs.Fields("flaeche").Value = fl
@@ -286,11 +286,11 @@ Partial Module DalnerioMod
 
         sql = "SELECT COUNT(Code) AS CodeCount, aktiv, Code FROM Mittel GROUP BY aktiv, Code HAVING(COUNT(Code) = 2) ORDER BY COUNT(Code) DESC"
 
-        rs.Open(sql, conn, 0, 1)
+        rs.Open(sql, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
         If Not rs.EOF And Not rs.BOF Then
 
             ' Appending "" turns a Null code into an empty string before Replace.
-            rs1.Open("Select * from mittel where code ='" & Replace(rs.Fields("code").Value & "", "'", "''") & "'", conn, 0, 2)
+            rs1.Open("Select * from mittel where code ='" & Replace(rs.Fields("code").Value & "", "'", "''") & "'", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
             If Not rs1.EOF And Not rs1.BOF Then
                 Do
                     BezMittel = BezMittel & " ; " & IstNull(rs1.Fields("bezeichnung").Value)
@@ -325,13 +325,13 @@ Partial Module DalnerioMod
         ' date format.
         dStartdate = CDate("01.01." & Year(Now))
 
-        rs.Open("Select buchungsdatum, wirtschaftsjahr from buchung where wirtschaftsjahr = " & njahr & " order by buchungsdatum", conn, 0, 1)
+        rs.Open("Select buchungsdatum, wirtschaftsjahr from buchung where wirtschaftsjahr = " & njahr & " order by buchungsdatum", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
         If Not rs.EOF And Not rs.BOF Then
             dStartdate = rs.Fields("Buchungsdatum").Value
         End If
         rs.Close()
 
-        rs.Open("Select lieferscheindatum, wirtschaftsjahr from wareneinkauf where wirtschaftsjahr = " & njahr & " order by lieferscheindatum", conn, 0, 1)
+        rs.Open("Select lieferscheindatum, wirtschaftsjahr from wareneinkauf where wirtschaftsjahr = " & njahr & " order by lieferscheindatum", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
         If Not rs.EOF And Not rs.BOF Then
             ' An earlier delivery-note date replaces an earlier booking date.
             If dStartdate > rs.Fields("lieferscheindatum").Value Then dStartdate = rs.Fields("Lieferscheindatum").Value

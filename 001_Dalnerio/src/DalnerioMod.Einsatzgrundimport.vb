@@ -35,13 +35,13 @@ Partial Module DalnerioMod
         conn.Execute("Delete from mitteleinsatzgrund where mittelnr ='" & Replace(mcode, "'", "''") & "'")
         'Blattduenger kommen alle 
         If sMittelcode = "Blattduenger" Then
-            rsItem.Open("Select * from mittel where code ='" & Replace(mcode, "'", "''") & "'", conn, 0, 3)
+            rsItem.Open("Select * from mittel where code ='" & Replace(mcode, "'", "''") & "'", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockOptimistic)
             If Not rsItem.EOF And Not rsItem.BOF Then
                 sMittelvbCode = rsItem.Fields!mittelcodevb.Value
             End If
             rsItem.Close()
             'aufgrund des mittelvb-codes den einsatzgrund-code
-            rsItem.Open("Select * from einsatzgrundstatisch where mittelvbcode ='" & Replace(sMittelvbCode, "'", "''") & "'", conn, 0, 3)
+            rsItem.Open("Select * from einsatzgrundstatisch where mittelvbcode ='" & Replace(sMittelvbCode, "'", "''") & "'", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockOptimistic)
             If Not rsItem.EOF And Not rsItem.BOF Then
                 sVerbandVBCode = rsItem.Fields!verbandcode.Value
             Else
@@ -56,10 +56,10 @@ Partial Module DalnerioMod
             sSQL = sSQL & " GROUP BY sd_wirkungen.name_de, Einsatzgrund.Code, sd_wirkungen.uid"
             ' Val turns the code into a number, e.g. "408" gives 408; a non-numeric code gives 0.
             sSQL = sSQL & " HAVING (sd_wirkungen.uid = " & Val(sVerbandVBCode) & ")"
-            rsItem.Open(sSQL, conn, 0, 2)
+            rsItem.Open(sSQL, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
             If Not rsItem.EOF And Not rsItem.BOF Then
                 Do
-                    rsSource.Open("Select * from MittelEinsatzgrund where mittelnr ='" & Replace(mcode, "'", "''") & "' and Verbandcode ='" & Replace(IstNull(rsItem.Fields!Wirkungid.Value), "'", "''") & "'", conn, 2, 3)
+                    rsSource.Open("Select * from MittelEinsatzgrund where mittelnr ='" & Replace(mcode, "'", "''") & "' and Verbandcode ='" & Replace(IstNull(rsItem.Fields!Wirkungid.Value), "'", "''") & "'", conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
                     ' A row is added only if none exists yet for this product and Verbandcode;
                     ' when the GROUP BY returns several Einsatzgrund codes for one Wirkung id,
                     ' only the first is kept.
@@ -101,14 +101,14 @@ Partial Module DalnerioMod
                 'Testen ob Wirkung_001 dicEinsatzgrund dabei ist
                 If q.Split("_"c)(0) = "Wirkung" Then
                     iCounter = iCounter + 1
-                    rsSource.Open("Select * from MittelEinsatzgrund", conn, 2, 3)
+                    rsSource.Open("Select * from MittelEinsatzgrund", conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
                     rsSource.AddNew()
                     rsSource.Fields!code.Value = CreateGUID()
                     rsSource.Fields!Mittelnr.Value = mcode
                     'klassifizierung
                     rsSource.Fields!richtlinie.Value = IstNull(dicEinsatzgrund("Wirkung_" & "001" & "_" & iCounter).Split("|"c)(19))
                     'Alle Kulturen supporten= default = ackerland(1)
-                    rsItem.Open("Select * from kulturen where Verbandcode ='1'", conn, 0, 3)
+                    rsItem.Open("Select * from kulturen where Verbandcode ='1'", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockOptimistic)
                     If Not rsItem.EOF And Not rsItem.BOF Then
                         rsSource.Fields!kultur.Value = IstNull(rsItem.Fields!kulturname.Value)
                     End If
@@ -117,7 +117,7 @@ Partial Module DalnerioMod
                     '1. Vgleicheinsatzgrund Talmevio 111086 ackerland+Grünland
                     If IstNull(dicEinsatzgrund("Wirkung_" & "001" & "_" & iCounter).Split("|"c)(21)) <> "" And IstNull(dicEinsatzgrund("Wirkung_" & "001" & "_" & iCounter).Split("|"c)(22)) <> "" Then
                         iBlattduenger = iBlattduenger + 1
-                        rsItem.Open("Select * from einsatzgrund where Verbandcode ='" & Replace(IstNull(dicEinsatzgrund("Wirkung_" & "001" & "_" & iCounter).Split("|"c)(21)), "'", "''") & "'", conn, 0, 3)
+                        rsItem.Open("Select * from einsatzgrund where Verbandcode ='" & Replace(IstNull(dicEinsatzgrund("Wirkung_" & "001" & "_" & iCounter).Split("|"c)(21)), "'", "''") & "'", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockOptimistic)
                         If Not rsItem.EOF And Not rsItem.BOF Then
 
                             rsSource.Fields!Bezeichnung.Value = IstNull(rsItem.Fields!Einsatzgrund.Value)
@@ -129,7 +129,7 @@ Partial Module DalnerioMod
                         ' Field 22 is already known to be non-empty here, so the Else branch never
                         ' runs.
                         If IstNull(dicEinsatzgrund("Wirkung_" & "001" & "_" & iCounter).Split("|"c)(22)) <> "" Then
-                            rsItem.Open("Select * from sd_zeitspannen where uid =" & Val(IstNull(dicEinsatzgrund("Wirkung_" & "001" & "_" & iCounter).Split("|"c)(22))), conn, 0, 3)
+                            rsItem.Open("Select * from sd_zeitspannen where uid =" & Val(IstNull(dicEinsatzgrund("Wirkung_" & "001" & "_" & iCounter).Split("|"c)(22))), conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockOptimistic)
                             If Not rsItem.EOF And Not rsItem.BOF Then
                                 rsSource.Fields!Zeitspanne.Value = IstNull(rsItem.Fields!name_de.Value)
                             End If
@@ -225,7 +225,7 @@ Partial Module DalnerioMod
         sSQL1 = "SELECT Mittel.Bezeichnung, Einheiten.Bezeichnung AS einheit"
         sSQL1 = sSQL1 & " FROM (Mittel INNER JOIN"
         sSQL1 = sSQL1 & " Einheiten ON Mittel.Einheitnr = Einheiten.Code) WHERE (Mittel.Code = '" & Replace(mcode, "'", "''") & "')"
-        rsItem.Open(sSQL1, conn, 0, 2)
+        rsItem.Open(sSQL1, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
         If Not rsItem.EOF And Not rsItem.BOF Then
             sEinheit = rsItem.Fields!einheit.Value
         End If
@@ -233,8 +233,8 @@ Partial Module DalnerioMod
         ' Only the first letter of the unit name is kept, so any unit starting with "l" takes the
         ' division by 1000 below.
         sEinheit = Left(sEinheit, 1)
-        rsSource.Open("Select * from mittel where code ='" & Replace(mcode, "'", "''") & "'", conn, 0, 2)
-        rsSource1.Open(sSQL, conn, 0, 2)
+        rsSource.Open("Select * from mittel where code ='" & Replace(mcode, "'", "''") & "'", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
+        rsSource1.Open(sSQL, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
         ' Every restriction row is written onto the same mittel record, so with several rows the
         ' last one wins.
         If Not rsSource1.EOF And Not rsSource1.BOF Then
@@ -262,7 +262,7 @@ Partial Module DalnerioMod
             sSQL = "SELECT Code, AnbauartCode, FruchtCode, MaxbehandlungproJahr, maxproanw, maxprojahr, BisMonat, BisTag, Anmerkung"
             sSQL = sSQL & " FROM dwlEinschraenkungZuPositivliste"
             sSQL = sSQL & " WHERE (AnbauartCode = '4') AND (FruchtCode = '1') AND (Code = '" & Replace(sMittelcode, "'", "''") & "')"
-            rsSource1.Open(sSQL, conn, 0, 2)
+            rsSource1.Open(sSQL, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
             If Not rsSource1.EOF And Not rsSource1.BOF Then
                 Do
                     rsSource.Fields!maxbehandlung.Value = IstNull99(rsSource1.Fields!maxbehandlungprojahr.Value)

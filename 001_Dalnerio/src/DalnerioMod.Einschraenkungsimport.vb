@@ -89,7 +89,7 @@ Partial Module DalnerioMod
         sEinheiten = sEinheiten & " FROM (Mittel INNER JOIN"
         sEinheiten = sEinheiten & " Einheiten ON Mittel.Einheitnr = Einheiten.Code) WHERE (Mittel.Code = '" & Replace(mcode, "'", "''") & "')"
 
-        rs1.Open(sEinheiten, conn, 0, 2)
+        rs1.Open(sEinheiten, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
         If Not rs1.EOF And Not rs1.BOF Then
             sEinheitBeschreibung = CStr(rs1.Fields("einheit").Value)
         End If
@@ -98,14 +98,14 @@ Partial Module DalnerioMod
         ' Field 1 is the uid in sd_wiedereintrittszeiten; if it is empty, sWartezeit stays "" and
         ' the re-entry time is cleared.
         If dicEinschraenkung("Wartefrist_001_1").Split("|"c)(1) <> "" Then
-            rs.Open("Select * from sd_wiedereintrittszeiten where uid =" & CLng(dicEinschraenkung("Wartefrist_001_1").Split("|"c)(1)), conn, 0, 3)
+            rs.Open("Select * from sd_wiedereintrittszeiten where uid =" & CLng(dicEinschraenkung("Wartefrist_001_1").Split("|"c)(1)), conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockOptimistic)
             If Not rs.EOF And Not rs.BOF Then
                 sWartezeit = CStr(rs.Fields("name_de").Value)
             End If
             rs.Close()
         End If
         If dicEinschraenkung.ContainsKey("Wirkung_001_1") Then
-            rs2.Open("Select * from mittel where code ='" & Replace(mcode, "'", "''") & "'", conn, 2, 3)
+            rs2.Open("Select * from mittel where code ='" & Replace(mcode, "'", "''") & "'", conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
             Try
             If Not rs2.EOF And Not rs2.BOF Then
 
@@ -226,7 +226,7 @@ Partial Module DalnerioMod
         Dim rs1 As New Recordset
         Dim scode1 As String = ""
 
-        rs1.Open("SELECT einheit, mittelcode, menge_hl, code FROM buchungmittel where mittelcode ='" & Replace(scode, "'", "''") & "' and wirtschaftsjahr = " & nWirtschaftsJahr, conn, 2, 3)
+        rs1.Open("SELECT einheit, mittelcode, menge_hl, code FROM buchungmittel where mittelcode ='" & Replace(scode, "'", "''") & "' and wirtschaftsjahr = " & nWirtschaftsJahr, conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
         If Not rs1.EOF And Not rs1.BOF Then
             ' The loop body runs before its test, so the EOF/BOF check above is what keeps an
             ' empty result from being edited.
@@ -239,7 +239,7 @@ Partial Module DalnerioMod
         End If
         rs1.Close()
 
-        rs1.Open("SELECT * FROM wareneinkauf WHERE  mittelnr ='" & Replace(scode, "'", "''") & "' and wirtschaftsjahr =" & nWirtschaftsJahr, conn, 2, 3)
+        rs1.Open("SELECT * FROM wareneinkauf WHERE  mittelnr ='" & Replace(scode, "'", "''") & "' and wirtschaftsjahr =" & nWirtschaftsJahr, conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
         If Not rs1.EOF And Not rs1.BOF Then
             Do
                 rs1.Fields("einheit").Value = seinheitBeschreibung
@@ -269,7 +269,7 @@ Partial Module DalnerioMod
         cmd.ActiveConnection = conn
         cmd.CommandText = "SELECT Einheitnr FROM Mittel WHERE Code = ?"
         cmd.Parameters.Append(cmd.CreateParameter("Code", DataTypeEnum.adVarWChar, ParameterDirectionEnum.adParamInput, Math.Max(1, Len(scode)), If(scode, "")))
-        rs.Open(cmd, , 0, 1)
+        rs.Open(cmd, , CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
         If Not rs.EOF And Not rs.BOF Then
             sEinheit = IstNull(rs.Fields("Einheitnr").Value)
         End If
@@ -295,7 +295,7 @@ Partial Module DalnerioMod
         cmd.ActiveConnection = conn
         cmd.CommandText = "SELECT Mittelnr FROM Lager WHERE Wirtschaftsjahr = ? GROUP BY Mittelnr"
         cmd.Parameters.Append(cmd.CreateParameter("Wirtschaftsjahr", DataTypeEnum.adInteger, ParameterDirectionEnum.adParamInput, 4, nWirtschaftsJahr))
-        rs.Open(cmd, , 0, 1)
+        rs.Open(cmd, , CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
         Do Until rs.EOF
             lMittel.Add(IstNull(rs.Fields("Mittelnr").Value))
             rs.MoveNext()

@@ -50,9 +50,8 @@ Partial Module DalnerioMod
         End If
 
 
-        ' CursorType 0 is adOpenForwardOnly and LockType 2 is adLockPessimistic; this loop only
-        ' reads forward.
-        rs.Open(sSQL, conn, 0, 2)
+        ' The cursor is forward-only; this loop only reads forward.
+        rs.Open(sSQL, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
 
         If (Not rs.EOF And Not rs.BOF) Then
             While (Not rs.EOF)
@@ -93,7 +92,7 @@ Partial Module DalnerioMod
         sSQL = sSQL & " HAVING(Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ")"
         sSQL = sSQL & " ORDER BY Buchung.Wirtschaftsjahr, Buchung.Buchungsnr"
 
-        rs.Open(sSQL, conn, 0, 2)
+        rs.Open(sSQL, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
         If (Not rs.EOF And Not rs.BOF) Then
             While (Not rs.EOF)
                 InsertGeraetCode(rs.Fields("buchungsnr").Value, rs.Fields("Wirtschaftsjahr").Value)
@@ -126,7 +125,7 @@ Partial Module DalnerioMod
         sSQL = sSQL & " Maschinen.Geraeteartcode = '2' OR"
         sSQL = sSQL & " Maschinen.Geraeteartcode = '4' OR Maschinen.Geraeteartcode = '5' OR Maschinen.Geraeteartcode = '6' OR Maschinen.Geraeteartcode = '7' OR Maschinen.Geraeteartcode = '8' OR Maschinen.Geraeteartcode = '9' OR Maschinen.Geraeteartcode = '17') AND (BuchungMaschinen.Wirtschaftsjahr = " & wnr & ") AND"
         sSQL = sSQL & " (BuchungMaschinen.Buchungsnr = " & sCode & ")"
-        rs.Open(sSQL, conn, 0, 2)
+        rs.Open(sSQL, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
 
         If Not rs.EOF And Not rs.BOF Then
             ' Without ORDER BY, the first matching machine decides when several qualify.
@@ -140,7 +139,7 @@ Partial Module DalnerioMod
             sSQL = sSQL & " Maschinen ON BuchungMaschinen.Maschinencode = Maschinen.Code)"
             sSQL = sSQL & " WHERE (Maschinen.Geraeteartcode = '3') AND (BuchungMaschinen.Wirtschaftsjahr = " & wnr & ") AND"
             sSQL = sSQL & " (BuchungMaschinen.Buchungsnr = " & sCode & ")"
-            rs.Open(sSQL, conn, 0, 2)
+            rs.Open(sSQL, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
             If Not rs.EOF And Not rs.BOF Then
                 sGCode = IstNull(rs.Fields("verbandcode").Value)
             End If
@@ -150,7 +149,7 @@ Partial Module DalnerioMod
 
         ' When no machine qualified, sGCode is still "" and the booking's existing GeraeteCode is
         ' overwritten with it.
-        rs.Open("Select * from buchung where buchungsnr =" & sCode & " and wirtschaftsjahr =" & wnr, conn, 0, 2)
+        rs.Open("Select * from buchung where buchungsnr =" & sCode & " and wirtschaftsjahr =" & wnr, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
         If Not rs.EOF And Not rs.BOF Then
             rs.Fields("GeraeteCode").Value = sGCode
             rs.Update()
@@ -171,7 +170,7 @@ Partial Module DalnerioMod
         cmd.CommandText = "SELECT Personen.VerbandCode FROM (BuchungPersonen INNER JOIN Personen ON BuchungPersonen.Personencode = Personen.Code) WHERE (BuchungPersonen.Wirtschaftsjahr = ?) AND (BuchungPersonen.Buchungsnr = ?)"
         cmd.Parameters.Append(cmd.CreateParameter("Wirtschaftsjahr", DataTypeEnum.adInteger, ParameterDirectionEnum.adParamInput, 4, wnr))
         cmd.Parameters.Append(cmd.CreateParameter("Buchungsnr", DataTypeEnum.adInteger, ParameterDirectionEnum.adParamInput, 4, sCode))
-        rs.Open(cmd, , 0, 1)
+        rs.Open(cmd, , CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
         If Not rs.EOF And Not rs.BOF Then
             sACode = IstNull(rs.Fields("VerbandCode").Value)
         End If
@@ -218,7 +217,7 @@ Partial Module DalnerioMod
                 test = test & " WHERE  (Maschinen.Standardeinsatz = 'S')"
             End If
 
-            rs.Open(test, conn, 0, 2)
+            rs.Open(test, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
             ' Only the first row is used; with several defaults and no ORDER BY, which one wins is
             ' unspecified.
             If Not rs.EOF And Not rs.BOF Then
@@ -229,7 +228,7 @@ Partial Module DalnerioMod
             If smcode <> "" Then
                 ' CursorType 2 (adOpenDynamic) is opened over the whole table only to append one
                 ' row.
-                rs.Open("select * from buchungmaschinen", conn, 2, 2)
+                rs.Open("select * from buchungmaschinen", conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockPessimistic)
                 rs.AddNew()
                 rs.Fields("code").Value = CreateGUID()
                 rs.Fields("Buchungsnr").Value = sCode
@@ -243,7 +242,7 @@ Partial Module DalnerioMod
 
                 ' The booking header is updated as well, so GeraeteCode and Maschine match the new
                 ' machine row.
-                rs.Open("Select * from buchung where buchungsnr =" & sCode & " and wirtschaftsjahr =" & wnr, conn, 0, 2)
+                rs.Open("Select * from buchung where buchungsnr =" & sCode & " and wirtschaftsjahr =" & wnr, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
                 If Not rs.EOF And Not rs.BOF Then
                     rs.Fields("GeraeteCode").Value = smcode
                     rs.Fields("Maschine").Value = bez
@@ -267,14 +266,14 @@ Partial Module DalnerioMod
                     test = test & " WHERE  (Maschinen.Standardeinsatz = 'H')"
                 End If
 
-                rs.Open(test, conn, 0, 2)
+                rs.Open(test, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
                 If Not rs.EOF And Not rs.BOF Then
                     smcode = rs.Fields("code").Value
                     bez = rs.Fields("Bezeichnung").Value
                 End If
                 rs.Close()
                 If smcode <> "" Then
-                    rs.Open("select * from buchungmaschinen", conn, 2, 2)
+                    rs.Open("select * from buchungmaschinen", conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockPessimistic)
                     rs.AddNew()
                     rs.Fields("code").Value = CreateGUID()
                     rs.Fields("Buchungsnr").Value = sCode
@@ -284,7 +283,7 @@ Partial Module DalnerioMod
                     rs.Update()
                     rs.Close()
 
-                    rs.Open("Select * from buchung where buchungsnr =" & sCode & " and wirtschaftsjahr =" & wnr, conn, 0, 2)
+                    rs.Open("Select * from buchung where buchungsnr =" & sCode & " and wirtschaftsjahr =" & wnr, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
                     If Not rs.EOF And Not rs.BOF Then
                         rs.Fields("GeraeteCode").Value = smcode
                         rs.Fields("Maschine").Value = bez
@@ -309,14 +308,14 @@ Partial Module DalnerioMod
                         test = test & " WHERE  (Maschinen.Standardeinsatz = 'D')"
                     End If
 
-                    rs.Open(test, conn, 0, 2)
+                    rs.Open(test, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
                     If Not rs.EOF And Not rs.BOF Then
                         smcode = rs.Fields("code").Value
                         bez = rs.Fields("Bezeichnung").Value
                     End If
                     rs.Close()
                     If smcode <> "" Then
-                        rs.Open("select * from buchungmaschinen", conn, 2, 2)
+                        rs.Open("select * from buchungmaschinen", conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockPessimistic)
                         rs.AddNew()
                         rs.Fields("code").Value = CreateGUID()
                         rs.Fields("Buchungsnr").Value = sCode
@@ -327,7 +326,7 @@ Partial Module DalnerioMod
                         rs.Close()
 
 
-                        rs.Open("Select * from buchung where buchungsnr =" & sCode & " and wirtschaftsjahr =" & wnr, conn, 0, 2)
+                        rs.Open("Select * from buchung where buchungsnr =" & sCode & " and wirtschaftsjahr =" & wnr, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
                         If Not rs.EOF And Not rs.BOF Then
                             rs.Fields("GeraeteCode").Value = smcode
                             rs.Fields("Maschine").Value = bez
@@ -350,14 +349,14 @@ Partial Module DalnerioMod
                             test = test & " WHERE  (Maschinen.Standardeinsatz = 'Di')"
                         End If
 
-                        rs.Open(test, conn, 0, 2)
+                        rs.Open(test, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
                         If Not rs.EOF And Not rs.BOF Then
                             smcode = rs.Fields("code").Value
                             bez = rs.Fields("Bezeichnung").Value
                         End If
                         rs.Close()
                         If smcode <> "" Then
-                            rs.Open("select * from buchungmaschinen", conn, 2, 2)
+                            rs.Open("select * from buchungmaschinen", conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockPessimistic)
                             rs.AddNew()
                             rs.Fields("code").Value = CreateGUID()
                             rs.Fields("Buchungsnr").Value = sCode
@@ -367,7 +366,7 @@ Partial Module DalnerioMod
                             rs.Update()
                             rs.Close()
 
-                            rs.Open("Select * from buchung where buchungsnr =" & sCode & " and wirtschaftsjahr =" & wnr, conn, 0, 2)
+                            rs.Open("Select * from buchung where buchungsnr =" & sCode & " and wirtschaftsjahr =" & wnr, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
                             If Not rs.EOF And Not rs.BOF Then
                                 rs.Fields("GeraeteCode").Value = smcode
                                 rs.Fields("Maschine").Value = bez
@@ -405,7 +404,7 @@ Partial Module DalnerioMod
         ' duplicate. COUNT skips NULL codes.
         sSQL = sSQL & " HAVING (VerbandCode <> '') and (COUNT(VerbandCode) > 1) and aktiv = " & iAkt
 
-        rs.Open(sSQL, conn, 0, 2)
+        rs.Open(sSQL, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
         If Not rs.EOF And Not rs.BOF Then
             MsgBox("Bitte kontrollieren Sie die Verbandcodes, welche Sie den Anwender gegeben haben. Es sind doppelte Einträge vorhanden !", MsgBoxStyle.Critical, "Kontrolle V.Code")
 

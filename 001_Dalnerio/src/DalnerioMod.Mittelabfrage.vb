@@ -122,7 +122,7 @@ Module DalnerioMod
 
         ' Forward-only cursor. Only the first active standard farm is read, so if several farms
         ' match, the database's row order decides which login is used.
-        rec.Open(sSql, conn, 0, 2)
+        rec.Open(sSql, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         If rec.EOF = False And rec.BOF = False Then
             dwlUsername = IstNull(rec.Fields("dwlusername").Value)
             dwlpassword = IstNull(rec.Fields("dwlpassword").Value)
@@ -471,7 +471,7 @@ Module DalnerioMod
                 Exit For
             Else
 
-                rec3.Open("Select * from mittelnaehrstoffe", conn, 2, 3)
+                rec3.Open("Select * from mittelnaehrstoffe", conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
                 rec3.AddNew()
                 rec3.Fields("Mittelnr").Value = mcode
 
@@ -489,7 +489,7 @@ Module DalnerioMod
 
                 ' The key is a nutrient code. Quotes are doubled so the key stays inside the SQL
                 ' literal.
-                rec.Open("Select * from naehrstoffe where code='" & Replace(key, "'", "''") & "'", conn, 0, 3)
+                rec.Open("Select * from naehrstoffe where code='" & Replace(key, "'", "''") & "'", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockOptimistic)
                 ' If the code is not in naehrstoffe, the row is still saved, but without
                 ' Bezeichnung or kontrollelement.
                 If rec.EOF = False And rec.BOF = False Then

@@ -30,7 +30,7 @@ Partial Module DalnerioMod
         sSql &= " HAVING (BuchungMittel.Mittelcode = '" & Replace(mcode, "'", "''") & "') AND (BuchungWiesenabschnitte.WiesenabschnittCode = '" & Replace(wcode, "'", "''") & "')"
         sSql &= " ORDER BY BuchungWiesenabschnitte.WiesenabschnittCode, Mittel.Bezeichnung"
 
-        Call rMittel.Open(sSql, conn, 0, 2)
+        Call rMittel.Open(sSql, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
 
         If Not rMittel.EOF And Not rMittel.BOF Then
             If rMittel.Fields("Einsatz").Value > IstNull99(rMittel.Fields("Maxbehandlung").Value) Then
@@ -62,7 +62,7 @@ Partial Module DalnerioMod
         sSql &= " HAVING (Mittel.Handelsregisternr = '0' OR Mittel.Handelsregisternr IS NULL OR"
         sSql &= " Mittel.Handelsregisternr = '')"
 
-        Call rMittel.Open(sSql, conn, 0, 2)
+        Call rMittel.Open(sSql, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
         If Not rMittel.EOF And Not rMittel.BOF Then
             MsgBox("Bitte kontrollieren Sie folgende Mittel auf die Richtigkeit der Zulassungsnr. :" & rMittel.Fields("Bezeichnung").Value, MsgBoxStyle.Information, "Mittelkontrolle")
             MittelKontrolleVCode = True
@@ -185,7 +185,7 @@ Partial Module DalnerioMod
         End If
         Dim nn = Mid(Application.ProductVersion, 3)
         currentDalnerioversion = CInt(nn) 'Versionsnummer ermitteln
-        Call rBetrieb.Open("select * from betriebe where aktiv = " & access & " and standard = " & access, conn, 0, 2)
+        Call rBetrieb.Open("select * from betriebe where aktiv = " & access & " and standard = " & access, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
 
         If Not rBetrieb.EOF And Not rBetrieb.BOF Then
             sBfirma = IstNull(rBetrieb.Fields("Firma").Value)
@@ -282,7 +282,7 @@ Partial Module DalnerioMod
         sSql &= " GROUP BY MittelArt.Mittelart, BuchungMittel.Mittelcode, Mittel.Bezeichnung, Mittel.aktiv"
         sSql &= " ORDER BY Mittel.Bezeichnung"
 
-        Call rZulNr.Open(sSql, conn, 0, 1)
+        Call rZulNr.Open(sSql, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
         If Not rZulNr.EOF And Not rZulNr.BOF Then
             Do Until rZulNr.EOF
                 sMsg &= rZulNr.Fields("bezeichnung").Value & " - " & rZulNr.Fields("mittelart").Value & vbNewLine
@@ -316,7 +316,7 @@ Partial Module DalnerioMod
         sSql &= " GROUP BY MittelArt.Mittelart, BuchungMittel.Mittelcode, Mittel.Bezeichnung, Mittel.aktiv"
         sSql &= " ORDER BY Mittel.Bezeichnung"
 
-        Call rZulNr.Open(sSql, conn, 0, 1)
+        Call rZulNr.Open(sSql, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
         If Not rZulNr.EOF And Not rZulNr.BOF Then
             Do Until rZulNr.EOF
                 sMsg &= rZulNr.Fields("bezeichnung").Value & " - " & rZulNr.Fields("mittelart").Value & vbNewLine
@@ -347,7 +347,7 @@ Partial Module DalnerioMod
         sSql &= " GROUP BY MittelArt.Mittelart, BuchungMittel.Mittelcode, Mittel.Bezeichnung, Mittel.aktiv"
         sSql &= " ORDER BY Mittel.Bezeichnung"
 
-        Call rZulNr.Open(sSql, conn, 0, 1)
+        Call rZulNr.Open(sSql, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
         If Not rZulNr.EOF And Not rZulNr.BOF Then
             Do Until rZulNr.EOF
                 sMsg &= rZulNr.Fields("bezeichnung").Value & " - " & rZulNr.Fields("mittelart").Value & vbNewLine
@@ -384,7 +384,7 @@ Partial Module DalnerioMod
                         sText = nod.InnerText
                     End If
                 Next
-                Call rDwl.Open("SELECT * FROM dwlbewaesserung", conn, 0, 2)
+                Call rDwl.Open("SELECT * FROM dwlbewaesserung", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
                 Call rDwl.AddNew()
                 rDwl.Fields("BewaesserungCode").Value = sCode
                 rDwl.Fields("BewaesserungArt").Value = sText

@@ -71,9 +71,8 @@ Partial Module DalnerioMod
                 ' supplied.
                 gruppenDic.Add(text1, neueDatei)
             Next
-            ' Cursor type 2 and lock type 2 are adOpenDynamic and adLockPessimistic. The insert
-            ' runs once per object and uses the values left by its last child.
-            rst2.Open("select * from dwlMittelgruppen", conn, 2, 2)
+            ' The insert runs once per object and uses the values left by its last child.
+            rst2.Open("select * from dwlMittelgruppen", conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockPessimistic)
             rst2.AddNew()
             rst2.Fields("Code").Value = neueDatei
             rst2.Fields("Bezeichnung").Value = IstNull(text1)
@@ -178,7 +177,7 @@ Partial Module DalnerioMod
                         Next
                         ' The recordset is reused, so it must be closed before the next object
                         ' opens it again.
-                        rst2.Open("select * from dwlwirkstoffe", conn, 2, 2)
+                        rst2.Open("select * from dwlwirkstoffe", conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockPessimistic)
                         rst2.AddNew()
                         rst2.Fields("code").Value = text1
                         rst2.Fields("bezeichnung").Value = IstNull(text2)
@@ -259,7 +258,7 @@ Partial Module DalnerioMod
                             ' Only the Einschraenkung collection is stored. Entries of the
                             ' pflanzenschutzmittelgruppe collection are read but discarded.
                             If layer5 = "Einschraenkung" Then
-                                rst2.Open("select * from dwleinschraenkungwirkstoffe", conn, 2, 2)
+                                rst2.Open("select * from dwleinschraenkungwirkstoffe", conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockPessimistic)
                                 rst2.AddNew()
                                 rst2.Fields("code").Value = text1
                                 rst2.Fields("anbauartcode").Value = IstNull(anbaurichtlinie)
@@ -334,9 +333,8 @@ Partial Module DalnerioMod
                     End Select
                 Next
             Next
-            ' Cursor type 0 is adOpenForwardOnly. Only AddNew is needed, so no scrolling cursor is
-            ' required.
-            rst2.Open("SELECT * FROM sd_richtlinien", conn, 0, 2)
+            ' Only AddNew is needed, so no scrolling cursor is required.
+            rst2.Open("SELECT * FROM sd_richtlinien", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
             rst2.AddNew()
             rst2.Fields("uid").Value = text1
             rst2.Fields("name_de").Value = IstNull(text2)
@@ -393,7 +391,7 @@ Partial Module DalnerioMod
                     End Select
                 Next
             Next
-            rst2.Open("select * from sd_einheiten", conn, 2, 2)
+            rst2.Open("select * from sd_einheiten", conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockPessimistic)
             rst2.AddNew()
             rst2.Fields("uid").Value = text1
             rst2.Fields("name_de").Value = IstNull(text2)
@@ -403,13 +401,13 @@ Partial Module DalnerioMod
         Next
 
         'jetzt eintragen in dwleinheit'
-        rst2.Open("select * from sd_einheiten", conn, 0, 2)
+        rst2.Open("select * from sd_einheiten", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
         ' On an empty table BOF and EOF are both true. Without this check the Do loop would read
         ' fields with no current record.
         If rst2.EOF = False And rst2.BOF = False Then
             Do
                 ' Opened and closed for every copied row, so only one record is held per pass.
-                rst3.Open("SELECT * FROM dwleinheit", conn, 0, 2)
+                rst3.Open("SELECT * FROM dwleinheit", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
                 rst3.AddNew()
                 rst3.Fields("Code").Value = rst2.Fields("uid").Value
                 rst3.Fields("Bezeichnung").Value = rst2.Fields("name_de").Value
@@ -467,7 +465,7 @@ Partial Module DalnerioMod
                     End Select
                 Next
             Next
-            rst2.Open("SELECT * FROM sd_wiedereintrittszeiten", conn, 0, 2)
+            rst2.Open("SELECT * FROM sd_wiedereintrittszeiten", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
             rst2.AddNew()
             rst2.Fields("uid").Value = text1
             rst2.Fields("name_de").Value = IstNull(text2)

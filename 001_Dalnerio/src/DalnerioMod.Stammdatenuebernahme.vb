@@ -18,7 +18,7 @@ Partial Module DalnerioMod
         conn.Execute("Delete from wirkstoffe")
         ' These three restriction rows are added before the join below. If their codes exist in
         ' dwlWirkstoffe, they pass the crop and cultivation filter and get BisBluehbeginn set.
-        recEinschraenkungWirkstoffe.Open("Select * from dwleinschraenkungwirkstoffe", conn, 2, 2)
+        recEinschraenkungWirkstoffe.Open("Select * from dwleinschraenkungwirkstoffe", conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockPessimistic)
         recEinschraenkungWirkstoffe.AddNew()
         recEinschraenkungWirkstoffe.Fields("code").Value = "2427"
         recEinschraenkungWirkstoffe.Fields("anbauartcode").Value = 3
@@ -26,7 +26,7 @@ Partial Module DalnerioMod
         recEinschraenkungWirkstoffe.Fields("bisbluehbeginn").Value = True
         recEinschraenkungWirkstoffe.Update()
         recEinschraenkungWirkstoffe.Close()
-        recEinschraenkungWirkstoffe.Open("Select * from dwleinschraenkungwirkstoffe", conn, 2, 2)
+        recEinschraenkungWirkstoffe.Open("Select * from dwleinschraenkungwirkstoffe", conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockPessimistic)
         recEinschraenkungWirkstoffe.AddNew()
         recEinschraenkungWirkstoffe.Fields("code").Value = "2428"
         recEinschraenkungWirkstoffe.Fields("anbauartcode").Value = 3
@@ -34,7 +34,7 @@ Partial Module DalnerioMod
         recEinschraenkungWirkstoffe.Fields("bisbluehbeginn").Value = True
         recEinschraenkungWirkstoffe.Update()
         recEinschraenkungWirkstoffe.Close()
-        recEinschraenkungWirkstoffe.Open("Select * from dwleinschraenkungwirkstoffe", conn, 2, 2)
+        recEinschraenkungWirkstoffe.Open("Select * from dwleinschraenkungwirkstoffe", conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockPessimistic)
         recEinschraenkungWirkstoffe.AddNew()
         recEinschraenkungWirkstoffe.Fields("code").Value = "2692"
         recEinschraenkungWirkstoffe.Fields("anbauartcode").Value = 3
@@ -51,7 +51,7 @@ Partial Module DalnerioMod
         strSQL += " dwlEinschraenkungWirkstoffe ON dwlWirkstoffe.Code = dwlEinschraenkungWirkstoffe.Code)"
         strSQL += " ORDER BY dwlWirkstoffe.Bezeichnung, dwlWirkstoffe.Code, dwlEinschraenkungWirkstoffe.FruchtCode, dwlEinschraenkungWirkstoffe.SorteCode"
 
-        rs1.Open(strSQL, conn, 0, 2)
+        rs1.Open(strSQL, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
 
         ' Do...Loop While runs its body before testing, so this check keeps it off an empty
         ' result.
@@ -138,11 +138,11 @@ Partial Module DalnerioMod
 
         ' Every import gives each reason a new GUID code. Verbandcode keeps the service's code.
         conn.Execute("delete from einsatzgrund")
-        recEinsatzgrundSt.Open("select * from dwleinsatzgrund", conn, 0, 2)
+        recEinsatzgrundSt.Open("select * from dwleinsatzgrund", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         If Not recEinsatzgrundSt.EOF And Not recEinsatzgrundSt.BOF Then
             Do
                 ' Reopened for each row, since it is closed after every insert.
-                recEinsatzgrundBez.Open("Select * from einsatzgrund", conn, 2, 3)
+                recEinsatzgrundBez.Open("Select * from einsatzgrund", conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
                 recEinsatzgrundBez.AddNew()
                 recEinsatzgrundBez.Fields("code").Value = CreateGUID()
                 recEinsatzgrundBez.Fields("aktiv").Value = iAktiv
@@ -221,7 +221,7 @@ Partial Module DalnerioMod
                         Next
                         ' The group row takes whatever key holds here. Key is reset per object, so
                         ' a group without a Code field is stored with an empty code.
-                        record.Open("select * from dwlwirkstoffgruppe", conn, 2, 2)
+                        record.Open("select * from dwlwirkstoffgruppe", conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockPessimistic)
                         record.AddNew()
                         record.Fields("code").Value = key
                         record.Fields("bezeichnung").Value = IstNull(dn)
@@ -286,7 +286,7 @@ Partial Module DalnerioMod
                                         indexMEAJ = suboject.InnerText
                                 End Select
                             Next
-                            record.Open("select * from dwlEinschzuwirkstoffgruppe", conn, 2, 2)
+                            record.Open("select * from dwlEinschzuwirkstoffgruppe", conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockPessimistic)
                             record.AddNew()
                             record.Fields("code").Value = key
                             record.Fields("anbauartcode").Value = IstNull(indexAR)

@@ -32,7 +32,7 @@ Partial Module DalnerioMod
         ' The same value filters both gap and aktiv, so only sections where both fields hold it
         ' are recalculated. The dynamic cursor with optimistic locking lets Update write back row
         ' by row.
-        rsabschnitt.Open("Select * from wiesenabschnitte where gap = " & sstring & " and aktiv = " & sstring, conn, 2, 3)
+        rsabschnitt.Open("Select * from wiesenabschnitte where gap = " & sstring & " and aktiv = " & sstring, conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
 
         If Not rsabschnitt.EOF And Not rsabschnitt.BOF Then
             Do While Not rsabschnitt.EOF
@@ -67,7 +67,7 @@ Partial Module DalnerioMod
 
             ' Bookings must receive the master quantities before their totals are recomputed
             ' below. Otherwise the totals would still reflect the old values.
-            rsWAB.Open("Select * from wiesenabschnitte where wassermenge > 0" & " and code = '" & Replace(Wabcode, "'", "''") & "' and aktiv = " & IstTrue(-1), conn, CursorTypeEnum.adOpenForwardOnly, 2, -1)
+            rsWAB.Open("Select * from wiesenabschnitte where wassermenge > 0" & " and code = '" & Replace(Wabcode, "'", "''") & "' and aktiv = " & IstTrue(-1), conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic, CommandTypeEnum.adCmdUnspecified)
             If Not rsWAB.EOF And Not rsWAB.BOF Then
                 Do While Not rsWAB.EOF
 
@@ -86,7 +86,7 @@ Partial Module DalnerioMod
             Sqlstring = Sqlstring & " WHERE (BuchungWiesenabschnitte.WiesenabschnittCode = '" & Replace(Wabcode, "'", "''") & "') AND (Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND "
             Sqlstring = Sqlstring & " (Buchung.BuchungsartCode = '2' OR Buchung.BuchungsartCode = '6')"
 
-            rsWAB.Open(Sqlstring, conn, CursorTypeEnum.adOpenForwardOnly, 2, -1)
+            rsWAB.Open(Sqlstring, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic, CommandTypeEnum.adCmdUnspecified)
             If Not rsWAB.EOF And Not rsWAB.BOF Then
                 Do While Not rsWAB.EOF
                     ' The new total is written into the row first, then read back from it, so the
@@ -119,7 +119,7 @@ Partial Module DalnerioMod
         sqlString = sqlString & " Sorten ON Wiesenabschnitte.SortenCode = Sorten.Code)"
         sqlString = sqlString & " WHERE (Wiesenabschnitte.Code = '" & Replace(code, "'", "''") & "')"
 
-        rsWAB.Open(sqlString, conn, CursorTypeEnum.adOpenForwardOnly, 3)
+        rsWAB.Open(sqlString, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockOptimistic)
 
         If Not rsWAB.EOF And Not rsWAB.BOF Then
             sstring = rsWAB.Fields("wiesenname").Value & "/" & rsWAB.Fields("sortenname").Value & "/" & rsWAB.Fields("pflanzdatum").Value
@@ -127,13 +127,13 @@ Partial Module DalnerioMod
         rsWAB.Close()
 
         rsBuchungWAB.Open("select * from buchungwiesenabschnitte where wiesenabschnittcode ='" & Replace(code, "'", "''") & "' and wirtschaftsjahr =" _
-                          & nWirtschaftsJahr, conn, CursorTypeEnum.adOpenDynamic, 2)
+                          & nWirtschaftsJahr, conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockPessimistic)
         If Not rsBuchungWAB.EOF And Not rsBuchungWAB.BOF Then
             Do While Not rsBuchungWAB.EOF
                 buchungsart = 0
                 ' The booking recordset is reused for every section row, so it has to be closed
                 ' before the next Open.
-                rsBuchung.Open("Select * from buchung where buchungsnr=" & rsBuchungWAB.Fields("Buchungsnr").Value & " and wirtschaftsjahr =" & rsBuchungWAB.Fields("Wirtschaftsjahr").Value, conn, 0, 3)
+                rsBuchung.Open("Select * from buchung where buchungsnr=" & rsBuchungWAB.Fields("Buchungsnr").Value & " and wirtschaftsjahr =" & rsBuchungWAB.Fields("Wirtschaftsjahr").Value, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockOptimistic)
                 If Not rsBuchung.EOF And Not rsBuchung.BOF Then buchungsart = rsBuchung.Fields("Buchungsartcode").Value
                 rsBuchung.Close()
                 ' Type 6 bookings get the herbicide quantity. Every other type gets the standard
@@ -160,7 +160,7 @@ Partial Module DalnerioMod
 
             ' Only active sections with a positive quantity are copied. Sections at zero leave
             ' their booking values untouched.
-            rsWAB.Open("Select * from wiesenabschnitte where wassermenge > 0" & " and aktiv = " & IstTrue(-1), conn, CursorTypeEnum.adOpenForwardOnly, 2, -1)
+            rsWAB.Open("Select * from wiesenabschnitte where wassermenge > 0" & " and aktiv = " & IstTrue(-1), conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic, CommandTypeEnum.adCmdUnspecified)
             If Not rsWAB.EOF And Not rsWAB.BOF Then
                 Do While Not rsWAB.EOF
 
@@ -174,7 +174,7 @@ Partial Module DalnerioMod
 
             ' Totals are refreshed for all type 2 and 6 bookings of the year, not only those whose
             ' sections changed.
-            rsWAB.Open("Select * from Buchung WHERE (BuchungsartCode  = '2' or BuchungsartCode  ='6') and Wirtschaftsjahr = " & nWirtschaftsJahr, conn, 2, 2)
+            rsWAB.Open("Select * from Buchung WHERE (BuchungsartCode  = '2' or BuchungsartCode  ='6') and Wirtschaftsjahr = " & nWirtschaftsJahr, conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockPessimistic)
             If Not rsWAB.EOF And Not rsWAB.BOF Then
                 Do While Not rsWAB.EOF
                     rsWAB.Fields("gesamthl").Value = CalcGesamthl(rsWAB.Fields("buchungsnr").Value, rsWAB.Fields("Wirtschaftsjahr").Value)
@@ -189,7 +189,7 @@ Partial Module DalnerioMod
         End If
         ' This step sits outside the confirmation block, so product amounts are redistributed even
         ' when the user answers No. It includes type 7 bookings and skips totals of zero.
-        rsWAB.Open("Select * from Buchung WHERE (gesamthl > 0) and (BuchungsartCode  = '2' or BuchungsartCode  ='6' or BuchungsartCode  = '7') and Wirtschaftsjahr = " & nWirtschaftsJahr, conn, 2, 2)
+        rsWAB.Open("Select * from Buchung WHERE (gesamthl > 0) and (BuchungsartCode  = '2' or BuchungsartCode  ='6' or BuchungsartCode  = '7') and Wirtschaftsjahr = " & nWirtschaftsJahr, conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockPessimistic)
 
         If Not rsWAB.EOF And Not rsWAB.BOF Then
             Do While Not rsWAB.EOF

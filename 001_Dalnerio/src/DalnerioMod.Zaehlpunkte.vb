@@ -98,7 +98,7 @@ Partial Module DalnerioMod
         Else
             sql = "select * from zaehlungenpunkte where wirtschaftsjahr =" & nWirtschaftsJahr & " and zaehlgrund ='" & Replace(einsatzgrundcode, "'", "''") & "' and code ='" & Replace(guid, "'", "''") & "' and (datum between  CONVERT(DATETIME,'" & IstFormatDate(datumToBuchung) & "', 104) AND CONVERT(DATETIME,'" & IstFormatDate(datumToBuchung) & "', 104)) "
         End If
-        rsAP.Open(sql, conn, 2, 3)
+        rsAP.Open(sql, conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
         If rsAP.EOF And rsAP.BOF Then
             If einsatzgrundcode = "8" Or einsatzgrundcode = "208" Or einsatzgrundcode = "15" Or einsatzgrundcode = "16" Or einsatzgrundcode = "930" Or einsatzgrundcode = "301" Or einsatzgrundcode = "196" Or einsatzgrundcode = "36" Or einsatzgrundcode = "10" Or einsatzgrundcode = "201" Then
 
@@ -133,7 +133,7 @@ Partial Module DalnerioMod
                 End With
             Else
                 With rs
-                    .Open("select * from zaehlungenpunkte where wirtschaftsjahr =" & nWirtschaftsJahr & " and zaehlgrund ='" & Replace(einsatzgrundcode, "'", "''") & "' and code ='" & Replace(guid, "'", "''") & "'", conn, 2, 3)
+                    .Open("select * from zaehlungenpunkte where wirtschaftsjahr =" & nWirtschaftsJahr & " and zaehlgrund ='" & Replace(einsatzgrundcode, "'", "''") & "' and code ='" & Replace(guid, "'", "''") & "'", conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
                 End With
                 If rs.EOF And rs.BOF Then
                     With rsAP
@@ -321,7 +321,7 @@ Partial Module DalnerioMod
         asql = asql & " Sorten.Sortenname, Wiesenabschnitte.Pflanzdatum, Mittel.Zulassungsstatus, Mittel.zugelassenbis, Buchung.Buchungsdatum"
         asql = asql & " ORDER BY Wiesen.Wiesenname, Sorten.Sortenname, Mittel.Bezeichnung"
 
-        lindarecord.Open(asql, conn, 0, 2)
+        lindarecord.Open(asql, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
         If lindarecord.EOF And lindarecord.BOF Then
             If herkunft = "" Then
                 MsgBox("Alle verwendeten Produkte sind zugelassen !", MsgBoxStyle.Information, "Mittelzulassung")

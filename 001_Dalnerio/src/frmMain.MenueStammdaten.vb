@@ -127,7 +127,7 @@ Partial Public Class frmMain
         sSQL = "SELECT Betriebe.Code, Betriebe.Firma, Betriebe.Aktiv, Betriebe.oidc, Betriebe.dwlUsername, Betriebe.dwlpassword, dwlVermarktungsbetriebe.Verband"
         sSQL = sSQL & " FROM (Betriebe INNER JOIN dwlVermarktungsbetriebe ON Betriebe.Vermarktungsbetrieb = dwlVermarktungsbetriebe.Code)"
         sSQL = sSQL & " WHERE (Betriebe.Aktiv = " & IstTrue("true") & ") AND (Betriebe.Standard =" & IstTrue("true") & ")"
-        rs.Open(sSQL, conn, 0, 2)
+        rs.Open(sSQL, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         ' Only the first matching row is read. If several companies are flagged active and
         ' standard, the first one returned supplies the credentials.
         If Not rs.EOF And Not rs.BOF Then
@@ -194,7 +194,7 @@ Partial Public Class frmMain
         sSQL = "SELECT Betriebe.Code, Betriebe.Firma, Betriebe.Aktiv, Betriebe.dwlUsername, Betriebe.dwlpassword, dwlVermarktungsbetriebe.Verband"
         sSQL = sSQL & " FROM (Betriebe INNER JOIN dwlVermarktungsbetriebe ON Betriebe.Vermarktungsbetrieb = dwlVermarktungsbetriebe.Code)"
         sSQL = sSQL & " WHERE (Betriebe.Aktiv = " & aktiv & ") AND (Betriebe.standard = " & aktiv & ")"
-        rs.Open(sSQL, conn, 0, 2)
+        rs.Open(sSQL, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         If Not rs.EOF And Not rs.BOF Then
             sUser = IstNull(rs.Fields("dwlusername").Value)
             sPass = IstNull(rs.Fields("dwlpassword").Value)
@@ -344,10 +344,9 @@ Partial Public Class frmMain
                             Case "Text" : bez = subNode.InnerText
                         End Select
                     Next
-                    ' Cursor 0 and lock 2 are the ADODB forward-only and pessimistic settings. The
-                    ' recordset is opened and closed per element, so each element appends exactly
+                    ' The recordset is opened and closed per element, so each element appends exactly
                     ' one row.
-                    rs.Open("SELECT * FROM dwlGiftklasse", conn, 0, 2)
+                    rs.Open("SELECT * FROM dwlGiftklasse", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
                     rs.AddNew()
                     rs.Fields("Code").Value = code
                     rs.Fields("Bezeichnung").Value = bez
@@ -375,7 +374,7 @@ Partial Public Class frmMain
                             Case "Text" : bez = subNode.InnerText
                         End Select
                     Next
-                    rs.Open("SELECT * FROM dwlzulassungsstatus", conn, 0, 2)
+                    rs.Open("SELECT * FROM dwlzulassungsstatus", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
                     rs.AddNew()
                     rs.Fields("Code").Value = code
                     rs.Fields("Bezeichnung").Value = bez
@@ -416,7 +415,7 @@ Partial Public Class frmMain
                             Case "EinheitartCode" : einheitartcode = subNode.InnerText
                         End Select
                     Next
-                    rs.Open("SELECT * FROM dwlmengeneinheit", conn, 0, 2)
+                    rs.Open("SELECT * FROM dwlmengeneinheit", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
                     rs.AddNew()
                     rs.Fields("Code").Value = code
                     rs.Fields("Bez").Value = bez
@@ -449,7 +448,7 @@ Partial Public Class frmMain
                         Case "Text" : bez = subNode.InnerText
                     End Select
                 Next
-                rs.Open("SELECT * FROM " & sTabelle, conn, 0, 2)
+                rs.Open("SELECT * FROM " & sTabelle, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
                 rs.AddNew()
                 rs.Fields("Code").Value = code
                 rs.Fields(sSpalte).Value = bez
