@@ -117,7 +117,7 @@ Partial Module DalnerioMod
         rs.Close()
 
         If dwlUsername = "" Or dwlpw = "" Then
-            MsgBox("Die Benutzerdaten des " + "Digitalen Betriebsheftes sind unvollständig oder nicht vorhanden !", 48, "Benutzerdaten")
+            MsgBox("Die Benutzerdaten des " + "Digitalen Betriebsheftes sind unvollständig oder nicht vorhanden !", MsgBoxStyle.Exclamation, "Benutzerdaten")
             Return oPflaDaten
         End If
 
@@ -195,7 +195,7 @@ Partial Module DalnerioMod
         Dim name As String = ""
         Dim xdoc2 As XmlDocument
         If uuid = "" Then
-            MsgBox("UUID des Agrarbetriebes ist leer, bitte updaten !", 16, "UUID Fehlt")
+            MsgBox("UUID des Agrarbetriebes ist leer, bitte updaten !", MsgBoxStyle.Critical, "UUID Fehlt")
             Return ""
         End If
 
@@ -401,7 +401,7 @@ Partial Module DalnerioMod
             End If
             rs.Close()
         Next
-        MsgBox("ID: " + leiterID + " / Status: " + aktStatus + " / Typ: " + StatusDetail + " / AufzeichnungenBis: " + AufzeichnungenBis + " / Displayname: " + DisplayName + " / Agrarbetrieb: " + betriebsleiter, 64, "Abgabedetails")
+        MsgBox("ID: " + leiterID + " / Status: " + aktStatus + " / Typ: " + StatusDetail + " / AufzeichnungenBis: " + AufzeichnungenBis + " / Displayname: " + DisplayName + " / Agrarbetrieb: " + betriebsleiter, MsgBoxStyle.Information, "Abgabedetails")
 
         If fForms.Contains("frmGlobalGapDrucken") Then
             fGlobalGapDrucken.dtFilterBis.Value = AufzeichnungenBis
