@@ -19,7 +19,7 @@ Public Class frmBitteWarten
 
         ' The download message keeps the window open. Any other text closes it after one timer
         ' interval of 1000 ms.
-        If sBitteWarten <> "Bitte haben Sie einen Moment Geduld !" & Chr(13) & Chr(10) & "Die Daten werden gerade heruntergeladen ......" Then
+        If sBitteWarten <> "Bitte haben Sie einen Moment Geduld !" & vbNewLine & "Die Daten werden gerade heruntergeladen ......" Then
             ttTimer.Start()
         End If
 
