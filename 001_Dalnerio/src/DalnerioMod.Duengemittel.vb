@@ -388,7 +388,7 @@ Partial Module DalnerioMod
                                     ' Double, so this only parses under a culture whose decimal
                                     ' separator is a comma. For example, "12.5" becomes "12,5",
                                     ' which is 12.5 under de-DE.
-                                    dMenge = Replace(nLowNode.InnerText.ToString(), ".", ",")
+                                    dMenge = Replace(nLowNode.InnerText, ".", ",")
                                 Case "einheit_id"
                                     sEinheit_id = nLowNode.InnerText
                             End Select

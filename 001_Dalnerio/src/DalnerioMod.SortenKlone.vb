@@ -99,7 +99,7 @@ Partial Module DalnerioMod
                         Case "ID"
                             Vogkatastersorte = xNode2.InnerText
                         Case "Katastersorte"
-                            fields = CType(xNode2.InnerText.ToString.Split(vorgabe, StringSplitOptions.RemoveEmptyEntries), String())
+                            fields = xNode2.InnerText.Split(vorgabe, StringSplitOptions.RemoveEmptyEntries)
                     End Select
                 Next xNode2
             Next xmNode
@@ -188,7 +188,7 @@ Partial Module DalnerioMod
                         Case "Code"
                             strcode = xNode2.InnerText
                         Case "KatasterKultur"
-                            fields = CType(xNode2.InnerText.ToString.Split(vorgabe, StringSplitOptions.RemoveEmptyEntries), String())
+                            fields = xNode2.InnerText.Split(vorgabe, StringSplitOptions.RemoveEmptyEntries)
                     End Select
                 Next xNode2
             Next xmNode

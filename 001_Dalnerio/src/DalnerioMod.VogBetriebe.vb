@@ -287,9 +287,9 @@ Partial Module DalnerioMod
                             byteArr = System.Text.Encoding.Default.GetBytes(Suchbegriff)
                             Suchbegriff = System.Text.Encoding.UTF8.GetString(byteArr)
                         Case "Adresse"
-                            aAddress = tmpsubNode.InnerText.ToString.Split(arrstr, StringSplitOptions.RemoveEmptyEntries)
+                            aAddress = tmpsubNode.InnerText.Split(arrstr, StringSplitOptions.RemoveEmptyEntries)
                         Case "Betriebsleiter"
-                            aBetriebsleiter = tmpsubNode.InnerText.ToString.Split(arrstr, StringSplitOptions.RemoveEmptyEntries)
+                            aBetriebsleiter = tmpsubNode.InnerText.Split(arrstr, StringSplitOptions.RemoveEmptyEntries)
                         Case "UUID"
                             UUID = tmpsubNode.InnerText
 
@@ -375,7 +375,7 @@ Partial Module DalnerioMod
                     Case "Suchbegriff"
                         name = tmpNode.InnerText
                     Case "Adresse"
-                        aBetriebsleiter = tmpNode.InnerText.ToString.Split(arrstr, StringSplitOptions.RemoveEmptyEntries)
+                        aBetriebsleiter = tmpNode.InnerText.Split(arrstr, StringSplitOptions.RemoveEmptyEntries)
                 End Select
             Next
         Next

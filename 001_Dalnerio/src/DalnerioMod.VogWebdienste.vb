@@ -500,14 +500,14 @@ Partial Module DalnerioMod
                         ' The cadastral value is split on "-" and "~" with empty parts dropped.
                         ' Index 3 becomes the KG code, so the value needs at least four parts. For
                         ' example, "a-b~c-1234" gives katparz(3) = "1234".
-                        katparz = xmlb.InnerText.ToString.Split(trenner, StringSplitOptions.RemoveEmptyEntries)
+                        katparz = xmlb.InnerText.Split(trenner, StringSplitOptions.RemoveEmptyEntries)
                     ElseIf sName = "Mitgliedsflaeche" Then
                         parzellenflaeche = xmlb.InnerText
                     ElseIf sName = "Anlage" Then
                         ' Index 1 of the split plantation value is matched against
                         ' dwlwiesen.wiesenstatuscode, which holds the QsID stored by
                         ' get_dwlAnlagen_vog. The value therefore needs at least two parts.
-                        anlagencode = xmlb.InnerText.ToString.Split(trenner, StringSplitOptions.RemoveEmptyEntries)
+                        anlagencode = xmlb.InnerText.Split(trenner, StringSplitOptions.RemoveEmptyEntries)
                     ElseIf sName = "Gesperrt" Then
                         gesperrt = xmlb.InnerText
                     End If

@@ -131,7 +131,7 @@ Partial Module DalnerioMod
                             ' Splitting on either "-" or "~" with RemoveEmptyEntries drops
                             ' empty segments, so "A--B" gives two parts, not three, and every
                             ' later index shifts.
-                            betriebsbogencodeSplit = xmlNode_userNode.InnerText.ToString.Split(tilde, StringSplitOptions.RemoveEmptyEntries)
+                            betriebsbogencodeSplit = xmlNode_userNode.InnerText.Split(tilde, StringSplitOptions.RemoveEmptyEntries)
 
                         Case "DisplayName"
                             bezeichnung = xmlNode_userNode.InnerText
@@ -152,36 +152,36 @@ Partial Module DalnerioMod
                             uuid = xmlNode_userNode.InnerText
 
                         Case "Anlage"
-                            wiesencodeSplit = xmlNode_userNode.InnerText.ToString.Split(tilde, StringSplitOptions.RemoveEmptyEntries)
+                            wiesencodeSplit = xmlNode_userNode.InnerText.Split(tilde, StringSplitOptions.RemoveEmptyEntries)
 
                         Case "Katasterunterlage"
                             ' = binds tighter than Not, so this block runs only when IstNull
                             ' returns something other than "". The same test guards the three
                             ' Cases below.
                             If Not IstNull(xmlNode_userNode.InnerText) = "" Then
-                                unterlageSplit = xmlNode_userNode.InnerText.ToString.Split(tilde, StringSplitOptions.RemoveEmptyEntries)
+                                unterlageSplit = xmlNode_userNode.InnerText.Split(tilde, StringSplitOptions.RemoveEmptyEntries)
                                 ' Takes the second part, so the text needs at least two
                                 ' non-empty parts after splitting.
                                 unterlagecode = unterlageSplit(1)
                             End If
 
                         Case "Katastersorte"
-                            fruchtcodeSplit = xmlNode_userNode.InnerText.ToString.Split(tilde, StringSplitOptions.RemoveEmptyEntries)
+                            fruchtcodeSplit = xmlNode_userNode.InnerText.Split(tilde, StringSplitOptions.RemoveEmptyEntries)
                         Case "Katastermutant"
                             If Not IstNull(xmlNode_userNode.InnerText) = "" Then
-                                klonbodeSplit = xmlNode_userNode.InnerText.ToString.Split(tilde, StringSplitOptions.RemoveEmptyEntries)
+                                klonbodeSplit = xmlNode_userNode.InnerText.Split(tilde, StringSplitOptions.RemoveEmptyEntries)
                                 ' Kloncode comes from the third part; fewer than three parts
                                 ' throws IndexOutOfRangeException.
                                 klonbode = klonbodeSplit(2)
                             End If
                         Case "KatasterErziehungsform"
                             If Not IstNull(xmlNode_userNode.InnerText) = "" Then
-                                baumformcodeSplit = xmlNode_userNode.InnerText.ToString.Split(tilde, StringSplitOptions.RemoveEmptyEntries)
+                                baumformcodeSplit = xmlNode_userNode.InnerText.Split(tilde, StringSplitOptions.RemoveEmptyEntries)
                                 baumformcode = baumformcodeSplit(1)
                             End If
                         Case "Bewaesserungsart"
                             If Not IstNull(xmlNode_userNode.InnerText) = "" Then
-                                bewaesserungscodeSplit = xmlNode_userNode.InnerText.ToString.Split(tilde, StringSplitOptions.RemoveEmptyEntries)
+                                bewaesserungscodeSplit = xmlNode_userNode.InnerText.Split(tilde, StringSplitOptions.RemoveEmptyEntries)
                                 bewaesserungscode = bewaesserungscodeSplit(1)
                             End If
                         Case "Gassenbreite"
@@ -197,7 +197,7 @@ Partial Module DalnerioMod
                         Case "Pflanzabstand"
                             abstandinreihe = xmlNode_userNode.InnerText
                         Case "Pflanzdatum"
-                            katastergemeindeagcodeSplit = xmlNode_userNode.InnerText.ToString.Split(tilde, StringSplitOptions.RemoveEmptyEntries)
+                            katastergemeindeagcodeSplit = xmlNode_userNode.InnerText.Split(tilde, StringSplitOptions.RemoveEmptyEntries)
                         Case "Gesperrt"
                             gesperrt = xmlNode_userNode.InnerText
 
