@@ -452,9 +452,7 @@ Partial Module DalnerioMod
 
         Dim bytes As Byte() = encodingUtf8.GetBytes(input)
         Dim value = Encoding.Convert(encodingUtf8, encoding2, bytes)
-        Dim s As String = ""
-        s = Encoding.Default.GetString(value)
-        Return s
+        Return Encoding.Default.GetString(value)
     End Function
 
 

@@ -113,12 +113,7 @@ Partial Module DalnerioMod
         End If
     End Sub
     Private Function Zulassungschicken(ByVal scode As String) As String
-        Dim sStr As String = ""
-        Dim x As Integer = 0
-
-        sStr = scode.Trim
-
-        Return sStr
+        Return scode.Trim
     End Function
 
     Public Sub InsertMittelkosten(ByVal wnr As Integer)

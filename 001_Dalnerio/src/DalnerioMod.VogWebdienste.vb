@@ -325,13 +325,9 @@ Partial Module DalnerioMod
             Next
         Next
 
-        Dim sResult2 As String = ""
-
         ' Result format: AufzeichnungenBis|ID|Typ|Status|AgrarbetriebUUID. Callers split on "|",
         ' so the order is fixed.
-        sResult2 = sAufzeichnungenbis + "|" + id + "|" + art + "|" + status + "|" + agrarbetriebUUID
-
-        Return sResult2
+        Return sAufzeichnungenbis + "|" + id + "|" + art + "|" + status + "|" + agrarbetriebUUID
 
     End Function
 
