@@ -99,7 +99,7 @@ Partial Module DalnerioMod
         rsData.Open("select * from mittel", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
         If Not rsData.EOF And Not rsData.BOF Then
             Do
-                handelsregisternr = Zulassungschicken(IstNull(rsData.Fields("handelsregisternr").Value))
+                handelsregisternr = ZulassungTrimmen(IstNull(rsData.Fields("handelsregisternr").Value))
                 rsData.Fields("Handelsregisternr").Value = handelsregisternr
                 rsData.Update()
                 rsData.MoveNext()
@@ -112,7 +112,7 @@ Partial Module DalnerioMod
             MsgBox("Nullentfernung der Zulassungsnummern erfolgreich abgeschlossen !", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Null Entfernung")
         End If
     End Sub
-    Private Function Zulassungschicken(ByVal scode As String) As String
+    Private Function ZulassungTrimmen(ByVal scode As String) As String
         Return scode.Trim
     End Function
 
