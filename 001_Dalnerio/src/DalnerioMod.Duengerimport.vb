@@ -4,7 +4,7 @@ Option Explicit On
 Imports VB = Microsoft.VisualBasic
 Partial Module DalnerioMod
     Public Sub WirkstoffimportAktMittel(ByVal sMittelcode As String, ByVal mcode As String, ByVal dictionary As Dictionary(Of String, String))
-        Dim oreflieferant As ADODB.Recordset = New ADODB.Recordset
+        Dim rsMittelwirkstoffe As ADODB.Recordset = New ADODB.Recordset
         Dim rsTemp As ADODB.Recordset = New ADODB.Recordset
         Dim sSQl As String = ""
         For Each wirkstoffnr As String In dictionary.Keys
@@ -13,32 +13,32 @@ Partial Module DalnerioMod
             If Not IsNumeric(wirkstoffnr) Then Exit For
             ' The recordset is opened and closed once per key, so each ingredient row is written
             ' on its own.
-            oreflieferant.Open("Select * from mittelwirkstoffe", conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
-            oreflieferant.AddNew()
-            oreflieferant.Fields("Mittelnr").Value = mcode
+            rsMittelwirkstoffe.Open("Select * from mittelwirkstoffe", conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
+            rsMittelwirkstoffe.AddNew()
+            rsMittelwirkstoffe.Fields("Mittelnr").Value = mcode
             ' Values have the form "amount|unit". For Access the dot is swapped for a comma before
             ' CSng, so "2.5|3" gives 2,5 and unit 3 under a comma-decimal locale. A value without
             ' "|" throws when the unit is read.
             If sAccess = 1 Then
-                oreflieferant.Fields("Menge_einheit").Value = CSng(VB.Replace(dictionary(wirkstoffnr).Split("|")(0), ".", ","))
+                rsMittelwirkstoffe.Fields("Menge_einheit").Value = CSng(VB.Replace(dictionary(wirkstoffnr).Split("|")(0), ".", ","))
             Else
-                oreflieferant.Fields("Menge_einheit").Value = Decimal.Parse(dictionary(wirkstoffnr).Split("|")(0), Globalization.NumberStyles.Number, Globalization.CultureInfo.InvariantCulture)
+                rsMittelwirkstoffe.Fields("Menge_einheit").Value = Decimal.Parse(dictionary(wirkstoffnr).Split("|")(0), Globalization.NumberStyles.Number, Globalization.CultureInfo.InvariantCulture)
             End If
-            oreflieferant.Fields("Wirkstoffnr").Value = wirkstoffnr
-            oreflieferant.Fields("code").Value = CreateGUID()
+            rsMittelwirkstoffe.Fields("Wirkstoffnr").Value = wirkstoffnr
+            rsMittelwirkstoffe.Fields("code").Value = CreateGUID()
             If sAccess = 1 Then
-                oreflieferant.Fields("Einheit").Value = IstNullN(dictionary(wirkstoffnr).Split("|")(1))
+                rsMittelwirkstoffe.Fields("Einheit").Value = IstNullN(dictionary(wirkstoffnr).Split("|")(1))
             Else
-                oreflieferant.Fields("Einheit").Value = CInt(IstNullN(dictionary(wirkstoffnr).Split("|")(1)))
+                rsMittelwirkstoffe.Fields("Einheit").Value = CInt(IstNullN(dictionary(wirkstoffnr).Split("|")(1)))
             End If
             ' The name is copied only if the ingredient exists. Otherwise Bezeichnung stays unset.
             rsTemp.Open("Select * from wirkstoffe where code='" & wirkstoffnr & "'", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockOptimistic)
             If Not rsTemp.EOF And Not rsTemp.BOF Then
-                oreflieferant.Fields("Bezeichnung").Value = rsTemp.Fields("bezeichnung").Value
+                rsMittelwirkstoffe.Fields("Bezeichnung").Value = rsTemp.Fields("bezeichnung").Value
             End If
             rsTemp.Close()
-            oreflieferant.Update()
-            oreflieferant.Close()
+            rsMittelwirkstoffe.Update()
+            rsMittelwirkstoffe.Close()
         Next
     End Sub
     Public Sub SendDuenger(ByVal scode As String, ByVal Handelsname As String, ByVal Zulassung As String, ByVal duengerart As String, ByVal dkatCode As String, ByVal shersteller As String, ByVal ausbringung As String, ByVal anmerkung As String, ByVal baktiv As String, ByVal mengeneh As String, ByVal zulassungstatuscode As String, ByVal dzugelassenbis As DateTime)

@@ -193,7 +193,7 @@ Partial Module DalnerioMod
         Dim rs As Recordset = New Recordset
         Dim smcode As String = ""
         Dim bez As String = ""
-        Dim test As String = ""
+        Dim sSQL As String = ""
 
         ' The delete runs before the type check, so any other type, or a missing default machine,
         ' leaves the booking with no machine rows. GeraeteCode and Maschine stay unchanged in that
@@ -203,21 +203,21 @@ Partial Module DalnerioMod
         If sArtCode = "2" Then
 
             If bcode <> "0" Then ' filter für testbetrieb
-                test = "SELECT Maschinen.Code, Maschinen.Bezeichnung, dwlGeraeteart.Geraeteart, Maschinen.Geraeteartcode, maschinen.betriebcode"
-                test = test & " FROM (Maschinen INNER JOIN"
-                test = test & " dwlGeraeteart ON Maschinen.Geraeteartcode = dwlGeraeteart.Code)"
+                sSQL = "SELECT Maschinen.Code, Maschinen.Bezeichnung, dwlGeraeteart.Geraeteart, Maschinen.Geraeteartcode, maschinen.betriebcode"
+                sSQL = sSQL & " FROM (Maschinen INNER JOIN"
+                sSQL = sSQL & " dwlGeraeteart ON Maschinen.Geraeteartcode = dwlGeraeteart.Code)"
                 ' This matches betriebcode with "=", while the booking selection uses LIKE, so a
                 ' bcode containing wildcards selects bookings here but finds no machine.
-                test = test & " WHERE  (Maschinen.Standardeinsatz = 'S') and (maschinen.betriebcode ='" & Replace(bcode, "'", "''") & "')"
+                sSQL = sSQL & " WHERE  (Maschinen.Standardeinsatz = 'S') and (maschinen.betriebcode ='" & Replace(bcode, "'", "''") & "')"
             Else
-                test = "SELECT Maschinen.Code, Maschinen.Bezeichnung, dwlGeraeteart.Geraeteart, Maschinen.Geraeteartcode, maschinen.betriebcode"
-                test = test & " FROM (Maschinen INNER JOIN"
-                test = test & " dwlGeraeteart ON Maschinen.Geraeteartcode = dwlGeraeteart.Code)"
+                sSQL = "SELECT Maschinen.Code, Maschinen.Bezeichnung, dwlGeraeteart.Geraeteart, Maschinen.Geraeteartcode, maschinen.betriebcode"
+                sSQL = sSQL & " FROM (Maschinen INNER JOIN"
+                sSQL = sSQL & " dwlGeraeteart ON Maschinen.Geraeteartcode = dwlGeraeteart.Code)"
                 ' Without a farm, a default machine from any farm can be chosen.
-                test = test & " WHERE  (Maschinen.Standardeinsatz = 'S')"
+                sSQL = sSQL & " WHERE  (Maschinen.Standardeinsatz = 'S')"
             End If
 
-            rs.Open(test, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
+            rs.Open(sSQL, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
             ' Only the first row is used; with several defaults and no ORDER BY, which one wins is
             ' unspecified.
             If Not rs.EOF And Not rs.BOF Then
@@ -255,18 +255,18 @@ Partial Module DalnerioMod
             ' Same steps as type "2", with default 'H'.
             If sArtCode = "6" Then
                 If bcode <> "0" Then ' filter für testbetrieb
-                    test = "SELECT Maschinen.Code, Maschinen.Bezeichnung, dwlGeraeteart.Geraeteart, Maschinen.Geraeteartcode, maschinen.betriebcode"
-                    test = test & " FROM (Maschinen INNER JOIN"
-                    test = test & " dwlGeraeteart ON Maschinen.Geraeteartcode = dwlGeraeteart.Code)"
-                    test = test & " WHERE  (Maschinen.Standardeinsatz = 'H') and (maschinen.betriebcode ='" & Replace(bcode, "'", "''") & "')"
+                    sSQL = "SELECT Maschinen.Code, Maschinen.Bezeichnung, dwlGeraeteart.Geraeteart, Maschinen.Geraeteartcode, maschinen.betriebcode"
+                    sSQL = sSQL & " FROM (Maschinen INNER JOIN"
+                    sSQL = sSQL & " dwlGeraeteart ON Maschinen.Geraeteartcode = dwlGeraeteart.Code)"
+                    sSQL = sSQL & " WHERE  (Maschinen.Standardeinsatz = 'H') and (maschinen.betriebcode ='" & Replace(bcode, "'", "''") & "')"
                 Else
-                    test = "SELECT Maschinen.Code, Maschinen.Bezeichnung, dwlGeraeteart.Geraeteart, Maschinen.Geraeteartcode, maschinen.betriebcode"
-                    test = test & " FROM (Maschinen INNER JOIN"
-                    test = test & " dwlGeraeteart ON Maschinen.Geraeteartcode = dwlGeraeteart.Code)"
-                    test = test & " WHERE  (Maschinen.Standardeinsatz = 'H')"
+                    sSQL = "SELECT Maschinen.Code, Maschinen.Bezeichnung, dwlGeraeteart.Geraeteart, Maschinen.Geraeteartcode, maschinen.betriebcode"
+                    sSQL = sSQL & " FROM (Maschinen INNER JOIN"
+                    sSQL = sSQL & " dwlGeraeteart ON Maschinen.Geraeteartcode = dwlGeraeteart.Code)"
+                    sSQL = sSQL & " WHERE  (Maschinen.Standardeinsatz = 'H')"
                 End If
 
-                rs.Open(test, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
+                rs.Open(sSQL, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
                 If Not rs.EOF And Not rs.BOF Then
                     smcode = rs.Fields("code").Value
                     bez = rs.Fields("Bezeichnung").Value
@@ -297,18 +297,18 @@ Partial Module DalnerioMod
                 If sArtCode = "5" Then
 
                     If bcode <> "0" Then ' filter für testbetrieb
-                        test = "SELECT Maschinen.Code, Maschinen.Bezeichnung, dwlGeraeteart.Geraeteart, Maschinen.Geraeteartcode, maschinen.betriebcode"
-                        test = test & " FROM (Maschinen INNER JOIN"
-                        test = test & " dwlGeraeteart ON Maschinen.Geraeteartcode = dwlGeraeteart.Code)"
-                        test = test & " WHERE  (Maschinen.Standardeinsatz = 'D') and (maschinen.betriebcode ='" & Replace(bcode, "'", "''") & "')"
+                        sSQL = "SELECT Maschinen.Code, Maschinen.Bezeichnung, dwlGeraeteart.Geraeteart, Maschinen.Geraeteartcode, maschinen.betriebcode"
+                        sSQL = sSQL & " FROM (Maschinen INNER JOIN"
+                        sSQL = sSQL & " dwlGeraeteart ON Maschinen.Geraeteartcode = dwlGeraeteart.Code)"
+                        sSQL = sSQL & " WHERE  (Maschinen.Standardeinsatz = 'D') and (maschinen.betriebcode ='" & Replace(bcode, "'", "''") & "')"
                     Else
-                        test = "SELECT Maschinen.Code, Maschinen.Bezeichnung, dwlGeraeteart.Geraeteart, Maschinen.Geraeteartcode, maschinen.betriebcode"
-                        test = test & " FROM (Maschinen INNER JOIN"
-                        test = test & " dwlGeraeteart ON Maschinen.Geraeteartcode = dwlGeraeteart.Code)"
-                        test = test & " WHERE  (Maschinen.Standardeinsatz = 'D')"
+                        sSQL = "SELECT Maschinen.Code, Maschinen.Bezeichnung, dwlGeraeteart.Geraeteart, Maschinen.Geraeteartcode, maschinen.betriebcode"
+                        sSQL = sSQL & " FROM (Maschinen INNER JOIN"
+                        sSQL = sSQL & " dwlGeraeteart ON Maschinen.Geraeteartcode = dwlGeraeteart.Code)"
+                        sSQL = sSQL & " WHERE  (Maschinen.Standardeinsatz = 'D')"
                     End If
 
-                    rs.Open(test, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
+                    rs.Open(sSQL, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
                     If Not rs.EOF And Not rs.BOF Then
                         smcode = rs.Fields("code").Value
                         bez = rs.Fields("Bezeichnung").Value
@@ -338,18 +338,18 @@ Partial Module DalnerioMod
                     ' Same steps as type "2", with default 'Di'. Other types end after the delete.
                     If sArtCode = "8" Then
                         If bcode <> "0" Then ' filter für testbetrieb
-                            test = "SELECT Maschinen.Code, Maschinen.Bezeichnung, dwlGeraeteart.Geraeteart, Maschinen.Geraeteartcode, maschinen.betriebcode"
-                            test = test & " FROM (Maschinen INNER JOIN"
-                            test = test & " dwlGeraeteart ON Maschinen.Geraeteartcode = dwlGeraeteart.Code)"
-                            test = test & " WHERE  (Maschinen.Standardeinsatz = 'Di') and (maschinen.betriebcode ='" & Replace(bcode, "'", "''") & "')"
+                            sSQL = "SELECT Maschinen.Code, Maschinen.Bezeichnung, dwlGeraeteart.Geraeteart, Maschinen.Geraeteartcode, maschinen.betriebcode"
+                            sSQL = sSQL & " FROM (Maschinen INNER JOIN"
+                            sSQL = sSQL & " dwlGeraeteart ON Maschinen.Geraeteartcode = dwlGeraeteart.Code)"
+                            sSQL = sSQL & " WHERE  (Maschinen.Standardeinsatz = 'Di') and (maschinen.betriebcode ='" & Replace(bcode, "'", "''") & "')"
                         Else
-                            test = "SELECT Maschinen.Code, Maschinen.Bezeichnung, dwlGeraeteart.Geraeteart, Maschinen.Geraeteartcode, maschinen.betriebcode"
-                            test = test & " FROM (Maschinen INNER JOIN"
-                            test = test & " dwlGeraeteart ON Maschinen.Geraeteartcode = dwlGeraeteart.Code)"
-                            test = test & " WHERE  (Maschinen.Standardeinsatz = 'Di')"
+                            sSQL = "SELECT Maschinen.Code, Maschinen.Bezeichnung, dwlGeraeteart.Geraeteart, Maschinen.Geraeteartcode, maschinen.betriebcode"
+                            sSQL = sSQL & " FROM (Maschinen INNER JOIN"
+                            sSQL = sSQL & " dwlGeraeteart ON Maschinen.Geraeteartcode = dwlGeraeteart.Code)"
+                            sSQL = sSQL & " WHERE  (Maschinen.Standardeinsatz = 'Di')"
                         End If
 
-                        rs.Open(test, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
+                        rs.Open(sSQL, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
                         If Not rs.EOF And Not rs.BOF Then
                             smcode = rs.Fields("code").Value
                             bez = rs.Fields("Bezeichnung").Value

@@ -194,7 +194,7 @@ Partial Module DalnerioMod
         RecTmp.Close()
         If sName <> "" Then MsgBox("Es gibt Wiesenabschnitte,welche einen fehlerhaften Blühbeginn bzw. ein fehlerhaftes Blühende aufweisen !", MsgBoxStyle.Critical, "Kontrolle Datum")
 
-        Dim nGallglap As Single
+        Dim nGapAbschnitte As Single
         sSql = "SELECT Wirtschaftsjahr, WiesenabschnittCode, Erntebeginn, Bluehbeginn"
         sSql = sSql & " FROM BluehErnteBeginn"
         sSql = sSql & " WHERE (Wirtschaftsjahr = " & nwnr & " ) AND (KeineErnte = 0) AND (Erntebeginn IS NULL or Erntebeginn ='')"
@@ -205,13 +205,13 @@ Partial Module DalnerioMod
             RecTmp.Close()
         Else
             RecTmp.Close()
-            nGallglap = 0
+            nGapAbschnitte = 0
             sSql = "SELECT COUNT(Code) AS Anzahl FROM Wiesenabschnitte"
             sSql = sSql & " GROUP BY aktiv, Gap"
             sSql = sSql & "  HAVING (aktiv = " & IstTrue(-1) & ") AND (Gap = " & IstTrue(-1) & ")"
             RecTmp.Open(sSql, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockOptimistic)
             If Not RecTmp.EOF And Not RecTmp.BOF Then
-                nGallglap = RecTmp.Fields("anzahl").Value
+                nGapAbschnitte = RecTmp.Fields("anzahl").Value
             End If
             RecTmp.Close()
             sSql = "SELECT COUNT(WiesenabschnittCode) AS Anzahl"
@@ -220,7 +220,7 @@ Partial Module DalnerioMod
             sSql = sSql & " HAVING(Wirtschaftsjahr = " & nwnr & ")"
             RecTmp.Open(sSql, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
             If Not RecTmp.EOF And Not RecTmp.BOF Then
-                If RecTmp.Fields("anzahl").Value < nGallglap Then
+                If RecTmp.Fields("anzahl").Value < nGapAbschnitte Then
                     MsgBox("Es wurde nicht für alle GlobalGap-Wiesenabschnitte ein voraus. Erntebeginn angegeben, deshalb kann die Kontrolle fehlerhaft sein !", MsgBoxStyle.Critical, "Kontrolle Erntebeginn")
                 End If
             End If

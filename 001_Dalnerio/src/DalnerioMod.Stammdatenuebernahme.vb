@@ -172,7 +172,7 @@ Partial Module DalnerioMod
         Dim xmlD As New XmlDocument
         Dim record As New ADODB.Recordset
         Dim record2 As New ADODB.Recordset
-        Dim baustelle As String = ""
+        Dim nStop As String = ""
         Dim indexKultur As String = ""
         Dim indexAR As String = ""
         Dim indexSorte As String = ""
@@ -198,7 +198,7 @@ Partial Module DalnerioMod
             key = ""
             dn = ""
             ni = ""
-            baustelle = ""
+            nStop = ""
             For Each Objnode As XmlNode In Listnode.ChildNodes
                 Select Case Objnode.Name
                     Case "Fields"
@@ -250,24 +250,24 @@ Partial Module DalnerioMod
                                         ' keeps the text after the first "~". For "A~12" the index
                                         ' is 1, and Mid from position 3 gives "12". Without a "~"
                                         ' the index is -1, and the whole text is kept.
-                                        baustelle = key.IndexOf("~")
-                                        key = Mid(key, (baustelle) + 2)
+                                        nStop = key.IndexOf("~")
+                                        key = Mid(key, (nStop) + 2)
                                     Case "Kultur"
                                         indexKultur = suboject.InnerText
-                                        baustelle = indexKultur.IndexOf("~")
-                                        indexKultur = Mid(indexKultur, (baustelle) + 2)
+                                        nStop = indexKultur.IndexOf("~")
+                                        indexKultur = Mid(indexKultur, (nStop) + 2)
                                     Case "Anbaurichtlinie"
                                         indexAR = suboject.InnerText
-                                        baustelle = indexAR.IndexOf("~")
-                                        indexAR = Mid(indexAR, (baustelle) + 2)
+                                        nStop = indexAR.IndexOf("~")
+                                        indexAR = Mid(indexAR, (nStop) + 2)
                                     Case "Sorte"
                                         indexSorte = suboject.InnerText
-                                        baustelle = indexSorte.IndexOf("~")
-                                        indexSorte = Mid(indexSorte, (baustelle) + 2)
+                                        nStop = indexSorte.IndexOf("~")
+                                        indexSorte = Mid(indexSorte, (nStop) + 2)
                                     Case "Wirkung"
                                         indexWirkung = suboject.InnerText
-                                        baustelle = indexWirkung.IndexOf("~")
-                                        indexWirkung = Mid(indexWirkung, (baustelle) + 2)
+                                        nStop = indexWirkung.IndexOf("~")
+                                        indexWirkung = Mid(indexWirkung, (nStop) + 2)
                                     Case "MaximaleEinsaetzeProJahr"
                                         indexEE = suboject.InnerText
                                     Case "MaximaleEinsaetzeInFolge"
@@ -276,8 +276,8 @@ Partial Module DalnerioMod
                                         indexMEJB = suboject.InnerText
                                     Case "MaximaleMengeProJahrEinheit"
                                         indexMEJE = suboject.InnerText
-                                        baustelle = indexMEJE.IndexOf("~")
-                                        indexMEJE = Mid(indexMEJE, (baustelle) + 2)
+                                        nStop = indexMEJE.IndexOf("~")
+                                        indexMEJE = Mid(indexMEJE, (nStop) + 2)
                                     Case "MinimalerAbstandZumNaechstenEinsatz"
                                         indexMEPM1 = suboject.InnerText
                                     Case "MaximalerAbstandZumNaechstenEinsatz"
