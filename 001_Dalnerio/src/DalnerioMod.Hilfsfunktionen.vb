@@ -90,7 +90,7 @@ Partial Module DalnerioMod
 
     End Sub
     Sub CreateTables()
-        Dim sDatei As String
+        Dim sZeile As String
         Dim IniIT As New IniFile
         Dim mySr As StreamReader
         Dim Beleg, Felder, sEnd As String
@@ -101,13 +101,13 @@ Partial Module DalnerioMod
         On Error Resume Next
         mySr = New StreamReader(Application.StartupPath & "\LVW.CDB")
         Do
-            sDatei = mySr.ReadLine
-            conn.Execute(sDatei)
+            sZeile = mySr.ReadLine
+            conn.Execute(sZeile)
         Loop While mySr.Peek <> -1
         mySr.Close()
     End Sub
     Sub FillTables()
-        Dim sDatei As String
+        Dim sZeile As String
         Dim IniIT As New IniFile
         Dim mySr As StreamReader
         Dim Beleg, Felder As String
@@ -117,8 +117,8 @@ Partial Module DalnerioMod
         On Error Resume Next
         mySr = New StreamReader(Application.StartupPath & "\LVW.fill")
         Do
-            sDatei = mySr.ReadLine
-            conn.Execute(sDatei)
+            sZeile = mySr.ReadLine
+            conn.Execute(sZeile)
         Loop While mySr.Peek <> -1
         mySr.Close()
     End Sub
