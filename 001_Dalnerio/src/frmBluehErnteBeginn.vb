@@ -266,7 +266,7 @@ Public Class frmBluehErnteBeginn
 
                 ' Area is looked up per row. A section missing from the master data adds nothing
                 ' to the total.
-                rs1.Open("select * from wiesenabschnitte where code ='" & SqlText(rs.Fields("wiesenabschnittcode").Value) & "'", conn, 0, 2)
+                rs1.Open("select * from wiesenabschnitte where code ='" & SqlText(rs.Fields("wiesenabschnittcode").Value) & "'", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
                 If rs1.EOF = False And rs1.BOF = False Then
                     ' The area total uses flaeche when markflaeche is 0 and bruttoflaeche
                     ' otherwise.
@@ -366,7 +366,7 @@ Public Class frmBluehErnteBeginn
                 ' An empty code marks a row not yet stored. It gets a new GUID here, so the lookup
                 ' below finds nothing and falls through to AddNew.
                 If grdBluehErnte(Me.grdBluehErnte.Row, 0) = "" Then grdBluehErnte(Me.grdBluehErnte.Row, 0) = CreateGUID()
-                rsabschnitte.Open("SELECT * FROM blueherntebeginn WHERE Code = '" & SqlText(grdBluehErnte(Me.grdBluehErnte.Row, 0)) & "' and wirtschaftsjahr =" & nWirtschaftsJahr, conn, 0, 2)
+                rsabschnitte.Open("SELECT * FROM blueherntebeginn WHERE Code = '" & SqlText(grdBluehErnte(Me.grdBluehErnte.Row, 0)) & "' and wirtschaftsjahr =" & nWirtschaftsJahr, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
                 ' The record is opened by code and crop year. An empty result means insert;
                 ' otherwise the existing record is updated in place.
                 If rsabschnitte.EOF = True And rsabschnitte.BOF = True Then rsabschnitte.AddNew()
@@ -396,7 +396,7 @@ Public Class frmBluehErnteBeginn
                 End If
                 If grdBluehErnte.Col = 5 Then
                     rsabschnitte.Fields("schaetzung").Value = IstNull(grdBluehErnte(Me.grdBluehErnte.Row, 5))
-                    rsfind.Open("select flaeche from wiesenabschnitte where code ='" & SqlText(grdBluehErnte(Me.grdBluehErnte.Row, 1)) & "'", conn, 0, 2)
+                    rsfind.Open("select flaeche from wiesenabschnitte where code ='" & SqlText(grdBluehErnte(Me.grdBluehErnte.Row, 1)) & "'", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
                     If rsabschnitte.EOF = False And rsabschnitte.BOF = False Then
                         sglFlaeche = IstNullN(rsfind.Fields("flaeche").Value)
                     End If
@@ -409,7 +409,7 @@ Public Class frmBluehErnteBeginn
                 End If
                 If grdBluehErnte.Col = 6 Then
                     rsabschnitte.Fields("schaetzungeff").Value = IstNull(grdBluehErnte(Me.grdBluehErnte.Row, 6))
-                    rsfind.Open("select flaeche from wiesenabschnitte where code ='" & SqlText(grdBluehErnte(Me.grdBluehErnte.Row, 1)) & "'", conn, 0, 2)
+                    rsfind.Open("select flaeche from wiesenabschnitte where code ='" & SqlText(grdBluehErnte(Me.grdBluehErnte.Row, 1)) & "'", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
                     If rsabschnitte.EOF = False And rsabschnitte.BOF = False Then
                         sglFlaeche = IstNullN(rsfind.Fields("flaeche").Value)
                     End If
@@ -611,7 +611,7 @@ Public Class frmBluehErnteBeginn
         rstemp = New ADODB.Recordset
         If MsgBox("Wollen Sie die Spalte 'Erntebeginn' wirklich löschen?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Löschen...") = MsgBoxResult.Yes Then
             For iRow = 1 To Me.grdBluehErnte.Rows.Count - 1
-                rstemp.Open("SELECT * FROM blueherntebeginn WHERE wirtschaftsjahr = " & nWirtschaftsJahr & " and Code ='" & SqlText(grdBluehErnte(iRow, 0)) & "'", conn, 0, 2)
+                rstemp.Open("SELECT * FROM blueherntebeginn WHERE wirtschaftsjahr = " & nWirtschaftsJahr & " and Code ='" & SqlText(grdBluehErnte(iRow, 0)) & "'", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
                 ' Runs over every row in the grid, which means every row the current filter shows,
                 ' not just marked ones. The cell is cleared first so its now empty content is what
                 ' gets written.
@@ -629,7 +629,7 @@ Public Class frmBluehErnteBeginn
         rstemp = New ADODB.Recordset
         If MsgBox("Wollen Sie die Spalte 'Blühbeginn' wirklich löschen?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Löschen...") = MsgBoxResult.Yes Then
             For iRow = 1 To Me.grdBluehErnte.Rows.Count - 1
-                rstemp.Open("SELECT * FROM blueherntebeginn WHERE wirtschaftsjahr = " & nWirtschaftsJahr & " and Code ='" & SqlText(grdBluehErnte(iRow, 0)) & "'", conn, 0, 2)
+                rstemp.Open("SELECT * FROM blueherntebeginn WHERE wirtschaftsjahr = " & nWirtschaftsJahr & " and Code ='" & SqlText(grdBluehErnte(iRow, 0)) & "'", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
                 grdBluehErnte.Clear(ClearFlags.Content, iRow, 2)
                 rstemp.Fields("bluehbeginn").Value = IstNull(grdBluehErnte(iRow, 2))
                 rstemp.Update()
@@ -657,7 +657,7 @@ Public Class frmBluehErnteBeginn
                 ' Only marked rows change, and rows with no stored record are skipped. The date is
                 ' written as the text that was typed.
                 If Me.grdBluehErnte.Rows(ergebnis).Selected = True Then
-                    rsErntebeginn.Open("Select * from blueherntebeginn where wirtschaftsjahr =" & nWirtschaftsJahr & " and Code = '" & SqlText(grdBluehErnte(ergebnis, 0)) & "'", conn, 0, 2)
+                    rsErntebeginn.Open("Select * from blueherntebeginn where wirtschaftsjahr =" & nWirtschaftsJahr & " and Code = '" & SqlText(grdBluehErnte(ergebnis, 0)) & "'", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
                     If rsErntebeginn.EOF = False And rsErntebeginn.BOF = False Then
                         rsErntebeginn.Fields("Erntebeginn").Value = terntebeginn
                         rsErntebeginn.Update()
@@ -686,7 +686,7 @@ Public Class frmBluehErnteBeginn
         If MsgBox("Sind Sie sicher, dass Sie den Blühbeginn für die ausgewählten Wiesenabschnitte ändern wollen ?", MsgBoxStyle.OkOnly, "Wiesenabschnitte ändern") = MsgBoxResult.Ok Then
             For ergebnis = 1 To mymark
                 If Me.grdBluehErnte.Rows(ergebnis).Selected = True Then
-                    rsblueh.Open("Select * from blueherntebeginn where wirtschaftsjahr =" & nWirtschaftsJahr & " and Code = '" & SqlText(grdBluehErnte(ergebnis, 0)) & "'", conn, 0, 2)
+                    rsblueh.Open("Select * from blueherntebeginn where wirtschaftsjahr =" & nWirtschaftsJahr & " and Code = '" & SqlText(grdBluehErnte(ergebnis, 0)) & "'", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
                     If rsblueh.EOF = False And rsblueh.BOF = False Then
                         rsblueh.Fields("Bluehbeginn").Value = tbluehbeginn
                         rsblueh.Update()
@@ -751,7 +751,7 @@ Public Class frmBluehErnteBeginn
         ' Findeintraege may use bruttoflaeche.
         For iRow = 1 To Me.grdBluehErnte.Rows.Count - 1
             If Me.grdBluehErnte.Rows(iRow).Selected = True Then
-                rsflaeche.Open("select flaeche from wiesenabschnitte where code ='" & SqlText(grdBluehErnte(iRow, 1)) & "'", conn, 0, 2)
+                rsflaeche.Open("select flaeche from wiesenabschnitte where code ='" & SqlText(grdBluehErnte(iRow, 1)) & "'", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
                 If rsflaeche.EOF = False And rsflaeche.BOF = False Then
                     temppFlaeche = temppFlaeche + rsflaeche.Fields("flaeche").value
                 End If
@@ -762,7 +762,7 @@ Public Class frmBluehErnteBeginn
 
         For iRow = 1 To Me.grdBluehErnte.Rows.Count - 1
             If Me.grdBluehErnte.Rows(iRow).Selected = True Then
-                rsflaeche.Open("select flaeche from wiesenabschnitte where code ='" & SqlText(grdBluehErnte(iRow, 1)) & "'", conn, 0, 2)
+                rsflaeche.Open("select flaeche from wiesenabschnitte where code ='" & SqlText(grdBluehErnte(iRow, 1)) & "'", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
                 If rsflaeche.EOF = False And rsflaeche.BOF = False Then
                     ' Prozente is this section's share of the marked total area, in percent,
                     ' because 100 / (total / area) equals area / total * 100. Example: marked
@@ -775,7 +775,7 @@ Public Class frmBluehErnteBeginn
 
                 ' The record is looked up by field section and crop year, not by its code, so this
                 ' expects one record per section and year.
-                rsSchaetzung.Open("Select * from blueherntebeginn where wirtschaftsjahr =" & nWirtschaftsJahr & " and wiesenabschnittcode='" & SqlText(Me.grdBluehErnte(iRow, 1)) & "'", conn, 2, 2)
+                rsSchaetzung.Open("Select * from blueherntebeginn where wirtschaftsjahr =" & nWirtschaftsJahr & " and wiesenabschnittcode='" & SqlText(Me.grdBluehErnte(iRow, 1)) & "'", conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockPessimistic)
                 ' This is the section's share of the entered total. Example: a total of 10 t at 30
                 ' % gives 3.00 t, stored as SchaetzungEff.
                 EffSchaetzung = CSng(ergebnis * Prozente / 100)
@@ -818,7 +818,7 @@ Public Class frmBluehErnteBeginn
         rstemp = New ADODB.Recordset
         If MsgBox("Wollen Sie die Spalte 'E. Schätzung/Ha' wirklich löschen?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Löschen...") = MsgBoxResult.Yes Then
             For iRow = 1 To Me.grdBluehErnte.Rows.Count - 1
-                rstemp.Open("SELECT * FROM blueherntebeginn WHERE wirtschaftsjahr = " & nWirtschaftsJahr & " and Code ='" & SqlText(grdBluehErnte(iRow, 0)) & "'", conn, 0, 2)
+                rstemp.Open("SELECT * FROM blueherntebeginn WHERE wirtschaftsjahr = " & nWirtschaftsJahr & " and Code ='" & SqlText(grdBluehErnte(iRow, 0)) & "'", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
                 grdBluehErnte.Clear(ClearFlags.Content, iRow, 5)
                 rstemp.Fields("schaetzung").Value = IstNull(grdBluehErnte(iRow, 5))
                 rstemp.Update()
@@ -833,7 +833,7 @@ Public Class frmBluehErnteBeginn
         rstemp = New ADODB.Recordset
         If MsgBox("Wollen Sie die Spalte 'E. Schätzung Eff.' wirklich löschen?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Löschen...") = MsgBoxResult.Yes Then
             For iRow = 1 To Me.grdBluehErnte.Rows.Count - 1
-                rstemp.Open("SELECT * FROM blueherntebeginn WHERE wirtschaftsjahr = " & nWirtschaftsJahr & " and Code ='" & SqlText(grdBluehErnte(iRow, 0)) & "'", conn, 0, 2)
+                rstemp.Open("SELECT * FROM blueherntebeginn WHERE wirtschaftsjahr = " & nWirtschaftsJahr & " and Code ='" & SqlText(grdBluehErnte(iRow, 0)) & "'", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
                 grdBluehErnte.Clear(ClearFlags.Content, iRow, 6)
                 rstemp.Fields("schaetzungeff").Value = IstNull(grdBluehErnte(iRow, 6))
                 rstemp.Update()
@@ -878,7 +878,7 @@ Public Class frmBluehErnteBeginn
             If Me.grdBluehErnte.Rows(iRow).Selected = True Then
                 ' Marked rows with an empty or zero per-hectare estimate are left unchanged.
                 If CDbl(IstNullN(Me.grdBluehErnte(iRow, 5))) > 0 Then
-                    rsflaeche.Open("select flaeche from wiesenabschnitte where code ='" & SqlText(grdBluehErnte(iRow, 1)) & "'", conn, 0, 2)
+                    rsflaeche.Open("select flaeche from wiesenabschnitte where code ='" & SqlText(grdBluehErnte(iRow, 1)) & "'", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
                     If rsflaeche.EOF = False And rsflaeche.BOF = False Then
                         Prozente = 100 / (temppFlaeche / rsflaeche.Fields("flaeche").Value)
                         ' Uses the same rule as editing column 5. Example: 8 t/ha on 5000 m² gives
@@ -887,7 +887,7 @@ Public Class frmBluehErnteBeginn
                         Me.grdBluehErnte(iRow, 6) = EffSchaetzung
 
                     End If
-                    rsSchaetzung.Open("Select * from blueherntebeginn where wirtschaftsjahr =" & nWirtschaftsJahr & " and wiesenabschnittcode='" & SqlText(Me.grdBluehErnte(iRow, 1)) & "'", conn, 2, 2)
+                    rsSchaetzung.Open("Select * from blueherntebeginn where wirtschaftsjahr =" & nWirtschaftsJahr & " and wiesenabschnittcode='" & SqlText(Me.grdBluehErnte(iRow, 1)) & "'", conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockPessimistic)
                     rsSchaetzung.Fields("SchaetzungEff").Value = Format(EffSchaetzung, "N2")
                     rsSchaetzung.Update()
                     rsSchaetzung.Close()
@@ -932,7 +932,7 @@ Public Class frmBluehErnteBeginn
         rstemp = New ADODB.Recordset
         If MsgBox("Wollen Sie die Spalte 'Blühende' wirklich löschen?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Löschen...") = MsgBoxResult.Yes Then
             For iRow = 1 To Me.grdBluehErnte.Rows.Count - 1
-                rstemp.Open("SELECT * FROM blueherntebeginn WHERE wirtschaftsjahr = " & nWirtschaftsJahr & " and Code ='" & SqlText(grdBluehErnte(iRow, 0)) & "'", conn, 0, 2)
+                rstemp.Open("SELECT * FROM blueherntebeginn WHERE wirtschaftsjahr = " & nWirtschaftsJahr & " and Code ='" & SqlText(grdBluehErnte(iRow, 0)) & "'", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
                 grdBluehErnte.Clear(ClearFlags.Content, iRow, 3)
                 rstemp.Fields("bluehende").Value = IstNull(grdBluehErnte(iRow, 3))
                 rstemp.Update()
@@ -956,7 +956,7 @@ Public Class frmBluehErnteBeginn
         If MsgBox("Sind Sie sicher, dass Sie das Blühende für die ausgewählten Wiesenabschnitte ändern wollen ?", MsgBoxStyle.OkOnly, "Wiesenabschnitte ändern") = MsgBoxResult.Ok Then
             For ergebnis = 1 To mymark
                 If Me.grdBluehErnte.Rows(ergebnis).Selected = True Then
-                    rsblueh.Open("Select * from blueherntebeginn where wirtschaftsjahr =" & nWirtschaftsJahr & " and Code = '" & SqlText(grdBluehErnte(ergebnis, 0)) & "'", conn, 0, 2)
+                    rsblueh.Open("Select * from blueherntebeginn where wirtschaftsjahr =" & nWirtschaftsJahr & " and Code = '" & SqlText(grdBluehErnte(ergebnis, 0)) & "'", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
                     If rsblueh.EOF = False And rsblueh.BOF = False Then
                         rsblueh.Fields("Bluehende").Value = tbluehende
                         rsblueh.Update()
@@ -1030,10 +1030,10 @@ Public Class frmBluehErnteBeginn
         rstemp = New ADODB.Recordset
         ' Adds a record for each active Gap section that has none for the crop year, with all
         ' three dates set to today. Existing records are left untouched.
-        rs.Open("Select * from wiesenabschnitte where gap =" & IstTrue(True) & " and aktiv =" & IstTrue(True), conn, 0, 3)
+        rs.Open("Select * from wiesenabschnitte where gap =" & IstTrue(True) & " and aktiv =" & IstTrue(True), conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockOptimistic)
         If rs.EOF = False And rs.BOF = False Then
             Do
-                rstemp.Open("Select * from blueherntebeginn where wirtschaftsjahr =" & nWirtschaftsJahr & " and wiesenabschnittcode ='" & SqlText(rs.Fields("Code").Value) & "'", conn, 2, 3)
+                rstemp.Open("Select * from blueherntebeginn where wirtschaftsjahr =" & nWirtschaftsJahr & " and wiesenabschnittcode ='" & SqlText(rs.Fields("Code").Value) & "'", conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
                 If rstemp.EOF = True And rstemp.BOF = True Then
                     rstemp.AddNew()
                     rstemp.Fields("Code").Value = CreateGUID()

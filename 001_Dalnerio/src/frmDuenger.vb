@@ -156,7 +156,7 @@ Public Class frmDuenger
         cboduengerkategorie.Items.Add(New mytxtItem("", ""))
 
         sSql = "SELECT uid, name_de FROM sd_duenge_klassifizierung ORDER BY name_de"
-        rsData.Open(sSql, conn, 0, 1)
+        rsData.Open(sSql, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
         If Not (rsData.EOF) And Not (rsData.BOF) Then
             Do
                 cboduengerkategorie.Items.Add(New mytxtItem(CStr(rsData.Fields("name_de").Value), CStr(rsData.Fields("uid").Value)))
@@ -168,7 +168,7 @@ Public Class frmDuenger
         cboHersteller.Items.Clear()
         cboHersteller.Items.Add(New mytxtItem("", ""))
 
-        rsData.Open("SELECT hersteller, code FROM dwlhersteller ORDER BY hersteller", conn, 0, 1)
+        rsData.Open("SELECT hersteller, code FROM dwlhersteller ORDER BY hersteller", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
 
         If Not (rsData.EOF) And Not (rsData.BOF) Then
             Do
@@ -180,7 +180,7 @@ Public Class frmDuenger
 
         cboEinheit.Items.Clear()
         cboEinheit.Items.Add(New mytxtItem("", ""))
-        rsData.Open("SELECT Bezeichnung, Code, aktiv FROM einheiten where aktiv = " & nAktiv & " ORDER BY Bezeichnung", conn, 0, 1)
+        rsData.Open("SELECT Bezeichnung, Code, aktiv FROM einheiten where aktiv = " & nAktiv & " ORDER BY Bezeichnung", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
         If Not (rsData.EOF) And Not (rsData.BOF) Then
             Do
                 cboEinheit.Items.Add(New mytxtItem(CStr(rsData.Fields("bezeichnung").Value), CStr(rsData.Fields("code").Value)))
@@ -191,7 +191,7 @@ Public Class frmDuenger
 
         cboDuengerart.Items.Clear()
         cboDuengerart.Items.Add(New mytxtItem("", ""))
-        rsData.Open("SELECT Code, Mittelart FROM MittelArt WHERE (Code = '5') OR (Code = '6') OR (Code = '7') ORDER BY Mittelart", conn, 0, 1)
+        rsData.Open("SELECT Code, Mittelart FROM MittelArt WHERE (Code = '5') OR (Code = '6') OR (Code = '7') ORDER BY Mittelart", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
         If Not (rsData.EOF) And Not (rsData.BOF) Then
             Do
                 ' ListDictionary.Add throws on a duplicate key, so each MittelArt Code may appear
@@ -208,7 +208,7 @@ Public Class frmDuenger
         ' for types 5, 6 and 7.
         grdDuenger.Cols.Item(2).DataMap = lstForm
 
-        rsData.Open("SELECT Code, Bezeichnung FROM Naehrstoffe ORDER BY Bezeichnung", conn, 0, 1)
+        rsData.Open("SELECT Code, Bezeichnung FROM Naehrstoffe ORDER BY Bezeichnung", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
         If Not (rsData.EOF) And Not (rsData.BOF) Then
             Do
                 lstForm2.Add(rsData.Fields("Code").Value, Trim(CStr(rsData.Fields("Bezeichnung").Value)))
@@ -231,7 +231,7 @@ Public Class frmDuenger
         cboDuengerInsert.Items.Clear()
         cboDuengerInsert.Items.Add(New mytxtItem("", ""))
 
-        rs.Open("SELECT Handelsname, id, Gruppentext FROM duengemittel where (Gruppentext like '%Bodendünger%') ORDER BY Handelsname", conn, 0, 1)
+        rs.Open("SELECT Handelsname, id, Gruppentext FROM duengemittel where (Gruppentext like '%Bodendünger%') ORDER BY Handelsname", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
         If Not (rs.EOF) And Not (rs.BOF) Then
             Do
                 sText = rs.Fields("handelsname").Value
@@ -254,7 +254,7 @@ Public Class frmDuenger
         sSql = "SELECT naehrstoffe.code, naehrstoffe.bezeichnung, naehrstoffe.maxmenge from naehrstoffe"
         sSql = sSql & " order by naehrstoffe.bezeichnung"
         grdNaehrstoffe.Rows.Count = 1
-        rsLst.Open(sSql, conn, 0, 1)
+        rsLst.Open(sSql, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
         If Not (rsLst.EOF) And Not (rsLst.BOF) Then
             Do
                 grdNaehrstoffe.AddItem("")
@@ -296,7 +296,7 @@ Public Class frmDuenger
         ' Redraw stays off while rows are appended, so the grid repaints once after the fill
         ' instead of once per row.
         grdDuenger.Redraw = False
-        rsLst.Open(sSql, conn, 0, 1)
+        rsLst.Open(sSql, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
         If Not (rsLst.EOF) And Not (rsLst.BOF) Then
             Do
                 grdDuenger.AddItem("")
@@ -351,7 +351,7 @@ Public Class frmDuenger
         Dim Item As mytxtItem
         rsLst = New Recordset
         rsData = New Recordset
-        rsData.Open("Select * from mittel where Code ='" & sCode & "'", conn, 0, 1)
+        rsData.Open("Select * from mittel where Code ='" & sCode & "'", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
         If Not (rsData.EOF) And Not (rsData.BOF) Then
             txtDuenger.Text = IstNull(rsData.Fields("bezeichnung").Value)
             SetText(txtDuenger, IstNull(rsData.Fields("Bezeichnung").Value))
@@ -399,7 +399,7 @@ Public Class frmDuenger
         sSql = sSql & " mittelnaehrstoffe.mittelnr, mittelnaehrstoffe.naehrstoffnr from mittelnaehrstoffe"
         sSql = sSql & " where mittelnaehrstoffe.mittelnr = '" & sCode & "' order by mittelnaehrstoffe.bezeichnung"
 
-        rsLst.Open(sSql, conn, 0, 1)
+        rsLst.Open(sSql, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
         If Not (rsLst.EOF) And Not (rsLst.BOF) Then
             ' The blank row left by clearfields is dropped here and in the Else branch. The grid
             ' then holds only stored nutrient rows.
@@ -467,9 +467,9 @@ Public Class frmDuenger
                     ' 0, so later edits update the same record instead of adding one.
                     grdDuengerNaehrstoffe.Item(grdDuengerNaehrstoffe.Row, 0) = CreateGUID()
                 End If
-                ' Lock type 2 opens the recordset for update. When no row exists, AddNew makes
-                ' this an insert, otherwise the fields overwrite the found row.
-                rsData.Open("SELECT * FROM mittelnaehrstoffe WHERE Code = '" & grdDuengerNaehrstoffe.Item(grdDuengerNaehrstoffe.Row, 0) & "' and Mittelnr = '" & lblDuengercode.Text & "'", conn, 0, 2)
+                ' The pessimistic lock opens the recordset for update. When no row exists, AddNew
+                ' makes this an insert, otherwise the fields overwrite the found row.
+                rsData.Open("SELECT * FROM mittelnaehrstoffe WHERE Code = '" & grdDuengerNaehrstoffe.Item(grdDuengerNaehrstoffe.Row, 0) & "' and Mittelnr = '" & lblDuengercode.Text & "'", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
                 If (rsData.EOF) And (rsData.BOF) Then rsData.AddNew()
                 rsData.Fields("Code").Value = grdDuengerNaehrstoffe.Item(grdDuengerNaehrstoffe.Row, 0)
                 rsData.Fields("Bezeichnung").Value = grdDuengerNaehrstoffe.GetCellRange(grdDuengerNaehrstoffe.Row, 1).DataDisplay
@@ -526,7 +526,7 @@ Public Class frmDuenger
             Exit Sub
         End If
 
-        rsData.Open("SELECT * FROM mittel WHERE Code = '" & lblDuengercode.Text & "'", conn, 0, 2)
+        rsData.Open("SELECT * FROM mittel WHERE Code = '" & lblDuengercode.Text & "'", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
         If (rsData.EOF) And (rsData.BOF) Then rsData.AddNew()
         rsData.Fields("Code").Value = lblDuengercode.Text
         rsData.Fields("Bezeichnung").Value = IstNull(txtDuenger.Text)
@@ -617,7 +617,7 @@ Public Class frmDuenger
         If MsgBox("Wollen Sie die Dünger aktualisieren ?", MsgBoxStyle.OkCancel Or MsgBoxStyle.Question, "Dünger aktualisieren") = MsgBoxResult.Cancel Then
             Exit Sub
         End If
-        rsData.Open(sSql, conn, 0, 2)
+        rsData.Open(sSql, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
         If (rsData.EOF) And (rsData.BOF) Then
             MsgBox("Es sind keine Dünger zum Aktualisieren vorhanden !", MsgBoxStyle.Information, "Dünger aktualisieren")
             rsData.Close()
@@ -656,7 +656,7 @@ Public Class frmDuenger
         End If
         ' DoEvents lets the wait window paint before the blocking loop starts.
         Application.DoEvents()
-        rsData.Open(sSql, conn, 0, 2)
+        rsData.Open(sSql, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
         If Not (rsData.EOF) And Not (rsData.BOF) Then
             ' The first pass only counts the rows to set progBar.Maximum. MoveFirst then starts
             ' the import pass at the top.
@@ -694,7 +694,7 @@ Public Class frmDuenger
         Else
             Exit Sub
         End If
-        rsMittel.Open(sSql, conn, 0, 2)
+        rsMittel.Open(sSql, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
         If Not (rsMittel.EOF) And Not (rsMittel.BOF) Then
             Do
                 SendDuenger(IstNull(rsMittel.Fields("Code").Value), IstNull(rsMittel.Fields("handelsname").Value), IstNull(rsMittel.Fields("Zulassungsnr").Value), IstNull(rsMittel.Fields("Duengerartcode").Value), IstNull(rsMittel.Fields("duengerkategoriecode").Value), _
@@ -725,7 +725,7 @@ Public Class frmDuenger
         End If
         ' An entry counts as present only when both name and approval number match. The same
         ' number under another name is imported again.
-        rsData.Open("Select * from mittel where bezeichnung ='" & Replace(sZul, "'", "''") & "' and handelsregisternr ='" & Replace(sZnr, "'", "''") & "'", conn, 0, 2)
+        rsData.Open("Select * from mittel where bezeichnung ='" & Replace(sZul, "'", "''") & "' and handelsregisternr ='" & Replace(sZnr, "'", "''") & "'", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
         If Not (rsData.EOF) And Not (rsData.BOF) Then
             MsgBox("Der Dünger " & sZul & " mit der Zulassungsnr. " & sZnr & " ist bereits vorhanden !", MsgBoxStyle.Critical, "Bereits vorhanden")
             rsData.Close()
@@ -827,7 +827,7 @@ Public Class frmDuenger
             If grdNaehrstoffe.Item(grdNaehrstoffe.Row, 0) = "" Then
                 grdNaehrstoffe.Item(grdNaehrstoffe.Row, 0) = CreateGUID()
             End If
-            rsData.Open("SELECT * FROM naehrstoffe WHERE Code = '" & grdNaehrstoffe.Item(grdNaehrstoffe.Row, 0) & "'", conn, 0, 2)
+            rsData.Open("SELECT * FROM naehrstoffe WHERE Code = '" & grdNaehrstoffe.Item(grdNaehrstoffe.Row, 0) & "'", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
             If (rsData.EOF) And (rsData.BOF) Then rsData.AddNew()
             rsData.Fields("Code").Value = grdNaehrstoffe.Item(grdNaehrstoffe.Row, 0)
             rsData.Fields("Bezeichnung").Value = grdNaehrstoffe.Item(grdNaehrstoffe.Row, 1)
@@ -870,7 +870,7 @@ Public Class frmDuenger
         sSql = sSql & " ORDER BY Mittel.Bezeichnung"
 
         grdDuenger.Rows.Count = 1
-        rsLst.Open(sSql, conn, 0, 1)
+        rsLst.Open(sSql, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
         If Not (rsLst.EOF) And Not (rsLst.BOF) Then
             Do
                 grdDuenger.AddItem("")
@@ -907,9 +907,9 @@ Public Class frmDuenger
     Private Sub AlleDüngerAktivierenToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AlleDüngerAktivierenToolStripMenuItem.Click
         Dim rsData As Recordset
         rsData = New Recordset
-        ' Each row is updated one by one through a lock type 2 recordset, across types 5 to 7,
+        ' Each row is updated one by one through a pessimistic recordset, across types 5 to 7,
         ' whatever the list currently shows.
-        rsData.Open("Select * from mittel where mittelart = '5' OR Mittelart = '6' OR Mittelart = '7'", conn, 0, 2)
+        rsData.Open("Select * from mittel where mittelart = '5' OR Mittelart = '6' OR Mittelart = '7'", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
         If Not (rsData.EOF) And Not (rsData.BOF) Then
             Do
                 rsData.Fields("aktiv").Value = True
@@ -924,7 +924,7 @@ Public Class frmDuenger
     Private Sub AlleDüngerDeaktivierenToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AlleDüngerDeaktivierenToolStripMenuItem.Click
         Dim rsData As Recordset
         rsData = New Recordset
-        rsData.Open("Select * from mittel where mittelart = '5' OR Mittelart = '6' OR Mittelart = '7'", conn, 0, 2)
+        rsData.Open("Select * from mittel where mittelart = '5' OR Mittelart = '6' OR Mittelart = '7'", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
         If Not (rsData.EOF) And Not (rsData.BOF) Then
             Do
                 rsData.Fields("aktiv").Value = False
@@ -996,11 +996,11 @@ Public Class frmDuenger
         sSql = sSql & " ORDER BY Mittel.Bezeichnung"
 
         grdDuenger.Rows.Count = 1
-        rsLst.Open(sSql, conn, 0, 1)
+        rsLst.Open(sSql, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
         If Not (rsLst.EOF) And Not (rsLst.BOF) Then
             Do
                 sZul = ""
-                rsMittel.Open("select * from dwlpositivlisteduenger where zulassungsnr ='" & rsLst.Fields("mittelcodevb").Value & "'", conn, 0, 3)
+                rsMittel.Open("select * from dwlpositivlisteduenger where zulassungsnr ='" & rsLst.Fields("mittelcodevb").Value & "'", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockOptimistic)
                 If Not (rsMittel.EOF) And Not (rsMittel.BOF) Then
                     sZul = IstNull(rsMittel.Fields("handelsname").Value)
                 End If
@@ -1052,7 +1052,7 @@ Public Class frmDuenger
         sSql = sSql & " ORDER BY Mittel.Bezeichnung"
 
 
-        rsLst.Open(sSql, conn, 0, 3)
+        rsLst.Open(sSql, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockOptimistic)
         If Not (rsLst.EOF) And Not (rsLst.BOF) Then
             Do
                 sMittelCode = sMittelCode & "Mittel.Code = '" & rsLst.Fields("code").Value & "' OR "
@@ -1076,7 +1076,7 @@ Public Class frmDuenger
         sSql = sSql & " GROUP BY MittelArt.Mittelart, Mittel.Code, Mittel.Bezeichnung, Mittel.aktiv"
         sSql = sSql & " ORDER BY Mittel.Bezeichnung"
         grdDuenger.Rows.Count = 1
-        rsLst.Open(sSql, conn, 0, 1)
+        rsLst.Open(sSql, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
         If Not (rsLst.EOF) And Not (rsLst.BOF) Then
             Do
                 grdDuenger.AddItem("")
@@ -1113,7 +1113,7 @@ Public Class frmDuenger
         sSql = sSql & " ORDER BY Mittel.Bezeichnung"
 
         grdDuenger.Rows.Count = 1
-        rsLst.Open(sSql, conn, 0, 1)
+        rsLst.Open(sSql, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
         If Not (rsLst.EOF) And Not (rsLst.BOF) Then
             Do
                 grdDuenger.AddItem("")

@@ -46,9 +46,8 @@ Public Class frmMitteleinsatzgrund
         Dim lrs As ADODB.Recordset
         If MsgBox("Sind Sie sicher, dass Sie den Einsatzgrund " + grdMittelEinsatzgrund.GetCellRange(grdMittelEinsatzgrund.Row, 1).DataDisplay + " zur Einsatzgrundliste des Mittels " + fBuchungen.grdMittel.GetCellRange(fBuchungen.grdMittel.Row, 1).DataDisplay + " hinzufügen wollen ?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Einsatzgrund hinzufügen") = MsgBoxResult.No Then Exit Sub
         lrs = New ADODB.Recordset
-        ' Cursor 0 and lock 2 are forward-only and pessimistic, so the record can be updated in
-        ' place.
-        lrs.Open("Select * from mitteleinsatzgrund where mittelnr ='" & SqlText(fBuchungen.grdMittel.Item(fBuchungen.grdMittel.Row, 1)) & "' and einsatzgrundnr ='" & SqlText(grdMittelEinsatzgrund.Item(grdMittelEinsatzgrund.Row, 1)) & "'", conn, 0, 2)
+        ' The pessimistic lock lets the record be updated in place.
+        lrs.Open("Select * from mitteleinsatzgrund where mittelnr ='" & SqlText(fBuchungen.grdMittel.Item(fBuchungen.grdMittel.Row, 1)) & "' and einsatzgrundnr ='" & SqlText(grdMittelEinsatzgrund.Item(grdMittelEinsatzgrund.Row, 1)) & "'", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         ' A new row is added only when the product/reason pair is missing. Otherwise the existing
         ' row is overwritten, including a fresh code.
         If lrs.EOF And lrs.BOF Then
@@ -74,7 +73,7 @@ Public Class frmMitteleinsatzgrund
         sSQL = sSQL & " Mittel ON BuchungMittelEinsatzgrund.Mittelcode = Mittel.Code)"
         sSQL = sSQL & " WHERE (BuchungMittelEinsatzgrund.Buchungsnr = " & SqlZahl(fBuchungen.txtBuchungsNr.Text) & ") AND (BuchungMittelEinsatzgrund.Wirtschaftsjahr = " & SqlZahl(fBuchungen.txtWirtschaftsjahr.Text) & ") AND "
         sSQL = sSQL & " (BuchungMittelEinsatzgrund.Mittelcode = '" & SqlText(fBuchungen.grdMittel.Item(fBuchungen.grdMittel.Row, 1)) & "')"
-        lrs.Open(sSQL, conn, 0, 2)
+        lrs.Open(sSQL, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         If Not lrs.EOF And Not lrs.BOF Then
             Do Until lrs.EOF
                 ' Rows come from the booking number, business year and product of the current
@@ -113,7 +112,7 @@ Public Class frmMitteleinsatzgrund
         lrs = New ADODB.Recordset
         ' The empty entry lets a cell be cleared back to no reason.
         llistDict.Add("", "")
-        lrs.Open("SELECT Code, Einsatzgrund AS Bezeichnung FROM Einsatzgrund ORDER BY Einsatzgrund  ", conn, 0, 1)
+        lrs.Open("SELECT Code, Einsatzgrund AS Bezeichnung FROM Einsatzgrund ORDER BY Einsatzgrund  ", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
         If Not lrs.EOF And Not lrs.BOF Then
             Do Until lrs.EOF
                 ' Column 1 stores codes and shows names through this map. A duplicate code would

@@ -89,7 +89,7 @@ Public Class frmOekologischeMassnahmen
 
         ' Row 0 is the header, so results are written from row 1 on.
         grdResults.Rows.Count = 1
-        myRec.Open(sSQL, conn, 0, 2)
+        myRec.Open(sSQL, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
         If Not myRec.EOF And Not myRec.BOF Then
             Do
                 grdResults.AddItem("")
@@ -136,7 +136,7 @@ Public Class frmOekologischeMassnahmen
         sSQL = sSQL & " where (Wiesenabschnitte.aktiv = " & nAktiv & ")"
         sSQL = sSQL & " ORDER BY Wiesen.Wiesenname, Sorten.Sortenname"
 
-        myRec.Open(sSQL, conn, 0, 1)
+        myRec.Open(sSQL, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
 
         If Not myRec.EOF And Not myRec.BOF Then
             Do
@@ -153,7 +153,7 @@ Public Class frmOekologischeMassnahmen
         ' map, such as an inactive section, has no mapped text.
         grdWiesen.Cols(1).DataMap = myListEigentuemer
 
-        myRec.Open("Select * from massnahmetyp order by bezeichnung", conn, 0, 1)
+        myRec.Open("Select * from massnahmetyp order by bezeichnung", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
         If Not myRec.EOF And Not myRec.BOF Then
             Do
                 myListMethode.Add(myRec.Fields("code").Value, Trim(myRec.Fields("bezeichnung").Value))
@@ -168,7 +168,7 @@ Public Class frmOekologischeMassnahmen
         cboAnwender.Items.Add(New myTxtItem("", ""))
         cboAnwenderAuto.Items.Add(New myTxtItem("", ""))
 
-        myRec.Open("SELECT Code, nachname, vorname FROM personen where aktiv = " & nAktiv & " ORDER BY Nachname", conn, 0, 1)
+        myRec.Open("SELECT Code, nachname, vorname FROM personen where aktiv = " & nAktiv & " ORDER BY Nachname", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
         If Not myRec.EOF And Not myRec.BOF Then
             Do
                 cboAnwender.Items.Add(New myTxtItem(myRec.Fields("nachname").Value & " " & myRec.Fields("vorname").Value, myRec.Fields("Code").Value))
@@ -189,8 +189,8 @@ Public Class frmOekologischeMassnahmen
         clearfields()
         panMain.Enabled = True
 
-        ' Lock type 2 (pessimistic) is used here even though this recordset is only read.
-        myRec.Open("Select * from massnahmen where code ='" & SqlText(sCode) & "' and wirtschaftsjahr = " & nWnr, conn, 0, 2)
+        ' A pessimistic lock is used here even though this recordset is only read.
+        myRec.Open("Select * from massnahmen where code ='" & SqlText(sCode) & "' and wirtschaftsjahr = " & nWnr, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
 
         If Not myRec.EOF And Not myRec.BOF Then
             dtDatum.Value = myRec.Fields("erstellungsdatum").Value
@@ -200,7 +200,7 @@ Public Class frmOekologischeMassnahmen
         End If
         myRec.Close()
 
-        myRec.Open("SELECT * FROM massnahmenwiesenabschnitte WHERE  code ='" & SqlText(sCode) & "' AND Wirtschaftsjahr = " & nWnr, conn, 0, 1)
+        myRec.Open("SELECT * FROM massnahmenwiesenabschnitte WHERE  code ='" & SqlText(sCode) & "' AND Wirtschaftsjahr = " & nWnr, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
         If Not myRec.EOF And Not myRec.BOF Then
             nRow = 1
             Do
@@ -216,7 +216,7 @@ Public Class frmOekologischeMassnahmen
         End If
         myRec.Close()
 
-        myRecpos.Open("SELECT * FROM massnahmenpunkte WHERE  code ='" & SqlText(sCode) & "' AND Wirtschaftsjahr = " & nWnr & " order by zeile", conn, 0, 1)
+        myRecpos.Open("SELECT * FROM massnahmenpunkte WHERE  code ='" & SqlText(sCode) & "' AND Wirtschaftsjahr = " & nWnr & " order by zeile", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
         If Not myRecpos.EOF And Not myRecpos.BOF Then
             nRow = 1
             Do
@@ -276,7 +276,7 @@ Public Class frmOekologischeMassnahmen
 
         ' If the code and year pair does not exist yet, a new row is added. Otherwise the existing
         ' row is overwritten.
-        myRec.Open("Select * from massnahmen where code = '" & SqlText(lblCode.Text) & "' and wirtschaftsjahr =" & wnr, conn, 0, 2)
+        myRec.Open("Select * from massnahmen where code = '" & SqlText(lblCode.Text) & "' and wirtschaftsjahr =" & wnr, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
         If myRec.EOF And myRec.BOF Then
             myRec.AddNew()
         End If
@@ -310,7 +310,7 @@ Public Class frmOekologischeMassnahmen
             ' and then the grid content is inserted again. A row removed from the grid therefore
             ' disappears from the table.
             conn.Execute("Delete from massnahmenwiesenabschnitte where code = '" & SqlText(lblCode.Text) & "' and wirtschaftsjahr = " & wnr)
-            myRec.Open("Select * from massnahmenwiesenabschnitte where wirtschaftsjahr = " & wnr & " and code ='" & SqlText(lblCode.Text) & "'", conn, 0, 2)
+            myRec.Open("Select * from massnahmenwiesenabschnitte where wirtschaftsjahr = " & wnr & " and code ='" & SqlText(lblCode.Text) & "'", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
 
             For nRowflex = 1 To (grdWiesen.Rows.Count - 1)
                 ' Saving stops at the first row with an empty section. Any rows below a blank row
@@ -336,7 +336,7 @@ Public Class frmOekologischeMassnahmen
             myRec.Close()
 
             conn.Execute("Delete from massnahmenpunkte where code = '" & SqlText(lblCode.Text) & "' and wirtschaftsjahr = " & wnr)
-            myRec.Open("Select * from massnahmenpunkte", conn, 0, 2)
+            myRec.Open("Select * from massnahmenpunkte", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
 
             For nRowflex = 1 To (grdMassnahme.Rows.Count - 1)
 
@@ -595,7 +595,7 @@ Public Class frmOekologischeMassnahmen
         sSql = sSql & " FROM massnahmen"
         sSql = sSql & " where massnahmen.code ='" & SqlText(sCode) & "' and massnahmen.wirtschaftsjahr = " & wnr
 
-        myRec.Open(sSql, conn, 0, 2)
+        myRec.Open(sSql, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
 
         If Not myRec.EOF And Not myRec.BOF Then
             Do
@@ -652,14 +652,14 @@ Public Class frmOekologischeMassnahmen
         ' copies in the target year.
         sNeuCode = CreateGUID()
         'Wiesenabschnitte kopieren
-        rec1.Open("select * from massnahmenwiesenabschnitte where code ='" & SqlText(scode) & "' and wirtschaftsjahr =" & wnr, conn, 0, 2)
+        rec1.Open("select * from massnahmenwiesenabschnitte where code ='" & SqlText(scode) & "' and wirtschaftsjahr =" & wnr, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
         If Not rec1.EOF And Not rec1.BOF Then
             Do
 
 
                 ' A separate recordset is opened and closed for each copied row, using a dynamic
-                ' cursor (2).
-                rec2.Open("Select * from massnahmenwiesenabschnitte", conn, 2, 2)
+                ' cursor.
+                rec2.Open("Select * from massnahmenwiesenabschnitte", conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockPessimistic)
                 rec2.AddNew()
                 rec2.Fields("code").Value = sNeuCode
                 ' The source rows are read with wnr, the year in the combo, and written with
@@ -676,10 +676,10 @@ Public Class frmOekologischeMassnahmen
         rec1.Close()
 
         'Punkte kopieren
-        rec1.Open("select * from massnahmenpunkte where code ='" & SqlText(scode) & "' and wirtschaftsjahr =" & wnr, conn, 0, 2)
+        rec1.Open("select * from massnahmenpunkte where code ='" & SqlText(scode) & "' and wirtschaftsjahr =" & wnr, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
         If Not rec1.EOF And Not rec1.BOF Then
             Do
-                rec2.Open("Select * from massnahmenpunkte", conn, 2, 2)
+                rec2.Open("Select * from massnahmenpunkte", conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockPessimistic)
                 rec2.AddNew()
                 rec2.Fields("code").Value = sNeuCode
                 rec2.Fields("wirtschaftsjahr").Value = nWirtschaftsJahr
@@ -693,12 +693,12 @@ Public Class frmOekologischeMassnahmen
         rec1.Close()
 
         'Haupt kopieren
-        rec1.Open("select * from massnahmen where code ='" & SqlText(scode) & "' and wirtschaftsjahr =" & wnr, conn, 0, 2)
+        rec1.Open("select * from massnahmen where code ='" & SqlText(scode) & "' and wirtschaftsjahr =" & wnr, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
         If Not rec1.EOF And Not rec1.BOF Then
             Do
 
 
-                rec2.Open("Select * from massnahmen", conn, 2, 2)
+                rec2.Open("Select * from massnahmen", conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockPessimistic)
                 rec2.AddNew()
                 rec2.Fields("code").Value = sNeuCode
                 rec2.Fields("wirtschaftsjahr").Value = nWirtschaftsJahr
@@ -743,7 +743,7 @@ Public Class frmOekologischeMassnahmen
         ' Replaces all rows currently in the section grid.
         grdWiesen.Rows.Count = 1
 
-        myRec.Open("Select * from standardbuchung where code ='" & SqlText(scode) & "' and typ = '" & SqlText(typ) & "'", conn, 0, 2)
+        myRec.Open("Select * from standardbuchung where code ='" & SqlText(scode) & "' and typ = '" & SqlText(typ) & "'", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
         If Not myRec.EOF And Not myRec.BOF Then
             Do
                 grdWiesen.AddItem("")
@@ -799,7 +799,7 @@ Public Class frmOekologischeMassnahmen
         ' Creation date is set to 30 days before the current time, including the time of day.
         dErstellung = Date.Now.AddDays(-30)
 
-        rec1.Open("Select * from massnahmen where code = '" & SqlText(lblCode.Text) & "' and wirtschaftsjahr =" & wnr, conn, 0, 2)
+        rec1.Open("Select * from massnahmen where code = '" & SqlText(lblCode.Text) & "' and wirtschaftsjahr =" & wnr, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
         If rec1.EOF And rec1.BOF Then
             rec1.AddNew()
         End If
@@ -819,9 +819,9 @@ Public Class frmOekologischeMassnahmen
         rec1.Close()
 
         'wiesen eintragen
-        rec1.Open("Select * from massnahmenwiesenabschnitte where wirtschaftsjahr = " & wnr & " and code ='" & SqlText(lblCode.Text) & "'", conn, 2, 2)
+        rec1.Open("Select * from massnahmenwiesenabschnitte where wirtschaftsjahr = " & wnr & " and code ='" & SqlText(lblCode.Text) & "'", conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockPessimistic)
         ' Only sections that satisfy both the aktiv and the gap condition are attached.
-        rec2.Open(sSql, conn, 0, 3)
+        rec2.Open(sSql, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockOptimistic)
         If Not rec2.EOF And Not rec2.BOF Then
             Do
                 rec1.AddNew()
@@ -848,7 +848,7 @@ Public Class frmOekologischeMassnahmen
         'Punkte eintragen
         punkte(0) = "40009"
         punkte(1) = "40018"
-        rec1.Open("Select * from massnahmenpunkte", conn, 2, 2)
+        rec1.Open("Select * from massnahmenpunkte", conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockPessimistic)
         For nPunkt = 0 To UBound(punkte)
 
             rec1.AddNew()

@@ -67,9 +67,8 @@ Partial Public Class frmPersonen_Taetigkeiten
         ' this size at least 2, so an empty search becomes "%%" and lists every surname with the
         ' chosen active state.
         cmdP.Parameters.Append(cmdP.CreateParameter("Nachname", DataTypeEnum.adVarWChar, ParameterDirectionEnum.adParamInput, Math.Max(1, Len(sSuche)), sSuche))
-        ' Cursor type 0 is adOpenForwardOnly and lock type 1 is adLockReadOnly. The loop only
-        ' reads forward, so that is all it needs.
-        rsP.Open(cmdP, , 0, 1)
+        ' The loop only reads forward, so a forward-only, read-only cursor is all it needs.
+        rsP.Open(cmdP, , CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
 
         If rsP.EOF = False And rsP.BOF = False Then
             Do While rsP.EOF = False
@@ -122,7 +121,7 @@ Partial Public Class frmPersonen_Taetigkeiten
         ' Appending "" turns Nothing into an empty string. Math.Max keeps the parameter size valid
         ' for an empty code.
         cmdP.Parameters.Append(cmdP.CreateParameter("Code", DataTypeEnum.adVarWChar, ParameterDirectionEnum.adParamInput, Math.Max(1, Len(sCode)), sCode & ""))
-        rsP.Open(cmdP, , 0, 1)
+        rsP.Open(cmdP, , CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
 
         If rsP.EOF = False And rsP.BOF = False Then
             lblpersonencode.Text = IstNull(rsP.Fields("Code").Value)
