@@ -748,9 +748,9 @@ Public Class frmDuenger
 
     Private Sub cboZuordnung_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles cboZuordnung.KeyUp
         Dim Item As mytxtItem
-        ' Key code 13 is Enter. It copies the selected item's id into the approval number, the
-        ' same as a selection change does.
-        If e.KeyCode = 13 Then
+        ' Enter copies the selected item's id into the approval number, the same as a selection
+        ' change does.
+        If e.KeyCode = Windows.Forms.Keys.Enter Then
             If cboZuordnung.SelectedIndex > -1 Then
                 Item = cboZuordnung.SelectedItem
                 txtZulassungsnr.Text = Item.mysData

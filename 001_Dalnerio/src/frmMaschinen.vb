@@ -359,11 +359,10 @@ Public Class frmMaschinen
     End Sub
 
     Private Sub grdMaschinenSuche_MouseClick(sender As Object, e As MouseEventArgs) Handles grdMaschinenSuche.MouseClick
-        ' Column 11 holds the delete icon, and MsgBox returns 6 for Yes. The database row is
-        ' deleted first, then the grid row. An unsaved row has an empty code, so its DELETE
-        ' matches nothing.
+        ' Column 11 holds the delete icon. The database row is deleted first, then the grid
+        ' row. An unsaved row has an empty code, so its DELETE matches nothing.
         If grdMaschinenSuche.MouseCol = 11 And grdMaschinenSuche.MouseRow > 0 Then
-            If MsgBox("Wollen Sie die Zeile wirklich löschen?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Löschen...") = 6 Then
+            If MsgBox("Wollen Sie die Zeile wirklich löschen?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Löschen...") = MsgBoxResult.Yes Then
                 conn.Execute("DELETE FROM Maschinen WHERE Code = '" & Replace(grdMaschinenSuche.Item(grdMaschinenSuche.Row, 0), "'", "''") & "'")
                 grdMaschinenSuche.RemoveItem(grdMaschinenSuche.Row)
             End If
@@ -408,7 +407,7 @@ Public Class frmMaschinen
         ' Column 2 holds the delete icon. Deleting a type does not touch the machines that use its
         ' code.
         If grdGeraeteart.MouseCol = 2 And grdGeraeteart.MouseRow > 0 Then
-            If MsgBox("Wollen Sie die Zeile wirklich löschen?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Löschen...") = 6 Then
+            If MsgBox("Wollen Sie die Zeile wirklich löschen?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Löschen...") = MsgBoxResult.Yes Then
                 conn.Execute("DELETE FROM dwlgeraeteart WHERE Code = '" & Replace(grdGeraeteart.Item(grdGeraeteart.Row, 0), "'", "''") & "'")
                 grdGeraeteart.RemoveItem(grdGeraeteart.Row)
             End If
@@ -597,7 +596,7 @@ Public Class frmMaschinen
         Else
             answer = getVogGemeldeteSpruehgeraete(sUsername, sPW, uuid, oidc)
             If answer <> "" Then
-                If MsgBox("Soll die Nr. aktualisiert werden ?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Rahmennr anpassen") = 6 Then
+                If MsgBox("Soll die Nr. aktualisiert werden ?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Rahmennr anpassen") = MsgBoxResult.Yes Then
                     ' Only the first machine with Geraeteartcode '4' receives the returned number;
                     ' other rows of that type are left alone. The default import creates
                     ' "Sprühgerät" with that code.

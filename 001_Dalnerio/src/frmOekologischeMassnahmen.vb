@@ -424,7 +424,7 @@ Public Class frmOekologischeMassnahmen
             LL.Print(0, evrilix.ListLabel13.LlProject.List, sAppPath & "\reports\OekologischeMassnahmen.lst", _
                  False, LlPrintMode.PrintModeDisplay, CType(6, LlBoxType), Me.Handle, "Ökologische Massnahmen", False, "")
         Catch ex As ListLabelException
-            MessageBox.Show("Information: " + ex.Message + Chr(13) + Chr(10), _
+            MessageBox.Show("Information: " + ex.Message + vbCrLf, _
                "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End Try
     End Sub
@@ -523,7 +523,7 @@ Public Class frmOekologischeMassnahmen
                  False, LlPrintMode.PrintModePrinter, CType(6, LlBoxType), Me.Handle, "Ökologische Massnahmen", True, "")
 
         Catch ex As ListLabelException
-            MessageBox.Show("Information: " + ex.Message + Chr(13) + Chr(10), _
+            MessageBox.Show("Information: " + ex.Message + vbCrLf, _
                "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End Try
 
