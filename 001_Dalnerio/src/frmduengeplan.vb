@@ -300,7 +300,7 @@ Public Class frmduengeplan
         End If
         rs.Close()
 
-        CType(grdduenger.Cols(3), C1.Win.C1FlexGrid.RowCol).DataMap = ldView
+        grdduenger.Cols(3).DataMap = ldView
 
         '-----------------------------------------------------------------------------
         ldYear.Add("", "")
@@ -308,13 +308,13 @@ Public Class frmduengeplan
         For yRes = nWirtschaftsJahr - 1 To 2100
             ldYear.Add(yRes, yRes)
         Next
-        CType(grdduenger.Cols(1), C1.Win.C1FlexGrid.RowCol).DataMap = ldYear
+        grdduenger.Cols(1).DataMap = ldYear
 
         '-----------------------------------------------------------------------------
         ldHalt.Add("", "")
         ldHalt.Add("1", "Frühjahr")
         ldHalt.Add("2", "Herbst")
-        CType(grdduenger.Cols(2), C1.Win.C1FlexGrid.RowCol).DataMap = ldHalt
+        grdduenger.Cols(2).DataMap = ldHalt
     End Sub
 
     ''' <summary>
@@ -940,7 +940,7 @@ Public Class frmduengeplan
         '-------------------------------------------------------------
         connstr = ""
         If sAccess = 1 Then
-            connstr = CType(conn, ADODB.Connection).ConnectionString
+            connstr = conn.ConnectionString
         Else
             connstr = SQLConn
         End If
