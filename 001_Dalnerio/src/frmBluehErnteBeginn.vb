@@ -527,15 +527,11 @@ Public Class frmBluehErnteBeginn
         End If
         Dim DBCommand As OleDb.OleDbCommand
         Dim DBConn As OleDb.OleDbConnection
-        Dim strSQL As String
-        Dim returnDataReader As OleDb.OleDbDataReader
-        strSQL = ExSql
         DBConn = New OleDb.OleDbConnection(g_CNString)
         DBConn.Open()
-        DBCommand = New OleDb.OleDbCommand(strSQL, DBConn)
+        DBCommand = New OleDb.OleDbCommand(ExSql, DBConn)
 
-        returnDataReader = DBCommand.ExecuteReader(CommandBehavior.CloseConnection)
-        Return returnDataReader
+        Return DBCommand.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' Doubles single quotes so a value can sit inside a quoted SQL literal. Nothing and DBNull

@@ -425,9 +425,7 @@ Public Class frmDuenger
     ''' through Isedited before the move. A cancelled reply keeps the cursor where it was.
     ''' </summary>
     Private Sub grdDuenger_BeforeRowColChange(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.RangeEventArgs) Handles grdDuenger.BeforeRowColChange
-        Dim bRet As Boolean
-        bRet = Isedited()
-        If bRet = False Then
+        If Isedited() = False Then
             e.Cancel = True
         End If
     End Sub

@@ -235,7 +235,6 @@ Public Class frmMateriallager
         Dim sCon As String
         Dim cmd As OleDbCommand
         Dim cn As OleDbConnection
-        Dim rdr As OleDbDataReader
         Dim SQL As String = ""
         Dim rs As New ADODB.Recordset
 
@@ -257,9 +256,7 @@ Public Class frmMateriallager
         cmd = New OleDbCommand(SQL, cn)
         ' CloseConnection closes cn when the reader is closed, so the connection lives only as
         ' long as List & Label reads the data.
-        rdr = cmd.ExecuteReader(CommandBehavior.CloseConnection)
-
-        Return rdr
+        Return cmd.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 

@@ -521,8 +521,7 @@ Public Class frmVermarktungsBetriebe
     End Sub
 
     Private Sub cmdSucheBetrieb_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSucheBetrieb.Click
-        Dim bEdited As Boolean = Isedited()
-        If bEdited = False Then
+        If Isedited() = False Then
             Exit Sub
         End If
         ' bSave is set when Savebetrieb refused for missing names. The list is then not reloaded,
@@ -779,10 +778,8 @@ Public Class frmVermarktungsBetriebe
     End Sub
 
     Private Sub grdSucheBetrieb_BeforeRowColChange(ByVal sender As System.Object, ByVal e As C1.Win.C1FlexGrid.RangeEventArgs) Handles grdSucheBetrieb.BeforeRowColChange
-        ' This local bEdit only holds the result, while Isedited updates the form's field.
         ' Cancelling keeps the grid on the current farm.
-        Dim bEdit As Boolean = Isedited()
-        If bEdit = False Then
+        If Isedited() = False Then
             e.Cancel = True
         End If
     End Sub

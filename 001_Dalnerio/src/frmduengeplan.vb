@@ -836,12 +836,9 @@ Public Class frmduengeplan
 
     Private Sub grdresults_BeforeRowColChange(ByVal sender As System.Object, ByVal e As C1.Win.C1FlexGrid.RangeEventArgs) Handles grdresults.BeforeRowColChange
 
-        Dim bn As Boolean
-
         ' A row change in the results is blocked when Isedited returns False. When allowed,
         ' grdresults_AfterRowColChange loads the new row.
-        bn = Isedited()
-        If bn = False Then
+        If Isedited() = False Then
             e.Cancel = True
         End If
 
@@ -945,11 +942,9 @@ Public Class frmduengeplan
             connstr = SQLConn
         End If
 
-        Dim strSQL As String = stSQL
-
         DBconnection = New OleDbConnection(connstr)
         DBconnection.Open()
-        DBcommand = New OleDbCommand(strSQL, DBconnection)
+        DBcommand = New OleDbCommand(stSQL, DBconnection)
         ' CloseConnection ties the OleDb connection to the reader, so it closes when the caller
         ' closes the reader.
         Return DBcommand.ExecuteReader(CommandBehavior.CloseConnection)
@@ -1140,7 +1135,6 @@ Public Class frmduengeplan
     ''' grid.
     ''' </summary>
     Public Function DuengeplanNaehrstoffCalc(ByVal mcode As String) As String
-        Dim RETval As String
         Dim rs As New ADODB.Recordset
         Dim sSql As String = ""
         Dim sRES As String = ""
@@ -1152,7 +1146,6 @@ Public Class frmduengeplan
             nHide = 1
         End If
 
-        RETval = ""
         sSql = "SELECT Mittel.Code, Mittel.Bezeichnung AS Duenger, MittelNaehrstoffe.Bezeichnung AS Naehrstoff, MittelNaehrstoffe.Menge_Einheit, Mittel.Hersteller,"
         sSql = sSql & " Mittel.Mittelart FROM (Mittel INNER JOIN"
         sSql = sSql & " MittelNaehrstoffe ON Mittel.Code = MittelNaehrstoffe.MittelNr)"
@@ -1170,8 +1163,7 @@ Public Class frmduengeplan
             sRES = Mid(sRES, 3)
         End If
         rs.Close()
-        RETval = sRES
-        Return RETval
+        Return sRES
     End Function
 
     Private Sub grdduenger_AfterEdit(ByVal sender As System.Object, ByVal e As C1.Win.C1FlexGrid.RowColEventArgs) Handles grdduenger.AfterEdit
