@@ -48,7 +48,7 @@ Partial Public Class frmVersteigerung
 
     Private Sub LoadGridCombos()
         Dim sCboList As New System.Collections.Specialized.ListDictionary
-        Dim rsdLieferscheine As New ADODB.Recordset
+        Dim rs As New ADODB.Recordset
         Dim sSQL As String = ""
         Dim sFilter As String = ""
         Dim sCboText As String = ""
@@ -61,25 +61,25 @@ Partial Public Class frmVersteigerung
         sSQL = sSQL & " WHERE Wiesen.Code = Wiesenabschnitte.WiesenCode And Wiesenabschnitte.SortenCode = Sorten.Code And (Wiesenabschnitte.Aktiv = " & IstTrue(-1) & ")"
         sSQL = sSQL & " ORDER BY Wiesen.Wiesenname, sorten.sortenname, wiesenabschnitte.Pflanzdatum"
 
-        rsdLieferscheine.Open(sSQL, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
+        rs.Open(sSQL, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
 
 
         ' An empty result skips the loop, so the list holds only the blank entry.
-        If Not rsdLieferscheine.EOF And Not rsdLieferscheine.BOF Then
-            Do Until rsdLieferscheine.EOF
+        If Not rs.EOF And Not rs.BOF Then
+            Do Until rs.EOF
                 ' The running "-" & xLevel suffix keeps the display texts distinct. The first row
                 ' ends in "-0", the second in "-1", and so on in the ORDER BY sequence.
                 ' ListDictionary.Add throws on a duplicate key, so each section Code must occur
                 ' only once.
-                sCboText = rsdLieferscheine.Fields("Wiesenname").Value & "/" & rsdLieferscheine.Fields("sortenname").Value _
-                        & "/" & rsdLieferscheine.Fields("Pflanzjahr").Value & "-" & xLevel
-                sCboList.Add(rsdLieferscheine.Fields("Code").Value, sCboText)
+                sCboText = rs.Fields("Wiesenname").Value & "/" & rs.Fields("sortenname").Value _
+                        & "/" & rs.Fields("Pflanzjahr").Value & "-" & xLevel
+                sCboList.Add(rs.Fields("Code").Value, sCboText)
                 xLevel += 1
-                rsdLieferscheine.MoveNext()
+                rs.MoveNext()
             Loop
         End If
         ' The same Recordset is reopened below, so it must be closed first.
-        rsdLieferscheine.Close()
+        rs.Close()
 
         grdWiesen.Cols(1).DataMap = sCboList
 
@@ -90,14 +90,14 @@ Partial Public Class frmVersteigerung
         cboBetrieb.SelectedIndex = 0
 
         'Betriebe laden
-        rsdLieferscheine.Open("SELECT Code, Firma + ' ' + nachname + ' ' + Vorname AS Name FROM Betriebe WHERE aktiv = " & IstTrue(-1) & " ORDER BY (Firma + Nachname + Vorname)  ", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
-        If Not rsdLieferscheine.EOF And Not rsdLieferscheine.BOF Then
-            Do Until rsdLieferscheine.EOF
-                cboBetrieb.Items.Add(New mytxtItem(rsdLieferscheine.Fields("Name").Value, rsdLieferscheine.Fields("Code").Value))
-                rsdLieferscheine.MoveNext()
+        rs.Open("SELECT Code, Firma + ' ' + nachname + ' ' + Vorname AS Name FROM Betriebe WHERE aktiv = " & IstTrue(-1) & " ORDER BY (Firma + Nachname + Vorname)  ", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
+        If Not rs.EOF And Not rs.BOF Then
+            Do Until rs.EOF
+                cboBetrieb.Items.Add(New mytxtItem(rs.Fields("Name").Value, rs.Fields("Code").Value))
+                rs.MoveNext()
             Loop
         End If
-        rsdLieferscheine.Close()
+        rs.Close()
 
         cboQualitaet.Items.Clear()
 
@@ -185,7 +185,7 @@ Partial Public Class frmVersteigerung
     Private Function Isedited() As Boolean
 
         Dim sBetrieb As String = ""
-        Dim myItemkauf As mytxtItem
+        Dim myItem As mytxtItem
         Dim sQualitaet As String = ""
         Dim sLieferscheindatum As String = ""
         Dim sSvdatum As String = ""
@@ -195,13 +195,13 @@ Partial Public Class frmVersteigerung
 
         ' Index 0 is the placeholder and counts as no selection ("").
         If cboBetrieb.SelectedIndex > 0 Then
-            myItemkauf = cboBetrieb.SelectedItem
-            sBetrieb = myItemkauf.mysData
+            myItem = cboBetrieb.SelectedItem
+            sBetrieb = myItem.mysData
         End If
 
         If cboQualitaet.SelectedIndex > 0 Then
-            myItemkauf = cboQualitaet.SelectedItem
-            sQualitaet = myItemkauf.mysData
+            myItem = cboQualitaet.SelectedItem
+            sQualitaet = myItem.mysData
         End If
 
         sLieferscheindatum = IstNullD(dtLieferscheindatum.Value)
