@@ -14,7 +14,7 @@ Partial Public Class frmPersonen_Taetigkeiten
     End Function
 
     Private Sub savePerson()
-        Dim rsGruppen As New ADODB.Recordset
+        Dim rsPersonen As New ADODB.Recordset
         Dim bStandard As Boolean
         bStandard = False
 
@@ -32,13 +32,13 @@ Partial Public Class frmPersonen_Taetigkeiten
             bStandard = chkPersonenStd.Checked
             ' Only the first row with the default flag set is compared, so this check assumes at
             ' most one person carries the default flag.
-            rsGruppen.Open("select * from personen where standard = " & If(sAccess = 1, -1, 1), conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockOptimistic)
-            If Not rsGruppen.EOF And Not rsGruppen.BOF Then
+            rsPersonen.Open("select * from personen where standard = " & If(sAccess = 1, -1, 1), conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockOptimistic)
+            If Not rsPersonen.EOF And Not rsPersonen.BOF Then
                 If bStandard = True Then
                     ' If this person already holds the default flag, the warning is skipped and
                     ' the ticked state is saved as it is.
-                    If rsGruppen.Fields("Code").Value = lblpersonencode.Text Then
-                        rsGruppen.Close()
+                    If rsPersonen.Fields("Code").Value = lblpersonencode.Text Then
+                        rsPersonen.Close()
                         GoTo leave
                     Else
                         MsgBox("Sie haben bereits eine Person, als Standardperson deklariert !", MsgBoxStyle.Information, "Standardperson")
@@ -48,63 +48,63 @@ Partial Public Class frmPersonen_Taetigkeiten
                     End If
                 End If
             End If
-            rsGruppen.Close()
+            rsPersonen.Close()
 leave:
-            rsGruppen.Open(CreateTextCommand("SELECT * FROM personen where code = ?", lblpersonencode.Text), , CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockOptimistic)
+            rsPersonen.Open(CreateTextCommand("SELECT * FROM personen where code = ?", lblpersonencode.Text), , CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockOptimistic)
             ' EOF and BOF both true means no row has this code, so the same path inserts a new
             ' person or updates an existing one.
-            If rsGruppen.EOF And rsGruppen.BOF Then rsGruppen.AddNew()
-            rsGruppen.Fields("Code").Value = lblpersonencode.Text
-            rsGruppen.Fields("Nachname").Value = IstNull(txtNachname.Text)
+            If rsPersonen.EOF And rsPersonen.BOF Then rsPersonen.AddNew()
+            rsPersonen.Fields("Code").Value = lblpersonencode.Text
+            rsPersonen.Fields("Nachname").Value = IstNull(txtNachname.Text)
             SetText(Me.txtNachname, Me.txtNachname.Text)
-            rsGruppen.Fields("Vorname").Value = IstNull(txtVorname.Text)
+            rsPersonen.Fields("Vorname").Value = IstNull(txtVorname.Text)
             SetText(Me.txtVorname, Me.txtVorname.Text)
             ' Without a selected group, an empty string is stored as the group.
             If Me.cboGruppe.SelectedIndex > -1 Then
                 Dim mySelected As mytxtItem = Me.cboGruppe.SelectedItem
-                rsGruppen.Fields("gruppe").Value = mySelected.mysData
+                rsPersonen.Fields("gruppe").Value = mySelected.mysData
             Else
-                rsGruppen.Fields("gruppe").Value = ""
+                rsPersonen.Fields("gruppe").Value = ""
             End If
-            rsGruppen.Fields("Strasse").Value = IstNull(txtStrasse.Text)
+            rsPersonen.Fields("Strasse").Value = IstNull(txtStrasse.Text)
             SetText(Me.txtStrasse, Me.txtStrasse.Text)
-            rsGruppen.Fields("kuerzel").Value = IstNull(txtKuerzel.Text)
+            rsPersonen.Fields("kuerzel").Value = IstNull(txtKuerzel.Text)
             SetText(Me.txtKuerzel, Me.txtKuerzel.Text)
-            rsGruppen.Fields("Plz").Value = IstNull(txtPlz.Text)
+            rsPersonen.Fields("Plz").Value = IstNull(txtPlz.Text)
             SetText(Me.txtPlz, Me.txtPlz.Text)
-            rsGruppen.Fields("ort").Value = IstNull(Me.txtOrt.Text)
+            rsPersonen.Fields("ort").Value = IstNull(Me.txtOrt.Text)
             SetText(Me.txtOrt, Me.txtOrt.Text)
-            rsGruppen.Fields("steuernr").Value = IstNull(txtSteuernr.Text)
+            rsPersonen.Fields("steuernr").Value = IstNull(txtSteuernr.Text)
             SetText(Me.txtSteuernr, Me.txtSteuernr.Text)
-            rsGruppen.Fields("mwstr").Value = IstNull(txtIva.Text)
+            rsPersonen.Fields("mwstr").Value = IstNull(txtIva.Text)
             SetText(Me.txtIva, Me.txtIva.Text)
-            rsGruppen.Fields("land").Value = IstNull(txtLand.Text)
+            rsPersonen.Fields("land").Value = IstNull(txtLand.Text)
             SetText(Me.txtLand, Me.txtLand.Text)
-            rsGruppen.Fields("tel").Value = IstNull(txtTel.Text)
+            rsPersonen.Fields("tel").Value = IstNull(txtTel.Text)
             SetText(Me.txtTel, Me.txtTel.Text)
-            rsGruppen.Fields("fax").Value = IstNull(txtFax.Text)
+            rsPersonen.Fields("fax").Value = IstNull(txtFax.Text)
             SetText(Me.txtFax, Me.txtFax.Text)
-            rsGruppen.Fields("geburtsort").Value = IstNull(txtGeburtsort.Text)
+            rsPersonen.Fields("geburtsort").Value = IstNull(txtGeburtsort.Text)
             SetText(Me.txtGeburtsort, Me.txtGeburtsort.Text)
             ' An empty birth date is stored as the current date and time, not as null.
-            rsGruppen.Fields("geburtsdatum").Value = IIf(Me.txtGeburtsdatum.Text = "", Now, Me.txtGeburtsdatum.Text)
+            rsPersonen.Fields("geburtsdatum").Value = IIf(Me.txtGeburtsdatum.Text = "", Now, Me.txtGeburtsdatum.Text)
             SetText(Me.txtGeburtsdatum, Me.txtGeburtsdatum.Text)
-            rsGruppen.Fields("ausweisnr").Value = IstNull(txtAusweisnr.Text)
+            rsPersonen.Fields("ausweisnr").Value = IstNull(txtAusweisnr.Text)
             SetText(Me.txtAusweisnr, Me.txtAusweisnr.Text)
-            rsGruppen.Fields("mobil").Value = IstNull(txtMobil.Text)
+            rsPersonen.Fields("mobil").Value = IstNull(txtMobil.Text)
             SetText(Me.txtMobil, Me.txtMobil.Text)
-            rsGruppen.Fields("aktiv").Value = chkAktivPersonen.Checked
+            rsPersonen.Fields("aktiv").Value = chkAktivPersonen.Checked
             SetTextBoolean(Me.chkAktivPersonen, Me.chkAktivPersonen.Checked)
-            rsGruppen.Fields("email").Value = IstNull(txtemail.Text)
+            rsPersonen.Fields("email").Value = IstNull(txtemail.Text)
             SetText(Me.txtemail, Me.txtemail.Text)
             ' The column takes bStandard, which may be False after the check above, while
             ' SetTextBoolean below takes the checkbox state.
-            rsGruppen.Fields("standard").Value = bStandard
+            rsPersonen.Fields("standard").Value = bStandard
             SetTextBoolean(Me.chkPersonenStd, Me.chkPersonenStd.Checked)
-            rsGruppen.Fields("Verbandcode").Value = IstNull(Me.txtVCode.Text)
+            rsPersonen.Fields("Verbandcode").Value = IstNull(Me.txtVCode.Text)
             SetText(Me.txtVCode, Me.txtVCode.Text)
-            rsGruppen.Update()
-            rsGruppen.Close()
+            rsPersonen.Update()
+            rsPersonen.Close()
         End If
 
         ' bEdit is cleared on every path past the name check, including the one where no code was
@@ -345,13 +345,13 @@ leave:
     Private Sub LoadComboAnwender()
         Dim rsFind As New ADODB.Recordset
         Dim personVollname As String = ""
-        Dim _tmpSQL As String = ""
+        Dim sSQL As String = ""
 
-        _tmpSQL = "SELECT Nachname, vorname, Code, aktiv FROM personen ORDER BY Nachname"
+        sSQL = "SELECT Nachname, vorname, Code, aktiv FROM personen ORDER BY Nachname"
         Me.cboPersonenAuswahl.Items.Clear()
         ' The empty first entry allows no person to be chosen.
         Me.cboPersonenAuswahl.Items.Add(New mytxtItem("", ""))
-        rsFind.Open(_tmpSQL, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
+        rsFind.Open(sSQL, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
         If Not rsFind.EOF And Not rsFind.BOF Then
             Do While Not rsFind.EOF
                 personVollname = rsFind.Fields("nachname").Value & " " & rsFind.Fields("vorname").Value
