@@ -81,18 +81,18 @@ Public Class frmMaterial
     Private Sub LoadEinheit()
         Dim EDictionary As Specialized.ListDictionary = New Specialized.ListDictionary
         Dim rs As New Recordset
-        Dim Counter As Integer
+        Dim iAktiv As Integer
 
-        Counter = 1
+        iAktiv = 1
         ' The active flag is compared with -1 when sAccess is 1 and with 1 otherwise. Inactive
         ' units are left out of the lookup.
         If sAccess = 1 Then
-            Counter = -1
+            iAktiv = -1
         Else
-            Counter = 1
+            iAktiv = 1
         End If
 
-        rs.Open("SELECT Code, Bezeichnung FROM Einheiten where aktiv = " & Counter & " ORDER BY Bezeichnung", DalnerioMod.conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
+        rs.Open("SELECT Code, Bezeichnung FROM Einheiten where aktiv = " & iAktiv & " ORDER BY Bezeichnung", DalnerioMod.conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
         If Not rs.EOF And Not rs.BOF Then
             Do Until rs.EOF
                 ' ListDictionary.Add throws on a duplicate key, so two units with the same Code
@@ -109,16 +109,16 @@ Public Class frmMaterial
     Private Sub LoadMaterialart()
         Dim MDictionary As Specialized.ListDictionary = New Specialized.ListDictionary
         Dim rs As New Recordset
-        Dim Counter As Integer
+        Dim iAktiv As Integer
 
-        Counter = 1
+        iAktiv = 1
         If sAccess = 1 Then
-            Counter = -1
+            iAktiv = -1
         Else
-            Counter = 1
+            iAktiv = 1
         End If
 
-        rs.Open("SELECT Code, Bezeichnung FROM Materialart where aktiv = " & Counter & " ORDER BY Bezeichnung", DalnerioMod.conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
+        rs.Open("SELECT Code, Bezeichnung FROM Materialart where aktiv = " & iAktiv & " ORDER BY Bezeichnung", DalnerioMod.conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
         If Not rs.EOF And Not rs.BOF Then
             Do Until rs.EOF
                 MDictionary.Add(rs.Fields("Code").Value, Trim(rs.Fields("Bezeichnung").Value))
