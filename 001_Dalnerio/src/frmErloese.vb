@@ -398,19 +398,20 @@ Public Class frmErloese
         FindBetriebe()
     End Sub
 
-    Private Sub DatenInsert(mcode As String, Beschreibung As String, erloes As Single, sgrd As String, scode As String)
+    Private Sub DatenInsert(mcode As String, Beschreibung As String, erloes As Single, sTabelle As String, sCodeFeld As String)
         Dim rs As New ADODB.Recordset
 
-        ' sgrd and scode are spliced into the SQL as table and column names, so callers pass fixed
-        ' names such as "jahrwiesenerloese" and "Wiesencode". Only mcode is bound as a parameter.
-        rs.Open(CodeCommand("Select * from " & sgrd & " where wirtschaftsjahr = " & nWirtschaftsJahr & " and " & scode & " = ?", mcode), , ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
+        ' sTabelle and sCodeFeld are spliced into the SQL as table and column names, so callers
+        ' pass fixed names such as "jahrwiesenerloese" and "Wiesencode". Only mcode is bound as a
+        ' parameter.
+        rs.Open(CodeCommand("Select * from " & sTabelle & " where wirtschaftsjahr = " & nWirtschaftsJahr & " and " & sCodeFeld & " = ?", mcode), , ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         ' A record is added only if the current year has none for this code, so copying twice adds
         ' nothing new and entries already made this year are kept.
         If rs.EOF And rs.BOF Then
             rs.AddNew()
             rs.Fields("Code").Value = CreateGUID()
             rs.Fields("wirtschaftsjahr").Value = nWirtschaftsJahr
-            rs.Fields(scode).Value = mcode
+            rs.Fields(sCodeFeld).Value = mcode
             rs.Fields("Beschreibung").Value = Beschreibung
             rs.Fields("Erloes").Value = erloes
             rs.Update()
