@@ -375,16 +375,16 @@ Public Class frmVermarktungsBetriebe
             End If
             ' Without a code nothing is written, but bEdit is still reset below.
             If lblCode.Text <> "" Then
-                Dim rs As New ADODB.Recordset, sStandard As Boolean = False
-                sStandard = chkStandard.Checked
+                Dim rs As New ADODB.Recordset, bStandard As Boolean = False
+                bStandard = chkStandard.Checked
                 ' Only one farm may be the standard farm. If another farm already holds the flag,
                 ' this one is saved with standard set to false after the message.
                 rs.Open("select * from betriebe where standard = " & IstTrue(-1), conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
                 If rs.EOF = False And rs.BOF = False Then
-                    If sStandard = True Then
+                    If bStandard = True Then
                         If rs.Fields("Code").Value <> lblCode.Text Then
                             MsgBox("Sie haben bereits einen Betrieb, als Standardbetrieb deklariert !", MsgBoxStyle.Information, "Standardbetrieb")
-                            sStandard = False
+                            bStandard = False
                         End If
                     End If
                 End If
@@ -422,7 +422,7 @@ Public Class frmVermarktungsBetriebe
                 Call SetTextBoolean(chkAktiv, chkAktiv.Checked)
                 rs.Fields("oidc").Value = IstNullB(Me.chkOidc.Checked)
                 Call SetTextBoolean(chkOidc, chkOidc.Checked)
-                rs.Fields("standard").Value = sStandard
+                rs.Fields("standard").Value = bStandard
                 Call SetTextBoolean(chkStandard, chkStandard.Checked)
                 rs.Fields("dwlusername").Value = IstNull(txtdwlUsername.Text)
                 Call SetText(txtdwlUsername, txtdwlUsername.Text)
