@@ -57,7 +57,7 @@ Public Class frmDatenbanken
         Dim rs_Z As New ADODB.Recordset
         Dim ini As New IniFile
         Dim loopC As Integer = 0
-        Dim strSelectGUID As String = ""
+        Dim strSelectDBName As String = ""
         Dim sQuellDb As String = ""
         ini.FileName = sLocalPath & "dbDaten.ini"
         ' InputBox returns "" both on Cancel and on empty input, so both cases end here.
@@ -69,7 +69,7 @@ Public Class frmDatenbanken
             If grdDatenbanken.Rows.Item(loopC).Selected = True Then
                 ' When several rows are selected, the last selected one wins, because the loop
                 ' keeps overwriting the value.
-                strSelectGUID = grdDatenbanken.Item(loopC, 1)
+                strSelectDBName = grdDatenbanken.Item(loopC, 1)
             End If
         Next
         ' File.Copy will not overwrite an existing target, so the old snapshot is removed first.
@@ -79,7 +79,7 @@ Public Class frmDatenbanken
         ' The snapshot is taken on every click, even when the chosen name later turns out to be
         ' taken.
         System.IO.File.Copy(sAppPath & "\Dalnerio.mdb", sAppPath & "\backup\Dalneriobackup.mdb")
-        If strSelectGUID = "" Then
+        If strSelectDBName = "" Then
             MsgBox("Da keine bestehende Datenbank markiert wurde, wird die Standarddatenbank als Quelle genommen!", MsgBoxStyle.Information, "Datenbankauswahl")
             ' This points at the snapshot made just above, so with no selection the source is
             ' always a fresh copy of Dalnerio.mdb taken during this click.
@@ -87,7 +87,7 @@ Public Class frmDatenbanken
         Else
             ' The text in column 1 is the ini section name, which is also the file base name. A
             ' section "Hof" therefore maps to sAppPath\Hof.mdb.
-            sQuellDb = "\" & strSelectGUID & ".mdb"
+            sQuellDb = "\" & strSelectDBName & ".mdb"
         End If
         If strDBName = "" Then
             Exit Sub
