@@ -111,7 +111,7 @@ Public Class frmOekologischeMassnahmen
     Private Sub LoadCombos()
 
         Dim myRec As New Recordset
-        Dim myListEigentuemer As ListDictionary = New ListDictionary
+        Dim myListWiesenabschnitte As ListDictionary = New ListDictionary
         Dim myListMethode As ListDictionary = New ListDictionary
         Dim sSQL As String = ""
         Dim nAktiv As Integer = 0
@@ -142,7 +142,7 @@ Public Class frmOekologischeMassnahmen
             Do
                 ' ListDictionary.Add throws on a key that already exists, so a section code
                 ' returned twice stops loading the combos.
-                myListEigentuemer.Add(myRec.Fields("code").Value, Trim(myRec.Fields("wiesenname").Value & " " & myRec.Fields("sortenname").Value & " " & myRec.Fields("pflanzdatum").Value))
+                myListWiesenabschnitte.Add(myRec.Fields("code").Value, Trim(myRec.Fields("wiesenname").Value & " " & myRec.Fields("sortenname").Value & " " & myRec.Fields("pflanzdatum").Value))
                 cboFilterWiesenabschnitt.Items.Add(New myTxtItem(myRec.Fields("wiesenname").Value & " " & myRec.Fields("sortenname").Value & " " & myRec.Fields("pflanzdatum").Value, myRec.Fields("Code").Value))
                 myRec.MoveNext()
             Loop Until myRec.EOF
@@ -151,7 +151,7 @@ Public Class frmOekologischeMassnahmen
 
         ' Column 1 stores section codes and shows the text mapped here. A code missing from the
         ' map, such as an inactive section, has no mapped text.
-        grdWiesen.Cols(1).DataMap = myListEigentuemer
+        grdWiesen.Cols(1).DataMap = myListWiesenabschnitte
 
         myRec.Open("Select * from massnahmetyp order by bezeichnung", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
         If Not myRec.EOF And Not myRec.BOF Then
