@@ -71,16 +71,16 @@ Public Class frmMateriallager
         Dim rs As New ADODB.Recordset
 
 
-        Dim itemp As Integer = 1
+        Dim iAktiv As Integer = 1
 
         ' With sAccess = 1 the Jet/Access database is used, which stores a true Boolean as -1. The
         ' other database stores it as 1.
         If sAccess = 1 Then
-            itemp = -1
+            iAktiv = -1
         Else
-            itemp = 1
+            iAktiv = 1
         End If
-        rs.Open("SELECT Code, Bezeichnung FROM material where aktiv = " & itemp & " ORDER BY bezeichnung", conn)
+        rs.Open("SELECT Code, Bezeichnung FROM material where aktiv = " & iAktiv & " ORDER BY bezeichnung", conn)
         If rs.EOF = False And rs.BOF = False Then
             Do While rs.EOF = False
                 ' The DataMap shows the material name for the stored code. ListDictionary.Add
@@ -93,7 +93,7 @@ Public Class frmMateriallager
         ' Column 1 of grdLager holds the material code and column 2 the unit code. Both are shown
         ' through these maps.
         grdLager.Cols(1).DataMap = ldMaterial
-        rs.Open("SELECT Code, Bezeichnung FROM einheiten where aktiv = " & itemp & " ORDER BY bezeichnung", conn)
+        rs.Open("SELECT Code, Bezeichnung FROM einheiten where aktiv = " & iAktiv & " ORDER BY bezeichnung", conn)
         If rs.EOF = False And rs.BOF = False Then
             Do While rs.EOF = False
                 ldEinheiten.Add(rs.Fields("Code").Value, Trim(rs.Fields("bezeichnung").Value))
@@ -107,7 +107,7 @@ Public Class frmMateriallager
         ' read SelectedItem as a mytxtItem, so the combo is never left without a selection.
         cboBetrieb.Items.Add(New mytxtItem("Allgemeines Lager", ""))
         cboBetrieb.SelectedIndex = 0
-        rs.Open("SELECT Code, Firma + ' ' + nachname + ' ' + Vorname AS Name FROM Betriebe WHERE aktiv = " & itemp & " ORDER BY (Firma + Nachname + Vorname)  ", conn)
+        rs.Open("SELECT Code, Firma + ' ' + nachname + ' ' + Vorname AS Name FROM Betriebe WHERE aktiv = " & iAktiv & " ORDER BY (Firma + Nachname + Vorname)  ", conn)
         If rs.EOF = False And rs.BOF = False Then
             Do While rs.EOF = False
                 cboBetrieb.Items.Add(New mytxtItem(rs.Fields("Name").Value, rs.Fields("Code").Value))
@@ -304,12 +304,12 @@ Public Class frmMateriallager
         Dim sSQl As String = ""
         Dim sBcode As String = ""
         Dim item As mytxtItem
-        Dim sstmp As String = ""
+        Dim sBetriebsFilter As String = ""
         Dim ifor, iend As Integer
         Dim bMarked As Boolean = False
         item = cboBetrieb.SelectedItem
         sBcode = item.mysData
-        sstmp = ""
+        sBetriebsFilter = ""
         ifor = 1
         ' Any selected row in the print grid switches the whole calculation to the multi-farm
         ' summary.
@@ -335,18 +335,18 @@ Public Class frmMateriallager
             End If
         Else
 
-            sstmp = "("
+            sBetriebsFilter = "("
             For ifor = 1 To grdBetriebsauswahlDruck.Rows.Count - 1
                 If (grdBetriebsauswahlDruck.Rows(ifor).Selected = True) Then
-                    sstmp &= "Wiesenabschnitte.BetriebsCode = '" & SqlStr(grdBetriebsauswahlDruck(ifor, 0)) & "' OR "
+                    sBetriebsFilter &= "Wiesenabschnitte.BetriebsCode = '" & SqlStr(grdBetriebsauswahlDruck(ifor, 0)) & "' OR "
                 End If
             Next
             ' This cuts the trailing " OR " (4 characters). For example, "(X = 'a' OR X = 'b' OR "
             ' becomes "(X = 'a' OR X = 'b'", and the next line closes the bracket. This branch
             ' runs only when at least one farm row is selected, so the string always holds one
             ' condition.
-            sstmp = Mid(sstmp, 1, sstmp.Length - 4)
-            sstmp = sstmp & ")"
+            sBetriebsFilter = Mid(sBetriebsFilter, 1, sBetriebsFilter.Length - 4)
+            sBetriebsFilter = sBetriebsFilter & ")"
             'Verbrauch (nach Abschnitten) 
             sSQl = "SELECT Buchungmaterial.Wirtschaftsjahr, Buchungmaterial.Materialcode, SUM(BuchungMaterial.Menge * (BuchungWiesenabschnitte.Flaeche / Buchung.GesamtFlaeche)) AS Gesamtmenge"
             sSQl = sSQl & " FROM ((Wiesenabschnitte INNER JOIN"
@@ -355,11 +355,11 @@ Public Class frmMateriallager
             sSQl = sSQl & " Buchung ON Buchungmaterial.Buchungsnr = Buchung.Buchungsnr AND Buchungmaterial.Wirtschaftsjahr = Buchung.Wirtschaftsjahr) ON"
             sSQl = sSQl & " BuchungWiesenabschnitte.Wirtschaftsjahr = Buchung.Wirtschaftsjahr AND BuchungWiesenabschnitte.Buchungsnr = Buchung.Buchungsnr)"
             If sAccess = 1 Then
-                sSQl = sSQl & " WHERE (Buchung.Buchungsdatum BETWEEN datevalue('" & dStartdate & "') AND datevalue('" & dEnddate & "')) and Buchungsartcode <> " & "'" & "1" & "'" & " and " & sstmp
+                sSQl = sSQl & " WHERE (Buchung.Buchungsdatum BETWEEN datevalue('" & dStartdate & "') AND datevalue('" & dEnddate & "')) and Buchungsartcode <> " & "'" & "1" & "'" & " and " & sBetriebsFilter
             Else
                 ' Style 104 parses dd.mm.yyyy, so dStartdate and dEnddate are written in that form,
                 ' whatever the current culture.
-                sSQl = sSQl & " WHERE (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & IstFormatDate(dStartdate) & "', 104) AND CONVERT(DATETIME,'" & IstFormatDate(dEnddate) & "', 104)) and Buchungsartcode <> " & "'" & "1" & "'" & " and " & sstmp
+                sSQl = sSQl & " WHERE (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & IstFormatDate(dStartdate) & "', 104) AND CONVERT(DATETIME,'" & IstFormatDate(dEnddate) & "', 104)) and Buchungsartcode <> " & "'" & "1" & "'" & " and " & sBetriebsFilter
             End If
             sSQl = sSQl & " GROUP BY Buchungmaterial.Wirtschaftsjahr, Buchungmaterial.Materialcode"
             ' Only bookings of the current fiscal year count, even when the date range spans more.
@@ -385,22 +385,22 @@ Public Class frmMateriallager
                 sSQl = ErmittelungLagerZukaufSQL(sBcode)
             End If
         Else
-            sstmp = "("
+            sBetriebsFilter = "("
             For ifor = 1 To grdBetriebsauswahlDruck.Rows.Count - 1
                 If (grdBetriebsauswahlDruck.Rows(ifor).Selected = True) Then
-                    sstmp = sstmp & "WareneinkaufMaterial.BetriebsCode = '" & SqlStr(grdBetriebsauswahlDruck(ifor, 0)) & "' OR "
+                    sBetriebsFilter = sBetriebsFilter & "WareneinkaufMaterial.BetriebsCode = '" & SqlStr(grdBetriebsauswahlDruck(ifor, 0)) & "' OR "
                 End If
             Next
-            sstmp = Mid(sstmp, 1, sstmp.Length - 4)
-            sstmp = sstmp & ")"
+            sBetriebsFilter = Mid(sBetriebsFilter, 1, sBetriebsFilter.Length - 4)
+            sBetriebsFilter = sBetriebsFilter & ")"
             sSQl = "SELECT WareneinkaufMaterial.Materialnr, WareneinkaufMaterial.Wirtschaftsjahr, sum(WareneinkaufMaterial.Menge) AS Gesamtmenge, "
             sSQl &= " Material.Bezeichnung AS Material"
             sSQl &= " FROM (WareneinkaufMaterial INNER JOIN"
             sSQl &= " Material ON WareneinkaufMaterial.Materialnr = Material.Code)"
             If sAccess = 1 Then
-                sSQl = sSQl & " WHERE (WareneinkaufMaterial.Lieferscheindatum BETWEEN datevalue('" & dStartdate & "') AND datevalue('" & dEnddate & "')) and " & sstmp
+                sSQl = sSQl & " WHERE (WareneinkaufMaterial.Lieferscheindatum BETWEEN datevalue('" & dStartdate & "') AND datevalue('" & dEnddate & "')) and " & sBetriebsFilter
             Else
-                sSQl = sSQl & " WHERE (WareneinkaufMaterial.Lieferscheindatum BETWEEN CONVERT(DATETIME,'" & IstFormatDate(dStartdate) & "', 104) AND CONVERT(DATETIME,'" & IstFormatDate(dEnddate) & "', 104)) and " & sstmp
+                sSQl = sSQl & " WHERE (WareneinkaufMaterial.Lieferscheindatum BETWEEN CONVERT(DATETIME,'" & IstFormatDate(dStartdate) & "', 104) AND CONVERT(DATETIME,'" & IstFormatDate(dEnddate) & "', 104)) and " & sBetriebsFilter
             End If
             sSQl = sSQl & " GROUP BY WareneinkaufMaterial.Materialnr, WareneinkaufMaterial.Wirtschaftsjahr, Material.Bezeichnung"
             sSQl = sSQl & " HAVING (WareneinkaufMaterial.Wirtschaftsjahr = " & nWirtschaftsJahr & ")"
@@ -418,19 +418,19 @@ Public Class frmMateriallager
         If bMarked = False Then
             sSQl = ErmittelungLagerAnfangsmengeSQL(sBcode)
         Else
-            sstmp = "("
+            sBetriebsFilter = "("
             For ifor = 1 To grdBetriebsauswahlDruck.Rows.Count - 1
                 If (grdBetriebsauswahlDruck.Rows(ifor).Selected = True) Then
-                    sstmp = sstmp & "MaterialLager.BetriebsCode = '" & SqlStr(grdBetriebsauswahlDruck(ifor, 0)) & "' OR "
+                    sBetriebsFilter = sBetriebsFilter & "MaterialLager.BetriebsCode = '" & SqlStr(grdBetriebsauswahlDruck(ifor, 0)) & "' OR "
                 End If
             Next
-            sstmp = Mid(sstmp, 1, sstmp.Length - 4)
-            sstmp = sstmp & ")"
+            sBetriebsFilter = Mid(sBetriebsFilter, 1, sBetriebsFilter.Length - 4)
+            sBetriebsFilter = sBetriebsFilter & ")"
             ' In the multi-farm summary, opening stock is summed per material over the selected
             ' farms.
             sSQl = "SELECT MaterialLager.Wirtschaftsjahr, sum(MaterialLager.Anfangsmenge) as Anfangsmenge, Material.Bezeichnung, Einheiten.Bezeichnung AS Einheit, MaterialLager.Materialnr"
             sSQl = sSQl & " FROM ((MaterialLager INNER JOIN Material ON MaterialLager.Materialnr = Material.Code) INNER JOIN Einheiten ON Material.Einheitcode = Einheiten.Code)"
-            sSQl = sSQl & " where " & sstmp
+            sSQl = sSQl & " where " & sBetriebsFilter
             sSQl = sSQl & " GROUP BY MaterialLager.Wirtschaftsjahr, Material.Bezeichnung, Einheiten.Bezeichnung, MaterialLager.Materialnr"
             sSQl = sSQl & " HAVING (MaterialLager.Wirtschaftsjahr = " & nWirtschaftsJahr & ")"
         End If
@@ -825,17 +825,17 @@ Public Class frmMateriallager
         Dim rs As New ADODB.Recordset
         Dim zeile As Integer = 1
         Dim sSql As String = ""
-        Dim itemp As Integer = 1
+        Dim iAktiv As Integer = 1
 
         If sAccess = 1 Then
-            itemp = -1
+            iAktiv = -1
         Else
-            itemp = 1
+            iAktiv = 1
         End If
         ' Reloading the grid clears all selections, which is how both "remove marking" commands
         ' work. Column 0 holds the farm code and column 1 the company name.
         grdBetriebsauswahlDruck.Rows.Count = 1
-        sSql = "Select * from betriebe where aktiv = " & itemp & " order by Firma"
+        sSql = "Select * from betriebe where aktiv = " & iAktiv & " order by Firma"
         rs.Open(sSql, conn)
         If rs.EOF = False And rs.BOF = False Then
             Do While rs.EOF = False
