@@ -308,7 +308,7 @@ Partial Public Class frmQualifikationsnachweis
         Dim rsGrid As Recordset = New Recordset
         Dim nCnt As Integer = 0
         Dim mycboitem As mytxtItem
-        Dim sRead As String = ""
+        Dim sZeile As String = ""
 
         ' A record without a code gets a new GUID. The lookup below then finds nothing and AddNew
         ' creates the row, so this one routine handles both insert and update.
@@ -401,12 +401,12 @@ Partial Public Class frmQualifikationsnachweis
             ' Zeile is stored as text padded to two digits: row 1 becomes "01" and row 12 stays
             ' "12". This keeps the text ORDER BY Zeile in InitDataReader in grid order for rows 1
             ' to 99.
-            sRead = nCnt
+            sZeile = nCnt
 
-            If sRead.Length <= 1 Then
-                rsMassnahme.Fields("Zeile").Value = "0" & sRead
+            If sZeile.Length <= 1 Then
+                rsMassnahme.Fields("Zeile").Value = "0" & sZeile
             Else
-                rsMassnahme.Fields("Zeile").Value = sRead
+                rsMassnahme.Fields("Zeile").Value = sZeile
             End If
 
             rsMassnahme.Update()
