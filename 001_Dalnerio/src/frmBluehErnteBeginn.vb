@@ -57,17 +57,17 @@ Public Class frmBluehErnteBeginn
         LoadComboBetrieb()
     End Sub
     Private Sub LoadComboBetrieb()
-        Dim WhereTemp As String
+        Dim sAktiv As String
         Dim rs As ADODB.Recordset
         rs = New ADODB.Recordset
 
-        WhereTemp = ""
+        sAktiv = ""
         ' True is written as -1 when sAccess = 1 and as 1 otherwise, so only active farms are
         ' listed.
         If sAccess = 1 Then
-            WhereTemp = -1
+            sAktiv = -1
         Else
-            WhereTemp = 1
+            sAktiv = 1
         End If
 
         cbobetrieb.Items.Clear()
@@ -75,7 +75,7 @@ Public Class frmBluehErnteBeginn
         ' as all farms.
         cbobetrieb.Items.Add(New mytxtItem("<--Alle Betriebe-->", "0"))
 
-        rs.Open("SELECT Firma, Code, aktiv FROM betriebe where aktiv = " & WhereTemp & " ORDER BY firma", conn)
+        rs.Open("SELECT Firma, Code, aktiv FROM betriebe where aktiv = " & sAktiv & " ORDER BY firma", conn)
         If rs.EOF = False And rs.BOF = False Then
             Do
                 cbobetrieb.Items.Add(New mytxtItem(rs.Fields("Firma").Value, rs.Fields("code").Value))
@@ -159,17 +159,17 @@ Public Class frmBluehErnteBeginn
     Private Sub LoadKulturen()
         Dim rs As ADODB.Recordset
         rs = New ADODB.Recordset
-        Dim WhereTemp As Integer = 1
+        Dim iAktiv As Integer = 1
         If sAccess = 1 Then
-            WhereTemp = -1
+            iAktiv = -1
         Else
-            WhereTemp = 1
+            iAktiv = 1
         End If
         cboKulturen.Items.Clear()
         cboKulturen.Items.Add(New mytxtItem("Alle Kulturen", ""))
         cboKulturen.SelectedIndex = 0
         rs.Open("SELECT code, Kulturname AS Name" & _
-                " FROM Kulturen WHERE aktiv = " & WhereTemp & " ORDER BY Kulturname", conn)
+                " FROM Kulturen WHERE aktiv = " & iAktiv & " ORDER BY Kulturname", conn)
         If rs.EOF = False And rs.BOF = False Then
             Do
                 cboKulturen.Items.Add(New mytxtItem(rs.Fields("Name").Value, rs.Fields("Code").Value))
@@ -183,7 +183,7 @@ Public Class frmBluehErnteBeginn
         Dim rs1 As ADODB.Recordset
         rs = New ADODB.Recordset
         Dim strSuche As String = ""
-        Dim sglGesamtFlaeche As Double = 0
+        Dim dblSchaetzung As Double = 0
         rs1 = New ADODB.Recordset
         Dim temppFlaeche As Single = 0
         ' bcode carries one filter at a time: "Neuanlage", a variety code prefixed with "Sorte", a
@@ -226,9 +226,8 @@ Public Class frmBluehErnteBeginn
                 grdBluehErnte(Row, 4) = IstNull(rs.Fields("erntebeginn").Value)
                 grdBluehErnte(Row, 5) = IstNull(rs.Fields("schaetzung").Value)
                 grdBluehErnte(Row, 6) = IstNull(rs.Fields("schaetzungeff").Value)
-                ' Despite its name, this sums the effective estimates in tonnes shown in
-                ' lblSchaetzung, not an area.
-                sglGesamtFlaeche += IstNullN(rs.Fields("schaetzungeff").Value)
+                ' Sums the effective estimates in tonnes shown in lblSchaetzung.
+                dblSchaetzung += IstNullN(rs.Fields("schaetzungeff").Value)
                 grdBluehErnte(Row, 7) = IstNull(rs.Fields("keineernte").Value)
                 grdBluehErnte(Row, 8) = IstNull(rs.Fields("vermerk").Value)
                 grdBluehErnte.SetCellImage(Row, 9, Me.picDelete.Image)
@@ -285,7 +284,7 @@ Public Class frmBluehErnteBeginn
         End If
 
         lblGFlaeche.Text = "Gesamtfläche: " & Format(temppFlaeche, "N2") & " m²"
-        lblSchaetzung.Text = "Ernteschätzung: " & (sglGesamtFlaeche) & " t"
+        lblSchaetzung.Text = "Ernteschätzung: " & (dblSchaetzung) & " t"
         ' Row starts at 1 and advances after each record, so Row - 1 is the number of records
         ' loaded. wabcount comes from LoadWiesenabschnitte.
         lblCount.Text = wabcount & " - " & Row - 1 & " Wiesenabschnitte im Formular"
@@ -299,18 +298,18 @@ Public Class frmBluehErnteBeginn
         Dim sSearch As String = ""
         Dim mySText As String = ""
         Dim result As Integer = 1
-        Dim Temp As Integer = 1
+        Dim iAktiv As Integer = 1
         If sAccess = 1 Then
-            Temp = -1
+            iAktiv = -1
         Else
-            Temp = 1
+            iAktiv = 1
         End If
 
         sSearch = "SELECT Wiesen.Wiesenname, Wiesenabschnitte.Code, Wiesen.Aktiv, Sorten.Sortenname, Wiesenabschnitte.Pflanzdatum AS Pflanzjahr"
         sSearch += " FROM Wiesen, Wiesenabschnitte, Sorten"
         ' True is written as -1 when sAccess = 1 and as 1 otherwise. Only active sections flagged
         ' Gap are offered.
-        sSearch += " WHERE Wiesen.Code = Wiesenabschnitte.WiesenCode And Wiesenabschnitte.SortenCode = Sorten.Code And (Wiesenabschnitte.Aktiv = " & Temp & ") and (Wiesenabschnitte.Gap = " & Temp & ")"
+        sSearch += " WHERE Wiesen.Code = Wiesenabschnitte.WiesenCode And Wiesenabschnitte.SortenCode = Sorten.Code And (Wiesenabschnitte.Aktiv = " & iAktiv & ") and (Wiesenabschnitte.Gap = " & iAktiv & ")"
         sSearch += " ORDER BY Wiesen.Wiesenname"
         rs.Open(sSearch, conn)
         If rs.EOF = False And rs.BOF = False Then
@@ -348,10 +347,10 @@ Public Class frmBluehErnteBeginn
 
         Dim iFound As Integer = 0
         Dim sglFlaeche As Double = 0
-        Dim rsabschnitte As ADODB.Recordset
+        Dim rsBluehErnte As ADODB.Recordset
         Dim rsfind As ADODB.Recordset
         Dim mycell1row As String = ""
-        rsabschnitte = New ADODB.Recordset
+        rsBluehErnte = New ADODB.Recordset
         rsfind = New ADODB.Recordset
         'prüfen ob die Wiesenabschnittnummer bisher nicht abgespeichert wurde:
         If Me.grdBluehErnte.Row > 0 Then
@@ -366,70 +365,70 @@ Public Class frmBluehErnteBeginn
                 ' An empty code marks a row not yet stored. It gets a new GUID here, so the lookup
                 ' below finds nothing and falls through to AddNew.
                 If grdBluehErnte(Me.grdBluehErnte.Row, 0) = "" Then grdBluehErnte(Me.grdBluehErnte.Row, 0) = CreateGUID()
-                rsabschnitte.Open("SELECT * FROM blueherntebeginn WHERE Code = '" & SqlText(grdBluehErnte(Me.grdBluehErnte.Row, 0)) & "' and wirtschaftsjahr =" & nWirtschaftsJahr, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
+                rsBluehErnte.Open("SELECT * FROM blueherntebeginn WHERE Code = '" & SqlText(grdBluehErnte(Me.grdBluehErnte.Row, 0)) & "' and wirtschaftsjahr =" & nWirtschaftsJahr, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
                 ' The record is opened by code and crop year. An empty result means insert;
                 ' otherwise the existing record is updated in place.
-                If rsabschnitte.EOF = True And rsabschnitte.BOF = True Then rsabschnitte.AddNew()
-                rsabschnitte.Fields("Code").Value = grdBluehErnte(Me.grdBluehErnte.Row, 0)
-                rsabschnitte.Fields("wirtschaftsjahr").Value = nWirtschaftsJahr
+                If rsBluehErnte.EOF = True And rsBluehErnte.BOF = True Then rsBluehErnte.AddNew()
+                rsBluehErnte.Fields("Code").Value = grdBluehErnte(Me.grdBluehErnte.Row, 0)
+                rsBluehErnte.Fields("wirtschaftsjahr").Value = nWirtschaftsJahr
 
-                rsabschnitte.Fields("wiesenabschnittcode").Value = grdBluehErnte(Me.grdBluehErnte.Row, 1)
+                rsBluehErnte.Fields("wiesenabschnittcode").Value = grdBluehErnte(Me.grdBluehErnte.Row, 1)
                 ' Only the edited date column is written, so editing one date never rewrites
                 ' another date from grid text. Columns 7 and 8 are written on every save.
                 If grdBluehErnte.Col = 2 Then
-                    rsabschnitte.Fields("bluehbeginn").Value = IstNullD(grdBluehErnte(Me.grdBluehErnte.Row, 2))
+                    rsBluehErnte.Fields("bluehbeginn").Value = IstNullD(grdBluehErnte(Me.grdBluehErnte.Row, 2))
                     If Not IsDate(IstNullD(grdBluehErnte(Me.grdBluehErnte.Row, 2))) And IstNull(grdBluehErnte(Me.grdBluehErnte.Row, 2)) <> "" Then
                         MsgBox("Das von Ihnen eingebene Datum 'Blühbeginn' ist fehlerhaft:" & IstNullD(grdBluehErnte(Me.grdBluehErnte.Row, 2)) & " ! Bitte korrigieren Sie das Datum", MsgBoxStyle.Exclamation, "Fehlerhaftes Datum")
                     End If
                 End If
                 If grdBluehErnte.Col = 3 Then
-                    rsabschnitte.Fields("bluehende").Value = IstNullD(grdBluehErnte(Me.grdBluehErnte.Row, 3))
+                    rsBluehErnte.Fields("bluehende").Value = IstNullD(grdBluehErnte(Me.grdBluehErnte.Row, 3))
                     If Not IsDate(IstNullD(grdBluehErnte(Me.grdBluehErnte.Row, 3))) And IstNull(grdBluehErnte(Me.grdBluehErnte.Row, 3)) <> "" Then
                         MsgBox("Das von Ihnen eingebene Datum 'Blühende' ist fehlerhaft:" & IstNullD(grdBluehErnte(Me.grdBluehErnte.Row, 3)) & " ! Bitte korrigieren Sie das Datum", MsgBoxStyle.Exclamation, "Fehlerhaftes Datum")
                     End If
                 End If
                 If grdBluehErnte.Col = 4 Then
-                    rsabschnitte.Fields("erntebeginn").Value = IstNullD(grdBluehErnte(Me.grdBluehErnte.Row, 4))
+                    rsBluehErnte.Fields("erntebeginn").Value = IstNullD(grdBluehErnte(Me.grdBluehErnte.Row, 4))
                     If Not IsDate(IstNullD(grdBluehErnte(Me.grdBluehErnte.Row, 4))) And IstNull(grdBluehErnte(Me.grdBluehErnte.Row, 4)) <> "" Then
                         MsgBox("Das von Ihnen eingebene Datum 'Erntebeginn' ist fehlerhaft:" & IstNullD(grdBluehErnte(Me.grdBluehErnte.Row, 4)) & " ! Bitte korrigieren Sie das Datum", MsgBoxStyle.Exclamation, "Fehlerhaftes Datum")
                     End If
                 End If
                 If grdBluehErnte.Col = 5 Then
-                    rsabschnitte.Fields("schaetzung").Value = IstNull(grdBluehErnte(Me.grdBluehErnte.Row, 5))
+                    rsBluehErnte.Fields("schaetzung").Value = IstNull(grdBluehErnte(Me.grdBluehErnte.Row, 5))
                     rsfind.Open("select flaeche from wiesenabschnitte where code ='" & SqlText(grdBluehErnte(Me.grdBluehErnte.Row, 1)) & "'", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
-                    If rsabschnitte.EOF = False And rsabschnitte.BOF = False Then
+                    If rsBluehErnte.EOF = False And rsBluehErnte.BOF = False Then
                         sglFlaeche = IstNullN(rsfind.Fields("flaeche").Value)
                     End If
                     rsfind.Close()
                     ' Effective yield is the per-hectare yield times the area in m² over 10000.
                     ' Example: 12 t/ha on 2500 m² gives 12 / 10000 * 2500 = 3.00 t. The grid and
                     ' the record get the same formatted value.
-                    rsabschnitte.Fields("schaetzungeff").Value = Format(((IstNullN(grdBluehErnte(Me.grdBluehErnte.Row, 5))) / 10000 * sglFlaeche), "N2")
+                    rsBluehErnte.Fields("schaetzungeff").Value = Format(((IstNullN(grdBluehErnte(Me.grdBluehErnte.Row, 5))) / 10000 * sglFlaeche), "N2")
                     grdBluehErnte(Me.grdBluehErnte.Row, 6) = Format(((IstNullN(grdBluehErnte(Me.grdBluehErnte.Row, 5))) / 10000 * sglFlaeche), "N2")
                 End If
                 If grdBluehErnte.Col = 6 Then
-                    rsabschnitte.Fields("schaetzungeff").Value = IstNull(grdBluehErnte(Me.grdBluehErnte.Row, 6))
+                    rsBluehErnte.Fields("schaetzungeff").Value = IstNull(grdBluehErnte(Me.grdBluehErnte.Row, 6))
                     rsfind.Open("select flaeche from wiesenabschnitte where code ='" & SqlText(grdBluehErnte(Me.grdBluehErnte.Row, 1)) & "'", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
-                    If rsabschnitte.EOF = False And rsabschnitte.BOF = False Then
+                    If rsBluehErnte.EOF = False And rsBluehErnte.BOF = False Then
                         sglFlaeche = IstNullN(rsfind.Fields("flaeche").Value)
                     End If
                     rsfind.Close()
                     ' This is the inverse of the column 5 rule: per-hectare yield is effective
                     ' yield over area times 10000. Example: 3 t on 2500 m² gives 12.00 t/ha.
-                    rsabschnitte.Fields("schaetzung").Value = Format(((IstNullN(grdBluehErnte(Me.grdBluehErnte.Row, 6))) / sglFlaeche * 10000), "N2")
+                    rsBluehErnte.Fields("schaetzung").Value = Format(((IstNullN(grdBluehErnte(Me.grdBluehErnte.Row, 6))) / sglFlaeche * 10000), "N2")
                     grdBluehErnte(Me.grdBluehErnte.Row, 5) = Format(((IstNullN(grdBluehErnte(Me.grdBluehErnte.Row, 6))) / sglFlaeche * 10000), "N2")
                 End If
-                rsabschnitte.Fields("keineernte").Value = IstNullB(grdBluehErnte(Me.grdBluehErnte.Row, 7))
-                rsabschnitte.Fields("vermerk").Value = IstNullD(grdBluehErnte(Me.grdBluehErnte.Row, 8))
+                rsBluehErnte.Fields("keineernte").Value = IstNullB(grdBluehErnte(Me.grdBluehErnte.Row, 7))
+                rsBluehErnte.Fields("vermerk").Value = IstNullD(grdBluehErnte(Me.grdBluehErnte.Row, 8))
 
                 If grdBluehErnte.Col = 11 Then
-                    rsabschnitte.Fields("erntebeginn1").Value = IstNullD(grdBluehErnte(Me.grdBluehErnte.Row, 11))
+                    rsBluehErnte.Fields("erntebeginn1").Value = IstNullD(grdBluehErnte(Me.grdBluehErnte.Row, 11))
                     If Not IsDate(IstNullD(grdBluehErnte(Me.grdBluehErnte.Row, 11))) And IstNull(grdBluehErnte(Me.grdBluehErnte.Row, 11)) <> "" Then
                         MsgBox("Das von Ihnen eingebene Datum 'NDF Datum' ist fehlerhaft:" & IstNullD(grdBluehErnte(Me.grdBluehErnte.Row, 11)) & " ! Bitte korrigieren Sie das Datum", MsgBoxStyle.Exclamation, "Fehlerhaftes Datum")
                     End If
                 End If
-                rsabschnitte.Update()
-                rsabschnitte.Close()
+                rsBluehErnte.Update()
+                rsBluehErnte.Close()
             Else
                 Dim iFindRow As Integer
                 iFindRow = Me.grdBluehErnte.FindRow(Me.grdBluehErnte.GetCellRange(Me.grdBluehErnte.Row, 1).DataDisplay, 0, 1, True, True, False)
@@ -505,8 +504,8 @@ Public Class frmBluehErnteBeginn
             rdr = GetDaten(strSQL)
             LL.SetDataBinding(rdr)
             LL.Print(0, LlProject.List, sAppPath & "\reports\BluehErnteBeginn.lst", False, LlPrintMode.Preview, CType(6, LlBoxType), Me.Handle, "Ernte/Blühbeginn", True, "")
-        Catch odbcex As ListLabelException
-            MessageBox.Show("Information: " & odbcex.Message & vbNewLine, "Information",
+        Catch ex As ListLabelException
+            MessageBox.Show("Information: " & ex.Message & vbNewLine, "Information",
               MessageBoxButtons.OK, MessageBoxIcon.Information)
         Finally
             If rdr IsNot Nothing Then rdr.Close()
@@ -569,8 +568,8 @@ Public Class frmBluehErnteBeginn
             rdr = GetDaten(strSQL)
             LL.SetDataBinding(rdr)
             LL.Design(0, Me.Handle, "Blüh/Ernte Beginn", LlProject.List, sAppPath & "\reports\BluehErnteBeginn.lst", False)
-        Catch odbcex As ListLabelException
-            MessageBox.Show("Information: " & odbcex.Message & vbNewLine, "Information",
+        Catch ex As ListLabelException
+            MessageBox.Show("Information: " & ex.Message & vbNewLine, "Information",
                             MessageBoxButtons.OK, MessageBoxIcon.Information)
         Finally
             If rdr IsNot Nothing Then rdr.Close()
