@@ -634,7 +634,7 @@ Public Class frmBluehErnteBeginn
     End Sub
 
     Private Sub cmdSetErnte_Click(sender As Object, e As EventArgs) Handles cmdSetErnte.Click
-        Dim ergebnis As Integer
+        Dim iRow As Integer
         Dim mymark As Integer
         Dim rsErntebeginn As ADODB.Recordset
         rsErntebeginn = New ADODB.Recordset
@@ -643,31 +643,31 @@ Public Class frmBluehErnteBeginn
             MsgBox("Bitte geben Sie ein korrektes Datum ein !", MsgBoxStyle.Information, "Datum")
             Exit Sub
         End If
-        ergebnis = 0
+        iRow = 0
         mymark = grdBluehErnte.Rows.Count - 1
         ' OkOnly offers just one button, so the question cannot be declined and the loop always
         ' runs.
         If MsgBox("Sind Sie sicher, dass Sie den Erntebeginn für die ausgewählten Wiesenabschnitte ändern wollen ?", MsgBoxStyle.OkOnly, "Wiesenabschnitte ändern") = MsgBoxResult.Ok Then
-            For ergebnis = 1 To mymark
+            For iRow = 1 To mymark
                 ' Only marked rows change, and rows with no stored record are skipped. The date is
                 ' written as the text that was typed.
-                If Me.grdBluehErnte.Rows(ergebnis).Selected = True Then
-                    rsErntebeginn.Open("Select * from blueherntebeginn where wirtschaftsjahr =" & nWirtschaftsJahr & " and Code = '" & SqlText(grdBluehErnte(ergebnis, 0)) & "'", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
+                If Me.grdBluehErnte.Rows(iRow).Selected = True Then
+                    rsErntebeginn.Open("Select * from blueherntebeginn where wirtschaftsjahr =" & nWirtschaftsJahr & " and Code = '" & SqlText(grdBluehErnte(iRow, 0)) & "'", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
                     If rsErntebeginn.EOF = False And rsErntebeginn.BOF = False Then
                         rsErntebeginn.Fields("Erntebeginn").Value = terntebeginn
                         rsErntebeginn.Update()
                     End If
                     rsErntebeginn.Close()
                 End If
-            Next ergebnis
-            ergebnis = 0
+            Next iRow
+            iRow = 0
         End If
         ' Reloads without a filter, so any active farm, variety or field filter is dropped.
         Findeintraege("")
     End Sub
 
     Private Sub cmdSetBlueh_Click(sender As Object, e As EventArgs) Handles cmdSetBlueh.Click
-        Dim ergebnis As Integer
+        Dim iRow As Integer
         Dim mymark As Integer
         Dim rsblueh As ADODB.Recordset
         rsblueh = New ADODB.Recordset
@@ -676,20 +676,20 @@ Public Class frmBluehErnteBeginn
             MsgBox("Bitte geben Sie ein korrektes Datum ein !", MsgBoxStyle.Information, "Datum")
             Exit Sub
         End If
-        ergebnis = 0
+        iRow = 0
         mymark = grdBluehErnte.Rows.Count - 1
         If MsgBox("Sind Sie sicher, dass Sie den Blühbeginn für die ausgewählten Wiesenabschnitte ändern wollen ?", MsgBoxStyle.OkOnly, "Wiesenabschnitte ändern") = MsgBoxResult.Ok Then
-            For ergebnis = 1 To mymark
-                If Me.grdBluehErnte.Rows(ergebnis).Selected = True Then
-                    rsblueh.Open("Select * from blueherntebeginn where wirtschaftsjahr =" & nWirtschaftsJahr & " and Code = '" & SqlText(grdBluehErnte(ergebnis, 0)) & "'", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
+            For iRow = 1 To mymark
+                If Me.grdBluehErnte.Rows(iRow).Selected = True Then
+                    rsblueh.Open("Select * from blueherntebeginn where wirtschaftsjahr =" & nWirtschaftsJahr & " and Code = '" & SqlText(grdBluehErnte(iRow, 0)) & "'", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
                     If rsblueh.EOF = False And rsblueh.BOF = False Then
                         rsblueh.Fields("Bluehbeginn").Value = tbluehbeginn
                         rsblueh.Update()
                     End If
                     rsblueh.Close()
                 End If
-            Next ergebnis
-            ergebnis = 0
+            Next iRow
+            iRow = 0
         End If
         Findeintraege("")
     End Sub
@@ -800,11 +800,11 @@ Public Class frmBluehErnteBeginn
     End Sub
 
     Private Sub cmdDelMarkWiesen_Click(sender As Object, e As EventArgs) Handles cmdDelMarkWiesen.Click
-        Dim ergebnis As Integer
-        For ergebnis = 1 To Me.grdBluehErnte.Rows.Count - 1
-            Me.grdBluehErnte.Rows(ergebnis).Selected = False
-            Me.grdBluehErnte(ergebnis, 10) = 0
-        Next ergebnis
+        Dim iRow As Integer
+        For iRow = 1 To Me.grdBluehErnte.Rows.Count - 1
+            Me.grdBluehErnte.Rows(iRow).Selected = False
+            Me.grdBluehErnte(iRow, 10) = 0
+        Next iRow
     End Sub
 
     Private Sub cmdDeleteSchaetzung_Click(sender As Object, e As EventArgs) Handles cmdDeleteSchaetzung.Click
@@ -838,11 +838,11 @@ Public Class frmBluehErnteBeginn
     End Sub
 
     Private Sub cmdSelectAll_Click(sender As Object, e As EventArgs) Handles cmdSelectAll.Click
-        Dim ergebnis As Integer
-        For ergebnis = 1 To Me.grdBluehErnte.Rows.Count - 1
-            Me.grdBluehErnte.Rows(ergebnis).Selected = True
-            Me.grdBluehErnte(ergebnis, 10) = -1
-        Next ergebnis
+        Dim iRow As Integer
+        For iRow = 1 To Me.grdBluehErnte.Rows.Count - 1
+            Me.grdBluehErnte.Rows(iRow).Selected = True
+            Me.grdBluehErnte(iRow, 10) = -1
+        Next iRow
     End Sub
 
     ''' <summary>
@@ -901,18 +901,18 @@ Public Class frmBluehErnteBeginn
     End Sub
 
     Private Sub cmdMarkDelete_Click(sender As Object, e As EventArgs) Handles cmdMarkDelete.Click
-        Dim ergebnis As Integer
+        Dim iRow As Integer
         Dim mymark As Integer
-        ergebnis = 0
+        iRow = 0
         mymark = grdBluehErnte.Rows.Count - 1
         If MsgBox("Sind Sie sicher, dass Sie die ausgewählten Wiesenabschnitte löschen wollen ?", MsgBoxStyle.OkOnly, "Wiesenabschnitte löschen") = MsgBoxResult.Ok Then
-            For ergebnis = 1 To mymark
-                If Me.grdBluehErnte.Rows(ergebnis).Selected = True Then
+            For iRow = 1 To mymark
+                If Me.grdBluehErnte.Rows(iRow).Selected = True Then
                     ' Deletes by record code alone, without a crop year condition.
-                    conn.Execute("DELETE FROM blueherntebeginn WHERE Code = '" & SqlText(Me.grdBluehErnte(ergebnis, 0)) & "'")
+                    conn.Execute("DELETE FROM blueherntebeginn WHERE Code = '" & SqlText(Me.grdBluehErnte(iRow, 0)) & "'")
                 End If
-            Next ergebnis
-            ergebnis = 0
+            Next iRow
+            iRow = 0
         End If
         Findeintraege("")
     End Sub
@@ -937,7 +937,7 @@ Public Class frmBluehErnteBeginn
     End Sub
 
     Private Sub cmdSetBluehEnde_Click(sender As Object, e As EventArgs) Handles cmdSetBluehEnde.Click
-        Dim ergebnis As Integer
+        Dim iRow As Integer
         Dim mymark As Integer
         Dim rsblueh As ADODB.Recordset
         rsblueh = New ADODB.Recordset
@@ -946,20 +946,20 @@ Public Class frmBluehErnteBeginn
             MsgBox("Bitte geben Sie ein korrektes Datum ein !", MsgBoxStyle.Information, "Datum")
             Exit Sub
         End If
-        ergebnis = 0
+        iRow = 0
         mymark = grdBluehErnte.Rows.Count - 1
         If MsgBox("Sind Sie sicher, dass Sie das Blühende für die ausgewählten Wiesenabschnitte ändern wollen ?", MsgBoxStyle.OkOnly, "Wiesenabschnitte ändern") = MsgBoxResult.Ok Then
-            For ergebnis = 1 To mymark
-                If Me.grdBluehErnte.Rows(ergebnis).Selected = True Then
-                    rsblueh.Open("Select * from blueherntebeginn where wirtschaftsjahr =" & nWirtschaftsJahr & " and Code = '" & SqlText(grdBluehErnte(ergebnis, 0)) & "'", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
+            For iRow = 1 To mymark
+                If Me.grdBluehErnte.Rows(iRow).Selected = True Then
+                    rsblueh.Open("Select * from blueherntebeginn where wirtschaftsjahr =" & nWirtschaftsJahr & " and Code = '" & SqlText(grdBluehErnte(iRow, 0)) & "'", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
                     If rsblueh.EOF = False And rsblueh.BOF = False Then
                         rsblueh.Fields("Bluehende").Value = tbluehende
                         rsblueh.Update()
                     End If
                     rsblueh.Close()
                 End If
-            Next ergebnis
-            ergebnis = 0
+            Next iRow
+            iRow = 0
         End If
         Findeintraege("")
     End Sub
