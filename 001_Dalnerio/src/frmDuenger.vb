@@ -71,28 +71,28 @@ Public Class frmDuenger
     ''' </summary>
     Private Function Isedited() As Boolean
         Dim Item As mytxtItem
-        Dim sTagStand As String = ""
-        Dim sTagART As String = ""
-        Dim sTagUnterArt As String = ""
-        Dim sTagArtname As String = ""
+        Dim sEinheit As String = ""
+        Dim sDuengerArt As String = ""
+        Dim sKat As String = ""
+        Dim sHersteller As String = ""
 
         ' Index 0 is the blank item that Loadcombos adds first. So a blank selection and no
         ' selection both compare as "" against the stored tag.
         If cboEinheit.SelectedIndex > 0 Then
             Item = cboEinheit.SelectedItem
-            sTagStand = Item.mysData
+            sEinheit = Item.mysData
         End If
         If cboDuengerart.SelectedIndex > 0 Then
             Item = cboDuengerart.SelectedItem
-            sTagART = Item.mysData
+            sDuengerArt = Item.mysData
         End If
         If cboduengerkategorie.SelectedIndex > 0 Then
             Item = cboduengerkategorie.SelectedItem
-            sTagUnterArt = Item.mysData
+            sKat = Item.mysData
         End If
         If cboHersteller.SelectedIndex > 0 Then
             Item = cboHersteller.SelectedItem
-            sTagArtname = Item.mysData
+            sHersteller = Item.mysData
         End If
         ' bEdit is only ever set here. LoadDuengerNaehrstoffe, SaveDuenger and the add button clear it, so a
         ' change flagged once stays flagged until one of them runs.
@@ -101,10 +101,10 @@ Public Class frmDuenger
         If TextChange(txtZulassungsnr) Then bEdit = True
         If TextChange(txtmenge_hl) Then bEdit = True
         If TextBooleanChange(chkAktiv) Then bEdit = True
-        If sTagEinheit <> sTagStand Then bEdit = True
-        If sTagHersteller <> sTagArtname Then bEdit = True
-        If sTagkat <> sTagUnterArt Then bEdit = True
-        If sTagDuengerArt <> sTagART Then bEdit = True
+        If sTagEinheit <> sEinheit Then bEdit = True
+        If sTagHersteller <> sHersteller Then bEdit = True
+        If sTagkat <> sKat Then bEdit = True
+        If sTagDuengerArt <> sDuengerArt Then bEdit = True
         If bEdit = True Then
             Select Case MsgBox("Wollen Sie die Änderungen speichern?" _
                          , MsgBoxStyle.YesNoCancel Or MsgBoxStyle.Question, "Speichern....")
@@ -778,20 +778,20 @@ Public Class frmDuenger
         deleteduenger("")
     End Sub
     ''' <summary>
-    ''' An empty status deletes the current fertiliser after asking, then reloads the list. Any
+    ''' An empty sCode deletes the current fertiliser after asking, then reloads the list. Any
     ''' other value is taken as a code and deleted without asking, and the caller reloads. Nutrient
     ''' links are deleted before the fertiliser row.
     ''' </summary>
-    Private Sub deleteduenger(ByVal status As String)
-        If status = "" Then
+    Private Sub deleteduenger(ByVal sCode As String)
+        If sCode = "" Then
             If MsgBox("Wollen Sie den Dünger " & txtDuenger.Text & " löschen ?", MsgBoxStyle.Question Or MsgBoxStyle.OkCancel, "Dünger löschen") = MsgBoxResult.Cancel Then Exit Sub
             conn.Execute("delete from mittelnaehrstoffe where mittelnr = '" & lblDuengercode.Text & "'")
             conn.Execute("delete from mittel where code = '" & lblDuengercode.Text & "'")
             txtSucheDuenger.Text = ""
             FindDuenger()
         Else
-            conn.Execute("delete from mittelnaehrstoffe where mittelnr = '" & status & "'")
-            conn.Execute("delete from mittel where code = '" & status & "'")
+            conn.Execute("delete from mittelnaehrstoffe where mittelnr = '" & sCode & "'")
+            conn.Execute("delete from mittel where code = '" & sCode & "'")
         End If
     End Sub
 
