@@ -890,7 +890,7 @@ Public Class frmImportAccess
                 ' The initializer runs on every pass, so the name list starts empty for each
                 ' booking. A Dim inside a loop without an initializer would keep the previous
                 ' booking's value.
-                Dim personalnr As String = ""
+                Dim personalbz As String = ""
                 sqlbuch.Open(sql & " WHERE tblbuchungpersonal.BuchungsNr = " & IstNull(rs1.Fields("BuchungsId").Value), Oldconn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
                 If sqlbuch.EOF = False And sqlbuch.BOF = False Then
                     man.Open("SELECT * FROM BuchungPersonen  WHERE BuchungsNr = " & SqlNumber(IstNull(rs1.Fields("Buchungsnr").Value)) & " AND PersonenCode = '" & SqlText(IstNull(sqlbuch.Fields("PersonalNr").Value)) & "' and wirtschaftsjahr = " & SqlNumber(IstNull(sqlbuch.Fields("Wnr").Value)), conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
@@ -908,7 +908,7 @@ Public Class frmImportAccess
                             man.Fields("Buchungsnr").Value = IstNull(rs1.Fields("buchungsnr").Value)
                             ' Names are collected for Buchung.Person only while rows are being
                             ' added, each prefixed with " / ".
-                            personalnr = personalnr & " / " & IstNull(sqlbuch.Fields("Nachname").Value) & " " & IstNull(sqlbuch.Fields("Vorname").Value)
+                            personalbz = personalbz & " / " & IstNull(sqlbuch.Fields("Nachname").Value) & " " & IstNull(sqlbuch.Fields("Vorname").Value)
                             man.Fields("PersonenCode").Value = IstNull(sqlbuch.Fields("PersonalNr").Value)
                             man.Fields("Taetigkeitscode").Value = IstNull(sqlbuch.Fields("TatigkeitsNr").Value)
                             man.Fields("Stunden").Value = IstNullN(sqlbuch.Fields("Stunden").Value)
@@ -1016,10 +1016,10 @@ Public Class frmImportAccess
                 ' Same trimming as for the machines. The names were collected as " / Nachname
                 ' Vorname" per staff row and are only present when staff rows were added in this
                 ' run.
-                If personalnr = "" Or personalnr.Length > 50 Then
+                If personalbz = "" Or personalbz.Length > 50 Then
                     recbuch.Fields("Person").Value = ""
                 Else
-                    recbuch.Fields("person").Value = Mid(personalnr.Trim, 3, personalnr.Length - 3)
+                    recbuch.Fields("person").Value = Mid(personalbz.Trim, 3, personalbz.Length - 3)
                 End If
 
                 ' The booking row is written last because Maschine and Person come from the child
