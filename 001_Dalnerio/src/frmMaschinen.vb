@@ -429,7 +429,7 @@ Public Class frmMaschinen
         Dim rst_json As String = ""
         Dim gAnswer As String = ""
         Dim selTyp As Boolean
-        Dim anzSuchemaschine As mytxtItem
+        Dim myItem As mytxtItem
 
         If sAccess = 1 Then
             aktstat = -1
@@ -444,14 +444,14 @@ Public Class frmMaschinen
             Exit Sub
         Else
             If cboBetrieb.SelectedIndex > -1 Then
-                anzSuchemaschine = DirectCast(cboBetrieb.SelectedItem, mytxtItem)
-                h_betrieb = anzSuchemaschine.mysData
+                myItem = DirectCast(cboBetrieb.SelectedItem, mytxtItem)
+                h_betrieb = myItem.mysData
             Else
                 h_betrieb = ""
             End If
             If cboGeraetAuswahl.SelectedIndex > -1 Then
-                anzSuchemaschine = DirectCast(cboGeraetAuswahl.SelectedItem, mytxtItem)
-                h_geraet = anzSuchemaschine.mysData
+                myItem = DirectCast(cboGeraetAuswahl.SelectedItem, mytxtItem)
+                h_geraet = myItem.mysData
             Else
                 h_geraet = ""
             End If
@@ -523,7 +523,7 @@ Public Class frmMaschinen
 
     Private Sub cmdDownloadGeraete_Click(sender As Object, e As EventArgs) Handles cmdDownloadGeraete.Click
         Dim ticketid As String = ""
-        Dim anzSuchemaschine As mytxtItem
+        Dim myItem As mytxtItem
         Dim h_betrieb As String = ""
         Dim sUsername As String = ""
         Dim sPW As String = ""
@@ -550,8 +550,8 @@ Public Class frmMaschinen
         If cboBetrieb.SelectedIndex > -1 Then
             ' No selection is required here. An empty code finds no farm and ends at the
             ' credentials message.
-            anzSuchemaschine = DirectCast(cboBetrieb.SelectedItem, mytxtItem)
-            h_betrieb = anzSuchemaschine.mysData
+            myItem = DirectCast(cboBetrieb.SelectedItem, mytxtItem)
+            h_betrieb = myItem.mysData
         Else
             h_betrieb = ""
         End If
@@ -738,7 +738,7 @@ Public Class frmMaschinen
         Dim sVerband As String = ""
         Dim aktstat As Integer = 1
         Dim Aux() As String
-        Dim anzSuchemaschine As mytxtItem
+        Dim myItem As mytxtItem
 
         If sAccess = 1 Then
             aktstat = -1
@@ -751,8 +751,8 @@ Public Class frmMaschinen
             Exit Sub
         Else
             If cboBetrieb.SelectedIndex > -1 Then
-                anzSuchemaschine = DirectCast(cboBetrieb.SelectedItem, mytxtItem)
-                h_betrieb = anzSuchemaschine.mysData
+                myItem = DirectCast(cboBetrieb.SelectedItem, mytxtItem)
+                h_betrieb = myItem.mysData
             Else
                 h_betrieb = ""
             End If
@@ -835,10 +835,10 @@ Public Class frmMaschinen
         Dim nCounter As Integer = 0
         Dim aktstat As Integer = 1
         Dim Aux() As String
-        Dim anzSuchemaschine As mytxtItem
+        Dim myItem As mytxtItem
         Dim selTyp As Boolean
         Dim oidc As Boolean = False
-        Dim currentYear As Integer
+        Dim previousYear As Integer
         Dim dsdate As String = ""
 
 
@@ -853,8 +853,8 @@ Public Class frmMaschinen
             Exit Sub
         Else
             If cboBetrieb.SelectedIndex > -1 Then
-                anzSuchemaschine = DirectCast(cboBetrieb.SelectedItem, mytxtItem)
-                h_betrieb = anzSuchemaschine.mysData
+                myItem = DirectCast(cboBetrieb.SelectedItem, mytxtItem)
+                h_betrieb = myItem.mysData
             Else
                 h_betrieb = ""
             End If
@@ -893,10 +893,10 @@ Public Class frmMaschinen
                     rst.Open("Select * from dwlgeraete where code ='" & Replace(grdGeraetSenden.Item(nCounter, 0), "'", "''") & "'", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
                     If rst.EOF = False And rst.BOF = False Then
                         ' Verkaufsdatum = 31.12. des Vorjahres
-                        currentYear = Now.Year - 1
+                        previousYear = Now.Year - 1
                         ' The sale date is 31 December of the previous year: run in year Y, it
                         ' sends (Y-1)-12-31.
-                        dsdate = currentYear.ToString & "-12-31"
+                        dsdate = previousYear.ToString & "-12-31"
                         rst_json = "{" & Chr(34) & "Fields" & Chr(34) & " : {" & Chr(34) & "Code" & Chr(34) & ":" & Chr(34) & rst.Fields("code").Value & Chr(34) & "," _
                           & Chr(34) & "Name" & Chr(34) & ":" & Chr(34) & rst.Fields("Bezeichnung").Value & Chr(34) & "," _
                           & Chr(34) & "Kuerzel" & Chr(34) & ":" & Chr(34) & IstNull(rst.Fields("kuerzel").Value) & Chr(34) & "," _
@@ -1033,7 +1033,7 @@ Public Class frmMaschinen
         Dim rst_json As String = ""
         Dim gAnswer As String = ""
         Dim vkdate As String = ""
-        Dim anzSuchemaschine As mytxtItem
+        Dim myItem As mytxtItem
 
         If sAccess = 1 Then
             aktstat = -1
@@ -1046,14 +1046,14 @@ Public Class frmMaschinen
             Exit Sub
         Else
             If cboBetrieb.SelectedIndex > -1 Then
-                anzSuchemaschine = DirectCast(cboBetrieb.SelectedItem, mytxtItem)
-                h_betrieb = anzSuchemaschine.mysData
+                myItem = DirectCast(cboBetrieb.SelectedItem, mytxtItem)
+                h_betrieb = myItem.mysData
             Else
                 h_betrieb = ""
             End If
             If cboGeraetAuswahl.SelectedIndex > -1 Then
-                anzSuchemaschine = DirectCast(cboGeraetAuswahl.SelectedItem, mytxtItem)
-                h_geraet = anzSuchemaschine.mysData
+                myItem = DirectCast(cboGeraetAuswahl.SelectedItem, mytxtItem)
+                h_geraet = myItem.mysData
             Else
                 h_geraet = ""
             End If
@@ -1118,7 +1118,7 @@ Public Class frmMaschinen
         Dim oidc As Boolean = False
         Dim aktstat As Integer = 1
         Dim Aux() As String
-        Dim anzSuchemaschine As mytxtItem
+        Dim myItem As mytxtItem
 
         If sAccess = 1 Then
             aktstat = -1
@@ -1129,8 +1129,8 @@ Public Class frmMaschinen
         ' No selection is required. With none, the farm lookup finds nothing and the credentials
         ' message appears.
         If cboBetrieb.SelectedIndex > -1 Then
-            anzSuchemaschine = DirectCast(cboBetrieb.SelectedItem, mytxtItem)
-            h_betrieb = anzSuchemaschine.mysData
+            myItem = DirectCast(cboBetrieb.SelectedItem, mytxtItem)
+            h_betrieb = myItem.mysData
         Else
             h_betrieb = ""
         End If
