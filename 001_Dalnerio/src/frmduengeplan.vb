@@ -272,16 +272,16 @@ Public Class frmduengeplan
         Dim ldYear As New ListDictionary
         Dim ldHalt As New ListDictionary
         Dim Sqlstring As String = ""
-        Dim ncheck As Integer = 0
+        Dim nAktiv As Integer = 0
         Dim yRes As Integer
 
         If sAccess = 1 Then
             ' When sAccess is 1, True converted to Integer is -1, so the filter reads "aktiv =
             ' -1". Otherwise it reads "aktiv = 1". The same switch appears in loadcbo,
             ' cboAnlage_SelectedIndexChanged and DuengeplanNaehrstoffCalc.
-            ncheck = True
+            nAktiv = True
         Else
-            ncheck = 1
+            nAktiv = 1
         End If
 
         ' The empty key lets a grid cell stay blank. ListDictionary.Add throws on a duplicate key,
@@ -289,7 +289,7 @@ Public Class frmduengeplan
         ldView.Add("", "")
         Sqlstring = "SELECT Code, Bezeichnung"
         Sqlstring = Sqlstring & " FROM Mittel"
-        Sqlstring = Sqlstring & " WHERE aktiv = " & ncheck & " AND (Mittelart = '6' OR Mittelart = '7')"
+        Sqlstring = Sqlstring & " WHERE aktiv = " & nAktiv & " AND (Mittelart = '6' OR Mittelart = '7')"
         Sqlstring = Sqlstring & " ORDER BY Bezeichnung"
         rs.Open(Sqlstring, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
         If rs.EOF = False And rs.BOF = False Then
@@ -325,13 +325,13 @@ Public Class frmduengeplan
 
         Dim rs As New ADODB.Recordset
         Dim Sqlstring As String = ""
-        Dim sW As Integer = 0
+        Dim nAktiv As Integer = 0
         Dim bW As Boolean
         '-----------------------------------------------------------------
         If sAccess = 1 Then
-            sW = True
+            nAktiv = True
         Else
-            sW = 1
+            nAktiv = 1
         End If
         cboFilterAnlagen.Items.Clear()
         ' Index 0 of the filter carries an empty code and means all Anlagen. FindResults only
@@ -345,7 +345,7 @@ Public Class frmduengeplan
         cboBetrieb.Items.Add(New mytxtItem("", ""))
         Sqlstring = "SELECT Code, Firma"
         Sqlstring = Sqlstring & " FROM Betriebe"
-        Sqlstring = Sqlstring & " WHERE aktiv = " & sW
+        Sqlstring = Sqlstring & " WHERE aktiv = " & nAktiv
         Sqlstring = Sqlstring & " ORDER BY Firma"
         rs.Open(Sqlstring, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
         If rs.EOF = False And rs.BOF = False Then
@@ -362,12 +362,12 @@ Public Class frmduengeplan
         If bW = True Then
             Sqlstring = "SELECT Code, Wiesenname"
             Sqlstring = Sqlstring & " FROM wiesen"
-            Sqlstring = Sqlstring & " WHERE aktiv = " & sW
+            Sqlstring = Sqlstring & " WHERE aktiv = " & nAktiv
             Sqlstring = Sqlstring & " ORDER BY wiesenname"
         Else
             Sqlstring = "SELECT Code, Wiesenname"
             Sqlstring = Sqlstring & " FROM wiesen"
-            Sqlstring = Sqlstring & " WHERE aktiv = " & sW
+            Sqlstring = Sqlstring & " WHERE aktiv = " & nAktiv
             Sqlstring = Sqlstring & " ORDER BY grundstuecksnr"
         End If
 
@@ -774,12 +774,12 @@ Public Class frmduengeplan
         Dim staysd As String = ""
         Dim stx As mytxtItem
         Dim sSql As String = ""
-        Dim nHide As Integer = 0
+        Dim nAktiv As Integer = 0
 
         If sAccess = 1 Then
-            nHide = True
+            nAktiv = True
         Else
-            nHide = 1
+            nAktiv = 1
         End If
 
         If cboAnlage.SelectedIndex > 0 Then
@@ -799,7 +799,7 @@ Public Class frmduengeplan
             sSql = sSql & " FROM wiesen where (code = '" & SqlText(staysd) & "')"
         Else
             sSql = "SELECT WiesenCode, SUM(Flaeche) AS Gesamtnettoflaeche"
-            sSql = sSql & " FROM Wiesenabschnitte where aktiv = " & nHide
+            sSql = sSql & " FROM Wiesenabschnitte where aktiv = " & nAktiv
             sSql = sSql & " GROUP BY WiesenCode HAVING (WiesenCode = '" & SqlText(staysd) & "')"
         End If
         rs.Open(sSql, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
@@ -1058,12 +1058,12 @@ Public Class frmduengeplan
     ''' Supplies the analysis header values as List &amp; Label variables for each page.
     ''' </summary>
     Private Sub LL_AutoDefineNewPage(ByVal sender As Object, ByVal e As evrilix.ListLabel13.AutoDefineNewPageEventArgs) Handles LL.AutoDefineNewPage
-        Dim abchen As Boolean
+        Dim bKomplett As Boolean
         Dim rs As New ADODB.Recordset
         Dim sSql As String = ""
         Dim sCode As String = lblcode.Text
         Dim iIndex As Integer = 0
-        abchen = True
+        bKomplett = True
         '----------------ListLabel-------------------
         sSql = "SELECT Wiesen.Wiesenname, Betriebe.Firma, Betriebe.Vorname, Betriebe.Nachname, Betriebe.Betriebsleiter_vorname, Betriebe.Betriebsleiter_nachname,"
         sSql = sSql & " Bodenanalyse.Wirtschaftsjahr, Bodenanalyse.Nr, Bodenanalyse.Flaeche, Bodenanalyse.Datum, Bodenanalyse.Phosphat, Bodenanalyse.Kalium,"
@@ -1088,7 +1088,7 @@ Public Class frmduengeplan
             sSql = sSql & " Bodenanalyse ON Wiesen.Code = Bodenanalyse.Anlage) INNER JOIN"
             sSql = sSql & " Betriebe ON Bodenanalyse.Betriebcode = Betriebe.Code)"
             sSql = sSql & " WHERE (Bodenanalyse.Code = '" & SqlText(sCode) & "') AND (Bodenanalyse.Wirtschaftsjahr = " & wnr & ")"
-            abchen = False
+            bKomplett = False
 
             LL.Variables.Add("jahr", "", LlFieldType.Text)
             LL.Variables.Add("zeitpunkt", "", LlFieldType.Text)
@@ -1119,7 +1119,7 @@ Public Class frmduengeplan
                 LL.Variables.Add("Karbonat", CStr(rs.Fields("Karbonat").Value), LlFieldType.Text)
                 ' Komplett is True when the fertiliser join returned rows and False when the
                 ' fallback query was used.
-                LL.Variables.Add("Komplett", CStr(abchen), LlFieldType.Boolean)
+                LL.Variables.Add("Komplett", CStr(bKomplett), LlFieldType.Boolean)
                 rs.MoveNext()
             Loop Until rs.EOF = True
         End If
@@ -1138,18 +1138,18 @@ Public Class frmduengeplan
         Dim rs As New ADODB.Recordset
         Dim sSql As String = ""
         Dim sRES As String = ""
-        Dim nHide As Integer = 0
+        Dim nAktiv As Integer = 0
 
         If sAccess = 1 Then
-            nHide = True
+            nAktiv = True
         Else
-            nHide = 1
+            nAktiv = 1
         End If
 
         sSql = "SELECT Mittel.Code, Mittel.Bezeichnung AS Duenger, MittelNaehrstoffe.Bezeichnung AS Naehrstoff, MittelNaehrstoffe.Menge_Einheit, Mittel.Hersteller,"
         sSql = sSql & " Mittel.Mittelart FROM (Mittel INNER JOIN"
         sSql = sSql & " MittelNaehrstoffe ON Mittel.Code = MittelNaehrstoffe.MittelNr)"
-        sSql = sSql & " WHERE (Mittel.Mittelart = '6' OR Mittel.Mittelart = '7') AND (Mittel.aktiv = " & nHide & ") AND (Mittel.Code = '" & SqlText(mcode) & "')"
+        sSql = sSql & " WHERE (Mittel.Mittelart = '6' OR Mittel.Mittelart = '7') AND (Mittel.aktiv = " & nAktiv & ") AND (Mittel.Code = '" & SqlText(mcode) & "')"
         rs.Open(sSql, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         If rs.EOF = False And rs.BOF = False Then
             Do
