@@ -235,7 +235,7 @@ Partial Public Class frmBuchungen
         End If
     End Sub
 
-    Private Sub LeereZeileEinfügenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles AddRowMittel.Click
+    Private Sub AddRowMittel_Click(sender As Object, e As EventArgs) Handles AddRowMittel.Click
         grdMittel.AddItem("")
         AddDelPic(grdMittel, grdMittel.Rows.Count - 1, 12)
         ' Only column 9 is preset here; column 11 stays empty.
@@ -243,17 +243,17 @@ Partial Public Class frmBuchungen
 
     End Sub
 
-    Private Sub LeereZeileEinfügenToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles AddRowMaterial.Click
+    Private Sub AddRowMaterial_Click(sender As Object, e As EventArgs) Handles AddRowMaterial.Click
         grdMaterial.AddItem("")
         AddDelPic(grdMaterial, grdMaterial.Rows.Count - 1, 6)
     End Sub
 
-    Private Sub LeereZeileEinfügenToolStripMenuItem2_Click(sender As Object, e As EventArgs) Handles AddRowMaschinen.Click
+    Private Sub AddRowMaschinen_Click(sender As Object, e As EventArgs) Handles AddRowMaschinen.Click
         grdMaschinen.AddItem("")
         AddDelPic(grdMaschinen, grdMaschinen.Rows.Count - 1, 5)
     End Sub
 
-    Private Sub LeereZeileEinfügenToolStripMenuItem3_Click(sender As Object, e As EventArgs) Handles AddrowPersonen.Click
+    Private Sub AddrowPersonen_Click(sender As Object, e As EventArgs) Handles AddrowPersonen.Click
         grdPersonen.AddItem("")
         AddDelPic(grdPersonen, grdPersonen.Rows.Count - 1, 6)
     End Sub
@@ -341,7 +341,7 @@ Partial Public Class frmBuchungen
     End Sub
 
 
-    Private Sub StandardSpeichernToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles SaveStandardWiesen.Click
+    Private Sub SaveStandardWiesen_Click(sender As Object, e As EventArgs) Handles SaveStandardWiesen.Click
         Dim strSpeicher As String = ""
         Dim sGUID As String
         sGUID = CreateGUID()

@@ -329,7 +329,7 @@ Partial Public Class frmBuchungen
         End If
     End Sub
 
-    Private Sub DelStandardMittelMaterial_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles DelStandardMittel.Click
+    Private Sub DelStandardMittel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles DelStandardMittel.Click
         StandardLoeschen(conCboMittelStandard)
         ConLoadStandardMittel()
     End Sub

@@ -256,7 +256,7 @@ Partial Public Class frmBuchungen
         rs.Close()
     End Sub
 
-    Private Sub StandardLöschenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles DelStandardWiesen.Click
+    Private Sub DelStandardWiesen_Click(sender As Object, e As EventArgs) Handles DelStandardWiesen.Click
         'ausgewählte Standardbuchung löschen
         Dim sCode As String = ""
         Dim myt As mytxtItem

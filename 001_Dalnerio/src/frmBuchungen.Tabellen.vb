@@ -46,7 +46,7 @@ Partial Public Class frmBuchungen
     ''' then gets row 1 and a column that differs per grid: 7 meadows, 6 people, 5 machines, 12
     ''' agents, 6 material.
     ''' </summary>
-    Private Sub TabelleLeerenToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles DelTableWiesen.Click
+    Private Sub DelTableWiesen_Click(sender As System.Object, e As System.EventArgs) Handles DelTableWiesen.Click
         ' Setting Count to 1 drops every data row at once but keeps the header.
         grdWiesen.Rows.Count = 1
         grdWiesen.AddItem("")
@@ -54,21 +54,21 @@ Partial Public Class frmBuchungen
         bEdit = True
     End Sub
 
-    Private Sub TabelleLeerenToolStripMenuItem2_Click(sender As System.Object, e As System.EventArgs) Handles DelTablePersonen.Click
+    Private Sub DelTablePersonen_Click(sender As System.Object, e As System.EventArgs) Handles DelTablePersonen.Click
         grdPersonen.Rows.Count = 1
         grdPersonen.AddItem("")
         AddDelPic(grdPersonen, 1, 6)
         bEdit = True
     End Sub
 
-    Private Sub TabelleLeerenToolStripMenuItem3_Click(sender As System.Object, e As System.EventArgs) Handles DelTableMaschinen.Click
+    Private Sub DelTableMaschinen_Click(sender As System.Object, e As System.EventArgs) Handles DelTableMaschinen.Click
         grdMaschinen.Rows.Count = 1
         grdMaschinen.AddItem("")
         AddDelPic(grdMaschinen, 1, 5)
         bEdit = True
     End Sub
 
-    Private Sub TabelleLeerenToolStripMenuItem4_Click(sender As System.Object, e As System.EventArgs) Handles DelTabelMittel.Click
+    Private Sub DelTabelMittel_Click(sender As System.Object, e As System.EventArgs) Handles DelTabelMittel.Click
         grdMittel.Rows.Count = 1
         grdMittel.AddItem("")
         AddDelPic(grdMittel, 1, 12)
@@ -81,7 +81,7 @@ Partial Public Class frmBuchungen
     End Sub
 
 
-    Private Sub TabelleLeerenToolStripMenuItem5_Click(sender As System.Object, e As System.EventArgs) Handles DelTableMaterial.Click
+    Private Sub DelTableMaterial_Click(sender As System.Object, e As System.EventArgs) Handles DelTableMaterial.Click
         grdMaterial.Rows.Count = 1
         grdMaterial.AddItem("")
         AddDelPic(grdMaterial, 1, 6)

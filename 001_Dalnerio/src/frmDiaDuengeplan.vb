@@ -908,7 +908,7 @@ Public Class frmDiaDuengeplan
 
     End Sub
 
-    Private Sub AusgewähltesMittelFreischaltenToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsfreischalten.Click
+    Private Sub tsfreischalten_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsfreischalten.Click
         Dim Handelsreg As String = ""
         Dim Handelsname As String = ""
         Dim rs As New ADODB.Recordset
