@@ -155,11 +155,11 @@ Partial Public Class frmWiesen
         rsb = New ADODB.Recordset
 
         rswa = New ADODB.Recordset
-        Dim nWaFlaeche As Single
+        Dim nWassermenge As Single
         Dim nMarkFlaeche As Single
         Dim nHerbFlaeche As Single
 
-        nWaFlaeche = 0
+        nWassermenge = 0
         nMarkFlaeche = 0
         nHerbFlaeche = 0
 
@@ -171,7 +171,7 @@ Partial Public Class frmWiesen
         ' is not found, all of them stay 0 or empty and are still written.
         rsb.Open("Select * from wiesenabschnitte where code ='" & Replace(neuwa, "'", "''") & "'", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockOptimistic)
         If rsb.EOF = False And rsb.BOF = False Then
-            nWaFlaeche = rsb.Fields("wassermenge").Value
+            nWassermenge = rsb.Fields("wassermenge").Value
             ' When the markflaeche flag is false the net Flaeche is used, otherwise bruttoflaeche.
             If CBool(IstNullB(rsb.Fields("markflaeche").Value)) = False Then
                 nMarkFlaeche = rsb.Fields("Flaeche").Value
@@ -234,7 +234,7 @@ Partial Public Class frmWiesen
                 ' The new row goes one line below the source row. insertWADaten skips bookings
                 ' that already hold the new section, so a rerun over the same range adds no
                 ' duplicates.
-                Call insertWADaten(nBuchungsnr, nWirtschaftsJahr, nzeile + 1, neuwa, nMarkFlaeche, nHerbFlaeche, skultur, nWaFlaeche)
+                Call insertWADaten(nBuchungsnr, nWirtschaftsJahr, nzeile + 1, neuwa, nMarkFlaeche, nHerbFlaeche, skultur, nWassermenge)
                 ' Runs for every source row, even when insertWADaten skipped the insert.
                 Call Verbandcodeinsert(sbuchungdat, nBuchungsnr)
 

@@ -184,13 +184,13 @@ Partial Public Class frmWiesen
         End If
     End Sub
     Private Sub cmdBerechnungBaumhoehe_Click(sender As Object, e As EventArgs) Handles cmdBerechnungBaumhoehe.Click
-        Dim sngErmittelteFlaechen As Single
+        Dim sngErmittelteHl As Single
         Dim strHl As String
         Dim nBaumHoehe As Single
         Dim sngHl As Single = 0
         strHl = ""
         nBaumHoehe = 0
-        sngErmittelteFlaechen = 0
+        sngErmittelteHl = 0
         If MsgBox("Sind Sie sicher, dass Sie die Standardwassermenge für den aktuellen Wiesenabschnitt nach Baumhöhe berechnen wollen ?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Berechnung Hl nach Baumhöhe") = MsgBoxResult.Yes Then
             strHl = InputBox("Bitte geben Sie den Brühaufwand pro m Baumhöhe an !", "Hl/m Baumhöhe", "5,00")
             ' IsNumeric rejects an empty string, so cancelling the InputBox also ends here.
@@ -206,9 +206,9 @@ Partial Public Class frmWiesen
             End If
             ' Volume is height × hl per metre of height × net area / 10000. For example, 4 m × 5
             ' hl/m × 2000 m² / 10000 gives 4 hl. The result is held as Single.
-            sngErmittelteFlaechen = CSng(IstNullN(txtBaumhoehe.Text)) * CSng(strHl) * CDbl(IstNullN(txtnettoflaeche.Text)) / 10000
-            If MsgBox("Soll der errechnete Wert von " & CStr(sngErmittelteFlaechen) & " hl als Standardbrühmenge für den aktuellen Wiesenabschnitt übernommen werden ?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Hl-Wert übernehmen") = MsgBoxResult.Yes Then
-                txtwassermenge.Text = CStr(sngErmittelteFlaechen)
+            sngErmittelteHl = CSng(IstNullN(txtBaumhoehe.Text)) * CSng(strHl) * CDbl(IstNullN(txtnettoflaeche.Text)) / 10000
+            If MsgBox("Soll der errechnete Wert von " & CStr(sngErmittelteHl) & " hl als Standardbrühmenge für den aktuellen Wiesenabschnitt übernommen werden ?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Hl-Wert übernehmen") = MsgBoxResult.Yes Then
+                txtwassermenge.Text = CStr(sngErmittelteHl)
             End If
             ' Saving happens whether or not the computed value was taken over.
             saveWiesenabschnitt()

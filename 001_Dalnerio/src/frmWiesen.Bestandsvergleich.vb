@@ -31,15 +31,15 @@ Partial Public Class frmWiesen
     ''' </summary>
     Private Sub ShowRealWiesenabDaten(ByVal str As String)
         Dim Rst As New ADODB.Recordset
-        Dim test As Object
+        Dim betriebsfilter As Object
         Dim mstr As String = ""
-        Dim betried As String = ""
+        Dim sBetrieb As String = ""
         Dim pszeile As Integer = 1
         Dim myRstFlaeche As Double = 0
         Dim myRstBruttoFlaeche As Double = 0
         Dim myaktiv As Integer = 1
-        Dim inEdit As mytxtItem
-        test = ""
+        Dim myItem As mytxtItem
+        betriebsfilter = ""
         ' myaktiv is an Integer, so True is stored as -1. Access compares the aktiv and Gap flags
         ' against -1, any other database against 1.
         If sAccess = 1 Then myaktiv = True Else myaktiv = 1
@@ -50,22 +50,22 @@ Partial Public Class frmWiesen
                 Do While Not Rst.EOF
                     ' Download farms are matched through Betriebe.MitgliedNr against
                     ' dwlbetriebe.code, not through Betriebscode as in the other modes.
-                    test = test & "Betriebe.MitgliedNr = '" & Replace(CStr(Rst.Fields("code").Value & ""), "'", "''") & "' OR "
+                    betriebsfilter = betriebsfilter & "Betriebe.MitgliedNr = '" & Replace(CStr(Rst.Fields("code").Value & ""), "'", "''") & "' OR "
                     Rst.MoveNext()
                 Loop
             End If
             Rst.Close()
             ' Cuts the trailing "OR " (3 characters) and wraps the list as "AND (...)". If
-            ' dwlbetriebe is empty, test stays "" and no farm filter is added, so every active
+            ' dwlbetriebe is empty, betriebsfilter stays "" and no farm filter is added, so every active
             ' plot is listed.
-            If test <> "" Then test = Mid(CStr(test), 1, test.ToString.Length - 3) : test = "AND (" & test & ")"
+            If betriebsfilter <> "" Then betriebsfilter = Mid(CStr(betriebsfilter), 1, betriebsfilter.ToString.Length - 3) : betriebsfilter = "AND (" & betriebsfilter & ")"
             mstr = "SELECT Wiesenabschnitte.Code, wiesenabschnitte.verbandcode, Wiesen.Wiesenname, Sorten.Sortenname, Wiesenabschnitte.Pflanzdatum, Wiesenabschnitte.Flaeche, Wiesenabschnitte.BruttoFlaeche, Betriebe.MitgliedNr"
             mstr = mstr & " FROM (((Wiesen INNER JOIN"
             mstr = mstr & " Wiesenabschnitte ON Wiesen.Code = Wiesenabschnitte.WiesenCode) INNER JOIN"
             mstr = mstr & " Sorten ON Wiesenabschnitte.SortenCode = Sorten.Code)"
             mstr = mstr & " INNER JOIN Betriebe ON Wiesenabschnitte.BetriebsCode = Betriebe.Code)"
             ' A plot is listed only if both aktiv and Gap equal the same flag value.
-            mstr = mstr & " WHERE (Wiesenabschnitte.aktiv = " & myaktiv & ") AND (Wiesenabschnitte.Gap = " & myaktiv & ") " & test
+            mstr = mstr & " WHERE (Wiesenabschnitte.aktiv = " & myaktiv & ") AND (Wiesenabschnitte.Gap = " & myaktiv & ") " & betriebsfilter
             mstr = mstr & " ORDER BY Wiesen.Wiesenname, Sorten.Sortenname"
 
             ' Keeps only the header row, so the row appended by AddItem has index pszeile, which
@@ -98,19 +98,19 @@ Partial Public Class frmWiesen
             ' The selected item's mysData is used as the Betriebscode. With nothing selected, all
             ' farms are listed.
             If cboDwlBetrieb.SelectedIndex > -1 Then
-                inEdit = cboDwlBetrieb.SelectedItem
-                betried = inEdit.mysData
+                myItem = cboDwlBetrieb.SelectedItem
+                sBetrieb = myItem.mysData
             Else
-                betried = ""
+                sBetrieb = ""
             End If
-            If betried <> "" Then
+            If sBetrieb <> "" Then
                 mstr = "SELECT Wiesenabschnitte.Code, wiesenabschnitte.verbandcode, Wiesen.Wiesenname, Sorten.Sortenname, Wiesenabschnitte.Pflanzdatum, Wiesenabschnitte.Flaeche, Wiesenabschnitte.BruttoFlaeche"
                 mstr = mstr & " FROM ((Wiesen INNER JOIN"
                 mstr = mstr & " Wiesenabschnitte ON Wiesen.Code = Wiesenabschnitte.WiesenCode) INNER JOIN"
                 mstr = mstr & " Sorten ON Wiesenabschnitte.SortenCode = Sorten.Code)"
                 ' Doubling single quotes keeps a code that contains ' inside the SQL string
                 ' literal.
-                mstr = mstr & " WHERE (Wiesenabschnitte.aktiv = " & myaktiv & ") AND (Wiesenabschnitte.Gap = " & myaktiv & ") AND (Wiesenabschnitte.Betriebscode ='" & Replace(betried, "'", "''") & "')"
+                mstr = mstr & " WHERE (Wiesenabschnitte.aktiv = " & myaktiv & ") AND (Wiesenabschnitte.Gap = " & myaktiv & ") AND (Wiesenabschnitte.Betriebscode ='" & Replace(sBetrieb, "'", "''") & "')"
                 mstr = mstr & " ORDER BY Wiesen.Wiesenname, Sorten.Sortenname"
             Else
                 mstr = "SELECT Wiesenabschnitte.Code, wiesenabschnitte.verbandcode, Wiesen.Wiesenname, Sorten.Sortenname, Wiesenabschnitte.Pflanzdatum, Wiesenabschnitte.Flaeche, Wiesenabschnitte.BruttoFlaeche"
@@ -210,17 +210,17 @@ Partial Public Class frmWiesen
             ' Empty str: same query as "revers" but without the comparison, so no rows are
             ' coloured.
             If cboDwlBetrieb.SelectedIndex > -1 Then
-                inEdit = cboDwlBetrieb.SelectedItem
-                betried = inEdit.mysData
+                myItem = cboDwlBetrieb.SelectedItem
+                sBetrieb = myItem.mysData
             Else
-                betried = ""
+                sBetrieb = ""
             End If
-            If betried <> "" Then
+            If sBetrieb <> "" Then
                 mstr = "SELECT Wiesenabschnitte.Code, wiesenabschnitte.verbandcode, Wiesen.Wiesenname, Sorten.Sortenname, Wiesenabschnitte.Pflanzdatum, Wiesenabschnitte.Flaeche, Wiesenabschnitte.BruttoFlaeche"
                 mstr = mstr & " FROM ((Wiesen INNER JOIN"
                 mstr = mstr & " Wiesenabschnitte ON Wiesen.Code = Wiesenabschnitte.WiesenCode) INNER JOIN"
                 mstr = mstr & " Sorten ON Wiesenabschnitte.SortenCode = Sorten.Code)"
-                mstr = mstr & " WHERE (Wiesenabschnitte.aktiv = " & myaktiv & ") AND (Wiesenabschnitte.Gap = " & myaktiv & ") AND (Wiesenabschnitte.Betriebscode ='" & Replace(betried, "'", "''") & "')"
+                mstr = mstr & " WHERE (Wiesenabschnitte.aktiv = " & myaktiv & ") AND (Wiesenabschnitte.Gap = " & myaktiv & ") AND (Wiesenabschnitte.Betriebscode ='" & Replace(sBetrieb, "'", "''") & "')"
                 mstr = mstr & " ORDER BY Wiesen.Wiesenname, Sorten.Sortenname"
             Else
                 mstr = "SELECT Wiesenabschnitte.Code, wiesenabschnitte.verbandcode, Wiesen.Wiesenname, Sorten.Sortenname, Wiesenabschnitte.Pflanzdatum, Wiesenabschnitte.Flaeche, Wiesenabschnitte.BruttoFlaeche"

@@ -348,20 +348,20 @@ Partial Public Class frmWiesen
         lblDwnWiesenabAnzahl.Text = "Anzahl Wiesenabschitte: " & CStr(grdVergleichDownload.Rows.Count - 1)
         Dim dzi As Integer = 0
         Dim r1i As Integer = 0
-        Dim rbez As String = ""
-        Dim dbez As String = ""
+        Dim dwlbez As String = ""
+        Dim realbez As String = ""
         Dim gefunden As Boolean = False
         ' Any other value of str loads the grid without red marking.
         If str = "" Then
             For dzi = 1 To grdVergleichDownload.Rows.Count - 1
-                rbez = grdVergleichDownload.Item(dzi, 0) & grdVergleichDownload.Item(dzi, 1) & grdVergleichDownload.Item(dzi, 2) & grdVergleichDownload.Item(dzi, 3) & grdVergleichDownload.Item(dzi, 4) & grdVergleichDownload.Item(dzi, 5)
+                dwlbez = grdVergleichDownload.Item(dzi, 0) & grdVergleichDownload.Item(dzi, 1) & grdVergleichDownload.Item(dzi, 2) & grdVergleichDownload.Item(dzi, 3) & grdVergleichDownload.Item(dzi, 4) & grdVergleichDownload.Item(dzi, 5)
                 For r1i = 1 To grdVergleichReal.Rows.Count - 1
                     ' The real grid is offset by one column, so download columns 0 to 5 are
                     ' compared with real columns 1 to 6. Rows match only when the joined cell
                     ' texts are identical, so differently formatted numbers or dates count as no
                     ' match.
-                    dbez = grdVergleichReal.Item(r1i, 1) & grdVergleichReal.Item(r1i, 2) & grdVergleichReal.Item(r1i, 3) & grdVergleichReal.Item(r1i, 4) & grdVergleichReal.Item(r1i, 5) & grdVergleichReal.Item(r1i, 6)
-                    If dbez = rbez Then gefunden = True
+                    realbez = grdVergleichReal.Item(r1i, 1) & grdVergleichReal.Item(r1i, 2) & grdVergleichReal.Item(r1i, 3) & grdVergleichReal.Item(r1i, 4) & grdVergleichReal.Item(r1i, 5) & grdVergleichReal.Item(r1i, 6)
+                    If realbez = dwlbez Then gefunden = True
                 Next
                 r1i = 0
                 If Not gefunden = True Then
@@ -380,10 +380,10 @@ Partial Public Class frmWiesen
             For dzi = 1 To grdVergleichDownload.Rows.Count - 1
                 ' In the "keineWiese" mode the meadow name and the Lw area are left out of the
                 ' match. The highlighting still covers all six cells.
-                rbez = grdVergleichDownload.Item(dzi, 0) & grdVergleichDownload.Item(dzi, 2) & grdVergleichDownload.Item(dzi, 3) & grdVergleichDownload.Item(dzi, 4)
+                dwlbez = grdVergleichDownload.Item(dzi, 0) & grdVergleichDownload.Item(dzi, 2) & grdVergleichDownload.Item(dzi, 3) & grdVergleichDownload.Item(dzi, 4)
                 For r1i = 1 To grdVergleichReal.Rows.Count - 1
-                    dbez = grdVergleichReal.Item(r1i, 1) & grdVergleichReal.Item(r1i, 3) & grdVergleichReal.Item(r1i, 4) & grdVergleichReal.Item(r1i, 5)
-                    If dbez = rbez Then gefunden = True
+                    realbez = grdVergleichReal.Item(r1i, 1) & grdVergleichReal.Item(r1i, 3) & grdVergleichReal.Item(r1i, 4) & grdVergleichReal.Item(r1i, 5)
+                    If realbez = dwlbez Then gefunden = True
                 Next
                 r1i = 0
                 If Not gefunden = True Then

@@ -16,13 +16,13 @@ Partial Public Class frmWiesen
         Dim dwlDruckenKulturObj As mytxtItem
 
         Dim KulturCode As String
-        Dim WiesenCode As String
+        Dim BetriebsCode As String
 
         Dim iGap As Integer
         iGap = 1
 
         KulturCode = ""
-        WiesenCode = ""
+        BetriebsCode = ""
         Dim Aktiv As Integer
         Aktiv = 1
         ' The active flag is compared to -1 when sAccess is 1 and to 1 otherwise, so the same
@@ -47,7 +47,7 @@ Partial Public Class frmWiesen
         ' report must not depend on that field.
         If cboDwlBetrieb.SelectedIndex > -1 Then
             dwlBetriebeobj = CType(cboDwlBetrieb.SelectedItem, mytxtItem)
-            WiesenCode = dwlBetriebeobj.mysData
+            BetriebsCode = dwlBetriebeobj.mysData
             wiesenabshnitte.Append("SELECT Wiesenabschnitte.Code, Wiesenabschnitte.Flaeche, wiesen.KG, wiesen.meereshoehe, Wiesenabschnitte.Bruttoflaeche, wiesen.parzellen, Wiesen.Wiesenname, Wiesenabschnitte.VerbandCode,")
             wiesenabshnitte.Append(" Wiesenabschnitte.Baumhoehe, Wiesenabschnitte.mfr, Wiesenabschnitte.abstand_mfr, Wiesenabschnitte.herbizidflaeche,")
             wiesenabshnitte.Append(" Wiesenabschnitte.Reihenabstand, Wiesenabschnitte.Pflanzabstand, Wiesenabschnitte.Pflanzmenge, Wiesenabschnitte.Pflanzdatum,")
@@ -60,10 +60,10 @@ Partial Public Class frmWiesen
             wiesenabshnitte.Append(" dwlUnterlage ON Wiesenabschnitte.Unterlage = dwlUnterlage.Code) LEFT OUTER JOIN")
             wiesenabshnitte.Append(" dwlPflanzsystem ON Wiesenabschnitte.Pflanzsystem = dwlPflanzsystem.Code) LEFT OUTER JOIN")
             ' Quotes in the codes are doubled before being spliced into the SQL text.
-            wiesenabshnitte.Append(" dwlBewaesserung ON Wiesenabschnitte.Bewaesserungsart = dwlBewaesserung.BewaesserungCode) where (wiesenabschnitte.aktiv = " & Aktiv & ") AND (Wiesenabschnitte.BetriebsCode = '" & Replace(WiesenCode, "'", "''") & "') and " & KulturCode & " order by Betriebe.firma, wiesenabschnitte.verbandcode")
+            wiesenabshnitte.Append(" dwlBewaesserung ON Wiesenabschnitte.Bewaesserungsart = dwlBewaesserung.BewaesserungCode) where (wiesenabschnitte.aktiv = " & Aktiv & ") AND (Wiesenabschnitte.BetriebsCode = '" & Replace(BetriebsCode, "'", "''") & "') and " & KulturCode & " order by Betriebe.firma, wiesenabschnitte.verbandcode")
 
         Else
-            WiesenCode = ""
+            BetriebsCode = ""
             wiesenabshnitte.Append("SELECT Wiesenabschnitte.Code, Wiesenabschnitte.Flaeche, wiesen.KG, wiesen.meereshoehe, Wiesenabschnitte.Bruttoflaeche, wiesen.parzellen, Wiesen.Wiesenname, Wiesenabschnitte.VerbandCode,")
             wiesenabshnitte.Append(" Wiesenabschnitte.Baumhoehe, Wiesenabschnitte.mfr, Wiesenabschnitte.abstand_mfr, Wiesenabschnitte.herbizidflaeche,")
             wiesenabshnitte.Append(" Wiesenabschnitte.Reihenabstand, Wiesenabschnitte.Pflanzabstand, Wiesenabschnitte.Pflanzmenge, Wiesenabschnitte.Pflanzdatum,")
@@ -151,19 +151,19 @@ Partial Public Class frmWiesen
     ''' </summary>
     Private Sub cmdGetWiesenabschnitte_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdGetWiesenabschnitte.Click
         Dim rootnode As XmlNode
-        Dim strVerband As String
+        Dim strBetrieb As String
         Dim dwlBetriebeobj As mytxtItem
         Dim ssql As String
-        Dim rspersonen As ADODB.Recordset
+        Dim rsBetrieb As ADODB.Recordset
         Dim sUserid As String
         Dim sPass As String
         Dim sVerbandCode As String
         Dim sUsernamePasswordKey As String
 
         sUsernamePasswordKey = ""
-        strVerband = ""
+        strBetrieb = ""
         ssql = ""
-        rspersonen = New ADODB.Recordset
+        rsBetrieb = New ADODB.Recordset
         sUserid = ""
         sPass = ""
         sVerbandCode = ""
@@ -175,25 +175,25 @@ Partial Public Class frmWiesen
 
             If cboDwlBetrieb.SelectedIndex > -1 Then
                 dwlBetriebeobj = CType(cboDwlBetrieb.SelectedItem, mytxtItem)
-                strVerband = dwlBetriebeobj.mysData
+                strBetrieb = dwlBetriebeobj.mysData
             Else
-                strVerband = ""
+                strBetrieb = ""
             End If
 
 
             ssql = "SELECT Betriebe.Code, Betriebe.Firma, Betriebe.Aktiv, Betriebe.dwlUsername, Betriebe.dwlpassword, dwlVermarktungsbetriebe.Verband"
             ssql = ssql & " FROM (Betriebe INNER JOIN dwlVermarktungsbetriebe ON Betriebe.Vermarktungsbetrieb = dwlVermarktungsbetriebe.Code)"
-            ssql = ssql & " WHERE (Betriebe.Aktiv = " & IstTrue(True) & ") AND (Betriebe.Code = '" & Replace(strVerband, "'", "''") & "')"
+            ssql = ssql & " WHERE (Betriebe.Aktiv = " & IstTrue(True) & ") AND (Betriebe.Code = '" & Replace(strBetrieb, "'", "''") & "')"
 
-            rspersonen.Open(ssql, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
+            rsBetrieb.Open(ssql, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
 
 
             ' A forward-only recordset with no row leaves the credentials empty, so an unknown or
             ' inactive business ends at the check below.
-            If rspersonen.EOF = False And rspersonen.BOF = False Then
-                sUserid = IstNull(rspersonen.Fields("dwlusername").Value)
-                sPass = IstNull(rspersonen.Fields("dwlpassword").Value)
-                sVerbandCode = IstNull(rspersonen.Fields("verband").Value)
+            If rsBetrieb.EOF = False And rsBetrieb.BOF = False Then
+                sUserid = IstNull(rsBetrieb.Fields("dwlusername").Value)
+                sPass = IstNull(rsBetrieb.Fields("dwlpassword").Value)
+                sVerbandCode = IstNull(rsBetrieb.Fields("verband").Value)
             End If
             If sUserid = "" Or sPass = "" Then
                 MsgBox("Die Benutzerdaten des Digitalen Betriebsheftes sind unvollständig oder nicht vorhanden !", MsgBoxStyle.Exclamation, "Benutzerdaten")

@@ -10,15 +10,15 @@ Partial Public Class frmWiesen
     End Sub
 
     Private Sub frmWiesen_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim swohin As String
+        Dim sWahr As String
         Dim rs As New ADODB.Recordset
-        swohin = ""
+        sWahr = ""
         ' Access stores True as -1, other databases as 1, so the default-farm query below needs
         ' the matching value.
         If sAccess = 1 Then
-            swohin = "-1"
+            sWahr = "-1"
         Else
-            swohin = "1"
+            sWahr = "1"
         End If
         rs.Open("Select * from einstellungen", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockOptimistic)
         ' Only the first settings row is read. With no row, sSort keeps its previous value.
@@ -74,7 +74,7 @@ Partial Public Class frmWiesen
 
         ' The recordset is reused after Close. If no farm is marked as default, cboDwlBetrieb
         ' keeps its current selection.
-        rs.Open("select code from betriebe where standard = " & swohin, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockOptimistic)
+        rs.Open("select code from betriebe where standard = " & sWahr, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockOptimistic)
         If Not (rs.EOF) And Not (rs.BOF) Then
             FindInCombo(Me.cboDwlBetrieb, rs.Fields("code").Value)
         End If

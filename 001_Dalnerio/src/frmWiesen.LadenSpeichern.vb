@@ -14,11 +14,11 @@ Partial Public Class frmWiesen
         '------------------------------------------------------------------------
         Dim rst As New ADODB.Recordset
         Dim sSql As String
-        Dim nDensity As Single
-        Dim nBruttoflaeche As Single
+        Dim nWassermenge As Single
+        Dim nHerbizidstreifen As Single
 
-        nDensity = 0.0#
-        nBruttoflaeche = 0.0#
+        nWassermenge = 0.0#
+        nHerbizidstreifen = 0.0#
         ' Single quotes in the code are doubled so the value stays inside the SQL string literal.
         sSql = "SELECT * FROM Wiesenabschnitte WHERE Code = '" & Replace(sCode, "'", "''") & "'"
         rst.Open(sSql, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
@@ -32,8 +32,8 @@ Partial Public Class frmWiesen
             txtHerbizidflaeche.Text = Format(CDbl(IstNullN(rst.Fields("herbizidflaeche").Value)), "N2")
             txtpflanzdatum.Text = IstNullN(rst.Fields("Pflanzdatum").Value)
             chkMarkflaeche.Checked = IstNullB(rst.Fields("markflaeche").Value)
-            nDensity = IstNullN(rst.Fields("wassermenge").Value)
-            txtwassermenge.Text = Format(nDensity, "N4")
+            nWassermenge = IstNullN(rst.Fields("wassermenge").Value)
+            txtwassermenge.Text = Format(nWassermenge, "N4")
             If chkMarkflaeche.Checked = True Then
                 ' Water per hectare: the amount is divided by the area and scaled by 10000, e.g.
                 ' 250 over 5000 gives 250 / 5000 * 10000 = 500. Sections flagged as Markfläche use
@@ -45,8 +45,8 @@ Partial Public Class frmWiesen
                 txtbrueheHa.Text = Format(CDbl(txtwassermenge.Text) / CDbl(txtnettoflaeche.Text) * 10000, "N3")
             End If
             '---
-            nDensity = IstNullN(rst.Fields("herbizidwassermenge").Value)
-            txtherbizidwassermenge.Text = Format(nDensity, "N3")
+            nWassermenge = IstNullN(rst.Fields("herbizidwassermenge").Value)
+            txtherbizidwassermenge.Text = Format(nWassermenge, "N3")
             If chkMarkflaeche.Checked = True Then
                 ' The herbicide amount is read back after N3 formatting, so it enters the ratio
                 ' rounded to three decimals, not to four like the spray water above.
@@ -83,9 +83,8 @@ Partial Public Class frmWiesen
             txtmuem.Text = IstNull(rst.Fields("meereshoehe").Value)
             '---
             rchNotizenWiesenAb.Text = IstNull(rst.Fields("bemerkung").Value)
-            ' This variable is reused here to hold the herbicide strip width, not a gross area.
-            nBruttoflaeche = IstNullN(rst.Fields("herbizidstreifen").Value)
-            txtHerbizidstreifen.Text = Format(nBruttoflaeche, "N2")
+            nHerbizidstreifen = IstNullN(rst.Fields("herbizidstreifen").Value)
+            txtHerbizidstreifen.Text = Format(nHerbizidstreifen, "N2")
         End If
         rst.Close()
     End Sub

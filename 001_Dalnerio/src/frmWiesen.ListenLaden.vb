@@ -35,7 +35,7 @@ Partial Public Class frmWiesen
 
         Dim i As Integer
 
-        Dim minMax As Integer
+        Dim nWahr As Integer
 
         dMengeGeschaetzt = 0
         dFlaeche = 0
@@ -56,16 +56,16 @@ Partial Public Class frmWiesen
 
         keineernte = False
 
-        minMax = 1
+        nWahr = 1
 
 
         ' An empty bcode means no farm filter. Otherwise bcode becomes an extra AND clause, with
         ' single quotes doubled so the code stays inside the SQL literal.
         If bcode <> "" Then bcode = "AND (Wiesenabschnitte.BetriebsCode = '" & bcode.Replace("'", "''") & "')"
 
-        ' Yes/No columns are compared against minMax rather than a fixed value: -1 when sAccess is
+        ' Yes/No columns are compared against nWahr rather than a fixed value: -1 when sAccess is
         ' 1, otherwise 1. Jet/Access stores True as -1, while a bit column stores it as 1.
-        If sAccess = 1 Then minMax = -1 Else minMax = 1
+        If sAccess = 1 Then nWahr = -1 Else nWahr = 1
 
         sSQL = "SELECT Wiesenabschnitte.Code, Wiesen.Wiesenname, Wiesenabschnitte.VerbandCode, Wiesenabschnitte.Pilzresistent, Sorten.Sortenname,"
         sSQL = sSQL & " Wiesenabschnitte.Pflanzdatum, Wiesenabschnitte.Flaeche, wiesenabschnitte.bruttoflaeche, wiesenabschnitte.markflaeche, Wiesenabschnitte.Wassermenge, Wiesenabschnitte.Baumhoehe"
@@ -73,7 +73,7 @@ Partial Public Class frmWiesen
         sSQL = sSQL & " Wiesenabschnitte ON Wiesen.Code = Wiesenabschnitte.WiesenCode) INNER JOIN"
         sSQL = sSQL & " Sorten ON Wiesenabschnitte.SortenCode = Sorten.Code)"
 
-        sSQL = sSQL & " WHERE (Wiesenabschnitte.aktiv = " & minMax & ") AND (Wiesenabschnitte.Gap = " & minMax & ") " & bcode
+        sSQL = sSQL & " WHERE (Wiesenabschnitte.aktiv = " & nWahr & ") AND (Wiesenabschnitte.Gap = " & nWahr & ") " & bcode
         sSQL = sSQL & " ORDER BY Wiesen.Wiesenname, Sorten.Sortenname, Wiesenabschnitte.Pflanzdatum"
 
         ' Resetting to 1 row keeps only the header row. The counter i starts at 1, so each AddItem
@@ -194,15 +194,15 @@ Partial Public Class frmWiesen
     Private Sub LoadCombos()
         Dim rsTemp As New ADODB.Recordset
         Dim sSQL As String = ""
-        Dim sSort As String = ""
+        Dim sAnzeige As String = ""
         Dim nZeile As Integer
 
-        Dim minMax As Integer
+        Dim nWahr As Integer
 
         nZeile = 1
-        minMax = 1
+        nWahr = 1
 
-        If sAccess = 1 Then minMax = -1 Else minMax = 1
+        If sAccess = 1 Then nWahr = -1 Else nWahr = 1
 
 
         cboWiese.Items.Clear()
@@ -225,7 +225,7 @@ Partial Public Class frmWiesen
 
         'Wiesen
         cboWiese.Items.Add(New mytxtItem("", ""))
-        rsTemp.Open("SELECT wiesenname, Code FROM wiesen where aktiv =" & minMax & " ORDER BY wiesenname", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
+        rsTemp.Open("SELECT wiesenname, Code FROM wiesen where aktiv =" & nWahr & " ORDER BY wiesenname", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
         If rsTemp.EOF = False And rsTemp.BOF = False Then
             Do Until rsTemp.EOF = True
                 cboWiese.Items.Add(New mytxtItem(rsTemp.Fields("wiesenname").Value, rsTemp.Fields("code").Value))
@@ -239,7 +239,7 @@ Partial Public Class frmWiesen
         cboKultur.Items.Add(New mytxtItem("", ""))
         ' The "Alle Kulturen" entry carries code "0" and is selected below as the default filter.
         cboDruckenKulturfilter.Items.Add(New mytxtItem("Alle Kulturen", "0"))
-        rsTemp.Open("SELECT kulturname, Code FROM kulturen where aktiv =" & minMax & " ORDER BY kulturname", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
+        rsTemp.Open("SELECT kulturname, Code FROM kulturen where aktiv =" & nWahr & " ORDER BY kulturname", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
         If rsTemp.EOF = False And rsTemp.BOF = False Then
             Do Until rsTemp.EOF = True
                 cboKultur.Items.Add(New mytxtItem(IstNull(rsTemp.Fields("Kulturname").Value), IstNull(rsTemp.Fields("code").Value)))
@@ -254,7 +254,7 @@ Partial Public Class frmWiesen
         'Sorten
 
         cboSorte.Items.Add(New mytxtItem("", ""))
-        rsTemp.Open("SELECT sortenname, Code FROM sorten where aktiv =" & minMax & " ORDER BY sortenname", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
+        rsTemp.Open("SELECT sortenname, Code FROM sorten where aktiv =" & nWahr & " ORDER BY sortenname", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
         If rsTemp.EOF = False And rsTemp.BOF = False Then
             Do Until rsTemp.EOF = True
                 cboSorte.Items.Add(New mytxtItem(IstNull(rsTemp.Fields("sortenname").Value), IstNull(rsTemp.Fields("code").Value)))
@@ -266,7 +266,7 @@ Partial Public Class frmWiesen
 
         'Sorten Klone
         cboSorteKlon.Items.Add(New mytxtItem("", ""))
-        rsTemp.Open("SELECT klon, Code FROM klone where aktiv =" & minMax & " ORDER BY klon", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
+        rsTemp.Open("SELECT klon, Code FROM klone where aktiv =" & nWahr & " ORDER BY klon", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
         If rsTemp.EOF = False And rsTemp.BOF = False Then
             Do Until rsTemp.EOF = True
                 cboSorteKlon.Items.Add(New mytxtItem(rsTemp.Fields("klon").Value, rsTemp.Fields("code").Value))
@@ -281,7 +281,7 @@ Partial Public Class frmWiesen
         ' The "Alles" entries carry an empty code, which stands for no farm restriction.
         tcboBetriebsfilter.ComboBox.Items.Add(New mytxtItem("Alles", ""))
         tscboWiesenvergleich.ComboBox.Items.Add(New mytxtItem("Alles", ""))
-        rsTemp.Open("SELECT firma, Code FROM betriebe where aktiv =" & minMax & " ORDER BY firma", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
+        rsTemp.Open("SELECT firma, Code FROM betriebe where aktiv =" & nWahr & " ORDER BY firma", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
         If rsTemp.EOF = False And rsTemp.BOF = False Then
             Do Until rsTemp.EOF = True
                 cboBetrieb.Items.Add(New mytxtItem(rsTemp.Fields("firma").Value, rsTemp.Fields("code").Value))
@@ -345,7 +345,7 @@ Partial Public Class frmWiesen
         sSQL = sSQL & " FROM Wiesen, Wiesenabschnitte, Sorten"
         ' Only active sections are listed. Because of the inner joins, sections whose plot or
         ' variety is missing are left out.
-        sSQL = sSQL & " WHERE Wiesen.Code = Wiesenabschnitte.WiesenCode And Wiesenabschnitte.SortenCode = Sorten.Code and Wiesenabschnitte.aktiv = " & minMax
+        sSQL = sSQL & " WHERE Wiesen.Code = Wiesenabschnitte.WiesenCode And Wiesenabschnitte.SortenCode = Sorten.Code and Wiesenabschnitte.aktiv = " & nWahr
         sSQL = sSQL & " ORDER BY Wiesen.Wiesenname, sorten.sortenname, wiesenabschnitte.Pflanzdatum"
         rsTemp.Open(sSQL, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
         If rsTemp.EOF = False And rsTemp.BOF = False Then
@@ -353,9 +353,9 @@ Partial Public Class frmWiesen
                 ' The running number nZeile is appended so the text stays unique even when two
                 ' sections share plot, variety and planting date. For example, "Nord/Gala/2015-3"
                 ' is the third row in query order.
-                sSort = rsTemp.Fields("Wiesenname").Value & "/" & rsTemp.Fields("sortenname").Value & "/" & rsTemp.Fields("Pflanzjahr").Value & "-" & nZeile
-                cboWiesenabNeu.Items.Add(New mytxtItem(sSort, rsTemp.Fields("Code").Value))
-                cboWiesenabAlt.Items.Add(New mytxtItem(sSort, rsTemp.Fields("Code").Value))
+                sAnzeige = rsTemp.Fields("Wiesenname").Value & "/" & rsTemp.Fields("sortenname").Value & "/" & rsTemp.Fields("Pflanzjahr").Value & "-" & nZeile
+                cboWiesenabNeu.Items.Add(New mytxtItem(sAnzeige, rsTemp.Fields("Code").Value))
+                cboWiesenabAlt.Items.Add(New mytxtItem(sAnzeige, rsTemp.Fields("Code").Value))
                 nZeile += 1
                 rsTemp.MoveNext()
             Loop

@@ -42,7 +42,7 @@ Partial Public Class frmWiesen
         Dim decgesamtParzellenFlaeche As Decimal = 0
         Dim decWiesenabschnittFlaeche As Decimal = 0
         Dim decverwendeteFlaeche As Decimal = 0
-        Dim decgesamtFlaecheParzellen As Decimal = 0
+        Dim decWiesenabschnittBruttoflaeche As Decimal = 0
         Dim rs As New ADODB.Recordset
 
         ' CInt(True) is -1 in VB, so where sAccess is 1 a checked box filters on aktiv = -1.
@@ -59,7 +59,7 @@ Partial Public Class frmWiesen
             rs.Open("Select * from wiesenabschnitte where aktiv = " & lAktiv & " and Code ='" & Replace(grdWiesenabschnittSuche(iCount, 0) & "", "'", "''") & "'", conn, 0, 3)
             If Not rs.EOF And Not rs.BOF Then
                 Do While Not rs.EOF
-                    decgesamtFlaecheParzellen = decgesamtFlaecheParzellen + IstNullN(rs.Fields("bruttoflaeche").Value)
+                    decWiesenabschnittBruttoflaeche = decWiesenabschnittBruttoflaeche + IstNullN(rs.Fields("bruttoflaeche").Value)
                     rs.MoveNext()
                 Loop
             End If
@@ -90,7 +90,7 @@ Partial Public Class frmWiesen
         lblGesflaecheWiesenabschnitt_Num.Text = Format(decWiesenabschnittFlaeche, "N2")
         lblverwendeteflaechezahl.Text = Format(decverwendeteFlaeche, "N2")
         lblGesFlacheNum_Parzellen.Text = Format(decgesamtParzellenFlaeche, "N2")
-        lbllwgesamtfl.Text = Format(decgesamtFlaecheParzellen, "N2")
+        lbllwgesamtfl.Text = Format(decWiesenabschnittBruttoflaeche, "N2")
         ' Rows.Count includes the header row, so 1 is subtracted.
         lblgrundparzellenanzahlcount.Text = grdParzellen.Rows.Count - 1
         lblwiesenabanzahlcount.Text = grdWiesenabschnittSuche.Rows.Count - 1

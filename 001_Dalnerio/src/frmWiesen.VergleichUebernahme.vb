@@ -263,7 +263,7 @@ Partial Public Class frmWiesen
         Dim j As Integer = 1
         Dim anz As Single = 0
         Dim a As Integer = 1
-        Dim aktv As String = ""
+        Dim bcode As String = ""
         Dim myitm As mytxtItem
 
 
@@ -276,11 +276,11 @@ Partial Public Class frmWiesen
 
         If Me.tscboWiesenvergleich.ComboBox.SelectedIndex > -1 Then
             myitm = tscboWiesenvergleich.ComboBox.SelectedItem
-            aktv = myitm.mysData
+            bcode = myitm.mysData
         End If
 
-        If aktv <> "" Then
-            Me.ShowRealWiesenabDaten(aktv)
+        If bcode <> "" Then
+            Me.ShowRealWiesenabDaten(bcode)
         Else
             Me.ShowRealWiesenabDaten("")
         End If

@@ -12,11 +12,11 @@ Partial Public Class frmWiesen
         Dim sSorte As String = ""
         Dim sWiese As String = ""
 
-        Dim SortItem As mytxtItem
-        SortItem = cboSorte.SelectedItem
-        If SortItem IsNot Nothing Then sSorte = SortItem.mysShowText
-        SortItem = cboWiese.SelectedItem
-        If SortItem IsNot Nothing Then sWiese = SortItem.mysShowText
+        Dim myItem As mytxtItem
+        myItem = cboSorte.SelectedItem
+        If myItem IsNot Nothing Then sSorte = myItem.mysShowText
+        myItem = cboWiese.SelectedItem
+        If myItem IsNot Nothing Then sWiese = myItem.mysShowText
         sName = sWiese & " / " & sSorte & " / " & txtpflanzdatum.Text
         AnpassungHlproWAG(sName, lblWiesenabschnittCode.Text)
     End Sub
@@ -99,12 +99,12 @@ Partial Public Class frmWiesen
     Private Sub tsDesignBruehe_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsDesignBruehe.Click
         Dim aktivsql As String = ""
         Dim iaktiv As Integer = 1
-        Dim iOffene As Integer
-        iOffene = 1
+        Dim iWahr As Integer
+        iWahr = 1
         If sAccess = 1 Then
-            iOffene = -1
+            iWahr = -1
         Else
-            iOffene = 1
+            iWahr = 1
         End If
         ' This query only feeds the designer's field list. It has neither BetriebsCode nor
         ' KulturCode, so those fields cannot be picked while designing.
@@ -121,7 +121,7 @@ Partial Public Class frmWiesen
         aktivsql &= " dwlPflanzsystem ON Wiesenabschnitte.Pflanzsystem = dwlPflanzsystem.Code) LEFT OUTER JOIN"
         ' Unlike printing, the designer data is also restricted by gap, using the same true value
         ' as aktiv, and is sorted by plot name.
-        aktivsql &= " dwlBewaesserung ON Wiesenabschnitte.Bewaesserungsart = dwlBewaesserung.BewaesserungCode) where wiesenabschnitte.aktiv = " & iOffene & " and wiesenabschnitte.gap = " & iOffene & " order by wiesen.wiesenname"
+        aktivsql &= " dwlBewaesserung ON Wiesenabschnitte.Bewaesserungsart = dwlBewaesserung.BewaesserungCode) where wiesenabschnitte.aktiv = " & iWahr & " and wiesenabschnitte.gap = " & iWahr & " order by wiesen.wiesenname"
         Dim rdr As OleDb.OleDbDataReader = Nothing
         Try
             rdr = GetDaten(aktivsql)
