@@ -102,30 +102,30 @@ Partial Public Class frmBuchungen
         Dim rstempZaehlungen As New ADODB.Recordset
         Dim rstempBuchung As ADODB.Recordset
         Dim VorgabeCode As String
-        Dim lrsestand As Integer
+        Dim nZeile As Integer
         Dim dgesamtflaeche As Single
         Dim sNullgrund As String
-        Dim lngfeld As Single
+        Dim sngStunden As Single
         Dim stempSql As String
-        Dim nBuchung As Integer
+        Dim nWahr As Integer
 
         PersCode = ""
         PersName = ""
         sSql = ""
         rstempBuchung = New ADODB.Recordset
         VorgabeCode = ""
-        lrsestand = 0
+        nZeile = 0
         dgesamtflaeche = 0
         sNullgrund = ""
 
-        nBuchung = 1
+        nWahr = 1
 
         ' With sAccess = 1 the queries use Access syntax, where a true Yes/No field reads as -1.
         ' Otherwise the default user flag is compared with 1.
         If sAccess = 1 Then
-            nBuchung = -1
+            nWahr = -1
         Else
-            nBuchung = 1
+            nWahr = 1
         End If
 
         ' Val returns 0 for text that does not start with a number, so an empty or non-numeric box
@@ -137,7 +137,7 @@ Partial Public Class frmBuchungen
         rstempBuchung.Open(sSql, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockOptimistic)
         If rstempBuchung.EOF = False And rstempBuchung.BOF = False Then
             Do While rstempBuchung.EOF = False
-                lrsestand = lrsestand + 1
+                nZeile = nZeile + 1
 
                 ' The table is opened only to append one row. It is reopened and closed for every
                 ' section.
@@ -148,10 +148,10 @@ Partial Public Class frmBuchungen
                 rstempZaehlungen.Fields("wiesenabschnittcode").Value = rstempBuchung.Fields("wiesenabschnittcode").Value
                 ' Pads the row number to two digits: 1 becomes "01" and 9 becomes "09". From 10
                 ' on, the number is stored unpadded.
-                If lrsestand < 10 Then
-                    rstempZaehlungen.Fields("zeile").Value = "0" & lrsestand
+                If nZeile < 10 Then
+                    rstempZaehlungen.Fields("zeile").Value = "0" & nZeile
                 Else
-                    rstempZaehlungen.Fields("zeile").Value = lrsestand
+                    rstempZaehlungen.Fields("zeile").Value = nZeile
                 End If
                 rstempZaehlungen.Update()
                 rstempZaehlungen.Close()
@@ -168,7 +168,7 @@ Partial Public Class frmBuchungen
         ' The section rows above are already written under VorgabeCode when this lookup runs. If
         ' no default user exists, those rows are removed again and the method exits without
         ' creating the matching zaehlungen row.
-        sSql = "SELECT Code, Vorname, Nachname FROM Personen WHERE (Standard = " & nBuchung & ")"
+        sSql = "SELECT Code, Vorname, Nachname FROM Personen WHERE (Standard = " & nWahr & ")"
         rstempBuchung.Open(sSql, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockOptimistic)
         If rstempBuchung.EOF = False And rstempBuchung.BOF = False Then
             PersCode = rstempBuchung.Fields("code").Value
@@ -220,13 +220,13 @@ Partial Public Class frmBuchungen
             'Hier wird für die erstellte Buchung die Zählung auf Basis der zu zähldenden Nester durchgeführt
             'geschätzt wird mit 3",5 Bund wird hier mit 0,0003 pro dm2 geschätzt
             '******************************************************************************************************
-            lngfeld = 0.0003 * dgesamtflaeche
-            If lngfeld > 7 Then lngfeld = 7
+            sngStunden = 0.0003 * dgesamtflaeche
+            If sngStunden > 7 Then sngStunden = 7
             ' The counter is reused here as the running number passed to each count.
-            lrsestand = 0
+            nZeile = 0
             Do While rstempZaehlungen.EOF = False
-                lrsestand = lrsestand + 1
-                Call erstellenzaehlung(rstempZaehlungen.Fields("datum").Value, rstempZaehlungen.Fields("verbandcode").Value, VorgabeCode, lngfeld, lrsestand)
+                nZeile = nZeile + 1
+                Call erstellenzaehlung(rstempZaehlungen.Fields("datum").Value, rstempZaehlungen.Fields("verbandcode").Value, VorgabeCode, sngStunden, nZeile)
                 rstempZaehlungen.MoveNext()
             Loop
             ' This update is not limited to the new count: every row in ZaehlungenPunkte with

@@ -86,11 +86,11 @@ Partial Public Class frmBuchungen
 
     Private Sub grdMittel_AfterEdit(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.RowColEventArgs) Handles grdMittel.AfterEdit
         Dim s As String = ""
-        Dim company As mytxtItem
+        Dim myItem As mytxtItem
 
         If cboBuchungsart.SelectedIndex > 0 Then
-            company = CType(cboBuchungsart.SelectedItem, mytxtItem)
-            s = company.mysData
+            myItem = CType(cboBuchungsart.SelectedItem, mytxtItem)
+            s = myItem.mysData
 
         End If
 
@@ -255,8 +255,8 @@ Partial Public Class frmBuchungen
     Sub SetWiesen(ByVal sWiesenCode As String, ByVal dHl As Decimal, ByVal nhlsum As Decimal, ByVal sWiesenabHl As String)
 
         Dim i As Integer = 0
-        Dim aa() As String
-        Dim aaab() As String
+        Dim sCodeArr() As String
+        Dim sHlArr() As String
 
         ' leere erste zeile löschen
         If grdWiesen.Rows.Count > 1 Then
@@ -268,16 +268,16 @@ Partial Public Class frmBuchungen
 
         ' Split on an empty string still returns one element, so the check below always passes and
         ' an empty input adds one row with a blank code.
-        aa = Split(sWiesenCode.Trim(), vbLf)
-        aaab = Split(sWiesenabHl.Trim(), vbLf)
-        i = UBound(aa)
+        sCodeArr = Split(sWiesenCode.Trim(), vbLf)
+        sHlArr = Split(sWiesenabHl.Trim(), vbLf)
+        i = UBound(sCodeArr)
         If i >= 0 Then
-            For i = 0 To UBound(aa)
+            For i = 0 To UBound(sCodeArr)
 
                 grdWiesen.AddItem("")
-                grdWiesen.Item(grdWiesen.Rows.Count - 1, 1) = Replace(aa(i), vbLf, "")
-                getWiesen(Replace(aa(i), vbLf, ""), grdWiesen.Rows.Count - 1, IstNullN(dHl), IstNull(nhlsum) _
-                          , If(i <= UBound(aaab), Replace(aaab(i), vbLf, ""), ""))
+                grdWiesen.Item(grdWiesen.Rows.Count - 1, 1) = Replace(sCodeArr(i), vbLf, "")
+                getWiesen(Replace(sCodeArr(i), vbLf, ""), grdWiesen.Rows.Count - 1, IstNullN(dHl), IstNull(nhlsum) _
+                          , If(i <= UBound(sHlArr), Replace(sHlArr(i), vbLf, ""), ""))
 
                 AddDelPic(grdWiesen, grdWiesen.Rows.Count - 1, 7)
             Next
@@ -290,25 +290,25 @@ Partial Public Class frmBuchungen
     Sub SetPersonal(ByVal sPersonalcode As String, ByVal sTatCode As String, ByVal dDauer As Decimal)
 
         Dim i As Integer = 0
-        Dim aa() As String
+        Dim sCodeArr() As String
 
         ' leere erste zeile löschen
         If grdPersonen.Rows.Count > 1 Then
             If grdPersonen.Item(grdPersonen.Row, 1) = "" Then grdPersonen.Rows.Count = 1
         End If
 
-        aa = Split(sPersonalcode.Trim(), vbLf)
-        i = UBound(aa)
+        sCodeArr = Split(sPersonalcode.Trim(), vbLf)
+        i = UBound(sCodeArr)
         If i >= 0 Then
-            For i = 0 To UBound(aa)
+            For i = 0 To UBound(sCodeArr)
 
                 grdPersonen.AddItem("")
-                grdPersonen.Item(grdPersonen.Rows.Count - 1, 1) = Replace(aa(i), vbLf, "")
+                grdPersonen.Item(grdPersonen.Rows.Count - 1, 1) = Replace(sCodeArr(i), vbLf, "")
                 ' Every person from the list gets the same duration and activity code.
                 grdPersonen.Item(grdPersonen.Rows.Count - 1, 3) = dDauer
                 grdPersonen.Item(grdPersonen.Rows.Count - 1, 4) = sTatCode
 
-                grdPersonen.Item(grdPersonen.Rows.Count - 1, 2) = getPersonalKosten(Replace(aa(i), vbLf, ""))
+                grdPersonen.Item(grdPersonen.Rows.Count - 1, 2) = getPersonalKosten(Replace(sCodeArr(i), vbLf, ""))
                 AddDelPic(grdPersonen, grdPersonen.Rows.Count - 1, 6)
             Next
             CalcPersonen()
@@ -322,7 +322,7 @@ Partial Public Class frmBuchungen
         Dim i As Integer = 0
         Dim h As Integer = 0
         Dim rs As Recordset = New Recordset
-        Dim aa() As String
+        Dim sCodeArr() As String
 
         If grdMittel.Rows.Count > 1 Then
             If grdMittel.Item(grdMittel.Row, 1) = "" Then grdMittel.Rows.Count = 1
@@ -332,22 +332,22 @@ Partial Public Class frmBuchungen
         ' without zeroing dependent values.
         If dKonzentration = 0 Then dKonzentration = 1
 
-        aa = Split(sMittelCode.Trim(), vbLf)
-        i = UBound(aa)
+        sCodeArr = Split(sMittelCode.Trim(), vbLf)
+        i = UBound(sCodeArr)
         If i >= 0 Then
-            For i = 0 To UBound(aa)
+            For i = 0 To UBound(sCodeArr)
 
                 grdMittel.AddItem("")
-                grdMittel.Item(grdMittel.Rows.Count - 1, 1) = Replace(aa(i), vbLf, "")
+                grdMittel.Item(grdMittel.Rows.Count - 1, 1) = Replace(sCodeArr(i), vbLf, "")
                 grdMittel.Item(grdMittel.Rows.Count - 1, 6) = dKonzentration
 
-                getMittel(Replace(aa(i), vbLf, ""), grdMittel.Rows.Count - 1, dKonzentration, sEinsatzgrundCode, chkHl.Checked, sStatus)
+                getMittel(Replace(sCodeArr(i), vbLf, ""), grdMittel.Rows.Count - 1, dKonzentration, sEinsatzgrundCode, chkHl.Checked, sStatus)
 
                 AddDelPic(grdMittel, grdMittel.Rows.Count - 1, 12)
 
                 ' The same Recordset is reused for every code, so it has to be closed at the end
                 ' of each pass before it is opened again.
-                rs.Open("Select * from mittel where code ='" & Replace(Replace(aa(i), vbLf, "") & "", "'", "''") & "'", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockOptimistic)
+                rs.Open("Select * from mittel where code ='" & Replace(Replace(sCodeArr(i), vbLf, "") & "", "'", "''") & "'", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockOptimistic)
                 If Not rs.BOF And Not rs.EOF Then
                     ' A product with one of these statuses still gets its row added; the user only
                     ' receives the warning.
@@ -366,20 +366,20 @@ Partial Public Class frmBuchungen
     Sub SetMaschinen(ByVal sMaschinenCode As String, ByVal sStunden As Double)
 
         Dim i As Integer = 0
-        Dim aa() As String
+        Dim sCodeArr() As String
 
         ' leere erste zeile löschen
         If grdMaschinen.Rows.Count > 1 Then
             If grdMaschinen.Item(grdMaschinen.Row, 1) = "" Then grdMaschinen.Rows.Count = 1
         End If
         sMaschinenCode = sMaschinenCode.Trim()
-        aa = Split(sMaschinenCode.Trim(), vbLf)
-        i = UBound(aa)
+        sCodeArr = Split(sMaschinenCode.Trim(), vbLf)
+        i = UBound(sCodeArr)
         If i >= 0 Then
-            For i = 0 To UBound(aa)
+            For i = 0 To UBound(sCodeArr)
                 grdMaschinen.AddItem("")
-                grdMaschinen.Item(grdMaschinen.Rows.Count - 1, 1) = Replace(aa(i), vbLf, "")
-                grdMaschinen.Item(grdMaschinen.Rows.Count - 1, 2) = getMaschinenKosten(Trim(aa(i)))
+                grdMaschinen.Item(grdMaschinen.Rows.Count - 1, 1) = Replace(sCodeArr(i), vbLf, "")
+                grdMaschinen.Item(grdMaschinen.Rows.Count - 1, 2) = getMaschinenKosten(Trim(sCodeArr(i)))
 
                 ' Every machine from the list gets the same hours.
                 grdMaschinen.Item(grdMaschinen.Rows.Count - 1, 3) = sStunden

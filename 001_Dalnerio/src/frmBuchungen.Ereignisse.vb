@@ -41,7 +41,7 @@ Partial Public Class frmBuchungen
             bMKontrolle = IstNullB(rs.Fields("mittelmengenkontrolle").Value)
             bMittelhinweise = IstNullB(rs.Fields("mittelhinweise").Value)
             bKonzBerech = IstNullB(rs.Fields("konzentrationsberechnung").Value)
-            bStandardPer_Mas = IstNullB(rs.Fields("keinestandardper_mas_buchung").Value)
+            bKeineStandardPer_Mas = IstNullB(rs.Fields("keinestandardper_mas_buchung").Value)
             bBuchungsnrHide = IstNullB(rs.Fields("buchungsnrhide").Value)
             sStdBuchungsart = IstNull(rs.Fields("buchungsartcode").Value)
             sStdAusbringung = IstNull(rs.Fields("ausbringungcode").Value)

@@ -14,27 +14,27 @@ Partial Public Class frmBuchungen
         Dim rstBuchungen As Recordset = New Recordset
         Dim strBuchungsTyp As String
         Dim strVermerk As String
-        Dim nBuchungartcode As String
+        Dim strSQL As String
 
         strBuchungsTyp = ""
         strVermerk = ""
-        nBuchungartcode = ""
+        strSQL = ""
         Dim i As Integer = 1
         ' Keeps only the header row, so i starts at 1 to match the first data row.
         grdResults.Rows.Count = 1
-        nBuchungartcode = "SELECT Buchung.Code AS Bcode, Buchung.Buchungsdatum AS Datum, Buchung.Buchungsnr as Nr, Buchung.Vermerk,"
-        nBuchungartcode += " Buchung.Wirtschaftsjahr AS Wjahr, Buchung.BuchungsartCode"
-        nBuchungartcode += " FROM (Buchung INNER JOIN"
-        nBuchungartcode += " BuchungWiesenabschnitte ON Buchung.Buchungsnr = BuchungWiesenabschnitte.Buchungsnr AND"
-        nBuchungartcode += " Buchung.Wirtschaftsjahr = BuchungWiesenabschnitte.Wirtschaftsjahr)"
-        nBuchungartcode += " WHERE (BuchungWiesenabschnitte.herbizidflaeche IS NULL OR"
-        nBuchungartcode += " BuchungWiesenabschnitte.herbizidflaeche = 0)"
+        strSQL = "SELECT Buchung.Code AS Bcode, Buchung.Buchungsdatum AS Datum, Buchung.Buchungsnr as Nr, Buchung.Vermerk,"
+        strSQL += " Buchung.Wirtschaftsjahr AS Wjahr, Buchung.BuchungsartCode"
+        strSQL += " FROM (Buchung INNER JOIN"
+        strSQL += " BuchungWiesenabschnitte ON Buchung.Buchungsnr = BuchungWiesenabschnitte.Buchungsnr AND"
+        strSQL += " Buchung.Wirtschaftsjahr = BuchungWiesenabschnitte.Wirtschaftsjahr)"
+        strSQL += " WHERE (BuchungWiesenabschnitte.herbizidflaeche IS NULL OR"
+        strSQL += " BuchungWiesenabschnitte.herbizidflaeche = 0)"
         ' Several matching meadow sections of one booking collapse into one row here.
-        nBuchungartcode += " GROUP BY Buchung.Code, Buchung.Buchungsdatum, Buchung.Buchungsnr, Buchung.Buchungsartcode, Buchung.Vermerk, Buchung.Wirtschaftsjahr"
+        strSQL += " GROUP BY Buchung.Code, Buchung.Buchungsdatum, Buchung.Buchungsnr, Buchung.Buchungsartcode, Buchung.Vermerk, Buchung.Wirtschaftsjahr"
         ' Only the business year in nWirtschaftsJahr is listed.
-        nBuchungartcode += " HAVING(Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ")"
+        strSQL += " HAVING(Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ")"
 
-        rstBuchungen.Open(nBuchungartcode, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
+        rstBuchungen.Open(strSQL, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
         ' With no matching bookings the grid stays empty and LoadBuchung is not called.
         If Not rstBuchungen.EOF And Not rstBuchungen.BOF Then
             Do Until rstBuchungen.EOF

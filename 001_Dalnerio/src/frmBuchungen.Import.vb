@@ -16,12 +16,12 @@ Partial Public Class frmBuchungen
         Dim sPassword As String
         Dim sUsername As String
         Dim rs2 As ADODB.Recordset
-        Dim sConnStr As ADODB.Connection
+        Dim connImport As ADODB.Connection
         Dim blueherntebegin As ADODB.Recordset
         Dim OIDC As Boolean
         Dim StartDate As Date
         Dim sSQL As String
-        Dim lAccess As Integer
+        Dim nWahr As Integer
         Dim sTicket As String
         Dim aField As XmlNode
         Dim VIPXMLDoc As XmlNode
@@ -43,18 +43,18 @@ Partial Public Class frmBuchungen
 
         ' With sAccess = 1, a true flag is matched as -1 (the Access value); otherwise it is
         ' matched as 1. Only the company flagged both active and standard is selected.
-        lAccess = 1
+        nWahr = 1
         If sAccess = 1 Then
-            lAccess = -1
+            nWahr = -1
         Else
-            lAccess = 1
+            nWahr = 1
         End If
 
         sSQL = "SELECT Betriebe.Code, Betriebe.Mitgliednr, Betriebe.Firma, Betriebe.Aktiv, Betriebe.UUID, Betriebe.oidc, Betriebe.dwlUsername, Betriebe.dwlpassword, dwlVermarktungsbetriebe.Verband, dwlBetriebe.ID"
         sSQL = sSQL + " FROM  ((Betriebe INNER JOIN"
         sSQL = sSQL + " dwlVermarktungsbetriebe ON Betriebe.Vermarktungsbetrieb = dwlVermarktungsbetriebe.Code) LEFT OUTER JOIN"
         sSQL = sSQL + " dwlBetriebe ON Betriebe.MitgliedNr = dwlBetriebe.Code)"
-        sSQL = sSQL + " WHERE (Betriebe.Aktiv =" & lAccess & ") AND (Betriebe.standard =  " & lAccess & ")"
+        sSQL = sSQL + " WHERE (Betriebe.Aktiv =" & nWahr & ") AND (Betriebe.standard =  " & nWahr & ")"
 
         rs2.Open(sSQL, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         ' Only the first matching company row is read.
@@ -122,12 +122,12 @@ Partial Public Class frmBuchungen
             Exit Sub
         End If
 
-        sConnStr = CreateObject("ADODB.Connection")
-        sConnStr.Open("Provider = Microsoft.Jet.OLEDB.4.0;Data Source = " & openfile.FileName)
+        connImport = CreateObject("ADODB.Connection")
+        connImport.Open("Provider = Microsoft.Jet.OLEDB.4.0;Data Source = " & openfile.FileName)
         blueherntebegin = New ADODB.Recordset
 
         If MsgBox("Blühbeginne/Erntebeginne importieren", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Erntebeginn importieren") = MsgBoxResult.Yes Then
-            rs2.Open("SELECT * FROM blueherntebeginn WHERE wirtschaftsjahr =" & nWirtschaftsJahr, sConnStr, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
+            rs2.Open("SELECT * FROM blueherntebeginn WHERE wirtschaftsjahr =" & nWirtschaftsJahr, connImport, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
             If rs2.EOF = False And rs2.BOF = False Then
                 Do
                     ' Looks up the same section and year in the main database, with quotes doubled
@@ -157,7 +157,7 @@ Partial Public Class frmBuchungen
                 Loop
             End If
             rs2.Close()
-            sConnStr.Close()
+            connImport.Close()
             MsgBox("Import Erntebeginne wurde erfolgreich abgeschlossen!")
         End If
 
@@ -178,7 +178,7 @@ Partial Public Class frmBuchungen
                 austauschflaechebuchung(False)
             End If
         End If
-        Dim sDruschart As String = ""
+        Dim sBuchungsTyp As String = ""
         Dim sVermerk As String = ""
 
         Dim rs3 As ADODB.Recordset
@@ -248,28 +248,28 @@ Partial Public Class frmBuchungen
 
                     ' Maps the booking type to the one- or two-letter code shown in column 3.
                     If rs2.Fields("Buchungsartcode").Value = "1" Then
-                        sDruschart = "P" 'Ernte
+                        sBuchungsTyp = "P" 'Ernte
                     ElseIf rs2.Fields("Buchungsartcode").Value = "2" Then
-                        sDruschart = "B"
+                        sBuchungsTyp = "B"
                     ElseIf rs2.Fields("Buchungsartcode").Value = "3" Then
-                        sDruschart = "A" ' Acker / Futterbau
+                        sBuchungsTyp = "A" ' Acker / Futterbau
                     ElseIf rs2.Fields("Buchungsartcode").Value = "4" Then
-                        sDruschart = "E" ' Pflege
+                        sBuchungsTyp = "E" ' Pflege
 
                     ElseIf rs2.Fields("Buchungsartcode").Value = "5" Then
-                        sDruschart = "D" 'Duengen
+                        sBuchungsTyp = "D" 'Duengen
 
                     ElseIf rs2.Fields("Buchungsartcode").Value = "6" Then
-                        sDruschart = "H" 'Hütehaltung
+                        sBuchungsTyp = "H" 'Hütehaltung
 
                     ElseIf rs2.Fields("BuchungsartCode").Value = "7" Then
-                        sDruschart = "F" 'Pflanzenschutz
+                        sBuchungsTyp = "F" 'Pflanzenschutz
 
                     ElseIf rs2.Fields("BuchungsartCode").Value = "8" Then
-                        sDruschart = "Di" 'Dienstleistungen
+                        sBuchungsTyp = "Di" 'Dienstleistungen
 
                     End If
-                    grdResults(nResult2, 3) = sDruschart
+                    grdResults(nResult2, 3) = sBuchungsTyp
                     grdResults(nResult2, 4) = rs2.Fields("WJahr").Value
 
                     grdResults(nResult2, 5) = sVermerk

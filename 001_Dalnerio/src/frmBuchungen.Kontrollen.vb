@@ -163,17 +163,16 @@ Partial Public Class frmBuchungen
     ''' Shows the result of the active-ingredient-group check, or an all-clear message.
     ''' </summary>
     Private Sub WirkstoffgruppeToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles WirkstoffgruppeToolStripMenuItem.Click
-        Dim sSQL_Mittel_Wirkstoffkontrolle, sSQL_Globalgap, sAusgabetext As String
+        Dim sMeldung, sSQL_Globalgap, sAusgabetext As String
         Dim RSmittel As ADODB.Recordset
-        sSQL_Mittel_Wirkstoffkontrolle = ""
+        sMeldung = ""
         sAusgabetext = ""
         RSmittel = New ADODB.Recordset
 
-        ' Despite the variable name, the returned string is message text and not SQL. Any
-        ' non-empty text means overuse was found.
-        sSQL_Mittel_Wirkstoffkontrolle = wirkgruppespezial(chkGap.Checked)
-        If sSQL_Mittel_Wirkstoffkontrolle <> "" Then
-            MsgBox(sSQL_Mittel_Wirkstoffkontrolle, MsgBoxStyle.Critical, "Überschreitung Einsatzhäufigkeit von Wirkstoffengruppen")
+        ' The returned string is message text. Any non-empty text means overuse was found.
+        sMeldung = wirkgruppespezial(chkGap.Checked)
+        If sMeldung <> "" Then
+            MsgBox(sMeldung, MsgBoxStyle.Critical, "Überschreitung Einsatzhäufigkeit von Wirkstoffengruppen")
         Else
             MsgBox("Keine Überschreitungen der Einsatzhäufigkeit der Wirkstoffgruppen vorhanden !", MsgBoxStyle.Information, "Überschreitung der Einsatzhäufigkeit")
 
@@ -249,31 +248,31 @@ Partial Public Class frmBuchungen
     ''' </summary>
     Private Sub WirkstoffeinsatzhäufigkeitToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles WirkstoffeinsatzhäufigkeitToolStripMenuItem.Click
         'Kontrolle der maximalen, wdh. Mittelanwendung wieviel jedes Mittel pro Wiesenabschnitt eingesetzt wurde.
-        Dim sSQL_Wirkstoffkontrolle, sSQL_Globalgap, sAusgabetext As String
+        Dim sMeldung, sSQL_Globalgap, sAusgabetext As String
         Dim RSmittel As ADODB.Recordset
-        sSQL_Wirkstoffkontrolle = ""
+        sMeldung = ""
         sAusgabetext = ""
         RSmittel = New ADODB.Recordset
 
-        sSQL_Wirkstoffkontrolle = wirkspezial(chkGap.Checked)
-        If sSQL_Wirkstoffkontrolle = "" Then
+        sMeldung = wirkspezial(chkGap.Checked)
+        If sMeldung = "" Then
             MsgBox("Keine Überschreitungen der Einsatzhäufigkeit der Wirkstoffe vorhanden !", MsgBoxStyle.Information, "Überschreitung der Einsatzhäufigkeit")
         Else
-            MsgBox(sSQL_Wirkstoffkontrolle, MsgBoxStyle.Critical, "Überschreitung Einsatzhäufigkeit von Wirkstoffen/Mittel")
+            MsgBox(sMeldung, MsgBoxStyle.Critical, "Überschreitung Einsatzhäufigkeit von Wirkstoffen/Mittel")
         End If
 
         'zeitraumkontroll
-        sSQL_Wirkstoffkontrolle = wirkspezialzeitraum(chkGap.Checked)
-        If sSQL_Wirkstoffkontrolle = "" Then
+        sMeldung = wirkspezialzeitraum(chkGap.Checked)
+        If sMeldung = "" Then
             MsgBox("Alle Wirkstoffe in zulässigen Zeiträumen eingesetzt !", MsgBoxStyle.Information, "Zeiträume Wirkstoffe")
         Else
-            MsgBox(sSQL_Wirkstoffkontrolle, MsgBoxStyle.Critical, "Einsatz Wirkstoff in nicht zulässigen Zeitraum")
+            MsgBox(sMeldung, MsgBoxStyle.Critical, "Einsatz Wirkstoff in nicht zulässigen Zeitraum")
         End If
 
         ' This period check has no all-clear message and is shown only when it finds something.
-        sSQL_Wirkstoffkontrolle = wirkspezialzeitraumbis(chkGap.Checked)
-        If sSQL_Wirkstoffkontrolle <> "" Then
-            MsgBox(sSQL_Wirkstoffkontrolle, MsgBoxStyle.Critical, "Einsatz Wirkstoff in nicht zulässigen Zeitraum")
+        sMeldung = wirkspezialzeitraumbis(chkGap.Checked)
+        If sMeldung <> "" Then
+            MsgBox(sMeldung, MsgBoxStyle.Critical, "Einsatz Wirkstoff in nicht zulässigen Zeitraum")
         End If
 
         sSQL_Globalgap = "SELECT Wiesenabschnitte.Code, Wiesen.Wiesenname, Sorten.Sortenname, Wiesenabschnitte.Pflanzdatum, Wiesenabschnitte.Meereshoehe"
@@ -294,13 +293,13 @@ Partial Public Class frmBuchungen
         RSmittel.Close()
 
         sAusgabetext = ""
-        sSQL_Wirkstoffkontrolle = ""
+        sMeldung = ""
 
         ' bienespezial runs before the Meereshoehe UPDATE, so it still sees NULL heights.
-        sSQL_Wirkstoffkontrolle = bienespezial(chkGap.Checked)
-        If Trim(sSQL_Wirkstoffkontrolle) <> "" Then MsgBox(sSQL_Wirkstoffkontrolle, MsgBoxStyle.Critical, "Bienenwanderung nach Landesterminen")
+        sMeldung = bienespezial(chkGap.Checked)
+        If Trim(sMeldung) <> "" Then MsgBox(sMeldung, MsgBoxStyle.Critical, "Bienenwanderung nach Landesterminen")
 
-        sSQL_Wirkstoffkontrolle = ""
+        sMeldung = ""
         ' This writes 0 into the master data for every section without a height. The warning query
         ' above must run before this line, or no height would show as NULL any more.
         conn.Execute("UPDATE Wiesenabschnitte SET Meereshoehe = 0 WHERE(Wiesenabschnitte.Meereshoehe Is NULL)")
@@ -332,18 +331,18 @@ Partial Public Class frmBuchungen
                 Do
                     ' Each section adds a leading space even when bienespezialwab returns nothing.
                     ' That is why the result is trimmed before it is tested.
-                    sSQL_Wirkstoffkontrolle = sSQL_Wirkstoffkontrolle & " " & bienespezialwab(CStr(RSmittel.Fields("wiesenabschnittcode").Value), IstNull(RSmittel.Fields("bluehbeginn").Value), IstNull(RSmittel.Fields("bluehende").Value), chkGap.Checked)
+                    sMeldung = sMeldung & " " & bienespezialwab(CStr(RSmittel.Fields("wiesenabschnittcode").Value), IstNull(RSmittel.Fields("bluehbeginn").Value), IstNull(RSmittel.Fields("bluehende").Value), chkGap.Checked)
                     RSmittel.MoveNext()
                 Loop While RSmittel.EOF = False
             End If
             RSmittel.Close()
-            If Trim(sSQL_Wirkstoffkontrolle) <> "" Then MsgBox(sSQL_Wirkstoffkontrolle, MsgBoxStyle.Critical, "Bienenwanderung nach eigenen Blühbeginn/Blühende")
+            If Trim(sMeldung) <> "" Then MsgBox(sMeldung, MsgBoxStyle.Critical, "Bienenwanderung nach eigenen Blühbeginn/Blühende")
 
             sAusgabetext = ""
-            sSQL_Wirkstoffkontrolle = ""
+            sMeldung = ""
 
-            sSQL_Wirkstoffkontrolle = bluehbeginnspezial(chkGap.Checked)
-            If Trim(sSQL_Wirkstoffkontrolle) <> "" Then MsgBox(sSQL_Wirkstoffkontrolle, MsgBoxStyle.Critical, "Einsatz nicht erlaubter Zeitraum von Wirkstoffen")
+            sMeldung = bluehbeginnspezial(chkGap.Checked)
+            If Trim(sMeldung) <> "" Then MsgBox(sMeldung, MsgBoxStyle.Critical, "Einsatz nicht erlaubter Zeitraum von Wirkstoffen")
 
 
             ' Kontrollbluehende runs between the blossom-start and blossom-end checks and reports
@@ -351,25 +350,25 @@ Partial Public Class frmBuchungen
             Kontrollbluehende()
 
             sAusgabetext = ""
-            sSQL_Wirkstoffkontrolle = ""
+            sMeldung = ""
 
-            sSQL_Wirkstoffkontrolle = bluehbeginnendespezial(chkGap.Checked)
-            If Trim(sSQL_Wirkstoffkontrolle) <> "" Then MsgBox(sSQL_Wirkstoffkontrolle, MsgBoxStyle.Critical, "Einsatz nicht erlaubter Zeitraum von Wirkstoffen")
-
-            sAusgabetext = ""
-            sSQL_Wirkstoffkontrolle = ""
-
-            sSQL_Wirkstoffkontrolle = bluehendespezial(chkGap.Checked)
-            If Trim(sSQL_Wirkstoffkontrolle) <> "" Then MsgBox(sSQL_Wirkstoffkontrolle, MsgBoxStyle.Critical, "Einsatz nicht erlaubter Zeitraum von Wirkstoffen")
+            sMeldung = bluehbeginnendespezial(chkGap.Checked)
+            If Trim(sMeldung) <> "" Then MsgBox(sMeldung, MsgBoxStyle.Critical, "Einsatz nicht erlaubter Zeitraum von Wirkstoffen")
 
             sAusgabetext = ""
-            sSQL_Wirkstoffkontrolle = ""
+            sMeldung = ""
 
-            sSQL_Wirkstoffkontrolle = abbluehendespezial(chkGap.Checked)
+            sMeldung = bluehendespezial(chkGap.Checked)
+            If Trim(sMeldung) <> "" Then MsgBox(sMeldung, MsgBoxStyle.Critical, "Einsatz nicht erlaubter Zeitraum von Wirkstoffen")
+
+            sAusgabetext = ""
+            sMeldung = ""
+
+            sMeldung = abbluehendespezial(chkGap.Checked)
             ' The closing all-clear message depends only on abbluehendespezial. Findings from the
             ' earlier checks were already shown in their own message boxes.
-            If Trim(sSQL_Wirkstoffkontrolle) <> "" Then
-                MsgBox(sSQL_Wirkstoffkontrolle, MsgBoxStyle.Critical, "Einsatz nicht erlaubter Zeitraum von Wirkstoffen")
+            If Trim(sMeldung) <> "" Then
+                MsgBox(sMeldung, MsgBoxStyle.Critical, "Einsatz nicht erlaubter Zeitraum von Wirkstoffen")
             Else
                 MsgBox("Keine Zeitraumprobleme bei den Wirkstoffen vorhanden !", MsgBoxStyle.Information, "Zeitraumprobleme (Bienenwanderung, Vorblüte, Blüte, Nachblüte)")
             End If

@@ -61,10 +61,10 @@ Partial Public Class frmBuchungen
             FindInCombo(cboWitterung, IstNull(recBuchung.Fields("Witterungcode").Value))
             FindInCombo(cboAusbringung, IstNull(recBuchung.Fields("Ausbringungcode").Value))
             ' A stored booking keeps its own persons and machines: no standard entries here.
-            Dim bKeineStandard As Boolean = bStandardPer_Mas
-            bStandardPer_Mas = True
+            Dim bKeineStandard As Boolean = bKeineStandardPer_Mas
+            bKeineStandardPer_Mas = True
             FindInCombo(cboBuchungsart, IstNull(recBuchung.Fields("buchungsartcode").Value))
-            bStandardPer_Mas = bKeineStandard
+            bKeineStandardPer_Mas = bKeineStandard
             FindInCombo(cboVegetation, IstNull(recBuchung.Fields("vegetation").Value))
 
             ' Grid mit Infos füllen

@@ -19,7 +19,7 @@ Partial Public Class frmBuchungen
         Dim sTicket As String = ""
         Dim sVerband As String = ""
         Dim sFirma As String = ""
-        Dim sTill As String = ""
+        Dim sUUID As String = ""
         Dim xmlnodeAbgabeListe As XmlNode
         Dim oidc As Boolean
         Dim xmlnodeAbgabe As XmlNode
@@ -32,22 +32,22 @@ Partial Public Class frmBuchungen
         Dim Recordset0 As ADODB.Recordset = New ADODB.Recordset
         Dim sVermerk As String = ""
         Dim sSQLABV As String = ""
-        Dim idx As Integer = 1
+        Dim nWahr As Integer = 1
 
         'Abgabedatum aus dem Digitalen Betriebsheft holen
         If sAccess = 1 Then
             ' Access stores a true Yes/No value as -1, while SQL Server stores a true bit as 1, so
             ' the same filter needs a different literal per backend.
-            idx = -1
+            nWahr = -1
         Else
-            idx = 1
+            nWahr = 1
         End If
 
         sSQLABV = "SELECT Betriebe.Code, Betriebe.Mitgliednr, Betriebe.Firma, Betriebe.UUID, Betriebe.oidc, Betriebe.Aktiv, Betriebe.dwlUsername, Betriebe.dwlpassword, dwlVermarktungsbetriebe.Verband, dwlBetriebe.ID"
         sSQLABV = sSQLABV & " FROM  ((Betriebe INNER JOIN"
         sSQLABV = sSQLABV & " dwlVermarktungsbetriebe ON Betriebe.Vermarktungsbetrieb = dwlVermarktungsbetriebe.Code) LEFT OUTER JOIN"
         sSQLABV = sSQLABV & " dwlBetriebe ON Betriebe.MitgliedNr = dwlBetriebe.Code)"
-        sSQLABV = sSQLABV & " WHERE (Betriebe.Aktiv =" & idx & ") AND (Betriebe.standard =  " & idx & ")"
+        sSQLABV = sSQLABV & " WHERE (Betriebe.Aktiv =" & nWahr & ") AND (Betriebe.standard =  " & nWahr & ")"
 
         Recordset0.Open(sSQLABV, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
         ' Only the first matching business is read. With no match, user and password stay empty
@@ -58,7 +58,7 @@ Partial Public Class frmBuchungen
             sVerband = IstNull(Recordset0.Fields("verband").Value)
             sdwlID = IstNull(Recordset0.Fields("ID").Value)
             sFirma = IstNull(Recordset0.Fields("Firma").Value)
-            sTill = IstNull(Recordset0.Fields("UUID").Value)
+            sUUID = IstNull(Recordset0.Fields("UUID").Value)
             oidc = IstNullB(Recordset0.Fields("oidc").Value)
 
 
@@ -93,7 +93,7 @@ Partial Public Class frmBuchungen
             If sAbgabe = "" Then Exit Sub
             dAbgabedatum = sAbgabe
         ElseIf sVerband = "VOG" Then
-            sVOG = getAbgabeVog(sDwlUser, sDwlPwd, oidc, sTill)
+            sVOG = getAbgabeVog(sDwlUser, sDwlPwd, oidc, sUUID)
             ' dVogAbgabedatum is read only after getAbgabeVog has run.
             dAbgabedatum = dVogAbgabedatum
         Else
@@ -291,14 +291,14 @@ Partial Public Class frmBuchungen
     ''' </summary>
     Private Sub NurBuchungenMit0MittelmengeInBuchungToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles NurBuchungenMit0MittelmengeInBuchungToolStripMenuItem.Click
         'Nur Buchungen mit Menge 0 in der Buchung anzeigen und damit auch korrigieren oder löschen
-        Dim sAbgabe As String
+        Dim sBuchungsTyp As String
 
         Dim idxAbgabe As Integer
         'Open recordset.
         Dim Recordset0 As ADODB.Recordset = New ADODB.Recordset
         Dim sVermerk As String = ""
         Dim strSQLBuchMittel As String = ""
-        sAbgabe = ""
+        sBuchungsTyp = ""
 
         idxAbgabe = 1
         grdResults.Rows.Count = 1
@@ -335,23 +335,23 @@ Partial Public Class frmBuchungen
                 grdResults.Item(idxAbgabe, 2) = Recordset0.Fields("Datum").Value
 
                 If Recordset0.Fields("Buchungsartcode").Value = "1" Then
-                    sAbgabe = "P"
+                    sBuchungsTyp = "P"
                 ElseIf Recordset0.Fields("Buchungsartcode").Value = "2" Then
-                    sAbgabe = "B"
+                    sBuchungsTyp = "B"
                 ElseIf Recordset0.Fields("Buchungsartcode").Value = "3" Then
-                    sAbgabe = "A"
+                    sBuchungsTyp = "A"
                 ElseIf Recordset0.Fields("Buchungsartcode").Value = "4" Then
-                    sAbgabe = "E"
+                    sBuchungsTyp = "E"
                 ElseIf Recordset0.Fields("Buchungsartcode").Value = "5" Then
-                    sAbgabe = "D"
+                    sBuchungsTyp = "D"
                 ElseIf Recordset0.Fields("Buchungsartcode").Value = "6" Then
-                    sAbgabe = "H"
+                    sBuchungsTyp = "H"
                 ElseIf Recordset0.Fields("BuchungsartCode").Value = "7" Then
-                    sAbgabe = "F"
+                    sBuchungsTyp = "F"
                 ElseIf Recordset0.Fields("BuchungsartCode").Value = "8" Then
-                    sAbgabe = "Di"
+                    sBuchungsTyp = "Di"
                 End If
-                grdResults.Item(idxAbgabe, 3) = sAbgabe
+                grdResults.Item(idxAbgabe, 3) = sBuchungsTyp
                 grdResults.Item(idxAbgabe, 4) = Recordset0.Fields("WJahr").Value
                 grdResults.Item(idxAbgabe, 5) = sVermerk
 

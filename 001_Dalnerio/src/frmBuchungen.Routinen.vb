@@ -51,7 +51,7 @@ Partial Public Class frmBuchungen
     ''' Starts a new booking of the type at index nBuchungsart of cboBuchungsart, with the next
     ''' free number of nWirtschaftsJahr, today's date and the normal concentration 1. With
     ''' bStandard the type change enters the standard persons and machines (standardclick), unless
-    ''' the setting bStandardPer_Mas (no standard persons/machines) is on.
+    ''' the setting bKeineStandardPer_Mas (no standard persons/machines) is on.
     ''' </summary>
     Private Sub NeueBuchung(ByVal bStandard As Boolean, ByVal nBuchungsart As Integer)
         If Not Isedited() Then Exit Sub
@@ -66,10 +66,10 @@ Partial Public Class frmBuchungen
         sKonz = 1
         FindInCombo(cboKonzentration, sKonz)
 
-        Dim bKeineStandard As Boolean = bStandardPer_Mas
-        bStandardPer_Mas = bKeineStandard Or Not bStandard
+        Dim bKeineStandard As Boolean = bKeineStandardPer_Mas
+        bKeineStandardPer_Mas = bKeineStandard Or Not bStandard
         cboBuchungsart.SelectedIndex = nBuchungsart
-        bStandardPer_Mas = bKeineStandard
+        bKeineStandardPer_Mas = bKeineStandard
         sStatus = ComboCode(cboBuchungsart)
     End Sub
 
@@ -175,14 +175,14 @@ Partial Public Class frmBuchungen
     ''' <summary>
     ''' Quantity check after saving: the products sMittelCode on the sections sWie (SQL conditions
     ''' built by SaveBuchung) against their maximum dose per hectare and season, for herbicide
-    ''' bookings (sMitte "6") the herbicide rule, in the filter's date range. Shows the overruns.
+    ''' bookings (sBuchungsart "6") the herbicide rule, in the filter's date range. Shows the overruns.
     ''' </summary>
-    Private Sub MittelmengenKontrolle(ByVal sMittelCode As String, ByVal sWie As String, ByVal sMitte As String, ByVal dVon As Date, ByVal dBis As Date)
+    Private Sub MittelmengenKontrolle(ByVal sMittelCode As String, ByVal sWie As String, ByVal sBuchungsart As String, ByVal dVon As Date, ByVal dBis As Date)
         Dim rs As New ADODB.Recordset
         Dim sSql As String
         Dim sErg As String = ""
 
-        If sMitte = "6" Then
+        If sBuchungsart = "6" Then
             sSql = maxdosis_sql("herbizid", sWie, dVon, dBis, sMittelCode, 0, chkGap.Checked)
         Else
             sSql = maxdosis_sql("pfl", sWie, dVon, dBis, sMittelCode, 0, chkGap.Checked)
@@ -373,7 +373,7 @@ Partial Public Class frmBuchungen
     ''' </summary>
     Sub SetMaterial(ByVal sMaterialCode As String, ByVal dMenge As Decimal)
         Dim i As Integer = 0
-        Dim aa() As String
+        Dim sCodeArr() As String
         Dim rs As New ADODB.Recordset
         Dim cmd As ADODB.Command
 
@@ -382,19 +382,19 @@ Partial Public Class frmBuchungen
             If grdMaterial.Item(grdMaterial.Row, 1) = "" Then grdMaterial.Rows.Count = 1
         End If
 
-        aa = Split(sMaterialCode.Trim(), vbLf)
-        For i = 0 To UBound(aa)
+        sCodeArr = Split(sMaterialCode.Trim(), vbLf)
+        For i = 0 To UBound(sCodeArr)
             grdMaterial.AddItem("")
-            grdMaterial.Item(grdMaterial.Rows.Count - 1, 1) = aa(i)
+            grdMaterial.Item(grdMaterial.Rows.Count - 1, 1) = sCodeArr(i)
             cmd = New ADODB.Command
             cmd.ActiveConnection = conn
             cmd.CommandText = "SELECT Einheiten.Bezeichnung FROM (Einheiten INNER JOIN material ON Einheiten.Code = material.Einheitcode) WHERE (material.code = ?)"
-            cmd.Parameters.Append(cmd.CreateParameter("code", DataTypeEnum.adVarWChar, ParameterDirectionEnum.adParamInput, 255, aa(i)))
+            cmd.Parameters.Append(cmd.CreateParameter("code", DataTypeEnum.adVarWChar, ParameterDirectionEnum.adParamInput, 255, sCodeArr(i)))
             rs.Open(cmd, , CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
             If Not rs.EOF And Not rs.BOF Then grdMaterial.Item(grdMaterial.Rows.Count - 1, 2) = IstNull(rs.Fields("Bezeichnung").Value)
             rs.Close()
             grdMaterial.Item(grdMaterial.Rows.Count - 1, 3) = dMenge
-            grdMaterial.Item(grdMaterial.Rows.Count - 1, 4) = getMaterialKosten(aa(i))
+            grdMaterial.Item(grdMaterial.Rows.Count - 1, 4) = getMaterialKosten(sCodeArr(i))
             AddDelPic(grdMaterial, grdMaterial.Rows.Count - 1, 6)
         Next
         CalcMaterial()

@@ -28,7 +28,7 @@ Partial Public Class frmBuchungen
         Dim sGesamt, sPersonen, sMaschinen As String
         Dim sMittelCode, sSqlStickstoff, sErg As String
         Dim sWie As String
-        Dim sMitte As String
+        Dim sBuchungsart As String
         Dim sSqlKontroll As String
         Dim sDobWab As String
         Dim Idx, ik, idx1 As Integer
@@ -39,7 +39,7 @@ Partial Public Class frmBuchungen
         sKarenzzeit = ""
         sSqlStickstoff = ""
         sSql = ""
-        sMitte = ""
+        sBuchungsart = ""
         sSqlKontroll = ""
         sMittelCode = ""
         sWie = ""
@@ -152,8 +152,8 @@ Partial Public Class frmBuchungen
         If cboBuchungsart.SelectedIndex > 0 Then
             tmp = cboBuchungsart.SelectedItem
             rsTemp.Fields("buchungsartcode").Value = tmp.mysData
-            ' The booking type code is kept in sMitte for the agent quantity check further down.
-            sMitte = tmp.mysData
+            ' The booking type code is kept in sBuchungsart for the agent quantity check further down.
+            sBuchungsart = tmp.mysData
         Else
             rsTemp.Fields("buchungsartcode").Value = ""
         End If
@@ -954,7 +954,7 @@ Kalkduenger:
         sWie = Mid(sWie, 1, sWie.Length - 4)
         sWie = "(" & sWie & ")"
 
-        MittelmengenKontrolle(sMittelCode, sWie, sMitte, dtFilterVon.Value, dtFilterBis.Value)
+        MittelmengenKontrolle(sMittelCode, sWie, sBuchungsart, dtFilterVon.Value, dtFilterBis.Value)
 
         'Mittelzulassungskontrolle
         'Überprüfen, ob das Buchungsdatum innerhalb des Zulassungszeitraumes liegt

@@ -156,9 +156,9 @@ Partial Public Class frmBuchungen
             If cmdNeuberechnungHl.Visible = False Then Me.cmdNeuberechnungHl.Visible = True
             Me.chkHl.Checked = True
 
-            ' When bStandardPer_Mas is True, the defaults from standardclick are not applied. The
+            ' When bKeineStandardPer_Mas is True, the defaults from standardclick are not applied. The
             ' material branch never calls standardclick.
-            If Me.bStandardPer_Mas = False Then
+            If Me.bKeineStandardPer_Mas = False Then
                 standardclick()
             End If
         ElseIf Me.cboBuchungsart.SelectedIndex = 5 Then 'Düngungsbuchseite
@@ -189,7 +189,7 @@ Partial Public Class frmBuchungen
             If cmdNeuberechnungHl.Visible = True Then Me.cmdNeuberechnungHl.Visible = False
             Me.chkHl.Checked = False
 
-            If Me.bStandardPer_Mas = False Then
+            If Me.bKeineStandardPer_Mas = False Then
                 standardclick()
             End If
         ElseIf Me.cboBuchungsart.SelectedIndex = 6 Then 'Unkrautbekämpfung (Herbizide)
@@ -219,7 +219,7 @@ Partial Public Class frmBuchungen
             If cmdNeuberechnungHl.Visible = False Then Me.cmdNeuberechnungHl.Visible = True
             Me.chkHl.Checked = True
 
-            If Me.bStandardPer_Mas = False Then
+            If Me.bKeineStandardPer_Mas = False Then
                 standardclick()
             End If
         ElseIf Me.cboBuchungsart.SelectedIndex = 7 Then 'Extensivierung als Organisatorische Massnahme     
@@ -248,7 +248,7 @@ Partial Public Class frmBuchungen
             If cmdNeuberechnungHl.Visible = False Then Me.cmdNeuberechnungHl.Visible = True
             Me.chkHl.Checked = True
 
-            If Me.bStandardPer_Mas = False Then
+            If Me.bKeineStandardPer_Mas = False Then
                 standardclick()
             End If
         ElseIf Me.cboBuchungsart.SelectedIndex = 8 Then
@@ -280,7 +280,7 @@ Partial Public Class frmBuchungen
             If chkHl.Visible = True Then Me.chkHl.Visible = False
             If cmdNeuberechnungHl.Visible = True Then Me.cmdNeuberechnungHl.Visible = False
             Me.chkHl.Checked = False
-            If Me.bStandardPer_Mas = False Then
+            If Me.bKeineStandardPer_Mas = False Then
                 standardclick()
             End If
 

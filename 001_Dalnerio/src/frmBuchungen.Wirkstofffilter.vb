@@ -162,7 +162,7 @@ Partial Public Class frmBuchungen
         Dim rs As New ADODB.Recordset
         Dim mdata As mytxtItem
         Dim sWirkstoff As String
-        Dim sdPoint As String = ""
+        Dim sWabFilter As String = ""
 
         i = 1
 
@@ -171,7 +171,7 @@ Partial Public Class frmBuchungen
             mdata = cboFilterWiesenab.SelectedItem
             ' LIKE without wildcards matches the section code itself unless the code contains % or
             ' _; quotes are doubled so the value stays inside the SQL literal.
-            sdPoint = "AND (BuchungWiesenabschnitte.WiesenabschnittCode LIKE '" & Replace(mdata.mysData, "'", "''") & "')"
+            sWabFilter = "AND (BuchungWiesenabschnitte.WiesenabschnittCode LIKE '" & Replace(mdata.mysData, "'", "''") & "')"
         End If
         '------------------ Wirkstoff Filter ---------------------------
         If tscbowirkstoffe.ComboBox.SelectedIndex > 0 Then
@@ -181,7 +181,7 @@ Partial Public Class frmBuchungen
             sWirkstoff = ""
         End If
 
-        Call ConFilterWirkstoffe(sWirkstoff, sdPoint)
+        Call ConFilterWirkstoffe(sWirkstoff, sWabFilter)
 
     End Sub
     ''' <summary>
@@ -193,13 +193,13 @@ Partial Public Class frmBuchungen
         Dim i As Integer
         Dim rs As New ADODB.Recordset
         Dim strSQL As String = ""
-        Dim artwirk As String
-        Dim strvirec As String
+        Dim sBuchungsTyp As String
+        Dim sVermerk As String
 
         i = 1
         strSQL = ""
-        artwirk = ""
-        strvirec = ""
+        sBuchungsTyp = ""
+        sVermerk = ""
 
 
         ' Keeps only the header row; data rows are written from index 1, which is why i starts at
@@ -252,9 +252,9 @@ Partial Public Class frmBuchungen
 
 
                 If IstNull(rs.Fields("Vermerk").Value) = "" Then
-                    strvirec = ""
+                    sVermerk = ""
                 Else
-                    strvirec = rs.Fields("Vermerk").Value
+                    sVermerk = rs.Fields("Vermerk").Value
                 End If
 
                 grdResults.AddItem("")
@@ -264,31 +264,31 @@ Partial Public Class frmBuchungen
                 ' Booking type codes 1 to 8 map to the letters P, B, A, E, D, H, F and Di shown in
                 ' column 3.
                 If rs.Fields("BuchungsartCode").Value = "1" Then
-                    artwirk = "P"
-                    grdResults(i, 5) = strvirec
+                    sBuchungsTyp = "P"
+                    grdResults(i, 5) = sVermerk
                 ElseIf rs.Fields("BuchungsartCode").Value = "2" Then
-                    artwirk = "B"
-                    grdResults(i, 5) = strvirec
+                    sBuchungsTyp = "B"
+                    grdResults(i, 5) = sVermerk
                 ElseIf rs.Fields("BuchungsartCode").Value = "3" Then
-                    artwirk = "A"
-                    grdResults(i, 5) = strvirec
+                    sBuchungsTyp = "A"
+                    grdResults(i, 5) = sVermerk
                 ElseIf rs.Fields("BuchungsartCode").Value = "4" Then
-                    artwirk = "E"
-                    grdResults(i, 5) = strvirec
+                    sBuchungsTyp = "E"
+                    grdResults(i, 5) = sVermerk
                 ElseIf rs.Fields("BuchungsartCode").Value = "5" Then
-                    artwirk = "D"
-                    grdResults(i, 5) = strvirec
+                    sBuchungsTyp = "D"
+                    grdResults(i, 5) = sVermerk
                 ElseIf rs.Fields("BuchungsartCode").Value = "6" Then
-                    artwirk = "H"
-                    grdResults(i, 5) = strvirec
+                    sBuchungsTyp = "H"
+                    grdResults(i, 5) = sVermerk
                 ElseIf rs.Fields("BuchungsartCode").Value = "7" Then
-                    artwirk = "F"
-                    grdResults(i, 5) = strvirec
+                    sBuchungsTyp = "F"
+                    grdResults(i, 5) = sVermerk
                 ElseIf rs.Fields("BuchungsartCode").Value = "8" Then
-                    artwirk = "Di"
-                    grdResults(i, 5) = strvirec
+                    sBuchungsTyp = "Di"
+                    grdResults(i, 5) = sVermerk
                 End If
-                grdResults(i, 3) = artwirk
+                grdResults(i, 3) = sBuchungsTyp
                 grdResults(i, 4) = rs.Fields("WJahr").Value
                 i = i + 1
                 rs.MoveNext()
@@ -313,14 +313,14 @@ Partial Public Class frmBuchungen
         Dim rs As New ADODB.Recordset
         Dim mdata As mytxtItem
         Dim sWirkstoff As String
-        Dim sdPoint As String = ""
+        Dim sWabFilter As String = ""
 
         i = 1
 
         '----------------- Wiesenabschnitt als Filter
         If cboFilterWiesenab.SelectedIndex > 0 Then
             mdata = cboFilterWiesenab.SelectedItem
-            sdPoint = "AND (BuchungWiesenabschnitte.WiesenabschnittCode LIKE '" & Replace(mdata.mysData, "'", "''") & "')"
+            sWabFilter = "AND (BuchungWiesenabschnitte.WiesenabschnittCode LIKE '" & Replace(mdata.mysData, "'", "''") & "')"
         End If
         '------------------ Wirkstoffgruppe Filter ---------------------------
         If tscbowirkstoffgruppen.ComboBox.SelectedIndex > 0 Then
@@ -330,7 +330,7 @@ Partial Public Class frmBuchungen
             sWirkstoff = ""
         End If
 
-        Call ConFilterWirkstoffgruppen(sWirkstoff, sdPoint)
+        Call ConFilterWirkstoffgruppen(sWirkstoff, sWabFilter)
     End Sub
     ''' <summary>
     ''' Same search as ConFilterWirkstoffe, with one more join from Wirkstoffe to Wirkstoffgruppe so
@@ -340,13 +340,13 @@ Partial Public Class frmBuchungen
         Dim i As Integer
         Dim rs As New ADODB.Recordset
         Dim strSQL As String = ""
-        Dim artwirk As String
-        Dim strvirec As String
+        Dim sBuchungsTyp As String
+        Dim sVermerk As String
 
         i = 1
         strSQL = ""
-        artwirk = ""
-        strvirec = ""
+        sBuchungsTyp = ""
+        sVermerk = ""
 
         grdResults.Rows.Count = 1
 
@@ -387,9 +387,9 @@ Partial Public Class frmBuchungen
 
 
                 If IstNull(rs.Fields("Vermerk").Value) = "" Then
-                    strvirec = ""
+                    sVermerk = ""
                 Else
-                    strvirec = rs.Fields("Vermerk").Value
+                    sVermerk = rs.Fields("Vermerk").Value
                 End If
 
                 grdResults.AddItem("")
@@ -397,31 +397,31 @@ Partial Public Class frmBuchungen
                 grdResults(i, 1) = rs.Fields("Nr").Value
                 grdResults(i, 2) = rs.Fields("Datum").Value
                 If rs.Fields("BuchungsartCode").Value = "1" Then
-                    artwirk = "P"
-                    grdResults(i, 5) = strvirec
+                    sBuchungsTyp = "P"
+                    grdResults(i, 5) = sVermerk
                 ElseIf rs.Fields("BuchungsartCode").Value = "2" Then
-                    artwirk = "B"
-                    grdResults(i, 5) = strvirec
+                    sBuchungsTyp = "B"
+                    grdResults(i, 5) = sVermerk
                 ElseIf rs.Fields("BuchungsartCode").Value = "3" Then
-                    artwirk = "A"
-                    grdResults(i, 5) = strvirec
+                    sBuchungsTyp = "A"
+                    grdResults(i, 5) = sVermerk
                 ElseIf rs.Fields("BuchungsartCode").Value = "4" Then
-                    artwirk = "E"
-                    grdResults(i, 5) = strvirec
+                    sBuchungsTyp = "E"
+                    grdResults(i, 5) = sVermerk
                 ElseIf rs.Fields("BuchungsartCode").Value = "5" Then
-                    artwirk = "D"
-                    grdResults(i, 5) = strvirec
+                    sBuchungsTyp = "D"
+                    grdResults(i, 5) = sVermerk
                 ElseIf rs.Fields("BuchungsartCode").Value = "6" Then
-                    artwirk = "H"
-                    grdResults(i, 5) = strvirec
+                    sBuchungsTyp = "H"
+                    grdResults(i, 5) = sVermerk
                 ElseIf rs.Fields("BuchungsartCode").Value = "7" Then
-                    artwirk = "F"
-                    grdResults(i, 5) = strvirec
+                    sBuchungsTyp = "F"
+                    grdResults(i, 5) = sVermerk
                 ElseIf rs.Fields("BuchungsartCode").Value = "8" Then
-                    artwirk = "Di"
-                    grdResults(i, 5) = strvirec
+                    sBuchungsTyp = "Di"
+                    grdResults(i, 5) = sVermerk
                 End If
-                grdResults(i, 3) = artwirk
+                grdResults(i, 3) = sBuchungsTyp
                 grdResults(i, 4) = rs.Fields("WJahr").Value
                 i = i + 1
                 rs.MoveNext()

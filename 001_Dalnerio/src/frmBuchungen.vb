@@ -297,7 +297,7 @@ Partial Public Class frmBuchungen
     Dim bEdit, bKontrolle, bMKontrolle, bMittelkontrolle As Boolean
     Dim bDatumBuchung As Boolean
     Dim bBuchungsnrHide, bBuchungVermerk, bMittelhinweise As Boolean
-    Dim bStandardPer_Mas As Boolean
+    Dim bKeineStandardPer_Mas As Boolean
     ''' <summary>
     ''' These String fields start as Nothing, not as text. Calling a member such as Length or Trim
     ''' on one before it is assigned throws a NullReferenceException. VB's = comparison and
