@@ -182,12 +182,12 @@ Public Class frmDiaDuengeplan
         Dim i As Integer = 1
         Dim scode As String = ""
         Dim myData As mytxtItem
-        Dim bAktiv As Integer = 0
+        Dim nWahr As Integer = 0
 
         If DalnerioMod.sAccess = 1 Then
-            bAktiv = -1
+            nWahr = -1
         Else
-            bAktiv = 1
+            nWahr = 1
         End If
 
         If bWait = True Then
@@ -207,7 +207,7 @@ Public Class frmDiaDuengeplan
         mySQL = mySQL & " MittelNaehrstoffe ON Mittel.Code = MittelNaehrstoffe.MittelNr) INNER JOIN"
         mySQL = mySQL & " Einheiten ON Mittel.Einheitnr = Einheiten.Code)"
         mySQL = mySQL & " WHERE (Mittel.Mittelart = '6' OR"
-        mySQL = mySQL & " Mittel.Mittelart = '7') AND (Mittel.aktiv = " & bAktiv & ") order by Mittel.Bezeichnung, Mittel.Code"
+        mySQL = mySQL & " Mittel.Mittelart = '7') AND (Mittel.aktiv = " & nWahr & ") order by Mittel.Bezeichnung, Mittel.Code"
 
         ' Count 1 keeps only the header row.
         grdDuenger.Rows.Count = 1
@@ -230,7 +230,7 @@ Public Class frmDiaDuengeplan
                     mySQL = mySQL & " MittelNaehrstoffe ON Mittel.Code = MittelNaehrstoffe.MittelNr) INNER JOIN"
                     mySQL = mySQL & " Einheiten ON Mittel.Einheitnr = Einheiten.Code)"
                     mySQL = mySQL & " WHERE (Mittel.Mittelart = '6' OR"
-                    mySQL = mySQL & " Mittel.Mittelart = '7') AND (Mittel.aktiv = " & bAktiv & ") AND (MittelNaehrstoffe.NaehrstoffNr = '" & myData.mysData & "') order by Mittel.Bezeichnung"
+                    mySQL = mySQL & " Mittel.Mittelart = '7') AND (Mittel.aktiv = " & nWahr & ") AND (MittelNaehrstoffe.NaehrstoffNr = '" & myData.mysData & "') order by Mittel.Bezeichnung"
 
                     rs.Open(mySQL, DalnerioMod.conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
 
@@ -265,7 +265,7 @@ Public Class frmDiaDuengeplan
                     mySQL = mySQL & " MittelNaehrstoffe ON Mittel.Code = MittelNaehrstoffe.MittelNr) INNER JOIN"
                     mySQL = mySQL & " Einheiten ON Mittel.Einheitnr = Einheiten.Code)"
                     mySQL = mySQL & " WHERE (Mittel.Mittelart = '6' OR"
-                    mySQL = mySQL & " Mittel.Mittelart = '7') AND (Mittel.aktiv = " & bAktiv & ") and (" & scode & ") order by Mittel.Bezeichnung, Mittel.Code"
+                    mySQL = mySQL & " Mittel.Mittelart = '7') AND (Mittel.aktiv = " & nWahr & ") and (" & scode & ") order by Mittel.Bezeichnung, Mittel.Code"
                 Else
                     mySQL = "SELECT Mittel.Code as mcode, Mittel.Bezeichnung, MittelArt.Mittelart, MittelNaehrstoffe.Bezeichnung AS Naehrstoff, MittelNaehrstoffe.Menge_Einheit,"
                     mySQL = mySQL & " Mittel.Mittelart AS mittelartcode, Einheiten.Bezeichnung AS Einheit"
@@ -274,7 +274,7 @@ Public Class frmDiaDuengeplan
                     mySQL = mySQL & " MittelNaehrstoffe ON Mittel.Code = MittelNaehrstoffe.MittelNr) INNER JOIN"
                     mySQL = mySQL & " Einheiten ON Mittel.Einheitnr = Einheiten.Code)"
                     mySQL = mySQL & " WHERE (Mittel.Mittelart = '6' OR"
-                    mySQL = mySQL & " Mittel.Mittelart = '7') AND (Mittel.aktiv = " & bAktiv & ") order by Mittel.Bezeichnung, Mittel.Code"
+                    mySQL = mySQL & " Mittel.Mittelart = '7') AND (Mittel.aktiv = " & nWahr & ") order by Mittel.Bezeichnung, Mittel.Code"
                 End If
 
         End Select
@@ -388,14 +388,14 @@ Public Class frmDiaDuengeplan
         Dim mySQL As String = ""
         Dim rs As New ADODB.Recordset
         Dim i As Integer = 1
-        Dim bAktiv As Integer = 0
+        Dim nWahr As Integer = 0
 
         ' sAccess decides which aktiv value counts as active here. Loadduenger uses the same rule
         ' but ignores the search text and the full-list checkbox.
         If DalnerioMod.sAccess = 1 Then
-            bAktiv = -1
+            nWahr = -1
         Else
-            bAktiv = 1
+            nWahr = 1
         End If
 
         ' Two sources: the fertiliser table filtered by active state, or the full official list.
@@ -410,7 +410,7 @@ Public Class frmDiaDuengeplan
             mySQL = mySQL & " Einheiten ON Mittel.Einheitnr = Einheiten.Code)"
             mySQL = mySQL & " WHERE (Mittel.Mittelart = '6' OR"
             ' Doubling single quotes lets the search text contain apostrophes.
-            mySQL = mySQL & " Mittel.Mittelart = '7') AND (Mittel.aktiv = " & bAktiv & ") AND (Mittel.Bezeichnung LIKE '%" & Replace(txtSucheDuenger.Text, "'", "''") & "%') order by Mittel.Bezeichnung, Mittel.Code"
+            mySQL = mySQL & " Mittel.Mittelart = '7') AND (Mittel.aktiv = " & nWahr & ") AND (Mittel.Bezeichnung LIKE '%" & Replace(txtSucheDuenger.Text, "'", "''") & "%') order by Mittel.Bezeichnung, Mittel.Code"
         Else
             mySQL = "SELECT dwlPositivlisteDuenger.Zulassungsnr AS Mcode, dwlPositivlisteDuenger.Handelsname AS Bezeichnung, dwlDuengerart.Bezeichnung AS Mittelart, "
             mySQL = mySQL & " dwlNaehrstoffZuPositivlisteDuenger.Gehalt AS Menge_Einheit, dwlNaehrstoffZuPositivlisteDuenger.Element AS Naehrstoff"

@@ -84,14 +84,14 @@ Public Class frmDiaMittel
     End Sub
     Private Sub LoadCombo(ByVal sstatus As String)
         Dim rs As Recordset = New Recordset
-        Dim myBool As Integer = 1
+        Dim nWahr As Integer = 1
         ' Assigning True to this Integer stores -1, the value Access uses for true, so on Access
         ' the aktiv filters compare with -1. Any other database gets 1. The same switch is
         ' repeated in every method that builds a query.
         If CDbl(sAccess) = 1 Then
-            myBool = True
+            nWahr = True
         Else
-            myBool = 1
+            nWahr = 1
         End If
         cboMittelArt.Items.Clear()
         cboMittelArt.Items.Add(New mytxtItem("*** Alles ***", ""))
@@ -100,11 +100,11 @@ Public Class frmDiaMittel
             ' These type codes must match the ones FindMittel and FindMittelKeyDown use for the
             ' same status. Otherwise the filter combo would offer types that the search never
             ' returns.
-            rs.Open("SELECT Code, Mittelart AS Beschreibung FROM Mittelart WHERE (aktiv = " & myBool & ") " & " and (code ='6' or code ='7') ORDER BY Mittelart", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
+            rs.Open("SELECT Code, Mittelart AS Beschreibung FROM Mittelart WHERE (aktiv = " & nWahr & ") " & " and (code ='6' or code ='7') ORDER BY Mittelart", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
         ElseIf sstatus = "6" Then
-            rs.Open("SELECT Code, Mittelart AS Beschreibung FROM Mittelart WHERE (aktiv = " & myBool & ") " & " and (code ='2') ORDER BY Mittelart", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
+            rs.Open("SELECT Code, Mittelart AS Beschreibung FROM Mittelart WHERE (aktiv = " & nWahr & ") " & " and (code ='2') ORDER BY Mittelart", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
         Else
-            rs.Open("SELECT Code, Mittelart AS Beschreibung FROM Mittelart WHERE aktiv = " & myBool & "  ORDER BY Mittelart", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
+            rs.Open("SELECT Code, Mittelart AS Beschreibung FROM Mittelart WHERE aktiv = " & nWahr & "  ORDER BY Mittelart", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
         End If
         ' The Do ... Loop While body runs before its test, so the EOF/BOF check is needed to keep
         ' an empty recordset from being read.
@@ -147,7 +147,7 @@ Public Class frmDiaMittel
         ' reason is given with the handover, not "all reasons".
         cboEinsatz.Items.Add(New mytxtItem("", ""))
         cboEinsatz.SelectedIndex = 0
-        rs.Open("SELECT Code, Einsatzgrund AS Beschreibung FROM Einsatzgrund " & " WHERE aktiv = " & myBool & " ORDER BY Einsatzgrund", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
+        rs.Open("SELECT Code, Einsatzgrund AS Beschreibung FROM Einsatzgrund " & " WHERE aktiv = " & nWahr & " ORDER BY Einsatzgrund", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
         If rs.EOF = False And rs.BOF = False Then
             Do
                 cboEinsatzgrund.Items.Add(New mytxtItem(rs.Fields("Beschreibung").Value, rs.Fields("Code").Value))
@@ -162,18 +162,18 @@ Public Class frmDiaMittel
         Dim myItem As mytxtItem
         Dim sWhere As String = ""
         Dim nRow As Integer = 1
-        Dim myBool As Integer = 1
+        Dim nWahr As Integer = 1
         If CDbl(sAccess) = 1 Then
-            myBool = True
+            nWahr = True
         Else
-            myBool = 1
+            nWahr = 1
         End If
         ' This guard must come before bWait is set. The combo resets in the Select Case below
         ' re-enter this method through their change events and must return here.
         If bWait Or bNotLoaded Then Exit Sub
         bWait = True
         sWhere = " SELECT Mittel.Code AS MCode,MittelArt.Code, Einheiten.Bezeichnung AS Einheit, MittelArt.Mittelart, Mittel.Bezeichnung, Mittel.Einsatzmenge_hl, Mittel.Einsatzmenge_ha"
-        sWhere &= " FROM ((Mittel LEFT OUTER JOIN Einheiten ON Mittel.Einheitnr = Einheiten.Code) LEFT OUTER JOIN  MittelArt ON Mittel.Mittelart = MittelArt.Code) where Mittel.aktiv = " & myBool & " order by Mittel.Bezeichnung"
+        sWhere &= " FROM ((Mittel LEFT OUTER JOIN Einheiten ON Mittel.Einheitnr = Einheiten.Code) LEFT OUTER JOIN  MittelArt ON Mittel.Mittelart = MittelArt.Code) where Mittel.aktiv = " & nWahr & " order by Mittel.Bezeichnung"
         grdMittel.Rows.Count = 1
         ' Each filter clears the other three first, so only one filter is ever applied at a time.
         ' Index 0 of every filter combo is "*** Alles ***", which means no restriction.
@@ -186,10 +186,10 @@ Public Class frmDiaMittel
                     myItem = cboMittelArt.SelectedItem
                     sWhere = "SELECT Mittel.Code AS MCode, MittelArt.Code, Einheiten.Bezeichnung AS Einheit, MittelArt.Mittelart, Mittel.Bezeichnung, Mittel.Einsatzmenge_hl, Mittel.Einsatzmenge_ha"
                     sWhere &= " FROM ((Mittel LEFT OUTER JOIN Einheiten ON Mittel.Einheitnr = Einheiten.Code) LEFT OUTER JOIN  MittelArt ON Mittel.Mittelart = MittelArt.Code)" & " WHERE (MittelArt.Code = '" & Replace(myItem.mysData, "'", "''") _
-                        & "') and Mittel.aktiv = " & myBool & " order by Mittel.Bezeichnung"
+                        & "') and Mittel.aktiv = " & nWahr & " order by Mittel.Bezeichnung"
                 Else
                     sWhere = "SELECT Mittel.Code AS MCode, MittelArt.Code, Einheiten.Bezeichnung AS Einheit, MittelArt.Mittelart, Mittel.Bezeichnung, Mittel.Einsatzmenge_hl, Mittel.Einsatzmenge_ha"
-                    sWhere &= " FROM ((Mittel LEFT OUTER JOIN Einheiten ON Mittel.Einheitnr = Einheiten.Code) LEFT OUTER JOIN  MittelArt ON Mittel.Mittelart = MittelArt.Code) where mittel.aktiv = " & myBool & " order by Mittel.Bezeichnung"
+                    sWhere &= " FROM ((Mittel LEFT OUTER JOIN Einheiten ON Mittel.Einheitnr = Einheiten.Code) LEFT OUTER JOIN  MittelArt ON Mittel.Mittelart = MittelArt.Code) where mittel.aktiv = " & nWahr & " order by Mittel.Bezeichnung"
                 End If
             Case "WIRKSTOFF"
                 cboMittelArt.SelectedIndex = 0
@@ -199,10 +199,10 @@ Public Class frmDiaMittel
                     myItem = cboWirkstoffe.SelectedItem
                     sWhere = "SELECT Mittel.Code AS MCode, Einheiten.Bezeichnung AS Einheit, MittelArt.Mittelart, Mittel.Bezeichnung, Mittel.Einsatzmenge_hl, Mittel.Einsatzmenge_ha,MittelWirkstoffe.WirkstoffNr"
                     sWhere &= " FROM (((Mittel LEFT OUTER JOIN MittelWirkstoffe ON Mittel.Code = Mittelwirkstoffe.MittelNr) LEFT OUTER JOIN  Einheiten ON Mittel.Einheitnr = Einheiten.Code) LEFT OUTER JOIN MittelArt ON Mittel.Mittelart = MittelArt.Code)" _
-                        & " WHERE (MittelWirkstoffe.WirkstoffNr = '" & Replace(myItem.mysData, "'", "''") & "') and Mittel.aktiv = " & myBool & " order by Mittel.Bezeichnung"
+                        & " WHERE (MittelWirkstoffe.WirkstoffNr = '" & Replace(myItem.mysData, "'", "''") & "') and Mittel.aktiv = " & nWahr & " order by Mittel.Bezeichnung"
                 Else
                     sWhere = "SELECT Mittel.Code AS MCode, MittelArt.Code, Einheiten.Bezeichnung AS Einheit, MittelArt.Mittelart, Mittel.Bezeichnung, Mittel.Einsatzmenge_hl, Mittel.Einsatzmenge_ha"
-                    sWhere &= " FROM ((Mittel LEFT OUTER JOIN Einheiten ON Mittel.Einheitnr = Einheiten.Code) LEFT OUTER JOIN  MittelArt ON Mittel.Mittelart = MittelArt.Code) where Mittel.aktiv = " & myBool & " order by Mittel.Bezeichnung"
+                    sWhere &= " FROM ((Mittel LEFT OUTER JOIN Einheiten ON Mittel.Einheitnr = Einheiten.Code) LEFT OUTER JOIN  MittelArt ON Mittel.Mittelart = MittelArt.Code) where Mittel.aktiv = " & nWahr & " order by Mittel.Bezeichnung"
                 End If
             Case "NAEHRSTOFFE"
                 cboMittelArt.SelectedIndex = 0
@@ -212,10 +212,10 @@ Public Class frmDiaMittel
                     myItem = cboNahrstoffe.SelectedItem
                     sWhere = "SELECT  Mittel.Code AS MCode, Einheiten.Bezeichnung AS Einheit, MittelArt.Mittelart, Mittel.Bezeichnung, Mittel.Einsatzmenge_hl, Mittel.Einsatzmenge_ha,MittelNaehrstoffe.NaehrstoffNr"
                     sWhere &= " FROM (((Mittel LEFT OUTER JOIN MittelNaehrstoffe ON Mittel.Code = MittelNaehrstoffe.MittelNr) LEFT OUTER JOIN  Einheiten ON Mittel.Einheitnr = Einheiten.Code) LEFT OUTER JOIN MittelArt ON Mittel.Mittelart = MittelArt.Code)" _
-                        & " WHERE (MittelNaehrstoffe.NaehrstoffNr = '" & Replace(myItem.mysData, "'", "''") & "') and mittel.aktiv = " & myBool & " order by Mittel.Bezeichnung"
+                        & " WHERE (MittelNaehrstoffe.NaehrstoffNr = '" & Replace(myItem.mysData, "'", "''") & "') and mittel.aktiv = " & nWahr & " order by Mittel.Bezeichnung"
                 Else
                     sWhere = "SELECT Mittel.Code AS MCode, MittelArt.Code, Einheiten.Bezeichnung AS Einheit, MittelArt.Mittelart, Mittel.Bezeichnung, Mittel.Einsatzmenge_hl, Mittel.Einsatzmenge_ha"
-                    sWhere &= " FROM ((Mittel LEFT OUTER JOIN Einheiten ON Mittel.Einheitnr = Einheiten.Code) LEFT OUTER JOIN  MittelArt ON Mittel.Mittelart = MittelArt.Code) where mittel.aktiv = " & myBool & "  order by Mittel.Bezeichnung"
+                    sWhere &= " FROM ((Mittel LEFT OUTER JOIN Einheiten ON Mittel.Einheitnr = Einheiten.Code) LEFT OUTER JOIN  MittelArt ON Mittel.Mittelart = MittelArt.Code) where mittel.aktiv = " & nWahr & "  order by Mittel.Bezeichnung"
                 End If
             Case "EINSATZGRUND"
                 cboMittelArt.SelectedIndex = 0
@@ -225,10 +225,10 @@ Public Class frmDiaMittel
                     myItem = cboEinsatzgrund.SelectedItem
                     sWhere = "SELECT Mittel.Code AS MCode, Einheiten.Bezeichnung AS Einheit, MittelArt.Mittelart, Mittel.Bezeichnung, Mittel.Einsatzmenge_hl, Mittel.Einsatzmenge_ha, MittelEinsatzgrund.EinsatzGrundNr"
                     sWhere &= " FROM (((Mittel LEFT OUTER JOIN MittelEinsatzgrund ON Mittel.Code = MittelEinsatzgrund.MittelNr) LEFT OUTER JOIN Einheiten ON Mittel.Einheitnr = Einheiten.Code) LEFT OUTER JOIN MittelArt ON Mittel.Mittelart = MittelArt.Code)" _
-                        & " WHERE (MittelEinsatzgrund.EinsatzGrundNr = '" & Replace(myItem.mysData, "'", "''") & "') and Mittel.aktiv = " & myBool & " order by Mittel.Bezeichnung"
+                        & " WHERE (MittelEinsatzgrund.EinsatzGrundNr = '" & Replace(myItem.mysData, "'", "''") & "') and Mittel.aktiv = " & nWahr & " order by Mittel.Bezeichnung"
                 Else
                     sWhere = "SELECT Mittel.Code AS MCode, MittelArt.Code, Einheiten.Bezeichnung AS Einheit, MittelArt.Mittelart, Mittel.Bezeichnung, Mittel.Einsatzmenge_hl, Mittel.Einsatzmenge_ha"
-                    sWhere &= " FROM ((Mittel LEFT OUTER JOIN Einheiten ON Mittel.Einheitnr = Einheiten.Code) LEFT OUTER JOIN  MittelArt ON Mittel.Mittelart = MittelArt.Code) where Mittel.aktiv = " & myBool & " order by Mittel.Bezeichnung"
+                    sWhere &= " FROM ((Mittel LEFT OUTER JOIN Einheiten ON Mittel.Einheitnr = Einheiten.Code) LEFT OUTER JOIN  MittelArt ON Mittel.Mittelart = MittelArt.Code) where Mittel.aktiv = " & nWahr & " order by Mittel.Bezeichnung"
                 End If
         End Select
         rs.Open(sWhere, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
@@ -309,13 +309,13 @@ Public Class frmDiaMittel
         Dim sWhere As String = ""
         Dim rs As Recordset = New Recordset
         Dim nRow As Integer = 1
-        Dim myBool As Integer = 1
+        Dim nWahr As Integer = 1
         Dim dKonz As Single = 0
         Dim sSuche As String = Replace(txtSucheMittel.Text, "'", "''")
         If CDbl(sAccess) = 1 Then
-            myBool = True
+            nWahr = True
         Else
-            myBool = 1
+            nWahr = 1
         End If
         If sStatus = "5" Then
             sWhere = "SELECT Mittel.Code AS MCode, MittelArt.Code, Mittel.Zulassungsstatus, Einheiten.Bezeichnung AS Einheit, MittelArt.Mittelart, Mittel.Bezeichnung, Mittel.Einsatzmenge_hl,"
@@ -323,7 +323,7 @@ Public Class frmDiaMittel
             sWhere &= " FROM ((Mittel LEFT OUTER JOIN"
             sWhere &= " Einheiten ON Mittel.Einheitnr = Einheiten.Code) LEFT OUTER JOIN"
             sWhere &= " MittelArt ON Mittel.Mittelart = MittelArt.Code)"
-            sWhere &= " WHERE (Mittel.aktiv = " & myBool & ") AND (Mittel.Bezeichnung LIKE '%" & sSuche & "%') and (MittelArt.code ='6' or MittelArt.code ='7')"
+            sWhere &= " WHERE (Mittel.aktiv = " & nWahr & ") AND (Mittel.Bezeichnung LIKE '%" & sSuche & "%') and (MittelArt.code ='6' or MittelArt.code ='7')"
             sWhere &= " ORDER BY Mittel.Bezeichnung"
         ElseIf sStatus = "6" Then
             sWhere = "SELECT Mittel.Code AS MCode, MittelArt.Code, Mittel.Zulassungsstatus, Einheiten.Bezeichnung AS Einheit, MittelArt.Mittelart, Mittel.Bezeichnung, Mittel.Einsatzmenge_hl,"
@@ -331,7 +331,7 @@ Public Class frmDiaMittel
             sWhere &= " FROM ((Mittel LEFT OUTER JOIN"
             sWhere &= " Einheiten ON Mittel.Einheitnr = Einheiten.Code) LEFT OUTER JOIN"
             sWhere &= " MittelArt ON Mittel.Mittelart = MittelArt.Code)"
-            sWhere &= " WHERE (Mittel.aktiv = " & myBool & ") AND (Mittel.Bezeichnung LIKE '%" & sSuche & "%') and (MittelArt.code ='2')"
+            sWhere &= " WHERE (Mittel.aktiv = " & nWahr & ") AND (Mittel.Bezeichnung LIKE '%" & sSuche & "%') and (MittelArt.code ='2')"
             sWhere &= " ORDER BY Mittel.Bezeichnung"
         ElseIf sStatus = "8" Then
             sWhere = "SELECT Mittel.Code AS MCode, MittelArt.Code, Mittel.Zulassungsstatus, Einheiten.Bezeichnung AS Einheit, MittelArt.Mittelart, Mittel.Bezeichnung, Mittel.Einsatzmenge_hl,"
@@ -340,7 +340,7 @@ Public Class frmDiaMittel
             sWhere &= " Einheiten ON Mittel.Einheitnr = Einheiten.Code) LEFT OUTER JOIN"
             sWhere &= " MittelArt ON Mittel.Mittelart = MittelArt.Code)"
             ' Dispenser mode filters on Mittel.Pflart, not on MittelArt.code like the other modes.
-            sWhere &= " WHERE (Mittel.aktiv = " & myBool & ") AND (Mittel.Bezeichnung LIKE '%" & sSuche & "%') and (Mittel.Pflart ='7')"
+            sWhere &= " WHERE (Mittel.aktiv = " & nWahr & ") AND (Mittel.Bezeichnung LIKE '%" & sSuche & "%') and (Mittel.Pflart ='7')"
             sWhere &= " ORDER BY Mittel.Bezeichnung"
         Else
             sWhere = "SELECT Mittel.Code AS MCode, MittelArt.Code, Mittel.Zulassungsstatus,  Einheiten.Bezeichnung AS Einheit, MittelArt.Mittelart, Mittel.Bezeichnung, Mittel.Einsatzmenge_hl,"
@@ -348,7 +348,7 @@ Public Class frmDiaMittel
             sWhere &= " FROM ((Mittel LEFT OUTER JOIN"
             sWhere &= " Einheiten ON Mittel.Einheitnr = Einheiten.Code) LEFT OUTER JOIN"
             sWhere &= " MittelArt ON Mittel.Mittelart = MittelArt.Code)"
-            sWhere &= " WHERE (Mittel.aktiv = " & myBool & ") AND (Mittel.Bezeichnung LIKE '%" & sSuche & "%')"
+            sWhere &= " WHERE (Mittel.aktiv = " & nWahr & ") AND (Mittel.Bezeichnung LIKE '%" & sSuche & "%')"
             sWhere &= " ORDER BY Mittel.Bezeichnung"
         End If
         grdMittel.Rows.Count = 1
@@ -522,11 +522,11 @@ Public Class frmDiaMittel
         Dim nRow As Integer = 1
         Dim xRow As Integer = 1
         Dim nHiddenRows As Integer = 1
-        Dim myBool As Integer = 1
+        Dim nWahr As Integer = 1
         If CDbl(sAccess) = 1 Then
-            myBool = True
+            nWahr = True
         Else
-            myBool = 1
+            nWahr = 1
         End If
         grdHidden.Rows.Count = 1
         ' grdHidden is cleared to its header row before buffering, so rows from an earlier key
@@ -558,7 +558,7 @@ Public Class frmDiaMittel
             sWhere &= " MittelArt ON Mittel.Mittelart = MittelArt.Code)"
             ' skey is a Keys enum name, which contains only letters and digits. It is therefore
             ' placed into the LIKE pattern as it stands.
-            sWhere &= " WHERE (Mittel.aktiv = " & myBool & ") AND (Mittel.Bezeichnung LIKE '" & skey & "%') and (MittelArt.code ='6' or MittelArt.code ='7')"
+            sWhere &= " WHERE (Mittel.aktiv = " & nWahr & ") AND (Mittel.Bezeichnung LIKE '" & skey & "%') and (MittelArt.code ='6' or MittelArt.code ='7')"
             sWhere &= " ORDER BY Mittel.Bezeichnung"
         ElseIf sStatus = "6" Then
             sWhere = "SELECT Mittel.Code AS MCode, MittelArt.Code, Einheiten.Bezeichnung AS Einheit, MittelArt.Mittelart, Mittel.Bezeichnung, Mittel.Einsatzmenge_hl,"
@@ -566,7 +566,7 @@ Public Class frmDiaMittel
             sWhere &= " FROM ((Mittel LEFT OUTER JOIN"
             sWhere &= " Einheiten ON Mittel.Einheitnr = Einheiten.Code) LEFT OUTER JOIN"
             sWhere &= " MittelArt ON Mittel.Mittelart = MittelArt.Code)"
-            sWhere &= " WHERE (Mittel.aktiv = " & myBool & ") AND (Mittel.Bezeichnung LIKE '" & skey & "%') and (MittelArt.code ='2')"
+            sWhere &= " WHERE (Mittel.aktiv = " & nWahr & ") AND (Mittel.Bezeichnung LIKE '" & skey & "%') and (MittelArt.code ='2')"
             sWhere &= " ORDER BY Mittel.Bezeichnung"
         Else
             sWhere = "SELECT Mittel.Code AS MCode, MittelArt.Code, Einheiten.Bezeichnung AS Einheit, MittelArt.Mittelart, Mittel.Bezeichnung, Mittel.Einsatzmenge_hl,"
@@ -574,7 +574,7 @@ Public Class frmDiaMittel
             sWhere &= " FROM ((Mittel LEFT OUTER JOIN"
             sWhere &= " Einheiten ON Mittel.Einheitnr = Einheiten.Code) LEFT OUTER JOIN"
             sWhere &= " MittelArt ON Mittel.Mittelart = MittelArt.Code)"
-            sWhere &= " WHERE (Mittel.aktiv = " & myBool & ") AND (Mittel.Bezeichnung LIKE '" & skey & "%')"
+            sWhere &= " WHERE (Mittel.aktiv = " & nWahr & ") AND (Mittel.Bezeichnung LIKE '" & skey & "%')"
             sWhere &= " ORDER BY Mittel.Bezeichnung"
         End If
         nHiddenRows = 1

@@ -82,7 +82,7 @@ Public Class frmDiaPersonal
             aktiv = 1
         End If
 
-        Dim grd As mytxtItem
+        Dim myItem As mytxtItem
         Dim sSelect As String
         sSelect = ""
 
@@ -90,9 +90,9 @@ Public Class frmDiaPersonal
 
         ' Index 0 is the "Alle Gruppen" entry, so only a real group adds the filter.
         If Me.cboGruppe.SelectedIndex > 0 Then
-            grd = DirectCast(Me.cboGruppe.SelectedItem, mytxtItem)
+            myItem = DirectCast(Me.cboGruppe.SelectedItem, mytxtItem)
             ' Single quotes in the code are doubled so it stays one SQL string literal.
-            sSelect = sSelect & " AND gruppe = '" & Replace(grd.mysData, "'", "''") & "' "
+            sSelect = sSelect & " AND gruppe = '" & Replace(myItem.mysData, "'", "''") & "' "
         End If
         sSelect = sSelect & " ORDER BY Nachname + ' ' + Vorname"
 
@@ -165,10 +165,10 @@ Public Class frmDiaPersonal
             End If
         Next
 
-        Dim grd As mytxtItem
+        Dim myItem As mytxtItem
         If Me.cboTat.SelectedIndex > 0 Then
-            grd = DirectCast(Me.cboTat.SelectedItem, mytxtItem)
-            Taetigkeit = grd.mysData
+            myItem = DirectCast(Me.cboTat.SelectedItem, mytxtItem)
+            Taetigkeit = myItem.mysData
         End If
 
         ' With nobody marked, nothing is passed on, but the form still closes.

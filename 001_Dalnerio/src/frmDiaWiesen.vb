@@ -246,15 +246,13 @@ Public Class frmDiaWiesen
     Private Sub LoadCombos()
         Dim rs As New ADODB.Recordset
         Dim sSQL As String = ""
-        ' This local sSort hides the form field of the same name. Here it only holds the Verband
-        ' label, so the sort order is unaffected.
-        Dim irow As Integer = 1, sSort As String = ""
+        Dim nWahr As Integer = 1, sVerband As String = ""
         Dim bMehfachSorten As Boolean = False
 
         sSQL = ""
         ' This is the value that counts as active: -1 when sAccess is 1, otherwise 1. Every aktiv
         ' filter in this form follows the same rule.
-        If sAccess = 1 Then irow = -1 Else irow = 1
+        If sAccess = 1 Then nWahr = -1 Else nWahr = 1
         'Mehrfach Sorten haben zwei verschiedene Codes
         sSQL = "SELECT Sortenname, COUNT(Code) AS AnzahlSorte"
         sSQL = sSQL & " FROM Sorten"
@@ -282,10 +280,10 @@ Public Class frmDiaWiesen
                 'Mehrfach SortenNamen
                 If bMehfachSorten = True Then
                     'Alle Sorten in GARVIVO Verband und Original anzeigen
-                    sSort = IstNull(rs.Fields("verband").Value)
+                    sVerband = IstNull(rs.Fields("verband").Value)
                     ' An empty Verband is shown as "GARVIVO".
-                    If sSort = "" Then sSort = "GARVIVO"
-                    cboSorten.Items.Add(New mytxtItem(rs.Fields("Name").Value & " - " & sSort, rs.Fields("Code").Value))
+                    If sVerband = "" Then sVerband = "GARVIVO"
+                    cboSorten.Items.Add(New mytxtItem(rs.Fields("Name").Value & " - " & sVerband, rs.Fields("Code").Value))
                 Else
                     cboSorten.Items.Add(New mytxtItem(rs.Fields("Name").Value, rs.Fields("Code").Value))
                 End If
@@ -297,7 +295,7 @@ Public Class frmDiaWiesen
         cboWiesen.Items.Clear()
         cboWiesen.Items.Add(New mytxtItem("Alle Wiesen", ""))
         cboWiesen.SelectedIndex = 0
-        rs.Open("SELECT code, Wiesenname AS Name FROM Wiesen WHERE aktiv = " & irow & " ORDER BY Wiesenname", conn, 0, 1)
+        rs.Open("SELECT code, Wiesenname AS Name FROM Wiesen WHERE aktiv = " & nWahr & " ORDER BY Wiesenname", conn, 0, 1)
         If rs.EOF = False And rs.BOF = False Then
             Do
                 cboWiesen.Items.Add(New mytxtItem(rs.Fields("Name").Value, rs.Fields("Code").Value))
@@ -312,7 +310,7 @@ Public Class frmDiaWiesen
         cboBetriebe.Items.Clear()
         cboBetriebe.Items.Add(New mytxtItem("Alle Betriebe", ""))
         cboBetriebe.SelectedIndex = 0
-        rs.Open("SELECT code, Firma AS Name FROM Betriebe WHERE aktiv = " & irow & " ORDER BY Firma", conn, 0, 1)
+        rs.Open("SELECT code, Firma AS Name FROM Betriebe WHERE aktiv = " & nWahr & " ORDER BY Firma", conn, 0, 1)
         If rs.EOF = False And rs.BOF = False Then
             Do
                 cboBetriebe.Items.Add(New mytxtItem(rs.Fields("Name").Value, rs.Fields("Code").Value))
@@ -342,16 +340,16 @@ Public Class frmDiaWiesen
         Dim rs As New ADODB.Recordset, item As mytxtItem
         Dim row As Integer = 1
         Dim sSQL As String = ""
-        Dim irow As Integer = 1
+        Dim nWahr As Integer = 1
         sSQL = ""
-        If sAccess = 1 Then irow = -1 Else irow = 1
+        If sAccess = 1 Then nWahr = -1 Else nWahr = 1
         'alle Sorten finden welche in Wiesenabschnitte verwendet werden
         sSQL = "SELECT Wiesenabschnitte.WiesenCode, Wiesenabschnitte.SortenCode, Wiesen.Wiesenname, Sorten.Sortenname, Wiesenabschnitte.aktiv"
         sSQL = sSQL & " FROM ((Wiesen INNER JOIN"
         sSQL = sSQL & " Wiesenabschnitte ON Wiesen.Code = Wiesenabschnitte.WiesenCode) INNER JOIN"
         sSQL = sSQL & " Sorten ON Wiesenabschnitte.SortenCode = Sorten.Code)"
         sSQL = sSQL & " GROUP BY Wiesen.Wiesenname, Sorten.Sortenname, Wiesenabschnitte.aktiv, Wiesenabschnitte.WiesenCode, Wiesenabschnitte.SortenCode"
-        sSQL = sSQL & " HAVING (Wiesenabschnitte.aktiv = " & irow & ") "
+        sSQL = sSQL & " HAVING (Wiesenabschnitte.aktiv = " & nWahr & ") "
         If cboSorten.SelectedIndex > 0 Then
             item = cboSorten.SelectedItem
             sSQL = sSQL & " AND (Wiesenabschnitte.SortenCode = '" & Replace(item.mysData, "'", "''") & "') "
@@ -391,9 +389,9 @@ Public Class frmDiaWiesen
         Dim rs As New ADODB.Recordset, item As mytxtItem
         Dim row As Integer = 1
         Dim sSQL As String = ""
-        Dim irow As Integer = 1, dHl As Single = 0
+        Dim nWahr As Integer = 1, dHl As Single = 0
         sSQL = ""
-        If sAccess = 1 Then irow = -1 Else irow = 1
+        If sAccess = 1 Then nWahr = -1 Else nWahr = 1
         lblParzellenCount.Text = "Anzahl Wiesenabschnitte/Sortenquartiere:"
         status = "Wiesenabschnitte"
         ' The headers are reset here because the grouping views overwrite them.
@@ -404,7 +402,7 @@ Public Class frmDiaWiesen
         sSQL = sSQL & " FROM ((((Klone RIGHT OUTER JOIN Wiesenabschnitte ON Klone.Code = Wiesenabschnitte.Klon) LEFT OUTER JOIN"
         sSQL = sSQL & " Kulturen ON Wiesenabschnitte.KulturCode = Kulturen.Code) LEFT OUTER JOIN Sorten ON Wiesenabschnitte.SortenCode = Sorten.Code) LEFT OUTER JOIN"
         sSQL = sSQL & " Wiesen ON Wiesenabschnitte.WiesenCode = Wiesen.Code)"
-        sSQL = sSQL & " WHERE (Wiesenabschnitte.aktiv = " & irow & ") "
+        sSQL = sSQL & " WHERE (Wiesenabschnitte.aktiv = " & nWahr & ") "
 
         If cboSorten.SelectedIndex > 0 Then
             item = cboSorten.SelectedItem
@@ -505,14 +503,14 @@ Public Class frmDiaWiesen
     End Sub
 
     Sub WiesenabschnitteSenden()
-        Dim sSQL As String = "", irow As Integer = 1, row As Integer = 1
-        Dim rs As New ADODB.Recordset, icol As Integer = 1, mwert As Decimal = 0
-        Dim svonnach As String = "", svorumnach As String = ""
+        Dim sSQL As String = "", nWahr As Integer = 1, row As Integer = 1
+        Dim rs As New ADODB.Recordset, nZeile As Integer = 1, mwert As Decimal = 0
+        Dim sWiesenabHl As String = "", svorumnach As String = ""
         Dim SIDs As String = ""
         'herbizide und kunstdünger fix eingebaut !
         'Farbe grün für wiese, keingabe in markierter grüner zelle
         'kunstdünger wie Herbizide in namen übernehmen
-        If sAccess = 1 Then irow = -1 Else irow = 1
+        If sAccess = 1 Then nWahr = -1 Else nWahr = 1
         If sDiaWiesen = "ErnteBlueh" Then
             For row = 1 To grdWiesen.Rows.Count - 1
                 If grdWiesen.Rows(row).Selected = True Then
@@ -592,14 +590,14 @@ Public Class frmDiaWiesen
             For row = 1 To grdWiesen.Rows.Count - 1
                 If grdWiesen.Rows(row).Selected = True Then
                     fLieferscheine.grdWiesen.AddItem("")
-                    fLieferscheine.grdWiesen(icol, 0) = fLieferscheine.lbllieferscheincode
-                    fLieferscheine.grdWiesen(icol, 1) = grdWiesen(row, 0)
-                    fLieferscheine.grdWiesen(icol, 2) = getFlaeche(grdWiesen(row, 0))
+                    fLieferscheine.grdWiesen(nZeile, 0) = fLieferscheine.lbllieferscheincode
+                    fLieferscheine.grdWiesen(nZeile, 1) = grdWiesen(row, 0)
+                    fLieferscheine.grdWiesen(nZeile, 2) = getFlaeche(grdWiesen(row, 0))
                     ' 100 / (total / area) is the row's percentage of the selected total area. For
                     ' example, 2000 and 3000 m² give 40 and 60.
-                    fLieferscheine.grdWiesen(icol, 3) = (100 / (dflaechegesamt / fLieferscheine.grdWiesen(icol, 2)))
-                    fLieferscheine.grdWiesen.SetCellImage(icol, 4, fLieferscheine.picDelete.Image)
-                    icol += 1
+                    fLieferscheine.grdWiesen(nZeile, 3) = (100 / (dflaechegesamt / fLieferscheine.grdWiesen(nZeile, 2)))
+                    fLieferscheine.grdWiesen.SetCellImage(nZeile, 4, fLieferscheine.picDelete.Image)
+                    nZeile += 1
                 End If
             Next
         ElseIf sDiaWiesen = "Versteigerung" Then
@@ -611,12 +609,12 @@ Public Class frmDiaWiesen
             For row = 1 To grdWiesen.Rows.Count - 1
                 If grdWiesen.Rows(row).Selected = True Then
                     fVersteigerung.grdWiesen.AddItem("")
-                    fVersteigerung.grdWiesen(icol, 0) = fVersteigerung.lbllieferscheincode
-                    fVersteigerung.grdWiesen(icol, 1) = grdWiesen(row, 0)
-                    fVersteigerung.grdWiesen(icol, 2) = getFlaeche(grdWiesen(row, 0))
-                    fVersteigerung.grdWiesen(icol, 3) = (100 / (dflaechegesamt / fVersteigerung.grdWiesen(icol, 2)))
-                    fVersteigerung.grdWiesen.SetCellImage(icol, 4, fVersteigerung.picDelete.Image)
-                    icol += 1
+                    fVersteigerung.grdWiesen(nZeile, 0) = fVersteigerung.lbllieferscheincode
+                    fVersteigerung.grdWiesen(nZeile, 1) = grdWiesen(row, 0)
+                    fVersteigerung.grdWiesen(nZeile, 2) = getFlaeche(grdWiesen(row, 0))
+                    fVersteigerung.grdWiesen(nZeile, 3) = (100 / (dflaechegesamt / fVersteigerung.grdWiesen(nZeile, 2)))
+                    fVersteigerung.grdWiesen.SetCellImage(nZeile, 4, fVersteigerung.picDelete.Image)
+                    nZeile += 1
                 End If
             Next
         ElseIf sDiaWiesen = "Ökologische Massnahmen" Then
@@ -624,10 +622,10 @@ Public Class frmDiaWiesen
             For row = 1 To grdWiesen.Rows.Count - 1
                 If grdWiesen.Rows(row).Selected = True Then
                     fOekologischeMassnahmen.grdWiesen.AddItem("")
-                    fOekologischeMassnahmen.grdWiesen(icol, 0) = fOekologischeMassnahmen.lblCode
-                    fOekologischeMassnahmen.grdWiesen(icol, 1) = grdWiesen(row, 0)
-                    fOekologischeMassnahmen.grdWiesen.SetCellImage(icol, 2, fOekologischeMassnahmen.picDelete.Image)
-                    icol += 1
+                    fOekologischeMassnahmen.grdWiesen(nZeile, 0) = fOekologischeMassnahmen.lblCode
+                    fOekologischeMassnahmen.grdWiesen(nZeile, 1) = grdWiesen(row, 0)
+                    fOekologischeMassnahmen.grdWiesen.SetCellImage(nZeile, 2, fOekologischeMassnahmen.picDelete.Image)
+                    nZeile += 1
                 End If
             Next
         ElseIf sDiaWiesen = "Erntegang" Then
@@ -635,10 +633,10 @@ Public Class frmDiaWiesen
             For row = 1 To grdWiesen.Rows.Count - 1
                 If grdWiesen.Rows(row).Selected = True Then
                     fErntegang.grdWiesen.AddItem("")
-                    fErntegang.grdWiesen(icol, 0) = fErntegang.lblCode
-                    fErntegang.grdWiesen(icol, 1) = grdWiesen(row, 0)
-                    fErntegang.grdWiesen.SetCellImage(icol, 2, fErntegang.picDelete.Image)
-                    icol += 1
+                    fErntegang.grdWiesen(nZeile, 0) = fErntegang.lblCode
+                    fErntegang.grdWiesen(nZeile, 1) = grdWiesen(row, 0)
+                    fErntegang.grdWiesen.SetCellImage(nZeile, 2, fErntegang.picDelete.Image)
+                    nZeile += 1
                 End If
             Next
         ElseIf sDiaWiesen = "Auszaehlungen" Then
@@ -646,11 +644,11 @@ Public Class frmDiaWiesen
             For row = 1 To grdWiesen.Rows.Count - 1
                 If grdWiesen.Rows(row).Selected = True Then
                     fAuszaehlungenDigital.grdWiesen.AddItem("")
-                    fAuszaehlungenDigital.grdWiesen(icol, 0) = fAuszaehlungenDigital.lblCode
-                    fAuszaehlungenDigital.grdWiesen(icol, 1) = grdWiesen(row, 0)
-                    fAuszaehlungenDigital.grdWiesen(icol, 2) = grdWiesen(row, 7)
-                    fAuszaehlungenDigital.grdWiesen.SetCellImage(icol, 3, fAuszaehlungenDigital.picDelete.Image)
-                    icol += 1
+                    fAuszaehlungenDigital.grdWiesen(nZeile, 0) = fAuszaehlungenDigital.lblCode
+                    fAuszaehlungenDigital.grdWiesen(nZeile, 1) = grdWiesen(row, 0)
+                    fAuszaehlungenDigital.grdWiesen(nZeile, 2) = grdWiesen(row, 7)
+                    fAuszaehlungenDigital.grdWiesen.SetCellImage(nZeile, 3, fAuszaehlungenDigital.picDelete.Image)
+                    nZeile += 1
                 End If
             Next
             ' The OR list is built from the target grid, which at this point holds exactly the
@@ -674,11 +672,11 @@ Public Class frmDiaWiesen
             For row = 1 To grdWiesen.Rows.Count - 1
                 If grdWiesen.Rows(row).Selected = True Then
                     fBewaesserungsDigital.grdWiesen.AddItem("")
-                    fBewaesserungsDigital.grdWiesen(icol, 0) = fBewaesserungsDigital.lblCode
-                    fBewaesserungsDigital.grdWiesen(icol, 1) = grdWiesen(row, 0)
-                    fBewaesserungsDigital.grdWiesen(icol, 2) = grdWiesen(row, 7)
-                    fBewaesserungsDigital.grdWiesen.SetCellImage(icol, 3, fBewaesserungsDigital.picDelete.Image)
-                    icol += 1
+                    fBewaesserungsDigital.grdWiesen(nZeile, 0) = fBewaesserungsDigital.lblCode
+                    fBewaesserungsDigital.grdWiesen(nZeile, 1) = grdWiesen(row, 0)
+                    fBewaesserungsDigital.grdWiesen(nZeile, 2) = grdWiesen(row, 7)
+                    fBewaesserungsDigital.grdWiesen.SetCellImage(nZeile, 3, fBewaesserungsDigital.picDelete.Image)
+                    nZeile += 1
                 End If
             Next
             For row = 1 To fBewaesserungsDigital.grdWiesen.Rows.Count - 1
@@ -695,7 +693,7 @@ Public Class frmDiaWiesen
                     ' svorumnach only serves as a flag that at least one row was selected.
                     SIDs = SIDs & grdWiesen(row, 0) & vbLf
                     mwert = mwert + IstNullN(grdWiesen(row, 4))
-                    svonnach = svonnach & grdWiesen(row, 4) & vbLf
+                    sWiesenabHl = sWiesenabHl & grdWiesen(row, 4) & vbLf
                     svorumnach = "1"
                 End If
             Next
@@ -706,14 +704,14 @@ Public Class frmDiaWiesen
             If SIDs.Length > 0 Then
                 If IsNumeric(txtHl.Text) = True Then
                     ' txtHl is passed along only when it is numeric; otherwise 0 is passed.
-                    fWiesenabschnittgruppen.SetWiesenabschnittgruppen(SIDs, txtHl.Text, mwert, svonnach)
+                    fWiesenabschnittgruppen.SetWiesenabschnittgruppen(SIDs, txtHl.Text, mwert, sWiesenabHl)
                 Else
-                    fWiesenabschnittgruppen.SetWiesenabschnittgruppen(SIDs, 0, mwert, svonnach)
+                    fWiesenabschnittgruppen.SetWiesenabschnittgruppen(SIDs, 0, mwert, sWiesenabHl)
                 End If
             End If
         End If
         ' This runs only when the bookings window asked for the sections. svorumnach is cleared
-        ' here, but SIDs, mwert and svonnach keep whatever the mode branch already added.
+        ' here, but SIDs, mwert and sWiesenabHl keep whatever the mode branch already added.
         If sDiaWiesen = "Buchung" Then
             svorumnach = ""
             ' status decides how column 0 is read: as section codes, as meadow codes, or as meadow
@@ -725,7 +723,7 @@ Public Class frmDiaWiesen
                         If grdWiesen.Rows(row).Selected = True Then
                             SIDs = SIDs & grdWiesen(row, 0) & vbLf
                             mwert = mwert + IstNullN(grdWiesen(row, 4))
-                            svonnach = svonnach & grdWiesen(row, 4) & vbLf
+                            sWiesenabHl = sWiesenabHl & grdWiesen(row, 4) & vbLf
                             svorumnach = "1"
                         End If
                     Next row
@@ -735,20 +733,20 @@ Public Class frmDiaWiesen
                     End If
                     If SIDs.Length > 0 Then
                         If IsNumeric(txtHl.Text) = True Then
-                            fBuchungen.SetWiesen(SIDs, txtHl.Text, mwert, svonnach)
+                            fBuchungen.SetWiesen(SIDs, txtHl.Text, mwert, sWiesenabHl)
                         Else
-                            fBuchungen.SetWiesen(SIDs, 0, mwert, svonnach)
+                            fBuchungen.SetWiesen(SIDs, 0, mwert, sWiesenabHl)
                         End If
                     End If
                 Case "Wiesen"
-                    Dim dHlWiese As Single = 0, dummy1 As Single = 0, dHlWiese2 As Single = 1
+                    Dim dHlWiese As Single = 0, dWassermengeSumme As Single = 0, dHlWiese2 As Single = 1
                     For row = 1 To grdWiesen.Rows.Count - 1
                         If grdWiesen.Rows(row).Selected = True Then
                             ' This is cleared per row so each query covers only the current
                             ' meadow. After the loop it is non-empty exactly when some row was
                             ' selected, which the check below relies on.
                             svorumnach = ""
-                            dummy1 = 0
+                            dWassermengeSumme = 0
                             svorumnach = svorumnach & "Wiesenabschnitte.WiesenCode = '" & Replace(CStr(grdWiesen(row, 0)), "'", "''") & "' OR "
                             mwert = mwert + IstNullN(grdWiesen(row, 4))
                             dHlWiese = grdWiesen(row, 4)
@@ -758,11 +756,11 @@ Public Class frmDiaWiesen
                             sSQL = "SELECT Wiesen.Wiesenname, wiesenabschnitte.wassermenge, Sorten.Sortenname, Wiesenabschnitte.Pflanzdatum, Wiesenabschnitte.aktiv, Wiesenabschnitte.Code, Kulturen.Kulturname"
                             sSQL = sSQL & " FROM (((Kulturen RIGHT OUTER JOIN Wiesenabschnitte ON Kulturen.Code = Wiesenabschnitte.Kulturcode) LEFT OUTER JOIN"
                             sSQL = sSQL & " Sorten ON Wiesenabschnitte.SortenCode = Sorten.Code) LEFT OUTER JOIN Wiesen ON Wiesenabschnitte.WiesenCode = Wiesen.Code)"
-                            sSQL = sSQL & " WHERE (Wiesenabschnitte.aktiv = " & irow & " ) AND " & svorumnach
+                            sSQL = sSQL & " WHERE (Wiesenabschnitte.aktiv = " & nWahr & " ) AND " & svorumnach
                             rs.Open(sSQL, conn, 0, 2)
                             If rs.EOF = False And rs.BOF = False Then
                                 Do
-                                    dummy1 += IstNullN(rs.Fields("Wassermenge").Value)
+                                    dWassermengeSumme += IstNullN(rs.Fields("Wassermenge").Value)
                                     rs.MoveNext()
                                 Loop Until rs.EOF = True
                                 rs.MoveFirst()
@@ -774,8 +772,8 @@ Public Class frmDiaWiesen
                                     ' so the factor is 5 / 10 = 0.5 and the shares are 2 and 3.
                                     ' With booking type "6", column 4 holds herbicide hl, but the
                                     ' weights still come from wassermenge.
-                                    If dummy1 <> 0 Then dHlWiese2 = dHlWiese / dummy1 Else dHlWiese2 = 0
-                                    svonnach = svonnach & (IstNullN(rs.Fields("Wassermenge").Value) * dHlWiese2) & vbLf
+                                    If dWassermengeSumme <> 0 Then dHlWiese2 = dHlWiese / dWassermengeSumme Else dHlWiese2 = 0
+                                    sWiesenabHl = sWiesenabHl & (IstNullN(rs.Fields("Wassermenge").Value) * dHlWiese2) & vbLf
                                     rs.MoveNext()
                                 Loop Until rs.EOF = True
                             End If
@@ -788,18 +786,18 @@ Public Class frmDiaWiesen
                     End If
                     If SIDs.Length > 0 Then
                         If IsNumeric(txtHl.Text) = True Then
-                            fBuchungen.SetWiesen(SIDs, txtHl.Text, mwert, svonnach)
+                            fBuchungen.SetWiesen(SIDs, txtHl.Text, mwert, sWiesenabHl)
                         Else
-                            fBuchungen.SetWiesen(SIDs, 0, mwert, svonnach)
+                            fBuchungen.SetWiesen(SIDs, 0, mwert, sWiesenabHl)
                         End If
                     End If
                 Case "WiesenSorten"
-                    Dim dHlWiese As Single = 0, dummy1 As Single = 0, dHlWiese2 As Single = 1, sWDSC As String = ""
+                    Dim dHlWiese As Single = 0, dWassermengeSumme As Single = 0, dHlWiese2 As Single = 1, sWDSC As String = ""
                     For row = 1 To grdWiesen.Rows.Count - 1
                         If grdWiesen.Rows(row).Selected = True Then
                             svorumnach = ""
                             sWDSC = ""
-                            dummy1 = 0
+                            dWassermengeSumme = 0
                             svorumnach = svorumnach & "Wiesenabschnitte.WiesenCode = '" & Replace(CStr(grdWiesen(row, 0)), "'", "''") & "' OR "
                             mwert = mwert + IstNullN(grdWiesen(row, 4))
                             dHlWiese = grdWiesen(row, 4)
@@ -812,18 +810,18 @@ Public Class frmDiaWiesen
                             sSQL = "SELECT Wiesen.Wiesenname, wiesenabschnitte.wassermenge, Sorten.Sortenname, Wiesenabschnitte.Pflanzdatum, Wiesenabschnitte.aktiv, Wiesenabschnitte.Code, Kulturen.Kulturname"
                             sSQL = sSQL & " FROM (((Kulturen RIGHT OUTER JOIN Wiesenabschnitte ON Kulturen.Code = Wiesenabschnitte.Kulturcode) LEFT OUTER JOIN"
                             sSQL = sSQL & " Sorten ON Wiesenabschnitte.SortenCode = Sorten.Code) LEFT OUTER JOIN Wiesen ON Wiesenabschnitte.WiesenCode = Wiesen.Code)"
-                            sSQL = sSQL & " WHERE (Wiesenabschnitte.aktiv = " & irow & ") AND " & svorumnach & sWDSC
+                            sSQL = sSQL & " WHERE (Wiesenabschnitte.aktiv = " & nWahr & ") AND " & svorumnach & sWDSC
                             rs.Open(sSQL, conn, 0, 2)
                             If rs.EOF = False And rs.BOF = False Then
                                 Do
-                                    dummy1 += IstNullN(rs.Fields("Wassermenge").Value)
+                                    dWassermengeSumme += IstNullN(rs.Fields("Wassermenge").Value)
                                     rs.MoveNext()
                                 Loop Until rs.EOF = True
                                 rs.MoveFirst()
                                 Do
                                     SIDs = SIDs & IstNull(rs.Fields("Code").Value) & vbLf
-                                    If dummy1 <> 0 Then dHlWiese2 = dHlWiese / dummy1 Else dHlWiese2 = 0
-                                    svonnach = svonnach & (IstNullN(rs.Fields("Wassermenge").Value) * dHlWiese2) & vbLf
+                                    If dWassermengeSumme <> 0 Then dHlWiese2 = dHlWiese / dWassermengeSumme Else dHlWiese2 = 0
+                                    sWiesenabHl = sWiesenabHl & (IstNullN(rs.Fields("Wassermenge").Value) * dHlWiese2) & vbLf
                                     rs.MoveNext()
                                 Loop Until rs.EOF = True
                             End If
@@ -836,9 +834,9 @@ Public Class frmDiaWiesen
                     End If
                     If SIDs.Length > 0 Then
                         If IsNumeric(txtHl.Text) = True Then
-                            fBuchungen.SetWiesen(SIDs, txtHl.Text, mwert, svonnach)
+                            fBuchungen.SetWiesen(SIDs, txtHl.Text, mwert, sWiesenabHl)
                         Else
-                            fBuchungen.SetWiesen(SIDs, 0, mwert, svonnach)
+                            fBuchungen.SetWiesen(SIDs, 0, mwert, sWiesenabHl)
                         End If
                     End If
             End Select
@@ -951,20 +949,20 @@ Public Class frmDiaWiesen
         Dim rs As New ADODB.Recordset
         Dim row As Integer = 1
         Dim sSQL As String = ""
-        Dim irow As Integer = 1, dhl As Single = 0
+        Dim nWahr As Integer = 1, dhl As Single = 0
         sSQL = ""
-        If sAccess = 1 Then irow = -1 Else irow = 1
+        If sAccess = 1 Then nWahr = -1 Else nWahr = 1
         If sSort = "" Then
             sSQL = "SELECT Wiesen.Code, Wiesen.Wiesenname, SUM(Wiesenabschnitte.Wassermenge) AS Wiesenhl, sum(wiesenabschnitte.herbizidwassermenge) as Herbizidhl, Wiesen.Aktiv"
             sSQL = sSQL & " FROM (((Kulturen RIGHT OUTER JOIN"
             sSQL = sSQL & " Wiesenabschnitte ON Kulturen.Code = Wiesenabschnitte.KulturCode) LEFT OUTER JOIN"
             sSQL = sSQL & " Sorten ON Wiesenabschnitte.SortenCode = Sorten.Code) LEFT OUTER JOIN"
             sSQL = sSQL & " Wiesen ON Wiesenabschnitte.WiesenCode = Wiesen.Code)"
-            sSQL = sSQL & " WHERE (Wiesenabschnitte.aktiv = " & irow & ")"
+            sSQL = sSQL & " WHERE (Wiesenabschnitte.aktiv = " & nWahr & ")"
             sSQL = sSQL & " GROUP BY Wiesen.Wiesenname, Wiesen.Aktiv, Wiesen.Code"
             ' WHERE keeps active sections and HAVING keeps active meadows. Both use the same
             ' active value.
-            sSQL = sSQL & " HAVING(Wiesen.Aktiv = " & irow & ")"
+            sSQL = sSQL & " HAVING(Wiesen.Aktiv = " & nWahr & ")"
             sSQL = sSQL & " ORDER BY Wiesen.Wiesenname"
         Else
             sSQL = "SELECT Wiesen.Code, Wiesen.Wiesenname, Wiesen.grundstuecksnr, SUM(Wiesenabschnitte.Wassermenge) AS Wiesenhl, sum(wiesenabschnitte.herbizidwassermenge) as Herbizidhl, Wiesen.Aktiv"
@@ -972,9 +970,9 @@ Public Class frmDiaWiesen
             sSQL = sSQL & " Wiesenabschnitte ON Kulturen.Code = Wiesenabschnitte.KulturCode) LEFT OUTER JOIN"
             sSQL = sSQL & " Sorten ON Wiesenabschnitte.SortenCode = Sorten.Code) LEFT OUTER JOIN"
             sSQL = sSQL & " Wiesen ON Wiesenabschnitte.WiesenCode = Wiesen.Code)"
-            sSQL = sSQL & " WHERE (Wiesenabschnitte.aktiv = " & irow & ")"
+            sSQL = sSQL & " WHERE (Wiesenabschnitte.aktiv = " & nWahr & ")"
             sSQL = sSQL & " GROUP BY Wiesen.Wiesenname, Wiesen.Aktiv, Wiesen.Code, Wiesen.grundstuecksnr"
-            sSQL = sSQL & " HAVING(Wiesen.Aktiv = " & irow & ")"
+            sSQL = sSQL & " HAVING(Wiesen.Aktiv = " & nWahr & ")"
             sSQL = sSQL & " ORDER BY Wiesen.grundstuecksnr"
         End If
         grdWiesen.Rows.Count = 1
@@ -1015,18 +1013,18 @@ Public Class frmDiaWiesen
         Dim rs As New ADODB.Recordset
         Dim row As Integer = 1
         Dim sSQL As String = ""
-        Dim irow As Integer = 1, dHl As Single = 0
+        Dim nWahr As Integer = 1, dHl As Single = 0
         sSQL = ""
-        If sAccess = 1 Then irow = -1 Else irow = 1
+        If sAccess = 1 Then nWahr = -1 Else nWahr = 1
         If sSort = "" Then
             sSQL = "SELECT Wiesen.Code, Wiesen.Wiesenname, SUM(Wiesenabschnitte.Wassermenge) AS Wiesenhl, SUM(Wiesenabschnitte.herbizidWassermenge) AS herbizidhl, wiesenabschnitte.sortencode, Wiesen.Aktiv, Sorten.Sortenname"
             sSQL = sSQL & " FROM (((Kulturen RIGHT OUTER JOIN"
             sSQL = sSQL & " Wiesenabschnitte ON Kulturen.Code = Wiesenabschnitte.KulturCode) LEFT OUTER JOIN"
             sSQL = sSQL & " Sorten ON Wiesenabschnitte.SortenCode = Sorten.Code) LEFT OUTER JOIN"
             sSQL = sSQL & " Wiesen ON Wiesenabschnitte.WiesenCode = Wiesen.Code)"
-            sSQL = sSQL & " WHERE (Wiesenabschnitte.aktiv = " & irow & ")"
+            sSQL = sSQL & " WHERE (Wiesenabschnitte.aktiv = " & nWahr & ")"
             sSQL = sSQL & " GROUP BY Wiesen.Wiesenname, wiesenabschnitte.sortencode, Wiesen.Aktiv, Wiesen.Code, Sorten.Sortenname"
-            sSQL = sSQL & " HAVING(Wiesen.Aktiv = " & irow & ")"
+            sSQL = sSQL & " HAVING(Wiesen.Aktiv = " & nWahr & ")"
             sSQL = sSQL & " ORDER BY Wiesen.Wiesenname"
         Else
             sSQL = "SELECT Wiesen.Code, Wiesen.Wiesenname, SUM(Wiesenabschnitte.Wassermenge) AS Wiesenhl, SUM(Wiesenabschnitte.herbizidWassermenge) AS herbizidhl, wiesenabschnitte.sortencode, Wiesen.Aktiv, Sorten.Sortenname,Wiesen.grundstuecksnr"
@@ -1034,9 +1032,9 @@ Public Class frmDiaWiesen
             sSQL = sSQL & " Wiesenabschnitte ON Kulturen.Code = Wiesenabschnitte.KulturCode) LEFT OUTER JOIN"
             sSQL = sSQL & " Sorten ON Wiesenabschnitte.SortenCode = Sorten.Code) LEFT OUTER JOIN"
             sSQL = sSQL & " Wiesen ON Wiesenabschnitte.WiesenCode = Wiesen.Code)"
-            sSQL = sSQL & " WHERE (Wiesenabschnitte.aktiv = " & irow & ")"
+            sSQL = sSQL & " WHERE (Wiesenabschnitte.aktiv = " & nWahr & ")"
             sSQL = sSQL & " GROUP BY Wiesen.Wiesenname, wiesenabschnitte.sortencode, Wiesen.Aktiv, Wiesen.Code, Sorten.Sortenname, Wiesen.grundstuecksnr"
-            sSQL = sSQL & " HAVING(Wiesen.Aktiv = " & irow & ")"
+            sSQL = sSQL & " HAVING(Wiesen.Aktiv = " & nWahr & ")"
             sSQL = sSQL & " ORDER BY Wiesen.grundstuecksnr"
         End If
         grdWiesen.Rows.Count = 1

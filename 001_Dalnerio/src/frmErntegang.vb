@@ -82,7 +82,7 @@ Public Class frmErntegang
             Loop Until rsRes.EOF = True
             Me.grdResults.Focus()
             ' After a search the first result is loaded into the edit panel.
-            LoadBuchung(Me.grdResults(1, 0), Me.grdResults(1, 1))
+            LoadErntegang(Me.grdResults(1, 0), Me.grdResults(1, 1))
         End If
         rsRes.Close()
     End Sub
@@ -94,11 +94,11 @@ Public Class frmErntegang
 
         Dim rsData As ADODB.Recordset = New ADODB.Recordset
         Dim sSQL As String = ""
-        Dim i As Integer = 0
+        Dim nWahr As Integer = 0
         If sAccess = 1 Then
-            i = -1
+            nWahr = -1
         Else
-            i = 1
+            nWahr = 1
         End If
         cboFilterWiesenabschnitt.Items.Clear()
         cboFilterWiesenabschnitt.Items.Add(New mytxtItem("<<< Alle Wiesenabschnitte >>>", ""))
@@ -107,7 +107,7 @@ Public Class frmErntegang
         sSQL = sSQL & " FROM ((Wiesen INNER JOIN"
         sSQL = sSQL & " Wiesenabschnitte ON Wiesen.Code = Wiesenabschnitte.WiesenCode) INNER JOIN"
         sSQL = sSQL & " Sorten ON Wiesenabschnitte.SortenCode = Sorten.Code)"
-        sSQL = sSQL & " where (Wiesenabschnitte.aktiv = " & i & ")"
+        sSQL = sSQL & " where (Wiesenabschnitte.aktiv = " & nWahr & ")"
         sSQL = sSQL & " ORDER BY Wiesen.Wiesenname, Sorten.Sortenname"
 
         rsData.Open(sSQL, conn, 0, 1)
@@ -130,39 +130,39 @@ Public Class frmErntegang
     ''' Fills the edit panel and section grid for one run, identified by code and year. The panel is
     ''' enabled even when no run row matches.
     ''' </summary>
-    Private Sub LoadBuchung(ByVal sCode As String, ByVal nWnr As Integer)
+    Private Sub LoadErntegang(ByVal sCode As String, ByVal nWnr As Integer)
 
-        Dim rsBuchung As New ADODB.Recordset, rsWiesen As New ADODB.Recordset, nX As Integer = 1
+        Dim rsErntegang As New ADODB.Recordset, rsWiesen As New ADODB.Recordset, nX As Integer = 1
 
         clearfields()
         panMain.Enabled = True
         nLadeJahr = nWnr
 
-        rsBuchung.Open("Select * from erntegang where code ='" & Replace(sCode, "'", "''") & "' and wirtschaftsjahr = " & nWnr, conn, 0, 2)
-        If rsBuchung.EOF = False And rsBuchung.BOF = False Then
+        rsErntegang.Open("Select * from erntegang where code ='" & Replace(sCode, "'", "''") & "' and wirtschaftsjahr = " & nWnr, conn, 0, 2)
+        If rsErntegang.EOF = False And rsErntegang.BOF = False Then
 
-            Me.dtDatum.Value = CDate(rsBuchung.Fields("erstellungsdatum").Value)
-            Me.dtEndDatum.Value = CDate(rsBuchung.Fields("enddatum").Value)
-            Me.rchKommentar.Text = IstNull(rsBuchung.Fields("kommentar").Value)
-            Me.lblCode.Text = IstNull(rsBuchung.Fields("Code").Value)
+            Me.dtDatum.Value = CDate(rsErntegang.Fields("erstellungsdatum").Value)
+            Me.dtEndDatum.Value = CDate(rsErntegang.Fields("enddatum").Value)
+            Me.rchKommentar.Text = IstNull(rsErntegang.Fields("kommentar").Value)
+            Me.lblCode.Text = IstNull(rsErntegang.Fields("Code").Value)
         End If
-        rsBuchung.Close()
+        rsErntegang.Close()
 
-        rsBuchung.Open("SELECT * FROM erntegangwiesenabschnitte WHERE  code ='" & Replace(sCode, "'", "''") & "' AND Wirtschaftsjahr = " & nWnr, conn, 0, 1)
-        If rsBuchung.EOF = False And rsBuchung.BOF = False Then
+        rsErntegang.Open("SELECT * FROM erntegangwiesenabschnitte WHERE  code ='" & Replace(sCode, "'", "''") & "' AND Wirtschaftsjahr = " & nWnr, conn, 0, 1)
+        If rsErntegang.EOF = False And rsErntegang.BOF = False Then
             nX = 1
             Do
                 Me.grdWiesen.AddItem("")
-                Me.grdWiesen(nX, 0) = IstNull(rsBuchung.Fields("code").Value)
-                Me.grdWiesen(nX, 1) = IstNull(rsBuchung.Fields("wiesenabschnittcode").Value)
+                Me.grdWiesen(nX, 0) = IstNull(rsErntegang.Fields("code").Value)
+                Me.grdWiesen(nX, 1) = IstNull(rsErntegang.Fields("wiesenabschnittcode").Value)
                 AddDelPic(Me.grdWiesen, nX, 2)
 
                 nX = nX + 1
-                rsBuchung.MoveNext()
-            Loop Until rsBuchung.EOF = True
+                rsErntegang.MoveNext()
+            Loop Until rsErntegang.EOF = True
             AddDelPic(Me.grdWiesen, Me.grdWiesen.Rows.Count - 1, 2)
         End If
-        rsBuchung.Close()
+        rsErntegang.Close()
     End Sub
     Private Sub clearfields()
         Me.grdWiesen.Rows.Count = 1
@@ -187,7 +187,7 @@ Public Class frmErntegang
 
     Private Sub cmdSaveMassnahme_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSaveMassnahme.Click
 
-        Dim rsBuchung As New ADODB.Recordset, rsWiesen As New ADODB.Recordset, nX As Integer = 0, sZeile As String = ""
+        Dim rsErntegang As New ADODB.Recordset, rsWiesen As New ADODB.Recordset, nX As Integer = 0, sZeile As String = ""
         Dim nJahr As Integer = BuchungsJahr()
 
         ' A run without a code gets a new GUID here, so the save below inserts it.
@@ -210,17 +210,17 @@ Public Class frmErntegang
         ' An existing run is looked up by code and the year of the loaded run (or wnr for a new
         ' one). If no row matches, a new one is added, so the same code under another year becomes
         ' a separate row.
-        rsBuchung.Open("Select * from erntegang where code = '" & Replace(Me.lblCode.Text, "'", "''") & "' and wirtschaftsjahr =" & nJahr, conn, 0, 2)
-        If rsBuchung.EOF = True And rsBuchung.BOF = True Then
-            rsBuchung.AddNew()
+        rsErntegang.Open("Select * from erntegang where code = '" & Replace(Me.lblCode.Text, "'", "''") & "' and wirtschaftsjahr =" & nJahr, conn, 0, 2)
+        If rsErntegang.EOF = True And rsErntegang.BOF = True Then
+            rsErntegang.AddNew()
         End If
-        rsBuchung.Fields("Code").Value = Me.lblCode.Text
-        rsBuchung.Fields("Wirtschaftsjahr").Value = nJahr
-        rsBuchung.Fields("Erstellungsdatum").Value = Me.dtDatum.Value
-        rsBuchung.Fields("Enddatum").Value = Me.dtEndDatum.Value
-        rsBuchung.Fields("kommentar").Value = Me.rchKommentar.Text
-        rsBuchung.Update()
-        rsBuchung.Close()
+        rsErntegang.Fields("Code").Value = Me.lblCode.Text
+        rsErntegang.Fields("Wirtschaftsjahr").Value = nJahr
+        rsErntegang.Fields("Erstellungsdatum").Value = Me.dtDatum.Value
+        rsErntegang.Fields("Enddatum").Value = Me.dtEndDatum.Value
+        rsErntegang.Fields("kommentar").Value = Me.rchKommentar.Text
+        rsErntegang.Update()
+        rsErntegang.Close()
         nLadeJahr = nJahr
 
         ' Every section row of this run and year is deleted and then rewritten from the grid, so
@@ -313,7 +313,7 @@ Public Class frmErntegang
 
     Private Sub grdResults_AfterRowColChange(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.RangeEventArgs) Handles grdResults.AfterRowColChange
         If Me.grdResults.Row > 0 Then
-            LoadBuchung(Me.grdResults(Me.grdResults.Row, 0), Me.grdResults(Me.grdResults.Row, 1))
+            LoadErntegang(Me.grdResults(Me.grdResults.Row, 0), Me.grdResults(Me.grdResults.Row, 1))
         End If
     End Sub
 

@@ -187,7 +187,7 @@ Public Class frmWiesenabschnittgruppen
         Dim rsk As Recordset = New Recordset
         Dim sSql As String = ""
         Dim hlwert As Single = 0
-        Dim beregnung As Single = 0
+        Dim nAnteil As Single = 0
         Dim bewirtschaftung As String = "2"
 
         sSql = "SELECT Kulturen.Kulturname, Wiesenabschnitte.herbizidflaeche, Wiesenabschnitte.flaeche, Wiesenabschnitte.bruttoflaeche, Wiesenabschnitte.markflaeche, Wiesenabschnitte.Wassermenge, wiesenabschnitte.herbizidwassermenge, Wiesenabschnitte.Pflanzdatum, Wiesenabschnitte.Code,Sorten.Sortenname"
@@ -227,8 +227,8 @@ Public Class frmWiesenabschnittgruppen
             ' hlwert / hlcount. Example: hlwert 4, hlcount 20, gesamthl 30 gives a share of 20 and
             ' 6 hl. When gesamthl is 0, as from AfterEdit, the raw value is kept.
             If gesamthl > 0 Then
-                beregnung = (100 / (hlcount / hlwert))
-                hlwert = (gesamthl * beregnung) / 100
+                nAnteil = (100 / (hlcount / hlwert))
+                hlwert = (gesamthl * nAnteil) / 100
 
                 grdWiesen(nRow, 5) = hlwert
             Else
