@@ -337,7 +337,7 @@ Schleife:
 
 
         'Verbandcode eintragen 
-        Verbandcodeinsert(CStr(dtBuchungsDatum.Value), CStr(txtBuchungsNr.Text))
+        Verbandcodeinsert(CStr(dtBuchungsDatum.Value), txtBuchungsNr.Text)
 
         ' 20170215 Doppelte Wiesenabschnitte verhindern
         sSql = ""

@@ -376,7 +376,7 @@ Public Class frmDiaMittel
                 End If
                 ' A Zulassungsstatus of "3" colours columns 1 to 8 of the row red. Fertiliser mode
                 ' ("5") never gets this colouring.
-                If IstNull(rs.Fields("Zulassungsstatus").Value) = "3" And CStr(sStatus) <> "5" Then
+                If IstNull(rs.Fields("Zulassungsstatus").Value) = "3" And sStatus <> "5" Then
                     SetCellColor(grdMittel, nRow, 1, Color.Red, "Negativ")
                     SetCellColor(grdMittel, nRow, 2, Color.Red, "Negativ")
                     SetCellColor(grdMittel, nRow, 3, Color.Red, "Negativ")
