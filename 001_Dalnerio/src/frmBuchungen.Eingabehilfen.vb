@@ -54,16 +54,13 @@ Partial Public Class frmBuchungen
     Public Function hl_aufteilung(sNeuhl As Single, sAlthl As Single, w_hl As Single) As Single
 
         Dim auf As Single
-        Dim newkomasatz As Single
 
         ' auf is the plot's percentage of the old total, e.g. 100 of 400 gives 25. A new total of
         ' 600 then yields 600 / 100 * 25 = 150. A plot with zero water gets 0, and an all-zero
         ' total gives NaN.
         auf = 100 / (sAlthl / w_hl)
 
-        newkomasatz = sNeuhl / 100 * auf
-
-        Return newkomasatz
+        Return sNeuhl / 100 * auf
     End Function
 
 

@@ -411,9 +411,7 @@ Partial Public Class frmBuchungen
     End Sub
 
     Private Sub grdResults_BeforeRowColChange(sender As Object, e As RangeEventArgs) Handles grdResults.BeforeRowColChange
-        Dim bIsedited As Boolean
-        bIsedited = Isedited()
-        If bIsedited = False Then
+        If Isedited() = False Then
             ' Cancelling keeps the selection on the current row when Isedited returns False, so
             ' the change is not lost by moving away.
             e.Cancel = True
