@@ -86,7 +86,7 @@ Partial Public Class frmBuchungen
                 ' whether any excess exists.
                 rdr = GetDaten(sMengen)
                 LLSpritz.SetDataBinding(rdr)
-                LLSpritz.Print(0, 2, sAppPath & "\reports\maxdosiskontrollewirkstoff.lst", False, 512, 6, Me.Handle, "MaxDosisKonrolle Wirkstoffe", False, "")
+                LLSpritz.Print(0, LlProject.List, sAppPath & "\reports\maxdosiskontrollewirkstoff.lst", False, LlPrintMode.PrintModeDisplay, 6, Me.Handle, "MaxDosisKonrolle Wirkstoffe", False, "")
             Catch ex As ListLabelException
                 MessageBox.Show("Information: " & ex.Message & Chr(13) & Chr(10) & ex.StackTrace & Chr(13) & Chr(10), "Information",
                                     MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -149,7 +149,7 @@ Partial Public Class frmBuchungen
             Try
                 rdr = GetDaten(sMengen)
                 LLSpritz.SetDataBinding(rdr)
-                LLSpritz.Print(0, 2, sAppPath & "\reports\maxdosiskontrollemittelbruehe.lst", False, 512, 6, Me.Handle, "MaxDosisKonrolle/Hl Mittel", False, "")
+                LLSpritz.Print(0, LlProject.List, sAppPath & "\reports\maxdosiskontrollemittelbruehe.lst", False, LlPrintMode.PrintModeDisplay, 6, Me.Handle, "MaxDosisKonrolle/Hl Mittel", False, "")
             Catch ex As ListLabelException
                 MessageBox.Show("Information: " & ex.Message & Chr(13) & Chr(10) & ex.StackTrace & Chr(13) & Chr(10), "Information",
                                     MessageBoxButtons.OK, MessageBoxIcon.Information)

@@ -82,7 +82,7 @@ Partial Public Class frmWiesen
 
             rdr = GetDaten(wiesenabshnitte.ToString)
             LL.SetDataBinding(rdr)
-            LL.Print(0, evrilix.ListLabel13.LlProject.List, sAppPath & "\reports\Katasterdaten.lst", False, CType(4096, evrilix.ListLabel13.LlPrintMode), CType(6, evrilix.ListLabel13.LlBoxType), Me.Handle, "Katasterdaten", True, "")
+            LL.Print(0, evrilix.ListLabel13.LlProject.List, sAppPath & "\reports\Katasterdaten.lst", False, evrilix.ListLabel13.LlPrintMode.Preview, CType(6, evrilix.ListLabel13.LlBoxType), Me.Handle, "Katasterdaten", True, "")
 
         Catch ex As evrilix.ListLabel13.ListLabelException
             System.Windows.Forms.MessageBox.Show("Information: " & ex.Message & vbCrLf, "Information", _

@@ -86,7 +86,7 @@ Partial Public Class frmWiesen
             ' in every query bound to it.
             rdr = GetDaten(Sql)
             LL.SetDataBinding(rdr)
-            LL.Print(0, evrilix.ListLabel13.LlProject.List, sAppPath & "\reports\KatasterdatenBruehe.lst", False, CType(4096, evrilix.ListLabel13.LlPrintMode), evrilix.ListLabel13.LlBoxType.StandardWait, Me.Handle, "Ausdruck Katasterdaten Brühe", True, "")
+            LL.Print(0, evrilix.ListLabel13.LlProject.List, sAppPath & "\reports\KatasterdatenBruehe.lst", False, evrilix.ListLabel13.LlPrintMode.Preview, evrilix.ListLabel13.LlBoxType.StandardWait, Me.Handle, "Ausdruck Katasterdaten Brühe", True, "")
         Catch mye As evrilix.ListLabel13.ListLabelException
             ' Only ListLabelException is caught and shown. Any other exception leaves this
             ' handler.
