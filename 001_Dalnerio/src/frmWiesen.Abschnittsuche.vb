@@ -171,9 +171,8 @@ Partial Public Class frmWiesen
 
         ' Only the header row is kept. i starts at 1, so the first record lands in grid row 1.
         grdWiesenabschnittSuche.Rows.Count = 1
-        ' Cursor type 0 is forward-only and lock type 1 is read-only. The records are only read
-        ' once, in order.
-        rsWork.Open(xSQL, conn, 0, 1)
+        ' The records are only read once, in order.
+        rsWork.Open(xSQL, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
 
 
         ' EOF and BOF both true means no rows. In that case nothing is loaded or focused, but
@@ -190,7 +189,7 @@ Partial Public Class frmWiesen
                     ' The "Alle" query has no Sorten join, so each row looks up its variety
                     ' separately. When no variety matches the code, columns 0 to 2 of that row
                     ' turn red.
-                    rsSV.Open("Select * from sorten where code ='" & Replace(IstNull(rsWork.Fields("sortencode").Value), "'", "''") & "'", conn, 0, 3)
+                    rsSV.Open("Select * from sorten where code ='" & Replace(IstNull(rsWork.Fields("sortencode").Value), "'", "''") & "'", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockOptimistic)
                     If rsSV.EOF And rsSV.BOF Then
                         SetCellColor(grdWiesenabschnittSuche, i, 0, Color.Red, "Negativ")
                         SetCellColor(grdWiesenabschnittSuche, i, 1, Color.Red, "Negativ")
@@ -236,7 +235,7 @@ Partial Public Class frmWiesen
     ''' </summary>
     Private Sub LoadWiese(ByVal sCode As String)
         Dim rsWork As New ADODB.Recordset
-        rsWork.Open("SELECT * FROM Wiesen WHERE Code = '" & Replace(sCode, "'", "''") & "'", conn, 0, 1)
+        rsWork.Open("SELECT * FROM Wiesen WHERE Code = '" & Replace(sCode, "'", "''") & "'", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
         If Not rsWork.EOF And Not rsWork.BOF Then
             ' The label holds the table key. txtWiesenCode receives the plot number
             ' Grundstuecksnr, not the key.

@@ -9,8 +9,7 @@ Partial Public Class frmWiesen
         ' The parameter size must be at least 1, so an empty or Nothing value is sent as an empty
         ' string of size 1.
         cmd.Parameters.Append(cmd.CreateParameter("p1", ADODB.DataTypeEnum.adVarWChar, ADODB.ParameterDirectionEnum.adParamInput, Math.Max(1, value.Length), value))
-        ' Cursor type 0 is forward-only. lockType 2 is pessimistic locking and 3 is optimistic.
-        rs.Open(cmd, , 0, lockType)
+        rs.Open(cmd, , ADODB.CursorTypeEnum.adOpenForwardOnly, lockType)
     End Sub
 
     Private Sub SendWiesenabschnitte(ByVal sArt As String, ByVal code As String, ByVal wcode As String, ByVal fcode As String, ByVal scode As String, ByVal kcode As String, ByVal pfldatum As String, ByVal unterlage As String, baumform As String, anzbaum As String, reihenabstand As String, ByVal mfr As String, ByVal abstandmfr As String, ByVal nettoflaeche As String, ByVal bewaesserung As String, ByVal gesamtfl As String, ByVal pflanzabstand As String, ByVal verband As String, ByVal ncount As Integer, muem As Integer, uuid As String)
@@ -44,14 +43,14 @@ Partial Public Class frmWiesen
         ' hyphen only the part before it is kept. With none, the length is negative and Mid
         ' throws.
         Betriebscode = Mid(code, 1, CInt(ppos) + CInt(bpos) + 1)
-        OpenParamRecordset(myrs, "Select * from betriebe where mitgliednr = ?", Betriebscode, 2)
+        OpenParamRecordset(myrs, "Select * from betriebe where mitgliednr = ?", Betriebscode, ADODB.LockTypeEnum.adLockPessimistic)
         If Not myrs.EOF And Not myrs.BOF Then
             Betriebscode = myrs.Fields("code").Value
         Else
             Betriebscode = ""
         End If
         myrs.Close()
-        OpenParamRecordset(myrs, "select * from wiesen where grundstuecksnr = ?", wcode, 2)
+        OpenParamRecordset(myrs, "select * from wiesen where grundstuecksnr = ?", wcode, ADODB.LockTypeEnum.adLockPessimistic)
         If Not myrs.EOF And Not myrs.BOF Then
             wcode = myrs.Fields("code").Value
         Else
@@ -61,7 +60,7 @@ Partial Public Class frmWiesen
 
         'VOG-Code statt GARVIVO-Code verwenden wegen GARVIVO-Doppelbelegungen
         If verband = "VOG" Then
-            OpenParamRecordset(myrs, "select * from sorten where vogcode = ?", scode, 2)
+            OpenParamRecordset(myrs, "select * from sorten where vogcode = ?", scode, ADODB.LockTypeEnum.adLockPessimistic)
             If Not myrs.EOF And Not myrs.BOF Then
                 scode = myrs.Fields("code").Value
             Else
@@ -70,7 +69,7 @@ Partial Public Class frmWiesen
             myrs.Close()
         ElseIf verband = "GARVIVO" Then
             'GARVIVO immer mit GARVIVO-Code verwenden
-            OpenParamRecordset(myrs, "select * from sorten where verbandcode = ?", scode, 2)
+            OpenParamRecordset(myrs, "select * from sorten where verbandcode = ?", scode, ADODB.LockTypeEnum.adLockPessimistic)
             If Not myrs.EOF And Not myrs.BOF Then
                 scode = myrs.Fields("code").Value
             Else
@@ -78,14 +77,14 @@ Partial Public Class frmWiesen
             End If
             myrs.Close()
         End If
-        OpenParamRecordset(myrs, "select * from kulturen where verbandcode = ?", fcode, 2)
+        OpenParamRecordset(myrs, "select * from kulturen where verbandcode = ?", fcode, ADODB.LockTypeEnum.adLockPessimistic)
         If Not myrs.EOF And Not myrs.BOF Then
             fcode = myrs.Fields("code").Value
         Else
             fcode = ""
         End If
         myrs.Close()
-        OpenParamRecordset(myrs, "select * from klone where verbandcode = ?", kcode, 2)
+        OpenParamRecordset(myrs, "select * from klone where verbandcode = ?", kcode, ADODB.LockTypeEnum.adLockPessimistic)
         If Not myrs.EOF And Not myrs.BOF Then
             kcode = myrs.Fields("code").Value
         Else
@@ -105,7 +104,7 @@ Partial Public Class frmWiesen
         ' Update mode only changes existing sections. When no row matches, nothing is written.
         ' Meadow code, spacings and water amounts keep their stored values.
         If sArt = "Akt" Then
-            OpenParamRecordset(myrs, "Select * from wiesenabschnitte where verbandcode = ?", SearchCode, 3)
+            OpenParamRecordset(myrs, "Select * from wiesenabschnitte where verbandcode = ?", SearchCode, ADODB.LockTypeEnum.adLockOptimistic)
             If Not myrs.EOF And Not myrs.BOF Then
                 myrs.Fields("meereshoehe").Value = muem
                 myrs.Fields("UUID").Value = uuid
@@ -136,7 +135,7 @@ Partial Public Class frmWiesen
             myrs.Close()
 
         Else
-            OpenParamRecordset(myrs, "Select * from wiesenabschnitte where verbandcode = ?", SearchCode, 3)
+            OpenParamRecordset(myrs, "Select * from wiesenabschnitte where verbandcode = ?", SearchCode, ADODB.LockTypeEnum.adLockOptimistic)
 
             ' A new row is added only when no section has this association code. Otherwise the
             ' first matching row is overwritten.
@@ -215,7 +214,7 @@ Partial Public Class frmWiesen
         Dim myrs As New ADODB.Recordset
         Dim strParz As String = ""
         Dim strKG As String = ""
-        myrs.Open("select * from dwlwiesen", conn, 0, 2)
+        myrs.Open("select * from dwlwiesen", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         If Not myrs.EOF And Not myrs.BOF Then
             Do
                 strParz = GetParznrWiese(myrs.Fields("code").Value)
@@ -232,7 +231,7 @@ Partial Public Class frmWiesen
     Private Function GetParznrWiese(ByVal code As String) As String
         Dim myrs As New ADODB.Recordset
         Dim strParznr As String = ""
-        OpenParamRecordset(myrs, "Select * from grundparzellen where wiesencode = ?", code, 2)
+        OpenParamRecordset(myrs, "Select * from grundparzellen where wiesencode = ?", code, ADODB.LockTypeEnum.adLockPessimistic)
         If Not myrs.EOF And Not myrs.BOF Then
             Do
                 strParznr = strParznr & "; " & myrs.Fields("parzellnr").Value
@@ -248,7 +247,7 @@ Partial Public Class frmWiesen
     Private Function GetKGWiese(ByVal code As String) As String
         Dim myrs As New ADODB.Recordset
         Dim strKG As String = ""
-        OpenParamRecordset(myrs, "Select * from grundparzellen where wiesencode = ?", code, 2)
+        OpenParamRecordset(myrs, "Select * from grundparzellen where wiesencode = ?", code, ADODB.LockTypeEnum.adLockPessimistic)
         If Not myrs.EOF And Not myrs.BOF Then
             ' Only the first parcel's cadastral name is used.
             strKG = myrs.Fields("kgbez").Value
@@ -287,7 +286,7 @@ Partial Public Class frmWiesen
         Dim myrs As New ADODB.Recordset
         Dim ldblGesamtWLNfl As Double = 0
         Dim ldblNetto As Double = 0
-        myrs.Open("select * from dwlwiesenabschnitte", conn, 0, 2)
+        myrs.Open("select * from dwlwiesenabschnitte", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         If Not myrs.EOF And Not myrs.BOF Then
             Do
                 ldblGesamtWLNfl = 0

@@ -32,7 +32,7 @@ Partial Public Class frmWiesen
 
         'Betriebscode raussuchen
         'betriebscode testen
-        tmpRec.Open("Select * from betriebe where mitgliednr = '" + Replace(bcode, "'", "''") + "'", conn, 0, 2)
+        tmpRec.Open("Select * from betriebe where mitgliednr = '" + Replace(bcode, "'", "''") + "'", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
 
         If Not tmpRec.EOF And Not tmpRec.BOF Then
             bString = CStr(tmpRec.Fields("code").Value)
@@ -44,12 +44,12 @@ Partial Public Class frmWiesen
 
         'wiesencode raussuchen
         'wiesencode testen
-        tmpRec.Open("Select * from wiesen where grundstuecksnr ='" & Replace(wcode, "'", "''") & "'", conn, 0, 2)
+        tmpRec.Open("Select * from wiesen where grundstuecksnr ='" & Replace(wcode, "'", "''") & "'", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         If Not tmpRec.EOF And Not tmpRec.BOF Then
             wiCode = CStr(tmpRec.Fields("code").Value)
         Else
             wiesenhinzufuegen(wcode)
-            tmpRec2.Open("Select * from wiesen where grundstuecksnr ='" & Replace(wcode, "'", "''") & "'", conn, 0, 2)
+            tmpRec2.Open("Select * from wiesen where grundstuecksnr ='" & Replace(wcode, "'", "''") & "'", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
             If Not tmpRec2.EOF And Not tmpRec2.BOF Then
                 wiCode = CStr(tmpRec2.Fields("code").Value)
             End If
@@ -61,14 +61,14 @@ Partial Public Class frmWiesen
         'kulturcode testen
 
         'Kulturcode  testen
-        tmpRec.Open("Select * from kulturen where verbandcode ='" + Replace(kcode, "'", "''") + "'", conn, 0, 2)
+        tmpRec.Open("Select * from kulturen where verbandcode ='" + Replace(kcode, "'", "''") + "'", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         If Not tmpRec.EOF And Not tmpRec.BOF Then
             kString = CStr(tmpRec.Fields("code").Value)
         Else
             ' The crop is added before the variety lookup because Sortenhinzufuegen only adds a
             ' variety whose crop already exists in kulturen.
             Kulturenhinzufuegen(kcode)
-            tmpRec2.Open("Select * from kulturen where verbandcode ='" + Replace(kcode, "'", "''") + "'", conn, 0, 2)
+            tmpRec2.Open("Select * from kulturen where verbandcode ='" + Replace(kcode, "'", "''") + "'", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
             If Not tmpRec2.EOF And Not tmpRec2.BOF Then
                 kString = CStr(tmpRec2.Fields("code").Value)
             End If
@@ -77,12 +77,12 @@ Partial Public Class frmWiesen
         tmpRec.Close()
 
         'Sortencode testen
-        tmpRec.Open("Select * from sorten where verbandcode ='" + Replace(SortCode, "'", "''") + "'", conn, 0, 2)
+        tmpRec.Open("Select * from sorten where verbandcode ='" + Replace(SortCode, "'", "''") + "'", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         If Not tmpRec.EOF And Not tmpRec.BOF Then
             sCode = CStr(tmpRec.Fields("code").Value)
         Else
             Sortenhinzufuegen(SortCode)
-            tmpRec2.Open("Select * from sorten where verbandcode ='" + Replace(SortCode, "'", "''") + "'", conn, 0, 2)
+            tmpRec2.Open("Select * from sorten where verbandcode ='" + Replace(SortCode, "'", "''") + "'", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
             If Not tmpRec2.EOF And Not tmpRec2.BOF Then
                 sCode = CStr(tmpRec2.Fields("code").Value)
             End If
@@ -92,7 +92,7 @@ Partial Public Class frmWiesen
         ' A variety not found by its association code is tried once more by vogcode. This happens
         ' after any attempt to add it from the download.
         If sCode = "" Then
-            tmpRec.Open("Select * from sorten where vogcode ='" + Replace(SortCode, "'", "''") + "'", conn, 0, 2)
+            tmpRec.Open("Select * from sorten where vogcode ='" + Replace(SortCode, "'", "''") + "'", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
             If Not tmpRec.EOF And Not tmpRec.BOF Then
                 sCode = CStr(tmpRec.Fields("code").Value)
             End If
@@ -109,7 +109,7 @@ Partial Public Class frmWiesen
             Return False
         End If
         'Code testen ob er bereits vorhanden ist
-        tmpRec.Open("select * from wiesenabschnitte where verbandcode ='" + Replace(Code, "'", "''") + "'", conn, 0, 2)
+        tmpRec.Open("select * from wiesenabschnitte where verbandcode ='" + Replace(Code, "'", "''") + "'", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         If Not tmpRec.EOF And Not tmpRec.BOF Then
             tmpRec.Close()
             ' Sync runs skip the dialog, but they still return False for a duplicate association
@@ -184,12 +184,12 @@ Partial Public Class frmWiesen
         Dim kName As String = ""
         kString = ""
         kName = ""
-        kulturenRec.Open("Select * from kulturen where Verbandcode = '" & Replace(kcode, "'", "''") & "'", conn, 0, 3)
+        kulturenRec.Open("Select * from kulturen where Verbandcode = '" & Replace(kcode, "'", "''") & "'", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockOptimistic)
         If Not kulturenRec.EOF And Not kulturenRec.BOF Then
             kulturenRec.Close()
         Else
             kulturenRec.Close()
-            kulturenRec.Open("select * from dwlfrucht where code ='" & Replace(kcode, "'", "''") & "'", conn, 0, 2)
+            kulturenRec.Open("select * from dwlfrucht where code ='" & Replace(kcode, "'", "''") & "'", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
             If Not kulturenRec.EOF And Not kulturenRec.BOF Then
                 kString = CStr(kulturenRec.Fields("Code").Value)
                 kName = CStr(kulturenRec.Fields("bezeichnung").Value)
@@ -198,7 +198,7 @@ Partial Public Class frmWiesen
                 Exit Sub
             End If
             kulturenRec.Close()
-            kulturenRec.Open("Select * from kulturen", conn, 0, 3)
+            kulturenRec.Open("Select * from kulturen", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockOptimistic)
 
             kulturenRec.AddNew()
             kulturenRec.Fields("code").Value = CreateGUID()
@@ -223,12 +223,12 @@ Partial Public Class frmWiesen
         sString = ""
         sName = ""
         kulString = ""
-        sortenRec.Open("Select * from sorten where Verbandcode = '" & Replace(scode, "'", "''") & "'", conn, 0, 3)
+        sortenRec.Open("Select * from sorten where Verbandcode = '" & Replace(scode, "'", "''") & "'", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockOptimistic)
         If Not sortenRec.EOF And Not sortenRec.BOF Then
             sortenRec.Close()
         Else
             sortenRec.Close()
-            sortenRec.Open("select * from dwlsorte where code ='" & Replace(scode, "'", "''") & "'", conn, 0, 2)
+            sortenRec.Open("select * from dwlsorte where code ='" & Replace(scode, "'", "''") & "'", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
             If Not sortenRec.EOF And Not sortenRec.BOF Then
                 sString = CStr(sortenRec.Fields("Code").Value)
                 sName = CStr(sortenRec.Fields("bezeichnung").Value)
@@ -238,7 +238,7 @@ Partial Public Class frmWiesen
                 Exit Sub
             End If
             sortenRec.Close()
-            sortenRec.Open("Select * from kulturen where verbandcode='" & Replace(kulString, "'", "''") & "'", conn, 0, 3)
+            sortenRec.Open("Select * from kulturen where verbandcode='" & Replace(kulString, "'", "''") & "'", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockOptimistic)
             If Not sortenRec.EOF And Not sortenRec.BOF Then
                 ' The variety stores the local crop code, not the downloaded fruit code.
                 kulString = CStr(sortenRec.Fields("code").Value)
@@ -247,7 +247,7 @@ Partial Public Class frmWiesen
                 Exit Sub
             End If
             sortenRec.Close()
-            sortenRec.Open("Select * from sorten", conn, 0, 3)
+            sortenRec.Open("Select * from sorten", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockOptimistic)
 
             sortenRec.AddNew()
             sortenRec.Fields("code").Value = CreateGUID()
@@ -296,7 +296,7 @@ Partial Public Class frmWiesen
         End If
         If Not bcode = "" Then
 
-            dwlrec.Open("Select * from betriebe where code ='" & Replace(bcode, "'", "''") & "'", conn, 0, 3)
+            dwlrec.Open("Select * from betriebe where code ='" & Replace(bcode, "'", "''") & "'", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockOptimistic)
             If Not dwlrec.EOF And Not dwlrec.BOF Then
                 betriebsnr = IstNull(dwlrec.Fields("mitgliednr").Value)
             End If
@@ -325,7 +325,7 @@ Partial Public Class frmWiesen
         ' This keeps only the header row, so data rows start at index 1, matching lngZ.
         grdVergleichDownload.Rows.Count = 1
 
-        dwlrec.Open(sql, conn, 0, 2)
+        dwlrec.Open(sql, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         If Not dwlrec.EOF And Not dwlrec.BOF Then
             Do
                 grdVergleichDownload.AddItem("")

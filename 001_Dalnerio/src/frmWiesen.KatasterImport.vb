@@ -122,7 +122,7 @@ Partial Public Class frmWiesen
         ' no record. The credentials then stay empty and the check below ends the method.
         sql = sql + " WHERE (Betriebe.Aktiv = " & stat & ") AND (Betriebe.Code = '" & Replace(sBetrieb, "'", "''") & "')"
 
-        rst.Open(sql, conn, 0, 2)
+        rst.Open(sql, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
 
         If Not rst.EOF And Not rst.BOF Then
             dwlUsername = IstNull(rst("dwlusername").Value)
@@ -196,9 +196,8 @@ Partial Public Class frmWiesen
 
     Public Sub GrundparzellenImport(ByVal sCode As String)
         Dim rst As New ADODB.Recordset
-        ' Cursor type 0 is forward-only and lock type 2 is pessimistic. The rows are only read in
-        ' order here.
-        rst.Open("select * from dwlgrundparzellen", conn, 0, 2)
+        ' The rows are only read in order here.
+        rst.Open("select * from dwlgrundparzellen", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
 
         If Not rst.EOF And Not rst.BOF Then
             Do While Not rst.EOF
@@ -218,9 +217,9 @@ Partial Public Class frmWiesen
     Private Sub SendGrundparzellen(ByVal parznr As String, ByVal kgnr As String, ByVal kgbez As String, ByVal parzflaeche As String, ByVal wnrCode As String)
         Dim rst As New ADODB.Recordset
 
-        ' Lock type 3 (optimistic) allows AddNew and Update on this recordset. A parcel is matched
+        ' The optimistic lock allows AddNew and Update on this recordset. A parcel is matched
         ' on parcel number plus meadow code.
-        rst.Open("Select * from grundparzellen where parzellnr = '" & Replace(parznr, "'", "''") & "' and wiesencode = '" & Replace(wnrCode, "'", "''") & "'", conn, 0, 3)
+        rst.Open("Select * from grundparzellen where parzellnr = '" & Replace(parznr, "'", "''") & "' and wiesencode = '" & Replace(wnrCode, "'", "''") & "'", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockOptimistic)
 
         ' An empty result means a new parcel, which gets a fresh GUID. An existing parcel keeps
         ' its Code and has the remaining fields overwritten.
@@ -250,7 +249,7 @@ Partial Public Class frmWiesen
         Dim sparzCodes = ""
         Dim skgCodes = ""
 
-        rst.Open("select * from dwlwiesen", conn, 0, 2)
+        rst.Open("select * from dwlwiesen", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
 
         If Not rst.EOF And Not rst.BOF Then
             Do While Not rst.EOF
@@ -276,7 +275,7 @@ Partial Public Class frmWiesen
         ' "Akt" only updates a meadow that already exists under this grundstuecksnr. Without a
         ' match nothing is written. Gesamtflaeche is written as passed, without IstNullN.
         If art = "Akt" Then
-            rst.Open("Select * from wiesen where grundstuecksnr = '" & Replace(code, "'", "''") & "'", conn, 0, 3)
+            rst.Open("Select * from wiesen where grundstuecksnr = '" & Replace(code, "'", "''") & "'", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockOptimistic)
             If Not rst.EOF And Not rst.BOF Then
                 rst.Fields("grundstuecksnr").Value = code
                 rst.Fields("Gesamtflaeche").Value = gflaeche
@@ -291,7 +290,7 @@ Partial Public Class frmWiesen
             End If
         Else
             ' Every other art adds or updates a row.
-            rst.Open("Select * from wiesen where grundstuecksnr ='" & Replace(code, "'", "''") & "'", conn, 0, 3)
+            rst.Open("Select * from wiesen where grundstuecksnr ='" & Replace(code, "'", "''") & "'", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockOptimistic)
             If rst.EOF And rst.BOF Then
                 rst.AddNew()
             End If
@@ -323,7 +322,7 @@ Partial Public Class frmWiesen
         Dim strLW = ""
         Dim strA = ""
 
-        rst.Open("select * from dwlwiesenabschnitte", conn, 0, 2)
+        rst.Open("select * from dwlwiesenabschnitte", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
 
         If Not rst.EOF And Not rst.BOF Then
             Do While Not rst.EOF

@@ -82,9 +82,8 @@ Partial Public Class frmWiesen
         ' Drawing is switched off while the rows are added and switched back on after the loop.
         grdUploadWiesenabschnitte.Redraw = False
 
-        ' 0 and 1 are adOpenForwardOnly and adLockReadOnly, so the rows can only be read once, in
-        ' order.
-        rsWiesenabschnitte.Open(sSQL, conn, 0, 1)
+        ' The rows can only be read once, in order.
+        rsWiesenabschnitte.Open(sSQL, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
         ' Both EOF and BOF are true only for an empty result. In that case the grid keeps just its
         ' header row.
         If rsWiesenabschnitte.EOF = False And rsWiesenabschnitte.BOF = False Then

@@ -16,7 +16,7 @@ Partial Public Class frmWiesen
         SqlString &= " FROM ((dwlWiesen INNER JOIN"
         SqlString &= " dwlWiesenabschnitte ON dwlWiesen.Code = dwlWiesenabschnitte.Wiesencode) INNER JOIN"
         SqlString &= " dwlSorte ON dwlWiesenabschnitte.Sortecode = dwlSorte.Code) order by dwlwiesen.wiesenname, dwlsorte.Bezeichnung, dwlWiesenabschnitte.Pflanzdatum"
-        rs.Open(SqlString, conn, 0, 1)
+        rs.Open(SqlString, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
         If Not rs.EOF And Not rs.BOF Then
             Do While Not rs.EOF
                 ' Built as name/variety/planting date - net area m² / Vcode: code, e.g.
@@ -56,7 +56,7 @@ Partial Public Class frmWiesen
         For iCount = 1 To grdWiesenabschnittSuche.Rows.Count - 1
             ' Sections whose aktiv flag differs from the checkbox add nothing to the total. Column
             ' 0 of the section grid holds the section code.
-            rs.Open("Select * from wiesenabschnitte where aktiv = " & lAktiv & " and Code ='" & Replace(grdWiesenabschnittSuche(iCount, 0) & "", "'", "''") & "'", conn, 0, 3)
+            rs.Open("Select * from wiesenabschnitte where aktiv = " & lAktiv & " and Code ='" & Replace(grdWiesenabschnittSuche(iCount, 0) & "", "'", "''") & "'", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockOptimistic)
             If Not rs.EOF And Not rs.BOF Then
                 Do While Not rs.EOF
                     decWiesenabschnittBruttoflaeche = decWiesenabschnittBruttoflaeche + IstNullN(rs.Fields("bruttoflaeche").Value)
@@ -68,7 +68,7 @@ Partial Public Class frmWiesen
 
         For iCount = 1 To grdWiesenabschnittSuche.Rows.Count - 1
             ' Same lookup as above, but it sums flaeche instead of bruttoflaeche.
-            rs.Open("Select * from wiesenabschnitte where aktiv = " & lAktiv & " and Code ='" & Replace(grdWiesenabschnittSuche(iCount, 0) & "", "'", "''") & "'", conn, 0, 3)
+            rs.Open("Select * from wiesenabschnitte where aktiv = " & lAktiv & " and Code ='" & Replace(grdWiesenabschnittSuche(iCount, 0) & "", "'", "''") & "'", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockOptimistic)
             If Not rs.EOF And Not rs.BOF Then
                 Do While Not rs.EOF
                     decWiesenabschnittFlaeche = decWiesenabschnittFlaeche + IstNullN(rs.Fields("flaeche").Value)
@@ -120,7 +120,7 @@ Partial Public Class frmWiesen
         ' Keeps only the header row. iCount starts at 1 so it matches the row index each AddItem
         ' creates.
         grdParzellen.Rows.Count = 1
-        rs.Open("SELECT * FROM Grundparzellen ORDER BY Parzellnr", conn, 0, 1)
+        rs.Open("SELECT * FROM Grundparzellen ORDER BY Parzellnr", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
         If Not rs.EOF And Not rs.BOF Then
             Do While Not rs.EOF
                 grdParzellen.AddItem("")
@@ -150,9 +150,8 @@ Partial Public Class frmWiesen
             If grdParzellen(iRow, 0) = "" Then
                 grdParzellen(iRow, 0) = CreateGUID()
             End If
-            ' Cursor type 0 is forward-only and lock type 2 is pessimistic, because this recordset
-            ' is written back with Update.
-            rs.Open("SELECT * FROM Grundparzellen WHERE Code = '" & Replace(grdParzellen(iRow, 0) & "", "'", "''") & "'", conn, 0, 2)
+            ' The lock is pessimistic because this recordset is written back with Update.
+            rs.Open("SELECT * FROM Grundparzellen WHERE Code = '" & Replace(grdParzellen(iRow, 0) & "", "'", "''") & "'", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
             ' EOF and BOF both true means no record has this code.
             If rs.EOF And rs.BOF Then rs.AddNew()
             rs.Fields("Code").Value = grdParzellen(iRow, 0)
@@ -228,7 +227,7 @@ Partial Public Class frmWiesen
         End If
 
         grdWiesenSuche.Rows.Count = 1
-        rs.Open(SqlString, conn, 0, 1)
+        rs.Open(SqlString, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
         If Not rs.EOF And Not rs.BOF Then
             Do While Not rs.EOF
                 grdWiesenSuche.AddItem("")
