@@ -63,9 +63,9 @@ Partial Public Class frmBuchungen
             sqlstring = sqlstring & " (dateadd(d, Mittel.Karenzzeit + 1, Buchung.Buchungsdatum) > BluehErnteBeginn.Erntebeginn AND (BluehErnteBeginn.Erntebeginn <> ''))"
             sqlstring = sqlstring & " order by wiesen.wiesenname, sorten.sortenname, wiesenabschnitte.pflanzdatum, dateadd(d, Mittel.Karenzzeit + 1, Buchung.Buchungsdatum) Desc"
         End If
-        ' The recordset only tests whether any row exists. Cursor type 0 is forward-only, which is
-        ' enough for EOF/BOF. The same SQL runs again through GetDaten for the report.
-        RSmittel.Open(sqlstring, conn, 0, ADODB.LockTypeEnum.adLockPessimistic)
+        ' The recordset only tests whether any row exists. A forward-only cursor is enough for
+        ' EOF/BOF. The same SQL runs again through GetDaten for the report.
+        RSmittel.Open(sqlstring, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         ' A recordset that is both EOF and BOF has no rows. Only then is the all-clear message
         ' shown.
         If RSmittel.EOF And RSmittel.BOF Then
@@ -120,7 +120,7 @@ Partial Public Class frmBuchungen
         sSQL_Mittel = sSQL_Mittel & " HAVING (COUNT(BuchungMittel.Code) > Mittel.maxbehandlung)"
         sSQL_Mittel = sSQL_Mittel & " ORDER BY Wiesen.Wiesenname, Sorten.Sortenname, Mittel.Bezeichnung"
 
-        RSmittel.Open(sSQL_Mittel, conn, 0, ADODB.LockTypeEnum.adLockPessimistic)
+        RSmittel.Open(sSQL_Mittel, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         If RSmittel.EOF And RSmittel.BOF Then
             MsgBox("Keine Überschreitungen der Einsatzhäufigkeit vorhanden !", MsgBoxStyle.Information, "Überschreitung der Einsatzhäufigkeit")
             RSmittel.Close()
@@ -286,7 +286,7 @@ Partial Public Class frmBuchungen
         sSQL_Globalgap = sSQL_Globalgap & " Wiesenabschnitte.Meereshoehe = 0)"
 
         ' This is only a warning; the remaining checks still run.
-        RSmittel.Open(sSQL_Globalgap, conn, 0, ADODB.LockTypeEnum.adLockOptimistic)
+        RSmittel.Open(sSQL_Globalgap, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockOptimistic)
         If RSmittel.EOF = False And RSmittel.BOF = False Then
             MsgBox("Es gibt Globalgap-Wiesenabschnitte in den Stammdaten, welche keine Angabe über die 'Meereshöhe' aufweisen, dies ist für die Kontrollen aber zwingend erforderlich !", MsgBoxStyle.Critical, "Keine Meereshöhe bei den Wiesenabschnitten")
         End If
@@ -310,7 +310,7 @@ Partial Public Class frmBuchungen
         sSQL_Globalgap = sSQL_Globalgap & " WHERE (Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (Bluehbeginn IS NULL OR"
         sSQL_Globalgap = sSQL_Globalgap & " Bluehbeginn = '')"
 
-        RSmittel.Open(sSQL_Globalgap, conn, 0, ADODB.LockTypeEnum.adLockOptimistic)
+        RSmittel.Open(sSQL_Globalgap, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockOptimistic)
         ' If any section of the year has no blossom start, all remaining blossom-period checks are
         ' skipped and only this message is shown.
         If RSmittel.EOF = False And RSmittel.BOF = False Then
@@ -324,7 +324,7 @@ Partial Public Class frmBuchungen
             sSQL_Globalgap = sSQL_Globalgap & " FROM BluehErnteBeginn"
             sSQL_Globalgap = sSQL_Globalgap & " WHERE (Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (Bluehbeginn <> '')"
 
-            RSmittel.Open(sSQL_Globalgap, conn, 0, ADODB.LockTypeEnum.adLockOptimistic)
+            RSmittel.Open(sSQL_Globalgap, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockOptimistic)
             ' Do ... Loop While runs its body before testing EOF, so this guard keeps MoveNext and
             ' Fields off an empty recordset.
             If RSmittel.EOF = False And RSmittel.BOF = False Then
@@ -394,7 +394,7 @@ Partial Public Class frmBuchungen
 
         sSQL_Mittel = maxdosis_sql("pflproanw", "", dtFilterVon.Value, dtFilterBis.Value, "", CInt(Val(txtBuchungsNr.Text)), chkGap.Checked)
 
-        RSmittel.Open(sSQL_Mittel, conn, 0, ADODB.LockTypeEnum.adLockPessimistic)
+        RSmittel.Open(sSQL_Mittel, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         If RSmittel.EOF And RSmittel.BOF Then
             ' The text is only set when nothing was found, and it is shown after the If block.
             sMaxDosis = "Keine Überschreitungen der Maximaldosis pro Anwendung/Ha bei den Behandlungen vorhanden !" & Chr(13) & Chr(10)

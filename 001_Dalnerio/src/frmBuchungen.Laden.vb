@@ -26,7 +26,7 @@ Partial Public Class frmBuchungen
 
         'Buchung laden
         recBuchung.Open("SELECT * FROM Buchung WHERE  Buchungsnr =" & sBuchungsnr & " AND Wirtschaftsjahr = " &
-                        nWirtschaftsjahr, conn, 0, 1)
+                        nWirtschaftsjahr, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
         ' Without a matching booking all child grids stay empty and the panel is locked against
         ' input.
         If Not recBuchung.EOF And Not recBuchung.BOF Then
@@ -74,7 +74,7 @@ Partial Public Class frmBuchungen
 
             'Wiesen laden
             recParent.Open("SELECT * FROM BuchungWiesenabschnitte WHERE  Buchungsnr =" & sBuchungsnr &
-                           " AND Wirtschaftsjahr = " & nWirtschaftsjahr & " ORDER BY Zeile", conn, 0, 1)
+                           " AND Wirtschaftsjahr = " & nWirtschaftsjahr & " ORDER BY Zeile", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
             ' Do ... Loop Until runs its body at least once, so the EOF/BOF check has to come
             ' first or an empty result would be read.
             If Not recParent.EOF And Not recParent.BOF Then
@@ -116,7 +116,7 @@ Partial Public Class frmBuchungen
 
             'Personen laden
             recParent.Open("SELECT * FROM BuchungPersonen WHERE  Buchungsnr =" & sBuchungsnr & " AND Wirtschaftsjahr = " &
-                           nWirtschaftsjahr & " ORDER BY Zeile", conn, 0, 1)
+                           nWirtschaftsjahr & " ORDER BY Zeile", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
             If Not recParent.EOF And Not recParent.BOF Then
                 nCount = 1
                 Do
@@ -137,7 +137,7 @@ Partial Public Class frmBuchungen
 
             'Maschinen laden
             recParent.Open("SELECT * FROM BuchungMaschinen WHERE  Buchungsnr =" & sBuchungsnr & " AND Wirtschaftsjahr = " &
-                           nWirtschaftsjahr & " ORDER BY Zeile", conn, 0, 1)
+                           nWirtschaftsjahr & " ORDER BY Zeile", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
             If Not recParent.EOF And Not recParent.BOF Then
                 nCount = 1
                 ' Cuts the machine grid back to its header row, so that row index nCount lines up
@@ -164,7 +164,7 @@ Partial Public Class frmBuchungen
             nMenge_ha = 0
 
             recParent.Open("SELECT * FROM BuchungMittel WHERE  Buchungsnr =" & sBuchungsnr & " AND Wirtschaftsjahr = " &
-                           nWirtschaftsjahr & " ORDER BY Zeile", conn, 0, 1)
+                           nWirtschaftsjahr & " ORDER BY Zeile", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
             If Not recParent.EOF And Not recParent.BOF Then
                 nCount = 1
                 Do
@@ -203,7 +203,7 @@ Partial Public Class frmBuchungen
 
             'Material laden
             recParent.Open("SELECT * FROM BuchungMaterial WHERE  Buchungsnr =" & sBuchungsnr & " AND Wirtschaftsjahr = " &
-                           nWirtschaftsjahr & " ORDER BY Zeile", conn, 0, 1)
+                           nWirtschaftsjahr & " ORDER BY Zeile", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
             If Not recParent.EOF And Not recParent.BOF Then
                 nCount = 1
                 Do

@@ -15,7 +15,7 @@ Partial Public Class frmBuchungen
 
         rstKontrolle.Open(sMengen, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         If Not rstKontrolle.EOF And Not rstKontrolle.BOF Then
-            rstResult.Open("Select * from mengencheck", conn, 2, 3)
+            rstResult.Open("Select * from mengencheck", conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
             Do While Not rstKontrolle.EOF
                 rstResult.AddNew()
                 rstResult.Fields("code").Value = rstKontrolle.Fields("code").Value
@@ -45,7 +45,7 @@ Partial Public Class frmBuchungen
 
         ' Second pass over the scratch table: units whose first letter is M or G, in either case,
         ' are divided by 1000, so 500 becomes 0.5 before the per-hectare sums are built.
-        rstResult.Open("Select * from mengencheck", conn, 2, 3)
+        rstResult.Open("Select * from mengencheck", conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
         If Not rstResult.EOF And Not rstResult.BOF Then
             Do While Not rstResult.EOF
                 If UCase(Mid(rstResult.Fields("einheit").Value, 1, 1)) = "M" Or UCase(Mid(rstResult.Fields("einheit").Value, 1, 1)) = "G" Then
@@ -109,7 +109,7 @@ Partial Public Class frmBuchungen
 
         rstKontrolle.Open(sMengen, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         If Not rstKontrolle.EOF And Not rstKontrolle.BOF Then
-            rstResult.Open("Select * from mengencheck", conn, 2, 3)
+            rstResult.Open("Select * from mengencheck", conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
             Do While Not rstKontrolle.EOF
                 rstResult.AddNew()
                 rstResult.Fields("code").Value = rstKontrolle.Fields("code").Value
@@ -173,7 +173,7 @@ Partial Public Class frmBuchungen
         ' ignoring the date and booking filters. The codes are compared as strings.
         rstGAP.Open("Select * from buchung where wirtschaftsjahr =" & nWirtschaftsJahr & " AND " &
                     "(Buchung.BuchungsartCode = '2' OR Buchung.BuchungsartCode = '5' OR Buchung.BuchungsartCode = '6' OR Buchung.BuchungsartCode = '7' OR Buchung.BuchungsartCode = '8')",
-                    conn, 2, 3)
+                    conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
         If Not rstGAP.EOF And Not rstGAP.BOF Then
             Do While Not rstGAP.EOF
                 rstGAP.Fields("gap").Value = True

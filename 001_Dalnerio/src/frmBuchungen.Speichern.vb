@@ -80,7 +80,7 @@ Partial Public Class frmBuchungen
             If IstNullN(grdWiesen.Item(idx1, 5)) = 0 Then
                 ' Single quotes in codes are doubled so the value can sit inside the SQL literal.
                 ' The same pattern is used for every code pasted into a query below.
-                rsTemp.Open("select * from wiesenabschnitte where code='" & Replace(IstNull(grdWiesen.Item(idx1, 1)), "'", "''") & "'", conn, 0, 2)
+                rsTemp.Open("select * from wiesenabschnitte where code='" & Replace(IstNull(grdWiesen.Item(idx1, 1)), "'", "''") & "'", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
                 If rsTemp.EOF = False And rsTemp.BOF = False Then
                     WASSERMENGE = IstNullN(rsTemp.Fields("wassermenge").Value)
 
@@ -100,7 +100,7 @@ Partial Public Class frmBuchungen
         Next
 
         'Eintrag in BUCHUNG 
-        rsTemp.Open("SELECT * FROM Buchung WHERE  Buchungsnr =" & Val(txtBuchungsNr.Text) & " AND Wirtschaftsjahr = " & Val(txtWirtschaftsjahr.Text) & "", conn, 0, 2)
+        rsTemp.Open("SELECT * FROM Buchung WHERE  Buchungsnr =" & Val(txtBuchungsNr.Text) & " AND Wirtschaftsjahr = " & Val(txtWirtschaftsjahr.Text) & "", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
         ' Booking number plus business year identify the header. A new row is added only when none
         ' exists, so saving again overwrites the same header.
         If rsTemp.EOF = True And rsTemp.BOF = True Then
@@ -139,7 +139,7 @@ Partial Public Class frmBuchungen
         If grdMaschinen.Rows.Count >= 2 Then
             For ik = 1 To grdMaschinen.Rows.Count - 1
                 rsTemp1.Open("Select * from maschinen where (code ='" & Replace(IstNull(grdMaschinen.Item(ik, 1)), "'", "''") & "') and (Maschinen.Geraeteartcode = '1' OR " &
-             "Maschinen.Geraeteartcode = '2' OR Maschinen.Geraeteartcode = '4' OR Maschinen.Geraeteartcode = '5' OR Maschinen.Geraeteartcode = '6' OR Maschinen.Geraeteartcode = '7' OR Maschinen.Geraeteartcode = '8' OR Maschinen.Geraeteartcode = '9' OR Maschinen.Geraeteartcode = '17')", conn, 0, 2)
+             "Maschinen.Geraeteartcode = '2' OR Maschinen.Geraeteartcode = '4' OR Maschinen.Geraeteartcode = '5' OR Maschinen.Geraeteartcode = '6' OR Maschinen.Geraeteartcode = '7' OR Maschinen.Geraeteartcode = '8' OR Maschinen.Geraeteartcode = '9' OR Maschinen.Geraeteartcode = '17')", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
                 If rsTemp1.EOF = False And rsTemp1.BOF = False Then
                     sverb = IstNull(rsTemp1.Fields("Verbandcode").Value)
                 End If
@@ -278,7 +278,7 @@ Partial Public Class frmBuchungen
         ' Section rows for this booking are deleted and then re-added from the grid. The row Code
         ' in column 0 is reused, so existing rows keep their codes across saves.
         conn.Execute("DELETE FROM BuchungWiesenabschnitte WHERE Buchungsnr =" & Val(txtBuchungsNr.Text) & " AND Wirtschaftsjahr = " & Val(txtWirtschaftsjahr.Text) & "")
-        rsTemp.Open("SELECT * FROM BuchungWiesenabschnitte WHERE Buchungsnr =" & Val(txtBuchungsNr.Text) & " AND Wirtschaftsjahr = " & Val(txtWirtschaftsjahr.Text) & "", conn, 0, 2)
+        rsTemp.Open("SELECT * FROM BuchungWiesenabschnitte WHERE Buchungsnr =" & Val(txtBuchungsNr.Text) & " AND Wirtschaftsjahr = " & Val(txtWirtschaftsjahr.Text) & "", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
         For idx1 = 1 To grdWiesen.Rows.Count - 1
             ' Rows without a field section are skipped by jumping to the label at the end of the
             ' loop.
@@ -355,7 +355,7 @@ Schleife:
         sSql = sSql & " HAVING (BuchungWiesenabschnitte.Buchungsnr = " & Val(txtBuchungsNr.Text) & ") AND (BuchungWiesenabschnitte.Wirtschaftsjahr = " & nWirtschaftsJahr & ")"
         sSql = sSql & " AND (COUNT(BuchungWiesenabschnitte.WiesenabschnittCode) > 1)"
 
-        rsTemp.Open(sSql, conn, 0, 2)
+        rsTemp.Open(sSql, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
         If rsTemp.EOF = False And rsTemp.BOF = False Then
             Do Until rsTemp.EOF
                 ' Der Wiesenabschnitt Wiesenname Sortenname Pflanzdatum 
@@ -380,7 +380,7 @@ Schleife:
 
         'Eintrag in BuchungPersonen
         conn.Execute("DELETE FROM BuchungPersonen WHERE Buchungsnr =" & Val(txtBuchungsNr.Text) & " AND Wirtschaftsjahr = " & Val(txtWirtschaftsjahr.Text) & "")
-        rsTemp.Open("SELECT * FROM BuchungPersonen WHERE Buchungsnr =" & Val(txtBuchungsNr.Text) & " AND Wirtschaftsjahr = " & Val(txtWirtschaftsjahr.Text) & "", conn, 0, 2)
+        rsTemp.Open("SELECT * FROM BuchungPersonen WHERE Buchungsnr =" & Val(txtBuchungsNr.Text) & " AND Wirtschaftsjahr = " & Val(txtWirtschaftsjahr.Text) & "", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
         For idx1 = 1 To grdPersonen.Rows.Count - 1
             If grdPersonen.Item(idx1, 1) = "" Then
                 GoTo Schleife1
@@ -409,7 +409,7 @@ Schleife1:
         rsTemp.Close()
         'Eintrag in BuchungMaschinen
         conn.Execute("DELETE FROM BuchungMaschinen WHERE Buchungsnr =" & Val(txtBuchungsNr.Text) & " AND Wirtschaftsjahr = " & Val(txtWirtschaftsjahr.Text) & "")
-        rsTemp.Open("SELECT * FROM BuchungMaschinen WHERE Buchungsnr =" & Val(txtBuchungsNr.Text) & " AND Wirtschaftsjahr = " & Val(txtWirtschaftsjahr.Text) & "", conn, 0, 2)
+        rsTemp.Open("SELECT * FROM BuchungMaschinen WHERE Buchungsnr =" & Val(txtBuchungsNr.Text) & " AND Wirtschaftsjahr = " & Val(txtWirtschaftsjahr.Text) & "", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
         For idx1 = 1 To grdMaschinen.Rows.Count - 1
             If grdMaschinen.Item(idx1, 1) = "" Then
                 GoTo Schleife2
@@ -442,7 +442,7 @@ Schleife2:
         sMittelCode = ""
         'Eintrag in BuchungMittel
         conn.Execute("DELETE FROM BuchungMittel WHERE Buchungsnr =" & Val(txtBuchungsNr.Text) & " AND Wirtschaftsjahr = " & Val(txtWirtschaftsjahr.Text) & "")
-        rsTemp.Open("SELECT * FROM BuchungMittel WHERE Buchungsnr =" & Val(txtBuchungsNr.Text) & " AND Wirtschaftsjahr = " & Val(txtWirtschaftsjahr.Text) & "", conn, 0, 2)
+        rsTemp.Open("SELECT * FROM BuchungMittel WHERE Buchungsnr =" & Val(txtBuchungsNr.Text) & " AND Wirtschaftsjahr = " & Val(txtWirtschaftsjahr.Text) & "", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
         For idx1 = 1 To grdMittel.Rows.Count - 1
             If grdMittel.Item(idx1, 1) = "" Then
                 GoTo Schleife3
@@ -460,7 +460,7 @@ Schleife2:
             NaehrstoffGehalt = ""
             ' Builds the nutrient text as "; Name-Value %" per entry. For example, two entries
             ' give "; N-20 %; K-10 %".
-            rsTemp1.Open("SELECT Bezeichnung, Menge_Einheit, MittelNr FROM MittelNaehrstoffe where Mittelnr ='" & Replace(IstNull(grdMittel.Item(idx1, 1)), "'", "''") & "'", conn, 0, 2)
+            rsTemp1.Open("SELECT Bezeichnung, Menge_Einheit, MittelNr FROM MittelNaehrstoffe where Mittelnr ='" & Replace(IstNull(grdMittel.Item(idx1, 1)), "'", "''") & "'", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
             If rsTemp1.EOF = False And rsTemp1.BOF = False Then
                 Do Until rsTemp1.EOF
 
@@ -500,7 +500,7 @@ Schleife2:
             sErg = ""
             ' Collects the stored use reasons of this booking and agent as "; a; b". Mid from 3
             ' stores "a; b" in EinsatzgrundCode.
-            rsTemp1.Open("Select * from buchungmitteleinsatzgrund where buchungsnr =" & Val(txtBuchungsNr.Text) & " and wirtschaftsjahr = " & Val(txtWirtschaftsjahr.Text) & " and mittelcode ='" & Replace(IstNull(grdMittel.Item(idx1, 1)), "'", "''") & "'", conn, 0, 2)
+            rsTemp1.Open("Select * from buchungmitteleinsatzgrund where buchungsnr =" & Val(txtBuchungsNr.Text) & " and wirtschaftsjahr = " & Val(txtWirtschaftsjahr.Text) & " and mittelcode ='" & Replace(IstNull(grdMittel.Item(idx1, 1)), "'", "''") & "'", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
             If rsTemp1.EOF = False And rsTemp1.BOF = False Then
                 Do Until rsTemp1.EOF
                     sErg = sErg & "; " & rsTemp1.Fields("einsatzgrund").Value
@@ -512,10 +512,10 @@ Schleife2:
             ' Every stored use reason must exist in MittelEinsatzgrund for the same agent. Each
             ' missing pair gives its own message, and saving continues.
             If NoKontroll.Checked <> True Then
-                rsTemp1.Open("Select * from buchungmitteleinsatzgrund where buchungsnr =" & Val(txtBuchungsNr.Text) & " and wirtschaftsjahr = " & Val(txtWirtschaftsjahr.Text) & " and mittelcode ='" & Replace(IstNull(grdMittel.Item(idx1, 1)), "'", "''") & "'", conn, 0, 2)
+                rsTemp1.Open("Select * from buchungmitteleinsatzgrund where buchungsnr =" & Val(txtBuchungsNr.Text) & " and wirtschaftsjahr = " & Val(txtWirtschaftsjahr.Text) & " and mittelcode ='" & Replace(IstNull(grdMittel.Item(idx1, 1)), "'", "''") & "'", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
                 If rsTemp1.EOF = False And rsTemp1.BOF = False Then
                     Do Until rsTemp1.EOF
-                        rstoff.Open("SELECT * FROM MittelEinsatzgrund WHERE MittelNr = '" & Replace(IstNull(rsTemp1.Fields("mittelcode").Value), "'", "''") & "' and einsatzgrundnr ='" & Replace(IstNull(rsTemp1.Fields("Einsatzgrundcode").Value), "'", "''") & "'", conn, 0, 3)
+                        rstoff.Open("SELECT * FROM MittelEinsatzgrund WHERE MittelNr = '" & Replace(IstNull(rsTemp1.Fields("mittelcode").Value), "'", "''") & "' and einsatzgrundnr ='" & Replace(IstNull(rsTemp1.Fields("Einsatzgrundcode").Value), "'", "''") & "'", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockOptimistic)
                         If rstoff.EOF = True And rstoff.BOF = True Then
                             MsgBox("Der Einsatzgrund " & rsTemp1.Fields("einsatzgrund").Value & " ist laut SBR nicht dem Produkt " & grdMittel.GetCellRange(idx1, 1).DataDisplay & " zugewiesen", MsgBoxStyle.Critical, "Wirkung")
                         End If
@@ -546,7 +546,7 @@ Schleife3:
 
         'Eintrag in BuchungMaterial
         conn.Execute("DELETE FROM BuchungMaterial WHERE Buchungsnr =" & Val(txtBuchungsNr.Text) & " AND Wirtschaftsjahr = " & Val(txtWirtschaftsjahr.Text) & "")
-        rsTemp.Open("SELECT * FROM BuchungMaterial WHERE Buchungsnr =" & Val(txtBuchungsNr.Text) & " AND Wirtschaftsjahr = " & Val(txtWirtschaftsjahr.Text) & "", conn, 0, 2)
+        rsTemp.Open("SELECT * FROM BuchungMaterial WHERE Buchungsnr =" & Val(txtBuchungsNr.Text) & " AND Wirtschaftsjahr = " & Val(txtWirtschaftsjahr.Text) & "", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
         For idx1 = 1 To grdMaterial.Rows.Count - 1
             If grdMaterial.Item(idx1, 1) = "" Then
                 GoTo Schleife4
@@ -656,7 +656,7 @@ Schleife4:
                         'Kontrolle des Jahres
                         'wenn Buchungsdatum < als 1.1. des nächsten Jahres 
                         sSqlStickstoff = duengerkontroll("AND (Wiesenabschnitte.Pflanzdatum = " & Date.Now.Year & ") AND (Buchung.Buchungsnr = " & Val(txtBuchungsNr.Text) & ")", 40, chkGap.Checked)
-                        rsTemp.Open(sSqlStickstoff, conn, 0, 2)
+                        rsTemp.Open(sSqlStickstoff, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
 
                         If rsTemp.EOF = False And rsTemp.BOF = False Then
                             Do Until rsTemp.EOF
@@ -669,7 +669,7 @@ Schleife4:
                             sSqlStickstoff = ""
                             sSqlStickstoff = duengerkontroll("AND (Wiesenabschnitte.Pflanzdatum = " & Date.Now.Year & ")", 400, chkGap.Checked)
                             'Kontrolle des Buchungsdatums
-                            rsTemp.Open(sSqlStickstoff, conn, 0, 2)
+                            rsTemp.Open(sSqlStickstoff, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
                             If rsTemp.EOF = False And rsTemp.BOF = False Then
                                 Do Until rsTemp.EOF
                                     sGesamt = sGesamt & " " & "Der Wiesenabschnitt " & rsTemp.Fields("wiesenname").Value & " " & rsTemp.Fields("sortenname").Value & " " & rsTemp.Fields("pflanzdatum").Value & " - Stickstoff/Ha: " & rsTemp.Fields("Menge_ha").Value & " Kg" & vbNewLine
@@ -682,7 +682,7 @@ Schleife4:
 
                                 'Kontrolle des Buchungsdatums
                                 sSqlStickstoff = duengerkontroll("AND (Buchung.Buchungsnr = " & Val(txtBuchungsNr.Text) & ")", 60, chkGap.Checked)
-                                rsTemp.Open(sSqlStickstoff, conn, 0, 2)
+                                rsTemp.Open(sSqlStickstoff, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
                                 If rsTemp.EOF = False And rsTemp.BOF = False Then
                                     Do Until rsTemp.EOF
                                         sGesamt = sGesamt & " " & "Der Wiesenabschnitt " & rsTemp.Fields("wiesenname").Value & " " & rsTemp.Fields("sortenname").Value & " " & rsTemp.Fields("pflanzdatum").Value & " - Stickstoffüberschreitung: Dünger " & rsTemp.Fields("bezeichnung").Value & " - Stickstoff/Ha: " & rsTemp.Fields("Menge_ha").Value & " Kg" & vbNewLine
@@ -692,7 +692,7 @@ Schleife4:
                                 Else
                                     rsTemp.Close()
                                     sSqlStickstoff = duengerkontroll("", 110, chkGap.Checked)
-                                    rsTemp.Open(sSqlStickstoff, conn, 0, 2)
+                                    rsTemp.Open(sSqlStickstoff, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
                                     If rsTemp.EOF = False And rsTemp.BOF = False Then
                                         Do Until rsTemp.EOF
                                             sGesamt = sGesamt & " " & "Der Wiesenabschnitt " & rsTemp.Fields("wiesenname").Value & " " & rsTemp.Fields("sortenname").Value & " " & rsTemp.Fields("pflanzdatum").Value & " - Stickstoff/Ha: " & rsTemp.Fields("Menge_ha").Value & " Kg" & vbNewLine
@@ -717,7 +717,7 @@ Schleife4:
                         sSqlStickstoff = ""
                         'Kaliumjahresdüngung maximal 300 kg/ Ha
                         sSqlStickstoff = duengerkontrollkalium("", 300, chkGap.Checked)
-                        rsTemp.Open(sSqlStickstoff, conn, 0, 2)
+                        rsTemp.Open(sSqlStickstoff, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
                         If rsTemp.EOF = False And rsTemp.BOF = False Then
                             Do Until rsTemp.EOF
                                 sGesamt = sGesamt & " " & "Der Wiesenabschnitt " & rsTemp.Fields("wiesenname").Value & " " & rsTemp.Fields("sortenname").Value & " " & rsTemp.Fields("pflanzdatum").Value & " - Kalium/Ha: " & rsTemp.Fields("Menge_ha").Value & " Kg" & vbNewLine
@@ -799,7 +799,7 @@ Wirkstoffsonderkontrollen:
         sSqlKontroll = sSqlKontroll & " WHERE (Wiesenabschnitte.Gap = " & IstTrue(-1) & ") AND (Wiesenabschnitte.aktiv = " & IstTrue(-1) & ") AND (Wiesenabschnitte.Meereshoehe IS NULL OR"
         sSqlKontroll = sSqlKontroll & " Wiesenabschnitte.Meereshoehe = 0)"
 
-        rsTemp.Open(sSqlKontroll, conn, 0, 3)
+        rsTemp.Open(sSqlKontroll, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockOptimistic)
         If rsTemp.EOF = False And rsTemp.BOF = False Then
             MsgBox("Es gibt Globalgap-Wiesenabschnitte in den Stammdaten, welche keine Angabe über die 'Meereshöhe' aufweisen, dies ist für die Kontrollen aber zwingend erforderlich !", MsgBoxStyle.Critical, "Keine Meereshöhe bei den Wiesenabschnitten")
             rsTemp.Close()
@@ -833,7 +833,7 @@ Wirkstoffsonderkontrollen:
         ' Erntebeginn below.
         sSqlKontroll = sSqlKontroll & " WHERE (Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (Bluehbeginn IS NULL OR"
         sSqlKontroll = sSqlKontroll & " Bluehbeginn = '')"
-        rsTemp.Open(sSqlKontroll, conn, 0, 3)
+        rsTemp.Open(sSqlKontroll, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockOptimistic)
         If rsTemp.EOF = False And rsTemp.BOF = False Then
             MsgBox("Es gibt Wiesenabschnitte ohne Blühbeginn. Bitte kontrollieren Sie dies unter 'Betriebsmappe/Blüh-Erntebeginn'", MsgBoxStyle.Critical, "Kein Blühbeginn eingetragen")
         End If
@@ -843,7 +843,7 @@ Wirkstoffsonderkontrollen:
         sSqlKontroll = sSqlKontroll & " FROM BluehErnteBeginn"
         sSqlKontroll = sSqlKontroll & " WHERE (Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (Bluehende IS NULL OR"
         sSqlKontroll = sSqlKontroll & " Bluehende = '')"
-        rsTemp.Open(sSqlKontroll, conn, 0, 3)
+        rsTemp.Open(sSqlKontroll, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockOptimistic)
         If rsTemp.EOF = False And rsTemp.BOF = False Then
             MsgBox("Es gibt Wiesenabschnitte ohne Blühende. Bitte kontrollieren Sie dies unter 'Betriebsmappe/Blüh-Erntebeginn'", MsgBoxStyle.Critical, "Kein Blühende eingetragen")
         End If
@@ -853,7 +853,7 @@ Wirkstoffsonderkontrollen:
         sSqlKontroll = sSqlKontroll & " FROM BluehErnteBeginn"
         sSqlKontroll = sSqlKontroll & " WHERE (Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (Bluehbeginn <> '')"
 
-        rsTemp.Open(sSqlKontroll, conn, 0, 3)
+        rsTemp.Open(sSqlKontroll, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockOptimistic)
         sSqlKontroll = ""
         If rsTemp.EOF = False And rsTemp.BOF = False Then
             Do Until rsTemp.EOF
@@ -1010,7 +1010,7 @@ Kalkduenger:
         On Error GoTo VKontr
 
         'Dataset rsTemp neu laden
-        rsTemp.Open(sSql, conn, 0, 2)
+        rsTemp.Open(sSql, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
 
         If rsTemp.EOF = True And rsTemp.BOF = True Then
             rsTemp.Close()

@@ -16,7 +16,7 @@ Partial Public Class frmBuchungen
 
         ' This recordset only decides whether any overdose rows exist; the report is bound to a
         ' separate result of the same query through GetDaten.
-        rs.Open(sql, conn, 0, 2)
+        rs.Open(sql, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         If rs.EOF And rs.BOF Then
             txtabwarnung = txtabwarnung & "Keine Überschreitungen der Maximaldosis bei den Herbizidbehandlungen vorhanden !"
             rs.Close()
@@ -62,7 +62,7 @@ Partial Public Class frmBuchungen
 
         ' The work order is only printed for a booking that already exists in the Buchung table
         ' for this business year and number.
-        rs.Open("select * from buchung where wirtschaftsjahr =" & CInt(Val(txtWirtschaftsjahr.Text)) & " and buchungsnr =" & CInt(Val(txtBuchungsNr.Text)), conn, 0, 2)
+        rs.Open("select * from buchung where wirtschaftsjahr =" & CInt(Val(txtWirtschaftsjahr.Text)) & " and buchungsnr =" & CInt(Val(txtBuchungsNr.Text)), conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
 
         If rs.EOF And rs.BOF Then
             MsgBox("Bitte speichern Sie zuerst die Buchung", MsgBoxStyle.Information, "Buchung speichern")
@@ -91,7 +91,7 @@ Partial Public Class frmBuchungen
 
         ' Same check as for printing: the designer is only opened for a booking that is already
         ' stored.
-        rs.Open("select * from buchung where wirtschaftsjahr =" & CInt(Val(txtWirtschaftsjahr.Text)) & " and buchungsnr =" & CInt(Val(txtBuchungsNr.Text)), conn, 0, 2)
+        rs.Open("select * from buchung where wirtschaftsjahr =" & CInt(Val(txtWirtschaftsjahr.Text)) & " and buchungsnr =" & CInt(Val(txtBuchungsNr.Text)), conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
 
         If rs.EOF And rs.BOF Then
             MsgBox("Bitte speichern Sie zuerst die Buchung", MsgBoxStyle.Information, "Buchung speichern")
@@ -148,7 +148,7 @@ Partial Public Class frmBuchungen
 
         ' The list is filled in the order of bezeichnung, so items after index 0 are sorted by
         ' name.
-        rs.Open(strSQL, conn, 0, 1)
+        rs.Open(strSQL, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
         If (Not rs.EOF And Not rs.BOF) Then
             Do While Not rs.EOF
                 tscbowirkstoffe.ComboBox.Items.Add(New mytxtItem(rs.Fields("bezeichnung").Value, rs.Fields("Code").Value))
@@ -244,7 +244,7 @@ Partial Public Class frmBuchungen
 
         strSQL = strSQL & " ORDER BY Buchung.Buchungsdatum DESC, Buchung.Buchungsnr DESC"
 
-        rs.Open(strSQL, conn, 0, 1)
+        rs.Open(strSQL, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
 
         'Prüfen ob Daten vorhanden sind
         If (Not rs.EOF And Not rs.BOF) Then
@@ -379,7 +379,7 @@ Partial Public Class frmBuchungen
 
         strSQL = strSQL & " ORDER BY Buchung.Buchungsdatum DESC, Buchung.Buchungsnr DESC"
 
-        rs.Open(strSQL, conn, 0, 1)
+        rs.Open(strSQL, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
 
         'Prüfen ob Daten vorhanden sind
         If (Not rs.EOF And Not rs.BOF) Then
