@@ -32,7 +32,7 @@ Public Class frmDiaWiesen
     Private Sub frmDiaWiesen_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim rs As New ADODB.Recordset, item As mytxtItem
         ' Only the first settings row is read.
-        rs.Open("Select * from einstellungen", conn, 0, 2)
+        rs.Open("Select * from einstellungen", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         If rs.EOF = False And rs.BOF = False Then
             ' sSort becomes "Nr" only when IstNullB returns True for Sortierungwiese.
             If IstNullB(rs.Fields("Sortierungwiese").Value) Then
@@ -230,7 +230,7 @@ Public Class frmDiaWiesen
         sSQL = sSQL + " GROUP BY standardbuchung.bezeichnung, standardbuchung.code"
         sSQL = sSQL + " ORDER BY standardbuchung.bezeichnung"
         grdVorlagen.Rows.Count = 1
-        rs.Open(sSQL, conn, 0, 1)
+        rs.Open(sSQL, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
         If rs.EOF = False And rs.BOF = False Then
             Do
                 grdVorlagen.AddItem("")
@@ -259,7 +259,7 @@ Public Class frmDiaWiesen
         sSQL = sSQL & " GROUP BY Sortenname"
         sSQL = sSQL & " HAVING(COUNT(Code) = 2)"
         sSQL = sSQL & " ORDER BY Sortenname"
-        rs.Open(sSQL, conn, 0, 3)
+        rs.Open(sSQL, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockOptimistic)
         If rs.EOF = False And rs.BOF = False Then
             bMehfachSorten = True
         End If
@@ -274,7 +274,7 @@ Public Class frmDiaWiesen
         ' Setting SelectedIndex raises cboSorten_SelectedIndexChanged, which reloads grdWiesen, so
         ' each combo reset here causes a reload.
         cboSorten.SelectedIndex = 0
-        rs.Open(sSQL, conn, 0, 1)
+        rs.Open(sSQL, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
         If rs.EOF = False And rs.BOF = False Then
             Do
                 'Mehrfach SortenNamen
@@ -295,7 +295,7 @@ Public Class frmDiaWiesen
         cboWiesen.Items.Clear()
         cboWiesen.Items.Add(New mytxtItem("Alle Wiesen", ""))
         cboWiesen.SelectedIndex = 0
-        rs.Open("SELECT code, Wiesenname AS Name FROM Wiesen WHERE aktiv = " & nWahr & " ORDER BY Wiesenname", conn, 0, 1)
+        rs.Open("SELECT code, Wiesenname AS Name FROM Wiesen WHERE aktiv = " & nWahr & " ORDER BY Wiesenname", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
         If rs.EOF = False And rs.BOF = False Then
             Do
                 cboWiesen.Items.Add(New mytxtItem(rs.Fields("Name").Value, rs.Fields("Code").Value))
@@ -310,7 +310,7 @@ Public Class frmDiaWiesen
         cboBetriebe.Items.Clear()
         cboBetriebe.Items.Add(New mytxtItem("Alle Betriebe", ""))
         cboBetriebe.SelectedIndex = 0
-        rs.Open("SELECT code, Firma AS Name FROM Betriebe WHERE aktiv = " & nWahr & " ORDER BY Firma", conn, 0, 1)
+        rs.Open("SELECT code, Firma AS Name FROM Betriebe WHERE aktiv = " & nWahr & " ORDER BY Firma", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
         If rs.EOF = False And rs.BOF = False Then
             Do
                 cboBetriebe.Items.Add(New mytxtItem(rs.Fields("Name").Value, rs.Fields("Code").Value))
@@ -326,7 +326,7 @@ Public Class frmDiaWiesen
         sSQL = sSQL & " FROM (Wiesenabschnitte INNER JOIN"
         sSQL = sSQL & " Kulturen ON Wiesenabschnitte.KulturCode = Kulturen.Code)"
         sSQL = sSQL & " GROUP BY Kulturen.Code, Kulturen.Kulturname"
-        rs.Open(sSQL, conn, 0, 1)
+        rs.Open(sSQL, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
         If rs.EOF = False And rs.BOF = False Then
             Do
                 cboKulturen.Items.Add(New mytxtItem(rs.Fields("Kulturname").Value, rs.Fields("Code").Value))
@@ -360,7 +360,7 @@ Public Class frmDiaWiesen
         End If
         sSQL = sSQL & " ORDER BY Wiesen.Wiesenname, Sorten.Sortenname"
         grdWiesen.Rows.Count = 1
-        rs.Open(sSQL, conn, 0, 1)
+        rs.Open(sSQL, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
         If rs.EOF = False And rs.BOF = False Then
             Do
                 grdWiesen.AddItem("")
@@ -426,7 +426,7 @@ Public Class frmDiaWiesen
             sSQL = sSQL & " ORDER BY Wiesen.grundstuecksnr, Kulturen.Kulturname, Sorten.Sortenname, Wiesenabschnitte.Pflanzdatum"
         End If
         grdWiesen.Rows.Count = 1
-        rs.Open(sSQL, conn, 0, 1)
+        rs.Open(sSQL, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
         If rs.EOF = False And rs.BOF = False Then
             Do
                 grdWiesen.AddItem("")
@@ -517,7 +517,7 @@ Public Class frmDiaWiesen
                     ' This keeps at most one row per section and year. An existing row is
                     ' overwritten, otherwise a new one is added. Code gets a fresh GUID in both
                     ' cases.
-                    rs.Open("Select * from blueherntebeginn where wirtschaftsjahr = " & nWirtschaftsJahr & " and wiesenabschnittcode = '" & Replace(CStr(grdWiesen(row, 0)), "'", "''") & "'", conn, 0, 2)
+                    rs.Open("Select * from blueherntebeginn where wirtschaftsjahr = " & nWirtschaftsJahr & " and wiesenabschnittcode = '" & Replace(CStr(grdWiesen(row, 0)), "'", "''") & "'", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
                     If rs.EOF = True And rs.BOF = True Then rs.AddNew()
                     rs.Fields("Code").Value = CreateGUID()
                     rs.Fields("wiesenabschnittcode").Value = grdWiesen(row, 0)
@@ -536,7 +536,7 @@ Public Class frmDiaWiesen
                 If grdWiesen.Rows(row).Selected = True Then
                     ' The recordset is only opened to call AddNew. Every send adds one new row per
                     ' selected section, with no check for an existing entry.
-                    rs.Open("Select * from bewaesserung where wirtschaftsjahr = " & nWirtschaftsJahr, conn, 0, 2)
+                    rs.Open("Select * from bewaesserung where wirtschaftsjahr = " & nWirtschaftsJahr, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
                     rs.AddNew()
                     rs.Fields("Code").Value = CreateGUID()
                     rs.Fields("wiesenabschnittcode").Value = grdWiesen(row, 0)
@@ -560,7 +560,7 @@ Public Class frmDiaWiesen
         ElseIf sDiaWiesen = "BewaesserungWiesen" Then
             For row = 1 To grdWiesen.Rows.Count - 1
                 If grdWiesen.Rows(row).Selected = True Then
-                    rs.Open("Select * from bewaesserungwiesen where wirtschaftsjahr = " & nWirtschaftsJahr, conn, 0, 2)
+                    rs.Open("Select * from bewaesserungwiesen where wirtschaftsjahr = " & nWirtschaftsJahr, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
                     rs.AddNew()
                     rs.Fields("Code").Value = CreateGUID()
                     ' Column 0 holds meadow codes only after cmdWiesengruppierung has loaded the
@@ -659,7 +659,7 @@ Public Class frmDiaWiesen
             Next
             If sSQL = "" Then Exit Sub
             ' Mid drops the trailing "OR " of the last term.
-            rs.Open("SELECT SUM(Bruttoflaeche) AS Gesamtflaeche FROM Wiesenabschnitte WHERE " & Mid(sSQL, 1, sSQL.Length - 3), conn, 0, 2)
+            rs.Open("SELECT SUM(Bruttoflaeche) AS Gesamtflaeche FROM Wiesenabschnitte WHERE " & Mid(sSQL, 1, sSQL.Length - 3), conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
             If rs.EOF = False And rs.BOF = False Then
                 fAuszaehlungenDigital.lblGesamtflaeche.Text = "Gesamtfläche " & Format(rs.Fields("gesamtflaeche").Value, "N2") & " m²"
                 ' The estimate is twelve hours per hectare: 25000 m² / 10000 = 2.5 ha, times 12
@@ -683,7 +683,7 @@ Public Class frmDiaWiesen
                 sSQL = sSQL & "(Wiesenabschnitte.Code LIKE '" & Replace(CStr(fBewaesserungsDigital.grdWiesen(row, 1)), "'", "''") & "') OR "
             Next
             If sSQL = "" Then Exit Sub
-            rs.Open("SELECT SUM(Bruttoflaeche) AS Gesamtflaeche FROM Wiesenabschnitte WHERE " & Mid(sSQL, 1, sSQL.Length - 3), conn, 0, 2)
+            rs.Open("SELECT SUM(Bruttoflaeche) AS Gesamtflaeche FROM Wiesenabschnitte WHERE " & Mid(sSQL, 1, sSQL.Length - 3), conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
             If rs.EOF = False And rs.BOF = False Then fBewaesserungsDigital.lblGesamtflaeche.Text = "Gesamtfläche " & Format(rs.Fields("gesamtflaeche").Value, "N2") & " m²"
             rs.Close()
         ElseIf sDiaWiesen = "Wiesenabschnittgruppen" Then
@@ -757,7 +757,7 @@ Public Class frmDiaWiesen
                             sSQL = sSQL & " FROM (((Kulturen RIGHT OUTER JOIN Wiesenabschnitte ON Kulturen.Code = Wiesenabschnitte.Kulturcode) LEFT OUTER JOIN"
                             sSQL = sSQL & " Sorten ON Wiesenabschnitte.SortenCode = Sorten.Code) LEFT OUTER JOIN Wiesen ON Wiesenabschnitte.WiesenCode = Wiesen.Code)"
                             sSQL = sSQL & " WHERE (Wiesenabschnitte.aktiv = " & nWahr & " ) AND " & svorumnach
-                            rs.Open(sSQL, conn, 0, 2)
+                            rs.Open(sSQL, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
                             If rs.EOF = False And rs.BOF = False Then
                                 Do
                                     dWassermengeSumme += IstNullN(rs.Fields("Wassermenge").Value)
@@ -811,7 +811,7 @@ Public Class frmDiaWiesen
                             sSQL = sSQL & " FROM (((Kulturen RIGHT OUTER JOIN Wiesenabschnitte ON Kulturen.Code = Wiesenabschnitte.Kulturcode) LEFT OUTER JOIN"
                             sSQL = sSQL & " Sorten ON Wiesenabschnitte.SortenCode = Sorten.Code) LEFT OUTER JOIN Wiesen ON Wiesenabschnitte.WiesenCode = Wiesen.Code)"
                             sSQL = sSQL & " WHERE (Wiesenabschnitte.aktiv = " & nWahr & ") AND " & svorumnach & sWDSC
-                            rs.Open(sSQL, conn, 0, 2)
+                            rs.Open(sSQL, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
                             If rs.EOF = False And rs.BOF = False Then
                                 Do
                                     dWassermengeSumme += IstNullN(rs.Fields("Wassermenge").Value)
@@ -976,7 +976,7 @@ Public Class frmDiaWiesen
             sSQL = sSQL & " ORDER BY Wiesen.grundstuecksnr"
         End If
         grdWiesen.Rows.Count = 1
-        rs.Open(sSQL, conn, 0, 1)
+        rs.Open(sSQL, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
         If rs.EOF = False And rs.BOF = False Then
             Do
                 grdWiesen.AddItem("")
@@ -1038,7 +1038,7 @@ Public Class frmDiaWiesen
             sSQL = sSQL & " ORDER BY Wiesen.grundstuecksnr"
         End If
         grdWiesen.Rows.Count = 1
-        rs.Open(sSQL, conn, 0, 1)
+        rs.Open(sSQL, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
         If rs.EOF = False And rs.BOF = False Then
             Do
                 grdWiesen.AddItem("")

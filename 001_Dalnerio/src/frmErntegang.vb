@@ -69,7 +69,7 @@ Public Class frmErntegang
 
         ' Row 0 is the header, so data rows start at 1, matching nx.
         Me.grdResults.Rows.Count = 1
-        rsRes.Open(sSQL, conn, 0, 2)
+        rsRes.Open(sSQL, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         If rsRes.EOF = False And rsRes.BOF = False Then
             Do
                 Me.grdResults.AddItem("")
@@ -110,7 +110,7 @@ Public Class frmErntegang
         sSQL = sSQL & " where (Wiesenabschnitte.aktiv = " & nWahr & ")"
         sSQL = sSQL & " ORDER BY Wiesen.Wiesenname, Sorten.Sortenname"
 
-        rsData.Open(sSQL, conn, 0, 1)
+        rsData.Open(sSQL, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
         If rsData.EOF = False And rsData.BOF = False Then
 
             Do
@@ -138,7 +138,7 @@ Public Class frmErntegang
         panMain.Enabled = True
         nLadeJahr = nWnr
 
-        rsErntegang.Open("Select * from erntegang where code ='" & Replace(sCode, "'", "''") & "' and wirtschaftsjahr = " & nWnr, conn, 0, 2)
+        rsErntegang.Open("Select * from erntegang where code ='" & Replace(sCode, "'", "''") & "' and wirtschaftsjahr = " & nWnr, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         If rsErntegang.EOF = False And rsErntegang.BOF = False Then
 
             Me.dtDatum.Value = CDate(rsErntegang.Fields("erstellungsdatum").Value)
@@ -148,7 +148,7 @@ Public Class frmErntegang
         End If
         rsErntegang.Close()
 
-        rsErntegang.Open("SELECT * FROM erntegangwiesenabschnitte WHERE  code ='" & Replace(sCode, "'", "''") & "' AND Wirtschaftsjahr = " & nWnr, conn, 0, 1)
+        rsErntegang.Open("SELECT * FROM erntegangwiesenabschnitte WHERE  code ='" & Replace(sCode, "'", "''") & "' AND Wirtschaftsjahr = " & nWnr, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
         If rsErntegang.EOF = False And rsErntegang.BOF = False Then
             nX = 1
             Do
@@ -210,7 +210,7 @@ Public Class frmErntegang
         ' An existing run is looked up by code and the year of the loaded run (or wnr for a new
         ' one). If no row matches, a new one is added, so the same code under another year becomes
         ' a separate row.
-        rsErntegang.Open("Select * from erntegang where code = '" & Replace(Me.lblCode.Text, "'", "''") & "' and wirtschaftsjahr =" & nJahr, conn, 0, 2)
+        rsErntegang.Open("Select * from erntegang where code = '" & Replace(Me.lblCode.Text, "'", "''") & "' and wirtschaftsjahr =" & nJahr, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         If rsErntegang.EOF = True And rsErntegang.BOF = True Then
             rsErntegang.AddNew()
         End If
@@ -227,7 +227,7 @@ Public Class frmErntegang
         ' saving replaces the whole assignment list.
         conn.Execute("Delete from erntegangwiesenabschnitte where code = '" & Replace(Me.lblCode.Text, "'", "''") & "' and wirtschaftsjahr = " & nJahr)
 
-        rsWiesen.Open("Select * from erntegangwiesenabschnitte where wirtschaftsjahr = " & nJahr & " and code ='" & Replace(Me.lblCode.Text, "'", "''") & "'", conn, 0, 2)
+        rsWiesen.Open("Select * from erntegangwiesenabschnitte where wirtschaftsjahr = " & nJahr & " and code ='" & Replace(Me.lblCode.Text, "'", "''") & "'", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
 
         For nX = 1 To Me.grdWiesen.Rows.Count - 1
             ' Saving stops at the first row with an empty section, so rows after a blank one are
