@@ -48,7 +48,7 @@ Partial Public Class frmKosten
 
     End Sub
 
-    Private Sub frmKostenErloese_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub frmKosten_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
 
         ' The position is saved on every close, including closes through cmdExit, which calls
         ' Close.
@@ -56,7 +56,7 @@ Partial Public Class frmKosten
 
     End Sub
 
-    Private Sub frmKostenErloese_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub frmKosten_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
 
         ' The first tab is selected before the saved position is restored, so the window always
         ' opens on that tab.

@@ -24,7 +24,7 @@ Partial Public Class frmSpritzmittel
 
     End Sub
 
-    Private Sub frmWirk_Naehrstoffe_Load(sender As Object, e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmSpritzmittel_Load(sender As Object, e As System.EventArgs) Handles MyBase.Load
         ' The position is restored before any list is filled, so the form opens at its saved
         ' place.
         LoadFormPos(Me)
