@@ -14,9 +14,9 @@ Partial Public Class frmSpritzmittel
     Private Sub LoadCombos()
         Dim rs As adodb.Recordset = New adodb.Recordset
         Dim spmidic As Collections.Specialized.ListDictionary = New Collections.Specialized.ListDictionary
-        Dim einsatzgrddic As Collections.Specialized.ListDictionary = New Collections.Specialized.ListDictionary
-        Dim einsatzintervalldic As Collections.Specialized.ListDictionary = New Collections.Specialized.ListDictionary
-        Dim einsatzsortdic As Collections.Specialized.ListDictionary = New Collections.Specialized.ListDictionary
+        Dim richtliniendic As Collections.Specialized.ListDictionary = New Collections.Specialized.ListDictionary
+        Dim einsatzgrunddic As Collections.Specialized.ListDictionary = New Collections.Specialized.ListDictionary
+        Dim zeitspannendic As Collections.Specialized.ListDictionary = New Collections.Specialized.ListDictionary
         Dim fruchtdic As Collections.Specialized.ListDictionary = New Collections.Specialized.ListDictionary
         Dim einsatzgrundExtdic As Collections.Specialized.ListDictionary = New Collections.Specialized.ListDictionary
         Dim einheitnaktiv As Integer = 1
@@ -132,12 +132,12 @@ Partial Public Class frmSpritzmittel
         rs.Open("SELECT uid, name_de FROM sd_richtlinien ORDER BY name_de", conn)
         If Not rs.EOF And Not rs.BOF Then
             Do Until rs.EOF
-                einsatzgrddic.Add(rs.Fields("uid").Value, Trim(rs.Fields("name_de").Value))
+                richtliniendic.Add(rs.Fields("uid").Value, Trim(rs.Fields("name_de").Value))
                 rs.MoveNext()
             Loop
         End If
         rs.Close()
-        grdMittelEinsatzgrund.Cols(1).DataMap = einsatzgrddic
+        grdMittelEinsatzgrund.Cols(1).DataMap = richtliniendic
 
         rs.Open("SELECT Code, Bezeichnung FROM dwlfrucht ORDER BY Bezeichnung", conn)
         If Not rs.EOF And Not rs.BOF Then
@@ -153,27 +153,27 @@ Partial Public Class frmSpritzmittel
         rs.Open("SELECT Code, Einsatzgrund FROM einsatzgrund WHERE aktiv = " & einheitnaktiv & " ORDER BY einsatzgrund", conn)
         If Not rs.EOF And Not rs.BOF Then
             Do Until rs.EOF
-                einsatzintervalldic.Add(rs.Fields("Code").Value, Trim(rs.Fields("einsatzgrund").Value))
+                einsatzgrunddic.Add(rs.Fields("Code").Value, Trim(rs.Fields("einsatzgrund").Value))
                 rs.MoveNext()
             Loop
         End If
         rs.Close()
 
-        grdMittelEinsatzgrund.Cols(3).DataMap = einsatzintervalldic
+        grdMittelEinsatzgrund.Cols(3).DataMap = einsatzgrunddic
 
         rs.Open("SELECT uid, name_de FROM sd_zeitspannen ORDER BY name_de", conn)
         If Not rs.EOF And Not rs.BOF Then
             Do Until rs.EOF
                 ' Entries named "." are left out of the lookup for column 4.
                 If rs.Fields("name_de").Value <> "." Then
-                    einsatzsortdic.Add(rs.Fields("uid").Value, Trim(rs.Fields("name_de").Value))
+                    zeitspannendic.Add(rs.Fields("uid").Value, Trim(rs.Fields("name_de").Value))
                 End If
                 rs.MoveNext()
             Loop
         End If
         rs.Close()
 
-        grdMittelEinsatzgrund.Cols(4).DataMap = einsatzsortdic
+        grdMittelEinsatzgrund.Cols(4).DataMap = zeitspannendic
 
         rs.Open("SELECT Code, Bezeichnung FROM dwleinsatzgrund ORDER BY Bezeichnung", conn)
         If Not rs.EOF And Not rs.BOF Then

@@ -13,12 +13,12 @@ Partial Public Class frmSpritzmittel
       Dim child_node2 As XmlNode
       Dim child_node3 As XmlNode
       Dim sPAm_curr As String = GetTicketID()
-      Dim MID As String = ""
-      Dim PID As String = ""
-      Dim MName As String = ""
-      Dim KurzBez As String = ""
-      Dim maxProQuad As String = ""
-      Dim maxProMa As String = ""
+      Dim sCode As String = ""
+      Dim sBezeichnung As String = ""
+      Dim sKurzBez As String = ""
+      Dim sWirkstoffgruppeCode As String = ""
+      Dim maxBehandlungProJahr As String = ""
+      Dim maxProAnw As String = ""
       Dim maxProJahr As String = ""
       Dim maxProAnwBruehe As String = ""
       Dim maxProJahrBruehe As String = ""
@@ -59,28 +59,28 @@ Partial Public Class frmSpritzmittel
 
          Select Case child_node.Name
             Case "Wirkstoff"
-               MID = ""
-               PID = ""
-               MName = ""
-               KurzBez = ""
-               ' Code goes to MID, Bezeichnung to PID, KurzBez to MName and WirkstoffgruppeCode to
-               ' KurzBez. Each is stored in the column of the same XML name.
+               sCode = ""
+               sBezeichnung = ""
+               sKurzBez = ""
+               sWirkstoffgruppeCode = ""
+               ' Code, Bezeichnung, KurzBez and WirkstoffgruppeCode are each stored in the column of
+               ' the same XML name.
                For Each child_node2 In child_node.ChildNodes
                   Select Case child_node2.Name
                      Case "Code"
-                        MID = child_node2.InnerText
+                        sCode = child_node2.InnerText
                      Case "Bezeichnung"
-                        PID = child_node2.InnerText
+                        sBezeichnung = child_node2.InnerText
                      Case "KurzBez"
-                        MName = child_node2.InnerText
+                        sKurzBez = child_node2.InnerText
                      Case "WirkstoffgruppeCode"
-                        KurzBez = child_node2.InnerText
+                        sWirkstoffgruppeCode = child_node2.InnerText
                      Case "Einschraenkung"
                         ' Limits missing from this restriction are stored as "0" instead of
                         ' keeping the previous restriction's values. The date texts become empty
                         ' and the bloom flags False.
-                        maxProQuad = 0
-                        maxProMa = 0
+                        maxBehandlungProJahr = 0
+                        maxProAnw = 0
                         maxProJahr = 0
                         maxProAnwBruehe = 0
                         maxProJahrBruehe = 0
@@ -108,9 +108,9 @@ Partial Public Class frmSpritzmittel
                               Case "SorteCode"
                                  sorte = child_node3.InnerText
                               Case "MaxBehandlungProJahr"
-                                 maxProQuad = child_node3.InnerText
+                                 maxBehandlungProJahr = child_node3.InnerText
                               Case "MaxDosierungProAnw"
-                                 maxProMa = child_node3.InnerText
+                                 maxProAnw = child_node3.InnerText
                               Case "MaxDosierungProAnwBruehe"
                                  maxProAnwBruehe = child_node3.InnerText
                               Case "MaxDosierungProAnwFlaeche"
@@ -156,11 +156,11 @@ Partial Public Class frmSpritzmittel
                                     End Select
                                  Next
                                  ' This row is written as soon as its element is read, keyed by
-                                 ' the Code read so far. MID is reset for every Wirkstoff, so if
+                                 ' the Code read so far. sCode is reset for every Wirkstoff, so if
                                  ' Code comes after Einschraenkung, the row gets an empty code.
                                  rs.Open("select * from dwlWirkstoffEinsatzgrundZusaetzlichErlaubteEinsaetze", conn, 0, 2)
                                  rs.AddNew()
-                                 rs.Fields("Code").Value = MID
+                                 rs.Fields("Code").Value = sCode
                                  rs.Fields("EinsatzgrundCode").Value = EinsatzgrundCode
                                  rs.Update()
                                  rs.Close()
@@ -185,7 +185,7 @@ Partial Public Class frmSpritzmittel
                                  rs.Open("select * from dwlEinschraenkungWirkstoffeMaxDosisVegetation", conn, 0, 2)
 
                                  rs.AddNew()
-                                 rs.Fields("Code").Value = MID
+                                 rs.Fields("Code").Value = sCode
                                  rs.Fields("Anbauartcode").Value = AnbArt
                                  rs.Fields("fruchtcode").Value = Frucht
                                  rs.Fields("VegetationsstatusAbCode").Value = VegStatusAbCode
@@ -204,11 +204,11 @@ Partial Public Class frmSpritzmittel
                         rs2.Open("select * from dwlEinschraenkungWirkstoffe", conn, 0, 2)
 
                         rs2.AddNew()
-                        rs2.Fields("Code").Value = MID
+                        rs2.Fields("Code").Value = sCode
                         rs2.Fields("AnbauartCode").Value = AnbArt
                         rs2.Fields("FruchtCode").Value = Frucht
                         rs2.Fields("SorteCode").Value = sorte
-                        If IstNull(maxProQuad) <> "" Then rs2.Fields("MaxBehandlungProJahr").Value = maxProQuad
+                        If IstNull(maxBehandlungProJahr) <> "" Then rs2.Fields("MaxBehandlungProJahr").Value = maxBehandlungProJahr
                         ' maxproanw and MaxProAnwFlaeche both take the per-area dose per
                         ' application. maxprojahr and MaxProJahrFlaeche both take the per-area
                         ' dose per year.
@@ -241,10 +241,10 @@ Partial Public Class frmSpritzmittel
                ' restrictions.
                rs.Open("SELECT * FROM dwlWirkstoffe", conn, 0, 2)
                rs.AddNew()
-               rs.Fields("Code").Value = MID
-               rs.Fields("Bezeichnung").Value = PID
-               rs.Fields("KurzBez").Value = MName
-               rs.Fields("WirkstoffgruppeCode").Value = KurzBez
+               rs.Fields("Code").Value = sCode
+               rs.Fields("Bezeichnung").Value = sBezeichnung
+               rs.Fields("KurzBez").Value = sKurzBez
+               rs.Fields("WirkstoffgruppeCode").Value = sWirkstoffgruppeCode
                rs.Update()
                rs.Close()
 

@@ -30,16 +30,16 @@ Partial Public Class frmSpritzmittel
         Dim rs17 As New ADODB.Recordset
         Dim keyvalue As Date
         Dim sql17 As String
-        Dim AktB_hl As Boolean
+        Dim bEinheitAkt As Boolean
         Dim karenzstellen As Integer = 0
         Dim karenzbem As String
         karenzbem = ""
         Dim sAktEinheit As String
         sAktEinheit = ""
-        Dim sElement As String
-        Dim bdengung As Boolean = False
+        Dim sMittelart As String
+        Dim bBezeichnungAkt As Boolean = False
         Dim bEinsGrundAkt As Boolean = False
-        Dim bWirkstAkt As Boolean = False
+        Dim bDosierungAkt As Boolean = False
         Dim bHinweisAkt As Boolean = False
 
         ''hier werden einheit und Einsatzmenge für Mittel  aktualiziert 
@@ -62,12 +62,12 @@ Partial Public Class frmSpritzmittel
         '' einheiten aktualisieren 
         rs16.Open("Select * from einstellungen", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
         If Not rs16.EOF And Not rs16.BOF Then
-            AktB_hl = IstNullB(rs16.Fields("einheitakt").Value)
+            bEinheitAkt = IstNullB(rs16.Fields("einheitakt").Value)
             bEinsGrundAkt = IstNullB(rs16.Fields("einsatzgrundakt").Value)
-            bWirkstAkt = IstNullB(rs16.Fields("dosierungakt").Value)
+            bDosierungAkt = IstNullB(rs16.Fields("dosierungakt").Value)
             ' The name update follows no setting of its own. It is on whenever a settings row
             ' exists. With no settings row, every update flag stays False.
-            bdengung = True
+            bBezeichnungAkt = True
             bHinweisAkt = IstNullB(rs16.Fields("hinweisakt").Value)
         End If
         rs16.Close()
@@ -98,17 +98,17 @@ Partial Public Class frmSpritzmittel
         ' Maps the register product type to the local Mittelart: 1→2, 2→1, 4→9, 9→12, 11→8. Any
         ' other or non-numeric value becomes 1.
         If IstNullN(pflart) = 1 Then
-            sElement = 2
+            sMittelart = 2
         ElseIf IstNullN(pflart) = 2 Then
-            sElement = 1
+            sMittelart = 1
         ElseIf IstNullN(pflart) = 4 Then
-            sElement = 9
+            sMittelart = 9
         ElseIf IstNullN(pflart) = 9 Then
-            sElement = 12
+            sMittelart = 12
         ElseIf IstNullN(pflart) = 11 Then
-            sElement = 8
+            sMittelart = 8
         Else
-            sElement = 1
+            sMittelart = 1
         End If
         ' Only rows with one of these Mittelart values count as an existing product. The season
         ' and full refresh queries also select '5' and empty Mittelart, and such rows find no
@@ -131,15 +131,15 @@ Partial Public Class frmSpritzmittel
 
         rs16.Fields("mittelcodevb").Value = mittelcode
         rs16.Fields("LastChange").Value = keyvalue
-        rs16.Fields("Mittelart").Value = sElement
+        rs16.Fields("Mittelart").Value = sMittelart
         ' Without bherkunft, only the fields switched on in the settings are overwritten. With it,
         ' dosage, unit, name and notes are always replaced.
         If bherkunft = False Then
 
-            If bdengung = True Then
+            If bBezeichnungAkt = True Then
                 rs16.Fields("Bezeichnung").Value = Handelsname
             End If
-            If bWirkstAkt = True Then
+            If bDosierungAkt = True Then
                 ' A zero, negative or non-numeric dose keeps the stored amounts.
                 If IstNullN(dosis) > 0 Then
 
@@ -152,7 +152,7 @@ Partial Public Class frmSpritzmittel
 
             End If
 
-            If AktB_hl = True Then
+            If bEinheitAkt = True Then
                 rs16.Fields("Einheitnr").Value = seinheit
             End If
             If bHinweisAkt = True Then
@@ -199,7 +199,7 @@ Partial Public Class frmSpritzmittel
             EinsatzgrundinBuchungAusbessern(scode)
         End If
         ''Einheit anpassen
-        If AktB_hl = True Then
+        If bEinheitAkt = True Then
 
             EinheitinBuchungAusbessern(scode, sAktEinheit)
         End If

@@ -213,7 +213,7 @@ Partial Public Class frmSpritzmittel
         Dim rs As New ADODB.Recordset
         Dim rsDel As New ADODB.Recordset
 
-        Dim Fehler As String
+        Dim sSQLBuchung As String
         Dim missing As Object
         ' Answering No leaves the master data untouched.
         If MsgBox("Sind Sie sicher, dass Sie alle nicht verwendeten Mittel aus den Stammdaten löschen wollen ?", MsgBoxStyle.YesNo + MsgBoxStyle.Critical, "Mittel löschen") = MsgBoxResult.No Then
@@ -222,7 +222,7 @@ Partial Public Class frmSpritzmittel
         End If
 
         nCount = 1
-        Fehler = ""
+        sSQLBuchung = ""
         strSQL = ""
         ' Only agents with one of these type codes, or an empty type, are candidates for deletion.
         strSQL = "Select * from mittel where (Mittel.Mittelart = '1' OR"
@@ -238,25 +238,25 @@ Partial Public Class frmSpritzmittel
 
         If Not rsDel.EOF And Not rsDel.BOF Then
             Do While Not rsDel.EOF
-                Fehler = "SELECT BuchungMittel.Mittelcode as Code, Mittel.Bezeichnung, MittelArt.Mittelart, Mittel.aktiv"
-                Fehler = Fehler & " FROM ((BuchungMittel INNER JOIN"
-                Fehler = Fehler & " Mittel ON BuchungMittel.Mittelcode = Mittel.Code) LEFT OUTER JOIN"
-                Fehler = Fehler & " MittelArt ON Mittel.Mittelart = MittelArt.Code)"
-                Fehler = Fehler & " WHERE (BuchungMittel.Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (Mittel.Mittelart = '1' OR"
-                Fehler = Fehler & " Mittel.Mittelart = '2' OR"
-                Fehler = Fehler & " Mittel.Mittelart = '8' OR"
-                Fehler = Fehler & " Mittel.Mittelart = '9' OR"
-                Fehler = Fehler & " Mittel.Mittelart = '10' OR"
-                Fehler = Fehler & " Mittel.Mittelart = '11' OR"
-                Fehler = Fehler & " Mittel.Mittelart = '5' OR"
-                Fehler = Fehler & " Mittel.Mittelart = '12' OR Mittel.Mittelart ='')"
-                Fehler = Fehler & " GROUP BY MittelArt.Mittelart, BuchungMittel.Mittelcode, Mittel.Bezeichnung, Mittel.aktiv"
+                sSQLBuchung = "SELECT BuchungMittel.Mittelcode as Code, Mittel.Bezeichnung, MittelArt.Mittelart, Mittel.aktiv"
+                sSQLBuchung = sSQLBuchung & " FROM ((BuchungMittel INNER JOIN"
+                sSQLBuchung = sSQLBuchung & " Mittel ON BuchungMittel.Mittelcode = Mittel.Code) LEFT OUTER JOIN"
+                sSQLBuchung = sSQLBuchung & " MittelArt ON Mittel.Mittelart = MittelArt.Code)"
+                sSQLBuchung = sSQLBuchung & " WHERE (BuchungMittel.Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (Mittel.Mittelart = '1' OR"
+                sSQLBuchung = sSQLBuchung & " Mittel.Mittelart = '2' OR"
+                sSQLBuchung = sSQLBuchung & " Mittel.Mittelart = '8' OR"
+                sSQLBuchung = sSQLBuchung & " Mittel.Mittelart = '9' OR"
+                sSQLBuchung = sSQLBuchung & " Mittel.Mittelart = '10' OR"
+                sSQLBuchung = sSQLBuchung & " Mittel.Mittelart = '11' OR"
+                sSQLBuchung = sSQLBuchung & " Mittel.Mittelart = '5' OR"
+                sSQLBuchung = sSQLBuchung & " Mittel.Mittelart = '12' OR Mittel.Mittelart ='')"
+                sSQLBuchung = sSQLBuchung & " GROUP BY MittelArt.Mittelart, BuchungMittel.Mittelcode, Mittel.Bezeichnung, Mittel.aktiv"
                 ' HAVING limits the grouped result to the one agent being checked; its code has
                 ' quotes doubled.
-                Fehler = Fehler & " HAVING (BuchungMittel.Mittelcode = '" & Replace(rsDel.Fields("code").Value & "", "'", "''") & "')"
-                Fehler = Fehler & " ORDER BY Mittel.Bezeichnung"
+                sSQLBuchung = sSQLBuchung & " HAVING (BuchungMittel.Mittelcode = '" & Replace(rsDel.Fields("code").Value & "", "'", "''") & "')"
+                sSQLBuchung = sSQLBuchung & " ORDER BY Mittel.Bezeichnung"
 
-                rs.Open(Fehler, DalnerioMod.conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockOptimistic)
+                rs.Open(sSQLBuchung, DalnerioMod.conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockOptimistic)
 
 
                 ' An empty result means no booking of the current business year uses this agent,
@@ -283,9 +283,9 @@ Partial Public Class frmSpritzmittel
         Dim strMittelEinheit As String
         Dim item As mytxtItem
         Dim m As Single
-        Dim teilen As String
+        Dim alteEinheit As String
 
-        teilen = ""
+        alteEinheit = ""
         Dim ret As Integer
         strMittelEinheit = ""
         neueEinheit = ""
@@ -313,39 +313,39 @@ Partial Public Class frmSpritzmittel
 
         If Not rs.EOF And Not rs.BOF Then
             Do While Not rs.EOF
-                teilen = UCase(Mid(rs.Fields("einheit").Value, 1, 1))
-                If teilen = "M" And neueEinheit = "L" Then
+                alteEinheit = UCase(Mid(rs.Fields("einheit").Value, 1, 1))
+                If alteEinheit = "M" And neueEinheit = "L" Then
 
                     ' Conversion goes only by the first letter of the old and new unit,
                     ' upper-cased. Milli to litre and gram to kilo divide by 1000, so 500 ml
                     ' becomes 0.5 and 2500 g becomes 2.5.
                     rs.Fields("menge_hl").Value = rs.Fields("menge_hl").Value / 1000
 
-                ElseIf teilen = "G" And neueEinheit = "K" Then
+                ElseIf alteEinheit = "G" And neueEinheit = "K" Then
                     rs.Fields("menge_hl").Value = rs.Fields("menge_hl").Value / 1000
 
-                ElseIf teilen = "G" And neueEinheit = "L" Then
+                ElseIf alteEinheit = "G" And neueEinheit = "L" Then
                     rs.Fields("menge_hl").Value = rs.Fields("menge_hl").Value / 1000
 
-                ElseIf teilen = "M" And neueEinheit = "K" Then
+                ElseIf alteEinheit = "M" And neueEinheit = "K" Then
 
                     rs.Fields("menge_hl").Value = rs.Fields("menge_hl").Value / 1000
 
-                ElseIf teilen = "L" And neueEinheit = "M" Then
+                ElseIf alteEinheit = "L" And neueEinheit = "M" Then
 
                     ' Litre or kilo to a milli or gram unit multiplies by 1000, so 0.25 l becomes
                     ' 250.
                     rs.Fields("menge_hl").Value = rs.Fields("menge_hl").Value * 1000
 
-                ElseIf teilen = "K" And neueEinheit = "G" Then
+                ElseIf alteEinheit = "K" And neueEinheit = "G" Then
 
                     rs.Fields("menge_hl").Value = rs.Fields("menge_hl").Value * 1000
 
-                ElseIf teilen = "K" And neueEinheit = "M" Then
+                ElseIf alteEinheit = "K" And neueEinheit = "M" Then
 
                     rs.Fields("menge_hl").Value = rs.Fields("menge_hl").Value * 1000
 
-                ElseIf teilen = "L" And neueEinheit = "G" Then
+                ElseIf alteEinheit = "L" And neueEinheit = "G" Then
 
                     rs.Fields("menge_hl").Value = rs.Fields("menge_hl").Value * 1000
 

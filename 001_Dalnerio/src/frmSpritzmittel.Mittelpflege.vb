@@ -273,9 +273,9 @@ Partial Public Class frmSpritzmittel
     ''' refreshed; the caller handles that. Without one, the product shown in lblmittelcode is
     ''' deleted.
     ''' </summary>
-    Private Sub DeleteMittel(Optional status As String = "")
-        ' Status = Mittelcode, wird benötigt wenn innerhalb der Witterungsseitenfunktion das Mittel gelöscht wird
-        If status = "" Then
+    Private Sub DeleteMittel(Optional sMittelcode As String = "")
+        ' sMittelcode wird benötigt wenn innerhalb der Witterungsseitenfunktion das Mittel gelöscht wird
+        If sMittelcode = "" Then
             If MsgBox("Wollen Sie das Mittel " & txtMittel.Text & " löschen ?", MsgBoxStyle.Question + MsgBoxStyle.OkCancel, "Mittel löschen") = MsgBoxResult.Cancel Then
                 Exit Sub
             End If
@@ -286,9 +286,9 @@ Partial Public Class frmSpritzmittel
             txtSucheMittel.Text = ""
             FindMittel("")
         Else
-            conn.Execute("delete from mitteleinsatzgrund where mittelnr = '" & Replace(status, "'", "''") & "'")
-            conn.Execute("delete from mittelwirkstoffe where mittelnr = '" & Replace(status, "'", "''") & "'")
-            conn.Execute("delete from mittel where code = '" & Replace(status, "'", "''") & "'")
+            conn.Execute("delete from mitteleinsatzgrund where mittelnr = '" & Replace(sMittelcode, "'", "''") & "'")
+            conn.Execute("delete from mittelwirkstoffe where mittelnr = '" & Replace(sMittelcode, "'", "''") & "'")
+            conn.Execute("delete from mittel where code = '" & Replace(sMittelcode, "'", "''") & "'")
         End If
     End Sub
 

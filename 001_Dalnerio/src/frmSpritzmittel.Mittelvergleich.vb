@@ -66,7 +66,7 @@ Partial Public Class frmSpritzmittel
             sSql += " ORDER BY Mittel.Bezeichnung"
 
         End If
-        Dim regnr As String = ""
+        Dim sHandelsname As String = ""
 
         ' Row 0 is the fixed header. Resetting to one row keeps i, which starts at 1, equal to the
         ' index of the row AddItem appends.
@@ -76,15 +76,14 @@ Partial Public Class frmSpritzmittel
         If (rs.EOF = False) And (rs.BOF = False) Then
 
             While rs.EOF = False
-                regnr = ""
+                sHandelsname = ""
                 ' "XXX" is the marker for a product with no official counterpart, so it is skipped
                 ' just like an empty code. Any other value is read as a spritzmittel id.
                 If (IstNull(rs.Fields("mittelcodevb").Value) <> "") And (IstNull(rs.Fields("mittelcodevb").Value) <> "XXX") Then
                     rs2.Open("select * from spritzmittel where id =" & rs.Fields("mittelcodevb").Value, conn, 0, 3)
                     If (rs2.EOF = False) And (rs2.BOF = False) Then
-                        ' regnr holds the official trade name, not a registration number. Column 8
-                        ' and the filter compare against it.
-                        regnr = Trim(IstNull(rs2.Fields("handelsname").Value))
+                        ' Column 8 and the filter compare against the official trade name.
+                        sHandelsname = Trim(IstNull(rs2.Fields("handelsname").Value))
                     End If
                     rs2.Close()
 
@@ -101,8 +100,8 @@ Partial Public Class frmSpritzmittel
                     grdMittelliste.Item(i, 5) = IstNull(rs.Fields("maxdosisproanw").Value)
                     grdMittelliste.Item(i, 6) = IstNull(rs.Fields("maxbehandlung").Value)
                     grdMittelliste.Item(i, 7) = IstNull(rs.Fields("mittelcodevb").Value)
-                    If regnr <> "" Then
-                        grdMittelliste.Item(i, 8) = regnr
+                    If sHandelsname <> "" Then
+                        grdMittelliste.Item(i, 8) = sHandelsname
                     End If
 
                     ' A row turns red when the trimmed name in column 1 differs from the official
@@ -126,7 +125,7 @@ Partial Public Class frmSpritzmittel
                     ' Outside "alle", only products whose name differs from the official name, or
                     ' which are marked "XXX", are listed. "rotjahr" lists every booked product
                     ' regardless.
-                    If Not (Trim(IstNull(rs.Fields("Bezeichnung").Value)) = regnr) Or IstNull(rs.Fields("mittelcodevb").Value) = "XXX" Or (sStatus = "rotjahr") Then
+                    If Not (Trim(IstNull(rs.Fields("Bezeichnung").Value)) = sHandelsname) Or IstNull(rs.Fields("mittelcodevb").Value) = "XXX" Or (sStatus = "rotjahr") Then
                         grdMittelliste.AddItem("")
                         grdMittelliste.Item(i, 0) = IstNull(rs.Fields("Code").Value)
                         grdMittelliste.Item(i, 1) = IstNull(rs.Fields("Bezeichnung").Value)
@@ -136,8 +135,8 @@ Partial Public Class frmSpritzmittel
                         grdMittelliste.Item(i, 5) = IstNull(rs.Fields("maxdosisproanw").Value)
                         grdMittelliste.Item(i, 6) = IstNull(rs.Fields("maxbehandlung").Value)
                         grdMittelliste.Item(i, 7) = IstNull(rs.Fields("mittelcodevb").Value)
-                        If regnr <> "" Then
-                            grdMittelliste.Item(i, 8) = regnr
+                        If sHandelsname <> "" Then
+                            grdMittelliste.Item(i, 8) = sHandelsname
                         End If
 
                         If Not (Trim((grdMittelliste.Item(i, 1))) = Trim(grdMittelliste.Item(i, 8))) Or (grdMittelliste.Item(i, 2) = "") Then

@@ -265,20 +265,20 @@ Partial Public Class frmSpritzmittel
     Private Sub FilternToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles FilternToolStripMenuItem.Click
         Dim rs As New ADODB.Recordset
         Dim strTxtItem As mytxtItem
-        Dim sSQL As String = ""
+        Dim sCode As String = ""
         Dim i As Integer = 1
 
         ' With the empty entry selected, an empty code is passed. The query then matches only a
         ' group whose Code is empty.
         If tsCboWirkstoffgruppen.ComboBox.SelectedIndex > 0 Then
             strTxtItem = tsCboWirkstoffgruppen.ComboBox.SelectedItem
-            sSQL = strTxtItem.mysData
+            sCode = strTxtItem.mysData
         Else
-            sSQL = ""
+            sCode = ""
 
         End If
 
-        Call ConFilterWirkstoffgruppen(sSQL)
+        Call ConFilterWirkstoffgruppen(sCode)
 
 
     End Sub
