@@ -196,28 +196,28 @@ Partial Public Class frmAuswertungen
         'Kostenstellen anhängen
 
         Dim i As Int32
-        Dim bla As String
+        Dim strwiesenab As String
         Dim strwiesen As String
         Dim wiesenabWerte As New List(Of String)
         Dim wiesenWerte As New List(Of String)
         ' LIKE '%' matches every non-null code, so when no row is selected the filter keeps all
         ' rows.
-        bla = "(wiesenabschnitte.code LIKE '%')"
+        strwiesenab = "(wiesenabschnitte.code LIKE '%')"
         strwiesen = "(Wiesen.code LIKE '%')"
         ' Row 0 is skipped. Column 0 of each selected row supplies the code.
         For i = 1 To grdKomplettWiesenab.Rows.Count - 1
             If grdKomplettWiesenab.Rows(i).Selected Then 'Prüfen ob kst eingegeben wurde
                 ' Codes are bound as LIKE patterns, so a % or _ inside a code acts as a wildcard.
-                bla &= "(wiesenabschnitte.Code LIKE ?) OR "
+                strwiesenab &= "(wiesenabschnitte.Code LIKE ?) OR "
                 wiesenabWerte.Add(Convert.ToString(grdKomplettWiesenab.Item(i, 0)))
             End If
         Next
-        If bla <> "(wiesenabschnitte.code LIKE '%')" Then
+        If strwiesenab <> "(wiesenabschnitte.code LIKE '%')" Then
             ' The loop appended its terms after the match-all default, so this cuts off that
             ' 32-character default and the trailing " OR ". With one selected row the string is 32
             ' + 34 = 66 characters, and Mid from 33 with length 66 - 36 = 30 leaves
             ' "(wiesenabschnitte.Code LIKE ?)".
-            bla = Mid(bla, 33, bla.Length - 36)
+            strwiesenab = Mid(strwiesenab, 33, strwiesenab.Length - 36)
         End If
         For i = 1 To grdKomplettWiesen.Rows.Count - 1
             If grdKomplettWiesen.Rows(i).Selected Then
@@ -241,7 +241,7 @@ Partial Public Class frmAuswertungen
         End If
 
         If grdKomplettWiesenab.Rows(1).Selected Then
-            bla = "(wiesenabschnitte.Code LIKE '%')"
+            strwiesenab = "(wiesenabschnitte.Code LIKE '%')"
             wiesenabWerte.Clear()
         End If
 
@@ -255,7 +255,7 @@ Partial Public Class frmAuswertungen
             sqlstring &= " FROM ((Wiesen INNER JOIN"
             sqlstring &= " Wiesenabschnitte ON Wiesen.Code = Wiesenabschnitte.WiesenCode) INNER JOIN"
             sqlstring &= " Sorten ON Wiesenabschnitte.SortenCode = Sorten.Code)"
-            sqlstring &= " WHERE " & bla
+            sqlstring &= " WHERE " & strwiesenab
 
         End If
 

@@ -41,7 +41,7 @@ Partial Public Class frmAuswertungen
         Dim x As Integer
         Dim sabquery As String = "(Buchungwiesenabschnitte.WiesenabschnittCode LIKE '%')"
         Dim swiesenquery As String = "(Wiesenabschnitte.WiesenCode LIKE '%')"
-        Dim sMquery As String = "(BuchungPersonen.PersonenCode LIKE '%')"
+        Dim sPersonenquery As String = "(BuchungPersonen.PersonenCode LIKE '%')"
         Dim smaschinquery As String = "(BuchungMaschinen.MaschinenCode LIKE '%')"
         Dim smittelquery As String = "(BuchungMittel.MittelCode LIKE '%')"
         Dim smaterialquery As String = "(BuchungMaterial.MaterialCode LIKE '%')"
@@ -89,13 +89,13 @@ Partial Public Class frmAuswertungen
         With grdKomplettPersonen
             For x = 1 To .Rows.Count - 1
                 If .Rows(x).Selected = True Then
-                    sMquery = sMquery & "BuchungPersonen.Personencode = '" & Replace(Convert.ToString(.Item(x, 0)), "'", "''") & "' OR "
+                    sPersonenquery = sPersonenquery & "BuchungPersonen.Personencode = '" & Replace(Convert.ToString(.Item(x, 0)), "'", "''") & "' OR "
                 End If
             Next
-            If Not sMquery = "(BuchungPersonen.PersonenCode LIKE '%')" Then
+            If Not sPersonenquery = "(BuchungPersonen.PersonenCode LIKE '%')" Then
                 ' Same trimming with a 39-character seed.
-                sMquery = Mid(sMquery, 40, sMquery.Length() - 43)
-                sMquery = "(" & sMquery & ")"
+                sPersonenquery = Mid(sPersonenquery, 40, sPersonenquery.Length() - 43)
+                sPersonenquery = "(" & sPersonenquery & ")"
             End If
         End With
         '# maschinen
@@ -145,13 +145,13 @@ Partial Public Class frmAuswertungen
         If grdKomplettMittel.Rows(1).Selected = True Then smittelquery = "(BuchungMittel.MittelCode LIKE '%')"
         If grdKomplettMaterial.Rows(1).Selected = True Then smaterialquery = "(BuchungMaterial.MaterialCode LIKE '%')"
         If grdKomplettMaschinen.Rows(1).Selected = True Then smaschinquery = "(BuchungMaschinen.MaschinenCode LIKE '%')"
-        If grdKomplettPersonen.Rows(1).Selected = True Then sMquery = "(BuchungPersonen.PersonenCode LIKE '%')"
+        If grdKomplettPersonen.Rows(1).Selected = True Then sPersonenquery = "(BuchungPersonen.PersonenCode LIKE '%')"
 
         ' Plot section and plot filters are joined with AND. The other filters are passed
         ' separately.
         sQuerry = sabquery & " and " & swiesenquery
         Try
-            LL.SetDataBinding(getdatendataset(radWiesenabKomplett.Checked, radWiesenKomplett.Checked, sQuerry, smaschinquery, sMquery, smittelquery, smaterialquery, IstNullB(radKomplettTaetigkeit.Checked)))
+            LL.SetDataBinding(getdatendataset(radWiesenabKomplett.Checked, radWiesenKomplett.Checked, sQuerry, smaschinquery, sPersonenquery, smittelquery, smaterialquery, IstNullB(radKomplettTaetigkeit.Checked)))
             ' If neither radio button is checked, data is bound but no report is printed.
             If radWiesenabKomplett.Checked = True Then
                 LL.Print(0, LlProject.List, sAppPath & "\reports\AuswertungenKomplett.lst", False, If(sender Is cmdKomplettPreview, LlPrintMode.Preview, LlPrintMode.Normal), LlBoxType.StandardWait, Me.Handle, "Komplettauswertungen", True, "")
@@ -279,13 +279,13 @@ Partial Public Class frmAuswertungen
 
     Private Sub cmdKostenPreview_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdKostenPreview.Click, cmdKostenDesign.Click
         Dim x As Integer
-        Dim sSelectedhl As String
+        Dim sSql As String
         Dim sabquery As String = "(Wiesenabschnitte.Code LIKE '%')"
         Dim swiesenquery As String = "(Wiesenabschnitte.WiesenCode LIKE '%')"
         Dim sBquery As String = "(Wiesenabschnitte.Betriebscode LIKE '%')"
 
         x = 1
-        sSelectedhl = ""
+        sSql = ""
 
         dStartdate = dtFilterVon.Value
         dEnddate = dtFilterBis.Value
@@ -348,20 +348,20 @@ Partial Public Class frmAuswertungen
             getdatendatasetkosten(radKostenWiesenab.Checked, radKostenWiesen.Checked, radKostenBetriebe.Checked, sBquery)
         End If
 
-        sSelectedhl = "SELECT Kostenrechnung.*, Betriebe.Firma, Betriebe.Vorname, Betriebe.Nachname"
-        sSelectedhl = sSelectedhl & " FROM (Kostenrechnung INNER JOIN"
-        sSelectedhl = sSelectedhl & " Betriebe ON Kostenrechnung.betriebscode = Betriebe.Code)"
-        sSelectedhl = sSelectedhl & " order by kostenrechnung.wiese, kostenrechnung.taetigkeit, kostenrechnung.sorte"
+        sSql = "SELECT Kostenrechnung.*, Betriebe.Firma, Betriebe.Vorname, Betriebe.Nachname"
+        sSql = sSql & " FROM (Kostenrechnung INNER JOIN"
+        sSql = sSql & " Betriebe ON Kostenrechnung.betriebscode = Betriebe.Code)"
+        sSql = sSql & " order by kostenrechnung.wiese, kostenrechnung.taetigkeit, kostenrechnung.sorte"
 
         ' The report query is checked before the wait dialog and binding.
-        If SqlCheck(sSelectedhl) = False Then Exit Sub
+        If SqlCheck(sSql) = False Then Exit Sub
 
         sBitteWarten = "Bitte haben Sie einen Moment Geduld ! " & vbCrLf & "Die Daten für Ihre Auswertung werden gerade bereitgestellt !"
         ' The wait dialog is modal. Binding and preview start only after it closes.
         frmBitteWarten.ShowDialog()
         Dim rdr As OleDb.OleDbDataReader = Nothing
         Try
-            rdr = GetDaten(sSelectedhl)
+            rdr = GetDaten(sSql)
             LL.SetDataBinding(rdr)
             ' The design button opens the same report in the designer.
             If sender Is cmdKostenDesign Then LL.Design(0, Me.Handle, "Kostenrechnung Wiesenabschnitte", LlProject.List, sAppPath & "\reports\AuswertungenKostenWiesenab.lst", False) : Exit Try

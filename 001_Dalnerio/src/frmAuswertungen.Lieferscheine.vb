@@ -195,7 +195,7 @@ Partial Public Class frmAuswertungen
         ' Each seed matches everything and is kept when nothing is selected. The Mid offsets below
         ' depend on the exact length of these literals.
         Dim strAbschnitt As String = "(LieferscheinWiesenabschnitte.WiesenabschnittCode LIKE '%')"
-        Dim strKultur As String = "(Wiesenabschnitte.WiesenCode LIKE '%')"
+        Dim strWiese As String = "(Wiesenabschnitte.WiesenCode LIKE '%')"
         Dim strSorte As String = "(Wiesenabschnitte.Sortencode LIKE '%')"
         Dim strFloskel As String = ""
         Dim strSQL As String = ""
@@ -232,14 +232,14 @@ Partial Public Class frmAuswertungen
         'Wiesenliste auswerten
         For i = 1 To grdLieferscheineWiesen.Rows.Count - 1
             If grdLieferscheineWiesen.Rows(i).Selected Then
-                strKultur = strKultur & "(Wiesenabschnitte.WiesenCode LIKE '" & grdLieferscheineWiesen.Item(i, 0) & "') OR "
+                strWiese = strWiese & "(Wiesenabschnitte.WiesenCode LIKE '" & grdLieferscheineWiesen.Item(i, 0) & "') OR "
             End If
         Next
-        If strKultur <> "(Wiesenabschnitte.WiesenCode LIKE '%')" Then
+        If strWiese <> "(Wiesenabschnitte.WiesenCode LIKE '%')" Then
             ' The seed is 38 characters, so the remainder starts at 39 and 38 + 4 characters are
             ' cut off.
-            strKultur = Mid(strKultur, 39, strKultur.Length - 42)
-            strKultur = "(" & strKultur & ")"
+            strWiese = Mid(strWiese, 39, strWiese.Length - 42)
+            strWiese = "(" & strWiese & ")"
         End If
 
         'Sortenliste auswerten
@@ -256,7 +256,7 @@ Partial Public Class frmAuswertungen
 
         'Keine Kategorie selektiert -> Alle anzeigen
         If grdLieferscheineWiesen.Rows(1).Selected Then
-            strKultur = "(Wiesenabschnitte.WiesenCode LIKE '%')"
+            strWiese = "(Wiesenabschnitte.WiesenCode LIKE '%')"
         End If
         If grdLieferscheineWiesenab.Rows(1).Selected Then
             strAbschnitt = "(LieferscheinWiesenabschnitte.WiesenabschnittCode LIKE '%')"
@@ -267,7 +267,7 @@ Partial Public Class frmAuswertungen
 
         ' This filter has no quality term, so the designer's data source ignores the quality
         ' selection.
-        strFloskel = strAbschnitt & " and " & strKultur & " and " & strSorte
+        strFloskel = strAbschnitt & " and " & strWiese & " and " & strSorte
         ' The filter text stays in LFSQLCode after the method ends.
         LFSQLCode = strFloskel
         strSQL = GetSqlStringLieferscheine(strFloskel, iSort)
@@ -314,7 +314,7 @@ Partial Public Class frmAuswertungen
     ''' </summary>
     Private Sub cmdLieferscheinPreview_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdLieferscheinPreview.Click
         Dim strAbschnitt As String = "(LieferscheinWiesenabschnitte.WiesenabschnittCode LIKE '%')"
-        Dim strKultur As String = "(Wiesenabschnitte.WiesenCode LIKE '%')"
+        Dim strWiese As String = "(Wiesenabschnitte.WiesenCode LIKE '%')"
         Dim strSorte As String = "(Wiesenabschnitte.Sortencode LIKE '%')"
         Dim strQuali As String = "(Lieferscheine.Qualitaet LIKE '%')"
         Dim strFloskel As String = ""
@@ -352,14 +352,14 @@ Partial Public Class frmAuswertungen
         'Wiesenliste auswerten
         For i = 1 To grdLieferscheineWiesen.Rows.Count - 1
             If grdLieferscheineWiesen.Rows(i).Selected Then
-                strKultur = strKultur & "Wiesenabschnitte.WiesenCode LIKE '" & grdLieferscheineWiesen.Item(i, 0) & "' OR "
+                strWiese = strWiese & "Wiesenabschnitte.WiesenCode LIKE '" & grdLieferscheineWiesen.Item(i, 0) & "' OR "
             End If
         Next
-        If strKultur <> "(Wiesenabschnitte.WiesenCode LIKE '%')" Then
+        If strWiese <> "(Wiesenabschnitte.WiesenCode LIKE '%')" Then
             ' 38-character seed, so the terms start at 39 and 42 characters are subtracted in
             ' total.
-            strKultur = Mid(strKultur, 39, strKultur.Length - 42)
-            strKultur = "(" & strKultur & ")"
+            strWiese = Mid(strWiese, 39, strWiese.Length - 42)
+            strWiese = "(" & strWiese & ")"
         End If
 
         'Sortenliste auswerten
@@ -392,7 +392,7 @@ Partial Public Class frmAuswertungen
 
         'Keine Kategorie selektiert -> Alle anzeigen
         If grdLieferscheineWiesen.Rows(1).Selected Then
-            strKultur = "(Wiesenabschnitte.WiesenCode LIKE '%')"
+            strWiese = "(Wiesenabschnitte.WiesenCode LIKE '%')"
         End If
         If grdLieferscheineWiesenab.Rows(1).Selected Then
             strAbschnitt = "(LieferscheinWiesenabschnitte.WiesenabschnittCode LIKE '%')"
@@ -406,7 +406,7 @@ Partial Public Class frmAuswertungen
         End If
 
         ' All four terms are ANDed, so a delivery note has to match every list.
-        strFloskel = strAbschnitt & " and " & strKultur & " and " & strSorte & " and " & strQuali
+        strFloskel = strAbschnitt & " and " & strWiese & " and " & strSorte & " and " & strQuali
         LFSQLCode = strFloskel
         strSQL = GetSqlStringLieferscheine(strFloskel, iSort)
 

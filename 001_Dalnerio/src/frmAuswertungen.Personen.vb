@@ -16,18 +16,18 @@ Partial Public Class frmAuswertungen
         Dim rsTemp As New Recordset
         Dim strsql As String = ""
         Dim b As Integer = 2
-        Dim anzahl As Integer
-        anzahl = 1
+        Dim iAktiv As Integer
+        iAktiv = 1
 
 
         ' Access stores a true Yes/No value as -1 and joins text with &. The other engine uses 1
-        ' and +. anzahl keeps this flag for all four queries below.
+        ' and +. iAktiv keeps this flag for all four queries below.
         If sAccess = 1 Then
-            anzahl = -1
-            strsql = "Select code, nachname & ' ' & vorname as Name from personen where aktiv = " & anzahl & " order by Nachname"
+            iAktiv = -1
+            strsql = "Select code, nachname & ' ' & vorname as Name from personen where aktiv = " & iAktiv & " order by Nachname"
         Else
-            anzahl = 1
-            strsql = "Select code, nachname + ' ' + vorname as Name from personen where aktiv = " & anzahl & " order by Nachname"
+            iAktiv = 1
+            strsql = "Select code, nachname + ' ' + vorname as Name from personen where aktiv = " & iAktiv & " order by Nachname"
         End If
         rsTemp.Open(strsql, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
 
@@ -52,14 +52,14 @@ Partial Public Class frmAuswertungen
             strsql = strsql & " FROM ((Wiesenabschnitte INNER JOIN"
             strsql = strsql & " Wiesen ON Wiesenabschnitte.WiesenCode = Wiesen.Code) INNER JOIN"
             strsql = strsql & " Sorten ON Wiesenabschnitte.SortenCode = Sorten.Code)"
-            strsql = strsql & " where (wiesenabschnitte.aktiv = " & anzahl & ")"
+            strsql = strsql & " where (wiesenabschnitte.aktiv = " & iAktiv & ")"
             strsql = strsql & " ORDER BY Wiesen.Wiesenname, Sorten.Sortenname, Wiesenabschnitte.Pflanzdatum"
         Else
             strsql = "SELECT Wiesenabschnitte.Code, Wiesen.Wiesenname, Wiesenabschnitte.Bemerkung, Sorten.Sortenname, Wiesenabschnitte.Pflanzdatum"
             strsql = strsql & " FROM ((Wiesenabschnitte INNER JOIN"
             strsql = strsql & " Wiesen ON Wiesenabschnitte.WiesenCode = Wiesen.Code) INNER JOIN"
             strsql = strsql & " Sorten ON Wiesenabschnitte.SortenCode = Sorten.Code)"
-            strsql = strsql & " where (wiesenabschnitte.aktiv = " & anzahl & ")"
+            strsql = strsql & " where (wiesenabschnitte.aktiv = " & iAktiv & ")"
             strsql = strsql & " ORDER BY Wiesen.grundstuecksnr, Sorten.Sortenname, Wiesenabschnitte.Pflanzdatum"
         End If
 
@@ -81,9 +81,9 @@ Partial Public Class frmAuswertungen
 
         b = 2
         If sSort = "" Then
-            strsql = "Select code, Wiesenname from wiesen where aktiv = " & anzahl & " order by Wiesenname"
+            strsql = "Select code, Wiesenname from wiesen where aktiv = " & iAktiv & " order by Wiesenname"
         Else
-            strsql = "Select code, Wiesenname from wiesen where aktiv = " & anzahl & " order by grundstuecksnr"
+            strsql = "Select code, Wiesenname from wiesen where aktiv = " & iAktiv & " order by grundstuecksnr"
         End If
         rsTemp.Open(strsql, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
 
@@ -100,7 +100,7 @@ Partial Public Class frmAuswertungen
         rsTemp.Close()
 
         b = 2
-        strsql = "Select code, beschreibung from tatigkeiten where aktiv = " & anzahl & " order by Beschreibung"
+        strsql = "Select code, beschreibung from tatigkeiten where aktiv = " & iAktiv & " order by Beschreibung"
         rsTemp.Open(strsql, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
         If rsTemp.EOF = False And rsTemp.BOF = False Then
             Do
@@ -138,7 +138,7 @@ Partial Public Class frmAuswertungen
     ''' cmdPreview_Click. Changes must be made in both.
     ''' </summary>
     Private Sub cmdPrint_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdPrint.Click
-        Dim strSQL As String = ""
+        Dim strFilter As String = ""
         Dim Anz As Integer = 1
         Dim strWSAbschnitt, strWiese, strPersonen, strTaetigkeit As String
 
@@ -150,8 +150,8 @@ Partial Public Class frmAuswertungen
         strPersonen = "(BuchungPersonen.PersonenCode LIKE '%')"
         strTaetigkeit = "(BuchungPersonen.TaetigkeitsCode LIKE '%')"
 
-        strSQL = ""
-        Dim Gruppierung As String = ""
+        strFilter = ""
+        Dim strSQL As String = ""
 
         Anz = 1
         dStartdate = dtFilterVon.Value
@@ -213,7 +213,7 @@ Partial Public Class frmAuswertungen
 
         ' Each part is either match-all or a parenthesised OR list, so OR cannot bind across the
         ' ANDs.
-        strSQL = strWSAbschnitt & " and " & strWiese & " and " & strPersonen & " and " & strTaetigkeit
+        strFilter = strWSAbschnitt & " and " & strWiese & " and " & strPersonen & " and " & strTaetigkeit
 
         'Gruppierung Hinzufügen
         Dim Grp As String = ""
@@ -227,13 +227,13 @@ Partial Public Class frmAuswertungen
             Grp = "Tatigkeit"
         End If
 
-        Gruppierung = GetSqlString(strSQL, Grp)
+        strSQL = GetSqlString(strFilter, Grp)
 
         Dim rdr As OleDb.OleDbDataReader = Nothing
         Try
             ' Data must be bound before Print. Only ListLabelException is caught; any other error
             ' propagates.
-            rdr = GetDaten(Gruppierung)
+            rdr = GetDaten(strSQL)
             LL.SetDataBinding(rdr)
             If radWiesenabPersonen.Checked = True Then
                 LL.Print(0, LlProject.List, sAppPath & "\reports\AuswertungenPersonen.lst", False, LlPrintMode.Normal, LlBoxType.StandardWait, Me.Handle, "Auswertungen Personen", True, "")
@@ -258,7 +258,7 @@ Partial Public Class frmAuswertungen
     End Sub
 
     Private Sub cmdPreview_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdPreview.Click
-        Dim strSQL As String = ""
+        Dim strFilter As String = ""
         Dim Anz As Integer = 1
         Dim strWSAbschnitt, strWiese, strPersonen, strTaetigkeit As String
 
@@ -268,8 +268,8 @@ Partial Public Class frmAuswertungen
         strPersonen = "(BuchungPersonen.PersonenCode LIKE '%')"
         strTaetigkeit = "(BuchungPersonen.TaetigkeitsCode LIKE '%')"
 
-        strSQL = ""
-        Dim Gruppierung As String = ""
+        strFilter = ""
+        Dim strSQL As String = ""
 
         Anz = 1
         dStartdate = dtFilterVon.Value
@@ -322,7 +322,7 @@ Partial Public Class frmAuswertungen
         If grdTaetigkeit.Rows(1).Selected = True Then strTaetigkeit = "(BuchungPersonen.TaetigkeitsCode LIKE '%')"
 
 
-        strSQL = strWSAbschnitt & " and " & strWiese & " and " & strPersonen & " and " & strTaetigkeit
+        strFilter = strWSAbschnitt & " and " & strWiese & " and " & strPersonen & " and " & strTaetigkeit
 
 
         'Gruppierung Hinzufügen
@@ -335,11 +335,11 @@ Partial Public Class frmAuswertungen
             Grp = "Tatigkeit"
         End If
 
-        Gruppierung = GetSqlString(strSQL, Grp)
+        strSQL = GetSqlString(strFilter, Grp)
 
         Dim rdr As OleDb.OleDbDataReader = Nothing
         Try
-            rdr = GetDaten(Gruppierung)
+            rdr = GetDaten(strSQL)
             LL.SetDataBinding(rdr)
             If radWiesenabPersonen.Checked = True Then
                 ' Same layouts as printing, but in preview mode.

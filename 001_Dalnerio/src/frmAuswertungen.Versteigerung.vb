@@ -13,15 +13,15 @@ Partial Public Class frmAuswertungen
         ' previous Close.
         Dim RecTemp1 As New Recordset
         Dim SQL As String = ""
-        Dim i, nZusatz As Int32
+        Dim i, nAktiv As Int32
         i = 2
-        nZusatz = 1
+        nAktiv = 1
 
         ' The same active value is used for both the field-section and field lists further down.
         If sAccess = 1 Then
-            nZusatz = -1
+            nAktiv = -1
         Else
-            nZusatz = 1
+            nAktiv = 1
         End If
 
         ' Setting Rows.Count to 1 keeps only the header row 0 and drops rows from an earlier load.
@@ -134,14 +134,14 @@ Partial Public Class frmAuswertungen
             SQL = SQL & " FROM ((Wiesenabschnitte INNER JOIN"
             SQL = SQL & " Wiesen ON Wiesenabschnitte.WiesenCode = Wiesen.Code) INNER JOIN"
             SQL = SQL & " Sorten ON Wiesenabschnitte.SortenCode = Sorten.Code)"
-            SQL = SQL & " where (wiesenabschnitte.aktiv = " & nZusatz & ")"
+            SQL = SQL & " where (wiesenabschnitte.aktiv = " & nAktiv & ")"
             SQL = SQL & " ORDER BY Wiesen.Wiesenname, Sorten.Sortenname, Wiesenabschnitte.Pflanzdatum"
         Else
             SQL = "SELECT Wiesenabschnitte.Code, Wiesen.Wiesenname, Wiesenabschnitte.Bemerkung, Sorten.Sortenname, Wiesenabschnitte.Pflanzdatum"
             SQL = SQL & " FROM ((Wiesenabschnitte INNER JOIN"
             SQL = SQL & " Wiesen ON Wiesenabschnitte.WiesenCode = Wiesen.Code) INNER JOIN"
             SQL = SQL & " Sorten ON Wiesenabschnitte.SortenCode = Sorten.Code)"
-            SQL = SQL & " where (wiesenabschnitte.aktiv = " & nZusatz & ")"
+            SQL = SQL & " where (wiesenabschnitte.aktiv = " & nAktiv & ")"
             SQL = SQL & " ORDER BY Wiesen.grundstuecksnr, Sorten.Sortenname, Wiesenabschnitte.Pflanzdatum"
         End If
 
@@ -162,9 +162,9 @@ Partial Public Class frmAuswertungen
 
         i = 2
         If sSort = "" Then
-            SQL = "Select code, Wiesenname from wiesen where aktiv = " & nZusatz & " order by Wiesenname"
+            SQL = "Select code, Wiesenname from wiesen where aktiv = " & nAktiv & " order by Wiesenname"
         Else
-            SQL = "Select code, Wiesenname from wiesen where aktiv = " & nZusatz & " order by grundstuecksnr"
+            SQL = "Select code, Wiesenname from wiesen where aktiv = " & nAktiv & " order by grundstuecksnr"
         End If
 
         RecTemp1.Open(SQL, conn, 0, 1)
@@ -216,8 +216,8 @@ Partial Public Class frmAuswertungen
     Private Sub cmdPreviewVersteigerung_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdPreviewVersteigerung.Click, cmdVersteigerungPrint.Click, cmdVersteigerungDesign.Click, cmdVersteigerungGrafik.Click, cmdVersteigerungDesignGrafik.Click
         ' Each filter starts as a match-all LIKE '%' clause, which in SQL still excludes rows
         ' where the column is NULL. Selected rows are appended as "<clause> OR ".
-        Dim substring As String = "(VersteigerungWiesenabschnitte.WiesenabschnittCode LIKE '%')"
-        Dim WiesenabschnittCode As String = "(Wiesenabschnitte.WiesenCode LIKE '%')"
+        Dim sWiesenabschnitt As String = "(VersteigerungWiesenabschnitte.WiesenabschnittCode LIKE '%')"
+        Dim sWiese As String = "(Wiesenabschnitte.WiesenCode LIKE '%')"
         Dim SortenCode As String = "(Wiesenabschnitte.Sortencode LIKE '%')"
         Dim sQualitaet As String = "(Versteigerung.Qualitaet LIKE '%')"
         Dim sGroesse As String = "(VersteigerungErloese.Groesse LIKE '%')"
@@ -234,29 +234,29 @@ Partial Public Class frmAuswertungen
         'Versteigerung
         For i = 1 To Me.grdVersteigerungWiesenab.Rows.Count - 1
             If Me.grdVersteigerungWiesenab.Rows(i).Selected = True Then
-                substring = substring & "VersteigerungWiesenabschnitte.WiesenabschnittCode LIKE '" & Me.grdVersteigerungWiesenab(i, 0) & "' OR "
+                sWiesenabschnitt = sWiesenabschnitt & "VersteigerungWiesenabschnitte.WiesenabschnittCode LIKE '" & Me.grdVersteigerungWiesenab(i, 0) & "' OR "
             End If
         Next
         ' Only true when at least one row was selected, because the comparison text must equal the
         ' starting string exactly.
-        If substring <> "(VersteigerungWiesenabschnitte.WiesenabschnittCode LIKE '%')" Then
+        If sWiesenabschnitt <> "(VersteigerungWiesenabschnitte.WiesenabschnittCode LIKE '%')" Then
             ' Mid drops the 60-character starting clause and the trailing " OR ". With code 5
             ' selected, "(...LIKE '%')...LIKE '5' OR " becomes "...LIKE '5'", and this is then
             ' wrapped in parentheses.
-            substring = Mid(substring, 61, substring.Length - 64)
-            substring = "(" & substring & ")"
+            sWiesenabschnitt = Mid(sWiesenabschnitt, 61, sWiesenabschnitt.Length - 64)
+            sWiesenabschnitt = "(" & sWiesenabschnitt & ")"
         End If
 
         For i = 1 To Me.grdVersteigerungWiesen.Rows.Count - 1
             If Me.grdVersteigerungWiesen.Rows(i).Selected = True Then
-                WiesenabschnittCode = WiesenabschnittCode & "Wiesenabschnitte.WiesenCode LIKE '" & Me.grdVersteigerungWiesen(i, 0) & "' OR "
+                sWiese = sWiese & "Wiesenabschnitte.WiesenCode LIKE '" & Me.grdVersteigerungWiesen(i, 0) & "' OR "
             End If
         Next
-        If WiesenabschnittCode <> "(Wiesenabschnitte.WiesenCode LIKE '%')" Then
+        If sWiese <> "(Wiesenabschnitte.WiesenCode LIKE '%')" Then
             ' The starting clause here is 38 characters long. Starting at position 39 and taking
             ' Length - 42 removes it and the trailing " OR ".
-            WiesenabschnittCode = Mid(WiesenabschnittCode, 39, WiesenabschnittCode.Length - 42)
-            WiesenabschnittCode = "(" & WiesenabschnittCode & ")"
+            sWiese = Mid(sWiese, 39, sWiese.Length - 42)
+            sWiese = "(" & sWiese & ")"
         End If
 
         For i = 1 To Me.grdVersteigerungSorten.Rows.Count - 1
@@ -320,10 +320,10 @@ Partial Public Class frmAuswertungen
         ' A selected "all" row wins over any other rows selected in the same list, and resets that
         ' filter to match-all.
         If Me.grdVersteigerungWiesen.Rows(1).Selected Then
-            WiesenabschnittCode = "(Wiesenabschnitte.WiesenCode LIKE '%')"
+            sWiese = "(Wiesenabschnitte.WiesenCode LIKE '%')"
         End If
         If Me.grdVersteigerungWiesenab.Rows(1).Selected Then
-            substring = "(VersteigerungWiesenabschnitte.WiesenabschnittCode LIKE '%')"
+            sWiesenabschnitt = "(VersteigerungWiesenabschnitte.WiesenabschnittCode LIKE '%')"
         End If
         If Me.grdVersteigerungSorten.Rows(1).Selected Then
             SortenCode = "(Wiesenabschnitte.Sortencode LIKE '%')"
@@ -343,7 +343,7 @@ Partial Public Class frmAuswertungen
 
         ' Within a list the selected entries are ORed together, and the seven lists are ANDed. An
         ' empty selection in one list does not narrow the result.
-        sFilter = substring & " and " & WiesenabschnittCode & " and " & SortenCode & " and " & sQualitaet & " and " & sGroesse & " and " & sVerpackung & " and " & sVermerk
+        sFilter = sWiesenabschnitt & " and " & sWiese & " and " & SortenCode & " and " & sQualitaet & " and " & sGroesse & " and " & sVerpackung & " and " & sVermerk
         ResultString = GetSqlStringVersteigerung(sFilter)
         ' Print, design and the chart buttons show the same data (the chart in its own layout).
         If sender IsNot cmdPreviewVersteigerung Then
