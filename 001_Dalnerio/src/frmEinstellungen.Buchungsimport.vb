@@ -27,9 +27,9 @@ Partial Public Class frmEinstellungen
 
         Dim AdoConnTmp As ADODB.Connection
         Dim Rs As ADODB.Recordset
-        Dim rsParzellen As ADODB.Recordset
+        Dim rsZiel As ADODB.Recordset
         Dim rsMasterAlt As ADODB.Recordset
-        Dim rsMaschinen As ADODB.Recordset
+        Dim rsQuelle As ADODB.Recordset
 
         Dim rsBuchung As ADODB.Recordset
         Dim strSQL As String
@@ -43,10 +43,10 @@ Partial Public Class frmEinstellungen
         Try
 
         Rs = New ADODB.Recordset
-        rsParzellen = New ADODB.Recordset
+        rsZiel = New ADODB.Recordset
         ' Cursor type 0 and lock type 1 give a forward-only, read-only pass over the old bookings.
         Rs.Open("SELECT * FROM tblBuchung order by buchungsid", AdoConnTmp, 0, 1)
-        rsMaschinen = New ADODB.Recordset
+        rsQuelle = New ADODB.Recordset
         strSQL = ""
         rsMasterAlt = New ADODB.Recordset
         rsBuchung = New ADODB.Recordset
@@ -81,42 +81,42 @@ Partial Public Class frmEinstellungen
                         & " [WirtschaftsjahrID]+2000 AS wnr"
                 strSQL = strSQL & " FROM tblBuchung INNER JOIN tblBuchungParzelle ON tblBuchung.BuchungsID = tblBuchungParzelle.Buchungsnr "
 
-                rsMaschinen.Open(strSQL & " WHERE tblBuchungParzelle.BuchungsNr = " & IstNullN(Rs("BuchungsId").Value), AdoConnTmp, 0, 1)
-                If Not rsMaschinen.EOF And Not rsMaschinen.BOF Then
+                rsQuelle.Open(strSQL & " WHERE tblBuchungParzelle.BuchungsNr = " & IstNullN(Rs("BuchungsId").Value), AdoConnTmp, 0, 1)
+                If Not rsQuelle.EOF And Not rsQuelle.BOF Then
                     ' Only the first source line's plot is checked. If that plot already exists
                     ' for this booking and year, none of the booking's plots are written. The
                     ' personnel, machine and product sections follow the same rule.
-                    rsParzellen.Open("SELECT * FROM BuchungWiesenabschnitte WHERE BuchungsNr =" & IstNullN(Rs("Buchungsnr").Value) _
-                                      & " AND WiesenabschnittCode = '" & Replace(IstNull(rsMaschinen("Parzellnr").Value), "'", "''") & "' and wirtschaftsjahr = " & IstNullN(rsMaschinen("Wnr").Value), conn, 0, 2)
+                    rsZiel.Open("SELECT * FROM BuchungWiesenabschnitte WHERE BuchungsNr =" & IstNullN(Rs("Buchungsnr").Value) _
+                                      & " AND WiesenabschnittCode = '" & Replace(IstNull(rsQuelle("Parzellnr").Value), "'", "''") & "' and wirtschaftsjahr = " & IstNullN(rsQuelle("Wnr").Value), conn, 0, 2)
                     ' Zeile numbering restarts at 1 in each section of each booking. Plot rows
                     ' carry no Zeile.
                     nr = 1
-                    If rsParzellen.EOF And rsParzellen.BOF Then
-                        Do While Not rsMaschinen.EOF
-                            rsParzellen.AddNew()
+                    If rsZiel.EOF And rsZiel.BOF Then
+                        Do While Not rsQuelle.EOF
+                            rsZiel.AddNew()
 
-                            rsParzellen("Code").Value = CreateGUID()
-                            rsParzellen("Wirtschaftsjahr").Value = IstNullN(rsMaschinen("wnr").Value)
+                            rsZiel("Code").Value = CreateGUID()
+                            rsZiel("Wirtschaftsjahr").Value = IstNullN(rsQuelle("wnr").Value)
                             ' New detail rows are linked through the old Buchungsnr, while the
                             ' source rows were selected by BuchungsId.
-                            rsParzellen("Buchungsnr").Value = IstNull(Rs("buchungsnr").Value)
-                            rsParzellen("WiesenabschnittCode").Value = IstNull(rsMaschinen("Parzellnr").Value)
-                            rsParzellen("Flaeche").Value = IstNullN(rsMaschinen("Flaeche").Value)
-                            rsParzellen("KulturSorte").Value = IstNull(rsMaschinen("KulturSorte").Value)
-                            rsParzellen("Pflanzjahr").Value = IstNullN(rsMaschinen("Pflanzjahr").Value)
-                            rsParzellen("hl").Value = IstNullN(rsMaschinen("hl").Value)
-                            rsParzellen.Update()
+                            rsZiel("Buchungsnr").Value = IstNull(Rs("buchungsnr").Value)
+                            rsZiel("WiesenabschnittCode").Value = IstNull(rsQuelle("Parzellnr").Value)
+                            rsZiel("Flaeche").Value = IstNullN(rsQuelle("Flaeche").Value)
+                            rsZiel("KulturSorte").Value = IstNull(rsQuelle("KulturSorte").Value)
+                            rsZiel("Pflanzjahr").Value = IstNullN(rsQuelle("Pflanzjahr").Value)
+                            rsZiel("hl").Value = IstNullN(rsQuelle("hl").Value)
+                            rsZiel.Update()
 
-                            rsMaschinen.MoveNext()
+                            rsQuelle.MoveNext()
 
                         Loop
                     End If
-                    ' rsParzellen and rsMaschinen are reused by every section, so each must be
+                    ' rsZiel and rsQuelle are reused by every section, so each must be
                     ' closed before the next Open.
-                    rsParzellen.Close()
+                    rsZiel.Close()
 
                 End If
-                rsMaschinen.Close()
+                rsQuelle.Close()
                 strSQL = ""
 
                 strSQL = "SELECT tblBuchungPersonal.Buchungsnr, tblBuchungPersonal.Personalnr, tblBuchungPersonal.Stunden, tblBuchungPersonal.Tatigkeitsnr," _
@@ -124,76 +124,76 @@ Partial Public Class frmEinstellungen
                 strSQL = strSQL & " FROM tblPersonal INNER JOIN (tblBuchung INNER JOIN tblBuchungPersonal ON tblBuchung.BuchungsID = tblBuchungPersonal.Buchungsnr)" _
                         & " ON tblPersonal.Personalnr = tblBuchungPersonal.Personalnr"
                 strPerson = ""
-                rsMaschinen.Open(strSQL & " WHERE tblbuchungpersonal.BuchungsNr = " & IstNull(Rs("BuchungsId").Value), AdoConnTmp, 0, 1)
-                If Not rsMaschinen.EOF And Not rsMaschinen.BOF Then
-                    rsParzellen.Open("SELECT * FROM BuchungPersonen  WHERE BuchungsNr = " & IstNullN(Rs("Buchungsnr").Value) _
-                                   & " AND PersonenCode = '" & Replace(IstNull(rsMaschinen("PersonalNr").Value), "'", "''") & "' and wirtschaftsjahr = " & IstNullN(rsMaschinen("Wnr").Value), conn, 0, 2)
+                rsQuelle.Open(strSQL & " WHERE tblbuchungpersonal.BuchungsNr = " & IstNull(Rs("BuchungsId").Value), AdoConnTmp, 0, 1)
+                If Not rsQuelle.EOF And Not rsQuelle.BOF Then
+                    rsZiel.Open("SELECT * FROM BuchungPersonen  WHERE BuchungsNr = " & IstNullN(Rs("Buchungsnr").Value) _
+                                   & " AND PersonenCode = '" & Replace(IstNull(rsQuelle("PersonalNr").Value), "'", "''") & "' and wirtschaftsjahr = " & IstNullN(rsQuelle("Wnr").Value), conn, 0, 2)
                     nr = 1
-                    If rsParzellen.EOF And rsParzellen.BOF Then
+                    If rsZiel.EOF And rsZiel.BOF Then
 
-                        Do While Not rsMaschinen.EOF
+                        Do While Not rsQuelle.EOF
 
-                            rsParzellen.AddNew()
-                            rsParzellen("Code").Value = CreateGUID()
+                            rsZiel.AddNew()
+                            rsZiel("Code").Value = CreateGUID()
 
-                            rsParzellen("Zeile").Value = nr
-                            rsParzellen("Wirtschaftsjahr").Value = IstNullN(Rs("WirtschaftsjahrId").Value) + 2000
-                            rsParzellen("Buchungsnr").Value = IstNull(Rs("buchungsnr").Value)
+                            rsZiel("Zeile").Value = nr
+                            rsZiel("Wirtschaftsjahr").Value = IstNullN(Rs("WirtschaftsjahrId").Value) + 2000
+                            rsZiel("Buchungsnr").Value = IstNull(Rs("buchungsnr").Value)
 
                             ' Each person adds " / Nachname Vorname". The leading separator is
                             ' removed when the summary is stored.
-                            strPerson = strPerson & " / " & IstNull(rsMaschinen("Nachname").Value) & " " & IstNull(rsMaschinen("Vorname").Value)
-                            rsParzellen("PersonenCode").Value = IstNull(rsMaschinen("PersonalNr").Value)
-                            rsParzellen("Taetigkeitscode").Value = IstNull(rsMaschinen("TatigkeitsNr").Value)
-                            rsParzellen("Stunden").Value = IstNullN(rsMaschinen("Stunden").Value)
-                            rsParzellen("Lohnkosten").Value = IstNullN(rsMaschinen("Lohnkosten").Value)
-                            rsParzellen.Update()
+                            strPerson = strPerson & " / " & IstNull(rsQuelle("Nachname").Value) & " " & IstNull(rsQuelle("Vorname").Value)
+                            rsZiel("PersonenCode").Value = IstNull(rsQuelle("PersonalNr").Value)
+                            rsZiel("Taetigkeitscode").Value = IstNull(rsQuelle("TatigkeitsNr").Value)
+                            rsZiel("Stunden").Value = IstNullN(rsQuelle("Stunden").Value)
+                            rsZiel("Lohnkosten").Value = IstNullN(rsQuelle("Lohnkosten").Value)
+                            rsZiel.Update()
                             nr = nr + 1
 
-                            rsMaschinen.MoveNext()
+                            rsQuelle.MoveNext()
 
                         Loop
 
                     End If
-                    rsParzellen.Close()
+                    rsZiel.Close()
                 End If
-                rsMaschinen.Close()
+                rsQuelle.Close()
                 strSQL = ""
 
                 strSQL = "SELECT tblBuchungMaschinen.Buchungsnr, tblBuchungMaschinen.Maschinennr, tblBuchungMaschinen.Stunden," _
                          & " tblBuchungMaschinen.Preis, [WirtschaftsjahrID]+2000 AS wnr, tblMaschinen.Bezeichnung as Maschine"
                 strSQL = strSQL & " FROM tblMaschinen INNER JOIN (tblBuchung INNER JOIN tblBuchungMaschinen ON tblBuchung.BuchungsID = tblBuchungMaschinen.Buchungsnr) ON tblMaschinen.Maschinennr = tblBuchungMaschinen.Maschinennr"
                 strMaschine = ""
-                rsMaschinen.Open(strSQL & " WHERE tblBuchungMaschinen.BuchungsNr = " & IstNull(Rs("BuchungsId").Value), AdoConnTmp, 0, 1)
-                If Not rsMaschinen.EOF And Not rsMaschinen.BOF Then
-                    rsParzellen.Open("SELECT * FROM BuchungMaschinen  WHERE BuchungsNr =" & IstNullN(Rs("Buchungsnr").Value) _
-                              & " AND Maschinencode = '" & Replace(IstNull(rsMaschinen("MaschinenNr").Value), "'", "''") & "' and wirtschaftsjahr = " & IstNullN(rsMaschinen("Wnr").Value), conn, 0, 2)
+                rsQuelle.Open(strSQL & " WHERE tblBuchungMaschinen.BuchungsNr = " & IstNull(Rs("BuchungsId").Value), AdoConnTmp, 0, 1)
+                If Not rsQuelle.EOF And Not rsQuelle.BOF Then
+                    rsZiel.Open("SELECT * FROM BuchungMaschinen  WHERE BuchungsNr =" & IstNullN(Rs("Buchungsnr").Value) _
+                              & " AND Maschinencode = '" & Replace(IstNull(rsQuelle("MaschinenNr").Value), "'", "''") & "' and wirtschaftsjahr = " & IstNullN(rsQuelle("Wnr").Value), conn, 0, 2)
                     nr = 1
-                    If rsParzellen.EOF And rsParzellen.BOF Then
-                        Do While Not rsMaschinen.EOF
-                            rsParzellen.AddNew()
-                            rsParzellen("Code").Value = CreateGUID()
-                            rsParzellen("Zeile").Value = nr
-                            rsParzellen("Wirtschaftsjahr").Value = IstNullN(Rs("WirtschaftsjahrId").Value) + 2000
-                            rsParzellen("Buchungsnr").Value = IstNull(Rs("buchungsnr").Value)
+                    If rsZiel.EOF And rsZiel.BOF Then
+                        Do While Not rsQuelle.EOF
+                            rsZiel.AddNew()
+                            rsZiel("Code").Value = CreateGUID()
+                            rsZiel("Zeile").Value = nr
+                            rsZiel("Wirtschaftsjahr").Value = IstNullN(Rs("WirtschaftsjahrId").Value) + 2000
+                            rsZiel("Buchungsnr").Value = IstNull(Rs("buchungsnr").Value)
                             ' The machine names are collected the same way as the staff names, for
                             ' the summary on the header row.
-                            strMaschine = strMaschine & " / " & IstNull(rsMaschinen("Maschine").Value)
-                            rsParzellen("MaschinenCode").Value = IstNull(rsMaschinen("MaschinenNr").Value)
-                            rsParzellen("Stunden").Value = IstNullN(rsMaschinen("Stunden").Value)
-                            rsParzellen("Kosten").Value = IstNullN(rsMaschinen("Preis").Value)
-                            rsParzellen.Update()
+                            strMaschine = strMaschine & " / " & IstNull(rsQuelle("Maschine").Value)
+                            rsZiel("MaschinenCode").Value = IstNull(rsQuelle("MaschinenNr").Value)
+                            rsZiel("Stunden").Value = IstNullN(rsQuelle("Stunden").Value)
+                            rsZiel("Kosten").Value = IstNullN(rsQuelle("Preis").Value)
+                            rsZiel.Update()
                             nr = nr + 1
 
-                            rsMaschinen.MoveNext()
+                            rsQuelle.MoveNext()
 
                         Loop
 
                     End If
-                    rsParzellen.Close()
+                    rsZiel.Close()
 
                 End If
-                rsMaschinen.Close()
+                rsQuelle.Close()
 
 
                 strSQL = ""
@@ -206,54 +206,54 @@ Partial Public Class frmEinstellungen
                 ' This recordset is used only for the unit and reason lookups in the old file. It
                 ' is opened and closed once per product line.
                 rsMittel = New ADODB.Recordset
-                rsMaschinen.Open(strSQL & " where tblBuchungMittel.BuchungsNr = " & IstNull(Rs("BuchungsId").Value), AdoConnTmp, 0, 1)
-                If Not rsMaschinen.EOF And Not rsMaschinen.BOF Then
-                    rsParzellen.Open("SELECT * FROM BuchungMittel  WHERE BuchungsNr =" & IstNullN(Rs("Buchungsnr").Value) _
-                                  & " AND Mittelcode = '" & Replace(IstNull(rsMaschinen("Mittelnr").Value), "'", "''") & "' and wirtschaftsjahr = " & IstNullN(rsMaschinen("Wnr").Value), conn, 0, 2)
+                rsQuelle.Open(strSQL & " where tblBuchungMittel.BuchungsNr = " & IstNull(Rs("BuchungsId").Value), AdoConnTmp, 0, 1)
+                If Not rsQuelle.EOF And Not rsQuelle.BOF Then
+                    rsZiel.Open("SELECT * FROM BuchungMittel  WHERE BuchungsNr =" & IstNullN(Rs("Buchungsnr").Value) _
+                                  & " AND Mittelcode = '" & Replace(IstNull(rsQuelle("Mittelnr").Value), "'", "''") & "' and wirtschaftsjahr = " & IstNullN(rsQuelle("Wnr").Value), conn, 0, 2)
                     nr = 1
 
-                    If rsParzellen.EOF And rsParzellen.BOF Then
-                        Do While Not rsMaschinen.EOF
-                            rsParzellen.AddNew()
-                            rsParzellen("Code").Value = CreateGUID()
-                            rsParzellen("Zeile").Value = nr
-                            rsParzellen("Wirtschaftsjahr").Value = IstNullN(Rs("WirtschaftsjahrId").Value) + 2000
-                            rsParzellen("Buchungsnr").Value = IstNull(Rs("buchungsnr").Value)
+                    If rsZiel.EOF And rsZiel.BOF Then
+                        Do While Not rsQuelle.EOF
+                            rsZiel.AddNew()
+                            rsZiel("Code").Value = CreateGUID()
+                            rsZiel("Zeile").Value = nr
+                            rsZiel("Wirtschaftsjahr").Value = IstNullN(Rs("WirtschaftsjahrId").Value) + 2000
+                            rsZiel("Buchungsnr").Value = IstNull(Rs("buchungsnr").Value)
 
-                            rsParzellen("MittelCode").Value = IstNull(rsMaschinen("MittelNr").Value)
-                            rsMittel.Open("SELECT Bezeichnung FROM tblEinheiten WHERE Einheitennr = " & IstNullN(rsMaschinen("Einheitnr").Value), AdoConnTmp, 0, 1)
+                            rsZiel("MittelCode").Value = IstNull(rsQuelle("MittelNr").Value)
+                            rsMittel.Open("SELECT Bezeichnung FROM tblEinheiten WHERE Einheitennr = " & IstNullN(rsQuelle("Einheitnr").Value), AdoConnTmp, 0, 1)
                             If Not rsMittel.EOF And Not rsMittel.BOF Then
                                 ' If no unit matches, Einheit is left unset.
-                                rsParzellen("Einheit").Value = rsMittel("Bezeichnung").Value
+                                rsZiel("Einheit").Value = rsMittel("Bezeichnung").Value
                             End If
                             rsMittel.Close()
 
                             ' Einsatzgrundcode receives the reason text from tblMittelEinsatz, not
                             ' the old number.
-                            rsMittel.Open("SELECT Einsatzgrund AS Bezeichnung FROM tblMittelEinsatz WHERE Einsatznr = " & IstNullN(rsMaschinen("Einsatzgrund").Value), AdoConnTmp, 0, 1)
+                            rsMittel.Open("SELECT Einsatzgrund AS Bezeichnung FROM tblMittelEinsatz WHERE Einsatznr = " & IstNullN(rsQuelle("Einsatzgrund").Value), AdoConnTmp, 0, 1)
                             If Not rsMittel.EOF And Not rsMittel.BOF Then
-                                rsParzellen("Einsatzgrundcode").Value = rsMittel("Bezeichnung").Value
+                                rsZiel("Einsatzgrundcode").Value = rsMittel("Bezeichnung").Value
                             End If
                             rsMittel.Close()
 
 
-                            rsParzellen("Menge").Value = IstNullN(rsMaschinen("Menge").Value)
-                            rsParzellen("Menge_hl").Value = IstNullN(rsMaschinen("Menge_hl").Value)
-                            rsParzellen("Menge_ha").Value = IstNullN(rsMaschinen("Menge_ha").Value)
-                            rsParzellen("Konzentration").Value = IstNullN(rsMaschinen("Konzentration").Value)
+                            rsZiel("Menge").Value = IstNullN(rsQuelle("Menge").Value)
+                            rsZiel("Menge_hl").Value = IstNullN(rsQuelle("Menge_hl").Value)
+                            rsZiel("Menge_ha").Value = IstNullN(rsQuelle("Menge_ha").Value)
+                            rsZiel("Konzentration").Value = IstNullN(rsQuelle("Konzentration").Value)
 
-                            rsParzellen("Kosten").Value = IstNullN(rsMaschinen("Preis").Value)
-                            rsParzellen.Update()
+                            rsZiel("Kosten").Value = IstNullN(rsQuelle("Preis").Value)
+                            rsZiel.Update()
                             nr = nr + 1
-                            rsMaschinen.MoveNext()
+                            rsQuelle.MoveNext()
                         Loop
 
                     End If
-                    rsParzellen.Close()
+                    rsZiel.Close()
 
                 End If
 
-                rsMaschinen.Close()
+                rsQuelle.Close()
 
                 ' A summary longer than 50 characters, measured before trimming, is stored as
                 ' empty rather than cut short.

@@ -184,12 +184,12 @@ Partial Public Class frmEinstellungen
 
     Private Sub cmdSendSql_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) _
         Handles cmdSendSql.Click
-        Dim a As String = ""
-        a = IstNull(txtSql.Text)
-        If a <> "" Then
+        Dim sSql As String = ""
+        sSql = IstNull(txtSql.Text)
+        If sSql <> "" Then
             ' The text is sent to the database unchanged and without a confirmation prompt. Blank
             ' input does nothing. An error from Execute is raised before the success message.
-            conn.Execute(a)
+            conn.Execute(sSql)
             MsgBox("SQL-Befehl erfolgreich ausgeführt !", MsgBoxStyle.Information, "SQL")
         End If
 
