@@ -142,10 +142,10 @@ Partial Public Class frmKosten
         Dim WiesenabschnitteListe As System.Collections.Specialized.ListDictionary
         Dim VersteigerungsKatListe As System.Collections.Specialized.ListDictionary
 
-        Dim strWert As String
+        Dim sSQL As String
         Dim strAnzeige As String
 
-        Dim DauerAbschnitt As Integer
+        Dim nAbschnittNr As Integer
         RecSLoad = New ADODB.Recordset
         PersonenListe = New System.Collections.Specialized.ListDictionary
         MaschinenListe = New System.Collections.Specialized.ListDictionary
@@ -156,9 +156,9 @@ Partial Public Class frmKosten
         WiesenKatListe = New System.Collections.Specialized.ListDictionary
         WiesenabschnitteListe = New System.Collections.Specialized.ListDictionary
         VersteigerungsKatListe = New System.Collections.Specialized.ListDictionary
-        strWert = ""
+        sSQL = ""
         strAnzeige = ""
-        DauerAbschnitt = 1
+        nAbschnittNr = 1
         'Personen
         RecSLoad.Open("Select * from Personen where aktiv = " & IstTrue(-1) & " order by Nachname + ' ' + Vorname", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly, CommandTypeEnum.adCmdUnspecified)
         If Not RecSLoad.EOF And Not RecSLoad.BOF Then
@@ -239,21 +239,21 @@ Partial Public Class frmKosten
         ' Only column 1 gets the meadow map here; column 2 receives the category map below.
         grdWiesenkosten.Cols(1).DataMap = WiesenListe
         'Wiesenabschnitte 
-        strWert = "SELECT Wiesen.Wiesenname, Wiesenabschnitte.Code, Wiesen.Aktiv, Sorten.Sortenname, Wiesenabschnitte.Pflanzdatum AS Pflanzjahr"
-        strWert = strWert & " FROM Wiesen, Wiesenabschnitte, Sorten"
-        strWert = strWert & " WHERE Wiesen.Code = Wiesenabschnitte.WiesenCode And Wiesenabschnitte.SortenCode = Sorten.Code And (Wiesenabschnitte.Aktiv = " & IstTrue(-1) & ")"
-        strWert = strWert & " ORDER BY Wiesen.Wiesenname, sorten.sortenname, wiesenabschnitte.Pflanzdatum"
+        sSQL = "SELECT Wiesen.Wiesenname, Wiesenabschnitte.Code, Wiesen.Aktiv, Sorten.Sortenname, Wiesenabschnitte.Pflanzdatum AS Pflanzjahr"
+        sSQL = sSQL & " FROM Wiesen, Wiesenabschnitte, Sorten"
+        sSQL = sSQL & " WHERE Wiesen.Code = Wiesenabschnitte.WiesenCode And Wiesenabschnitte.SortenCode = Sorten.Code And (Wiesenabschnitte.Aktiv = " & IstTrue(-1) & ")"
+        sSQL = sSQL & " ORDER BY Wiesen.Wiesenname, sorten.sortenname, wiesenabschnitte.Pflanzdatum"
 
-        RecSLoad.Open(strWert, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly, CommandTypeEnum.adCmdUnspecified)
+        RecSLoad.Open(sSQL, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly, CommandTypeEnum.adCmdUnspecified)
         If Not RecSLoad.EOF And Not RecSLoad.BOF Then
             Do
-                ' DauerAbschnitt is never reset, so the suffix numbers the whole list in read
+                ' nAbschnittNr is never reset, so the suffix numbers the whole list in read
                 ' order, not per meadow. The third section read gets "-3" even if it is the first
                 ' of its meadow. This keeps labels distinct when meadow, variety and planting date
                 ' coincide.
-                strAnzeige = RecSLoad.Fields("Wiesenname").Value & "/" & RecSLoad.Fields("sortenname").Value & "/" & RecSLoad.Fields("Pflanzjahr").Value & "-" & DauerAbschnitt
+                strAnzeige = RecSLoad.Fields("Wiesenname").Value & "/" & RecSLoad.Fields("sortenname").Value & "/" & RecSLoad.Fields("Pflanzjahr").Value & "-" & nAbschnittNr
                 WiesenabschnitteListe.Add(RecSLoad.Fields("Code").Value, strAnzeige)
-                DauerAbschnitt = DauerAbschnitt + 1
+                nAbschnittNr = nAbschnittNr + 1
                 RecSLoad.MoveNext()
             Loop While RecSLoad.EOF = False
         End If
@@ -261,8 +261,8 @@ Partial Public Class frmKosten
         grdWiesenabkosten.Cols(1).DataMap = WiesenabschnitteListe
 
         'Wiesenkostenkategorien
-        strWert = "SELECT kostenkategorie.code, kostenkategorie.kategorie from kostenkategorie order by kategorie"
-        RecSLoad.Open(strWert, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly, CommandTypeEnum.adCmdUnspecified)
+        sSQL = "SELECT kostenkategorie.code, kostenkategorie.kategorie from kostenkategorie order by kategorie"
+        RecSLoad.Open(sSQL, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly, CommandTypeEnum.adCmdUnspecified)
         If Not RecSLoad.EOF And Not RecSLoad.BOF Then
             Do
                 strAnzeige = RecSLoad.Fields("kategorie").Value
@@ -277,8 +277,8 @@ Partial Public Class frmKosten
         grdWiesenabkosten.Cols(2).DataMap = WiesenKatListe
         grdBetriebskosten.Cols(2).DataMap = WiesenKatListe
         'Versteigerungskostenkategorien
-        strWert = "SELECT kostenversteigerungskategorie.code, kostenversteigerungskategorie.kategorie from kostenversteigerungskategorie order by kategorie"
-        RecSLoad.Open(strWert, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly, CommandTypeEnum.adCmdUnspecified)
+        sSQL = "SELECT kostenversteigerungskategorie.code, kostenversteigerungskategorie.kategorie from kostenversteigerungskategorie order by kategorie"
+        RecSLoad.Open(sSQL, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly, CommandTypeEnum.adCmdUnspecified)
         If Not RecSLoad.EOF And Not RecSLoad.BOF Then
             Do
                 strAnzeige = RecSLoad.Fields("kategorie").Value
