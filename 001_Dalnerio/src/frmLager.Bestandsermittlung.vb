@@ -141,19 +141,19 @@ Partial Public Class frmLager
     ''' </summary>
     Sub ErmittelungLagerEndbestand(ByVal sCode As String)
 
-        Dim mittelcode = ""
+        Dim sBetriebscode = ""
         Dim rs As Recordset
-        Dim sFile(4) As String
+        Dim sDatumTeile(4) As String
 
-        sFile(0) = Now.Day
-        sFile(1) = "."
-        sFile(2) = Now.Month
-        sFile(3) = "."
-        sFile(4) = Now.Year
+        sDatumTeile(0) = Now.Day
+        sDatumTeile(1) = "."
+        sDatumTeile(2) = Now.Month
+        sDatumTeile(3) = "."
+        sDatumTeile(4) = Now.Year
 
         ' The Date is parsed from day.month.year text under the current culture. Built this way,
         ' day 5 of month 3 gives "5.3." plus the four-digit year, without leading zeros.
-        dEnddate = String.Concat(sFile)
+        dEnddate = String.Concat(sDatumTeile)
         Ermittelungstartdate(nJahr)
 
         ' The order matters. Consumption and purchases must be written into lager before
@@ -165,20 +165,20 @@ Partial Public Class frmLager
         '---------Bei Betriebskontos-----------
         If sCode = "Betriebe" Then
             rs = New Recordset
-            mittelcode = ""
+            sBetriebscode = ""
             ' The value read from "code" here is the unit's code, used below as the Betriebscode
             ' filter.
             rs.Open("Select *from betriebe ", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
             If rs.EOF = False And rs.BOF = False Then
                 Do
                     '------------ Verbrauchsmenge eintragen ---------------
-                    mittelcode = IstNull(rs.Fields("code").Value)
+                    sBetriebscode = IstNull(rs.Fields("code").Value)
 
-                    ErmittelungLagerVerbrauch(mittelcode)
+                    ErmittelungLagerVerbrauch(sBetriebscode)
 
                     '----------Zukauf ermitteln -----------
 
-                    ErmittelungLagerZukauf(mittelcode)
+                    ErmittelungLagerZukauf(sBetriebscode)
                     '----------Lager Insert oder Update ----------
                     ErmittelungLagerAnfangsmenge()
                     rs.MoveNext()

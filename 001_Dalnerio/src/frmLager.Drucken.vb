@@ -23,10 +23,10 @@ Partial Public Class frmLager
 
     Dim cboitem As mytxtItem
     Dim sBetrieb As String = ""
-    Dim anz As Integer
+    Dim iStandard As Integer
 
     sql = ""
-    anz = 1
+    iStandard = 1
     ' Lagerberechnung runs before InitDataReader reads the Lagerdruck table, so keep this call
     ' ahead of the printing block.
     Call Lagerberechnung(True, False)
@@ -34,16 +34,16 @@ Partial Public Class frmLager
     ' Access stores a true Yes/No value as -1, so the default-farm lookup compares against -1
     ' there and against 1 on the other backend.
     If sAccess = 1 Then
-      anz = -1
+      iStandard = -1
     Else
-      anz = 1
+      iStandard = 1
     End If
 
     cboitem = cboBetrieb.SelectedItem
     sBetrieb = cboitem.mysData
     ' An empty code means no farm was picked, so the farm flagged as default is used instead.
     If sBetrieb = "" Then
-      rst.Open("Select Code from betriebe where standard = " & anz, conn, 0, 2)
+      rst.Open("Select Code from betriebe where standard = " & iStandard, conn, 0, 2)
       ' Only the first returned row is used if several farms carry the default flag.
       If Not rst.EOF And Not rst.BOF Then
         sBetrieb = rst.Fields("Code").Value

@@ -14,7 +14,7 @@ Partial Public Class frmLager
 
         Dim Rst1 As New ADODB.Recordset
         Dim sMsg As Object
-        Dim sAnzeige As String = ""
+        Dim sSQL As String = ""
         Dim sBetrieb As String = ""
         Dim sBetrieb1 As String = ""
         Dim i As Integer = 1
@@ -54,9 +54,9 @@ Partial Public Class frmLager
         'Verbrauch
         If bSelect = False Then
             If sBetrieb = "" Then
-                sAnzeige = ErmittelungLagerVerbrauchSQL("")
+                sSQL = ErmittelungLagerVerbrauchSQL("")
             Else
-                sAnzeige = ErmittelungLagerVerbrauchSQL(sBetrieb)
+                sSQL = ErmittelungLagerVerbrauchSQL(sBetrieb)
             End If
         Else
             ' Joins the selected farm codes with OR and doubles any single quote. Two rows "A" and
@@ -79,37 +79,37 @@ Partial Public Class frmLager
 
                 ' Consumption per field section is the quantity per hl times that section's hl.
                 ' 0.5 per hl on 4 hl gives 2, and the SUM adds this up over all sections.
-                sAnzeige = "SELECT BuchungMittel.Wirtschaftsjahr, BuchungMittel.Mittelcode, SUM(BuchungMittel.Menge_hl * BuchungWiesenabschnitte.hl) AS Gesamtmenge"
-                sAnzeige = sAnzeige & " FROM ((Wiesenabschnitte INNER JOIN"
-                sAnzeige = sAnzeige & " BuchungWiesenabschnitte ON Wiesenabschnitte.Code = BuchungWiesenabschnitte.WiesenabschnittCode) INNER JOIN"
-                sAnzeige = sAnzeige & " (BuchungMittel INNER JOIN"
-                sAnzeige = sAnzeige & " Buchung ON BuchungMittel.Buchungsnr = Buchung.Buchungsnr AND BuchungMittel.Wirtschaftsjahr = Buchung.Wirtschaftsjahr) ON"
-                sAnzeige = sAnzeige & " BuchungWiesenabschnitte.Wirtschaftsjahr = Buchung.Wirtschaftsjahr AND BuchungWiesenabschnitte.Buchungsnr = Buchung.Buchungsnr)"
+                sSQL = "SELECT BuchungMittel.Wirtschaftsjahr, BuchungMittel.Mittelcode, SUM(BuchungMittel.Menge_hl * BuchungWiesenabschnitte.hl) AS Gesamtmenge"
+                sSQL = sSQL & " FROM ((Wiesenabschnitte INNER JOIN"
+                sSQL = sSQL & " BuchungWiesenabschnitte ON Wiesenabschnitte.Code = BuchungWiesenabschnitte.WiesenabschnittCode) INNER JOIN"
+                sSQL = sSQL & " (BuchungMittel INNER JOIN"
+                sSQL = sSQL & " Buchung ON BuchungMittel.Buchungsnr = Buchung.Buchungsnr AND BuchungMittel.Wirtschaftsjahr = Buchung.Wirtschaftsjahr) ON"
+                sSQL = sSQL & " BuchungWiesenabschnitte.Wirtschaftsjahr = Buchung.Wirtschaftsjahr AND BuchungWiesenabschnitte.Buchungsnr = Buchung.Buchungsnr)"
                 If sAccess = 1 Then
-                    sAnzeige = sAnzeige & " WHERE (Buchung.Buchungsdatum BETWEEN datevalue('" & dStartdate & "') AND datevalue('" & dEnddate & "')) and Buchungsartcode <> '1' and " & sBetrieb1
+                    sSQL = sSQL & " WHERE (Buchung.Buchungsdatum BETWEEN datevalue('" & dStartdate & "') AND datevalue('" & dEnddate & "')) and Buchungsartcode <> '1' and " & sBetrieb1
                 Else
                     ' Style 104 parses dd.mm.yyyy, so the dates are written in that form. The Access
                     ' branch hands datevalue their text under the current culture.
-                    sAnzeige = sAnzeige & " WHERE (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & IstFormatDate(dStartdate) & "', 104) AND CONVERT(DATETIME,'" & IstFormatDate(dEnddate) & "', 104)) and Buchungsartcode <> '1' and " & sBetrieb1
+                    sSQL = sSQL & " WHERE (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & IstFormatDate(dStartdate) & "', 104) AND CONVERT(DATETIME,'" & IstFormatDate(dEnddate) & "', 104)) and Buchungsartcode <> '1' and " & sBetrieb1
                 End If
-                sAnzeige = sAnzeige & " GROUP BY BuchungMittel.Wirtschaftsjahr, BuchungMittel.Mittelcode"
-                sAnzeige = sAnzeige & " HAVING (BuchungMittel.Wirtschaftsjahr = " & nJahr & ")"
+                sSQL = sSQL & " GROUP BY BuchungMittel.Wirtschaftsjahr, BuchungMittel.Mittelcode"
+                sSQL = sSQL & " HAVING (BuchungMittel.Wirtschaftsjahr = " & nJahr & ")"
             Else
-                sAnzeige = "SELECT BuchungMittel.Mittelcode, SUM(BuchungMittel.Menge_hl * BuchungWiesenabschnitte.hl) AS Gesamtmenge"
-                sAnzeige = sAnzeige & " FROM ((Wiesenabschnitte INNER JOIN"
-                sAnzeige = sAnzeige & " BuchungWiesenabschnitte ON Wiesenabschnitte.Code = BuchungWiesenabschnitte.WiesenabschnittCode) INNER JOIN"
-                sAnzeige = sAnzeige & " (BuchungMittel INNER JOIN"
-                sAnzeige = sAnzeige & " Buchung ON BuchungMittel.Buchungsnr = Buchung.Buchungsnr AND BuchungMittel.Wirtschaftsjahr = Buchung.Wirtschaftsjahr) ON"
-                sAnzeige = sAnzeige & " BuchungWiesenabschnitte.Wirtschaftsjahr = Buchung.Wirtschaftsjahr AND BuchungWiesenabschnitte.Buchungsnr = Buchung.Buchungsnr)"
+                sSQL = "SELECT BuchungMittel.Mittelcode, SUM(BuchungMittel.Menge_hl * BuchungWiesenabschnitte.hl) AS Gesamtmenge"
+                sSQL = sSQL & " FROM ((Wiesenabschnitte INNER JOIN"
+                sSQL = sSQL & " BuchungWiesenabschnitte ON Wiesenabschnitte.Code = BuchungWiesenabschnitte.WiesenabschnittCode) INNER JOIN"
+                sSQL = sSQL & " (BuchungMittel INNER JOIN"
+                sSQL = sSQL & " Buchung ON BuchungMittel.Buchungsnr = Buchung.Buchungsnr AND BuchungMittel.Wirtschaftsjahr = Buchung.Wirtschaftsjahr) ON"
+                sSQL = sSQL & " BuchungWiesenabschnitte.Wirtschaftsjahr = Buchung.Wirtschaftsjahr AND BuchungWiesenabschnitte.Buchungsnr = Buchung.Buchungsnr)"
                 If sAccess = 1 Then
-                    sAnzeige = sAnzeige & " WHERE (Buchung.Buchungsdatum BETWEEN datevalue('" & dStartdate & "') AND datevalue('" & dEnddate & "')) and Buchungsartcode <> '1' and " & sBetrieb1
+                    sSQL = sSQL & " WHERE (Buchung.Buchungsdatum BETWEEN datevalue('" & dStartdate & "') AND datevalue('" & dEnddate & "')) and Buchungsartcode <> '1' and " & sBetrieb1
                 Else
-                    sAnzeige = sAnzeige & " WHERE (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & IstFormatDate(dStartdate) & "', 104) AND CONVERT(DATETIME,'" & IstFormatDate(dEnddate) & "', 104)) and Buchungsartcode <> '1' and " & sBetrieb1
+                    sSQL = sSQL & " WHERE (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & IstFormatDate(dStartdate) & "', 104) AND CONVERT(DATETIME,'" & IstFormatDate(dEnddate) & "', 104)) and Buchungsartcode <> '1' and " & sBetrieb1
                 End If
-                sAnzeige = sAnzeige & " GROUP BY BuchungMittel.Mittelcode"
+                sSQL = sSQL & " GROUP BY BuchungMittel.Mittelcode"
             End If
         End If
-        Rst1.Open(sAnzeige, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
+        Rst1.Open(sSQL, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
         ' An empty result inserts nothing. The Do loop runs at least once, so it must not start on
         ' an empty recordset.
         If Rst1.EOF = False And Rst1.BOF = False Then
@@ -127,9 +127,9 @@ Partial Public Class frmLager
 
         If bSelect = False Then
             If sBetrieb = "" Then
-                sAnzeige = ErmittelungLagerZukaufSQL("")
+                sSQL = ErmittelungLagerZukaufSQL("")
             Else
-                sAnzeige = ErmittelungLagerZukaufSQL(sBetrieb)
+                sSQL = ErmittelungLagerZukaufSQL(sBetrieb)
             End If
         Else
             sBetrieb1 = "("
@@ -144,32 +144,32 @@ Partial Public Class frmLager
             If chkAusdruckOhneWnr.Checked = False Then
 
 
-                sAnzeige = "SELECT Wareneinkauf.Mittelnr, Wareneinkauf.Wirtschaftsjahr, sum(Wareneinkauf.Menge) AS Gesamtmenge, "
-                sAnzeige = sAnzeige & " Mittel.Bezeichnung AS Mittel"
-                sAnzeige = sAnzeige & " FROM (Wareneinkauf INNER JOIN"
-                sAnzeige = sAnzeige & " Mittel ON Wareneinkauf.Mittelnr = Mittel.Code)"
+                sSQL = "SELECT Wareneinkauf.Mittelnr, Wareneinkauf.Wirtschaftsjahr, sum(Wareneinkauf.Menge) AS Gesamtmenge, "
+                sSQL = sSQL & " Mittel.Bezeichnung AS Mittel"
+                sSQL = sSQL & " FROM (Wareneinkauf INNER JOIN"
+                sSQL = sSQL & " Mittel ON Wareneinkauf.Mittelnr = Mittel.Code)"
                 If sAccess = 1 Then
-                    sAnzeige = sAnzeige & " WHERE (Wareneinkauf.Lieferscheindatum BETWEEN datevalue('" & dStartdate & "') AND datevalue('" & dEnddate & "')) and " & sBetrieb1
+                    sSQL = sSQL & " WHERE (Wareneinkauf.Lieferscheindatum BETWEEN datevalue('" & dStartdate & "') AND datevalue('" & dEnddate & "')) and " & sBetrieb1
                 Else
-                    sAnzeige = sAnzeige & " WHERE (Wareneinkauf.Lieferscheindatum BETWEEN CONVERT(DATETIME,'" & IstFormatDate(dStartdate) & "', 104) AND CONVERT(DATETIME,'" & IstFormatDate(dEnddate) & "', 104)) and " & sBetrieb1
+                    sSQL = sSQL & " WHERE (Wareneinkauf.Lieferscheindatum BETWEEN CONVERT(DATETIME,'" & IstFormatDate(dStartdate) & "', 104) AND CONVERT(DATETIME,'" & IstFormatDate(dEnddate) & "', 104)) and " & sBetrieb1
                 End If
-                sAnzeige = sAnzeige & " GROUP BY Wareneinkauf.Mittelnr, Wareneinkauf.Wirtschaftsjahr, Mittel.Bezeichnung"
-                sAnzeige = sAnzeige & " HAVING (Wareneinkauf.Wirtschaftsjahr = " & nJahr & ")"
+                sSQL = sSQL & " GROUP BY Wareneinkauf.Mittelnr, Wareneinkauf.Wirtschaftsjahr, Mittel.Bezeichnung"
+                sSQL = sSQL & " HAVING (Wareneinkauf.Wirtschaftsjahr = " & nJahr & ")"
             Else
-                sAnzeige = "SELECT Wareneinkauf.Mittelnr, sum(Wareneinkauf.Menge) AS Gesamtmenge, "
-                sAnzeige = sAnzeige & " Mittel.Bezeichnung AS Mittel"
-                sAnzeige = sAnzeige & " FROM (Wareneinkauf INNER JOIN"
-                sAnzeige = sAnzeige & " Mittel ON Wareneinkauf.Mittelnr = Mittel.Code)"
+                sSQL = "SELECT Wareneinkauf.Mittelnr, sum(Wareneinkauf.Menge) AS Gesamtmenge, "
+                sSQL = sSQL & " Mittel.Bezeichnung AS Mittel"
+                sSQL = sSQL & " FROM (Wareneinkauf INNER JOIN"
+                sSQL = sSQL & " Mittel ON Wareneinkauf.Mittelnr = Mittel.Code)"
                 If sAccess = 1 Then
-                    sAnzeige = sAnzeige & " WHERE (Wareneinkauf.Lieferscheindatum BETWEEN datevalue('" & dStartdate & "') AND datevalue('" & dEnddate & "')) and " & sBetrieb1
+                    sSQL = sSQL & " WHERE (Wareneinkauf.Lieferscheindatum BETWEEN datevalue('" & dStartdate & "') AND datevalue('" & dEnddate & "')) and " & sBetrieb1
                 Else
-                    sAnzeige = sAnzeige & " WHERE (Wareneinkauf.Lieferscheindatum BETWEEN CONVERT(DATETIME,'" & IstFormatDate(dStartdate) & "', 104) AND CONVERT(DATETIME,'" & IstFormatDate(dEnddate) & "', 104)) and " & sBetrieb1
+                    sSQL = sSQL & " WHERE (Wareneinkauf.Lieferscheindatum BETWEEN CONVERT(DATETIME,'" & IstFormatDate(dStartdate) & "', 104) AND CONVERT(DATETIME,'" & IstFormatDate(dEnddate) & "', 104)) and " & sBetrieb1
                 End If
-                sAnzeige = sAnzeige & " GROUP BY Wareneinkauf.Mittelnr, Mittel.Bezeichnung"
+                sSQL = sSQL & " GROUP BY Wareneinkauf.Mittelnr, Mittel.Bezeichnung"
             End If
         End If
 
-        Rst1.Open(sAnzeige, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
+        Rst1.Open(sSQL, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
         If Rst1.EOF = False And Rst1.BOF = False Then
             Do
                 If bSelect = False Then
@@ -185,7 +185,7 @@ Partial Public Class frmLager
         If bSelect = False Then
             ' Opening stock for a single farm, or for all farms when sBetrieb is empty, comes from
             ' the helper. It only feeds Lagerdruck; Lager itself is not written here.
-            sAnzeige = ErmittelungLagerAnfangsmengeSQL(sBetrieb)
+            sSQL = ErmittelungLagerAnfangsmengeSQL(sBetrieb)
         Else
             sBetrieb1 = "("
             For i = 1 To grdBetriebsauswahlDruck.Rows.Count - 1
@@ -199,19 +199,19 @@ Partial Public Class frmLager
             If chkAusdruckOhneWnr.Checked = False Then
                 ' Opening stock has no date filter. In multi-farm mode it is summed over the
                 ' selected farms per material.
-                sAnzeige = "SELECT Lager.Wirtschaftsjahr, sum(Lager.Anfangsmenge) as Anfangsmenge, Mittel.Bezeichnung, Einheiten.Bezeichnung AS Einheit, Lager.Mittelnr"
-                sAnzeige = sAnzeige & " FROM ((Lager INNER JOIN Mittel ON Lager.Mittelnr = Mittel.Code) INNER JOIN Einheiten ON Mittel.Einheitnr = Einheiten.Code)"
-                sAnzeige = sAnzeige & " where " & sBetrieb1
-                sAnzeige = sAnzeige & " GROUP BY Lager.Wirtschaftsjahr, Mittel.Bezeichnung, Einheiten.Bezeichnung, Lager.Mittelnr"
-                sAnzeige = sAnzeige & " HAVING (Lager.Wirtschaftsjahr = " & nJahr & ")"
+                sSQL = "SELECT Lager.Wirtschaftsjahr, sum(Lager.Anfangsmenge) as Anfangsmenge, Mittel.Bezeichnung, Einheiten.Bezeichnung AS Einheit, Lager.Mittelnr"
+                sSQL = sSQL & " FROM ((Lager INNER JOIN Mittel ON Lager.Mittelnr = Mittel.Code) INNER JOIN Einheiten ON Mittel.Einheitnr = Einheiten.Code)"
+                sSQL = sSQL & " where " & sBetrieb1
+                sSQL = sSQL & " GROUP BY Lager.Wirtschaftsjahr, Mittel.Bezeichnung, Einheiten.Bezeichnung, Lager.Mittelnr"
+                sSQL = sSQL & " HAVING (Lager.Wirtschaftsjahr = " & nJahr & ")"
             Else
-                sAnzeige = "SELECT sum(Lager.Anfangsmenge) as Anfangsmenge, Mittel.Bezeichnung, Einheiten.Bezeichnung AS Einheit, Lager.Mittelnr"
-                sAnzeige = sAnzeige & " FROM ((Lager INNER JOIN Mittel ON Lager.Mittelnr = Mittel.Code) INNER JOIN Einheiten ON Mittel.Einheitnr = Einheiten.Code)"
-                sAnzeige = sAnzeige & " where " & sBetrieb1
-                sAnzeige = sAnzeige & " GROUP BY Mittel.Bezeichnung, Einheiten.Bezeichnung, Lager.Mittelnr"
+                sSQL = "SELECT sum(Lager.Anfangsmenge) as Anfangsmenge, Mittel.Bezeichnung, Einheiten.Bezeichnung AS Einheit, Lager.Mittelnr"
+                sSQL = sSQL & " FROM ((Lager INNER JOIN Mittel ON Lager.Mittelnr = Mittel.Code) INNER JOIN Einheiten ON Mittel.Einheitnr = Einheiten.Code)"
+                sSQL = sSQL & " where " & sBetrieb1
+                sSQL = sSQL & " GROUP BY Mittel.Bezeichnung, Einheiten.Bezeichnung, Lager.Mittelnr"
             End If
         End If
-        Rst1.Open(sAnzeige, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
+        Rst1.Open(sSQL, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
         If Rst1.EOF = False And Rst1.BOF = False Then
             Do
                 InsertAnfangsmengeDruck(nJahr, IstNull(Rst1.Fields.Item("Mittelnr").Value), IstNullN(Rst1.Fields.Item("Anfangsmenge").Value), IstNull(Rst1.Fields.Item("Einheit").Value), IstNull(Rst1.Fields.Item("Bezeichnung").Value), sBetrieb)

@@ -15,15 +15,15 @@ Partial Class frmLager
         Dim sVerband As String
         Dim sql As String = ""
         sVerband = ""
-        Dim ireportStark As Integer = 1
+        Dim iStandard As Integer = 1
 
         Lagerberechnung(True, False)
 
         ' Flag columns are compared against -1 when sAccess is 1 and against 1 otherwise, so the
         ' same query finds the flagged rows in both cases.
         If sAccess = 1 Then
-            ireportStark = -1
-        Else : ireportStark = 1
+            iStandard = -1
+        Else : iStandard = 1
         End If
 
         btx = cboBetrieb.SelectedItem
@@ -32,7 +32,7 @@ Partial Class frmLager
         ' An empty code means the general-store entry at index 0 is selected. The printout then
         ' falls back to the farm marked as standard.
         If sBcode = "" Then
-            rs.Open("Select Code from betriebe where standard = " & ireportStark, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
+            rs.Open("Select Code from betriebe where standard = " & iStandard, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
             If Not rs.EOF And Not rs.BOF Then
                 sBcode = rs.Fields("Code").Value
             Else
@@ -162,19 +162,19 @@ Partial Class frmLager
     Private Sub LoadGridCombos()
         Dim oLDitem As System.Collections.Specialized.ListDictionary
         Dim oLDMittel As System.Collections.Specialized.ListDictionary
-        Dim ireportStark As Integer = 1
+        Dim iAktiv As Integer = 1
 
         oLDMittel = New System.Collections.Specialized.ListDictionary
         oLDitem = New System.Collections.Specialized.ListDictionary
 
         Dim rsData As New ADODB.Recordset
-        ireportStark = 1
+        iAktiv = 1
         If sAccess = 1 Then
-            ireportStark = -1
-        Else : ireportStark = 1
+            iAktiv = -1
+        Else : iAktiv = 1
         End If
 
-        rsData.Open("SELECT Code, Bezeichnung FROM mittel where aktiv = " & ireportStark & " ORDER BY bezeichnung", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
+        rsData.Open("SELECT Code, Bezeichnung FROM mittel where aktiv = " & iAktiv & " ORDER BY bezeichnung", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
 
         If Not rsData.EOF And Not rsData.BOF Then
             Do
@@ -190,7 +190,7 @@ Partial Class frmLager
         grdLager.Cols.Item(1).DataMap = oLDMittel
 
 
-        rsData.Open("SELECT Code, Bezeichnung FROM einheiten where aktiv = " & ireportStark & " ORDER BY bezeichnung", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
+        rsData.Open("SELECT Code, Bezeichnung FROM einheiten where aktiv = " & iAktiv & " ORDER BY bezeichnung", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
 
         If Not rsData.EOF And Not rsData.BOF Then
             Do
@@ -209,7 +209,7 @@ Partial Class frmLager
         cboBetrieb.SelectedIndex = 0
 
 
-        rsData.Open("SELECT Code, Firma + ' ' + nachname + ' ' + Vorname AS Name FROM Betriebe WHERE aktiv = " & ireportStark & " ORDER BY (Firma + Nachname + Vorname)  ", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
+        rsData.Open("SELECT Code, Firma + ' ' + nachname + ' ' + Vorname AS Name FROM Betriebe WHERE aktiv = " & iAktiv & " ORDER BY (Firma + Nachname + Vorname)  ", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
 
         If Not (rsData.EOF) And Not (rsData.BOF) Then
             Do
@@ -276,17 +276,17 @@ Partial Class frmLager
         Dim rsBetrieb As Recordset = New ADODB.Recordset
         Dim i As Integer = 1
         Dim sql As String = ""
-        Dim ireportStark As Integer = 1
+        Dim iAktiv As Integer = 1
 
         If sAccess = 1 Then
-            ireportStark = -1
-        Else : ireportStark = 1
+            iAktiv = -1
+        Else : iAktiv = 1
         End If
 
 
         grdBetriebsauswahlDruck.Rows.Count = 1
 
-        sql = "Select * from betriebe where aktiv = " & ireportStark & " order by Firma"
+        sql = "Select * from betriebe where aktiv = " & iAktiv & " order by Firma"
 
         rsBetrieb.Open(sql, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
         If Not rsBetrieb.EOF And Not rsBetrieb.BOF Then
