@@ -127,7 +127,7 @@ Partial Public Class frmEinstellungen
 
                 ' The linked rows are moved first because each helper finds its rows by the old
                 ' year. The booking's own year and date are written in the same Update.
-                recBuch.Fields("wirtschaftsjahr").Value = CInt(newwnr)
+                recBuch.Fields("wirtschaftsjahr").Value = newwnr
 
                 datum = recBuch.Fields("buchungsdatum").Value
 

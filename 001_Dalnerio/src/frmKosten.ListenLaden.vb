@@ -311,7 +311,7 @@ Partial Public Class frmKosten
 
             If Not checkdblEntry(grdPersonenkosten, 1, str) Then
 
-                lngRow = Me.grdPersonenkosten.FindRow(CType(Me.grdPersonenkosten.GetCellRange(Me.grdPersonenkosten.Row, 1).DataDisplay, String), 0, 1, True, True, False)
+                lngRow = Me.grdPersonenkosten.FindRow(Me.grdPersonenkosten.GetCellRange(Me.grdPersonenkosten.Row, 1).DataDisplay, 0, 1, True, True, False)
 
                 ' An empty person cell stops here, so a row is never written without a person.
                 If grdPersonenkosten.Item(grdPersonenkosten.Row, 1) = "" Then
@@ -339,7 +339,7 @@ Partial Public Class frmKosten
             Else
                 ' The row is looked up while the person text is still in the cell, because the
                 ' cell is cleared below.
-                lngRow = Me.grdPersonenkosten.FindRow(CType(Me.grdPersonenkosten.GetCellRange(Me.grdPersonenkosten.Row, 1).DataDisplay, String), 0, 1, True, True, False)
+                lngRow = Me.grdPersonenkosten.FindRow(Me.grdPersonenkosten.GetCellRange(Me.grdPersonenkosten.Row, 1).DataDisplay, 0, 1, True, True, False)
                 MsgBox("Person  " & grdPersonenkosten.GetCellRange(Me.grdPersonenkosten.Row, 1).DataDisplay & " schon vorhanden !", MsgBoxStyle.Information, "Person")
                 ' Only the person is cleared. A saved row keeps its key, so a later valid choice
                 ' updates its record instead of adding a second one.

@@ -128,7 +128,7 @@ Partial Public Class frmLager
         ' first pass, so an empty set must not enter it.
         If rs.EOF = False And rs.BOF = False Then
             Do
-                InsertMittelzukauf(If(chkAusdruckOhneWnr.Checked, CInt(nJahr), CInt(IstNullN(rs.Fields("wirtschaftsjahr").Value))), IstNull(rs.Fields("Mittelnr").Value), IstNullN(rs.Fields("Gesamtmenge").Value), scode)
+                InsertMittelzukauf(If(chkAusdruckOhneWnr.Checked, nJahr, CInt(IstNullN(rs.Fields("wirtschaftsjahr").Value))), IstNull(rs.Fields("Mittelnr").Value), IstNullN(rs.Fields("Gesamtmenge").Value), scode)
                 rs.MoveNext()
             Loop Until rs.EOF = True
         End If
@@ -195,7 +195,7 @@ Partial Public Class frmLager
         rs.Open(ssql, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
         If rs.EOF = False And rs.BOF = False Then
             Do
-                InsertMittelverbrauch(If(chkAusdruckOhneWnr.Checked, CInt(nJahr), CInt(IstNullN(rs.Fields("wirtschaftsjahr").Value))), IstNull(rs.Fields("Mittelcode").Value), IstNullN(rs.Fields("Gesamtmenge").Value), scode)
+                InsertMittelverbrauch(If(chkAusdruckOhneWnr.Checked, nJahr, CInt(IstNullN(rs.Fields("wirtschaftsjahr").Value))), IstNull(rs.Fields("Mittelcode").Value), IstNullN(rs.Fields("Gesamtmenge").Value), scode)
                 rs.MoveNext()
             Loop Until rs.EOF = True
         End If

@@ -370,7 +370,7 @@ Partial Public Class frmSpritzmittel
         End If
         rs.Close()
         ' The header row is subtracted. An empty result shows "0 Wirkstoffe vorhanden".
-        lblWirkstoffCount.Text = CInt(grdWirkstoffSuche.Rows.Count - 1) & " Wirkstoffe vorhanden"
+        lblWirkstoffCount.Text = (grdWirkstoffSuche.Rows.Count - 1) & " Wirkstoffe vorhanden"
 
     End Sub
 
