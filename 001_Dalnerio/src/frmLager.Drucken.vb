@@ -118,7 +118,6 @@ Partial Public Class frmLager
   Private Function InitDataReader() As System.Data.OleDb.OleDbDataReader
     Dim sql As String = ""
     Dim sConn As String
-    Dim strSQLCommand As String
     Dim objConn As OleDbConnection
 
     Dim rst As New ADODB.Recordset
@@ -158,12 +157,10 @@ Partial Public Class frmLager
       sConn = SQLConn
     End If
 
-    strSQLCommand = sql
-
     objConn = New OleDbConnection(sConn)
     objConn.Open()
 
-    Dim objCmd As New OleDbCommand(strSQLCommand, objConn)
+    Dim objCmd As New OleDbCommand(sql, objConn)
     ' With CloseConnection, closing the reader also closes objConn; whoever consumes the reader
     ' owns both.
     Return objCmd.ExecuteReader(CommandBehavior.CloseConnection)

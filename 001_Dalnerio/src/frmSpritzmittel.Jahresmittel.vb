@@ -222,8 +222,7 @@ Partial Public Class frmSpritzmittel
             vogLastaction = lastactionVOG(dwlid, dwlUsername, dwlpw)
             ' Only the part before the first "|" is parsed as a date. Taking the short date drops
             ' the time of day.
-            Dim vglvrgleich As Date = CDate(vogLastaction.Split("|"c)(0)).ToShortDateString
-            dVogAbgabedatum = vglvrgleich
+            dVogAbgabedatum = CDate(vogLastaction.Split("|"c)(0)).ToShortDateString
 
         End If
 

@@ -154,7 +154,6 @@ Partial Public Class frmSpritzmittel
         Dim rs As New Recordset
         Dim sSql As String = ""
         Dim sAktiv As String = "-1"
-        Dim s As String()
         iCountMittelart = 0
         iCountEinheit = 0
         '----------------------------------------------------
@@ -186,8 +185,7 @@ Partial Public Class frmSpritzmittel
 
             ' The escaped search text becomes a substring match, so an empty search box lists
             ' every product with the chosen active flag.
-            s = {sSql, " WHERE (Mittel.aktiv = ", sAktiv, ") AND (Mittel.Bezeichnung LIKE '%", Replace(txtSucheMittel.Text, "'", "''"), "%') AND "}
-            sSql = String.Concat(s)
+            sSql = String.Concat({sSql, " WHERE (Mittel.aktiv = ", sAktiv, ") AND (Mittel.Bezeichnung LIKE '%", Replace(txtSucheMittel.Text, "'", "''"), "%') AND "})
             ' Empty and null type codes are allowed here because the joins are LEFT OUTER JOINs.
             ' Without them, products lacking a type would drop out and the missing-type count
             ' below would always stay at zero.
