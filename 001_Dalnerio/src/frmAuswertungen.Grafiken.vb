@@ -136,7 +136,7 @@ Partial Public Class frmAuswertungen
         Try
             rdr = GetDaten(sDaten)
             LL.SetDataBinding(rdr)
-            LL.Print(0, evrilix.ListLabel13.LlProject.List, sAppPath & "\reports\AuswertungenLieferscheineGrafik.lst", False, CType(4096, evrilix.ListLabel13.LlPrintMode), CType(6, evrilix.ListLabel13.LlBoxType), Me.Handle, "Grafische Auswertungen Lieferschein", True, "")
+            LL.Print(0, evrilix.ListLabel13.LlProject.List, sAppPath & "\reports\AuswertungenLieferscheineGrafik.lst", False, evrilix.ListLabel13.LlPrintMode.Preview, CType(6, evrilix.ListLabel13.LlBoxType), Me.Handle, "Grafische Auswertungen Lieferschein", True, "")
 
         Catch ex As evrilix.ListLabel13.ListLabelException
             MessageBox.Show("Information: " & ex.Message & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -242,7 +242,7 @@ Partial Public Class frmAuswertungen
         Try
             rdr = GetDaten(sGrafik)
             LL.SetDataBinding(rdr)
-            LL.Print(0, evrilix.ListLabel13.LlProject.List, sAppPath & "\reports\AuswertungenPersonenGrafik.lst", False, CType(4096, evrilix.ListLabel13.LlPrintMode), CType(6, evrilix.ListLabel13.LlBoxType), Me.Handle, "Grafische Auswertungen Personen", True, "")
+            LL.Print(0, evrilix.ListLabel13.LlProject.List, sAppPath & "\reports\AuswertungenPersonenGrafik.lst", False, evrilix.ListLabel13.LlPrintMode.Preview, CType(6, evrilix.ListLabel13.LlBoxType), Me.Handle, "Grafische Auswertungen Personen", True, "")
         Catch ex As evrilix.ListLabel13.ListLabelException
             MessageBox.Show("Information: " & ex.Message & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
         Finally
@@ -318,7 +318,7 @@ Partial Public Class frmAuswertungen
         Try
             rdr = GetDaten(sGrafik)
             LL.SetDataBinding(rdr)
-            LL.Print(0, evrilix.ListLabel13.LlProject.List, sAppPath & "\reports\AuswertungenMaschinenGrafik.lst", False, CType(4096, evrilix.ListLabel13.LlPrintMode), CType(6, evrilix.ListLabel13.LlBoxType), Me.Handle, "Grafische Auswertungen Maschinen", True, "")
+            LL.Print(0, evrilix.ListLabel13.LlProject.List, sAppPath & "\reports\AuswertungenMaschinenGrafik.lst", False, evrilix.ListLabel13.LlPrintMode.Preview, CType(6, evrilix.ListLabel13.LlBoxType), Me.Handle, "Grafische Auswertungen Maschinen", True, "")
         Catch ex As evrilix.ListLabel13.ListLabelException
             MessageBox.Show("Information: " & ex.Message & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
         Finally
@@ -367,7 +367,7 @@ Partial Public Class frmAuswertungen
         Try
             rdr = GetDaten(sGrafik)
             LL.SetDataBinding(rdr)
-            LL.Print(0, evrilix.ListLabel13.LlProject.List, sAppPath & "\reports\AuswertungenMittelGrafik.lst", False, CType(4096, evrilix.ListLabel13.LlPrintMode), CType(6, evrilix.ListLabel13.LlBoxType), Me.Handle, "Grafische Auswertungen Mittel", True, "")
+            LL.Print(0, evrilix.ListLabel13.LlProject.List, sAppPath & "\reports\AuswertungenMittelGrafik.lst", False, evrilix.ListLabel13.LlPrintMode.Preview, CType(6, evrilix.ListLabel13.LlBoxType), Me.Handle, "Grafische Auswertungen Mittel", True, "")
         Catch ex As evrilix.ListLabel13.ListLabelException
             MessageBox.Show("Information: " & ex.Message & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
         Finally

@@ -419,11 +419,11 @@ Partial Public Class frmAuswertungen
             ' Report file and grouping follow the same radio button as iSort. Changing one without
             ' the other gives a layout that does not fit the data.
             If radLFKeine.Checked Then
-                LL.Print(0, evrilix.ListLabel13.LlProject.List, sAppPath & "\reports\AuswertungenLieferscheine.lst", False, CType(4096, evrilix.ListLabel13.LlPrintMode), CType(6, evrilix.ListLabel13.LlBoxType), Me.Handle, "Auswertungen Lieferschein", True, "")
+                LL.Print(0, evrilix.ListLabel13.LlProject.List, sAppPath & "\reports\AuswertungenLieferscheine.lst", False, evrilix.ListLabel13.LlPrintMode.Preview, CType(6, evrilix.ListLabel13.LlBoxType), Me.Handle, "Auswertungen Lieferschein", True, "")
             ElseIf radLFSorten.Checked Then
-                LL.Print(0, evrilix.ListLabel13.LlProject.List, sAppPath & "\reports\AuswertungenLieferscheineGruppSorten.lst", False, CType(4096, evrilix.ListLabel13.LlPrintMode), CType(6, evrilix.ListLabel13.LlBoxType), Me.Handle, "Auswertungen Lieferschein", True, "")
+                LL.Print(0, evrilix.ListLabel13.LlProject.List, sAppPath & "\reports\AuswertungenLieferscheineGruppSorten.lst", False, evrilix.ListLabel13.LlPrintMode.Preview, CType(6, evrilix.ListLabel13.LlBoxType), Me.Handle, "Auswertungen Lieferschein", True, "")
             ElseIf radLFWiesen.Checked Then
-                LL.Print(0, evrilix.ListLabel13.LlProject.List, sAppPath & "\reports\AuswertungenLieferscheineGruppWiesen.lst", False, CType(4096, evrilix.ListLabel13.LlPrintMode), CType(6, evrilix.ListLabel13.LlBoxType), Me.Handle, "Auswertungen Lieferschein", True, "")
+                LL.Print(0, evrilix.ListLabel13.LlProject.List, sAppPath & "\reports\AuswertungenLieferscheineGruppWiesen.lst", False, evrilix.ListLabel13.LlPrintMode.Preview, CType(6, evrilix.ListLabel13.LlBoxType), Me.Handle, "Auswertungen Lieferschein", True, "")
             End If
         Catch ex As evrilix.ListLabel13.ListLabelException
             MessageBox.Show("Information: " & ex.Message & Chr(13) & Chr(10), "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
