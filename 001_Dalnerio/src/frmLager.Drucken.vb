@@ -78,7 +78,7 @@ Partial Public Class frmLager
       LLlager.SetDataBinding(rdr)
 
       If sVerband = "" Then   'Betrieb hat keine Genossenschaftszuordnung
-        MsgBox("Dem ausgewählten Betrieb wurde keine Genossenschaft zugewiesen !", 64, "Betrieb")
+        MsgBox("Dem ausgewählten Betrieb wurde keine Genossenschaft zugewiesen !", MsgBoxStyle.Information, "Betrieb")
         cboBetrieb.Focus()
         Exit Sub
       Else

@@ -147,8 +147,8 @@ Partial Public Class frmSpritzmittel
     End Sub
 
     Private Sub AlleAusgewähltenMittelLöschenToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AlleAusgewähltenMittelLöschenToolStripMenuItem.Click
-        ' 33 is OK/Cancel plus the question icon. Only Cancel (or Esc) stops the deletion.
-        If MsgBox("Wollen Sie die ausgewählten Mittel wirklich löschen ?", 33, "Mittel löschen") = MsgBoxResult.Cancel Then
+        ' Only Cancel (or Esc) stops the deletion.
+        If MsgBox("Wollen Sie die ausgewählten Mittel wirklich löschen ?", MsgBoxStyle.OkCancel + MsgBoxStyle.Question, "Mittel löschen") = MsgBoxResult.Cancel Then
             Exit Sub
         End If
 
@@ -232,12 +232,12 @@ Partial Public Class frmSpritzmittel
     End Sub
 
     Private Sub cmdLoadListe_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdLoadListe.Click
-        MsgBox("Es wird ein Vergleich der Mittelnamen in Dalnerio mit jenen des SBR durchgeführt und etwaige fehlende Kodexe werden ausgebessert !", 64, "Vergleich")
+        MsgBox("Es wird ein Vergleich der Mittelnamen in Dalnerio mit jenen des SBR durchgeführt und etwaige fehlende Kodexe werden ausgebessert !", MsgBoxStyle.Information, "Vergleich")
         ' The names are matched and all products are updated before the list is shown. The red
         ' list then holds only products whose code is still missing or wrong after the correction.
         abgleichnamenpfl()
         AlleMittelAktualisierenTotal()
-        MsgBox("Jetzt werden alle Mittel dargestellt, welche keinen oder einen fehlerhaften Kodex haben. Bitte diese Mittel kontrollieren !", 48, "Kodexfehler")
+        MsgBox("Jetzt werden alle Mittel dargestellt, welche keinen oder einen fehlerhaften Kodex haben. Bitte diese Mittel kontrollieren !", MsgBoxStyle.Exclamation, "Kodexfehler")
         mittelvergleich("rot")
     End Sub
 End Class
