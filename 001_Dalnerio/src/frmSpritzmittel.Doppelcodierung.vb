@@ -23,9 +23,8 @@ Partial Public Class frmSpritzmittel
         ' Setting Rows.Count to 1 drops all data rows but keeps the header, so count starts at 1.
         grdEinsatzgrundSuche.Rows.Count = 1
 
-        ' 0 and 1 are adOpenForwardOnly and adLockReadOnly, which is enough for a single pass that
-        ' only reads.
-        rs.Open(sSQL, conn, 0, 1)
+        ' A forward-only, read-only cursor is enough for a single pass that only reads.
+        rs.Open(sSQL, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
 
         If (Not rs.EOF) And (Not rs.BOF) Then
             Do Until rs.EOF
@@ -79,7 +78,7 @@ Partial Public Class frmSpritzmittel
         ' aktiv counts an active and an inactive product with the same code separately.
         sSql = "SELECT COUNT(Code) AS CodeCount, aktiv, Code FROM Mittel GROUP BY aktiv, Code HAVING(COUNT(Code) = 2) ORDER BY COUNT(Code) DESC"
 
-        rs.Open(sSql, conn, 0, 2)
+        rs.Open(sSql, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
 
         ' Only the first returned code is shown, even if several codes are duplicated.
         If Not rs.EOF And Not rs.BOF Then
@@ -96,7 +95,7 @@ Partial Public Class frmSpritzmittel
 
         grdSpritzmittelSuche.Rows.Count = 1
 
-        rs.Open(sSql, conn, 0, 1)
+        rs.Open(sSql, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
 
         If Not rs.EOF And Not rs.BOF Then
             Do Until rs.EOF
@@ -203,7 +202,7 @@ Partial Public Class frmSpritzmittel
 
         grdSpritzmittelSuche.Rows.Count = 1
 
-        rs.Open(sSQL, conn, 0, 1)
+        rs.Open(sSQL, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
 
         If (Not rs.EOF) And (Not rs.BOF) Then
             Do Until rs.EOF

@@ -69,9 +69,8 @@ Partial Public Class frmSpritzmittel
                 grdMittelliste(i, 6) = ""
                 grdMittelliste(i, 7) = IstNull(rs.Fields("mittelcodevb").Value)
                 ' Apostrophes are doubled so a registry number containing one cannot break the
-                ' statement. Cursor 0 and lock 3 mean forward-only and optimistic; only the first
-                ' matching row is read.
-                rstmittelposliste.Open("select * from dwlpositivlisteduenger where zulassungsnr ='" & Replace(rs.Fields("mittelcodevb").Value & "", "'", "''") & "'", conn, 0, 3)
+                ' statement. Only the first matching row is read.
+                rstmittelposliste.Open("select * from dwlpositivlisteduenger where zulassungsnr ='" & Replace(rs.Fields("mittelcodevb").Value & "", "'", "''") & "'", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockOptimistic)
                 If Not rstmittelposliste.EOF And Not rstmittelposliste.BOF Then
                     grdMittelliste(i, 8) = IstNull(rstmittelposliste.Fields("handelsname").Value)
                 Else
@@ -152,7 +151,7 @@ Partial Public Class frmSpritzmittel
         ' Changes only the unit, in every booking of the product shown in lblmittelcode for the
         ' current business year. menge_hl is read but left as it is. Each row is saved by its own
         ' Update, so an error partway through leaves the earlier rows already changed.
-        rstEinhAustausch.Open("SELECT einheit, menge_hl FROM buchungmittel where mittelcode ='" & Replace(Me.lblmittelcode.Text, "'", "''") & "' and wirtschaftsjahr = " & nWirtschaftsJahr, conn, 2, 3)
+        rstEinhAustausch.Open("SELECT einheit, menge_hl FROM buchungmittel where mittelcode ='" & Replace(Me.lblmittelcode.Text, "'", "''") & "' and wirtschaftsjahr = " & nWirtschaftsJahr, conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
         If Not rstEinhAustausch.EOF And Not rstEinhAustausch.BOF Then
             Do While Not rstEinhAustausch.EOF
                 rstEinhAustausch.Fields("einheit").Value = sEinheit
@@ -305,7 +304,7 @@ Partial Public Class frmSpritzmittel
             sSQLEH = sSQLEH & " HAVING(Mittel.Einsatzmenge_hl > 0)"
             sSQLEH = sSQLEH & " ORDER BY Mittel.Bezeichnung"
 
-            rstEinhAustausch.Open(sSQLEH, conn, 0, 3)
+            rstEinhAustausch.Open(sSQLEH, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockOptimistic)
             If Not rstEinhAustausch.EOF And Not rstEinhAustausch.BOF Then
                 Do While Not rstEinhAustausch.EOF
                     sCode = ""

@@ -158,7 +158,7 @@ Partial Public Class frmSpritzmittel
                                  ' This row is written as soon as its element is read, keyed by
                                  ' the Code read so far. sCode is reset for every Wirkstoff, so if
                                  ' Code comes after Einschraenkung, the row gets an empty code.
-                                 rs.Open("select * from dwlWirkstoffEinsatzgrundZusaetzlichErlaubteEinsaetze", conn, 0, 2)
+                                 rs.Open("select * from dwlWirkstoffEinsatzgrundZusaetzlichErlaubteEinsaetze", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
                                  rs.AddNew()
                                  rs.Fields("Code").Value = sCode
                                  rs.Fields("EinsatzgrundCode").Value = EinsatzgrundCode
@@ -182,7 +182,7 @@ Partial Public Class frmSpritzmittel
                                  ' This row is also written at once, with the AnbauartCode and
                                  ' FruchtCode read so far in this Einschraenkung. Those elements
                                  ' must come before MaxDosierungNachVegetation to land in the row.
-                                 rs.Open("select * from dwlEinschraenkungWirkstoffeMaxDosisVegetation", conn, 0, 2)
+                                 rs.Open("select * from dwlEinschraenkungWirkstoffeMaxDosisVegetation", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
 
                                  rs.AddNew()
                                  rs.Fields("Code").Value = sCode
@@ -201,7 +201,7 @@ Partial Public Class frmSpritzmittel
                         Next
                         ' One restriction row is written per Einschraenkung, after all of its
                         ' children have been read.
-                        rs2.Open("select * from dwlEinschraenkungWirkstoffe", conn, 0, 2)
+                        rs2.Open("select * from dwlEinschraenkungWirkstoffe", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
 
                         rs2.AddNew()
                         rs2.Fields("Code").Value = sCode
@@ -239,7 +239,7 @@ Partial Public Class frmSpritzmittel
 
                ' The Wirkstoff row is written once per Wirkstoff element, after all of its
                ' restrictions.
-               rs.Open("SELECT * FROM dwlWirkstoffe", conn, 0, 2)
+               rs.Open("SELECT * FROM dwlWirkstoffe", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
                rs.AddNew()
                rs.Fields("Code").Value = sCode
                rs.Fields("Bezeichnung").Value = sBezeichnung
@@ -289,7 +289,7 @@ Partial Public Class frmSpritzmittel
             Exit Sub
          End If
 
-         rs.Open(sSQL, conn, 0, 2)
+         rs.Open(sSQL, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
 
          ' This check guards the Do...Loop Until, whose body runs once before EOF is tested.
          ' Without it, an empty result would read fields with no current row.
@@ -311,7 +311,7 @@ Partial Public Class frmSpritzmittel
             Exit Sub
          End If
 
-         rs.Open(sSQL, conn, 0, 2)
+         rs.Open(sSQL, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
 
          If Not rs.EOF And Not rs.BOF Then
             Do

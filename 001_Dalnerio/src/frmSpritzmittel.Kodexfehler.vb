@@ -35,7 +35,7 @@ Partial Public Class frmSpritzmittel
         strsql += " ORDER BY Mittel.Bezeichnung"
         ' Only the header row is kept, which is why the row counter i starts at 1.
         grdSpritzmittelSuche.Rows.Count = 1
-        rs5.Open(strsql, conn, 0, 1)
+        rs5.Open(strsql, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
         If rs5.EOF = False And rs5.BOF = False Then
             Do
 
@@ -46,13 +46,13 @@ Partial Public Class frmSpritzmittel
                 If IstNull(rs5.Fields("Mittelart").Value) <> "Blattduenger" Then
                     ' rs6 is reused for every row, so it has to be closed before the next Open.
                     ' Opening an ADO recordset that is already open raises an error.
-                    rs6.Open("select * from dwlpositivliste where mittelcode ='" & Replace(IstNull(rs5.Fields("mittelcodevb").Value), "'", "''") & "'", conn, 0, 3)
+                    rs6.Open("select * from dwlpositivliste where mittelcode ='" & Replace(IstNull(rs5.Fields("mittelcodevb").Value), "'", "''") & "'", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockOptimistic)
                     If rs6.EOF = False And rs6.BOF = False Then
                         bzStr = IstNull(rs6.Fields("handelsname").Value)
                     End If
                     rs6.Close()
                 Else
-                    rs6.Open("select * from dwlpositivlisteduenger where zulassungsnr ='" & Replace(IstNull(rs5.Fields("mittelcodevb").Value), "'", "''") & "'", conn, 0, 3)
+                    rs6.Open("select * from dwlpositivlisteduenger where zulassungsnr ='" & Replace(IstNull(rs5.Fields("mittelcodevb").Value), "'", "''") & "'", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockOptimistic)
                     If rs6.EOF = False And rs6.BOF = False Then
                         bzStr = IstNull(rs6.Fields("handelsname").Value)
                     End If
@@ -130,7 +130,7 @@ Partial Public Class frmSpritzmittel
         strsql += " ORDER BY Mittel.Bezeichnung"
 
         grdSpritzmittelSuche.Rows.Count = 1
-        rs.Open(strsql, conn, 0, 1)
+        rs.Open(strsql, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
         If rs.EOF = False And rs.BOF = False Then
             Do
                 grdSpritzmittelSuche.AddItem("")
@@ -160,8 +160,8 @@ Partial Public Class frmSpritzmittel
         Dim rs As New ADODB.Recordset
 
         ' Only the listed Mittelart codes are switched. Rows with '3', '5' or an empty Mittelart
-        ' keep their flag. Lock type 2 (pessimistic) allows the row-by-row Update.
-        rs.Open("Select * from mittel where mittelart = '1' OR Mittelart = '2' OR Mittelart = '8' OR Mittelart = '9' OR Mittelart = '10' OR Mittelart = '11' OR Mittelart = '12'", conn, 0, 2)
+        ' keep their flag. The pessimistic lock allows the row-by-row Update.
+        rs.Open("Select * from mittel where mittelart = '1' OR Mittelart = '2' OR Mittelart = '8' OR Mittelart = '9' OR Mittelart = '10' OR Mittelart = '11' OR Mittelart = '12'", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         If rs.EOF = False And rs.BOF = False Then
             Do
                 rs.Fields("aktiv").Value = False
@@ -178,7 +178,7 @@ Partial Public Class frmSpritzmittel
 
         ' Same code list as the deactivate handler. Both lists must stay identical or the two menu
         ' items act on different sets.
-        rs.Open("Select * from mittel where mittelart = '1' OR Mittelart = '2' OR Mittelart = '8' OR Mittelart = '9' OR Mittelart = '10' OR Mittelart = '11' OR Mittelart = '12'", conn, 0, 2)
+        rs.Open("Select * from mittel where mittelart = '1' OR Mittelart = '2' OR Mittelart = '8' OR Mittelart = '9' OR Mittelart = '10' OR Mittelart = '11' OR Mittelart = '12'", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         If rs.EOF = False And rs.BOF = False Then
             Do
                 rs.Fields("aktiv").Value = True
@@ -228,7 +228,7 @@ Partial Public Class frmSpritzmittel
             lblPflart.Text = "Düngerkategorie"
             cboPflArt.Items.Clear()
             cboPflArt.Items.Add(New mytxtItem("", ""))
-            rs.Open("SELECT bezeichnung, Code FROM dwlduengerkategorie ORDER BY bezeichnung", conn, 0, 1)
+            rs.Open("SELECT bezeichnung, Code FROM dwlduengerkategorie ORDER BY bezeichnung", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
             If rs.EOF = False And rs.BOF = False Then
                 Do
                     cboPflArt.Items.Add(New mytxtItem(rs.Fields("Bezeichnung").Value, rs.Fields("code").Value))
@@ -242,7 +242,7 @@ Partial Public Class frmSpritzmittel
             lblPflart.Text = "Pflanzenschutzart"
             cboPflArt.Items.Clear()
             cboPflArt.Items.Add(New mytxtItem("", ""))
-            rs.Open("SELECT bezeichnung, Code FROM dwlpflanzenschutzart ORDER BY bezeichnung", conn, 0, 1)
+            rs.Open("SELECT bezeichnung, Code FROM dwlpflanzenschutzart ORDER BY bezeichnung", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
             If rs.EOF = False And rs.BOF = False Then
                 Do
                     cboPflArt.Items.Add(New mytxtItem(rs.Fields("Bezeichnung").Value, rs.Fields("code").Value))
@@ -281,7 +281,7 @@ Partial Public Class frmSpritzmittel
 
         ' The duplicate check needs both name and registration number to match. The same
         ' Zulassungsnr under a different name is still imported.
-        rs.Open("Select * from mittel where bezeichnung ='" & Replace(sDuengername, "'", "''") & "' and handelsregisternr ='" & Replace(sZulassung, "'", "''") & "'", conn, 0, 2)
+        rs.Open("Select * from mittel where bezeichnung ='" & Replace(sDuengername, "'", "''") & "' and handelsregisternr ='" & Replace(sZulassung, "'", "''") & "'", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         If rs.EOF = False And rs.BOF = False Then
             MsgBox("Der Dünger " & sDuengername & " mit der Zulassungsnr. " & sZulassung & " ist bereits vorhanden !", MsgBoxStyle.Critical, "Bereits vorhanden")
             rs.Close()
@@ -312,7 +312,7 @@ Partial Public Class frmSpritzmittel
         Dim sDate As Date = "01.01.2050"
 
         sSQlr = "Select * from dwlpositivlisteduenger where zulassungsnr = '" & Replace(sZulassung, "'", "''") & "'"
-        rs.Open(sSQlr, conn, 0, 2)
+        rs.Open(sSQlr, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         If rs.EOF = False And rs.BOF = False Then
             Do
                 SendDuenger(IstNull(rs.Fields("Code").Value), IstNull(rs.Fields("handelsname").Value), _
@@ -361,7 +361,7 @@ Partial Public Class frmSpritzmittel
         strsql += " where einsatzgrund.aktiv = 0 order by einsatzgrund.Einsatzgrund"
         ' The grid is reset first, so an empty result leaves only the header row.
         grdEinsatzgrundSuche.Rows.Count = 1
-        rs.Open(strsql, conn, 0, 1)
+        rs.Open(strsql, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
         If rs.EOF = False And rs.BOF = False Then
             Do
                 grdEinsatzgrundSuche.AddItem("")

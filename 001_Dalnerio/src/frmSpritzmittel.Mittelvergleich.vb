@@ -16,7 +16,7 @@ Partial Public Class frmSpritzmittel
         ' The "" entry lets cells with no code map to a blank.
         cboDataMap.Add("", "")
         ' ListDictionary keeps insertion order, so the map's entries stay sorted by trade name.
-        rs.Open("SELECT Handelsname, reg_nr, id FROM spritzmittel ORDER BY Handelsname", conn, 0, 1)
+        rs.Open("SELECT Handelsname, reg_nr, id FROM spritzmittel ORDER BY Handelsname", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
 
         If (rs.EOF = False) And (rs.BOF = False) Then
 
@@ -71,7 +71,7 @@ Partial Public Class frmSpritzmittel
         ' Row 0 is the fixed header. Resetting to one row keeps i, which starts at 1, equal to the
         ' index of the row AddItem appends.
         grdMittelliste.Rows.Count = 1
-        rs.Open(sSql, conn, 0, 1)
+        rs.Open(sSql, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
 
         If (rs.EOF = False) And (rs.BOF = False) Then
 
@@ -80,7 +80,7 @@ Partial Public Class frmSpritzmittel
                 ' "XXX" is the marker for a product with no official counterpart, so it is skipped
                 ' just like an empty code. Any other value is read as a spritzmittel id.
                 If (IstNull(rs.Fields("mittelcodevb").Value) <> "") And (IstNull(rs.Fields("mittelcodevb").Value) <> "XXX") Then
-                    rs2.Open("select * from spritzmittel where id =" & rs.Fields("mittelcodevb").Value, conn, 0, 3)
+                    rs2.Open("select * from spritzmittel where id =" & rs.Fields("mittelcodevb").Value, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockOptimistic)
                     If (rs2.EOF = False) And (rs2.BOF = False) Then
                         ' Column 8 and the filter compare against the official trade name.
                         sHandelsname = Trim(IstNull(rs2.Fields("handelsname").Value))
@@ -189,15 +189,15 @@ Partial Public Class frmSpritzmittel
 
         sSql += " GROUP BY MittelArt.Mittelart, BuchungMittel.Mittelcode, mittel.mittelcodevb, Mittel.Bezeichnung, mittel.handelsregisternr, Mittel.aktiv, mittel.maxdosis, mittel.maxdosisproanw, mittel.karenzzeit, mittel.maxbehandlung"
         sSql += " ORDER BY Mittel.Bezeichnung"
-        rs.Open(sSql, conn, 0, 3)
+        rs.Open(sSql, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockOptimistic)
 
 
         If (rs.EOF = False) And (rs.BOF = False) Then
 
             Do
                 ' The full list is reopened for each booked product, so every scan starts at its
-                ' first row. The cursor is dynamic (2) and the lock optimistic (3).
-                rssrc.Open("Select * from spritzmittel", conn, 2, 3)
+                ' first row.
+                rssrc.Open("Select * from spritzmittel", conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
                 If (rssrc.EOF = False) And (rssrc.BOF = False) Then
                     Do
                         ' Names are matched case-insensitively. If several list rows match, each
@@ -206,7 +206,7 @@ Partial Public Class frmSpritzmittel
                         If UCase(rssrc.Fields("handelsname").Value) = UCase(rs.Fields("bezeichnung").Value) Then
                             ' Single quotes are doubled for the SQL literal. For example, O'X
                             ' becomes 'O''X'.
-                            rsdest.Open("Select * from mittel where code = '" & Replace(rs.Fields("code").Value & "", "'", "''") & "'", conn, 2, 3)
+                            rsdest.Open("Select * from mittel where code = '" & Replace(rs.Fields("code").Value & "", "'", "''") & "'", conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
                             If (rsdest.EOF = False) And (rsdest.BOF = False) Then
                                 rsdest.Fields("mittelcodevb").Value = rssrc.Fields("id").Value
                                 ' Copying the official spelling makes the name equal to the
@@ -251,17 +251,17 @@ Partial Public Class frmSpritzmittel
 
         sSql += " GROUP BY MittelArt.Mittelart, BuchungMittel.Mittelcode, mittel.mittelcodevb, Mittel.Bezeichnung, mittel.handelsregisternr, Mittel.aktiv, mittel.maxdosis, mittel.maxdosisproanw, mittel.karenzzeit, mittel.maxbehandlung"
         sSql += " ORDER BY Mittel.Bezeichnung"
-        rs.Open(sSql, conn, 0, 3)
+        rs.Open(sSql, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockOptimistic)
 
 
         If (rs.EOF = False) And (rs.BOF = False) Then
 
             Do
-                rssrc.Open("Select * from dwlpositivlisteduenger", conn, 2, 3)
+                rssrc.Open("Select * from dwlpositivlisteduenger", conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
                 If (rssrc.EOF = False) And (rssrc.BOF = False) Then
                     Do
                         If UCase(rssrc.Fields("handelsname").Value) = UCase(rs.Fields("bezeichnung").Value) Then
-                            rsdest.Open("Select * from mittel where code = '" & Replace(rs.Fields("code").Value & "", "'", "''") & "'", conn, 2, 3)
+                            rsdest.Open("Select * from mittel where code = '" & Replace(rs.Fields("code").Value & "", "'", "''") & "'", conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
                             If (rsdest.EOF = False) And (rsdest.BOF = False) Then
                                 ' Here the approval number, not an id, is stored in mittelcodevb.
                                 rsdest.Fields("mittelcodevb").Value = rssrc.Fields("zulassungsnr").Value
