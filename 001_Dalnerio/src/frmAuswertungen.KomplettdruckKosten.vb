@@ -208,9 +208,8 @@ Partial Public Class frmAuswertungen
         End With
 
         SQLQuerry = "Select code, Firma as Name from betriebe where aktiv = " & iaktiv & " order by Firma"
-        ' 0 and 1 are the ADODB forward-only cursor and read-only lock, which is enough for a
-        ' single pass.
-        rs.Open(SQLQuerry, conn, 0, 1)
+        ' A forward-only cursor and a read-only lock are enough for a single pass.
+        rs.Open(SQLQuerry, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
         ' The Do...Loop Until body runs at least once, so the empty-recordset check must come
         ' first.
         If rs.EOF = False And rs.BOF = False Then
@@ -242,7 +241,7 @@ Partial Public Class frmAuswertungen
             SQLQuerry = SQLQuerry & " where (wiesenabschnitte.aktiv = " & iaktiv & ")"
             SQLQuerry = SQLQuerry & " ORDER BY Wiesen.grundstuecksnr, Sorten.Sortenname, Wiesenabschnitte.Pflanzdatum"
         End If
-        rs.Open(SQLQuerry, conn, 0, 1)
+        rs.Open(SQLQuerry, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
         If rs.EOF = False And rs.BOF = False Then
             Do
                 grdKostenWiesenab.AddItem("")
@@ -261,7 +260,7 @@ Partial Public Class frmAuswertungen
         Else
             SQLQuerry = "Select code, Wiesenname from wiesen where aktiv = " & iaktiv & " order by grundstuecksnr"
         End If
-        rs.Open(SQLQuerry, conn, 0, 1)
+        rs.Open(SQLQuerry, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
         If rs.EOF = False And rs.BOF = False Then
             Do
                 grdKostenWiesen.AddItem("")

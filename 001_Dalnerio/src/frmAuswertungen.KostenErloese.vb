@@ -43,9 +43,9 @@ Partial Public Class frmAuswertungen
         sSQLpers = sSQLpers + " Wiesenabschnitte.Code, Betriebe.Firma, Wiesenabschnitte.BetriebsCode, Wiesenabschnitte.Flaeche, Wiesen.Gesamtflaeche"
         sSQLpers = sSQLpers + " HAVING " & ssql
         sSQLpers = sSQLpers + " ORDER BY Wiesen.Wiesenname, Sorten.Sortenname"
-        RsT.Open(sSQLpers, conn, 0, 2)
+        RsT.Open(sSQLpers, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         If RsT.EOF = False And RsT.BOF = False Then
-            RsT2.Open("Select * from kostenrechnung", conn, 0, 2)
+            RsT2.Open("Select * from kostenrechnung", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
             Do
                 RsT2.AddNew()
                 RsT2.Fields("jahr").Value = Wnr
@@ -90,10 +90,10 @@ Partial Public Class frmAuswertungen
         sSQLma = sSQLma + " Wiesenabschnitte.Code, Wiesenabschnitte.Flaeche, Betriebe.Firma, wiesenabschnitte.betriebscode"
         sSQLma = sSQLma + " HAVING " & ssql
         sSQLma = sSQLma + " ORDER BY Wiesen.Wiesenname, Sorten.Sortenname"
-        RsT.Open(sSQLma, conn, 0, 2)
+        RsT.Open(sSQLma, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         If RsT.EOF = False And RsT.BOF = False Then
             Do
-                RsT2.Open("Select * from kostenrechnung where jahr =" & Wnr & " and wiesenabcode ='" & RsT.Fields("wiesenabschnittscode").Value & "'", conn, 0, 2)
+                RsT2.Open("Select * from kostenrechnung where jahr =" & Wnr & " and wiesenabcode ='" & RsT.Fields("wiesenabschnittscode").Value & "'", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
                 If RsT2.EOF = True And RsT2.BOF = True Then
                     RsT2.AddNew()
                 End If
@@ -141,10 +141,10 @@ Partial Public Class frmAuswertungen
         sSQLm = sSQLm + " Wiesenabschnitte.Code, Wiesenabschnitte.Flaeche, Betriebe.Firma, wiesenabschnitte.betriebscode"
         sSQLm = sSQLm + " HAVING " & ssql
         sSQLm = sSQLm + " ORDER BY Wiesen.Wiesenname, Sorten.Sortenname"
-        RsT.Open(sSQLm, conn, 0, 2)
+        RsT.Open(sSQLm, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         If RsT.EOF = False And RsT.BOF = False Then
             Do
-                RsT2.Open("Select * from kostenrechnung where jahr =" & Wnr & " and wiesenabcode ='" & RsT.Fields("wiesenabschnittscode").Value & "'", conn, 0, 2)
+                RsT2.Open("Select * from kostenrechnung where jahr =" & Wnr & " and wiesenabcode ='" & RsT.Fields("wiesenabschnittscode").Value & "'", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
                 If RsT2.EOF = True And RsT2.BOF = True Then
                     RsT2.AddNew()
                 End If
@@ -185,10 +185,10 @@ Partial Public Class frmAuswertungen
         sSQLvv = sSQLvv + " Wiesenabschnitte.SortenCode, Wiesenabschnitte.WiesenCode, Wiesenabschnitte.BetriebsCode"
         sSQLvv = sSQLvv + " HAVING (JahrWiesenabkosten.Wirtschaftsjahr between " & Wnr & " and " & Wnr2 & ") and " + ssql
         sSQLvv = sSQLvv + " ORDER BY Wiesen.Wiesenname, Sorten.Sortenname, JahrWiesenabkosten.Wirtschaftsjahr"
-        RsT.Open(sSQLvv, conn, 0, 2)
+        RsT.Open(sSQLvv, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         If RsT.EOF = False And RsT.BOF = False Then
             Do
-                RsT2.Open("Select * from kostenrechnung where jahr =" & Wnr & " and wiesenabcode ='" & RsT.Fields("wiesenabschnittscode").Value & "'", conn, 0, 2)
+                RsT2.Open("Select * from kostenrechnung where jahr =" & Wnr & " and wiesenabcode ='" & RsT.Fields("wiesenabschnittscode").Value & "'", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
                 If RsT2.EOF = True And RsT2.BOF = True Then
                     RsT2.AddNew()
                 End If
@@ -225,10 +225,10 @@ Partial Public Class frmAuswertungen
         sSQLvv = sSQLvv + " JahrWiesenkosten.Wirtschaftsjahr"
         sSQLvv = sSQLvv + " HAVING (JahrWiesenkosten.Wirtschaftsjahr between " & Wnr & " and " & Wnr2 & ") and " + ssql
         sSQLvv = sSQLvv + " ORDER BY Wiesen.Wiesenname, Sorten.Sortenname, JahrWiesenkosten.Wirtschaftsjahr"
-        RsT.Open(sSQLvv, conn, 0, 2)
+        RsT.Open(sSQLvv, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         If RsT.EOF = False And RsT.BOF = False Then
             Do
-                RsT2.Open("Select * from kostenrechnung where jahr =" & Wnr & " and wiesenabcode ='" & RsT.Fields("wiesenabschnittscode").Value & "'", conn, 0, 2)
+                RsT2.Open("Select * from kostenrechnung where jahr =" & Wnr & " and wiesenabcode ='" & RsT.Fields("wiesenabschnittscode").Value & "'", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
                 If RsT2.EOF = True And RsT2.BOF = True Then
                     RsT2.AddNew()
                 End If
@@ -265,10 +265,10 @@ Partial Public Class frmAuswertungen
         sSQLvv = sSQLvv + " JahrBetriebsKosten.Wirtschaftsjahr"
         sSQLvv = sSQLvv + " HAVING (JahrBetriebskosten.Wirtschaftsjahr between " & Wnr & " and " & Wnr2 & ") and " + ssql
         sSQLvv = sSQLvv + " ORDER BY Wiesen.Wiesenname, Sorten.Sortenname, JahrBetriebsKosten.Wirtschaftsjahr"
-        RsT.Open(sSQLvv, conn, 0, 2)
+        RsT.Open(sSQLvv, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         If RsT.EOF = False And RsT.BOF = False Then
             Do
-                RsT2.Open("Select * from kostenrechnung where jahr =" & Wnr & " and wiesenabcode ='" & RsT.Fields("wiesenabschnittscode").Value & "'", conn, 0, 2)
+                RsT2.Open("Select * from kostenrechnung where jahr =" & Wnr & " and wiesenabcode ='" & RsT.Fields("wiesenabschnittscode").Value & "'", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
                 If RsT2.EOF = True And RsT2.BOF = True Then
                     RsT2.AddNew()
                 End If
@@ -305,10 +305,10 @@ Partial Public Class frmAuswertungen
         sSQLmV = sSQLmV + " JahrVersteigerungsKosten.Wirtschaftsjahr"
         sSQLmV = sSQLmV + " HAVING (JahrVersteigerungsKosten.Wirtschaftsjahr between " & Wnr & " and " & Wnr2 & ") and " + ssql
         sSQLmV = sSQLmV + " ORDER BY Wiesen.Wiesenname, Sorten.Sortenname, JahrVersteigerungsKosten.Wirtschaftsjahr"
-        RsT.Open(sSQLmV, conn, 0, 2)
+        RsT.Open(sSQLmV, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         If RsT.EOF = False And RsT.BOF = False Then
             Do
-                RsT2.Open("Select * from kostenrechnung where jahr =" & Wnr & " and wiesenabcode ='" & RsT.Fields("wiesenabschnittscode").Value & "'", conn, 0, 2)
+                RsT2.Open("Select * from kostenrechnung where jahr =" & Wnr & " and wiesenabcode ='" & RsT.Fields("wiesenabschnittscode").Value & "'", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
                 If RsT2.EOF = True And RsT2.BOF = True Then
                     RsT2.AddNew()
                 End If
@@ -367,10 +367,10 @@ Partial Public Class frmAuswertungen
         sSQLmVL = sSQLmVL + " HAVING (versteigerung.Wirtschaftsjahr between " & Wnr & " and " & Wnr2 & ")"
         sSQLmVL = sSQLmVL + " ORDER BY Wiesen.Wiesenname, Sorten.Sortenname, VersteigerungWiesenabschnitte.WiesenabschnittCode"
 
-        RsT.Open(sSQLwaLF, conn, 0, 2)
+        RsT.Open(sSQLwaLF, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         If RsT.EOF = False And RsT.BOF = False Then
             Do
-                RsT2.Open("Select * from kostenrechnung where jahr =" & Wnr & " and wiesenabcode ='" & RsT.Fields("wiesenabschnittscode").Value & "'", conn, 0, 2)
+                RsT2.Open("Select * from kostenrechnung where jahr =" & Wnr & " and wiesenabcode ='" & RsT.Fields("wiesenabschnittscode").Value & "'", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
                 If RsT2.EOF = True And RsT2.BOF = True Then
                     RsT2.AddNew()
                 End If
@@ -392,10 +392,10 @@ Partial Public Class frmAuswertungen
             Loop While RsT.EOF = False
         Else
             RsT.Close()
-            RsT.Open(sSQLmVL, conn, 0, 2)
+            RsT.Open(sSQLmVL, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
             If RsT.EOF = False And RsT.BOF = False Then
                 Do
-                    RsT2.Open("Select * from kostenrechnung where jahr =" & Wnr & " and wiesenabcode ='" & RsT.Fields("wiesenabschnittscode").Value & "'", conn, 0, 2)
+                    RsT2.Open("Select * from kostenrechnung where jahr =" & Wnr & " and wiesenabcode ='" & RsT.Fields("wiesenabschnittscode").Value & "'", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
                     If RsT2.EOF = True And RsT2.BOF = True Then
                         RsT2.AddNew()
                     End If
@@ -457,10 +457,10 @@ Partial Public Class frmAuswertungen
         sSQLmvE = sSQLmvE + " Wiesen.Gesamtflaeche, wiesenabschnitte.pflanzdatum"
         sSQLmvE = sSQLmvE + " ORDER BY Wiesen.Wiesenname, Sorten.Sortenname, Versteigerung.Wirtschaftsjahr"
 
-        RsT.Open(sSQLwaL, conn, 0, 2)
+        RsT.Open(sSQLwaL, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         If RsT.EOF = False And RsT.BOF = False Then
             Do
-                RsT2.Open("Select * from kostenrechnung where jahr =" & Wnr & " and wiesenabcode ='" & RsT.Fields("wiesenabschnittscode").Value & "'", conn, 0, 2)
+                RsT2.Open("Select * from kostenrechnung where jahr =" & Wnr & " and wiesenabcode ='" & RsT.Fields("wiesenabschnittscode").Value & "'", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
                 If RsT2.EOF = True And RsT2.BOF = True Then
                     RsT2.AddNew()
                 End If
@@ -482,10 +482,10 @@ Partial Public Class frmAuswertungen
             Loop While RsT.EOF = False
         Else
             RsT.Close()
-            RsT.Open(sSQLmvE, conn, 0, 2)
+            RsT.Open(sSQLmvE, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
             If RsT.EOF = False And RsT.BOF = False Then
                 Do
-                    RsT2.Open("Select * from kostenrechnung where jahr =" & Wnr & " and wiesenabcode ='" & RsT.Fields("wiesenabschnittscode").Value & "'", conn, 0, 2)
+                    RsT2.Open("Select * from kostenrechnung where jahr =" & Wnr & " and wiesenabcode ='" & RsT.Fields("wiesenabschnittscode").Value & "'", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
                     If RsT2.EOF = True And RsT2.BOF = True Then
                         RsT2.AddNew()
                     End If
@@ -525,10 +525,10 @@ Partial Public Class frmAuswertungen
         sSQLp = sSQLp + " Wiesenabschnitte.SortenCode, Wiesenabschnitte.WiesenCode, Wiesenabschnitte.BetriebsCode"
         sSQLp = sSQLp + " HAVING (JahrWiesenabschnitterloese.Wirtschaftsjahr between " & Wnr & " and " & Wnr2 & ") and " + ssql & ""
         sSQLp = sSQLp + " ORDER BY Wiesen.Wiesenname, Sorten.Sortenname, JahrWiesenabschnitterloese.Wirtschaftsjahr           "
-        RsT.Open(sSQLp, conn, 0, 2)
+        RsT.Open(sSQLp, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         If RsT.EOF = False And RsT.BOF = False Then
             Do
-                RsT2.Open("Select * from kostenrechnung where jahr =" & Wnr & " and wiesenabcode ='" & RsT.Fields("wiesenabschnittscode").Value & "'", conn, 0, 2)
+                RsT2.Open("Select * from kostenrechnung where jahr =" & Wnr & " and wiesenabcode ='" & RsT.Fields("wiesenabschnittscode").Value & "'", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
                 If RsT2.EOF = True And RsT2.BOF = True Then
                     RsT2.AddNew()
                 End If
@@ -565,10 +565,10 @@ Partial Public Class frmAuswertungen
         sSQLp = sSQLp + " JahrWiesenErloese.Wirtschaftsjahr"
         sSQLp = sSQLp + " HAVING (JahrWiesenErloese.Wirtschaftsjahr between " & Wnr & " and " & Wnr2 & ") and " + ssql
         sSQLp = sSQLp + " ORDER BY Wiesen.Wiesenname, Sorten.Sortenname, JahrWiesenErloese.Wirtschaftsjahr"
-        RsT.Open(sSQLp, conn, 0, 2)
+        RsT.Open(sSQLp, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         If RsT.EOF = False And RsT.BOF = False Then
             Do
-                RsT2.Open("Select * from kostenrechnung where jahr =" & Wnr & " and wiesenabcode ='" & RsT.Fields("wiesenabschnittscode").Value & "'", conn, 0, 2)
+                RsT2.Open("Select * from kostenrechnung where jahr =" & Wnr & " and wiesenabcode ='" & RsT.Fields("wiesenabschnittscode").Value & "'", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
                 If RsT2.EOF = True And RsT2.BOF = True Then
                     RsT2.AddNew()
                 End If
@@ -605,10 +605,10 @@ Partial Public Class frmAuswertungen
         sSQLp = sSQLp + " JahrBetriebserloese.Wirtschaftsjahr"
         sSQLp = sSQLp + " HAVING (JahrBetriebserloese.Wirtschaftsjahr between " & Wnr & " and " & Wnr2 & ") and " + ssql
         sSQLp = sSQLp + " ORDER BY Wiesen.Wiesenname, Sorten.Sortenname, JahrBetriebserloese.Wirtschaftsjahr"
-        RsT.Open(sSQLp, conn, 0, 2)
+        RsT.Open(sSQLp, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         If RsT.EOF = False And RsT.BOF = False Then
             Do
-                RsT2.Open("Select * from kostenrechnung where jahr =" & Wnr & " and wiesenabcode ='" & RsT.Fields("wiesenabschnittscode").Value & "'", conn, 0, 2)
+                RsT2.Open("Select * from kostenrechnung where jahr =" & Wnr & " and wiesenabcode ='" & RsT.Fields("wiesenabschnittscode").Value & "'", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
                 If RsT2.EOF = True And RsT2.BOF = True Then
                     RsT2.AddNew()
                 End If

@@ -54,7 +54,7 @@ Partial Public Class frmAuswertungen
         ' Blank notes are left out here, so they can only be reached through the "all" entry.
         SQL = "Select DISTINCT Vermerk FROM Versteigerung WHERE (Wirtschaftsjahr = " & (nWirtschaftsJahr) & ") GROUP BY Vermerk HAVING (Vermerk <> '')" _
         & " order by Vermerk"
-        RecTemp1.Open(SQL, conn, 0, 1)
+        RecTemp1.Open(SQL, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
         ' Do...Loop Until runs its body once before testing, so an empty recordset must be caught
         ' first or Fields would fail.
         If Not RecTemp1.EOF And Not RecTemp1.BOF Then
@@ -73,7 +73,7 @@ Partial Public Class frmAuswertungen
         i = 2
         SQL = "Select Groesse FROM VersteigerungErloese WHERE (Wirtschaftsjahr = " & (nWirtschaftsJahr) & ") GROUP BY Groesse" _
         & " order by groesse"
-        RecTemp1.Open(SQL, conn, 0, 1)
+        RecTemp1.Open(SQL, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
         If Not RecTemp1.EOF And Not RecTemp1.BOF Then
             Do
                 Me.grdVersteigerungGroessen.AddItem("")
@@ -92,7 +92,7 @@ Partial Public Class frmAuswertungen
         Me.grdVersteigerungVerpackung(1, 1) = "-> Alle Verpackungen <-"
         SQL = "Select Verpackung FROM VersteigerungErloese WHERE (Wirtschaftsjahr = " & (nWirtschaftsJahr) & ") GROUP BY Verpackung" _
         & " order by Verpackung"
-        RecTemp1.Open(SQL, conn, 0, 1)
+        RecTemp1.Open(SQL, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
         If Not RecTemp1.EOF And Not RecTemp1.BOF Then
             Do
                 Me.grdVersteigerungVerpackung.AddItem("")
@@ -114,7 +114,7 @@ Partial Public Class frmAuswertungen
         ' field section. Column 0 holds the variety code, which the filter compares with.
         SQL = "SELECT Sorten.Code, Sorten.Sortenname AS Name FROM (Sorten INNER JOIN Wiesenabschnitte ON Sorten.Code = Wiesenabschnitte.SortenCode)" _
         & " GROUP BY Sorten.Code, Sorten.Sortenname ORDER BY Sorten.Sortenname"
-        RecTemp1.Open(SQL, conn, 0, 1)
+        RecTemp1.Open(SQL, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
         If Not RecTemp1.EOF And Not RecTemp1.BOF Then
             Do
                 Me.grdVersteigerungSorten.AddItem("")
@@ -145,7 +145,7 @@ Partial Public Class frmAuswertungen
             SQL = SQL & " ORDER BY Wiesen.grundstuecksnr, Sorten.Sortenname, Wiesenabschnitte.Pflanzdatum"
         End If
 
-        RecTemp1.Open(SQL, conn, 0, 1)
+        RecTemp1.Open(SQL, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
         If Not RecTemp1.EOF And Not RecTemp1.BOF Then
             Do
                 Me.grdVersteigerungWiesenab.AddItem("")
@@ -167,7 +167,7 @@ Partial Public Class frmAuswertungen
             SQL = "Select code, Wiesenname from wiesen where aktiv = " & nAktiv & " order by grundstuecksnr"
         End If
 
-        RecTemp1.Open(SQL, conn, 0, 1)
+        RecTemp1.Open(SQL, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
         If Not RecTemp1.EOF And Not RecTemp1.BOF Then
             Do
                 Me.grdVersteigerungWiesen.AddItem("")
