@@ -44,8 +44,8 @@ Partial Public Class frmEinstellungen
 
         Rs = New ADODB.Recordset
         rsZiel = New ADODB.Recordset
-        ' Cursor type 0 and lock type 1 give a forward-only, read-only pass over the old bookings.
-        Rs.Open("SELECT * FROM tblBuchung order by buchungsid", AdoConnTmp, 0, 1)
+        ' The old bookings are read in one forward-only, read-only pass.
+        Rs.Open("SELECT * FROM tblBuchung order by buchungsid", AdoConnTmp, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
         rsQuelle = New ADODB.Recordset
         strSQL = ""
         rsMasterAlt = New ADODB.Recordset
@@ -54,9 +54,9 @@ Partial Public Class frmEinstellungen
         If Not Rs.EOF And Not Rs.BOF Then
             Do While Not Rs.EOF
                 ' The old BuchungsId, taken as text with single quotes doubled, is the matching
-                ' key. Lock type 2 keeps the header row open for writing until its Update at the
+                ' key. The pessimistic lock keeps the header row open for writing until its Update at the
                 ' end of the loop.
-                rsMasterAlt.Open("SELECT * FROM Buchung WHERE Code ='" & Replace(IstNull(Rs("BuchungsId").Value), "'", "''") & "'", conn, 0, 2)
+                rsMasterAlt.Open("SELECT * FROM Buchung WHERE Code ='" & Replace(IstNull(Rs("BuchungsId").Value), "'", "''") & "'", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
 
                 ' A new header row is added only when none matches. Otherwise the existing row is
                 ' overwritten field by field.
@@ -81,13 +81,13 @@ Partial Public Class frmEinstellungen
                         & " [WirtschaftsjahrID]+2000 AS wnr"
                 strSQL = strSQL & " FROM tblBuchung INNER JOIN tblBuchungParzelle ON tblBuchung.BuchungsID = tblBuchungParzelle.Buchungsnr "
 
-                rsQuelle.Open(strSQL & " WHERE tblBuchungParzelle.BuchungsNr = " & IstNullN(Rs("BuchungsId").Value), AdoConnTmp, 0, 1)
+                rsQuelle.Open(strSQL & " WHERE tblBuchungParzelle.BuchungsNr = " & IstNullN(Rs("BuchungsId").Value), AdoConnTmp, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
                 If Not rsQuelle.EOF And Not rsQuelle.BOF Then
                     ' Only the first source line's plot is checked. If that plot already exists
                     ' for this booking and year, none of the booking's plots are written. The
                     ' personnel, machine and product sections follow the same rule.
                     rsZiel.Open("SELECT * FROM BuchungWiesenabschnitte WHERE BuchungsNr =" & IstNullN(Rs("Buchungsnr").Value) _
-                                      & " AND WiesenabschnittCode = '" & Replace(IstNull(rsQuelle("Parzellnr").Value), "'", "''") & "' and wirtschaftsjahr = " & IstNullN(rsQuelle("Wnr").Value), conn, 0, 2)
+                                      & " AND WiesenabschnittCode = '" & Replace(IstNull(rsQuelle("Parzellnr").Value), "'", "''") & "' and wirtschaftsjahr = " & IstNullN(rsQuelle("Wnr").Value), conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
                     ' Zeile numbering restarts at 1 in each section of each booking. Plot rows
                     ' carry no Zeile.
                     nr = 1
@@ -124,10 +124,10 @@ Partial Public Class frmEinstellungen
                 strSQL = strSQL & " FROM tblPersonal INNER JOIN (tblBuchung INNER JOIN tblBuchungPersonal ON tblBuchung.BuchungsID = tblBuchungPersonal.Buchungsnr)" _
                         & " ON tblPersonal.Personalnr = tblBuchungPersonal.Personalnr"
                 strPerson = ""
-                rsQuelle.Open(strSQL & " WHERE tblbuchungpersonal.BuchungsNr = " & IstNull(Rs("BuchungsId").Value), AdoConnTmp, 0, 1)
+                rsQuelle.Open(strSQL & " WHERE tblbuchungpersonal.BuchungsNr = " & IstNull(Rs("BuchungsId").Value), AdoConnTmp, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
                 If Not rsQuelle.EOF And Not rsQuelle.BOF Then
                     rsZiel.Open("SELECT * FROM BuchungPersonen  WHERE BuchungsNr = " & IstNullN(Rs("Buchungsnr").Value) _
-                                   & " AND PersonenCode = '" & Replace(IstNull(rsQuelle("PersonalNr").Value), "'", "''") & "' and wirtschaftsjahr = " & IstNullN(rsQuelle("Wnr").Value), conn, 0, 2)
+                                   & " AND PersonenCode = '" & Replace(IstNull(rsQuelle("PersonalNr").Value), "'", "''") & "' and wirtschaftsjahr = " & IstNullN(rsQuelle("Wnr").Value), conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
                     nr = 1
                     If rsZiel.EOF And rsZiel.BOF Then
 
@@ -164,10 +164,10 @@ Partial Public Class frmEinstellungen
                          & " tblBuchungMaschinen.Preis, [WirtschaftsjahrID]+2000 AS wnr, tblMaschinen.Bezeichnung as Maschine"
                 strSQL = strSQL & " FROM tblMaschinen INNER JOIN (tblBuchung INNER JOIN tblBuchungMaschinen ON tblBuchung.BuchungsID = tblBuchungMaschinen.Buchungsnr) ON tblMaschinen.Maschinennr = tblBuchungMaschinen.Maschinennr"
                 strMaschine = ""
-                rsQuelle.Open(strSQL & " WHERE tblBuchungMaschinen.BuchungsNr = " & IstNull(Rs("BuchungsId").Value), AdoConnTmp, 0, 1)
+                rsQuelle.Open(strSQL & " WHERE tblBuchungMaschinen.BuchungsNr = " & IstNull(Rs("BuchungsId").Value), AdoConnTmp, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
                 If Not rsQuelle.EOF And Not rsQuelle.BOF Then
                     rsZiel.Open("SELECT * FROM BuchungMaschinen  WHERE BuchungsNr =" & IstNullN(Rs("Buchungsnr").Value) _
-                              & " AND Maschinencode = '" & Replace(IstNull(rsQuelle("MaschinenNr").Value), "'", "''") & "' and wirtschaftsjahr = " & IstNullN(rsQuelle("Wnr").Value), conn, 0, 2)
+                              & " AND Maschinencode = '" & Replace(IstNull(rsQuelle("MaschinenNr").Value), "'", "''") & "' and wirtschaftsjahr = " & IstNullN(rsQuelle("Wnr").Value), conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
                     nr = 1
                     If rsZiel.EOF And rsZiel.BOF Then
                         Do While Not rsQuelle.EOF
@@ -206,10 +206,10 @@ Partial Public Class frmEinstellungen
                 ' This recordset is used only for the unit and reason lookups in the old file. It
                 ' is opened and closed once per product line.
                 rsMittel = New ADODB.Recordset
-                rsQuelle.Open(strSQL & " where tblBuchungMittel.BuchungsNr = " & IstNull(Rs("BuchungsId").Value), AdoConnTmp, 0, 1)
+                rsQuelle.Open(strSQL & " where tblBuchungMittel.BuchungsNr = " & IstNull(Rs("BuchungsId").Value), AdoConnTmp, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
                 If Not rsQuelle.EOF And Not rsQuelle.BOF Then
                     rsZiel.Open("SELECT * FROM BuchungMittel  WHERE BuchungsNr =" & IstNullN(Rs("Buchungsnr").Value) _
-                                  & " AND Mittelcode = '" & Replace(IstNull(rsQuelle("Mittelnr").Value), "'", "''") & "' and wirtschaftsjahr = " & IstNullN(rsQuelle("Wnr").Value), conn, 0, 2)
+                                  & " AND Mittelcode = '" & Replace(IstNull(rsQuelle("Mittelnr").Value), "'", "''") & "' and wirtschaftsjahr = " & IstNullN(rsQuelle("Wnr").Value), conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
                     nr = 1
 
                     If rsZiel.EOF And rsZiel.BOF Then
@@ -221,7 +221,7 @@ Partial Public Class frmEinstellungen
                             rsZiel("Buchungsnr").Value = IstNull(Rs("buchungsnr").Value)
 
                             rsZiel("MittelCode").Value = IstNull(rsQuelle("MittelNr").Value)
-                            rsMittel.Open("SELECT Bezeichnung FROM tblEinheiten WHERE Einheitennr = " & IstNullN(rsQuelle("Einheitnr").Value), AdoConnTmp, 0, 1)
+                            rsMittel.Open("SELECT Bezeichnung FROM tblEinheiten WHERE Einheitennr = " & IstNullN(rsQuelle("Einheitnr").Value), AdoConnTmp, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
                             If Not rsMittel.EOF And Not rsMittel.BOF Then
                                 ' If no unit matches, Einheit is left unset.
                                 rsZiel("Einheit").Value = rsMittel("Bezeichnung").Value
@@ -230,7 +230,7 @@ Partial Public Class frmEinstellungen
 
                             ' Einsatzgrundcode receives the reason text from tblMittelEinsatz, not
                             ' the old number.
-                            rsMittel.Open("SELECT Einsatzgrund AS Bezeichnung FROM tblMittelEinsatz WHERE Einsatznr = " & IstNullN(rsQuelle("Einsatzgrund").Value), AdoConnTmp, 0, 1)
+                            rsMittel.Open("SELECT Einsatzgrund AS Bezeichnung FROM tblMittelEinsatz WHERE Einsatznr = " & IstNullN(rsQuelle("Einsatzgrund").Value), AdoConnTmp, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
                             If Not rsMittel.EOF And Not rsMittel.BOF Then
                                 rsZiel("Einsatzgrundcode").Value = rsMittel("Bezeichnung").Value
                             End If

@@ -25,7 +25,7 @@ Partial Public Class frmEinstellungen
         bt = MsgBox("Wollen Sie die Einsatzgrundkontrolle starten ?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Kontrolle starten") = MsgBoxResult.No
         If bt = True Then Exit Sub
 
-        rs.Open("select * from buchungmittel where wirtschaftsjahr = " & nWirtschaftsJahr, conn, 0, 2)
+        rs.Open("select * from buchungmittel where wirtschaftsjahr = " & nWirtschaftsJahr, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         bt = rs.EOF = False And rs.BOF = False
         If bt = True Then
             Do
@@ -67,7 +67,7 @@ Partial Public Class frmEinstellungen
         sql = sql & " GROUP BY BuchungMittel.Buchungsnr, BuchungMittel.Wirtschaftsjahr, BuchungMittel.Mittelcode, BuchungMittel.Einsatzgrundcode,"
         sql = sql & " BuchungMittel.Einsatzgrund"
         sql = sql & " HAVING(BuchungMittel.Wirtschaftsjahr = " & nWirtschaftsJahr & ")"
-        rs.Open(sql, conn, 0, 2)
+        rs.Open(sql, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         bt = rs.EOF = False And rs.BOF = False
         If bt = True Then
             Do
@@ -75,7 +75,7 @@ Partial Public Class frmEinstellungen
                 sbCode = ""
                 ' After pass one the Einsatzgrund column holds the code, so the lookup goes by
                 ' code and takes the text.
-                rsb.Open("Select * from einsatzgrund where code='" & SqlText(rs.Fields("einsatzgrund").Value) & "'", conn, 0, 2)
+                rsb.Open("Select * from einsatzgrund where code='" & SqlText(rs.Fields("einsatzgrund").Value) & "'", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
                 bt = rsb.EOF = False And rsb.BOF = False
                 If bt = True Then
                     sbCode = IstNull(rsb.Fields("einsatzgrund").Value)
@@ -83,7 +83,7 @@ Partial Public Class frmEinstellungen
                 rsb.Close()
                 ' Buchungsnr is joined in without quotes, so it must be numeric. Only the first
                 ' row of the reopened set is updated.
-                rsb.Open("Select * from buchungmittel where wirtschaftsjahr =" & nWirtschaftsJahr & " and buchungsnr =" & rs.Fields("buchungsnr").Value & " and mittelcode ='" & SqlText(rs.Fields("mittelcode").Value) & "'", conn, 0, 2)
+                rsb.Open("Select * from buchungmittel where wirtschaftsjahr =" & nWirtschaftsJahr & " and buchungsnr =" & rs.Fields("buchungsnr").Value & " and mittelcode ='" & SqlText(rs.Fields("mittelcode").Value) & "'", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
                 bt = rsb.EOF = False And rsb.BOF = False
                 If bt = True Then
                     bt = sbCode = ""
@@ -101,20 +101,20 @@ Partial Public Class frmEinstellungen
 
         ' This reuses the same query and must run after the pass above. It reads the text that
         ' pass wrote into Einsatzgrundcode and turns it into the code for Einsatzgrund.
-        rs.Open(sql, conn, 0, 2)
+        rs.Open(sql, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         bt = rs.EOF = False And rs.BOF = False
         If bt = True Then
             Do
                 'einsatzgrund ist hier die Text!!!!!
                 sbCode = ""
-                rsb.Open("Select * from einsatzgrund where Einsatzgrund='" & SqlText(rs.Fields("einsatzgrundcode").Value) & "'", conn, 0, 2)
+                rsb.Open("Select * from einsatzgrund where Einsatzgrund='" & SqlText(rs.Fields("einsatzgrundcode").Value) & "'", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
                 bt = rsb.EOF = False And rsb.BOF = False
                 If bt = True Then
                     'code ist hier die Code -nr
                     sbCode = IstNull(rsb.Fields("code").Value)
                 End If
                 rsb.Close()
-                rsb.Open("Select * from buchungmittel where wirtschaftsjahr =" & nWirtschaftsJahr & " and buchungsnr =" & rs.Fields("buchungsnr").Value & " and mittelcode ='" & SqlText(rs.Fields("mittelcode").Value) & "'", conn, 0, 2)
+                rsb.Open("Select * from buchungmittel where wirtschaftsjahr =" & nWirtschaftsJahr & " and buchungsnr =" & rs.Fields("buchungsnr").Value & " and mittelcode ='" & SqlText(rs.Fields("mittelcode").Value) & "'", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
                 bt = rsb.EOF = False And rsb.BOF = False
                 If bt = True Then
                     bt = sbCode = ""
@@ -145,7 +145,7 @@ Partial Public Class frmEinstellungen
         sBuchungsnr = ""
         ausgabe = ""
 
-        rs.Open("select * from mitteleinsatzgrund", conn, 0, 2)
+        rs.Open("select * from mitteleinsatzgrund", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         bt = rs.EOF = False And rs.BOF = False
         If bt = True Then
             Do
@@ -182,7 +182,7 @@ Partial Public Class frmEinstellungen
                     sql = sql & " GROUP BY MittelArt.Mittelart, BuchungMittel.Mittelcode, Mittel.Bezeichnung, Mittel.aktiv"
                     sql = sql & " HAVING (BuchungMittel.Mittelcode = '" & SqlText(rs.Fields("Mittelnr").Value) & "')"
                     sql = sql & " ORDER BY Mittel.Bezeichnung"
-                    rsMITTEL.Open(sql, conn, 0, 2)
+                    rsMITTEL.Open(sql, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
                     bt = rsMITTEL.EOF = False And rsMITTEL.BOF = False
                     If bt = True Then
                         sBuchungsnr = BuchungenErmitteln(rs.Fields("mittelnr").Value)
@@ -225,7 +225,7 @@ Partial Public Class frmEinstellungen
         sql = sql & " GROUP BY Buchung.Buchungsnr, Buchung.Wirtschaftsjahr, Buchung.Buchungsdatum, Buchung.Vermerk,Buchung.Code, Buchung.BuchungsartCode"
         sql = sql & " HAVING (Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ")"
         sql = sql & " order by Buchung.Buchungsdatum DESC, Buchung.Buchungsnr DESC"
-        rs.Open(sql, conn, 0, 2)
+        rs.Open(sql, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         bt = rs.EOF = False And rs.BOF = False
         If bt = True Then
             sql = ""
@@ -256,7 +256,7 @@ Partial Public Class frmEinstellungen
 
 
         sbCode = ""
-        rs.Open("Select * from einsatzgrund where code ='" & SqlText(sCode) & "'", conn, 0, 2)
+        rs.Open("Select * from einsatzgrund where code ='" & SqlText(sCode) & "'", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         If rs.EOF = False And rs.BOF = False Then
             sbCode = rs.Fields("einsatzgrund").Value
         Else
@@ -274,7 +274,7 @@ Partial Public Class frmEinstellungen
 
         Dim sbCode As String
         sbCode = ""
-        rs.Open("Select * from einsatzgrund where Einsatzgrund ='" & SqlText(sEinsatzgrund) & "'", conn, 0, 2)
+        rs.Open("Select * from einsatzgrund where Einsatzgrund ='" & SqlText(sEinsatzgrund) & "'", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         If rs.EOF = False And rs.BOF = False Then
             sbCode = rs.Fields("Code").Value
         Else
@@ -322,7 +322,7 @@ Partial Public Class frmEinstellungen
 
         ' Only an existing settings row is updated. When the table is empty nothing is saved, but
         ' the success message still shows.
-        rs.Open("Select * from einstellungen", conn, 0, 2)
+        rs.Open("Select * from einstellungen", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         If rs.EOF = False And rs.BOF = False Then
             rs.Fields("Buchungsartcode").Value = bt
             rs.Fields("ausbringungcode").Value = ausb
@@ -338,7 +338,7 @@ Partial Public Class frmEinstellungen
 
         SaveFormPos(Me)        'Windowposition speichern
         'Wirtschaftsjahr in der Tabelle Einstellung speichern
-        rs.Open("SELECT wirtschaftsjahr FROM Einstellungen", conn, 0, 2)
+        rs.Open("SELECT wirtschaftsjahr FROM Einstellungen", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         ' When the table is empty, closing creates the settings row.
         If rs.EOF And rs.BOF Then
             rs.AddNew()
@@ -366,7 +366,7 @@ Partial Public Class frmEinstellungen
 
         'Wirtschaftsjahre ermitteln + eintragen in die Liste
         Me.cboWirtschaftsjahr.Items.Add("Alles")
-        rs.Open("SELECT Wirtschaftsjahr FROM Buchung GROUP BY Wirtschaftsjahr", conn, 0, 3)
+        rs.Open("SELECT Wirtschaftsjahr FROM Buchung GROUP BY Wirtschaftsjahr", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockOptimistic)
         If rs.EOF = False And rs.BOF = False Then
             Do
                 Me.cboWirtschaftsjahr.Items.Add(rs.Fields("wirtschaftsjahr").Value)
@@ -421,7 +421,7 @@ Partial Public Class frmEinstellungen
         cboWitterung.Items.Clear()
         cboWitterung.Items.Add(New mytxtItem("", ""))
 
-        rs.Open("SELECT Code, Bezeichnung FROM dwlWitterung ORDER BY Bezeichnung", conn, 0, 1)
+        rs.Open("SELECT Code, Bezeichnung FROM dwlWitterung ORDER BY Bezeichnung", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
         If rs.EOF = False And rs.BOF = False Then
             Do
                 cboWitterung.Items.Add(New mytxtItem(rs.Fields("Bezeichnung").Value, rs.Fields("Code").Value))
@@ -440,7 +440,7 @@ Partial Public Class frmEinstellungen
         ' height of 1 + 4 * 16 = 65 pixels. The height is set only when at least one method was
         ' loaded.
         bt = 1
-        rs.Open("SELECT Code, Bezeichnung FROM dwlAusbringung ORDER BY Bezeichnung", conn, 0, 1)
+        rs.Open("SELECT Code, Bezeichnung FROM dwlAusbringung ORDER BY Bezeichnung", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
         If rs.EOF = False And rs.BOF = False Then
             Do
                 cboAusbringung.Items.Add(New mytxtItem(rs.Fields("Bezeichnung").Value, rs.Fields("Code").Value))
@@ -458,7 +458,7 @@ Partial Public Class frmEinstellungen
         ' Only the header row is kept. i starts at 1, so each row filled is the one AddItem just
         ' appended.
         Me.grdBienenZonen.Rows.Count = 1
-        rs.Open(sZonenGrid, conn, 0, 3)
+        rs.Open(sZonenGrid, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockOptimistic)
 
         If rs.EOF = False And rs.BOF = False Then
             Do

@@ -12,10 +12,10 @@ Partial Public Class frmEinstellungen
 #Region "Methoden"
     Private Sub wnrchangemittel(ByVal buchnr As Integer, ByVal Newwnr As Integer, ByVal Oldwnr As Integer)
         Dim recset As New Recordset
-        ' Opened dynamic (2) and optimistic (3) so rows can be edited in place. Each row is saved
+        ' Opened dynamic and optimistic so rows can be edited in place. Each row is saved
         ' on its own, so an error partway leaves earlier rows already in the new year. No matching
         ' rows means nothing changes.
-        recset.Open("Select * from buchungmittel where buchungsnr=" & buchnr & " and wirtschaftsjahr=" & Oldwnr, conn, 2, 3)
+        recset.Open("Select * from buchungmittel where buchungsnr=" & buchnr & " and wirtschaftsjahr=" & Oldwnr, conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
         If recset.EOF = False And recset.BOF = False Then
 
             Do While recset.EOF = False
@@ -28,7 +28,7 @@ Partial Public Class frmEinstellungen
     End Sub
     Private Sub wnrchangemaschinen(ByVal buchnr As Integer, ByVal Newwnr As Integer, ByVal Oldwnr As Integer)
         Dim recset As New Recordset
-        recset.Open("Select * from buchungmaschinen where buchungsnr=" & buchnr & " and wirtschaftsjahr=" & Oldwnr, conn, 2, 3)
+        recset.Open("Select * from buchungmaschinen where buchungsnr=" & buchnr & " and wirtschaftsjahr=" & Oldwnr, conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
         If recset.EOF = False And recset.BOF = False Then
 
             Do While recset.EOF = False
@@ -41,7 +41,7 @@ Partial Public Class frmEinstellungen
     End Sub
     Private Sub wnrchangepersonen(ByVal buchnr As Integer, ByVal Newwnr As Integer, ByVal Oldwnr As Integer)
         Dim recset As New Recordset
-        recset.Open("Select * from buchungpersonen where buchungsnr=" & buchnr & " and wirtschaftsjahr=" & Oldwnr, conn, 2, 3)
+        recset.Open("Select * from buchungpersonen where buchungsnr=" & buchnr & " and wirtschaftsjahr=" & Oldwnr, conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
         If recset.EOF = False And recset.BOF = False Then
 
             Do While recset.EOF = False
@@ -54,7 +54,7 @@ Partial Public Class frmEinstellungen
     End Sub
     Private Sub wnrchangemitteleinsatzgrund(ByVal buchnr As Integer, ByVal Newwnr As Integer, ByVal Oldwnr As Integer)
         Dim recset As New Recordset
-        recset.Open("Select * from buchungmitteleinsatzgrund where buchungsnr=" & buchnr & " and wirtschaftsjahr=" & Oldwnr, conn, 2, 3)
+        recset.Open("Select * from buchungmitteleinsatzgrund where buchungsnr=" & buchnr & " and wirtschaftsjahr=" & Oldwnr, conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
         If recset.EOF = False And recset.BOF = False Then
 
             Do While recset.EOF = False
@@ -109,7 +109,7 @@ Partial Public Class frmEinstellungen
         newwnr = CInt(Me.cboChangeWnrNew.Text)
         ' A booking moves only if its date lies in the old calendar year and its business year is
         ' also the old year. Rows matching just one of the two stay where they are.
-        recBuch.Open("Select * from buchung WHERE (Buchungsdatum BETWEEN #1/1/" & OldWnr & "# AND #31/12/" & OldWnr & "#) AND (Wirtschaftsjahr = " & OldWnr & ")", conn, 2, 3)
+        recBuch.Open("Select * from buchung WHERE (Buchungsdatum BETWEEN #1/1/" & OldWnr & "# AND #31/12/" & OldWnr & "#) AND (Wirtschaftsjahr = " & OldWnr & ")", conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
 
         Try
         If recBuch.EOF = False And recBuch.BOF = False Then
