@@ -43,7 +43,7 @@ Partial Public Class frmLager
     sBetrieb = cboitem.mysData
     ' An empty code means no farm was picked, so the farm flagged as default is used instead.
     If sBetrieb = "" Then
-      rst.Open("Select Code from betriebe where standard = " & iStandard, conn, 0, 2)
+      rst.Open("Select Code from betriebe where standard = " & iStandard, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
       ' Only the first returned row is used if several farms carry the default flag.
       If Not rst.EOF And Not rst.BOF Then
         sBetrieb = rst.Fields("Code").Value
@@ -60,7 +60,7 @@ Partial Public Class frmLager
     sql = sql & " FROM (Betriebe INNER JOIN dwlVermarktungsbetriebe ON Betriebe.Vermarktungsbetrieb = dwlVermarktungsbetriebe.Code)"
     ' Single quotes are doubled so a code containing an apostrophe stays one string literal.
     sql = sql & " WHERE (Betriebe.Code = '" & Replace(sBetrieb, "'", "''") & "')"
-    rst.Open(sql, conn, 0, 2)
+    rst.Open(sql, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
     ' The inner join returns no row when the farm has no matching marketing entry; sVerband then
     ' stays empty and printing stops below.
     If Not rst.EOF And Not rst.BOF Then
@@ -209,7 +209,7 @@ Partial Public Class frmLager
     sql = sql & " GROUP BY Buchung.Code, Buchung.Buchungsdatum, Buchung.Buchungsnr, Buchung.Buchungsartcode, Buchung.Vermerk, Buchung.Wirtschaftsjahr"
     sql = sql & " HAVING(Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ")"
 
-    rst.Open(sql, conn, 0, 1)
+    rst.Open(sql, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
 
     If Not rst.EOF And Not rst.BOF Then
       Do While Not rst.EOF

@@ -75,7 +75,7 @@ Partial Public Class frmLager
 
         'wenn nix da dann ist der Standardbetrieb gemeint
         If sBnr = "" Then
-            rs.Open("Select Code from betriebe where standard = " & activ, conn, 0, 2)
+            rs.Open("Select Code from betriebe where standard = " & activ, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
             If rs.EOF = False And rs.BOF = False Then
                 sBnr = rs.Fields("Code").Value
             Else
@@ -90,7 +90,7 @@ Partial Public Class frmLager
         sqlstr = sqlstr & " FROM (Betriebe INNER JOIN dwlVermarktungsbetriebe ON Betriebe.Vermarktungsbetrieb = dwlVermarktungsbetriebe.Code)"
         sqlstr = sqlstr & " WHERE (Betriebe.Code = ?)"
 
-        rs.Open(CreateSqlCommand(sqlstr, sBnr), , 0, 2)
+        rs.Open(CreateSqlCommand(sqlstr, sBnr), , ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         If rs.EOF = False And rs.BOF = False Then
             sBGenossenschaft = IstNull(rs.Fields("Verband").Value)
         End If
@@ -161,7 +161,7 @@ Partial Public Class frmLager
             Exit Sub
         End If
         ' The farm code goes in as a parameter. The year is an Integer and is appended as text.
-        rs.Open(CreateSqlCommand("Select * from lager where betriebscode = ? and wirtschaftsjahr =" & wjnr, sBnr), , 0, 2)
+        rs.Open(CreateSqlCommand("Select * from lager where betriebscode = ? and wirtschaftsjahr =" & wjnr, sBnr), , ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         If rs.EOF = False And rs.BOF = False Then
             Do
                 ' The closing stock is opening stock minus use plus purchases. For example, 100 -
@@ -183,7 +183,7 @@ Partial Public Class frmLager
     ''' </summary>
     Private Sub CopyLagerUebernahme(ByVal mnr As String, ByVal wnr As Integer, ByVal bnrcode As String, ByVal einheit As String, ByVal endmenge As Single)
         Dim rs As New ADODB.Recordset
-        rs.Open(CreateSqlCommand("Select * from lager where betriebscode=? and wirtschaftsjahr =" & wnr & " and mittelnr =?", bnrcode, mnr), , 0, 2)
+        rs.Open(CreateSqlCommand("Select * from lager where betriebscode=? and wirtschaftsjahr =" & wnr & " and mittelnr =?", bnrcode, mnr), , ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         ' An existing row is edited in place, so its other columns such as use and purchases keep
         ' their values. Only a new row starts empty apart from the fields set below.
         If rs.EOF = True Then rs.AddNew()
@@ -246,12 +246,12 @@ Partial Public Class frmLager
         Else
             activ = 1
         End If
-        rs.Open("select * from mittel where aktiv = " & activ, conn, 0, 2)
+        rs.Open("select * from mittel where aktiv = " & activ, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         If rs.EOF = False And rs.BOF = False Then
             Do
                 ' The check matches only product and year, not the farm. A row for this product in
                 ' this year under any farm stops a new row from being added.
-                rs2.Open(CreateSqlCommand("select * from lager where mittelnr=? and wirtschaftsjahr =" & nJahr, IstNull(rs.Fields("code").Value)), , 0, 2)
+                rs2.Open(CreateSqlCommand("select * from lager where mittelnr=? and wirtschaftsjahr =" & nJahr, IstNull(rs.Fields("code").Value)), , ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
                 If rs2.EOF = True And rs2.BOF = True Then
                     rs2.AddNew()
                     rs2.Fields("Mittelnr").Value = rs.Fields("code").Value
