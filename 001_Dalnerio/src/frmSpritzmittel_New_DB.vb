@@ -8,16 +8,16 @@ Partial Public Class frmSpritzmittel
         Dim rsBuchungsMittel As New ADODB.Recordset
         Dim cCode As String = ""
         Dim xx As mytxtItem
-        Dim sInc As Integer
+        Dim iAktiv As Integer
         Dim sSQL As String = ""
         nErfassungsAnzahl = 1
-        sInc = 1
+        iAktiv = 1
         ' Assigning True to an Integer gives -1, which is how Access stores a Yes/No field as
         ' true; other databases are matched with 1.
         If sAccess = 1 Then
-            sInc = True
+            iAktiv = True
         Else
-            sInc = 1
+            iAktiv = 1
         End If
         ' Index 0 counts as no selection, so cCode stays empty and the HAVING clause below still
         ' compares the group code against that empty value.
@@ -43,7 +43,7 @@ Partial Public Class frmSpritzmittel
         sSQL = sSQL + " MittelArt ON Mittel.Mittelart = MittelArt.Code)"
         sSQL = sSQL + " WHERE (BuchungMittel.Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (Mittel.Mittelart = '1' OR Mittel.Mittelart = '2' OR"
         sSQL = sSQL + " Mittel.Mittelart = '8' OR Mittel.Mittelart = '9' OR Mittel.Mittelart = '10' OR Mittel.Mittelart = '11' OR"
-        sSQL = sSQL + " Mittel.Mittelart = '12' OR Mittel.Mittelart = '') and (Mittel.Aktiv = " & sInc & ")"
+        sSQL = sSQL + " Mittel.Mittelart = '12' OR Mittel.Mittelart = '') and (Mittel.Aktiv = " & iAktiv & ")"
         sSQL = sSQL + " GROUP BY MittelArt.Mittelart, BuchungMittel.Mittelcode, Mittel.Bezeichnung, Mittel.aktiv, Mittel.maxdosisproanw, Mittel.maxdosis, Wirkstoffgruppe.Bezeichnung, Wirkstoffgruppe.Code"
         ' Doubling single quotes keeps the code inside the SQL string literal.
         sSQL = sSQL + " HAVING (Wirkstoffgruppe.Code = '" & Replace(cCode, "'", "''") & "') ORDER BY Mittel.Bezeichnung"
@@ -193,14 +193,14 @@ Partial Public Class frmSpritzmittel
         Dim rsBuchungsMittel As New ADODB.Recordset
         Dim cCode As String = ""
         Dim xx As mytxtItem
-        Dim sInc As Integer
+        Dim iAktiv As Integer
         Dim sSQL As String = ""
         nErfassungsAnzahl = 1
-        sInc = 1
+        iAktiv = 1
         If sAccess = 1 Then
-            sInc = True
+            iAktiv = True
         Else
-            sInc = 1
+            iAktiv = 1
         End If
         If tscbowirkstoffe.ComboBox.SelectedIndex > 0 Then
             xx = tscbowirkstoffe.ComboBox.SelectedItem
@@ -219,8 +219,8 @@ Partial Public Class frmSpritzmittel
         sSQL = sSQL + " MittelWirkstoffe ON Mittel.Code = MittelWirkstoffe.MittelNr) INNER JOIN"
         sSQL = sSQL + " Wirkstoffe ON MittelWirkstoffe.WirkstoffNr = Wirkstoffe.Code) LEFT OUTER JOIN"
         sSQL = sSQL + " MittelArt ON Mittel.Mittelart = MittelArt.Code)"
-        ' The aktiv flag uses sInc, giving -1 on Access and 1 elsewhere.
-        sSQL = sSQL + " WHERE (Mittel.aktiv = " & sInc & ") AND (BuchungMittel.Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (Mittel.Mittelart = '1' OR"
+        ' The aktiv flag uses iAktiv, giving -1 on Access and 1 elsewhere.
+        sSQL = sSQL + " WHERE (Mittel.aktiv = " & iAktiv & ") AND (BuchungMittel.Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (Mittel.Mittelart = '1' OR"
         sSQL = sSQL + " Mittel.Mittelart = '2' OR Mittel.Mittelart = '8' OR Mittel.Mittelart = '9' OR Mittel.Mittelart = '10' OR"
         sSQL = sSQL + " Mittel.Mittelart = '11' OR Mittel.Mittelart = '12' OR Mittel.Mittelart = '')"
         sSQL = sSQL + " GROUP BY MittelArt.Mittelart, BuchungMittel.Mittelcode, Mittel.Bezeichnung, Mittel.aktiv, Mittel.maxdosisproanw, Mittel.maxdosis, Wirkstoffe.Bezeichnung, Wirkstoffe.Code"
@@ -256,14 +256,14 @@ Partial Public Class frmSpritzmittel
         Dim rsBuchungsMittel As New ADODB.Recordset
         nErfassungsAnzahl = 1
         Dim sSQL As String = ""
-        Dim sInc As Integer
-        sInc = 1
+        Dim iBienengefahr As Integer
+        iBienengefahr = 1
         ' The Bienengefahr flag is compared with the same -1/1 value as aktiv. This query has no
         ' aktiv filter, so inactive products are listed too.
         If sAccess = 1 Then
-            sInc = True
+            iBienengefahr = True
         Else
-            sInc = 1
+            iBienengefahr = 1
         End If
         sSQL = "SELECT BuchungMittel.Mittelcode as Code, Mittel.Bezeichnung, MittelArt.Mittelart, Mittel.aktiv, Mittel.maxdosisproanw, Mittel.maxdosis"
         sSQL = sSQL + " FROM ((BuchungMittel INNER JOIN"
@@ -276,7 +276,7 @@ Partial Public Class frmSpritzmittel
         sSQL = sSQL + " Mittel.Mittelart = '10' OR"
         sSQL = sSQL + " Mittel.Mittelart = '11' OR"
         sSQL = sSQL + " Mittel.Mittelart = '5' OR"
-        sSQL = sSQL + " Mittel.Mittelart = '12' OR Mittel.Mittelart ='') and (Mittel.Bienengefahr = " & sInc & ")"
+        sSQL = sSQL + " Mittel.Mittelart = '12' OR Mittel.Mittelart ='') and (Mittel.Bienengefahr = " & iBienengefahr & ")"
         sSQL = sSQL + " GROUP BY MittelArt.Mittelart, BuchungMittel.Mittelcode, Mittel.Bezeichnung, Mittel.aktiv, Mittel.maxdosisproanw, Mittel.maxdosis"
         sSQL = sSQL + " ORDER BY Mittel.Bezeichnung"
 
