@@ -293,11 +293,11 @@ Partial Public Class frmAuswertungen
         ds.Tables.Add(dtmi)
         ds.Tables.Add(dtmat)
         drCurrent = ds.Tables("Haupt")
-        Dim ParentProdCategoryColumn(0) As DataColumn
+        Dim ParentColumn(0) As DataColumn
         ' Column lookup ignores case, so "code" finds the Code column of either Haupt query. Haupt
         ' must have such a column, or the relations below receive Nothing.
-        ParentProdCategoryColumn(0) = drCurrent.Columns("code")
-        dca = ParentProdCategoryColumn
+        ParentColumn(0) = drCurrent.Columns("code")
+        dca = ParentColumn
         drCurrent = Nothing
 
 
@@ -306,53 +306,53 @@ Partial Public Class frmAuswertungen
             ' The child column is the section code when Haupt lists sections and the meadow code
             ' when it lists meadows, matching what Haupt.code holds.
             drc = ds.Tables("Personen")
-            Dim ChildProdCategoryColumn(0) As DataColumn
-            ChildProdCategoryColumn(0) = drc.Columns("WiesenabschnittCode")
-            dcm = ChildProdCategoryColumn
+            Dim ChildColumn(0) As DataColumn
+            ChildColumn(0) = drc.Columns("WiesenabschnittCode")
+            dcm = ChildColumn
             drc = Nothing
 
             ' Table lookup ignores case, so "maschinen" finds "Maschinen".
             drc = ds.Tables("maschinen")
-            ReDim ChildProdCategoryColumn(0)
-            ChildProdCategoryColumn(0) = drc.Columns("WiesenabschnittCode")
-            dci = ChildProdCategoryColumn
+            ReDim ChildColumn(0)
+            ChildColumn(0) = drc.Columns("WiesenabschnittCode")
+            dci = ChildColumn
             drc = Nothing
 
             drc = ds.Tables("mittel")
-            ReDim ChildProdCategoryColumn(0)
-            ChildProdCategoryColumn(0) = drc.Columns("WiesenabschnittCode")
-            dtm = ChildProdCategoryColumn
+            ReDim ChildColumn(0)
+            ChildColumn(0) = drc.Columns("WiesenabschnittCode")
+            dtm = ChildColumn
             drc = Nothing
 
             drc = ds.Tables("material")
-            ReDim ChildProdCategoryColumn(0)
-            ChildProdCategoryColumn(0) = drc.Columns("WiesenabschnittCode")
-            dcmat = ChildProdCategoryColumn
+            ReDim ChildColumn(0)
+            ChildColumn(0) = drc.Columns("WiesenabschnittCode")
+            dcmat = ChildColumn
             drc = Nothing
         ElseIf bwiesen Then
             Dim drc As DataTable
             drc = ds.Tables("Personen")
-            Dim ChildProdCategoryColumn(0) As DataColumn
-            ChildProdCategoryColumn(0) = drc.Columns("WiesenCode")
-            dcm = ChildProdCategoryColumn
+            Dim ChildColumn(0) As DataColumn
+            ChildColumn(0) = drc.Columns("WiesenCode")
+            dcm = ChildColumn
             drc = Nothing
 
             drc = ds.Tables("maschinen")
-            ReDim ChildProdCategoryColumn(0)
-            ChildProdCategoryColumn(0) = drc.Columns("WiesenCode")
-            dci = ChildProdCategoryColumn
+            ReDim ChildColumn(0)
+            ChildColumn(0) = drc.Columns("WiesenCode")
+            dci = ChildColumn
             drc = Nothing
 
             drc = ds.Tables("mittel")
-            ReDim ChildProdCategoryColumn(0)
-            ChildProdCategoryColumn(0) = drc.Columns("WiesenCode")
-            dtm = ChildProdCategoryColumn
+            ReDim ChildColumn(0)
+            ChildColumn(0) = drc.Columns("WiesenCode")
+            dtm = ChildColumn
             drc = Nothing
 
             drc = ds.Tables("material")
-            ReDim ChildProdCategoryColumn(0)
-            ChildProdCategoryColumn(0) = drc.Columns("WiesenCode")
-            dcmat = ChildProdCategoryColumn
+            ReDim ChildColumn(0)
+            ChildColumn(0) = drc.Columns("WiesenCode")
+            dcmat = ChildColumn
             drc = Nothing
         End If
         ds.Relations.Clear()
