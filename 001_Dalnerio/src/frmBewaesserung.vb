@@ -349,7 +349,7 @@ Public Class frmBewaesserung
     ''' GetDaten source. An empty Verband stops the report; values other than "GARVIVO" and "VOG" print
     ''' nothing.
     ''' </summary>
-    Private Sub cmdPreview_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdPreviewWAB.Click
+    Private Sub cmdPreviewWAB_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdPreviewWAB.Click
 
         Dim sSql As String = ""
         Dim sbetrieb As String = ""
@@ -512,7 +512,7 @@ Public Class frmBewaesserung
     End Function
 
     ''' <summary>
-    ''' Same preparation as cmdPreview_Click, but it opens the List &amp; Label designer on the
+    ''' Same preparation as cmdPreviewWAB_Click, but it opens the List &amp; Label designer on the
     ''' layout for the farm's cooperative instead of printing.
     ''' </summary>
     Private Sub DesignToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DesignToolStripMenuItem.Click

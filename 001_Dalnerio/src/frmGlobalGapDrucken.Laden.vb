@@ -7,7 +7,7 @@ Partial Public Class frmGlobalGapDrucken
 
     End Sub
 
-    Private Sub GlobalGap_Drucken_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmGlobalGapDrucken_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
         Dim rs As New ADODB.Recordset
         Dim bDigitalesSpritzheft As Boolean = False
         Dim sAccess As String = ""

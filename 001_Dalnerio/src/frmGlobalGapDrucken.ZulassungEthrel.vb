@@ -9,7 +9,7 @@ Partial Public Class frmGlobalGapDrucken
     ''' Compares the trade names of used products with the association's approved lists and lists
     ''' every difference. It then opens the approval-check report in the designer.
     ''' </summary>
-    Private Sub cmdDesginMittelzulassung_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdDesignMittelzulassung.Click
+    Private Sub cmdDesignMittelzulassung_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdDesignMittelzulassung.Click
         Dim svSQL As String = ""
         Dim rs As New ADODB.Recordset
         Dim i As Integer

@@ -20,11 +20,11 @@ Partial Public Class frmWartungsplan
     ''' <summary>
     ''' Pairs with LoadFormPos in Load, so the position saved here is restored next time.
     ''' </summary>
-    Private Sub frmWarungsplan_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub frmWartungsplan_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Call DalnerioMod.SaveFormPos(Me)
     End Sub
 
-    Private Sub frmWarungsplan_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmWartungsplan_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         Call DalnerioMod.LoadFormPos(Me)
 
