@@ -180,7 +180,7 @@ Partial Public Class frmBewaesserungDigital
             If Me.grdResults.Rows(i).Selected Then
                 Anzahl = Anzahl + 1
                 sCode = CStr(Me.grdResults(i, 0))
-                deletezaehlung(sCode)
+                deletebewaesserung(sCode)
             End If
         Next
         clearfields()
@@ -190,7 +190,7 @@ Partial Public Class frmBewaesserungDigital
     End Sub
 
 
-    Private Sub deletezaehlung(ByVal sCode As String)
+    Private Sub deletebewaesserung(ByVal sCode As String)
         Dim cmd As New ADODB.Command
         cmd.ActiveConnection = conn
         ' One parameter serves both deletes. Its size is at least 1 because ADO needs a positive
