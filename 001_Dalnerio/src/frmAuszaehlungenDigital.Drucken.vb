@@ -27,15 +27,15 @@ Partial Public Class frmAuszaehlungenDigital
     ''' </summary>
     Private Sub CalcWiesen()
         Dim nWiesen As Integer
-        Dim dGesamtHl As Double
+        Dim dGesamtFlaeche As Double
         Dim i As Integer
         nWiesen = 1
-        dGesamtHl = 0.0
+        dGesamtFlaeche = 0.0
         i = 0
         For nWiesen = 1 To grdWiesen.Rows.Count - 1
-            If Convert.ToString(grdWiesen(nWiesen, 2)) <> "" Then dGesamtHl = dGesamtHl + IstNullN(CDec(grdWiesen(nWiesen, 2)))
+            If Convert.ToString(grdWiesen(nWiesen, 2)) <> "" Then dGesamtFlaeche = dGesamtFlaeche + IstNullN(CDec(grdWiesen(nWiesen, 2)))
         Next
-        lblGesamtflaeche.Text = "Gesamtfläche " & Format(dGesamtHl, "N2") & " m²"
+        lblGesamtflaeche.Text = "Gesamtfläche " & Format(dGesamtFlaeche, "N2") & " m²"
     End Sub
 
     Private Sub getWiesen(ByVal sCode As String, ByVal nRow As Integer, _
@@ -350,12 +350,12 @@ Partial Public Class frmAuszaehlungenDigital
     Private Sub CopyDaten(ByVal scode As String)
         Dim rs As New ADODB.Recordset
         Dim rsW As New ADODB.Recordset
-        Dim hAbschnittCodeN As String
+        Dim gcode As String
         Dim dDatum As Date
-        Dim dPflanzdatum As Date
+        Dim dErstellungsdatum As Date
 
         ' One code is made per call, not per row. It must be shared by every row inserted below.
-        hAbschnittCodeN = CreateGUID()
+        gcode = CreateGUID()
 
         rs.Open("select * from zaehlungenwiesenabschnitte where code ='" & Replace(scode, "'", "''") & "' and wirtschaftsjahr =" & wnr, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
 
@@ -365,7 +365,7 @@ Partial Public Class frmAuszaehlungenDigital
 
                 'Neue Werte eintragen
                 rsW.AddNew()
-                rsW.Fields("code").Value = hAbschnittCodeN
+                rsW.Fields("code").Value = gcode
                 rsW.Fields("wirtschaftsjahr").Value = nWirtschaftsjahr
                 rsW.Fields("wiesenabschnittcode").Value = rs.Fields("wiesenabschnittcode").Value
                 rsW.Fields("zeile").Value = rs.Fields("zeile").Value
@@ -385,7 +385,7 @@ Partial Public Class frmAuszaehlungenDigital
 
                 'Neue Werte eintragen
                 rsW.AddNew()
-                rsW.Fields("code").Value = hAbschnittCodeN
+                rsW.Fields("code").Value = gcode
                 ' Each copied point gets its own codeN, while code ties it to the new count.
                 rsW.Fields("codeN").Value = CreateGUID()
                 rsW.Fields("wirtschaftsjahr").Value = nWirtschaftsjahr
@@ -413,11 +413,11 @@ Partial Public Class frmAuszaehlungenDigital
 
                 'Neue Werte eintragen
                 rsW.AddNew()
-                rsW.Fields("code").Value = hAbschnittCodeN
+                rsW.Fields("code").Value = gcode
                 rsW.Fields("wirtschaftsjahr").Value = nWirtschaftsjahr
-                dPflanzdatum = IstNullD(rs.Fields("erstellungsdatum").Value)
+                dErstellungsdatum = IstNullD(rs.Fields("erstellungsdatum").Value)
                 ' The creation date moves forward one year in the same way as the point dates.
-                rsW.Fields("erstellungsdatum").Value = DateAdd(DateInterval.Year, 1, dPflanzdatum)
+                rsW.Fields("erstellungsdatum").Value = DateAdd(DateInterval.Year, 1, dErstellungsdatum)
 
                 rsW.Fields("zaehlungsart").Value = rs.Fields("zaehlungsart").Value
                 rsW.Fields("zaehlmethode").Value = rs.Fields("zaehlmethode").Value

@@ -74,14 +74,14 @@ Partial Public Class frmAuszaehlungenDigital
         Dim dlZaehlungseinheit As New ListDictionary
         Dim rs As Recordset = New Recordset
         Dim sSQL As String = ""
-        Dim i As Integer = 1
+        Dim iAktiv As Integer = 1
         Dim sMessgroesse As String
         ' The aktiv value that counts as active depends on sAccess: -1 when sAccess is 1,
         ' otherwise 1. The farm and section queries below both use it.
         If sAccess = 1 Then
-            i = -1
+            iAktiv = -1
         Else
-            i = 1
+            iAktiv = 1
         End If
 
         ' cboBetrieb
@@ -95,7 +95,7 @@ Partial Public Class frmAuszaehlungenDigital
         cbobetrieb.Items.Clear()
         cbobetrieb.Items.Add(New mytxtItem("<--Alle Betriebe-->", "0"))
 
-        rs.Open("SELECT Firma, Code, aktiv FROM betriebe where aktiv = " & i & " ORDER BY firma", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
+        rs.Open("SELECT Firma, Code, aktiv FROM betriebe where aktiv = " & iAktiv & " ORDER BY firma", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
         ' An empty result skips the loop and leaves only the placeholder entries added above.
         If Not rs.EOF And Not rs.BOF Then
             Do While Not rs.EOF
@@ -118,7 +118,7 @@ Partial Public Class frmAuszaehlungenDigital
         sSQL = sSQL + " FROM ((Wiesen INNER JOIN"
         sSQL = sSQL + " Wiesenabschnitte ON Wiesen.Code = Wiesenabschnitte.WiesenCode) INNER JOIN"
         sSQL = sSQL + " Sorten ON Wiesenabschnitte.SortenCode = Sorten.Code)"
-        sSQL = sSQL + " where (Wiesenabschnitte.aktiv = " & i & ")"
+        sSQL = sSQL + " where (Wiesenabschnitte.aktiv = " & iAktiv & ")"
         sSQL = sSQL + " ORDER BY Wiesen.Wiesenname , Sorten.Sortenname"
 
         rs.Open(sSQL, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)

@@ -5,18 +5,18 @@ Partial Public Class frmAuszaehlungenDigital
     Inherits System.Windows.Forms.Form
 
     Private Sub cmdStundenzaehlung_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdStundenzaehlung.Click
-        Dim nOrt As Single
+        Dim nGesamtflaeche As Single
         Dim strmeldung As String
-        Dim nStundenSoll As Single = 0
+        Dim nStundenProHa As Single = 0
         Dim rsgesamt As New ADODB.Recordset
         Dim rsbetrieb As New ADODB.Recordset
         Dim rs As New ADODB.Recordset
-        Dim strbetrieb As String
+        Dim strsqlstunden As String
         Dim strsql As String
         Dim nGapval As Integer
         strmeldung = ""
-        nOrt = 0
-        strbetrieb = ""
+        nGesamtflaeche = 0
+        strsqlstunden = ""
         nGapval = 1
         ' Picks the value stored as true for the aktiv and gap filters: -1 when sAccess is 1,
         ' otherwise 1.
@@ -39,20 +39,20 @@ Partial Public Class frmAuszaehlungenDigital
             Loop Until rsgesamt.EOF = True
         End If
         rsgesamt.Close()
-        strbetrieb = "SELECT Zaehlungen.Wirtschaftsjahr, "
+        strsqlstunden = "SELECT Zaehlungen.Wirtschaftsjahr, "
         ' Each row's share of the survey hours is its section area over the survey's total area.
         ' For example, 100 / (10000 / 2000) / 100 * 5 = 2000 / 10000 * 5 = 1 hour for a 2000 m²
         ' section of a 10000 m² survey with 5 hours.
-        strbetrieb = strbetrieb & " SUM(100 / (Zaehlungen.Gesamtflaeche / ZaehlungenWiesenabschnitte.Flaeche) / 100 * ZaehlungenPunkte.Stunden) AS Gesamtstunden, Wiesenabschnitte.BetriebsCode"
-        strbetrieb = strbetrieb & " FROM (((Zaehlungen INNER JOIN"
-        strbetrieb = strbetrieb & " ZaehlungenWiesenabschnitte ON Zaehlungen.Wirtschaftsjahr = ZaehlungenWiesenabschnitte.Wirtschaftsjahr AND "
-        strbetrieb = strbetrieb & " Zaehlungen.Code = ZaehlungenWiesenabschnitte.Code) INNER JOIN"
-        strbetrieb = strbetrieb & " ZaehlungenPunkte ON Zaehlungen.Wirtschaftsjahr = ZaehlungenPunkte.Wirtschaftsjahr AND Zaehlungen.Code = ZaehlungenPunkte.Code) INNER JOIN"
-        strbetrieb = strbetrieb & " Wiesenabschnitte ON ZaehlungenWiesenabschnitte.WiesenabschnittCode = Wiesenabschnitte.Code)"
-        strbetrieb = strbetrieb & " GROUP BY Zaehlungen.Wirtschaftsjahr, Wiesenabschnitte.BetriebsCode"
-        strbetrieb = strbetrieb & " HAVING(Zaehlungen.Wirtschaftsjahr = " & nWirtschaftsJahr & ")"
+        strsqlstunden = strsqlstunden & " SUM(100 / (Zaehlungen.Gesamtflaeche / ZaehlungenWiesenabschnitte.Flaeche) / 100 * ZaehlungenPunkte.Stunden) AS Gesamtstunden, Wiesenabschnitte.BetriebsCode"
+        strsqlstunden = strsqlstunden & " FROM (((Zaehlungen INNER JOIN"
+        strsqlstunden = strsqlstunden & " ZaehlungenWiesenabschnitte ON Zaehlungen.Wirtschaftsjahr = ZaehlungenWiesenabschnitte.Wirtschaftsjahr AND "
+        strsqlstunden = strsqlstunden & " Zaehlungen.Code = ZaehlungenWiesenabschnitte.Code) INNER JOIN"
+        strsqlstunden = strsqlstunden & " ZaehlungenPunkte ON Zaehlungen.Wirtschaftsjahr = ZaehlungenPunkte.Wirtschaftsjahr AND Zaehlungen.Code = ZaehlungenPunkte.Code) INNER JOIN"
+        strsqlstunden = strsqlstunden & " Wiesenabschnitte ON ZaehlungenWiesenabschnitte.WiesenabschnittCode = Wiesenabschnitte.Code)"
+        strsqlstunden = strsqlstunden & " GROUP BY Zaehlungen.Wirtschaftsjahr, Wiesenabschnitte.BetriebsCode"
+        strsqlstunden = strsqlstunden & " HAVING(Zaehlungen.Wirtschaftsjahr = " & nWirtschaftsJahr & ")"
 
-        rsgesamt.Open(strbetrieb, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
+        rsgesamt.Open(strsqlstunden, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
         If Not rsgesamt.EOF = True And Not rsgesamt.BOF = True Then
             Do
                 strsql = "SELECT * FROM Wiesenabschnitte"
@@ -61,31 +61,31 @@ Partial Public Class frmAuszaehlungenDigital
                 ' keeps the code inside the SQL literal.
                 strsql = strsql & " and (BetriebsCode = '" & Replace(rsgesamt.Fields("BetriebsCode").Value & "", "'", "''") & "')"
                 ' The area is reset for each farm, because rsbetrieb is reopened per farm row.
-                nOrt = 0
+                nGesamtflaeche = 0
                 rsbetrieb.Open(strsql, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
                 If Not rsbetrieb.EOF = True And Not rsbetrieb.BOF = True Then
                     Do
                         ' Sections flagged markflaeche count with their gross area, and all others
                         ' with their net area.
                         If rsbetrieb.Fields("markflaeche").Value = True Then
-                            nOrt = nOrt + IstNullN(rsbetrieb.Fields("bruttoflaeche").Value)
+                            nGesamtflaeche = nGesamtflaeche + IstNullN(rsbetrieb.Fields("bruttoflaeche").Value)
                         Else
-                            nOrt = nOrt + IstNullN(rsbetrieb.Fields("flaeche").Value)
+                            nGesamtflaeche = nGesamtflaeche + IstNullN(rsbetrieb.Fields("flaeche").Value)
                         End If
                         rsbetrieb.MoveNext()
                     Loop Until rsbetrieb.EOF = True
 
                     ' Hours per m² times 10000 gives hours per hectare. For example, 6 hours over
                     ' 10000 m² is 6 h/ha, which is below 8, so the farm is listed.
-                    nStundenSoll = rsgesamt.Fields("Gesamtstunden").Value / nOrt
-                    nStundenSoll = nStundenSoll * 10000
+                    nStundenProHa = rsgesamt.Fields("Gesamtstunden").Value / nGesamtflaeche
+                    nStundenProHa = nStundenProHa * 10000
 
                     ' Only farms under 8 h/ha are added to the message. A farm missing from
                     ' betriebe is left out without notice.
-                    If nStundenSoll < 8 Then
+                    If nStundenProHa < 8 Then
                         rs.Open("Select * from betriebe where code ='" & Replace(rsgesamt.Fields("BetriebsCode").Value & "", "'", "''") & "'", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockOptimistic)
                         If Not rs.EOF = True And Not rs.BOF = True Then
-                            strmeldung = strmeldung & " " & "Zu wenige Stunden ausgezählt bei Betrieb " & rs.Fields("firma").Value & " - Stunden gezählt: " & Format(rsgesamt.Fields("gesamtstunden").Value, "N2") & " bei einer Gesamtfläche von: " & Format(nOrt, "N2") & " m²" & vbCrLf
+                            strmeldung = strmeldung & " " & "Zu wenige Stunden ausgezählt bei Betrieb " & rs.Fields("firma").Value & " - Stunden gezählt: " & Format(rsgesamt.Fields("gesamtstunden").Value, "N2") & " bei einer Gesamtfläche von: " & Format(nGesamtflaeche, "N2") & " m²" & vbCrLf
                         End If
                         rs.Close()
                     End If
@@ -204,16 +204,16 @@ Partial Public Class frmAuszaehlungenDigital
     End Sub
 
     Private Sub cmdUebersicht_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdUebersicht.Click
-        Dim nOrt As Single
+        Dim nGesamtflaeche As Single
         Dim strmeldung As String
-        Dim nStundenSoll As Single = 0
+        Dim nStundenProHa As Single = 0
         Dim rsgesamt As New ADODB.Recordset
         Dim rsbetrieb As New ADODB.Recordset
         Dim rs As New ADODB.Recordset
         Dim strsql As String
 
         strmeldung = ""
-        nOrt = 0
+        nGesamtflaeche = 0
 
         strsql = "SELECT  Wirtschaftsjahr, Code FROM Zaehlungen"
         strsql = strsql & " GROUP BY Wirtschaftsjahr, Code"
@@ -244,26 +244,26 @@ Partial Public Class frmAuszaehlungenDigital
                 strsql = "SELECT * FROM Wiesenabschnitte"
                 strsql = strsql & " where aktiv = " & IstTrue(-1) & " and gap = " & IstTrue(-1)
                 strsql = strsql & " and (BetriebsCode = '" & Replace(rsgesamt.Fields("BetriebsCode").Value & "", "'", "''") & "')"
-                nOrt = 0
+                nGesamtflaeche = 0
                 rsbetrieb.Open(strsql, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
                 If Not rsbetrieb.EOF = True And Not rsbetrieb.BOF = True Then
                     Do
                         If rsbetrieb.Fields("markflaeche").Value = True Then
-                            nOrt = nOrt + IstNullN(rsbetrieb.Fields("bruttoflaeche").Value)
+                            nGesamtflaeche = nGesamtflaeche + IstNullN(rsbetrieb.Fields("bruttoflaeche").Value)
                         Else
-                            nOrt = nOrt + IstNullN(rsbetrieb.Fields("flaeche").Value)
+                            nGesamtflaeche = nGesamtflaeche + IstNullN(rsbetrieb.Fields("flaeche").Value)
                         End If
                         rsbetrieb.MoveNext()
                     Loop Until rsbetrieb.EOF = True
 
-                    nStundenSoll = rsgesamt.Fields("Gesamtstunden").Value / nOrt
-                    nStundenSoll = nStundenSoll * 10000
+                    nStundenProHa = rsgesamt.Fields("Gesamtstunden").Value / nGesamtflaeche
+                    nStundenProHa = nStundenProHa * 10000
 
                     ' Every farm with active eligible sections is listed whatever its hours per
                     ' hectare, unless it is missing from betriebe.
                     rs.Open("Select * from betriebe where code ='" & Replace(rsgesamt.Fields("BetriebsCode").Value & "", "'", "''") & "'", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockOptimistic)
                     If Not rs.EOF = True And Not rs.BOF = True Then
-                        strmeldung = strmeldung & " " & "Ausgezählte Stunden bei Betrieb " & rs.Fields("firma").Value & " - Stunden gezählt: " & Format(rsgesamt.Fields("gesamtstunden").Value, "N2") & " bei einer Gesamtfläche von: " & Format(nOrt, "N2") & " m²" & vbCrLf
+                        strmeldung = strmeldung & " " & "Ausgezählte Stunden bei Betrieb " & rs.Fields("firma").Value & " - Stunden gezählt: " & Format(rsgesamt.Fields("gesamtstunden").Value, "N2") & " bei einer Gesamtfläche von: " & Format(nGesamtflaeche, "N2") & " m²" & vbCrLf
                     End If
                     rs.Close()
                 End If
