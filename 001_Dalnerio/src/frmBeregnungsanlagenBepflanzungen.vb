@@ -79,16 +79,16 @@ Public Class frmBeregnungsanlagenBepflanzungen
         Dim rs As Recordset = New Recordset
         Dim ssql As String
         Dim srel As String = ""
-        Dim icount As Integer = 1
+        Dim iaktiv As Integer = 1
 
         ssql = ""
         Dim bIstverband As Boolean = False
-        ' A true Boolean is stored as -1 in Access and as 1 in a SQL Server bit column. icount
-        ' holds that value here and is not a counter.
+        ' A true Boolean is stored as -1 in Access and as 1 in a SQL Server bit column. iaktiv
+        ' holds that value here.
         If sAccess = 1 Then
-            icount = -1
+            iaktiv = -1
         Else
-            icount = 1
+            iaktiv = 1
         End If
 
         ' Any variety name that exists with exactly two codes switches every entry to the "Name -
@@ -136,7 +136,7 @@ Public Class frmBeregnungsanlagenBepflanzungen
         cboWiesen.Items.Clear()
         cboWiesen.Items.Add(New mytxtItem("Alle Wiesen", ""))
         cboWiesen.SelectedIndex = 0
-        rs.Open("SELECT code, Wiesenname AS Name FROM Wiesen WHERE aktiv = " & icount & " ORDER BY Wiesenname", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
+        rs.Open("SELECT code, Wiesenname AS Name FROM Wiesen WHERE aktiv = " & iaktiv & " ORDER BY Wiesenname", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
         If rs.EOF = False And rs.BOF = False Then
             Do While Not rs.EOF
                 cboWiesen.Items.Add(New mytxtItem(rs.Fields("Name").Value, rs.Fields("Code").Value))
@@ -147,7 +147,7 @@ Public Class frmBeregnungsanlagenBepflanzungen
         cboBetriebe.Items.Clear()
         cboBetriebe.Items.Add(New mytxtItem("Alle Betriebe", ""))
         cboBetriebe.SelectedIndex = 0
-        rs.Open("SELECT code, Firma AS Name FROM Betriebe WHERE aktiv = " & icount & " ORDER BY Firma", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
+        rs.Open("SELECT code, Firma AS Name FROM Betriebe WHERE aktiv = " & iaktiv & " ORDER BY Firma", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
         If rs.EOF = False And rs.BOF = False Then
             Do While Not rs.EOF
                 cboBetriebe.Items.Add(New mytxtItem(rs.Fields("Name").Value, rs.Fields("Code").Value))
