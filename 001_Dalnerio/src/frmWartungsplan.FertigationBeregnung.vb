@@ -127,8 +127,8 @@ Partial Public Class frmWartungsplan
         Dim rs As New Recordset, nRow As Integer = 0
 
         Dim sql As String = ""
-        Dim nRecs As String = ""
-        Dim params1 As String = ""
+        Dim sZeile As String = ""
+        Dim sBetrieb As String = ""
         Dim verband As String = ""
         Dim bezeichnung As String = ""
         Dim z, x As Integer
@@ -144,7 +144,7 @@ Partial Public Class frmWartungsplan
         If cboBetriebFertigBeregnung.SelectedIndex > -1 Then
             Dim b As mytxtItem
             b = (cboBetriebFertigBeregnung.SelectedItem)
-            params1 = b.mysData
+            sBetrieb = b.mysData
         Else
             MsgBox("Bitte wählen Sie vor dem Speichern einen Betrieb aus !", MsgBoxStyle.Critical, "Auswahl")
             Exit Sub
@@ -159,7 +159,7 @@ Partial Public Class frmWartungsplan
 
         sql = "SELECT Betriebe.Code, dwlVermarktungsbetriebe.Verband, Betriebe.Firma, Betriebe.Vorname, Betriebe.Nachname"
         sql = sql & " FROM (Betriebe INNER JOIN dwlVermarktungsbetriebe ON Betriebe.Vermarktungsbetrieb = dwlVermarktungsbetriebe.Code)"
-        sql = sql & " WHERE (Betriebe.Code = '" & Replace(params1, "'", "''") & "')"
+        sql = sql & " WHERE (Betriebe.Code = '" & Replace(sBetrieb, "'", "''") & "')"
         rs.Open(sql, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
 
 
@@ -190,7 +190,7 @@ Partial Public Class frmWartungsplan
             Else
                 rs.Fields("Art").Value = "FE"
             End If
-            rs.Fields("Betrieb").Value = params1
+            rs.Fields("Betrieb").Value = sBetrieb
             rs.Fields("Bezeichnung").Value = bezeichnung
             rs.Fields("Verband").Value = verband
             rs.Update()
@@ -223,14 +223,14 @@ Partial Public Class frmWartungsplan
                     rs.Fields("Kontrollpunkt").Value = grdMainFertigBeregnung(z, 1)
                     rs.Fields("Kontrolldatum").Value = grdMainFertigBeregnung(z, 3)
 
-                    ' nRecs is a String, so the row number is zero-padded to two digits: row 3
+                    ' sZeile is a String, so the row number is zero-padded to two digits: row 3
                     ' becomes "03" and row 12 stays "12". This keeps ORDER BY Zeile in grid order
                     ' even when the column is compared as text.
-                    nRecs = z
-                    If nRecs.Length <= 1 Then
-                        rs.Fields("Zeile").Value = "0" & nRecs
+                    sZeile = z
+                    If sZeile.Length <= 1 Then
+                        rs.Fields("Zeile").Value = "0" & sZeile
                     Else
-                        rs.Fields("Zeile").Value = nRecs
+                        rs.Fields("Zeile").Value = sZeile
                     End If
 
                     rs.Update()

@@ -106,7 +106,7 @@ Partial Public Class frmWartungsplan
         Dim rs As New ADODB.Recordset
         Dim i As Integer
         i = 0
-        Dim nZeile As String = ""
+        Dim sZeile As String = ""
         Dim txtItem As mytxtItem
         Dim sBetrieb, sSQL, sVerband, sBezeichnung As String
         sSQL = ""
@@ -192,11 +192,11 @@ Partial Public Class frmWartungsplan
 
                     ' Single-digit rows get a leading zero, so 7 becomes "07" while 12 stays "12".
                     ' This keeps the text order right up to row 99.
-                    nZeile = CStr(i)
-                    If nZeile.Length <= 1 Then
-                        rs.Fields("Zeile").Value = "0" + nZeile
+                    sZeile = CStr(i)
+                    If sZeile.Length <= 1 Then
+                        rs.Fields("Zeile").Value = "0" + sZeile
                     Else
-                        rs.Fields("Zeile").Value = nZeile
+                        rs.Fields("Zeile").Value = sZeile
                     End If
 
                     rs.Update()
