@@ -620,7 +620,7 @@ Public Class frmOGImport
         n = 1
         Dim strCode As String = ""
         Dim wert As Double = 0.0
-        Dim bracht As Double = 0.0
+        Dim gewicht As Double = 0.0
 
         Dim strfill As String = ""
 
@@ -681,9 +681,9 @@ Public Class frmOGImport
                 Me.grdOgImport.Item(n, 22) = rs.Fields("b5").Value
                 Me.grdOgImport.Item(n, 23) = IstNullN(rs.Fields("preis").Value)
 
-                ' bracht sums kg and wert sums kg × price. For example, 100 kg at 0.45 and 50 kg
+                ' gewicht sums kg and wert sums kg × price. For example, 100 kg at 0.45 and 50 kg
                 ' at 0.40 show as 150.00 Kg and 65.00 in the current culture's currency format.
-                bracht = bracht + IstNullN(rs.Fields("kg").Value)
+                gewicht = gewicht + IstNullN(rs.Fields("kg").Value)
                 wert = wert + IstNullN(rs.Fields("kg").Value) * IstNullN(rs.Fields("preis").Value)
 
                 n = n + 1
@@ -698,7 +698,7 @@ Public Class frmOGImport
         Me.Cursor = System.Windows.Forms.Cursors.Default
 
         Me.lblDatensaetze.Text = Me.grdOgImport.Rows.Count - 1 & " Datensätze vorhanden"
-        Me.lblGesamtbetrag.Text = "Gesamtgewicht: " & Format(bracht, "N2") & " Kg" & "   -  " & "Gesamtbetrag: " & Format(wert, "C2")
+        Me.lblGesamtbetrag.Text = "Gesamtgewicht: " & Format(gewicht, "N2") & " Kg" & "   -  " & "Gesamtbetrag: " & Format(wert, "C2")
 
         ' Refilled after every load so the filters list only meadows and varieties present for the
         ' farm and year.
