@@ -9,10 +9,10 @@ Partial Public Class frmGlobalGapDrucken
         ' der durchgeführt wurde, das Jahr (bezieht sich auf die Laufzeit eines Versuches), die Wiese
         ' und die Sorte 
         Dim strSQL As String = ""
-        Dim strBlub1 As String = ""
+        Dim strMittelcodeVB As String = ""
         Dim rs1, RS3 As ADODB.Recordset
         Dim sqlselect, strMitteleinsatzcode, wirkstoffeinsatzsum, referenzmittel As String
-        Dim blub As String = ""
+        Dim sql_extra As String = ""
         Dim mess1 As mytxtItem
 
         'Initialisierung der Datenbank
@@ -39,12 +39,12 @@ Partial Public Class frmGlobalGapDrucken
             rs1.Open("Select * from mittel where code ='" & Replace(strMitteleinsatzcode, "'", "''") & "'", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockOptimistic)
             If rs1.EOF = False And rs1.BOF = False Then
                 ' & "" turns a Null MittelcodeVB into an empty string. If no product row matches,
-                ' referenzmittel and strBlub1 both stay empty.
+                ' referenzmittel and strMittelcodeVB both stay empty.
                 referenzmittel = "(Mittel.MittelcodeVB = '" & Replace(rs1.Fields("MittelcodeVB").Value & "", "'", "''") & "')"
-                strBlub1 = rs1.Fields("MittelcodeVB").Value & ""
+                strMittelcodeVB = rs1.Fields("MittelcodeVB").Value & ""
             End If
             rs1.Close()
-            blub = extra_sql("", "", dtFilterVon.Value, dtFilterBis.Value, referenzmittel, 0, Me.chkKontrollGap.Checked)
+            sql_extra = extra_sql("", "", dtFilterVon.Value, dtFilterBis.Value, referenzmittel, 0, Me.chkKontrollGap.Checked)
         End If
         ' mengencheck is refilled from scratch on every run, so rows from an earlier run never
         ' enter these counts.
@@ -90,10 +90,10 @@ Partial Public Class frmGlobalGapDrucken
         ' zweiter ansatz für mittelliste , suche nicht über den wirkstoff, sondern über das mittel
         If sqlselect <> "" Then ' Gibt es ein Mittel ?
             ' geht die zeilen des wirkstoffs durch. danach liste in rs3, variant 2
-            rs1.Open(blub, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
+            rs1.Open(sql_extra, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
             If rs1.EOF = False And rs1.BOF = False Then
                 Do
-                    ' RS3 is reopened for each row of blub and closed before the next row, because
+                    ' RS3 is reopened for each row of sql_extra and closed before the next row, because
                     ' the same object is reused.
                     RS3.Open("Select * from mengencheck where code = '" & Replace(rs1.Fields("code").Value & "", "'", "''") & "' and referenzmittel =" & Val(rs1.Fields("mittelcodevb").Value & ""), conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
 
@@ -133,7 +133,7 @@ Partial Public Class frmGlobalGapDrucken
         Else
             strSQL = "SELECT Code, Jahr, Wiese, Sorte, Handelsname, flaeche, gesamtmenge, Buchungsdatum, konzentration, COUNT(wirkstoffcode) AS wirkstoffeinsatz"
             strSQL = strSQL & " FROM MengenCheck"
-            strSQL = strSQL & " WHERE (ReferenzMittel = " & Val(strBlub1) & ")"
+            strSQL = strSQL & " WHERE (ReferenzMittel = " & Val(strMittelcodeVB) & ")"
             strSQL = strSQL & " GROUP BY Code, Jahr, Wiese, Sorte, Handelsname, Buchungsdatum, flaeche, gesamtmenge, konzentration"
         End If
         ' This open only tests whether rows exist; the report gets its data from GetDaten with the

@@ -10,24 +10,24 @@ Partial Public Class frmGlobalGapDrucken
     ''' </summary>
     Private Sub BewaesserungsanlageZusammenstellen(ByVal betriebscode As String)
 
-        Dim sBewaesserungsanlageID, sSQL, sBewaesserungColl As String
-        Dim lngTest As Integer
-        Dim lngTest3, lngTest5 As Integer
-        Dim sQuery, sTest As String
+        Dim sAnlage, sSQL, sBewaesserungColl As String
+        Dim nAnzahl As Integer
+        Dim nAktiv, lngTest5 As Integer
+        Dim sQuery, sBewaesserungstyp As String
 
         sSQL = ""
 
-        lngTest3 = 0
+        nAktiv = 0
 
         sBewaesserungColl = ""
-        sTest = ""
+        sBewaesserungstyp = ""
 
         Dim rsBewaesserung As New ADODB.Recordset
 
-        sBewaesserungsanlageID = ""
+        sAnlage = ""
 
         lngTest5 = 0
-        lngTest = 0
+        nAnzahl = 0
         sQuery = ""
 
         Dim rsBewaesserungsanlagen As New ADODB.Recordset
@@ -37,9 +37,9 @@ Partial Public Class frmGlobalGapDrucken
         ' The Aktiv filter value depends on sAccess. It is -1 when sAccess is 1, otherwise 1.
         Select Case sAccess
             Case 1
-                lngTest3 = -1
+                nAktiv = -1
             Case Else
-                lngTest3 = 1
+                nAktiv = 1
         End Select
 
         sJsonBewaesserungsanlagen = ""
@@ -67,7 +67,7 @@ Partial Public Class frmGlobalGapDrucken
                         sSQL = sSQL & " Wiesenabschnitte ON BeregnungsanlagenWiesenabschnitte.WiesenabschnittCode = Wiesenabschnitte.Code) INNER JOIN"
                         sSQL = sSQL & " Wiesen ON Beregnungsanlagen.AnlageUUID = Wiesen.Code) INNER JOIN"
                         sSQL = sSQL & " dwlWiesen ON Wiesen.Grundstuecksnr = dwlWiesen.Code)"
-                        sSQL = sSQL & " WHERE (Beregnungsanlagen.Aktiv =" & lngTest3 & ")  AND (Beregnungsanlagen.BewaesserungsanlageID = '" & Replace(rsBewaesserungsanlagen.Fields("BewaesserungsanlageID").Value & "", "'", "''") & "') AND (Wiesenabschnitte.Wiesencode = '" & Replace(grdWiesen.Item(i, 0) & "", "'", "''") & "') and (Beregnungsanlagen.AnlageUUID ='" & Replace(grdWiesen.Item(i, 0) & "", "'", "''") & "')"
+                        sSQL = sSQL & " WHERE (Beregnungsanlagen.Aktiv =" & nAktiv & ")  AND (Beregnungsanlagen.BewaesserungsanlageID = '" & Replace(rsBewaesserungsanlagen.Fields("BewaesserungsanlageID").Value & "", "'", "''") & "') AND (Wiesenabschnitte.Wiesencode = '" & Replace(grdWiesen.Item(i, 0) & "", "'", "''") & "') and (Beregnungsanlagen.AnlageUUID ='" & Replace(grdWiesen.Item(i, 0) & "", "'", "''") & "')"
                         sSQL = sSQL & " ORDER BY Beregnungsanlagen.Name"
 
                         rsBewaesserung.Open(sSQL, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockOptimistic)
@@ -77,25 +77,25 @@ Partial Public Class frmGlobalGapDrucken
                             ' TropfAnzahlDuesen otherwise. Any other type value is reported as
                             ' Tropfbewaesserung in the JSON.
                             If rsBewaesserung.Fields("Tropfbewaesserung").Value = "Oberkronenbewaesserung" Then
-                                sTest = "Oberkronenbewaesserung"
-                                lngTest = IstNullN(rsBewaesserung.Fields("OberAnzahlRegner").Value)
+                                sBewaesserungstyp = "Oberkronenbewaesserung"
+                                nAnzahl = IstNullN(rsBewaesserung.Fields("OberAnzahlRegner").Value)
                             Else
-                                sTest = "Tropfbewaesserung"
+                                sBewaesserungstyp = "Tropfbewaesserung"
 
-                                lngTest = IstNullN(rsBewaesserung.Fields("TropfanzahlDuesen").Value)
+                                nAnzahl = IstNullN(rsBewaesserung.Fields("TropfanzahlDuesen").Value)
                             End If
 
                             ' The system fields are taken from the first joined row only. Decimal
                             ' commas become points so that, for example, 0,5 is written as the
                             ' JSON number 0.5.
-                            sBewaesserungsanlageID = "{""Fields"" : {""Name"" : """ & Replace(Replace(rsBewaesserung.Fields("name").Value & "", "\", "\\"), """", "\""") & """," &
+                            sAnlage = "{""Fields"" : {""Name"" : """ & Replace(Replace(rsBewaesserung.Fields("name").Value & "", "\", "\\"), """", "\""") & """," &
                             """GueltigAbErnte"" : " & rsBewaesserung.Fields("GueltigAbErnte").Value & "," &
                             """BewaesserungsanlageID"" : """ & rsBewaesserung.Fields("BewaesserungsanlageID").Value & """," &
                             """AnlageUUID"" : """ & rsBewaesserung.Fields("UUID").Value & """," &
-                            """Bewaesserungstyp"" : """ & sTest & """," &
+                            """Bewaesserungstyp"" : """ & sBewaesserungstyp & """," &
                             """AbstandDuese"" : " & Replace(IstNullN(rsBewaesserung.Fields("TropfabstandDuese").Value), ",", ".") &
                             "," & """WassermengeProAbgabepunkt"" : " & Replace(IstNullN(rsBewaesserung.Fields("TropfwassermengeProAbgabepunkt").Value), ",", ".") &
-                            "," & """Anzahl"" : " & lngTest &
+                            "," & """Anzahl"" : " & nAnzahl &
                             "," & """DurchmesserDuese"" : " & Replace(IstNullN(rsBewaesserung.Fields("OberDurchmesserDuese").Value), ",", ".") &
                             "," & """DruckDuese"" : " & Replace(IstNullN(rsBewaesserung.Fields("OberDruckDuese").Value), ",", ".") &
                             "," & """Leitungsabstand"" : " & Replace(IstNullN(rsBewaesserung.Fields("OberLeitungsabstand").Value), ",", ".") &
@@ -118,7 +118,7 @@ Partial Public Class frmGlobalGapDrucken
 
                         ' Clears the whole fragment and stops, so nothing from earlier systems is
                         ' kept.
-                        If sBewaesserungsanlageID = "" Then
+                        If sAnlage = "" Then
                             MsgBox("Keine Bewässerungsanlage für die ausgewählte/n Wiesen gefunden",
                                    MsgBoxStyle.Critical, "Bewässerungsanlagen")
                             sJsonBewaesserungsanlagen = ""
@@ -145,12 +145,12 @@ Partial Public Class frmGlobalGapDrucken
                         ' opened in the header.
                         sBewaesserungColl = """Collections"": { ""Bepflanzung"": { ""Data"" : [" & sBewaesserungColl & "]}}}"
 
-                        sBewaesserungsanlageID = sBewaesserungsanlageID & sBewaesserungColl & ","
-                        sJsonBewaesserungsanlagen = sJsonBewaesserungsanlagen & sBewaesserungsanlageID
+                        sAnlage = sAnlage & sBewaesserungColl & ","
+                        sJsonBewaesserungsanlagen = sJsonBewaesserungsanlagen & sAnlage
 
                         ' Reset so the next system starts an empty planting list.
                         sBewaesserungColl = ""
-                        sBewaesserungsanlageID = ""
+                        sAnlage = ""
 
                         rsBewaesserungsanlagen.MoveNext()
 

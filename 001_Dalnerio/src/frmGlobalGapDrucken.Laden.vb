@@ -10,13 +10,13 @@ Partial Public Class frmGlobalGapDrucken
     Private Sub frmGlobalGapDrucken_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
         Dim rs As New ADODB.Recordset
         Dim bDigitalesSpritzheft As Boolean = False
-        Dim sAccess As String = ""
+        Dim sAktiv As String = ""
         ' The literal for a true flag in the betriebe queries: -1 when DalnerioMod.sAccess is 1,
         ' otherwise 1. CDbl throws if DalnerioMod.sAccess is not numeric.
         If CDbl(DalnerioMod.sAccess) = 1 Then
-            sAccess = "-1"
+            sAktiv = "-1"
         Else
-            sAccess = "1"
+            sAktiv = "1"
         End If
         chkSendAlles.Checked = True
         LLSpritz.LicensingInfo = "<LISTLABEL_LICENSING_INFO>"
@@ -94,7 +94,7 @@ Partial Public Class frmGlobalGapDrucken
 
         ' Only the first farm flagged standard is used. With none, 0 is passed, the value of the
         ' "<--Alle Betriebe-->" entry.
-        rs.Open("select code from betriebe where standard = " & sAccess, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
+        rs.Open("select code from betriebe where standard = " & sAktiv, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         If Not rs.EOF And Not rs.BOF Then
             FindInCombo(Me.cboBetrieb, rs.Fields("code").Value)
         Else
@@ -117,14 +117,14 @@ Partial Public Class frmGlobalGapDrucken
 
     Private Sub LoadCombos()
         Dim rs As New ADODB.Recordset
-        Dim sAccess As String = ""
+        Dim sAktiv As String = ""
         Dim sSQL As String = ""
         ' Same true-literal choice as in the Load handler; both must stay in step or the two
         ' betriebe queries disagree.
         If CDbl(DalnerioMod.sAccess) = 1 Then
-            sAccess = "-1"
+            sAktiv = "-1"
         Else
-            sAccess = "1"
+            sAktiv = "1"
         End If
 
         ' Items are cleared first so repeated calls do not duplicate entries. Index 0 is always
@@ -133,7 +133,7 @@ Partial Public Class frmGlobalGapDrucken
         Me.cboBetrieb.Items.Add(New mytxtItem("<--Alle Betriebe-->", "0"))
 
         ' Only farms whose aktiv equals the true literal are listed, sorted by Firma.
-        rs.Open("SELECT Firma, Code, aktiv FROM betriebe where aktiv = " & sAccess & " ORDER BY firma", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
+        rs.Open("SELECT Firma, Code, aktiv FROM betriebe where aktiv = " & sAktiv & " ORDER BY firma", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
         If Not rs.EOF And Not rs.BOF Then
             Do While Not rs.EOF
                 cboBetrieb.Items.Add(New mytxtItem(rs.Fields("Firma").Value, rs.Fields("code").Value))

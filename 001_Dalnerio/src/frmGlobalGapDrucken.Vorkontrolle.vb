@@ -22,7 +22,7 @@ Partial Public Class frmGlobalGapDrucken
         Dim x As Integer = 1
         Dim rs As New ADODB.Recordset
         Dim gap As Boolean
-        Dim sak As Integer = 0
+        Dim nAktiv As Integer = 0
         Dim dwlPasswort As String = ""
         Dim dwlUsername As String = ""
         Dim uuid As String
@@ -34,12 +34,12 @@ Partial Public Class frmGlobalGapDrucken
         grd = 0
 
         ' The "active" value differs by backend: -1 for the Access branch (sAccess = 1) and 1
-        ' otherwise. The same split picks datevalue versus CONVERT further down. sak is used for
+        ' otherwise. The same split picks datevalue versus CONVERT further down. nAktiv is used for
         ' both Aktiv and standard in the farm lookup.
         If sAccess = 1 Then
-            sak = -1
+            nAktiv = -1
         Else
-            sak = 1
+            nAktiv = 1
         End If
         Dim betnr As String = ""
         '*** Suchkriterium Code
@@ -66,7 +66,7 @@ Partial Public Class frmGlobalGapDrucken
         strSuch = strSuch & " dwlVermarktungsbetriebe ON Betriebe.Vermarktungsbetrieb = dwlVermarktungsbetriebe.Code) LEFT OUTER JOIN"
         strSuch = strSuch & " dwlBetriebe ON Betriebe.MitgliedNr = dwlBetriebe.Code)"
         ' Single quotes in the code are doubled so the value stays inside the SQL literal.
-        strSuch = strSuch & " WHERE (Betriebe.Aktiv =" & sak & ") AND (Betriebe.Code = '" & Replace(strCode & "", "'", "''") & "')"
+        strSuch = strSuch & " WHERE (Betriebe.Aktiv =" & nAktiv & ") AND (Betriebe.Code = '" & Replace(strCode & "", "'", "''") & "')"
         rs.Open(strSuch, conn, 0, 2)
         If (Not rs.EOF) And (Not rs.BOF) Then
             dwlUsername = IstNull(rs.Fields("dwlusername").Value)
@@ -82,7 +82,7 @@ Partial Public Class frmGlobalGapDrucken
             strSuch = strSuch & " FROM  ((Betriebe INNER JOIN"
             strSuch = strSuch & " dwlVermarktungsbetriebe ON Betriebe.Vermarktungsbetrieb = dwlVermarktungsbetriebe.Code) LEFT OUTER JOIN"
             strSuch = strSuch & " dwlBetriebe ON Betriebe.MitgliedNr = dwlBetriebe.Code)"
-            strSuch = strSuch & " WHERE (Betriebe.Aktiv =" & sak & ") AND (Betriebe.standard =  " & sak & ")"
+            strSuch = strSuch & " WHERE (Betriebe.Aktiv =" & nAktiv & ") AND (Betriebe.standard =  " & nAktiv & ")"
             rs.Open(strSuch, conn, 0, 2)
             If (Not rs.EOF) And (Not rs.BOF) Then
                 dwlUsername = IstNull(rs.Fields("dwlusername").Value)
