@@ -12,8 +12,8 @@ Partial Public Class frmGlobalGapDrucken
 
         Dim sAnlage, sSQL, sBewaesserungColl As String
         Dim nAnzahl As Integer
-        Dim nAktiv, lngTest5 As Integer
-        Dim sQuery, sBewaesserungstyp As String
+        Dim nAktiv As Integer
+        Dim sBewaesserungstyp As String
 
         sSQL = ""
 
@@ -26,9 +26,7 @@ Partial Public Class frmGlobalGapDrucken
 
         sAnlage = ""
 
-        lngTest5 = 0
         nAnzahl = 0
-        sQuery = ""
 
         Dim rsBewaesserungsanlagen As New ADODB.Recordset
 
