@@ -419,8 +419,7 @@ Partial Public Class frmGlobalGapDrucken
         Else
 
             ' The result of SendXML becomes the return value.
-            Dim blnsender As Boolean = SendXML(sXML, verband, sSession)
-            pfl_senden = blnsender
+            pfl_senden = SendXML(sXML, verband, sSession)
 
         End If
     End Function

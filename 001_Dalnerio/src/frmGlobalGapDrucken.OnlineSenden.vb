@@ -1098,7 +1098,6 @@ Partial Public Class frmGlobalGapDrucken
                 Dim sdataveg As String = ""
                 Dim sdata As String = ""
                 Dim pflanzungendubletten As String = ""
-                Dim ando As String = ""
 
                 If chkveg.Checked = True Then
                     sdataveg = getDataAwsgetMongo("veg", sBetriebsCode)
@@ -1110,8 +1109,7 @@ Partial Public Class frmGlobalGapDrucken
                     pflanzungendubletten = Mid(sdataveg, 2, sdataveg.Length - 4)
                     If sDatabew.Length > 0 Then
                         sdata = Mid(sDatabew, 33, sDatabew.Length - 35)
-                        ando = pflanzungendubletten & "," & sdata & "]},"
-                        sDatabew = ando
+                        sDatabew = pflanzungendubletten & "," & sdata & "]},"
                     Else
                         sDatabew = pflanzungendubletten & "]},"
                     End If
@@ -1127,8 +1125,7 @@ Partial Public Class frmGlobalGapDrucken
                 pflanzungendubletten = Mid(sdataveg, 2, sdataveg.Length - 4)
                 If sJsonPFL.Length > 0 Then
                     sdata = Mid(sJsonPFL, 32, sJsonPFL.Length - 34)
-                    ando = pflanzungendubletten & "," & sdata & "]},"
-                    sJsonPFL = ando
+                    sJsonPFL = pflanzungendubletten & "," & sdata & "]},"
                 Else
                     sJsonPFL = pflanzungendubletten & "]},"
                 End If
@@ -1138,8 +1135,7 @@ Partial Public Class frmGlobalGapDrucken
                 pflanzungendubletten = Mid(sdataveg, 2, sdataveg.Length - 4)
                 If sJsonHerb.Length > 0 Then
                     sdata = Mid(sJsonHerb, 33, sJsonHerb.Length - 35)
-                    ando = pflanzungendubletten & "," & sdata & "]},"
-                    sJsonHerb = ando
+                    sJsonHerb = pflanzungendubletten & "," & sdata & "]},"
                 Else
                     sJsonHerb = pflanzungendubletten & "]},"
                 End If
@@ -1149,8 +1145,7 @@ Partial Public Class frmGlobalGapDrucken
                 pflanzungendubletten = Mid(sdataveg, 2, sdataveg.Length - 4)
                 If sJsonDueng.Length > 0 Then
                     sdata = Mid(sJsonDueng, 26, sJsonDueng.Length - 28)
-                    ando = pflanzungendubletten & "," & sdata & "]},"
-                    sJsonDueng = ando
+                    sJsonDueng = pflanzungendubletten & "," & sdata & "]},"
                 Else
                     sJsonDueng = pflanzungendubletten & "]},"
                 End If
@@ -1160,8 +1155,7 @@ Partial Public Class frmGlobalGapDrucken
                 pflanzungendubletten = Mid(sdataveg, 2, sdataveg.Length - 4)
                 If sJsonAndereM.Length > 0 Then
                     sdata = Mid(sJsonAndereM, 33, sJsonAndereM.Length - 35)
-                    ando = pflanzungendubletten & "," & sdata & "]},"
-                    sJsonAndereM = ando
+                    sJsonAndereM = pflanzungendubletten & "," & sdata & "]},"
                 Else
                     sJsonAndereM = pflanzungendubletten & "]},"
                 End If
@@ -1171,8 +1165,7 @@ Partial Public Class frmGlobalGapDrucken
                 pflanzungendubletten = Mid(sdataveg, 2, sdataveg.Length - 4)
                 If sJsonAuszaehl.Length > 0 Then
                     sdata = Mid(sJsonAuszaehl, 29, sJsonAuszaehl.Length - 31)
-                    ando = pflanzungendubletten & "," & sdata & "]},"
-                    sJsonAuszaehl = ando
+                    sJsonAuszaehl = pflanzungendubletten & "," & sdata & "]},"
                 Else
                     sJsonAuszaehl = pflanzungendubletten & "]},"
                 End If
@@ -1183,8 +1176,7 @@ Partial Public Class frmGlobalGapDrucken
                 'bei bestimmten Betrieben keine Bewässerung eingegeben
                 If sJsonBewaesserung.Length > 31 And pflanzungendubletten <> "" Then
                     sdata = Mid(sJsonBewaesserung, 30, sJsonBewaesserung.Length - 32)
-                    ando = pflanzungendubletten & "," & sdata & "]},"
-                    sJsonBewaesserung = ando
+                    sJsonBewaesserung = pflanzungendubletten & "," & sdata & "]},"
                 ElseIf pflanzungendubletten = "" Then
                     sJsonBewaesserung = sJsonBewaesserung
                 Else

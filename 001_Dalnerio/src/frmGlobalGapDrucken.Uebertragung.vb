@@ -299,8 +299,7 @@ Partial Public Class frmGlobalGapDrucken
 
                 MsgBox("Versenden der Spritzdaten an die Vog erfolgreich abgeschlossen", MsgBoxStyle.Information, "Spritzdaten senden")
                 MsgBox(retstring)
-                Dim tmpabgabe As String = getAbgabeVog(username, password, TestSite, sBetriebsid)
-                MsgBox(tmpabgabe, MsgBoxStyle.Information, "Letzte Abgabe")
+                MsgBox(getAbgabeVog(username, password, TestSite, sBetriebsid), MsgBoxStyle.Information, "Letzte Abgabe")
                 SendJsonVOG = True
 
 

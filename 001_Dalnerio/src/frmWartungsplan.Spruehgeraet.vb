@@ -212,10 +212,9 @@ Partial Public Class frmWartungsplan
             sDb = SQLConn
         End If
 
-        Dim sStatement = sSQL
         Dim DbConn As New OleDb.OleDbConnection(sDb)
         DbConn.Open()
-        Dim Command As New OleDb.OleDbCommand(sStatement, DbConn)
+        Dim Command As New OleDb.OleDbCommand(sSQL, DbConn)
         Command.Parameters.AddWithValue("@Code", If(sCode, ""))
         InitDataReader = Command.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
