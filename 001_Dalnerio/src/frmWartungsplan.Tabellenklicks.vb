@@ -74,7 +74,7 @@ Partial Public Class frmWartungsplan
             Dim vbtn As Integer
             vbtn = MsgBox("Wollen Sie das Datum wirklich löschen?", vbQuestion + vbYesNo, "Löschen...")
             If vbtn = vbYes Then
-                grdMainDuenger.Clear(C1.Win.C1FlexGrid.ClearFlags.Content, CInt(grdMainDuenger.Row), 3)
+                grdMainDuenger.Clear(C1.Win.C1FlexGrid.ClearFlags.Content, grdMainDuenger.Row, 3)
                 fWartungsplan.Text = "Wartungsplan Düngerstreuer"
             End If
         End If
@@ -89,7 +89,7 @@ Partial Public Class frmWartungsplan
             Dim vbtn As Integer
             vbtn = MsgBox("Wollen Sie das Datum wirklich löschen?", vbQuestion + vbYesNo, "Löschen...")
             If vbtn = vbYes Then
-                grdMainFertigBeregnung.Clear(C1.Win.C1FlexGrid.ClearFlags.Content, CInt(grdMainFertigBeregnung.Row), 3)
+                grdMainFertigBeregnung.Clear(C1.Win.C1FlexGrid.ClearFlags.Content, grdMainFertigBeregnung.Row, 3)
                 If radBeregnung.Checked = True Then
                     fWartungsplan.Text = "Wartungsplan Beregnung"
                 Else
@@ -107,7 +107,7 @@ Partial Public Class frmWartungsplan
             Dim vbtn As Integer
             vbtn = MsgBox("Wollen Sie das Datum wirklich löschen?", vbQuestion + vbYesNo, "Löschen...")
             If vbtn = vbYes Then
-                grdMainHerbizid.Clear(C1.Win.C1FlexGrid.ClearFlags.Content, CInt(grdMainHerbizid.Row), 3)
+                grdMainHerbizid.Clear(C1.Win.C1FlexGrid.ClearFlags.Content, grdMainHerbizid.Row, 3)
                 fWartungsplan.Text = "Wartungsplan Herbizidgerät"
             End If
         End If
