@@ -53,8 +53,7 @@ Public Class frmBewaesserung
         Dim nCount As Integer
         nCount = 1
         Me.grdBewaesserung.Rows.Count = 1
-        ' Cursor type 0 and lock type 1 give a forward-only, read-only recordset.
-        rsloc.Open("Select * from bewaesserung where wirtschaftsjahr = " & nWirtschaftsJahr & " order by datum", conn, 0, 1)
+        rsloc.Open("Select * from bewaesserung where wirtschaftsjahr = " & nWirtschaftsJahr & " order by datum", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
 
         ' Do ... Loop While runs the body once before testing EOF, so an empty recordset has to be
         ' caught here first.
@@ -87,7 +86,7 @@ Public Class frmBewaesserung
         Dim nCount As Integer
         nCount = 1
         Me.grdBewaesserungWiesen.Rows.Count = 1
-        rsloc.Open("Select * from bewaesserungwiesen where wirtschaftsjahr = " & nWirtschaftsJahr & " order by datum", conn, 0, 1)
+        rsloc.Open("Select * from bewaesserungwiesen where wirtschaftsjahr = " & nWirtschaftsJahr & " order by datum", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
 
         If Not rsloc.EOF And Not rsloc.BOF Then
             Do
@@ -140,7 +139,7 @@ Public Class frmBewaesserung
         sql = String.Concat(Parameters)
         sql = sql & " ORDER BY Wiesen.Wiesenname"
 
-        rs.Open(sql, conn, 0, 1)
+        rs.Open(sql, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
 
         If Not rs.EOF And Not rs.BOF Then
             Do
@@ -181,7 +180,7 @@ Public Class frmBewaesserung
         sql = sql & " ORDER BY Wiesen.Wiesenname"
 
 
-        rs.Open(sql, conn, 0, 1)
+        rs.Open(sql, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
 
         If Not rs.EOF And Not rs.BOF Then
             Do
@@ -219,7 +218,7 @@ Public Class frmBewaesserung
         cbobetrieb.SelectedIndex = 0
 
 
-        rsloc.Open("SELECT Code, Firma, nachname, Vorname FROM Betriebe WHERE aktiv = " & ACTIVE & " ORDER BY Firma, Nachname, Vorname  ", conn, 0, 1)
+        rsloc.Open("SELECT Code, Firma, nachname, Vorname FROM Betriebe WHERE aktiv = " & ACTIVE & " ORDER BY Firma, Nachname, Vorname  ", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
 
         If Not rsloc.EOF And Not rsloc.BOF Then
             Do
@@ -260,9 +259,8 @@ Public Class frmBewaesserung
             ' find and update this record instead of adding a new one.
             If Me.grdBewaesserung.Item(Me.grdBewaesserung.Row, 0) = "" Then Me.grdBewaesserung.Item(Me.grdBewaesserung.Row, 0) = CreateGUID()
 
-            ' Cursor type 0 and lock type 2 give a forward-only, pessimistically locked recordset
-            ' that allows AddNew and Update.
-            rs.Open("SELECT * FROM bewaesserung WHERE Code = '" & SqlText(Me.grdBewaesserung.Item(Me.grdBewaesserung.Row, 0)) & "' and wirtschaftsjahr =" & nWirtschaftsJahr, conn, 0, 2)
+            ' The pessimistically locked recordset allows AddNew and Update.
+            rs.Open("SELECT * FROM bewaesserung WHERE Code = '" & SqlText(Me.grdBewaesserung.Item(Me.grdBewaesserung.Row, 0)) & "' and wirtschaftsjahr =" & nWirtschaftsJahr, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
             ' EOF and BOF are both true only when no row matched.
             If rs.EOF And rs.BOF Then
                 rs.AddNew()
@@ -376,15 +374,15 @@ Public Class frmBewaesserung
         sComp = "SELECT Betriebe.Code, dwlVermarktungsbetriebe.Verband, Betriebe.Firma, Betriebe.Vorname, Betriebe.Nachname"
         sComp = sComp & " FROM (Betriebe INNER JOIN dwlVermarktungsbetriebe ON Betriebe.Vermarktungsbetrieb = dwlVermarktungsbetriebe.Code)"
         sComp = sComp & " WHERE (Betriebe.Code = '" & SqlText(sbetrieb) & "')"
-        rs.Open(sComp, conn, 0, 2)
+        rs.Open(sComp, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         If Not rs.EOF And Not rs.BOF Then
             sVerband = IstNull(rs.Fields("Verband").Value)
         End If
         rs.Close()
 
 
-        ' Cursor type 2 and lock type 2 give an updatable recordset for the loop below.
-        rs.Open("Select * from bewaesserung where wirtschaftsjahr = " & nWirtschaftsJahr & " order by datum", conn, 2, 2)
+        ' The dynamic, pessimistically locked recordset is updated in the loop below.
+        rs.Open("Select * from bewaesserung where wirtschaftsjahr = " & nWirtschaftsJahr & " order by datum", conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockPessimistic)
 
         If Not rs.EOF And Not rs.BOF Then
             Do
@@ -468,7 +466,7 @@ Public Class frmBewaesserung
         End If
 
         sSqlString_reparatur = "select * from wartungberegnung where betrieb = '" & SqlText(sBetrieb) & "' and wirtschaftsjahr = " & nWirtschaftsJahr
-        rSet.Open(sSqlString_reparatur, conn, 0, 3)
+        rSet.Open(sSqlString_reparatur, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockOptimistic)
 
         ' If the farm has no maintenance row for the year, a placeholder row with "Keine" is
         ' inserted, so Reparaturen is never empty. Its datum gets the year number as text.
@@ -539,13 +537,13 @@ Public Class frmBewaesserung
         sComp = "SELECT Betriebe.Code, dwlVermarktungsbetriebe.Verband, Betriebe.Firma, Betriebe.Vorname, Betriebe.Nachname"
         sComp = sComp & " FROM (Betriebe INNER JOIN dwlVermarktungsbetriebe ON Betriebe.Vermarktungsbetrieb = dwlVermarktungsbetriebe.Code)"
         sComp = sComp & " WHERE (Betriebe.Code = '" & SqlText(sbetrieb) & "')"
-        rs.Open(sComp, conn, 0, 2)
+        rs.Open(sComp, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         If Not rs.EOF And Not rs.BOF Then
             sVerband = IstNull(rs.Fields("Verband").Value)
         End If
         rs.Close()
 
-        rs.Open("Select * from bewaesserung where wirtschaftsjahr = " & nWirtschaftsJahr & " order by datum", conn, 2, 2)
+        rs.Open("Select * from bewaesserung where wirtschaftsjahr = " & nWirtschaftsJahr & " order by datum", conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockPessimistic)
 
         If Not rs.EOF And Not rs.BOF Then
             Do
@@ -612,7 +610,7 @@ Public Class frmBewaesserung
             End If
             If Me.grdBewaesserungWiesen.Item(Me.grdBewaesserungWiesen.Row, 0) = "" Then Me.grdBewaesserungWiesen.Item(Me.grdBewaesserungWiesen.Row, 0) = CreateGUID()
 
-            rs.Open("SELECT * FROM bewaesserungwiesen WHERE Code = '" & SqlText(Me.grdBewaesserungWiesen.Item(Me.grdBewaesserungWiesen.Row, 0)) & "' and wirtschaftsjahr =" & nWirtschaftsJahr, conn, 0, 2)
+            rs.Open("SELECT * FROM bewaesserungwiesen WHERE Code = '" & SqlText(Me.grdBewaesserungWiesen.Item(Me.grdBewaesserungWiesen.Row, 0)) & "' and wirtschaftsjahr =" & nWirtschaftsJahr, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
             If rs.EOF And rs.BOF Then
                 rs.AddNew()
             End If
@@ -666,7 +664,7 @@ Public Class frmBewaesserung
         sSql = "SELECT Betriebe.Code, dwlVermarktungsbetriebe.Verband, Betriebe.Firma, Betriebe.Vorname, Betriebe.Nachname"
         sSql = sSql & " FROM (Betriebe INNER JOIN dwlVermarktungsbetriebe ON Betriebe.Vermarktungsbetrieb = dwlVermarktungsbetriebe.Code)"
         sSql = sSql & " WHERE (Betriebe.Code = '" & SqlText(sCode) & "')"
-        rs.Open(sSql, conn, 0, 2)
+        rs.Open(sSql, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         If Not rs.EOF And Not rs.BOF Then
             sVerband = IstNull(rs.Fields("Verband").Value)
         End If
@@ -674,7 +672,7 @@ Public Class frmBewaesserung
         If lblcode.Text <> "" Then
             conn.Execute("Delete from wartungberegnung where betrieb = '" & SqlText(sCode) & "' and wirtschaftsjahr = " & nWirtschaftsJahr)
         End If
-        rs.Open("Select * from wartungberegnung", conn, 0, 2)
+        rs.Open("Select * from wartungberegnung", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         ' Every grid row from 1 is written, blank ones too. clearfields leaves one empty row, so
         ' saving an untouched grid stores one row with Reparatur "Kein Eintrag".
         For nCount = 1 To Me.grdWartungBeregnung.Rows.Count - 1
@@ -744,7 +742,7 @@ Public Class frmBewaesserung
         Dim rs As New ADODB.Recordset
         Dim nCount As Integer = 1
         clearfields()
-        rs.Open("SELECT * FROM wartungberegnung WHERE  betrieb ='" & SqlText(sCode) & "' AND Wirtschaftsjahr = " & nWirtschaftsjahr, conn, 0, 1)
+        rs.Open("SELECT * FROM wartungberegnung WHERE  betrieb ='" & SqlText(sCode) & "' AND Wirtschaftsjahr = " & nWirtschaftsjahr, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
 
         If Not rs.EOF And Not rs.BOF Then
             nCount = 1
@@ -826,7 +824,7 @@ Public Class frmBewaesserung
             sBetrieb = mytxtitem.mysData
         End If
 
-        rs.Open("Select * from Betriebe where code='" & SqlText(sBetrieb) & "'", conn, 0, 3)
+        rs.Open("Select * from Betriebe where code='" & SqlText(sBetrieb) & "'", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockOptimistic)
         If Not rs.EOF And Not rs.BOF Then
             sBetrieb = rs.Fields("Mitgliednr").Value
         End If
@@ -851,7 +849,7 @@ Public Class frmBewaesserung
             sBetrieb = mytxtitem.mysData
         End If
 
-        rs.Open("Select * from Betriebe where code='" & SqlText(sBetrieb) & "'", conn, 0, 3)
+        rs.Open("Select * from Betriebe where code='" & SqlText(sBetrieb) & "'", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockOptimistic)
         If Not rs.EOF And Not rs.BOF Then
             sBetrieb = rs.Fields("Mitgliednr").Value
         End If
@@ -889,13 +887,13 @@ Public Class frmBewaesserung
         sComp = "SELECT Betriebe.Code, dwlVermarktungsbetriebe.Verband, Betriebe.Firma, Betriebe.Vorname, Betriebe.Nachname"
         sComp = sComp & " FROM (Betriebe INNER JOIN dwlVermarktungsbetriebe ON Betriebe.Vermarktungsbetrieb = dwlVermarktungsbetriebe.Code)"
         sComp = sComp & " WHERE (Betriebe.Code = '" & SqlText(sbetrieb) & "')"
-        rs.Open(sComp, conn, 0, 2)
+        rs.Open(sComp, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         If Not rs.EOF And Not rs.BOF Then
             sVerband = IstNull(rs.Fields("Verband").Value)
         End If
         rs.Close()
 
-        rs.Open("Select * from bewaesserungwiesen where wirtschaftsjahr = " & nWirtschaftsJahr & " order by datum", conn, 2, 2)
+        rs.Open("Select * from bewaesserungwiesen where wirtschaftsjahr = " & nWirtschaftsJahr & " order by datum", conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockPessimistic)
 
         If Not rs.EOF And Not rs.BOF Then
             Do
@@ -979,13 +977,13 @@ Public Class frmBewaesserung
         sComp = "SELECT Betriebe.Code, dwlVermarktungsbetriebe.Verband, Betriebe.Firma, Betriebe.Vorname, Betriebe.Nachname"
         sComp = sComp & " FROM (Betriebe INNER JOIN dwlVermarktungsbetriebe ON Betriebe.Vermarktungsbetrieb = dwlVermarktungsbetriebe.Code)"
         sComp = sComp & " WHERE (Betriebe.Code = '" & SqlText(sbetrieb) & "')"
-        rs.Open(sComp, conn, 0, 2)
+        rs.Open(sComp, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         If Not rs.EOF And Not rs.BOF Then
             sVerband = IstNull(rs.Fields("Verband").Value)
         End If
         rs.Close()
 
-        rs.Open("Select * from bewaesserungwiesen where wirtschaftsjahr = " & nWirtschaftsJahr & " order by datum", conn, 2, 2)
+        rs.Open("Select * from bewaesserungwiesen where wirtschaftsjahr = " & nWirtschaftsJahr & " order by datum", conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockPessimistic)
 
         If Not rs.EOF And Not rs.BOF Then
             Do
@@ -1072,13 +1070,13 @@ Public Class frmBewaesserung
         sComp = "SELECT Betriebe.Code, dwlVermarktungsbetriebe.Verband, Betriebe.Firma, Betriebe.Vorname, Betriebe.Nachname"
         sComp = sComp & " FROM (Betriebe INNER JOIN dwlVermarktungsbetriebe ON Betriebe.Vermarktungsbetrieb = dwlVermarktungsbetriebe.Code)"
         sComp = sComp & " WHERE (Betriebe.Code = '" & SqlText(sbetrieb) & "')"
-        rs.Open(sComp, conn, 0, 2)
+        rs.Open(sComp, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         If Not rs.EOF And Not rs.BOF Then
             sVerband = IstNull(rs.Fields("Verband").Value)
         End If
         rs.Close()
 
-        rs.Open("Select * from bewaesserungwiesen where wirtschaftsjahr = " & nWirtschaftsJahr & " order by datum", conn, 2, 2)
+        rs.Open("Select * from bewaesserungwiesen where wirtschaftsjahr = " & nWirtschaftsJahr & " order by datum", conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockPessimistic)
 
         If Not rs.EOF And Not rs.BOF Then
             Do
