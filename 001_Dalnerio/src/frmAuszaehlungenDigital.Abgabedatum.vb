@@ -55,9 +55,9 @@ Partial Public Class frmAuszaehlungenDigital
             ' Day and month are both 6, so either day-month order parses to the same date.
             vonDatum = "06.06." & Now.Year
 
-            ' Cursor type 0 is forward-only and lock type 3 is optimistic, so the loop can only
+            ' The cursor is forward-only and the lock optimistic, so the loop can only
             ' move forward with MoveNext.
-            rs.Open(sSql, conn, 0, 3)
+            rs.Open(sSql, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockOptimistic)
 
             ' Do...Loop While runs its body before testing EOF, so an empty result has to be
             ' caught here first.
@@ -154,7 +154,7 @@ Partial Public Class frmAuszaehlungenDigital
         sql = sql & " WHERE (Betriebe.Aktiv =" & iAktiv & ") AND (Betriebe.standard =  " & iAktiv & ")"
 
 
-        rs.Open(sql, conn, 0, 2)
+        rs.Open(sql, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         ' Only the first matching farm is read. With no row, Username and Password stay empty and
         ' the check below stops.
         If Not rs.EOF And Not rs.BOF Then
@@ -234,7 +234,7 @@ sprungende:
         sql = sql & " dwlBetriebe ON Betriebe.MitgliedNr = dwlBetriebe.Code)"
         sql = sql & " WHERE (Betriebe.Aktiv =" & iAktiv & ") AND (Betriebe.standard =  " & iAktiv & ")"
 
-        rs.Open(sql, conn, 0, 2)
+        rs.Open(sql, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         If Not rs.EOF And Not rs.BOF Then
 
             Username = IstNull(rs.Fields("dwlusername").Value)
