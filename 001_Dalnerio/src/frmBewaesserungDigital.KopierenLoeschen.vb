@@ -71,7 +71,7 @@ Partial Public Class frmBewaesserungDigital
         rs.Open("select * from bewaesserungenwiesenabschnitte where code ='" & Replace(scode, "'", "''") & "' and wirtschaftsjahr =" & wnr, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
         If Not rs.EOF And Not rs.BOF Then
             Do
-                rs2.Open("Select * from bewaesserungenwiesenabschnitte", conn, 2, 2)
+                rs2.Open("Select * from bewaesserungenwiesenabschnitte", conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockPessimistic)
                 rs2.AddNew()
                 rs2.Fields("code").Value = gcode
                 rs2.Fields("wirtschaftsjahr").Value = nWirtschaftsJahr
@@ -87,7 +87,7 @@ Partial Public Class frmBewaesserungDigital
         rs.Open("select * from bewaesserungen where code ='" & Replace(scode, "'", "''") & "' and wirtschaftsjahr =" & wnr, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
         If Not rs.EOF And Not rs.BOF Then
             Do
-                rs2.Open("Select * from bewaesserungen", conn, 2, 2)
+                rs2.Open("Select * from bewaesserungen", conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockPessimistic)
                 rs2.AddNew()
                 rs2.Fields("code").Value = gcode
                 rs2.Fields("wirtschaftsjahr").Value = nWirtschaftsJahr
@@ -121,7 +121,7 @@ Partial Public Class frmBewaesserungDigital
         gcode = CreateGUID()
         nZ = 0
         Dim wz = ""
-        rs2.Open("select * from bewaesserungenwiesenabschnitte", conn, 2, 3)
+        rs2.Open("select * from bewaesserungenwiesenabschnitte", conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
         ' Stops at the first row without a section code, so anything after a gap is not saved.
         For nZ = 1 To grdWiesen.Rows.Count - 1
             If grdWiesen(nZ, 1) = "" Then Exit For
@@ -139,7 +139,7 @@ Partial Public Class frmBewaesserungDigital
             rs2.Update()
         Next
         rs2.Close()
-        rs2.Open("Select * from bewaesserungen", conn, 2, 2)
+        rs2.Open("Select * from bewaesserungen", conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockPessimistic)
         rs2.AddNew()
 
         rs2.Fields("code").Value = gcode
@@ -180,7 +180,7 @@ Partial Public Class frmBewaesserungDigital
         Dim rs As New ADODB.Recordset
         ' EOF and BOF both being true means the table is empty, and only then is master data
         ' downloaded.
-        rs.Open("Select * from dwlbewaesserung", conn, 0, 3)
+        rs.Open("Select * from dwlbewaesserung", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockOptimistic)
         If rs.EOF And rs.BOF Then
             MsgBox("Es wurden keine Bewässerungsarten in den Stammdaten gefunden, deshalb werde diese jetzt heruntergeladen !", MsgBoxStyle.Information, "Bewässerungsarten herunterladen")
             LoadStammdatenBewaesserung()
