@@ -29,7 +29,7 @@ Partial Public Class frmGlobalGapDrucken
         strSQL = maxdosis_sql("pflproanw", "", dtFilterVon.Value, dtFilterBis.Value, "", 0, chkKontrollGap.Checked)
 
         Me.Cursor = Cursors.WaitCursor
-        rsData.Open(strSQL, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic, -1)
+        rsData.Open(strSQL, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic, ADODB.CommandTypeEnum.adCmdUnspecified)
         ' EOF and BOF both true means the query returned no rows. This recordset is used only for
         ' that test; the report binds its own data through GetDaten.
         If rsData.EOF And rsData.BOF Then
@@ -62,7 +62,7 @@ Partial Public Class frmGlobalGapDrucken
         strSQL = maxdosis_sql("pfl", "", dtFilterVon.Value, dtFilterBis.Value, "", 0, chkKontrollGap.Checked)
 
         Me.Cursor = Cursors.WaitCursor
-        rsData.Open(strSQL, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic, -1)
+        rsData.Open(strSQL, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic, ADODB.CommandTypeEnum.adCmdUnspecified)
         If rsData.EOF And rsData.BOF Then
             'Wenn keine Ueberschreitungen gefunden wurden:
             meldung = meldung & "Keine Überschreitungen der Maximaldosis bei den Behandlungen vorhanden !" & vbCrLf
@@ -91,7 +91,7 @@ Partial Public Class frmGlobalGapDrucken
         Me.Cursor = Cursors.WaitCursor
         ' Empties mengencheck so the grouping query below sees only rows written by this run.
         conn.Execute("delete from mengencheck")
-        rsData.Open(strSQL, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic, -1)
+        rsData.Open(strSQL, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic, ADODB.CommandTypeEnum.adCmdUnspecified)
         ' The Do...Loop Until body reads fields before it tests EOF, so it needs this guard
         ' against an empty result.
         If rsData.EOF = False And rsData.BOF = False Then
@@ -131,7 +131,7 @@ Partial Public Class frmGlobalGapDrucken
         ' Keeps only groups whose reference amount is above MaxDosisMittel, so an empty result
         ' means no exceedance.
         strSQL = strSQL & " HAVING (MengenCheck.ReferenzMittel > MengenCheck.MaxDosisMittel)"
-        rsData.Open(strSQL, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic, -1)
+        rsData.Open(strSQL, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic, ADODB.CommandTypeEnum.adCmdUnspecified)
         If rsData.EOF And rsData.BOF Then
             'Wenn keine Ueberschreitungen gefunden wurden:
             meldung = meldung & "Keine Überschreitungen der Maximaldosis hinsichtlich der Einsatzhäufigkeitbei den Behandlungen vorhanden !" & vbCrLf
@@ -158,7 +158,7 @@ Partial Public Class frmGlobalGapDrucken
         strSQL = maxdosis_sql("herbizid", "", dtFilterVon.Value, dtFilterBis.Value, "", 0, chkKontrollGap.Checked)
 
         Me.Cursor = Cursors.WaitCursor
-        rsData.Open(strSQL, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic, -1)
+        rsData.Open(strSQL, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic, ADODB.CommandTypeEnum.adCmdUnspecified)
         If rsData.EOF And rsData.BOF Then
             'Wenn keine Ueberschreitungen gefunden wurden:
             meldung = meldung & "Keine Überschreitungen der Maximaldosis bei den Herbizidbehandlungen vorhanden !"

@@ -39,7 +39,7 @@ Partial Public Class frmGlobalGapDrucken
             sSql = sSql + " HAVING (Massnahmen.Wirtschaftsjahr = " & nWirtschaftsJahr & ") and (Massnahmen.Erstellungsdatum BETWEEN CONVERT(DATETIME,'" & IstFormatDate(dtFilterVon.Value) & "', 104) AND CONVERT(DATETIME,'" & IstFormatDate(dtFilterBis.Value) & "', 104))"
         End If
 
-        rsOeko.Open(sSql, conn, 0, 2)
+        rsOeko.Open(sSql, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
 
         If Not rsOeko.EOF And Not rsOeko.BOF Then
 
@@ -99,7 +99,7 @@ Partial Public Class frmGlobalGapDrucken
         End If
             ' Quotes in the code are doubled so the SQL literal stays intact. sBearbeiter keeps
             ' its previous value when this lookup finds no row.
-            rsBearbeiter.Open("Select * from massnahmen where code ='" & Replace(rsOeko.Fields("code").Value & "", "'", "''") & "' and wirtschaftsjahr =" & nWirtschaftsJahr, conn, 0, 2)
+            rsBearbeiter.Open("Select * from massnahmen where code ='" & Replace(rsOeko.Fields("code").Value & "", "'", "''") & "' and wirtschaftsjahr =" & nWirtschaftsJahr, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
             If (Not rsBearbeiter.EOF) And (Not rsBearbeiter.BOF) Then
                 sBearbeiter = IstNull(rsBearbeiter.Fields("kommentar").Value)
             End If
@@ -173,7 +173,7 @@ Partial Public Class frmGlobalGapDrucken
             sSql = sSql + " HAVING (Erntegang.Wirtschaftsjahr = " & nWirtschaftsJahr & ") and (Erntegang.Erstellungsdatum BETWEEN CONVERT(DATETIME,'" & IstFormatDate(dtFilterVon.Value) & "', 104) AND CONVERT(DATETIME,'" & IstFormatDate(dtFilterBis.Value) & "', 104))"
         End If
 
-        rsEga.Open(sSql, conn, 0, 2)
+        rsEga.Open(sSql, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
 
         If Not rsEga.EOF And Not rsEga.BOF Then
             While Not rsEga.EOF
@@ -216,7 +216,7 @@ Partial Public Class frmGlobalGapDrucken
         progbarGlobalgapSenden.Value = 0
         progbarGlobalgapSenden.Maximum = nMassnahmenCount
         Do
-            rsBearbeiter.Open("Select * from erntegang where code ='" & Replace(rsEga.Fields("code").Value & "", "'", "''") & "' and wirtschaftsjahr =" & nWirtschaftsJahr, conn, 0, 2)
+            rsBearbeiter.Open("Select * from erntegang where code ='" & Replace(rsEga.Fields("code").Value & "", "'", "''") & "' and wirtschaftsjahr =" & nWirtschaftsJahr, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
             If (Not rsBearbeiter.EOF) And (Not rsBearbeiter.BOF) Then
                 sBearbeiter = IstNull(rsBearbeiter.Fields("kommentar").Value)
             End If

@@ -23,15 +23,14 @@ Partial Public Class frmGlobalGapDrucken
         ' sees rows from this date range, and the print and design buttons overwrite each other's
         ' contents.
         conn.Execute("delete from mengencheck")
-        ' Cursor type 0 is forward-only and lock type 2 is pessimistic. The rows are read once, in
-        ' order.
-        rssteroleinsatz.Open(sSQL, conn, 0, 2)
+        ' The rows are read once, in order.
+        rssteroleinsatz.Open(sSQL, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
 
         ' Skips the copy entirely when the source query is empty. The count query below then finds
         ' no rows.
         If Not rssteroleinsatz.EOF And Not rssteroleinsatz.BOF Then
-            ' Opened dynamic with optimistic locking (2, 3) so AddNew/Update can append rows.
-            rsGetWirkstoff.Open("Select * from mengencheck", conn, 2, 3)
+            ' Opened dynamic with optimistic locking so AddNew/Update can append rows.
+            rsGetWirkstoff.Open("Select * from mengencheck", conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
             Do While Not rssteroleinsatz.EOF
                 rsGetWirkstoff.AddNew()
                 rsGetWirkstoff.Fields("code").Value = rssteroleinsatz.Fields("code").Value
@@ -73,7 +72,7 @@ Partial Public Class frmGlobalGapDrucken
 
         ' This query is opened only to test whether it returns rows. The same SQL string is then
         ' passed to GetDaten for the report binding.
-        rssteroleinsatz.Open(sSQL, conn, 0, 2)
+        rssteroleinsatz.Open(sSQL, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         If rssteroleinsatz.EOF And rssteroleinsatz.BOF Then
             TMessage = TMessage + "Keine Überschreitungen der Wirkstoffeinsätze !"
             rssteroleinsatz.Close()
@@ -115,10 +114,10 @@ Partial Public Class frmGlobalGapDrucken
         sSQL = maxdosis_sql("wirkstoffeinsatzsum", "", dtFilterVon.Value, dtFilterBis.Value, "", 0, chkKontrollGap.Checked)
 
         conn.Execute("delete from mengencheck")
-        rssteroleinsatz.Open(sSQL, conn, 0, 2)
+        rssteroleinsatz.Open(sSQL, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
 
         If Not rssteroleinsatz.EOF And Not rssteroleinsatz.BOF Then
-            rsGetWirkstoff.Open("Select * from mengencheck", conn, 2, 3)
+            rsGetWirkstoff.Open("Select * from mengencheck", conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
             Do While Not rssteroleinsatz.EOF
                 rsGetWirkstoff.AddNew()
                 rsGetWirkstoff.Fields("code").Value = rssteroleinsatz.Fields("code").Value
@@ -277,7 +276,7 @@ Partial Public Class frmGlobalGapDrucken
         sSQL = sSQL & " WHERE (Betriebe.Aktiv = " & n & ")" & " AND (Betriebe.Code = '" & Replace(Code, "'", "''") & "')"
 
 
-        rsSelect.Open(sSQL, conn, 0, 2)
+        rsSelect.Open(sSQL, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
 
         If Not rsSelect.EOF And Not rsSelect.BOF Then
 

@@ -215,7 +215,7 @@ Partial Public Class frmGlobalGapDrucken
             ssql &= " FROM (Betriebe INNER JOIN dwlVermarktungsbetriebe ON Betriebe.Vermarktungsbetrieb = dwlVermarktungsbetriebe.Code)"
             ssql &= " WHERE (Betriebe.Aktiv = " & rc & ") AND (Betriebe.Code = '" & Replace(bcode, "'", "''") & "')"
 
-            rst.Open(ssql, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic, -1)
+            rst.Open(ssql, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic, ADODB.CommandTypeEnum.adCmdUnspecified)
 
             ' If the selected Betrieb is missing or inactive, the active standard Betrieb is used
             ' instead. bcode then holds its Mitgliednr, not the combo code.
@@ -232,7 +232,7 @@ Partial Public Class frmGlobalGapDrucken
                 ssql &= " FROM (Betriebe INNER JOIN dwlVermarktungsbetriebe ON Betriebe.Vermarktungsbetrieb = dwlVermarktungsbetriebe.Code)"
                 ssql &= " WHERE (Betriebe.Aktiv = " & rc & ") AND (Betriebe.standard = " & rc & ")"
 
-                rst.Open(ssql, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic, -1)
+                rst.Open(ssql, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic, ADODB.CommandTypeEnum.adCmdUnspecified)
                 If rst.EOF = False And rst.BOF = False Then
                     bcode = IstNull(rst.Fields("Mitgliednr").Value)
                     sBetriebsid = IstNull(rst.Fields("uuid").Value)
@@ -247,7 +247,7 @@ Partial Public Class frmGlobalGapDrucken
             ' exists even when sending is declined or fails. Link and transfer id are filled in
             ' only after a non-empty reply.
             internecode = CreateGUID()
-            rst.Open("Select * from abgaben", conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic, -1)
+            rst.Open("Select * from abgaben", conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic, ADODB.CommandTypeEnum.adCmdUnspecified)
             rst.AddNew()
             rst.Fields("code").Value = internecode
             rst.Fields("abgabedatum").Value = Date.Now
@@ -289,7 +289,7 @@ Partial Public Class frmGlobalGapDrucken
                 mysplitsting = retstring.ToString.Split(mysplit, StringSplitOptions.RemoveEmptyEntries)
                 Dim idvog As String
                 idvog = mysplitsting(4)
-                rst.Open("Select * from abgaben where code ='" & internecode & "'", conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic, -1)
+                rst.Open("Select * from abgaben where code ='" & internecode & "'", conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic, ADODB.CommandTypeEnum.adCmdUnspecified)
                 rst.Fields("abgabelink").Value = weburlzweig
                 rst.Fields("UebertragungsID").Value = idvog
 

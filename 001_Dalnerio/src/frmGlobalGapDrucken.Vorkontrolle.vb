@@ -67,7 +67,7 @@ Partial Public Class frmGlobalGapDrucken
         strSuch = strSuch & " dwlBetriebe ON Betriebe.MitgliedNr = dwlBetriebe.Code)"
         ' Single quotes in the code are doubled so the value stays inside the SQL literal.
         strSuch = strSuch & " WHERE (Betriebe.Aktiv =" & nAktiv & ") AND (Betriebe.Code = '" & Replace(strCode & "", "'", "''") & "')"
-        rs.Open(strSuch, conn, 0, 2)
+        rs.Open(strSuch, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         If (Not rs.EOF) And (Not rs.BOF) Then
             dwlUsername = IstNull(rs.Fields("dwlusername").Value)
             dwlPasswort = IstNull(rs.Fields("dwlpassword").Value)
@@ -83,7 +83,7 @@ Partial Public Class frmGlobalGapDrucken
             strSuch = strSuch & " dwlVermarktungsbetriebe ON Betriebe.Vermarktungsbetrieb = dwlVermarktungsbetriebe.Code) LEFT OUTER JOIN"
             strSuch = strSuch & " dwlBetriebe ON Betriebe.MitgliedNr = dwlBetriebe.Code)"
             strSuch = strSuch & " WHERE (Betriebe.Aktiv =" & nAktiv & ") AND (Betriebe.standard =  " & nAktiv & ")"
-            rs.Open(strSuch, conn, 0, 2)
+            rs.Open(strSuch, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
             If (Not rs.EOF) And (Not rs.BOF) Then
                 dwlUsername = IstNull(rs.Fields("dwlusername").Value)
                 dwlPasswort = IstNull(rs.Fields("dwlpassword").Value)
@@ -114,7 +114,7 @@ Partial Public Class frmGlobalGapDrucken
             Exit Sub
         End If
         '*** Wenn Brutto > Netto =0 wählen
-        rs.Open("Select * from wiesenabschnitte where flaeche > 0 and aktiv = " & IstAktiv(-1), conn, 2, 3)
+        rs.Open("Select * from wiesenabschnitte where flaeche > 0 and aktiv = " & IstAktiv(-1), conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
         If (Not rs.EOF) And (Not rs.BOF) Then
             Do
                 If rs.Fields("flaeche").Value < rs.Fields("bruttoflaeche").Value Then
@@ -157,7 +157,7 @@ Partial Public Class frmGlobalGapDrucken
         End If
 
         'Es darf nicht nur bei den flächenbezogen markierten Wiesenabschnitten die Fläche und die Menge (hl) stehen!!!!
-        rs.Open("Select * from wiesenabschnitte where flaeche > 0 and aktiv = " & IstAktiv(-1), conn, 0, 2)
+        rs.Open("Select * from wiesenabschnitte where flaeche > 0 and aktiv = " & IstAktiv(-1), conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         If (Not rs.EOF) And (Not rs.BOF) Then
             Do
                 If rs.Fields("markflaeche").Value = IstAktiv(-1) Then
@@ -172,7 +172,7 @@ Partial Public Class frmGlobalGapDrucken
         rs.Close()
 
         'Einsatzfläche aktualisieren, ansonsten kommt bei Einsatzflächenänderung die WA-ID nicht mit
-        rs.Open("Select * from Buchung WHERE (BuchungsartCode  = '2' or BuchungsartCode  = '5' or BuchungsartCode  = '6' or BuchungsartCode  = '7' or BuchungsartCode  = '8') and Wirtschaftsjahr = " & nWirtschaftsJahr, conn, 0, 2)
+        rs.Open("Select * from Buchung WHERE (BuchungsartCode  = '2' or BuchungsartCode  = '5' or BuchungsartCode  = '6' or BuchungsartCode  = '7' or BuchungsartCode  = '8') and Wirtschaftsjahr = " & nWirtschaftsJahr, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         If (Not rs.EOF) And (Not rs.BOF) Then
             Do
                 rs.Fields("gesamtflaeche").Value = CalcGesamtflaeche(rs.Fields("buchungsnr").Value, rs.Fields("Wirtschaftsjahr").Value)
@@ -195,7 +195,7 @@ Partial Public Class frmGlobalGapDrucken
         ' Warning only. Products are listed one per line, and the routine continues.
         strSuch = strSuch & " Buchung.BuchungsartCode = '6') AND (Buchung.gap = " & IstTrue(True) & ") AND (Mittel.Einheitnr = '' OR"
         strSuch = strSuch & " Mittel.Einheitnr IS NULL)"
-        rs.Open(strSuch, conn, 0, 3)
+        rs.Open(strSuch, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockOptimistic)
         If (Not rs.EOF) And (Not rs.BOF) Then
             strtemp = ""
             Do
@@ -215,7 +215,7 @@ Partial Public Class frmGlobalGapDrucken
         ' Verband comes from the farm lookup at the start, which may be the standard farm.
         If Verband = "VOG" Then
             sql = "select * from wiesenabschnitte where aktiv = " & IstTrue(-1) & " and gap = " & IstTrue(-1)
-            rsfain.Open(sql, conn, 0, 3)
+            rsfain.Open(sql, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockOptimistic)
             If (Not rsfain.EOF) And (Not rsfain.BOF) Then
                 Do
                     '*** Prüfen ob alle Bewässerungen im Wirtschaftsjahr vorhanden sind
@@ -233,7 +233,7 @@ Partial Public Class frmGlobalGapDrucken
             ' the first offending record is named in the message, and the check warns and
             ' continues.
             sql = " Select * from bewaesserungen where wirtschaftsjahr = " & nWirtschaftsJahr & " and Frostberegnung =" & IstTrue(-1) & " and Bewaesserungsart <> '1' and Bewaesserungsart <> '01'"
-            rsfain.Open(sql, conn, 0, 3)
+            rsfain.Open(sql, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockOptimistic)
             If (Not rsfain.EOF) And (Not rsfain.BOF) Then
                 MsgBox("Bei Frostberegnung muss die Bewässerungsart 'Oberkronenberegnung' eingetragen werden ! Bitte prüfen Sie die Bewässerungen: " & rsfain.Fields("wirtschaftsjahr").Value & "/" & rsfain.Fields("erstellungsdatum").Value, MsgBoxStyle.Critical, "Flasche Bewässerungsart")
             End If
@@ -245,7 +245,7 @@ Partial Public Class frmGlobalGapDrucken
             ' For GARVIVO only type '1' is accepted with frost irrigation. Only the first offending
             ' record is named.
             sql = " Select * from bewaesserungen where wirtschaftsjahr = " & nWirtschaftsJahr & " and Frostberegnung =" & IstTrue(-1) & " and Bewaesserungsart <> '1'"
-            rsfain.Open(sql, conn, 0, 3)
+            rsfain.Open(sql, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockOptimistic)
             If (Not rsfain.EOF) And (Not rsfain.BOF) Then
                 MsgBox("Bei Frostberegnung muss die Bewässerungsart 'Oberkronenbewässerung' eingetragen werden ! Bitte prüfen Sie die Bewässerungen: " & rsfain.Fields("wirtschaftsjahr").Value & "/" & rsfain.Fields("erstellungsdatum").Value, MsgBoxStyle.Critical, "Flasche Bewässerungsart")
             End If
@@ -255,7 +255,7 @@ Partial Public Class frmGlobalGapDrucken
         'Überschreitung der maximalen Wassermengen
         '*** GARVIVO/VOG
         sql = " Select * from bewaesserungen where wirtschaftsjahr = " & nWirtschaftsJahr & " and Frostberegnung =" & IstFalse(0) & " and menge > 35"
-        rsfain.Open(sql, conn, 0, 3)
+        rsfain.Open(sql, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockOptimistic)
         If (Not rsfain.EOF) And (Not rsfain.BOF) Then
             MsgBox("Überschreitung max. Wassermenge von 35 mm ! Bitte prüfen Sie die Bewässerungen: " & rsfain.Fields("wirtschaftsjahr").Value & "/" & rsfain.Fields("erstellungsdatum").Value, MsgBoxStyle.Critical, "Max Menge überschritten")
         End If
@@ -265,7 +265,7 @@ Partial Public Class frmGlobalGapDrucken
         ' Types '02' and '04' above 15 mm are flagged. An entry of this type with more than 35 mm
         ' triggers both this and the previous message.
         sql = " Select * from bewaesserungen where wirtschaftsjahr = " & nWirtschaftsJahr & " and (Bewaesserungsart = '02' or Bewaesserungsart = '04') and Frostberegnung =" & IstFalse(0) & " and menge > 15"
-        rsfain.Open(sql, conn, 0, 3)
+        rsfain.Open(sql, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockOptimistic)
         If (Not rsfain.EOF) And (Not rsfain.BOF) Then
             MsgBox("Überschreitung max. Wassermenge von 15 mm (Tropfer / Mikrojet) ! Bitte prüfen Sie die Bewässerungen: " & rsfain.Fields("wirtschaftsjahr").Value & "/" & rsfain.Fields("erstellungsdatum").Value, MsgBoxStyle.Critical, "Max Menge überschritten")
         End If
@@ -285,7 +285,7 @@ Partial Public Class frmGlobalGapDrucken
         strSuch = strSuch & " WHERE (Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (Buchung.BuchungsartCode = '1' OR"
         strSuch = strSuch & " Buchung.BuchungsartCode = '2' OR"
         strSuch = strSuch & " Buchung.BuchungsartCode = '6') AND (Buchung.gap = " & IstTrue(chkKontrollGap.Checked) & ")"
-        rs.Open(strSuch, conn, 0, 1)
+        rs.Open(strSuch, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
         If (Not rs.EOF) And (Not rs.BOF) Then
             strtemp = ""
             strtemp2 = ""
@@ -342,7 +342,7 @@ Partial Public Class frmGlobalGapDrucken
         strSuch = strSuch & " dwlEinheit.Bezeichnung"
         strSuch = strSuch & " HAVING (Mittel.aktiv = " & IstTrue(True) & ") AND (dwlPositivliste.DosierungEinheitCode <> Einheiten.VerbandCode) AND (Mittel.Mittelart <> '5') AND (Mittel.Mittelart <> '6') AND "
         strSuch = strSuch & " (Mittel.Mittelart <> '7') ORDER BY Mittel.Bezeichnung"
-        rs.Open(strSuch, conn, 0, 3)
+        rs.Open(strSuch, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockOptimistic)
         If (Not rs.EOF) And (Not rs.BOF) Then
             strtemp = ""
             Do
@@ -371,7 +371,7 @@ Partial Public Class frmGlobalGapDrucken
         strSuch = strSuch & " HAVING (Mittel.aktiv = " & IstTrue(True) & ") AND (Mittel.Mittelart = '6' OR"
         strSuch = strSuch & " Mittel.Mittelart = '5') AND (dwlPositivlisteDuenger.MengenEH <> Einheiten.VerbandCode)"
         strSuch = strSuch & " ORDER BY Mittel.Bezeichnung"
-        rs.Open(strSuch, conn, 0, 3)
+        rs.Open(strSuch, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockOptimistic)
         If (Not rs.EOF) And (Not rs.BOF) Then
             strtemp = ""
             Do
@@ -405,7 +405,7 @@ Partial Public Class frmGlobalGapDrucken
         ' Dosage per hl above 99 for the first list of unit codes blocks. The hits are shown in
         ' the Buchungen form.
         strSuch = strSuch & " Buchung.BuchungsartCode = '6') AND (Buchung.gap = " & IstTrue(chkKontrollGap.Checked) & ") AND (BuchungMittel.Menge_hl > 99)"
-        rs.Open(strSuch, conn, 0, 1)
+        rs.Open(strSuch, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
         If (Not rs.EOF) And (Not rs.BOF) Then
             strtemp = ""
             strtemp2 = ""
@@ -464,7 +464,7 @@ Partial Public Class frmGlobalGapDrucken
         ' an earlier check would otherwise be shown.
         strtemp = ""
         strtemp2 = ""
-        rs.Open(strSuch, conn, 0, 1)
+        rs.Open(strSuch, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
         If (Not rs.EOF) And (Not rs.BOF) Then
             Do
                 strtemp2 = strtemp2 & "Buchungsnr =" & rs.Fields("Nr").Value & " OR "
@@ -520,7 +520,7 @@ Partial Public Class frmGlobalGapDrucken
             strSuch = strSuch & " HAVING(Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & IstFormatDate(Me.dtFilterVon.Value) & "', 104) AND CONVERT(DATETIME,'" & IstFormatDate(Me.dtFilterBis.Value) & "', 104))"
         End If
 
-        rs.Open(strSuch, conn, 0, 1)
+        rs.Open(strSuch, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
 
         If (Not rs.EOF) And (Not rs.BOF) Then
             strtemp = ""
@@ -569,7 +569,7 @@ Partial Public Class frmGlobalGapDrucken
             strSuch = strSuch & " HAVING(Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (Buchung.Buchungsdatum BETWEEN CONVERT(DATETIME,'" & IstFormatDate(Me.dtFilterVon.Value) & "', 104) AND CONVERT(DATETIME,'" & IstFormatDate(Me.dtFilterBis.Value) & "', 104))"
         End If
 
-        rs.Open(strSuch, conn, 0, 1)
+        rs.Open(strSuch, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
 
         If (Not rs.EOF) And (Not rs.BOF) Then
             strtemp = ""
@@ -615,7 +615,7 @@ Partial Public Class frmGlobalGapDrucken
         ' no follow-up form.
         strSuch = strSuch & " HAVING (Wiesenabschnitte.BetriebsCode IS NULL OR Wiesenabschnitte.BetriebsCode = '') AND (Wiesenabschnitte.aktiv = " & IstTrue(True) & ")"
 
-        rs.Open(strSuch, conn, 0, 1)
+        rs.Open(strSuch, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
         If (Not rs.EOF) And (Not rs.BOF) Then
             MsgBox("Bitte kontrollieren Sie die Katasterdaten/Wiesenabschnitte-Sortenquartiere, denn es gibt Wiesenabschnitte, welche keine Betriebszuordnung haben !", MsgBoxStyle.Critical, "Betriebszuordnung")
             rs.Close()
@@ -637,7 +637,7 @@ Partial Public Class frmGlobalGapDrucken
         strSuch = strSuch & " GROUP BY Buchung.Buchungsnr, Buchung.Buchungsdatum, BuchungWiesenabschnitte.WiesenabschnittCode, Buchung.Wirtschaftsjahr"
         strSuch = strSuch & " HAVING        (COUNT(BuchungWiesenabschnitte.WiesenabschnittCode) > 1) AND (Buchung.Wirtschaftsjahr =  " & nWirtschaftsJahr & ")"
 
-        rs.Open(strSuch, conn, 0, 1)
+        rs.Open(strSuch, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
         If (Not rs.EOF) And (Not rs.BOF) Then
             strtemp = ""
             strtemp2 = ""
@@ -682,7 +682,7 @@ Partial Public Class frmGlobalGapDrucken
         ' HAVING.
         strSuch = strSuch & " HAVING (Einheiten.VerbandCode = '')"
 
-        rs.Open(strSuch, conn, 0, 3)
+        rs.Open(strSuch, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockOptimistic)
         If (Not rs.EOF) And (Not rs.BOF) Then
             MsgBox("Es sind Einheiten vorhanden, welche keine Verbandscodezuordnung haben, bitte korrigieren Sie dies !", MsgBoxStyle.Exclamation, "Einheiten")
             rs.Close()
@@ -712,7 +712,7 @@ Partial Public Class frmGlobalGapDrucken
         ' after the loop, so it appears only when there are hits.
         strSuch = strSuch & " Buchung.BuchungsartCode = '7') AND (BuchungMittel.Einheit IS NULL OR BuchungMittel.Einheit = '')"
 
-        rs.Open(strSuch, conn, 0, 2)
+        rs.Open(strSuch, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         If (Not rs.EOF) And (Not rs.BOF) Then
             Do
                 strtemp = strtemp & "Buchung Nr. " & rs.Fields("Buchungsnr").Value & "/" & rs.Fields("Wirtschaftsjahr").Value & " - Mittel/Dünger: " & rs.Fields("bezeichnung").Value & vbCrLf
@@ -785,7 +785,7 @@ Partial Public Class frmGlobalGapDrucken
         strSuch = "SELECT Code, Wirtschaftsjahr, Erstellungsdatum, Anwender, Anwendername, Kommentar"
         strSuch = strSuch & " FROM Massnahmen"
         strSuch = strSuch & " WHERE (Anwender IS NULL OR Anwender = '') AND (Wirtschaftsjahr = " & nWirtschaftsJahr & ")"
-        rs.Open(strSuch, conn, 0, 1)
+        rs.Open(strSuch, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
         If (Not rs.EOF) And (Not rs.BOF) Then
             MsgBox("Es sind ökologische Massnahmen vorhanden, welche keinen Anwender eingetragen haben. Bitte kontrollieren !", MsgBoxStyle.Critical, "Kontrolle Anwender")
             rs.Close()
@@ -811,7 +811,7 @@ Partial Public Class frmGlobalGapDrucken
         strSuch = strSuch & " (ZaehlungsArt = '') AND (Wirtschaftsjahr = " & nWirtschaftsJahr & ") OR"
         strSuch = strSuch & " (ZaehlMethode IS NULL) AND (Wirtschaftsjahr = " & nWirtschaftsJahr & ") OR"
         strSuch = strSuch & " (ZaehlMethode = '') AND (Wirtschaftsjahr = " & nWirtschaftsJahr & ")"
-        rs.Open(strSuch, conn, 0, 1)
+        rs.Open(strSuch, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
         If (Not rs.EOF) And (Not rs.BOF) Then
             MsgBox("Es sind Auszählungen vorhanden, welche keinen Anwender/Auszählart oder Zählmethode eingetragen haben. Bitte kontrollieren !", MsgBoxStyle.Critical, "Kontrolle Zählungen")
             rs.Close()
@@ -837,7 +837,7 @@ Partial Public Class frmGlobalGapDrucken
         strSuch = strSuch & " (Zaehlungen.Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (ZaehlungenPunkte.Zaehlergebnis IS NULL) OR"
         strSuch = strSuch & " (Zaehlungen.Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (ZaehlungenPunkte.Zaehleinheit IS NULL) OR"
         strSuch = strSuch & " (Zaehlungen.Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (ZaehlungenPunkte.Stunden IS NULL)"
-        rs.Open(strSuch, conn, 0, 1)
+        rs.Open(strSuch, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
         If (Not rs.EOF) And (Not rs.BOF) Then
             MsgBox("Es sind Auszählungen vorhanden, welche keinen Zählergebnisart/Zählgrund/Zählergebnis/Zähleinheit oder Stunden eingetragen haben. Bitte kontrollieren !", MsgBoxStyle.Critical, "Kontrolle Zählungen")
             rs.Close()

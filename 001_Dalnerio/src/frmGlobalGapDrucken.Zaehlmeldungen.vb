@@ -26,7 +26,7 @@ Partial Public Class frmGlobalGapDrucken
         ' Quotes are doubled for the SQL literal. sWiesen is appended as raw SQL and must be a
         ' complete condition.
         sQuery = sQuery & " WHERE (ZaehlungenWiesenabschnitte.Code = '" & Replace(code, "'", "''") & "') AND (ZaehlungenWiesenabschnitte.Wirtschaftsjahr = " & wnr & ") and " & sWiesen
-        rs.Open(sQuery, conn, 0, 2)
+        rs.Open(sQuery, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         If Not rs.EOF And Not rs.BOF Then
             Do
                 If verband = "VOG" Then
@@ -134,10 +134,10 @@ Partial Public Class frmGlobalGapDrucken
         sQuery = sQuery & " GROUP BY zaehlungen.Code, zaehlungen.Wirtschaftsjahr, zaehlungen.Erstellungsdatum, Gesendet"
         sQuery = sQuery & " ORDER BY zaehlungen.Erstellungsdatum"
 
-        rs.Open(sQuery, conn, 0, 2)
+        rs.Open(sQuery, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         If Not rs.EOF And Not rs.BOF Then
             Do
-                rsaendern.Open("Select * from zaehlungen where wirtschaftsjahr =" & rs.Fields("Wirtschaftsjahr").Value & " and code ='" & Replace(rs.Fields("Code").Value & "", "'", "''") & "'", conn, 0, 2)
+                rsaendern.Open("Select * from zaehlungen where wirtschaftsjahr =" & rs.Fields("Wirtschaftsjahr").Value & " and code ='" & Replace(rs.Fields("Code").Value & "", "'", "''") & "'", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
                 If Not rsaendern.EOF And Not rsaendern.BOF Then
                     ' -1 is the stored True value.
                     rsaendern.Fields("gesendet").Value = -1
@@ -167,7 +167,7 @@ Partial Public Class frmGlobalGapDrucken
         sQuery = sQuery & " FROM (MassnahmenWiesenabschnitte INNER JOIN"
         sQuery = sQuery & " Wiesenabschnitte ON MassnahmenWiesenabschnitte.WiesenabschnittCode = Wiesenabschnitte.Code)"
         sQuery = sQuery & " WHERE (MassnahmenWiesenabschnitte.Code = '" & Replace(code, "'", "''") & "') AND (MassnahmenWiesenabschnitte.Wirtschaftsjahr = " & wnr & ") and " & sWiesen
-        rs.Open(sQuery, conn, 0, 2)
+        rs.Open(sQuery, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         If Not rs.EOF And Not rs.BOF Then
             Do
                 sCollektion = sCollektion & "<WiesenabschnittZuZaehlung><WiesenabschnittCode>" & rs.Fields("Verbandcode").Value & "</WiesenabschnittCode></WiesenabschnittZuZaehlung>"
@@ -179,7 +179,7 @@ Partial Public Class frmGlobalGapDrucken
         sQuery = "SELECT Code, Wirtschaftsjahr, massnahme"
         sQuery = sQuery & " FROM massnahmenPunkte"
         sQuery = sQuery & " WHERE (Code = '" & Replace(code, "'", "''") & "') AND (Wirtschaftsjahr = " & wnr & " )"
-        rs.Open(sQuery, conn, 0, 2)
+        rs.Open(sQuery, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         If Not rs.EOF And Not rs.BOF Then
             Do
                 sSendTop = sSendTop & "<ZaehlergebnisZuZaehlung><ZaehlergebnisartCode>" & rs.Fields("zaehlergebnisart").Value & "</ZaehlergebnisartCode>" &

@@ -47,7 +47,7 @@ Partial Public Class frmGlobalGapDrucken
         ' checked once per year.
         svSQL = svSQL + " GROUP BY MittelArt.Mittelart, BuchungMittel.Mittelcode, mittel.mittelcodevb, Mittel.Bezeichnung, mittel.handelsregisternr, Mittel.aktiv, mittel.maxdosis, mittel.maxdosisproanw, mittel.karenzzeit, mittel.maxbehandlung"
         svSQL = svSQL + " ORDER BY Mittel.Bezeichnung"
-        rs.Open(svSQL, conn, 0, 1)
+        rs.Open(svSQL, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
 
         If Not rs.EOF And Not rs.BOF Then
             Do While Not rs.EOF
@@ -58,7 +58,7 @@ Partial Public Class frmGlobalGapDrucken
                 ' Plant protection products are matched on the association code. If the list has
                 ' no entry, handelsname_2 stays empty, and the product is reported unless its own
                 ' name is blank too.
-                rs_2.Open("select * from dwlpositivliste where mittelcode ='" & Replace(rs.Fields("mittelcodevb").Value & "", "'", "''") & "'", conn, 0, 3)
+                rs_2.Open("select * from dwlpositivliste where mittelcode ='" & Replace(rs.Fields("mittelcodevb").Value & "", "'", "''") & "'", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockOptimistic)
                 If Not rs_2.EOF And Not rs_2.BOF Then
                     handelsname_2 = IstNull(rs_2.Fields("handelsname").Value)
                 End If
@@ -86,7 +86,7 @@ Partial Public Class frmGlobalGapDrucken
         svSQL = svSQL + " Mittel.Mittelart ='') AND (Buchung.gap = " & IstTrue(chkKontrollGap.Checked) & ")"
         svSQL = svSQL + " GROUP BY MittelArt.Mittelart, BuchungMittel.Mittelcode, mittel.mittelcodevb, Mittel.Bezeichnung, mittel.handelsregisternr, Mittel.aktiv, mittel.maxdosis, mittel.maxdosisproanw, mittel.karenzzeit, mittel.maxbehandlung"
         svSQL = svSQL + " ORDER BY Mittel.Bezeichnung"
-        rs.Open(svSQL, conn, 0, 1)
+        rs.Open(svSQL, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockReadOnly)
 
         If Not rs.EOF And Not rs.BOF Then
             Do While Not rs.EOF
@@ -97,7 +97,7 @@ Partial Public Class frmGlobalGapDrucken
                 ' Fertilizers are matched on registration number, not on the association code. A
                 ' number with no list entry yields "Fehler", so unlisted fertilizers always show
                 ' up as mismatches.
-                rs_2.Open("select * from dwlpositivlisteduenger where zulassungsnr ='" & Replace(rs.Fields("handelsregisternr").Value & "", "'", "''") & "'", conn, 0, 3)
+                rs_2.Open("select * from dwlpositivlisteduenger where zulassungsnr ='" & Replace(rs.Fields("handelsregisternr").Value & "", "'", "''") & "'", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockOptimistic)
                 If Not rs_2.EOF And Not rs_2.BOF Then
                     handelsname_2 = IstNull(rs_2.Fields("handelsname").Value)
                 Else
@@ -157,11 +157,11 @@ Partial Public Class frmGlobalGapDrucken
         ' overlapping on the same connection would mix their rows.
         conn.Execute("delete from mengencheck")
 
-        rs_extra.Open(sql_uebersicht, conn, 0, 2)
+        rs_extra.Open(sql_uebersicht, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         If Not rs_extra.EOF And Not rs_extra.BOF Then
-            ' Cursor type 2 with lock type 3 makes the recordset updatable for AddNew. The source
+            ' The dynamic, optimistically locked recordset is updatable for AddNew. The source
             ' recordsets are opened forward-only.
-            rs_even.Open("Select * from mengencheck", conn, 2, 3)
+            rs_even.Open("Select * from mengencheck", conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
             Do While Not rs_extra.EOF
                 rs_even.AddNew() 'neuen datensatz anlegen
                 rs_even.Fields("code").Value = rs_extra.Fields("code").Value
@@ -193,13 +193,13 @@ Partial Public Class frmGlobalGapDrucken
         End If
 
         rs_extra.Close()
-        rs_extra.Open(sql_extra, conn, 0, 2)
+        rs_extra.Open(sql_extra, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         If Not rs_extra.EOF And Not rs_extra.BOF Then
             Do While Not rs_extra.EOF
                 ' Each row of the extra query writes its Mittelcount into every mengencheck row
                 ' with the same code and reference product. The body runs before EOF is tested, so
                 ' it relies on the first pass having stored at least one such row.
-                rs_even.Open("Select * from mengencheck where code = '" & Replace(rs_extra.Fields("code").Value & "", "'", "''") & "' and referenzmittel =" & Val(rs_extra.Fields("mittelcodevb").Value & ""), conn, 2, 3)
+                rs_even.Open("Select * from mengencheck where code = '" & Replace(rs_extra.Fields("code").Value & "", "'", "''") & "' and referenzmittel =" & Val(rs_extra.Fields("mittelcodevb").Value & ""), conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
                 Do
                     rs_even.Fields("konzentration").Value = rs_extra.Fields("Mittelcount").Value
                     rs_even.Update()
@@ -221,7 +221,7 @@ Partial Public Class frmGlobalGapDrucken
         sql_uebersicht = sql_uebersicht & " GROUP BY Code, Jahr, Wiese, Sorte, Handelsname, Buchungsdatum, flaeche, gesamtmenge, konzentration"
         sql_uebersicht = sql_uebersicht & " order by Handelsname"
 
-        rs_extra.Open(sql_uebersicht, conn, 0, 2)
+        rs_extra.Open(sql_uebersicht, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         ' With no matching rows nothing is printed, and only the message is shown.
         If rs_extra.EOF And rs_extra.BOF Then
             meldung = meldung & "Keine Überschreitungen bei Ethrel !"
@@ -264,9 +264,9 @@ Partial Public Class frmGlobalGapDrucken
         sql_extra = extra_sql("Ethrel", "", dtFilterVon.Value, dtFilterBis.Value, "(Mittel.MittelcodeVB = '116' OR Mittel.MittelcodeVB = '4560')", 0, chkKontrollGap.Checked)
         conn.Execute("delete from mengencheck")
 
-        rs_extra.Open(sql_uebersicht, conn, 0, 2)
+        rs_extra.Open(sql_uebersicht, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         If Not rs_extra.EOF And Not rs_extra.BOF Then
-            rs_even.Open("Select * from mengencheck", conn, 2, 3)
+            rs_even.Open("Select * from mengencheck", conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
             Do While Not rs_extra.EOF
                 rs_even.AddNew() 'neuen datensatz anlegen
                 rs_even.Fields("code").Value = rs_extra.Fields("code").Value
@@ -294,10 +294,10 @@ Partial Public Class frmGlobalGapDrucken
         End If
 
         rs_extra.Close()
-        rs_extra.Open(sql_extra, conn, 0, 2)
+        rs_extra.Open(sql_extra, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         If Not rs_extra.EOF And Not rs_extra.BOF Then
             Do While Not rs_extra.EOF
-                rs_even.Open("Select * from mengencheck where code = '" & Replace(rs_extra.Fields("code").Value & "", "'", "''") & "' and referenzmittel =" & Val(rs_extra.Fields("mittelcodevb").Value & ""), conn, 2, 3)
+                rs_even.Open("Select * from mengencheck where code = '" & Replace(rs_extra.Fields("code").Value & "", "'", "''") & "' and referenzmittel =" & Val(rs_extra.Fields("mittelcodevb").Value & ""), conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
                 Do
                     rs_even.Fields("konzentration").Value = rs_extra.Fields("Mittelcount").Value
                     rs_even.Update()
