@@ -104,9 +104,8 @@ Public Class frmOGImport
         cboBetrieb.Items.Add(New mytxtItem("Alle Betriebe", "1"))
         Me.cboBetrieb.SelectedIndex = 0
 
-        ' aktiv = -1 is the Access value for True. The final -1 leaves the command type
-        ' unspecified.
-        rs.Open("SELECT Code, Firma & ' ' & nachname & ' ' & Vorname AS Name FROM Betriebe WHERE aktiv = -1 ORDER BY (Firma & Nachname & Vorname)  ", conn, , , -1)
+        ' aktiv = -1 is the Access value for True.
+        rs.Open("SELECT Code, Firma & ' ' & nachname & ' ' & Vorname AS Name FROM Betriebe WHERE aktiv = -1 ORDER BY (Firma & Nachname & Vorname)  ", conn, , , ADODB.CommandTypeEnum.adCmdUnspecified)
 
         If Not rs.EOF And Not rs.BOF Then
             Do
@@ -227,7 +226,7 @@ Public Class frmOGImport
         conn.Execute("Delete * from endabrechnung where betriebscode ='" & Replace(strData, "'", "''") & "' and wirtschaftsjahr =" & njahr)
 
         If strvalue = "neu" Then
-            rs.Open("Select * from endabrechnung", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic, -1)
+            rs.Open("Select * from endabrechnung", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic, ADODB.CommandTypeEnum.adCmdUnspecified)
 
             Dim i As Integer
             ' Starts at row 2, so grid rows 0 and 1 are never written.
@@ -275,7 +274,7 @@ Public Class frmOGImport
 
             rs.Close()
         ElseIf strvalue = "2014" Then
-            rs.Open("Select * from endabrechnung", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic, -1)
+            rs.Open("Select * from endabrechnung", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic, ADODB.CommandTypeEnum.adCmdUnspecified)
 
             Dim i As Integer
             For i = 2 To (Me.grdOgImport.Rows.Count - 1)
@@ -322,7 +321,7 @@ Public Class frmOGImport
 
             rs.Close()
         Else
-            rs.Open("Select * from endabrechnung", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic, -1)
+            rs.Open("Select * from endabrechnung", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic, ADODB.CommandTypeEnum.adCmdUnspecified)
 
             Dim i As Integer
             For i = 2 To (Me.grdOgImport.Rows.Count - 1)
@@ -647,7 +646,7 @@ Public Class frmOGImport
         Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
 
 
-        rs.Open(strfill, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic, -1)
+        rs.Open(strfill, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic, ADODB.CommandTypeEnum.adCmdUnspecified)
 
         If Not rs.EOF And Not rs.BOF Then
             Do
