@@ -29,9 +29,9 @@ Partial Public Class frmWartungsplan
         sSQL = sSQL & " ORDER BY WartungsplanPunkte.Zeile"
 
 
-        ' Cursor type 0 is forward-only; only the first row's plan and company fields are read,
+        ' Only the first row's plan and company fields are read,
         ' since they repeat on every check-point row.
-        rs.Open(sSQL, conn, 0, 2)
+        rs.Open(sSQL, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
 
         ' The header variables are only defined when the plan exists; with no match the report
         ' gets no Baujahr, Anlage, Ergebnis or Betrieb.
