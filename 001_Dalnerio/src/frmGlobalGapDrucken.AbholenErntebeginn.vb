@@ -146,7 +146,7 @@ MsgBoxStyle.Exclamation, "Benutzerdaten")
         ' getmassnahme has already been emptied just above, so a failing or empty reply leaves the
         ' table empty. A timeout of -1 lets the call wait without limit, and the form is blocked
         ' until it returns.
-        sGARVIVOSoapDaten.Timeout = -1
+        sGARVIVOSoapDaten.Timeout = Threading.Timeout.Infinite
         result = sGARVIVOSoapDaten.getMassnahmen(
                  sTicketID, myDate12, myDate33)
 

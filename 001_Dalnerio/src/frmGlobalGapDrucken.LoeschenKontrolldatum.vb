@@ -156,7 +156,7 @@ Partial Public Class frmGlobalGapDrucken
         If sVerband = "GARVIVO" Then
             '' in GARVIVO Tabellenstruktur löschen
 
-            sGARVIVOSoapDaten.Timeout = -1
+            sGARVIVOSoapDaten.Timeout = Threading.Timeout.Infinite
             nodes = sGARVIVOSoapDaten.deleteMassnahme(sTicketid, dVonDatum, Anwender, dVonDatum)
 
         End If

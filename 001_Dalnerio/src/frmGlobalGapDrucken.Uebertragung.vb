@@ -35,7 +35,7 @@ Partial Public Class frmGlobalGapDrucken
         doc.LoadXml(xmlstring)
         'Einsetzen Import Methode
         For Each node As XmlNode In doc.DocumentElement.ChildNodes
-            sGARVIVOSoapDaten.Timeout = -1
+            sGARVIVOSoapDaten.Timeout = Threading.Timeout.Infinite
             If chkNachreichung.Checked = False Then
                 xmlNode1 = sGARVIVOSoapDaten.insertMassnahme(sessionid, node)
             Else
@@ -326,7 +326,7 @@ Partial Public Class frmGlobalGapDrucken
 
         'Einsetzen Import Methode
         For Each node As XmlNode In doc.DocumentElement.ChildNodes
-            sGARVIVOSoapDaten.Timeout = -1
+            sGARVIVOSoapDaten.Timeout = Threading.Timeout.Infinite
             ' Unlike SendXML, this always uses insertMassnahme, whatever chkNachreichung says.
             xmlNode1 = sGARVIVOSoapDaten.insertMassnahme(sessionid, node)
 
@@ -395,7 +395,7 @@ Partial Public Class frmGlobalGapDrucken
         For Each node As XmlNode In doc.DocumentElement.ChildNodes
             ' Nodes are sent only when verband is "GARVIVO".
             If verband = "GARVIVO" Then
-                sGARVIVOSoapDaten.Timeout = -1
+                sGARVIVOSoapDaten.Timeout = Threading.Timeout.Infinite
                 If chkNachreichung.Checked = False Then
                     xmlNode1 = sGARVIVOSoapDaten.insertMassnahme(sessionid, node)
                 Else
@@ -468,7 +468,7 @@ Partial Public Class frmGlobalGapDrucken
 
         doc.LoadXml(xmlstring)
         For Each node As XmlNode In doc.DocumentElement.ChildNodes
-            sGARVIVOSoapDaten.Timeout = -1
+            sGARVIVOSoapDaten.Timeout = Threading.Timeout.Infinite
             If chkNachreichung.Checked = False Then
                 xmlNode1 = sGARVIVOSoapDaten.insertMassnahme(sessionid, node)
             Else
@@ -524,7 +524,7 @@ Partial Public Class frmGlobalGapDrucken
             If verband = "GARVIVO" Then
                 ' -1 disables the client-side timeout, so the UI thread blocks for as long as the
                 ' service takes on each call.
-                sGARVIVOSoapDaten.Timeout = -1
+                sGARVIVOSoapDaten.Timeout = Threading.Timeout.Infinite
                 If chkNachreichung.Checked = False Then
                     ' rootnode is overwritten on every pass, so the report below covers only the
                     ' reply to the last child sent.
