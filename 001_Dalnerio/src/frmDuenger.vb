@@ -17,6 +17,11 @@ Public Class frmDuenger
         Me.Close()
     End Sub
 
+    ''' <summary>
+    ''' A fertiliser is created only in memory until it is saved. The button adds a fresh GUID to
+    ''' lblDuengercode, and SaveDuenger inserts the row under that code. clearfields does not touch
+    ''' lblDuengercode, so the code survives the reset that follows.
+    ''' </summary>
     Private Sub cmdAddDuenger_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdAddDuenger.Click
         If Not Isedited() Then Exit Sub
         bEdit = False
@@ -769,11 +774,6 @@ Public Class frmDuenger
         End If
     End Sub
 
-    ''' <summary>
-    ''' A fertiliser is created only in memory until it is saved. The button adds a fresh GUID to
-    ''' lblDuengercode, and SaveDuenger inserts the row under that code. clearfields does not touch
-    ''' lblDuengercode, so the code survives the reset that follows.
-    ''' </summary>
     Private Sub cmdDelAll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdDelAll.Click
         deleteduenger("")
     End Sub

@@ -2576,7 +2576,7 @@ namespace evrilix.ListLabel13
             if (lResult == -44)
             {
                 // A null buffer with size 0 makes the function return the needed length.
-                BufferSize = _LlGetUsedIdentifiers(m_hJob, projectFile, null, 0); // get size of buffer into nBufsize
+                BufferSize = _LlGetUsedIdentifiers(m_hJob, projectFile, null, 0); // get size of buffer into BufferSize
                 s.Capacity = BufferSize;
                 LLException.CheckReturn(_LlGetUsedIdentifiers(m_hJob, projectFile, s, s.Capacity));
             }
