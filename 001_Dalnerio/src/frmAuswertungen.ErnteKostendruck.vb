@@ -394,7 +394,7 @@ Partial Public Class frmAuswertungen
             Exit Sub
         End If
 
-        sBitteWarten = "Bitte haben Sie einen Moment Geduld ! " & Chr(13) & Chr(10) & "Die Daten für Ihre Auswertung werden gerade bereitgestellt !"
+        sBitteWarten = "Bitte haben Sie einen Moment Geduld ! " & vbCrLf & "Die Daten für Ihre Auswertung werden gerade bereitgestellt !"
         ' ShowDialog blocks until the wait form is closed, so the data is loaded and printed only
         ' afterwards.
         frmBitteWarten.ShowDialog()

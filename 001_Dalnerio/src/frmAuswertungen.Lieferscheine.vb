@@ -289,7 +289,7 @@ Partial Public Class frmAuswertungen
                 LL.Design(0, Me.Handle, "Design Gruppierung Wiesen", evrilix.ListLabel13.LlProject.List, sAppPath & "\reports\AuswertungenLieferscheineGruppWiesen.lst", False)
             End If
         Catch ex As evrilix.ListLabel13.ListLabelException
-            MessageBox.Show("Information: " & ex.Message & Chr(13) & Chr(10), "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            MessageBox.Show("Information: " & ex.Message & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
         Finally
             If rdr IsNot Nothing Then rdr.Close()
         End Try
@@ -426,7 +426,7 @@ Partial Public Class frmAuswertungen
                 LL.Print(0, evrilix.ListLabel13.LlProject.List, sAppPath & "\reports\AuswertungenLieferscheineGruppWiesen.lst", False, evrilix.ListLabel13.LlPrintMode.Preview, CType(6, evrilix.ListLabel13.LlBoxType), Me.Handle, "Auswertungen Lieferschein", True, "")
             End If
         Catch ex As evrilix.ListLabel13.ListLabelException
-            MessageBox.Show("Information: " & ex.Message & Chr(13) & Chr(10), "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            MessageBox.Show("Information: " & ex.Message & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
         Finally
             If rdr IsNot Nothing Then rdr.Close()
         End Try

@@ -138,7 +138,7 @@ Partial Public Class frmBewaesserungDigital
             LL.Design(0, Me.Handle, "", LlProject.List, sAppPath & "\reports\BewaesserungDigital.lst", False)
 
         Catch eLL As ListLabelException
-            MessageBox.Show("Information: " & eLL.Message & Chr(13) & Chr(10), "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            MessageBox.Show("Information: " & eLL.Message & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End Try
 
     End Sub
@@ -163,7 +163,7 @@ Partial Public Class frmBewaesserungDigital
             LL.DataSource = getdaten("all")
             LL.Print(0, LlProject.List, sAppPath & "\reports\BewaesserungDigital.lst", False, LlPrintMode.Preview, LlBoxType.StandardWait, Me.Handle, "Bewässerung", False, "")
         Catch eLL As ListLabelException
-            MessageBox.Show("Information: " & eLL.Message & Chr(13) & Chr(10), "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            MessageBox.Show("Information: " & eLL.Message & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End Try
 
     End Sub

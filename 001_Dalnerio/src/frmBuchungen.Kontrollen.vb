@@ -80,7 +80,7 @@ Partial Public Class frmBuchungen
                 LLSpritz.SetDataBinding(rdr) 'Über interfaces
                 LLSpritz.Print(0, evrilix.ListLabel13.LlProject.List, sAppPath & "\reports\karenzzeitkontrolle.lst", False, evrilix.ListLabel13.LlPrintMode.Preview, evrilix.ListLabel13.LlBoxType.StandardWait, Me.Handle, "Karenzzeitkontrolle Pflanzenschutz", False, "")
             Catch ex As evrilix.ListLabel13.ListLabelException
-                MessageBox.Show("Information: " & ex.Message & Chr(13) & Chr(10), "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                MessageBox.Show("Information: " & ex.Message & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
             Finally
                 If rdr IsNot Nothing Then rdr.Close()
             End Try
@@ -133,7 +133,7 @@ Partial Public Class frmBuchungen
                 LLSpritz.SetDataBinding(rdr) 'Über interfaces
                 LLSpritz.Print(0, evrilix.ListLabel13.LlProject.List, sAppPath & "\reports\wirkstoffkontrolle.lst", False, evrilix.ListLabel13.LlPrintMode.Preview, evrilix.ListLabel13.LlBoxType.StandardWait, Me.Handle, "Karenzzeitkontrolle Pflanzenschutz", False, "")
             Catch ex As evrilix.ListLabel13.ListLabelException
-                MessageBox.Show("Information: " & ex.Message & Chr(13) & Chr(10), "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                MessageBox.Show("Information: " & ex.Message & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
             Finally
                 If rdr IsNot Nothing Then rdr.Close()
             End Try
@@ -152,7 +152,7 @@ Partial Public Class frmBuchungen
                 LLSpritz.SetDataBinding(rdr) 'Über interfaces
                 LLSpritz.Print(0, evrilix.ListLabel13.LlProject.List, sAppPath & "\reports\mittelzulassungskontrolle.lst", False, evrilix.ListLabel13.LlPrintMode.Preview, evrilix.ListLabel13.LlBoxType.StandardWait, Me.Handle, "Zulassung Pflanzenschutz", False, "")
             Catch ex As evrilix.ListLabel13.ListLabelException
-                MessageBox.Show("Information: " & ex.Message & Chr(13) & Chr(10), "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                MessageBox.Show("Information: " & ex.Message & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
             Finally
                 If rdr IsNot Nothing Then rdr.Close()
             End Try
@@ -191,7 +191,7 @@ Partial Public Class frmBuchungen
             LLSpritz.SetDataBinding(rdr) 'Über interfaces
             LLSpritz.Print(0, evrilix.ListLabel13.LlProject.List, sAppPath & "\reports\SpritzheftDuengerKontrolle.lst", False, evrilix.ListLabel13.LlPrintMode.Preview, evrilix.ListLabel13.LlBoxType.StandardWait, Me.Handle, "Duengerkontrolle", False, "")
         Catch ex As evrilix.ListLabel13.ListLabelException
-            MessageBox.Show("Information: " & ex.Message & Chr(13) & Chr(10), "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            MessageBox.Show("Information: " & ex.Message & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
         Finally
             If rdr IsNot Nothing Then rdr.Close()
         End Try
@@ -230,7 +230,7 @@ Partial Public Class frmBuchungen
             LLSpritz.SetDataBinding(rdr) 'Über interfaces
             LLSpritz.Design(0, Me.Handle, "", evrilix.ListLabel13.LlProject.List, sAppPath & "\reports\mittelzulassungskontrolle.lst", False)
         Catch ex As evrilix.ListLabel13.ListLabelException
-            MessageBox.Show("Information: " & ex.Message & Chr(13) & Chr(10), "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            MessageBox.Show("Information: " & ex.Message & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
         Finally
             If rdr IsNot Nothing Then rdr.Close()
         End Try
@@ -397,7 +397,7 @@ Partial Public Class frmBuchungen
         RSmittel.Open(sSQL_Mittel, conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
         If RSmittel.EOF And RSmittel.BOF Then
             ' The text is only set when nothing was found, and it is shown after the If block.
-            sMaxDosis = "Keine Überschreitungen der Maximaldosis pro Anwendung/Ha bei den Behandlungen vorhanden !" & Chr(13) & Chr(10)
+            sMaxDosis = "Keine Überschreitungen der Maximaldosis pro Anwendung/Ha bei den Behandlungen vorhanden !" & vbCrLf
             RSmittel.Close()
         Else
             Dim rdr As OleDb.OleDbDataReader = Nothing
@@ -407,7 +407,7 @@ Partial Public Class frmBuchungen
                 LLSpritz.SetDataBinding(rdr) 'Über interfaces
                 LLSpritz.Print(0, evrilix.ListLabel13.LlProject.List, sAppPath & "\reports\maxdosiskontrolleanwendung.lst", False, evrilix.ListLabel13.LlPrintMode.Preview, evrilix.ListLabel13.LlBoxType.StandardWait, Me.Handle, "MaxDosisKonrolle pro Anwendung", False, "")
             Catch ex As evrilix.ListLabel13.ListLabelException
-                MessageBox.Show("Information: " & ex.Message & Chr(13) & Chr(10) & ex.StackTrace & Chr(13) & Chr(10), "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                MessageBox.Show("Information: " & ex.Message & vbCrLf & ex.StackTrace & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
             Finally
                 If rdr IsNot Nothing Then rdr.Close()
             End Try

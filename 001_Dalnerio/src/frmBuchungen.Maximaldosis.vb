@@ -88,7 +88,7 @@ Partial Public Class frmBuchungen
                 LLSpritz.SetDataBinding(rdr)
                 LLSpritz.Print(0, LlProject.List, sAppPath & "\reports\maxdosiskontrollewirkstoff.lst", False, LlPrintMode.PrintModeDisplay, 6, Me.Handle, "MaxDosisKonrolle Wirkstoffe", False, "")
             Catch ex As ListLabelException
-                MessageBox.Show("Information: " & ex.Message & Chr(13) & Chr(10) & ex.StackTrace & Chr(13) & Chr(10), "Information",
+                MessageBox.Show("Information: " & ex.Message & vbCrLf & ex.StackTrace & vbCrLf, "Information",
                                     MessageBoxButtons.OK, MessageBoxIcon.Information)
             Finally
                 If rdr IsNot Nothing Then rdr.Close()
@@ -151,7 +151,7 @@ Partial Public Class frmBuchungen
                 LLSpritz.SetDataBinding(rdr)
                 LLSpritz.Print(0, LlProject.List, sAppPath & "\reports\maxdosiskontrollemittelbruehe.lst", False, LlPrintMode.PrintModeDisplay, 6, Me.Handle, "MaxDosisKonrolle/Hl Mittel", False, "")
             Catch ex As ListLabelException
-                MessageBox.Show("Information: " & ex.Message & Chr(13) & Chr(10) & ex.StackTrace & Chr(13) & Chr(10), "Information",
+                MessageBox.Show("Information: " & ex.Message & vbCrLf & ex.StackTrace & vbCrLf, "Information",
                                     MessageBoxButtons.OK, MessageBoxIcon.Information)
             Finally
                 If rdr IsNot Nothing Then rdr.Close()

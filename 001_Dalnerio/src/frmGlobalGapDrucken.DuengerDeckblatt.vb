@@ -59,10 +59,10 @@ Partial Public Class frmGlobalGapDrucken
             ' Each section adds a blank line and a heading only when it has rows, so bstick stays
             ' empty when no nitrogen limit is exceeded, which is what the final message depends
             ' on.
-            bstick += Chr(13) & Chr(10)
-            bstick += "Überschreitungen Stickstoffgabe pro Gabe (Neuanlagen) von 40 KG / HA" & Chr(13) & Chr(10)
+            bstick += vbCrLf
+            bstick += "Überschreitungen Stickstoffgabe pro Gabe (Neuanlagen) von 40 KG / HA" & vbCrLf
             Do
-                bstick = bstick & " " & rstDuenger.Fields("wiesenname").Value & " " & rstDuenger.Fields("sortenname").Value & " " & rstDuenger.Fields("pflanzdatum").Value & " - Stickstoff/Ha: " & rstDuenger.Fields("Menge_ha").Value & " Kg" & Chr(13) & Chr(10)
+                bstick = bstick & " " & rstDuenger.Fields("wiesenname").Value & " " & rstDuenger.Fields("sortenname").Value & " " & rstDuenger.Fields("pflanzdatum").Value & " - Stickstoff/Ha: " & rstDuenger.Fields("Menge_ha").Value & " Kg" & vbCrLf
                 rstDuenger.MoveNext()
             Loop While rstDuenger.EOF = False
             ' The shared recordset is closed on both branches because an ADODB Recordset cannot be
@@ -80,10 +80,10 @@ Partial Public Class frmGlobalGapDrucken
         dqueryduengerstick = DalnerioMod.duengerkontroll("AND (Wiesenabschnitte.Pflanzdatum = " & Date.Now.Year & ")", 400, chkKontrollGap.Checked)
         rstDuenger.Open(dqueryduengerstick, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
         If rstDuenger.EOF = False And rstDuenger.BOF = False Then
-            bstick += Chr(13) & Chr(10)
-            bstick += "Überschreitungen Stickstoffgabe pro Jahr (Neuanlagen) von 40 KG / HA" & Chr(13) & Chr(10)
+            bstick += vbCrLf
+            bstick += "Überschreitungen Stickstoffgabe pro Jahr (Neuanlagen) von 40 KG / HA" & vbCrLf
             Do
-                bstick = bstick & " " & rstDuenger.Fields("wiesenname").Value & " " & rstDuenger.Fields("sortenname").Value & " " & rstDuenger.Fields("pflanzdatum").Value & " - Stickstoff/Ha: " & rstDuenger.Fields("Menge_ha").Value & " Kg" & Chr(13) & Chr(10)
+                bstick = bstick & " " & rstDuenger.Fields("wiesenname").Value & " " & rstDuenger.Fields("sortenname").Value & " " & rstDuenger.Fields("pflanzdatum").Value & " - Stickstoff/Ha: " & rstDuenger.Fields("Menge_ha").Value & " Kg" & vbCrLf
                 rstDuenger.MoveNext()
             Loop While rstDuenger.EOF = False
             rstDuenger.Close()
@@ -100,10 +100,10 @@ Partial Public Class frmGlobalGapDrucken
         dqueryduengerstick = DalnerioMod.duengerkontroll("", 60, chkKontrollGap.Checked)
         rstDuenger.Open(dqueryduengerstick, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
         If rstDuenger.EOF = False And rstDuenger.BOF = False Then
-            bstick += Chr(13) & Chr(10)
-            bstick += "Überschreitungen Stickstoffgabe pro Gabe von 60 KG / HA" & Chr(13) & Chr(10)
+            bstick += vbCrLf
+            bstick += "Überschreitungen Stickstoffgabe pro Gabe von 60 KG / HA" & vbCrLf
             Do
-                bstick = bstick & " " & rstDuenger.Fields("wiesenname").Value & " " & rstDuenger.Fields("sortenname").Value & " " & rstDuenger.Fields("pflanzdatum").Value & " - Stickstoff/Ha: " & rstDuenger.Fields("Menge_ha").Value & " Kg" & Chr(13) & Chr(10)
+                bstick = bstick & " " & rstDuenger.Fields("wiesenname").Value & " " & rstDuenger.Fields("sortenname").Value & " " & rstDuenger.Fields("pflanzdatum").Value & " - Stickstoff/Ha: " & rstDuenger.Fields("Menge_ha").Value & " Kg" & vbCrLf
                 rstDuenger.MoveNext()
             Loop While rstDuenger.EOF = False
             rstDuenger.Close()
@@ -120,10 +120,10 @@ Partial Public Class frmGlobalGapDrucken
         dqueryduengerstick = DalnerioMod.duengerkontroll("", 110, chkKontrollGap.Checked)
         rstDuenger.Open(dqueryduengerstick, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
         If rstDuenger.EOF = False And rstDuenger.BOF = False Then
-            bstick += Chr(13) & Chr(10)
-            bstick += "Überschreitungen Stickstoffgabe pro Jahr von 110 KG / HA" & Chr(13) & Chr(10)
+            bstick += vbCrLf
+            bstick += "Überschreitungen Stickstoffgabe pro Jahr von 110 KG / HA" & vbCrLf
             Do
-                bstick = bstick & " " & rstDuenger.Fields("wiesenname").Value & " " & rstDuenger.Fields("sortenname").Value & " " & rstDuenger.Fields("pflanzdatum").Value & " - Stickstoff/Ha: " & rstDuenger.Fields("Menge_ha").Value & " Kg" & Chr(13) & Chr(10)
+                bstick = bstick & " " & rstDuenger.Fields("wiesenname").Value & " " & rstDuenger.Fields("sortenname").Value & " " & rstDuenger.Fields("pflanzdatum").Value & " - Stickstoff/Ha: " & rstDuenger.Fields("Menge_ha").Value & " Kg" & vbCrLf
                 rstDuenger.MoveNext()
             Loop While rstDuenger.EOF = False
             rstDuenger.Close()
@@ -144,7 +144,7 @@ Partial Public Class frmGlobalGapDrucken
         rstDuenger.Open(dqueryduengerkali, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
         If rstDuenger.EOF = False And rstDuenger.BOF = False Then
             Do
-                bkali = bkali & " " & rstDuenger.Fields("wiesenname").Value & " " & rstDuenger.Fields("sortenname").Value & " " & rstDuenger.Fields("pflanzdatum").Value & " - Kalium/Ha: " & rstDuenger.Fields("Menge_ha").Value & " Kg" & Chr(13) & Chr(10)
+                bkali = bkali & " " & rstDuenger.Fields("wiesenname").Value & " " & rstDuenger.Fields("sortenname").Value & " " & rstDuenger.Fields("pflanzdatum").Value & " - Kalium/Ha: " & rstDuenger.Fields("Menge_ha").Value & " Kg" & vbCrLf
                 rstDuenger.MoveNext()
             Loop While rstDuenger.EOF = False
             rstDuenger.Close()
@@ -198,7 +198,7 @@ Partial Public Class frmGlobalGapDrucken
         Catch eLL As ListLabelException
             ' Only List & Label exceptions are caught and shown. Database or other errors from
             ' GetDaten pass on to the caller.
-            MessageBox.Show("Information: " + eLL.Message + Chr(13) + Chr(10), "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            MessageBox.Show("Information: " + eLL.Message + vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
         Finally
             If rdr IsNot Nothing Then rdr.Close()
         End Try
@@ -289,7 +289,7 @@ Partial Public Class frmGlobalGapDrucken
             LLSpritz.SetDataBinding(rdr)
             LLSpritz.Design(0, (Me.Handle), "", (LlProject.List), DalnerioMod.sAppPath & "\reports\maxdosiskontrolleanwendung.lst", False)
         Catch eLL As ListLabelException
-            MessageBox.Show("Information: " + eLL.Message + Chr(13) + Chr(10), "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            MessageBox.Show("Information: " + eLL.Message + vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
         Finally
             If rdr IsNot Nothing Then rdr.Close()
         End Try
@@ -316,7 +316,7 @@ Partial Public Class frmGlobalGapDrucken
             LLSpritz.Design(0, (Me.Handle), "", (LlProject.List), DalnerioMod.sAppPath & "\reports\maxdosiskontrolleherbizid.lst", False)
 
         Catch eLL As ListLabelException
-            MessageBox.Show("Information: " + eLL.Message + Chr(13) + Chr(10), "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            MessageBox.Show("Information: " + eLL.Message + vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
         Finally
             If rdr IsNot Nothing Then rdr.Close()
         End Try
@@ -463,7 +463,7 @@ Partial Public Class frmGlobalGapDrucken
 
 
         Catch eLL As ListLabelException
-            MessageBox.Show("Information: " + eLL.Message + Chr(13) + Chr(10), "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            MessageBox.Show("Information: " + eLL.Message + vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
         Finally
             If rdr IsNot Nothing Then rdr.Close()
         End Try
@@ -513,7 +513,7 @@ Partial Public Class frmGlobalGapDrucken
             LLSpritz.Design(0, (Me.Handle), "Deckblatt Betriebsheft", (LlProject.List), DalnerioMod.sAppPath & "\reports\Spritzheft_Zusatz.lst", False)
 
         Catch eLL As ListLabelException
-            MessageBox.Show("Information: " + eLL.Message + Chr(13) + Chr(10), "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            MessageBox.Show("Information: " + eLL.Message + vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
         Finally
             If rdr IsNot Nothing Then rdr.Close()
         End Try
@@ -557,7 +557,7 @@ Partial Public Class frmGlobalGapDrucken
             LLSpritz.SetDataBinding(rdr)
             LLSpritz.Design(0, (Me.Handle), "", (LlProject.List), DalnerioMod.sAppPath & "\reports\wirkstoffeinsatzkontrolle.lst", False)
         Catch eLL As ListLabelException
-            MessageBox.Show("Information: " + eLL.Message + Chr(13) + Chr(10), "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            MessageBox.Show("Information: " + eLL.Message + vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
         Finally
             If rdr IsNot Nothing Then rdr.Close()
         End Try

@@ -40,7 +40,7 @@ Partial Public Class frmGlobalGapDrucken
             LLSpritz.SetDataBinding(rdr)
             LLSpritz.Design(0, Me.Handle, "", LlProject.List, sAppPath & "\reports\Karenzzeitkontrolle.lst", False)
         Catch ex As ListLabelException
-            MessageBox.Show("Information: " & ex.Message & Chr(13) & Chr(10), "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            MessageBox.Show("Information: " & ex.Message & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
 
         Finally
             If rdr IsNot Nothing Then rdr.Close()
@@ -136,7 +136,7 @@ Partial Public Class frmGlobalGapDrucken
                 LLSpritz.Print(0, LlProject.List, sAppPath & "\reports\karenzzeitkontrolle.lst", False, LlPrintMode.Preview, CType(6, LlBoxType), Me.Handle, "Karenzzeitkontrolle Pflanzenschutz", False, "")
 
             Catch ll
-                MessageBox.Show("Information: " & ll.Message & Chr(13) & Chr(10), "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                MessageBox.Show("Information: " & ll.Message & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
             Finally
                 If rdr IsNot Nothing Then rdr.Close()
             End Try
@@ -278,7 +278,7 @@ Partial Public Class frmGlobalGapDrucken
                 LLSpritz.Print(0, LlProject.List, sAppPath & "\reports\mittelzulassungskontrolle.lst", False, LlPrintMode.Preview, CType(6, LlBoxType), Me.Handle, "Zulassung Pflanzenschutz", False, "")
 
             Catch ll
-                MessageBox.Show("Information: " & ll.Message & Chr(13) & Chr(10), "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                MessageBox.Show("Information: " & ll.Message & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
             Finally
                 If rdr IsNot Nothing Then rdr.Close()
             End Try
@@ -309,7 +309,7 @@ Partial Public Class frmGlobalGapDrucken
             LLSpritz.SetDataBinding(rdr)
             LLSpritz.Design(0, Me.Handle, "", LlProject.List, sAppPath & "\reports\wirkstoffkontrolle.lst", False)
         Catch ex As ListLabelException
-            MessageBox.Show("Information: " & ex.Message & Chr(13) & Chr(10), "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            MessageBox.Show("Information: " & ex.Message & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
         Finally
             If rdr IsNot Nothing Then rdr.Close()
         End Try
@@ -378,7 +378,7 @@ Partial Public Class frmGlobalGapDrucken
             LLSpritz.SetDataBinding(rdr)
             LLSpritz.Design(0, Me.Handle, "", LlProject.List, sAppPath & "\reports\wirkstoffgruppenkontrolle.lst", False)
         Catch ex As ListLabelException
-            MessageBox.Show("Information: " & ex.Message & Chr(13) & Chr(10), "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            MessageBox.Show("Information: " & ex.Message & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
         Finally
             If rdr IsNot Nothing Then rdr.Close()
         End Try

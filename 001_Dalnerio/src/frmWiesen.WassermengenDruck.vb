@@ -90,7 +90,7 @@ Partial Public Class frmWiesen
         Catch mye As evrilix.ListLabel13.ListLabelException
             ' Only ListLabelException is caught and shown. Any other exception leaves this
             ' handler.
-            MessageBox.Show("Information: " & mye.Message & Chr(13) & Chr(10), "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            MessageBox.Show("Information: " & mye.Message & vbCrLf, "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
         Finally
             If rdr IsNot Nothing Then rdr.Close()
         End Try
