@@ -127,7 +127,7 @@ Partial Module DalnerioMod
             ' The namespace and element names must match what updateVegetationsjahr expects. The
             ' Bluehende and VoraussichtlErntebeginn elements are left out entirely when their
             ' strings are empty, rather than sent as empty elements.
-            Dim strWA As String = "<vegetationsjahr><Vegetationsjahre xmlns='http://localhost/nutriWebServices/v0003'><Vegetationsjahr><Jahr>" & wnr & "</Jahr><WiesenabschnittCode>" & Vcode & "</WiesenabschnittCode><Bluehbeginn>" & sblueh.ToString("yyyy") & "-" & sblueh.ToString("MM") & "-" & sblueh.ToString("dd") & "</Bluehbeginn>" & sbluehendeneu & sernteneu & "<Baumhoehe>" & sbaumhoehe & "</Baumhoehe><Bruehmenge>" & sbruehmenge & "</Bruehmenge><Ernteschaetzung>" & serntemenge & "</Ernteschaetzung><Pilzresistent>" & bpilz.ToString.ToLower & "</Pilzresistent><KeineErnte>" & keineernte.ToString.ToLower & "</KeineErnte><Anmerkung>" & vermerk & "</Anmerkung></Vegetationsjahr></Vegetationsjahre></vegetationsjahr>"
+            Dim strWA As String = "<vegetationsjahr><Vegetationsjahre xmlns='http://localhost/nutriWebServices/v0003'><Vegetationsjahr><Jahr>" & wnr & "</Jahr><WiesenabschnittCode>" & System.Security.SecurityElement.Escape(Vcode) & "</WiesenabschnittCode><Bluehbeginn>" & sblueh.ToString("yyyy") & "-" & sblueh.ToString("MM") & "-" & sblueh.ToString("dd") & "</Bluehbeginn>" & sbluehendeneu & sernteneu & "<Baumhoehe>" & sbaumhoehe & "</Baumhoehe><Bruehmenge>" & sbruehmenge & "</Bruehmenge><Ernteschaetzung>" & serntemenge & "</Ernteschaetzung><Pilzresistent>" & bpilz.ToString.ToLower & "</Pilzresistent><KeineErnte>" & keineernte.ToString.ToLower & "</KeineErnte><Anmerkung>" & System.Security.SecurityElement.Escape(vermerk) & "</Anmerkung></Vegetationsjahr></Vegetationsjahre></vegetationsjahr>"
 
             Dim sReturnValueXml As XmlNode = Nothing
             Dim sRueckmelder As String = ""
@@ -179,7 +179,7 @@ Partial Module DalnerioMod
                 sbruehmenge = Replace(bruehmenge.ToString, ",", ".")
                 sbaumhoehe = Replace(baumhoehe.ToString, ",", ".")
             End If
-            Dim strWA As String = "<vegetationsjahr><Vegetationsjahre xmlns='http://localhost/nutriWebServices/v0003'><Vegetationsjahr><Jahr>" & wnr & "</Jahr><WiesenabschnittCode>" & Vcode & "</WiesenabschnittCode><Baumhoehe>" & sbaumhoehe & "</Baumhoehe><Bruehmenge>" & sbruehmenge & "</Bruehmenge><Pilzresistent>" & bpilz.ToString.ToLower & "</Pilzresistent><KeineErnte>" & keineernte.ToString.ToLower & "</KeineErnte><Anmerkung>" & vermerk & "</Anmerkung></Vegetationsjahr></Vegetationsjahre></vegetationsjahr>"
+            Dim strWA As String = "<vegetationsjahr><Vegetationsjahre xmlns='http://localhost/nutriWebServices/v0003'><Vegetationsjahr><Jahr>" & wnr & "</Jahr><WiesenabschnittCode>" & System.Security.SecurityElement.Escape(Vcode) & "</WiesenabschnittCode><Baumhoehe>" & sbaumhoehe & "</Baumhoehe><Bruehmenge>" & sbruehmenge & "</Bruehmenge><Pilzresistent>" & bpilz.ToString.ToLower & "</Pilzresistent><KeineErnte>" & keineernte.ToString.ToLower & "</KeineErnte><Anmerkung>" & System.Security.SecurityElement.Escape(vermerk) & "</Anmerkung></Vegetationsjahr></Vegetationsjahre></vegetationsjahr>"
 
             Dim sReturnValueXml As XmlNode = Nothing
             Dim doc As XmlDocument = New XmlDocument

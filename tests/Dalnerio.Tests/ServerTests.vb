@@ -487,4 +487,15 @@ Public Class ServerTests
         Assert.Contains("Erfolgreich", WiesenabschickenKeineErnte("WAB1", "67-175-1012", "GARVIVO", sTicket, "Leitenacker", 5000, 2026, "", "", "", 3.5, 12.5, False, 0, True, ""))
         Assert.Contains("<Baumhoehe>3.5</Baumhoehe><Bruehmenge>12.5</Bruehmenge>", New garvivo.betriebsheft.XWSNutriExchangeService().getVegetationsjahr(sTicket, 2026).OuterXml)
     End Sub
+
+    ' The vegetation data are sent with a note that holds an ampersand and angle brackets, and the note arrives as written.
+    <Fact>
+    Public Sub VegetationDataWithAnAmpersandInTheNoteAreSent()
+        TestRun.Open()
+        Dim sTicket As String = GetTicketid_user_pass("mitglied-67-175", "Apfelbaum1", "GARVIVO")
+        ' A note of this run's own, so that the one fetched can only be the one sent here.
+        Dim sTag As String = Guid.NewGuid.ToString("N").Substring(0, 8)
+        Assert.Contains("Erfolgreich", Wiesenabschicken("WAB1", "67-175-1012", "GARVIVO", sTicket, "Leitenacker", 5000, 2026, "10.04.2026", "", "01.09.2026", 3.5, 12.5, False, 30, False, "Hagel & Frost <" & sTag & ">"))
+        Assert.Contains("<Anmerkung>Hagel &amp; Frost &lt;" & sTag & "&gt;</Anmerkung>", New garvivo.betriebsheft.XWSNutriExchangeService().getVegetationsjahr(sTicket, 2026).OuterXml)
+    End Sub
 End Class
