@@ -403,13 +403,13 @@ Partial Module DalnerioMod
         Next
         MsgBox("ID: " + leiterID + " / Status: " + aktStatus + " / Typ: " + StatusDetail + " / AufzeichnungenBis: " + AufzeichnungenBis + " / Displayname: " + DisplayName + " / Agrarbetrieb: " + betriebsleiter, MsgBoxStyle.Information, "Abgabedetails")
 
-        If fForms.Contains("frmGlobalGapDrucken") Then
+        If fForms.Contains("frmGlobalGapDrucken") And AufzeichnungenBis <> "" Then
             fGlobalGapDrucken.dtFilterBis.Value = AufzeichnungenBis
             fGlobalGapDrucken.dtkontrolldatum.Value = AufzeichnungenBis
         End If
 
 
-        If Now.Month > 9 Then
+        If Now.Month > 9 And AufzeichnungenBis <> "" Then
             dNeuVog = DateAdd(DateInterval.Day, 1, CDate(AufzeichnungenBis))
             '*** Fenster Cockpit umstellen !!! , hier kein Zugriff natürlich
             If fForms.Contains("frmGlobalGapDrucken") Then

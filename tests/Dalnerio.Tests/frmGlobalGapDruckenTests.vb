@@ -673,6 +673,23 @@ Public Class frmGlobalGapDruckenTests
         Assert.Equal(2, Split(sSent, """Bewaesserungstyp""").Length)
     End Sub
 
+    ' VOG: irrigation systems are sent, and the submission the association reports back without a records-until
+    ' date ends the send as done.
+    <Fact>
+    Public Sub IrrigationSystemsSentAreReportedBackWithoutARecordsUntilDate()
+        Mitglied("VOG")
+        conn.Execute("UPDATE Wiesen SET Grundstuecksnr = 'G1'")
+        conn.Execute("INSERT INTO dwlwiesen (Code, UUID) VALUES ('G1', 'a0000000-0067-0175-0001-000000000001')")
+        conn.Execute("INSERT INTO Beregnungsanlagen (BewaesserungsanlageID, Name, AnlageUUID, GueltigAbErnte, Tropfbewaesserung, TropfAnzahlDuesen, Aktiv) VALUES ('BA1', 'Tropf', 'W1', 2026, 'Tropfbewaesserung', 4, -1)")
+        conn.Execute("INSERT INTO BeregnungsanlagenWiesenabschnitte (Code, WiesenabschnittCode) VALUES ('BA1', 'WAB1')")
+        Using d As New Dialogs, f As frmGlobalGapDrucken = Open()
+            ChooseCode(f.cboAbgabetyp, "3")
+            Senden(f, False)
+            Assert.Contains(d.Seen, Function(s) s.Contains("AufzeichnungenBis:  /"))
+            Assert.Contains(d.Seen, Function(s) s.Contains("Abgabe der Pflanzenschutzdaten des digitalen Betriebsheftes erfolgreich abgeschlossen"))
+        End Using
+    End Sub
+
     ' GARVIVO: the whole send warns of the dose above the product's maximum per hectare with the amount
     ' the section got (all 1 kg: 0,2 kg/hl on its 5 hl).
     <Fact>
