@@ -271,6 +271,12 @@ Partial Module DalnerioMod
         xdoc2.LoadXml(xmlResponse)
 
         For Each ch2 As XmlNode In xdoc2.SelectNodes("List/Data/Object/Fields")
+            geraetID = ""
+            geraetbezeichnung = ""
+            geraetAktiv = True
+            geraetkuerzel = ""
+            geraeteartCode = ""
+            rnr = ""
             For Each ch3 In ch2.ChildNodes
                 Select Case ch3.Attributes("Name").Value
                     Case "Code"

@@ -458,6 +458,25 @@ Public Class ServerTests
         Assert.Equal("-1 0", Scalar("SELECT group_concat(Aktiv, ' ') FROM (SELECT Aktiv FROM dwlGeraete WHERE Code LIKE '" & sCode & "%' ORDER BY Code)"))
     End Sub
 
+    ' Geräte empfangen (VOG): a device the farm reported itself, listed after one the association has locked, is received active.
+    <Fact>
+    Public Sub DeviceReportedAfterALockedOneIsReceivedActive()
+        TestRun.Open()
+        Farm("VOG")
+        Dim sCode As String = "V-" & Guid.NewGuid.ToString("N").Substring(0, 8)
+        Geraet_Senden_VOG("mitglied-67-175", "Apfelbaum1", "{""Fields"": {""Code"": """ & sCode & "1"", ""Geraeteart"": ""4"", ""Name"": ""Sprüher"", ""Rahmennummer"": ""R-7"", ""Gesperrt"": ""1""}}", False, False, sCode & "1")
+        conn.Execute("INSERT INTO Maschinen (Code, Aktiv, Bezeichnung, Geraeteartcode, VerbandCode, Kennzeichen, Fahrgestellnummer) VALUES ('M1', -1, 'Sprüher Lipco', '4', '" & sCode & "2', 'BZ 1', 'R-77')")
+        Using d As New Dialogs, f As New frmMaschinen
+            f.Show()
+            f.tabMain.SelectedTab = f.tabOnlineSenden
+            Pick(f.cboBetrieb, "B1")
+            Pick(f.cboGeraetAuswahl, "M1")
+            f.cmdSendGeraet.PerformClick()
+            f.cmdDownloadGeraete.PerformClick()
+        End Using
+        Assert.Equal("0 -1", Scalar("SELECT group_concat(Aktiv, ' ') FROM (SELECT Aktiv FROM dwlGeraete WHERE Code LIKE '" & sCode & "%' ORDER BY Code)"))
+    End Sub
+
     ' Geräte empfangen (cooperative): a device without a chassis number is stored without one, and
     ' without Aktiv inactive, whatever the device before it had.
     <Fact>
