@@ -55,8 +55,8 @@ Partial Module DalnerioMod
 
         If (Not rs.EOF And Not rs.BOF) Then
             While (Not rs.EOF)
-                ' The callee first deletes this booking's machine rows, so every booking returned
-                ' here loses its current machines.
+                ' The callee replaces this booking's machine rows only when its type has a default
+                ' machine; otherwise the booking keeps its machines.
                 InsertGeraetCodeAustausch(rs.Fields("buchungsnr").Value, rs.Fields("Wirtschaftsjahr").Value, rs.Fields("BuchungsartCode").Value, bcode)
                 rs.MoveNext()
             End While
@@ -195,11 +195,6 @@ Partial Module DalnerioMod
         Dim bez As String = ""
         Dim sSQL As String = ""
 
-        ' The delete runs before the type check, so any other type, or a missing default machine,
-        ' leaves the booking with no machine rows. GeraeteCode and Maschine stay unchanged in that
-        ' case.
-        conn.Execute("Delete from buchungmaschinen where wirtschaftsjahr = " & wnr & " and buchungsnr = " & sCode)
-
         If sArtCode = "2" Then
 
             If bcode <> "0" Then ' filter für testbetrieb
@@ -226,6 +221,7 @@ Partial Module DalnerioMod
             End If
             rs.Close()
             If smcode <> "" Then
+                conn.Execute("Delete from buchungmaschinen where wirtschaftsjahr = " & wnr & " and buchungsnr = " & sCode)
                 ' CursorType 2 (adOpenDynamic) is opened over the whole table only to append one
                 ' row.
                 rs.Open("select * from buchungmaschinen", conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockPessimistic)
@@ -273,6 +269,7 @@ Partial Module DalnerioMod
                 End If
                 rs.Close()
                 If smcode <> "" Then
+                    conn.Execute("Delete from buchungmaschinen where wirtschaftsjahr = " & wnr & " and buchungsnr = " & sCode)
                     rs.Open("select * from buchungmaschinen", conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockPessimistic)
                     rs.AddNew()
                     rs.Fields("code").Value = CreateGUID()
@@ -315,6 +312,7 @@ Partial Module DalnerioMod
                     End If
                     rs.Close()
                     If smcode <> "" Then
+                        conn.Execute("Delete from buchungmaschinen where wirtschaftsjahr = " & wnr & " and buchungsnr = " & sCode)
                         rs.Open("select * from buchungmaschinen", conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockPessimistic)
                         rs.AddNew()
                         rs.Fields("code").Value = CreateGUID()
@@ -335,7 +333,7 @@ Partial Module DalnerioMod
                         rs.Close()
                     End If
                 Else
-                    ' Same steps as type "2", with default 'Di'. Other types end after the delete.
+                    ' Same steps as type "2", with default 'Di'. Other types keep their machines.
                     If sArtCode = "8" Then
                         If bcode <> "0" Then ' filter für testbetrieb
                             sSQL = "SELECT Maschinen.Code, Maschinen.Bezeichnung, dwlGeraeteart.Geraeteart, Maschinen.Geraeteartcode, maschinen.betriebcode"
@@ -356,6 +354,7 @@ Partial Module DalnerioMod
                         End If
                         rs.Close()
                         If smcode <> "" Then
+                            conn.Execute("Delete from buchungmaschinen where wirtschaftsjahr = " & wnr & " and buchungsnr = " & sCode)
                             rs.Open("select * from buchungmaschinen", conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockPessimistic)
                             rs.AddNew()
                             rs.Fields("code").Value = CreateGUID()

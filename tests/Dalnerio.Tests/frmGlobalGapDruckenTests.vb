@@ -456,6 +456,19 @@ Public Class frmGlobalGapDruckenTests
         End Using
     End Sub
 
+    ' With no standard machine for its type, a booking keeps the machine it has.
+    <Fact>
+    Public Sub DeviceExchangeKeepsTheMachineWhenThereIsNoStandardMachine()
+        Spritzungen()
+        conn.Execute("INSERT INTO dwlGeraeteart (Code, Geraeteart) VALUES ('4', 'Sprühgerät')")
+        conn.Execute("INSERT INTO Maschinen (Code, Aktiv, Bezeichnung, Geraeteartcode, VerbandCode) VALUES ('MA1', -1, 'Sprüher alt', '4', 'G-1')")
+        conn.Execute("INSERT INTO BuchungMaschinen (Code, Buchungsnr, Wirtschaftsjahr, Maschinencode) VALUES ('BMA1', 1, 2026, 'MA1')")
+        Using d As New Dialogs, f As frmGlobalGapDrucken = Open()
+            f.AustauschMaschinenInBuchungToolStripMenuItem.PerformClick()
+            Assert.Equal("MA1", Scalar("SELECT Maschinencode FROM BuchungMaschinen WHERE Buchungsnr = 1"))
+        End Using
+    End Sub
+
     <Fact>
     Public Sub AllButtonsAreEnabledAndHiddenOptionsShown()
         Spritzungen()
