@@ -190,6 +190,8 @@ Partial Module DalnerioMod
             dosflachen_emp = ""
             dosvolumen_emp = ""
             dospflanze_emp = ""
+            greg = Nothing
+            sgruppetext = ""
             For Each ncontent In nOuterNode.ChildNodes
                 For Each nInnerNode In ncontent.ChildNodes
                     value = nInnerNode.Attributes("Name").Value

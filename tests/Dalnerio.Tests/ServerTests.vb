@@ -184,6 +184,43 @@ Public Class ServerTests
         Assert.Equal("1", Scalar("SELECT Mittelart FROM Mittel WHERE Bezeichnung = 'Cupro Blau'"))
     End Sub
 
+    ''' <summary>Runs DalnerioMod's download job sJob with args while a list server of the test's own
+    ''' answers its request with the list sXml.</summary>
+    Private Shared Sub Herunterladen(ByVal sXml As String, ByVal sJob As String, ByVal ParamArray args() As Object)
+        Dim p As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        p.Start()
+        Dim sUrl As String = "http://127.0.0.1:" & CType(p.LocalEndpoint, Net.IPEndPoint).Port & "/"
+        p.Stop()
+        Dim sAlt As Object = sAwsUrl
+        Using l As New Net.HttpListener
+            l.Prefixes.Add(sUrl)
+            l.Start()
+            l.BeginGetContext(Sub(ar)
+                                  Dim c As Net.HttpListenerContext = l.EndGetContext(ar)
+                                  Dim b() As Byte = Text.Encoding.UTF8.GetBytes("<List><Data>" & sXml & "</Data></List>")
+                                  c.Response.OutputStream.Write(b, 0, b.Length)
+                                  c.Response.Close()
+                              End Sub, Nothing)
+            sAwsUrl = sUrl & "?"
+            Try
+                GetType(frmMain).Assembly.GetType("Dalnerio.DalnerioMod").GetMethod(sJob, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).Invoke(Nothing, args)
+            Finally
+                sAwsUrl = sAlt
+            End Try
+        End Using
+    End Sub
+
+    ' A fertiliser without group text and change date, after one with them, takes neither over.
+    <Fact>
+    Public Sub FertiliserWithoutGroupTextIsNotClassedAsTheOneBefore()
+        TestRun.Open()
+        Herunterladen("<Object><Fields><Field Name=""Code"">4801</Field><Field Name=""DisplayName"">Fertimix</Field><Field Name=""LetzteAenderungSBR"">2026-01-10</Field><Field Name=""GruppenText"">Fertigation</Field></Fields></Object>" &
+                      "<Object><Fields><Field Name=""Code"">4802</Field><Field Name=""DisplayName"">Kompost</Field></Fields></Object>", "getDuenger", "u", "p", "method=qsduengemittel", False)
+        Assert.Equal("3", Scalar("SELECT DuengerArtCode FROM dwlpositivlisteDuenger WHERE Handelsname = 'Fertimix'"))
+        Assert.Equal("", Scalar("SELECT DuengerArtCode FROM dwlpositivlisteDuenger WHERE Handelsname = 'Kompost'") & "")
+        Assert.NotEqual(Scalar("SELECT last_change FROM duengemittel WHERE Handelsname = 'Fertimix'"), Scalar("SELECT last_change FROM duengemittel WHERE Handelsname = 'Kompost'"))
+    End Sub
+
     ' The association's master data (menu Stammdaten herunterladen) for a VOG farm: every list it asks for.
     <Fact>
     Public Sub MasterDataOfTheAssociationAreDownloaded()
