@@ -144,7 +144,7 @@ Partial Module DalnerioMod
       End If
       If IstNull(Bienengf) <> "" Then rs.Fields("bienengefaehrlich").Value = IstNull(Bienengf)
       If IstNull(DosierungEinheitCode) <> "" Then rs.Fields("dosierung_einheit_id").Value = IstNull(DosierungEinheitCode)
-      If IstNull(MaxEinsatzBehProJahr) <> "" Then rs.Fields("MaximaleMengeProJahrEinheit").Value = IstNull(MaxEinsatzBehProJahr)
+      If IstNull(MaxEinsatzBehProJahr) <> "" Then rs.Fields("MaximaleMengeProEinsatzEinheit").Value = IstNull(MaxEinsatzBehProJahr)
 
       If IstNull(MaxEinsatzBehProFrucht) <> "" Then rs.Fields("MaximaleMengeProJahrEinheit").Value = IstNullN(MaxEinsatzBehProFrucht)
       rs.Update()

@@ -210,6 +210,16 @@ Public Class ServerTests
         End Using
     End Sub
 
+    ' A product with a maximum unit per use and one per year keeps both.
+    <Fact>
+    Public Sub ProductKeepsItsUnitPerUseBesideItsUnitPerYear()
+        TestRun.Open()
+        Herunterladen("<Object><Fields><Field Name=""Code"">730</Field><Field Name=""DisplayName"">Kumar</Field><Field Name=""MaximaleMengeProEinsatzEinheit"">Dosierungseinheit~9</Field>" &
+                      "<Field Name=""MaximaleMengeProJahrEinheit"">Dosierungseinheit~10</Field></Fields></Object>", "getMittel", "u", "p", "method=qspflanzenschutzmittel", New Dictionary(Of String, String), False)
+        Assert.Equal("9", Scalar("SELECT MaximaleMengeProEinsatzEinheit FROM spritzmittel WHERE Handelsname = 'Kumar'") & "")
+        Assert.Equal("10", Scalar("SELECT MaximaleMengeProJahrEinheit FROM spritzmittel WHERE Handelsname = 'Kumar'") & "")
+    End Sub
+
     ' A fertiliser without group text and change date, after one with them, takes neither over.
     <Fact>
     Public Sub FertiliserWithoutGroupTextIsNotClassedAsTheOneBefore()
