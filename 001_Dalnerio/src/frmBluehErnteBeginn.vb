@@ -905,7 +905,7 @@ Public Class frmBluehErnteBeginn
         Dim mymark As Integer
         iRow = 0
         mymark = grdBluehErnte.Rows.Count - 1
-        If MsgBox("Sind Sie sicher, dass Sie die ausgewählten Wiesenabschnitte löschen wollen ?", MsgBoxStyle.OkOnly, "Wiesenabschnitte löschen") = MsgBoxResult.Ok Then
+        If MsgBox("Sind Sie sicher, dass Sie die ausgewählten Wiesenabschnitte löschen wollen ?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Wiesenabschnitte löschen") = MsgBoxResult.Yes Then
             For iRow = 1 To mymark
                 If Me.grdBluehErnte.Rows(iRow).Selected = True Then
                     ' Deletes by record code alone, without a crop year condition.

@@ -235,7 +235,6 @@ Public Class frmBluehErnteBeginnTests
             Dim r As Integer = Enumerable.Range(1, 3).First(Function(i) f.grdBluehErnte(i, 1) = "WAB2")
             ClickCell(f.grdBluehErnte, r, 9)
             Assert.Equal("WAB1=|WAB3=", Column("Bluehbeginn"))
-            d.Answer = DialogResult.OK
             Mark(f, "WAB3")
             f.cmdMarkDelete.PerformClick()
             Assert.Equal("WAB1=", Column("Bluehbeginn"))
@@ -244,6 +243,21 @@ Public Class frmBluehErnteBeginnTests
             Assert.Equal(0L, TestRun.Scalar("SELECT COUNT(*) FROM BluehErnteBeginn WHERE Wirtschaftsjahr = 2026"))
             Assert.Equal(1L, TestRun.Scalar("SELECT COUNT(*) FROM BluehErnteBeginn"))
             Assert.Equal(1, f.grdBluehErnte.Rows.Count)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub MarkedRowsStayWhenTheDeletionIsRefused()
+        TestRun.Open()
+        Sections()
+        Entry("E1", "WAB1")
+        Entry("E2", "WAB2")
+        Using d As New Dialogs With {.Answer = DialogResult.No}, f As frmBluehErnteBeginn = Open()
+            Mark(f, "WAB1")
+            f.cmdMarkDelete.PerformClick()
+            Assert.Contains("löschen wollen", d.Seen.Single)
+            Assert.Equal("WAB1|WAB2", Shown(f))
+            Assert.Equal(2L, TestRun.Scalar("SELECT COUNT(*) FROM BluehErnteBeginn"))
         End Using
     End Sub
 
