@@ -645,9 +645,7 @@ Public Class frmBluehErnteBeginn
         End If
         iRow = 0
         mymark = grdBluehErnte.Rows.Count - 1
-        ' OkOnly offers just one button, so the question cannot be declined and the loop always
-        ' runs.
-        If MsgBox("Sind Sie sicher, dass Sie den Erntebeginn für die ausgewählten Wiesenabschnitte ändern wollen ?", MsgBoxStyle.OkOnly, "Wiesenabschnitte ändern") = MsgBoxResult.Ok Then
+        If MsgBox("Sind Sie sicher, dass Sie den Erntebeginn für die ausgewählten Wiesenabschnitte ändern wollen ?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Wiesenabschnitte ändern") = MsgBoxResult.Yes Then
             For iRow = 1 To mymark
                 ' Only marked rows change, and rows with no stored record are skipped. The date is
                 ' written as the text that was typed.
@@ -678,7 +676,7 @@ Public Class frmBluehErnteBeginn
         End If
         iRow = 0
         mymark = grdBluehErnte.Rows.Count - 1
-        If MsgBox("Sind Sie sicher, dass Sie den Blühbeginn für die ausgewählten Wiesenabschnitte ändern wollen ?", MsgBoxStyle.OkOnly, "Wiesenabschnitte ändern") = MsgBoxResult.Ok Then
+        If MsgBox("Sind Sie sicher, dass Sie den Blühbeginn für die ausgewählten Wiesenabschnitte ändern wollen ?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Wiesenabschnitte ändern") = MsgBoxResult.Yes Then
             For iRow = 1 To mymark
                 If Me.grdBluehErnte.Rows(iRow).Selected = True Then
                     rsblueh.Open("Select * from blueherntebeginn where wirtschaftsjahr =" & nWirtschaftsJahr & " and Code = '" & SqlText(grdBluehErnte(iRow, 0)) & "'", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
@@ -948,7 +946,7 @@ Public Class frmBluehErnteBeginn
         End If
         iRow = 0
         mymark = grdBluehErnte.Rows.Count - 1
-        If MsgBox("Sind Sie sicher, dass Sie das Blühende für die ausgewählten Wiesenabschnitte ändern wollen ?", MsgBoxStyle.OkOnly, "Wiesenabschnitte ändern") = MsgBoxResult.Ok Then
+        If MsgBox("Sind Sie sicher, dass Sie das Blühende für die ausgewählten Wiesenabschnitte ändern wollen ?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Wiesenabschnitte ändern") = MsgBoxResult.Yes Then
             For iRow = 1 To mymark
                 If Me.grdBluehErnte.Rows(iRow).Selected = True Then
                     rsblueh.Open("Select * from blueherntebeginn where wirtschaftsjahr =" & nWirtschaftsJahr & " and Code = '" & SqlText(grdBluehErnte(iRow, 0)) & "'", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)

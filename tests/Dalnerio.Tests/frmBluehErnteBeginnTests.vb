@@ -130,7 +130,7 @@ Public Class frmBluehErnteBeginnTests
         Entry("E1", "WAB1")
         Entry("E2", "WAB2")
         Entry("E3", "WAB3")
-        Using d As New Dialogs With {.Answer = DialogResult.OK}, f As frmBluehErnteBeginn = Open()
+        Using d As New Dialogs, f As frmBluehErnteBeginn = Open()
             Mark(f, "WAB1")
             Mark(f, "WAB3")
             f.txtBlueh.Text = "11.04.2026"
@@ -151,12 +151,32 @@ Public Class frmBluehErnteBeginnTests
     End Sub
 
     <Fact>
+    Public Sub DatesStayWhenTheChangeIsRefused()
+        TestRun.Open()
+        Sections()
+        Entry("E1", "WAB1")
+        Using d As New Dialogs With {.Answer = DialogResult.No}, f As frmBluehErnteBeginn = Open()
+            Mark(f, "WAB1")
+            f.txtBlueh.Text = "11.04.2026"
+            f.cmdSetBlueh.PerformClick()
+            Mark(f, "WAB1")
+            f.txtbluehende.Text = "22.04.2026"
+            f.cmdSetBluehEnde.PerformClick()
+            Mark(f, "WAB1")
+            f.txtErntebeginn.Text = "02.09.2026"
+            f.cmdSetErnte.PerformClick()
+            Assert.Equal(3, d.Seen.Count)
+            Assert.Equal("WAB1=|20.04.2026|01.09.2026", Column("Bluehbeginn || '|' || Bluehende || '|' || Erntebeginn"))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub AllAreMarkedAndUnmarked()
         TestRun.Open()
         Sections()
         Entry("E1", "WAB1")
         Entry("E2", "WAB2")
-        Using d As New Dialogs With {.Answer = DialogResult.OK}, f As frmBluehErnteBeginn = Open()
+        Using d As New Dialogs, f As frmBluehErnteBeginn = Open()
             f.cmdSelectAll.PerformClick()
             f.txtBlueh.Text = "11.04.2026"
             f.cmdSetBlueh.PerformClick()
