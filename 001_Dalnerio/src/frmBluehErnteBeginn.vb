@@ -396,7 +396,7 @@ Public Class frmBluehErnteBeginn
                 If grdBluehErnte.Col = 5 Then
                     rsBluehErnte.Fields("schaetzung").Value = IstNull(grdBluehErnte(Me.grdBluehErnte.Row, 5))
                     rsfind.Open("select flaeche from wiesenabschnitte where code ='" & SqlText(grdBluehErnte(Me.grdBluehErnte.Row, 1)) & "'", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
-                    If rsBluehErnte.EOF = False And rsBluehErnte.BOF = False Then
+                    If rsfind.EOF = False And rsfind.BOF = False Then
                         sglFlaeche = IstNullN(rsfind.Fields("flaeche").Value)
                     End If
                     rsfind.Close()
@@ -409,7 +409,7 @@ Public Class frmBluehErnteBeginn
                 If grdBluehErnte.Col = 6 Then
                     rsBluehErnte.Fields("schaetzungeff").Value = IstNull(grdBluehErnte(Me.grdBluehErnte.Row, 6))
                     rsfind.Open("select flaeche from wiesenabschnitte where code ='" & SqlText(grdBluehErnte(Me.grdBluehErnte.Row, 1)) & "'", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
-                    If rsBluehErnte.EOF = False And rsBluehErnte.BOF = False Then
+                    If rsfind.EOF = False And rsfind.BOF = False Then
                         sglFlaeche = IstNullN(rsfind.Fields("flaeche").Value)
                     End If
                     rsfind.Close()

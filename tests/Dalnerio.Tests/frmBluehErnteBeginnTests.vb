@@ -97,6 +97,19 @@ Public Class frmBluehErnteBeginnTests
     End Sub
 
     <Fact>
+    Public Sub EstimateOfASectionDeletedMeanwhileIsStoredWithoutArea()
+        TestRun.Open()
+        Sections()
+        Entry("E1", "WAB1")
+        Using d As New Dialogs, f As frmBluehErnteBeginn = Open()
+            conn.Execute("DELETE FROM Wiesenabschnitte WHERE Code = 'WAB1'")
+            TypeCell(f.grdBluehErnte, 1, 5, "12")
+            Assert.Equal("WAB1=12", Column("Schaetzung"))
+            Assert.Equal("WAB1=0,00", Column("SchaetzungEff"))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub SectionTypedTwiceIsRefused()
         TestRun.Open()
         Sections()
