@@ -611,8 +611,10 @@ Public Class frmBluehErnteBeginn
                 ' not just marked ones. The cell is cleared first so its now empty content is what
                 ' gets written.
                 grdBluehErnte.Clear(ClearFlags.Content, iRow, 4)
-                rstemp.Fields("erntebeginn").Value = IstNull(grdBluehErnte(iRow, 4))
-                rstemp.Update()
+                If rstemp.EOF = False And rstemp.BOF = False Then
+                    rstemp.Fields("erntebeginn").Value = IstNull(grdBluehErnte(iRow, 4))
+                    rstemp.Update()
+                End If
                 rstemp.Close()
             Next iRow
         End If
@@ -626,8 +628,10 @@ Public Class frmBluehErnteBeginn
             For iRow = 1 To Me.grdBluehErnte.Rows.Count - 1
                 rstemp.Open("SELECT * FROM blueherntebeginn WHERE wirtschaftsjahr = " & nWirtschaftsJahr & " and Code ='" & SqlText(grdBluehErnte(iRow, 0)) & "'", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
                 grdBluehErnte.Clear(ClearFlags.Content, iRow, 2)
-                rstemp.Fields("bluehbeginn").Value = IstNull(grdBluehErnte(iRow, 2))
-                rstemp.Update()
+                If rstemp.EOF = False And rstemp.BOF = False Then
+                    rstemp.Fields("bluehbeginn").Value = IstNull(grdBluehErnte(iRow, 2))
+                    rstemp.Update()
+                End If
                 rstemp.Close()
             Next iRow
         End If
@@ -813,8 +817,10 @@ Public Class frmBluehErnteBeginn
             For iRow = 1 To Me.grdBluehErnte.Rows.Count - 1
                 rstemp.Open("SELECT * FROM blueherntebeginn WHERE wirtschaftsjahr = " & nWirtschaftsJahr & " and Code ='" & SqlText(grdBluehErnte(iRow, 0)) & "'", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
                 grdBluehErnte.Clear(ClearFlags.Content, iRow, 5)
-                rstemp.Fields("schaetzung").Value = IstNull(grdBluehErnte(iRow, 5))
-                rstemp.Update()
+                If rstemp.EOF = False And rstemp.BOF = False Then
+                    rstemp.Fields("schaetzung").Value = IstNull(grdBluehErnte(iRow, 5))
+                    rstemp.Update()
+                End If
                 rstemp.Close()
             Next iRow
         End If
@@ -828,8 +834,10 @@ Public Class frmBluehErnteBeginn
             For iRow = 1 To Me.grdBluehErnte.Rows.Count - 1
                 rstemp.Open("SELECT * FROM blueherntebeginn WHERE wirtschaftsjahr = " & nWirtschaftsJahr & " and Code ='" & SqlText(grdBluehErnte(iRow, 0)) & "'", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
                 grdBluehErnte.Clear(ClearFlags.Content, iRow, 6)
-                rstemp.Fields("schaetzungeff").Value = IstNull(grdBluehErnte(iRow, 6))
-                rstemp.Update()
+                If rstemp.EOF = False And rstemp.BOF = False Then
+                    rstemp.Fields("schaetzungeff").Value = IstNull(grdBluehErnte(iRow, 6))
+                    rstemp.Update()
+                End If
                 rstemp.Close()
             Next iRow
         End If
@@ -927,8 +935,10 @@ Public Class frmBluehErnteBeginn
             For iRow = 1 To Me.grdBluehErnte.Rows.Count - 1
                 rstemp.Open("SELECT * FROM blueherntebeginn WHERE wirtschaftsjahr = " & nWirtschaftsJahr & " and Code ='" & SqlText(grdBluehErnte(iRow, 0)) & "'", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
                 grdBluehErnte.Clear(ClearFlags.Content, iRow, 3)
-                rstemp.Fields("bluehende").Value = IstNull(grdBluehErnte(iRow, 3))
-                rstemp.Update()
+                If rstemp.EOF = False And rstemp.BOF = False Then
+                    rstemp.Fields("bluehende").Value = IstNull(grdBluehErnte(iRow, 3))
+                    rstemp.Update()
+                End If
                 rstemp.Close()
             Next iRow
         End If

@@ -280,6 +280,23 @@ Public Class frmBluehErnteBeginnTests
     End Sub
 
     <Fact>
+    Public Sub ColumnsAreDeletedBesideANewRowWithoutSection()
+        TestRun.Open()
+        Sections()
+        Entry("E1", "WAB1", "10.04.2026", "30")
+        Using d As New Dialogs, f As frmBluehErnteBeginn = Open()
+            f.cmdAddRow.PerformClick()
+            f.cmdDeleteBlueh.PerformClick()
+            f.cmdDeleteBluehende.PerformClick()
+            f.cmdDeleteErnte.PerformClick()
+            f.cmdDeleteSchaetzung.PerformClick()
+            f.cmdDeleteschaetzungeff.PerformClick()
+            Assert.Equal("WAB1=", Column("ifnull(Bluehbeginn, '') || ifnull(Bluehende, '') || ifnull(Erntebeginn, '') || ifnull(Schaetzung, '') || ifnull(SchaetzungEff, '')"))
+            Assert.Equal(2, f.grdBluehErnte.Rows.Count - 1)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub MarkedRowsStayWhenTheDeletionIsRefused()
         TestRun.Open()
         Sections()
