@@ -221,9 +221,7 @@ Partial Public Class frmBuchungen
             strselection = strselection & " Wiesen ON Wiesenabschnitte.WiesenCode = Wiesen.Code) INNER JOIN"
             strselection = strselection & " Sorten ON Wiesenabschnitte.SortenCode = Sorten.Code)"
 
-            ' The report filters by nWirtschaftsJahr, while the existence check above uses the
-            ' year typed into txtWirtschaftsjahr.
-            strselection = strselection & " WHERE (Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (Buchung.Buchungsnr = " & nBuchungsNr & ")"
+            strselection = strselection & " WHERE (Buchung.Wirtschaftsjahr = " & nJahr & ") AND (Buchung.Buchungsnr = " & nBuchungsNr & ")"
             Dim rdr As OleDb.OleDbDataReader = Nothing
             Try
                 rdr = GetDaten(strselection)
@@ -266,7 +264,7 @@ Partial Public Class frmBuchungen
             strselection = strselection & " Wiesen ON Wiesenabschnitte.WiesenCode = Wiesen.Code) INNER JOIN"
             strselection = strselection & " Sorten ON Wiesenabschnitte.SortenCode = Sorten.Code)"
 
-            strselection = strselection & " WHERE (Buchung.Wirtschaftsjahr = " & nWirtschaftsJahr & ") AND (Buchung.Buchungsnr = " & nBuchungsNr & ")"
+            strselection = strselection & " WHERE (Buchung.Wirtschaftsjahr = " & nJahr & ") AND (Buchung.Buchungsnr = " & nBuchungsNr & ")"
             Dim rdr As OleDb.OleDbDataReader = Nothing
             Try
                 rdr = GetDaten(strselection)

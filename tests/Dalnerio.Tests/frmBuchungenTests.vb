@@ -549,6 +549,20 @@ Public Class frmBuchungenTests
     End Sub
 
     <Fact>
+    Public Sub PlantProtectionInstructionOfABookingOfAnotherYearPrintsThatBooking()
+        Stammdaten()
+        Buchung(1, "2", Now.Date, "WA2", "M1")
+        conn.Execute("INSERT INTO Buchung (Code, Buchungsnr, Wirtschaftsjahr, Buchungsdatum, BuchungsartCode, Konzentration, Ausbringungcode, Gap) VALUES ('A1', 1, 2025, '2025-06-01 00:00:00', '2', 1, 'A1', 0)")
+        conn.Execute("INSERT INTO BuchungWiesenabschnitte (Code, Buchungsnr, Wirtschaftsjahr, WiesenabschnittCode, Flaeche, Herbizidflaeche, hl, Zeile) VALUES ('AW1', 1, 2025, 'WA1', 5000, 1000, 8, 1)")
+        conn.Execute("INSERT INTO BuchungMittel (Code, Buchungsnr, Wirtschaftsjahr, Mittelcode, Menge, Menge_hl, Einheit, Zeile) VALUES ('AM1', 1, 2025, 'M1', 0.4, 0.05, 'kg', 1)")
+        Using d As New Dialogs, b As frmBuchungen = Open()
+            b.LoadBuchung(1, 2025)
+            b.ToolStripMenuItem6.PerformClick()
+            Assert.Contains("Field Wiesenname = Oberfeld (Text)", Report("Pflanweisung_VOG"))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub BookingListPrintsTheListedBookingsWithTheirFieldsOnly()
         Stammdaten()
         Using d As New Dialogs, b As frmBuchungen = NeueBuchung()
