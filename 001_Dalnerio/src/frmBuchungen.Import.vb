@@ -139,7 +139,7 @@ Partial Public Class frmBuchungen
 
                         blueherntebegin.Fields("Code").Value = CreateGUID()
                         blueherntebegin.Fields("wirtschaftsjahr").Value = CDbl(IstNull(rs2.Fields("wirtschaftsjahr").Value))
-                        blueherntebegin.Fields("wiesenabschnittcode").Value = IstNullB(rs2.Fields("wiesenabschnittcode").Value)
+                        blueherntebegin.Fields("wiesenabschnittcode").Value = IstNull(rs2.Fields("wiesenabschnittcode").Value)
                         blueherntebegin.Fields("bluehbeginn").Value = IstNullD(rs2.Fields("bluehbeginn").Value)
                         blueherntebegin.Fields("bluehende").Value = IstNullD(rs2.Fields("bluehende").Value)
                         blueherntebegin.Fields("erntebeginn").Value = IstNullD(rs2.Fields("erntebeginn").Value)

@@ -842,6 +842,20 @@ Public Class frmBuchungenTests
     End Sub
 
     <Fact>
+    Public Sub ImportingAHarvestBeginWithoutSectionTwiceKeepsOneRow()
+        Stammdaten()
+        conn.Execute("INSERT INTO BluehErnteBeginn (Code, Wirtschaftsjahr, WiesenabschnittCode, Erntebeginn) VALUES ('BE1', 2026, '', '01.09.2026')")
+        Importquelle("BluehErnteBeginn")
+        Using d As New Dialogs, b As frmBuchungen = Open()
+            For i As Integer = 1 To 2
+                PickFile(b.openfile, Path.Combine(sRun, "c:", "Programme", "Alvara", "Import", "dalnerio.mdb"))
+                b.ImportBuchungenAbgabeDatumVon.PerformClick()
+            Next
+            Assert.Equal(1L, CLng(TestRun.Scalar("SELECT COUNT(*) FROM BluehErnteBeginn")))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ImportGivesABookingWithoutSprayerNoDeviceCodeOfTheBookingBefore()
         Stammdaten()
         Buchung(1, "2", Now.Date.AddDays(-2))
