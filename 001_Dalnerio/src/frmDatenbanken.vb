@@ -81,8 +81,8 @@ Public Class frmDatenbanken
         System.IO.File.Copy(sAppPath & "\Dalnerio.mdb", sAppPath & "\backup\Dalneriobackup.mdb")
         If strSelectDBName = "" Then
             MsgBox("Da keine bestehende Datenbank markiert wurde, wird die Standarddatenbank als Quelle genommen!", MsgBoxStyle.Information, "Datenbankauswahl")
-            ' This points at the snapshot made just above, so with no selection the source is
-            ' always a fresh copy of Dalnerio.mdb taken during this click.
+            ' This is the empty template database kept in backup, not the snapshot made just
+            ' above; the steps below add the settings, activities and checked rows to its copy.
             sQuellDb = "\backup\Dalnerio.mdb"
         Else
             ' The text in column 1 is the ini section name, which is also the file base name. A
