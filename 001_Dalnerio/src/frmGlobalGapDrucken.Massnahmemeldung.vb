@@ -768,10 +768,10 @@ Partial Public Class frmGlobalGapDrucken
 
             If verband = "VOG" Then
 
-                ' Runs whether or not products were found. An empty list reaches Mid with length
-                ' -1, which throws, so a VOG herbicide record needs at least one product in the
-                ' Mittel list.
-                mArrB = Mid(mArrB, 1, mArrB.Length - 1)
+                ' Runs whether or not products were found. Only a filled list has a trailing comma
+                ' to cut, so a record whose products all went to mArr (foliar fertiliser, Mittelart
+                ' 5 to 7) gets an empty Mittel list.
+                If mArrB <> "" Then mArrB = Mid(mArrB, 1, mArrB.Length - 1)
                 mArrB = """Mittel"": { ""Data"" : [" & mArrB & "]}"
 
             End If
