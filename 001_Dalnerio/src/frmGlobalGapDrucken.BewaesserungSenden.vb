@@ -10,7 +10,7 @@ Partial Public Class frmGlobalGapDrucken
     Inherits System.Windows.Forms.Form
 
     Private Sub MaschinenVBCodeNachtragen()
-        Dim nautoincr As Integer
+        Dim nautoincr As Long
         Dim rstMaschinen As New ADODB.Recordset
         Dim rst As ADODB.Recordset
         Dim sQuery As String
