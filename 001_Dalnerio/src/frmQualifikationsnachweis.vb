@@ -384,9 +384,9 @@ Partial Public Class frmQualifikationsnachweis
 
         For nCnt = 1 To grdweiterbildung.Rows.Count - 1
 
-            ' Saving stops at the first row whose Schulung column is empty. This skips the
-            ' trailing blank row, but it also drops every row below an empty Schulung.
-            If IstNull(grdweiterbildung(nCnt, 3)) = "" Then Exit For
+            ' A row whose Schulung column is empty is skipped, such as the trailing blank row;
+            ' the rows below it are still saved.
+            If IstNull(grdweiterbildung(nCnt, 3)) = "" Then Continue For
 
             rsMassnahme.AddNew()
 

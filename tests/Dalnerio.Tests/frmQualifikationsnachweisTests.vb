@@ -75,6 +75,19 @@ Public Class frmQualifikationsnachweisTests
     End Sub
 
     <Fact>
+    Public Sub TrainingAddedBelowTheBlankRowIsSaved()
+        TestRun.Open()
+        People()
+        Proof("Q1", 2026, "P1", "Huber Max", "B1")
+        Using d As New Dialogs, f As frmQualifikationsnachweis = Open()
+            f.cmdAddMassnahmen.PerformClick()
+            TypeCell(f.grdweiterbildung, 3, 3, "Erste Hilfe")
+            f.cmdSaveMassnahme.PerformClick()
+            Assert.Equal("Kurs Q1|Erste Hilfe", TestRun.Scalar("SELECT group_concat(Schulung, '|') FROM (SELECT * FROM QualifikationsnachweisWeiterbildung ORDER BY Zeile)"))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub TrainingRemovedByItsDeleteCellIsGoneAfterSaving()
         TestRun.Open()
         People()
