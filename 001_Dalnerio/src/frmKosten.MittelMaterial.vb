@@ -150,8 +150,9 @@ Partial Public Class frmKosten
             End If
             oRs.Close()
         End If
-        If e.Col = 3 Then
-            ' Column 4 is divided by the packaging quantity in column 3, e.g. 50 / 25 = 2.
+        If e.Col = 3 And IstNullN(grdMaterialkosten.Item(e.Row, 3)) <> 0 Then
+            ' Column 4 is divided by the packaging quantity in column 3, e.g. 50 / 25 = 2. A zero
+            ' or empty quantity leaves the price as it is.
             grdMaterialkosten.Item(e.Row, 4) = grdMaterialkosten.Item(e.Row, 4) / grdMaterialkosten.Item(e.Row, 3)
         End If
         ' Row 0 is the header row and is never saved.

@@ -98,8 +98,9 @@ Partial Public Class frmKosten
             rs = Nothing
         End If
 
-        If e.Col = 3 Then
+        If e.Col = 3 And IstNullN(grdMittelkosten.Item(e.Row, 3)) <> 0 Then
             ' Runs before the save below, dividing column 4 by column 3, e.g. 20 with 4 gives 5.
+            ' A zero or empty quantity leaves the price as it is.
             grdMittelkosten.Item(e.Row, 4) = grdMittelkosten.Item(e.Row, 4) / grdMittelkosten.Item(e.Row, 3)
         End If
 

@@ -137,6 +137,26 @@ Public Class frmKostenTests
     End Sub
 
     <Fact>
+    Public Sub AZeroOrClearedPackagingLeavesThePriceAsItIs()
+        TestRun.Open()
+        conn.Execute("INSERT INTO Mittel (Code, Bezeichnung, Aktiv) VALUES ('M1', 'Kali 60', -1)")
+        conn.Execute("INSERT INTO Material (Code, Bezeichnung, Aktiv) VALUES ('X1', 'Bindedraht', -1)")
+        Using d As New Dialogs, f As frmKosten = Open()
+            ClickOnTab(f.cmdAddMittel)
+            TypeCell(f.grdMittelkosten, 1, 1, "Kali 60")
+            TypeCell(f.grdMittelkosten, 1, 4, "20")
+            TypeCell(f.grdMittelkosten, 1, 3, "0")
+            Assert.Equal(20.0, TestRun.Scalar("SELECT Preis FROM JahrMittelKosten"))
+            ClickOnTab(f.cmdAddMaterial)
+            TypeCell(f.grdMaterialkosten, 1, 1, "Bindedraht")
+            TypeCell(f.grdMaterialkosten, 1, 4, "20")
+            TypeCell(f.grdMaterialkosten, 1, 3, "4")
+            TypeCell(f.grdMaterialkosten, 1, 3, "")
+            Assert.Equal(5.0, TestRun.Scalar("SELECT Preis FROM JahrMaterialKosten"))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub DeleteRemovesOnlyThisYearsMachineCosts()
         TestRun.Open()
         conn.Execute("INSERT INTO Maschinen (Code, Bezeichnung, Aktiv) VALUES ('M1', 'Traktor', -1)")
