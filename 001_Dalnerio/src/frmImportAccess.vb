@@ -124,7 +124,7 @@ Public Class frmImportAccess
                 End If
                 rs2.Fields("Code").Value = CreateGUID()
                 rs2.Fields("wirtschaftsjahr").Value = IstNull(rs1.Fields("wirtschaftsjahrnr").Value) + 2000
-                rs2.Fields("wiesenabschnittcode").Value = IstNullB(rs1.Fields("parzellnr").Value)
+                rs2.Fields("wiesenabschnittcode").Value = IstNull(rs1.Fields("parzellnr").Value)
                 rs2.Fields("bluehbeginn").Value = IstNullD(rs1.Fields("bluehbeginn").Value)
                 rs2.Fields("erntebeginn").Value = IstNullD(rs1.Fields("erntebeginn").Value)
                 rs2.Update()

@@ -13,7 +13,7 @@ Public Class frmImportAccessTests
         "CREATE TABLE tblMaschinen (Maschinennr text, Bezeichnung text)",
         "CREATE TABLE tblEinkauf_Lieferanten (ID text, Firma text, aktiv bit)",
         "CREATE TABLE tblKulturen (Kulturnr text, aktiv bit, Kulturname text, Code text)",
-        "CREATE TABLE tblLager (x integer)", "CREATE TABLE tbl_Blueh_ernte_beginn (x integer)", "CREATE TABLE tblEinkauf_Lieferschein (x integer)",
+        "CREATE TABLE tblLager (x integer)", "CREATE TABLE tbl_Blueh_ernte_beginn (wirtschaftsjahrnr integer, parzellnr text, bluehbeginn datetime, erntebeginn datetime)", "CREATE TABLE tblEinkauf_Lieferschein (x integer)",
         "CREATE TABLE tblVermarktungsbetriebe (x integer)", "CREATE TABLE tblBetriebe (x integer)", "CREATE TABLE tblMittelArt (x integer)",
         "CREATE TABLE tblWirkstoffgruppe (x integer)", "CREATE TABLE tblWirkstoffe (x integer)", "CREATE TABLE [tblNährstoffe] (x integer)",
         "CREATE TABLE tblMitteleinsatz (Einsatznr integer, Einsatzgrund text)", "CREATE TABLE tblMittel_Einsatzgrund (x integer)",
@@ -74,5 +74,17 @@ Public Class frmImportAccessTests
             Assert.Contains("Doppelte Buchungsnummern: Kontrollieren Sie die Buchungsnr. 3 Wirtschaftsjahr 2026", d.Seen)
         End Using
         Assert.Equal(0L, TestRun.Scalar("SELECT COUNT(*) FROM Lieferanten"))
+    End Sub
+
+    <Fact>
+    Public Sub ABloomRowWithoutParcelImportedTwiceIsKeptOnce()
+        Dim sRun = TestRun.Open()
+        Dim sOld = OldDb(Path.Combine(sRun, "Dalnerio_Daten.mdb"), Tables.Concat({
+            "INSERT INTO tbl_Blueh_ernte_beginn (wirtschaftsjahrnr) VALUES (26)"}).ToArray)
+        Using d As New Dialogs
+            Import(sOld, d)
+            Import(sOld, d)
+        End Using
+        Assert.Equal("2026|", TestRun.Scalar("SELECT group_concat(Wirtschaftsjahr || '|' || WiesenabschnittCode) FROM BluehErnteBeginn"))
     End Sub
 End Class
