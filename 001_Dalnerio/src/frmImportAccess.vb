@@ -663,7 +663,7 @@ Public Class frmImportAccess
                 rs2.Fields("MittelCode").Value = IstNull(rs1.Fields("Mittelnr").Value)
                 rs2.Fields("Mittelart").Value = IstNull(rs1.Fields("Mittelart").Value)
                 rs2.Fields("Preis").Value = CDec(IstNullN(rs1.Fields("Preis").Value))
-                rs2.Fields("Verpackung").Value = CDec(IstNull(rs1.Fields("Verpackung").Value))
+                rs2.Fields("Verpackung").Value = CDec(IstNullN(rs1.Fields("Verpackung").Value))
                 rs2.Fields("Einheit").Value = IstNull(rs1.Fields("Einheit").Value)
                 rs2.Update()
                 rs2.Close()

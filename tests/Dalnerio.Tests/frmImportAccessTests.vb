@@ -20,7 +20,7 @@ Public Class frmImportAccessTests
         "CREATE TABLE tblEinheiten (Einheitennr integer, Bezeichnung text)", "CREATE TABLE tblTatigkeit (x integer)",
         "CREATE TABLE tblWiesenparzellen (x integer)", "CREATE TABLE tblWiesen (x integer)", "CREATE TABLE tblParzellen (x integer)",
         "CREATE TABLE tblMittel (x integer)", "CREATE TABLE [tblMittel_Nährstoffe] (x integer)", "CREATE TABLE tblMittel_Wirkstoffe (x integer)",
-        "CREATE TABLE tblJahr_Daten_Personal (x integer)", "CREATE TABLE tblJahr_Daten_Maschinen (x integer)", "CREATE TABLE tblJahr_Daten_Mittel (x integer)",
+        "CREATE TABLE tblJahr_Daten_Personal (x integer)", "CREATE TABLE tblJahr_Daten_Maschinen (x integer)", "CREATE TABLE tblJahr_Daten_Mittel (WirtschaftsjahrId integer, Mittelnr text, Mittelart text, Preis double, Verpackung double, Einheit text)",
         "CREATE TABLE tblSorten (x integer)", "CREATE TABLE tblKlone (x integer)", "CREATE TABLE tbl_download_Geraeteart (x integer)"}
 
     Private Shared Sub Import(ByVal sOld As String, ByVal d As Dialogs)
@@ -86,5 +86,16 @@ Public Class frmImportAccessTests
             Import(sOld, d)
         End Using
         Assert.Equal("2026|", TestRun.Scalar("SELECT group_concat(Wirtschaftsjahr || '|' || WiesenabschnittCode) FROM BluehErnteBeginn"))
+    End Sub
+
+    <Fact>
+    Public Sub AProductCostWithoutPackagingComesOverWithNone()
+        Dim sRun = TestRun.Open()
+        Dim sOld = OldDb(Path.Combine(sRun, "Dalnerio_Daten.mdb"), Tables.Concat({
+            "INSERT INTO tblJahr_Daten_Mittel (WirtschaftsjahrId, Mittelnr, Preis) VALUES (26, 'M1', 12.5)"}).ToArray)
+        Using d As New Dialogs
+            Import(sOld, d)
+        End Using
+        Assert.Equal("12.5|0.0", TestRun.Scalar("SELECT Preis || '|' || Verpackung FROM JahrMittelKosten WHERE Wirtschaftsjahr = 2026 AND Mittelcode = 'M1'"))
     End Sub
 End Class
