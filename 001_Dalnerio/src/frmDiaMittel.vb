@@ -414,6 +414,7 @@ Public Class frmDiaMittel
         rs.Open("select * from lager where (Lager.Wirtschaftsjahr = " & nJahr & ") and (lager.betriebscode='') and (Lager.mittelnr='" & Replace(mcode, "'", "''") & "')", conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
         If rs.EOF = False And rs.BOF = False Then
             getEndmengeMittel = rs.Fields("endmenge").Value
+            rs.Close()
         Else
             rs.Close()
         End If
