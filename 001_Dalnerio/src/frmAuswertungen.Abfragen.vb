@@ -167,7 +167,8 @@ Partial Public Class frmAuswertungen
 
     ''' <summary>
     ''' Chart data for the delivery notes: the delivered Kg per year and variety, filtered by the
-    ''' variety, field and quality terms and the date range as GetSqlStringLieferscheine.
+    ''' variety and section terms (sSorten), the field and quality terms and the date range as
+    ''' GetSqlStringLieferscheine.
     ''' </summary>
     Private Function GetSqlGrafikLieferscheine(ByVal sSorten As String, ByVal sWiesen As String, ByVal sQualitaet As String) As String
         Dim sSql As String = ""

@@ -120,9 +120,10 @@ Partial Public Class frmAuswertungen
         If grdLieferscheineWiesenab.Rows(1).Selected = True Then sWiesenabschnittsql = "(LieferscheinWiesenabschnitte.WiesenabschnittCode LIKE '%')"
         If grdLieferscheineSorten.Rows(1).Selected = True Then sSortensql = "(Wiesenabschnitte.Sortencode LIKE '%')"
         If grdLieferscheineQuali.Rows(1).Selected = True Then sQualitaetensql = "(Lieferscheine.Qualitaet LIKE '%')"
-        sGrafik = sSortensql
-        ' Only the variety, meadow and quality filters are passed here. The date range is not an
-        ' argument; it sits in dStartdate and dEnddate, set above.
+        sGrafik = sSortensql & " AND " & sWiesenabschnittsql
+        ' The variety and section filters go in together as the first argument, then the meadow and
+        ' quality filters. The date range is not an argument; it sits in dStartdate and dEnddate,
+        ' set above.
         sDaten = GetSqlGrafikLieferscheine(sGrafik, sWiesensql, sQualitaetensql)
         sBitteWarten = "Bitte haben Sie einen Moment Geduld ! " & vbCrLf & "Die Daten für Ihre Auswertung werden gerade bereitgestellt !"
         ' ShowDialog blocks until the wait form closes, so sBitteWarten has to be set first, and
@@ -202,7 +203,7 @@ Partial Public Class frmAuswertungen
         If grdLieferscheineWiesenab.Rows(1).Selected = True Then sWiesenabschnittsql = "(LieferscheinWiesenabschnitte.WiesenabschnittCode LIKE '%')"
         If grdLieferscheineSorten.Rows(1).Selected = True Then sSortensql = "(Wiesenabschnitte.Sortencode LIKE '%')"
         If grdLieferscheineQuali.Rows(1).Selected = True Then sQualitaetensql = "(Lieferscheine.Qualitaet LIKE '%')"
-        sGrafik = sSortensql
+        sGrafik = sSortensql & " AND " & sWiesenabschnittsql
         sDaten = GetSqlGrafikLieferscheine(sGrafik, sWiesensql, sQualitaetensql)
         sBitteWarten = "Bitte haben Sie einen Moment Geduld ! " & vbCrLf & "Die Daten für Ihre Auswertung werden gerade bereitgestellt !"
         frmBitteWarten.ShowDialog()

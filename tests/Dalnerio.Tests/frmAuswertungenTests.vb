@@ -254,6 +254,23 @@ Public Class frmAuswertungenTests
     End Sub
 
     <Fact>
+    Public Sub DeliveryNoteChartAndItsDesignerTakeOnlyTheMarkedSection()
+        Using d As New Dialogs, f As frmAuswertungen = Open()
+            Lieferschein()
+            conn.Execute("INSERT INTO Wiesenabschnitte (Code, WiesenCode, SortenCode, Flaeche, Aktiv, Pflanzdatum) VALUES ('WAB2', 'W1', 'S1', 1, -1, 2016)")
+            conn.Execute("INSERT INTO LieferscheinWiesenabschnitte (Code, WiesenabschnittCode, Aufteilung, Wirtschaftsjahr) VALUES ('L1', 'WAB2', 10, 2026)")
+            Reiter(f, f.docLieferscheine)
+            ClickCell(f.grdLieferscheineWiesenab, f.grdLieferscheineWiesenab.FindRow("WAB1", 1, 0, True, True, False), 1)
+            Raise(f.lblLieferscheineSorten, "OnDoubleClick", EventArgs.Empty)
+            For Each b As Button In {f.cmdPreviewPrintGrafik, f.cmdLFDesignGrafik}
+                File.Delete(Path.Combine(sRun, "reports", "AuswertungenLieferscheineGrafik.txt"))
+                b.PerformClick()
+                Assert.Contains("Field Kg = 400 ", Bericht("AuswertungenLieferscheineGrafik"))
+            Next
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub AuctionNotesArePreviewedWithTheSectionsShare()
         Using d As New Dialogs, f As frmAuswertungen = Open()
             Reiter(f, f.docVersteigerung)
