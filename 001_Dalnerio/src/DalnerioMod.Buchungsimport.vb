@@ -583,8 +583,9 @@ Partial Module DalnerioMod
 
         End If
 
-        ' The message appears only when every step ran without an exception.
+        ' The message and the result True come only when every step ran without an exception.
         MsgBox("Import Buchungen wurde abgeschlossen!")
+        importBuchungen = True
 
     End Function
 

@@ -1108,4 +1108,16 @@ Public Class frmBuchungenTests
         Assert.Equal("Mehltau,Schorf", TestRun.Scalar("SELECT group_concat(Einsatzgrund) FROM (SELECT Einsatzgrund FROM BuchungMittelEinsatzgrund WHERE Buchungsnr = 7 ORDER BY Einsatzgrund)"))
     End Sub
 
+    ' A complete import answers True, as the empty file name answers False.
+    <Fact>
+    Public Sub ACompleteBookingImportReportsSuccess()
+        Stammdaten()
+        Buchung(7, "2", Now.Date.AddDays(-1))
+        Importquelle("Buchung")
+        Using d As New Dialogs
+            Assert.True(importBuchungen(Path.Combine(sRun, "c:", "Programme", "Alvara", "Import", "dalnerio.mdb"), Now.Date.AddDays(-10), "ALL"))
+        End Using
+        Assert.Equal(1L, TestRun.Scalar("SELECT COUNT(*) FROM Buchung WHERE Buchungsnr = 7"))
+    End Sub
+
 End Class
