@@ -6,8 +6,8 @@ Partial Module DalnerioMod
 #Region "Datenbereinigung"
     ''' <summary>
     ''' Works only on the year in nWirtschaftsJahr and only on sections with aktiv = 0 and Gap = 0.
-    ''' Only the booking deletion and the hl recalculation below wait for the Yes answer. The
-    ''' Mittelmenge and area recalculations and the deletions from counts, measures, irrigations and
+    ''' Only the booking and irrigation deletions and the hl recalculation below wait for the Yes
+    ''' answer. The Mittelmenge and area recalculations and the deletions from counts, measures and
     ''' bloom/harvest records always run.
     ''' </summary>
     Public Sub deaktiviertewabloeschen()
@@ -17,6 +17,7 @@ Partial Module DalnerioMod
         Dim r As New Recordset
         Dim r1 As New Recordset
         Dim nCount As Integer = 0
+        Dim bLoeschen As Boolean = False
 
         'zunächst gelöschte Buchungen löschen
         sSQL = "SELECT Buchung.Buchungsdatum, Buchung.Buchungsnr, Buchung.Wirtschaftsjahr, BuchungWiesenabschnitte.WiesenabschnittCode, "
@@ -52,6 +53,7 @@ Partial Module DalnerioMod
         r.Close()
 
         If MsgBox("Sind Sie sicher, dass Sie die deaktivierten Wiesenabschnitte aus den Buchungen und Bewässerungen löschen wollen ?", MsgBoxStyle.Information + MsgBoxStyle.YesNo, "Deaktivierte Wiesenabschnitte aus Buchung löschen") = MsgBoxResult.Yes Then
+            bLoeschen = True
 
             r.Open(sSQL, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
             If Not r.EOF And Not r.BOF Then
@@ -183,7 +185,8 @@ Partial Module DalnerioMod
         sSQL = sSQL & " WHERE (Wiesenabschnitte.aktiv = 0) AND (Wiesenabschnitte.Gap = 0) AND (bewaesserungen.Wirtschaftsjahr = " & nWirtschaftsJahr & ")"
 
         r.Open(sSQL, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)
-        If Not r.EOF And Not r.BOF Then
+        ' Only after the Yes answer above, which names the irrigations too.
+        If bLoeschen And Not r.EOF And Not r.BOF Then
 
             Do While Not r.EOF
 

@@ -305,6 +305,21 @@ Public Class frmEinstellungenTests
     End Sub
 
     <Fact>
+    Public Sub DeactivatedSectionsLeaveTheIrrigationsOnlyAfterYes()
+        TestRun.Open()
+        conn.Execute("INSERT INTO Wiesen (Code, Wiesenname) VALUES ('WI', 'Anger')")
+        conn.Execute("INSERT INTO Wiesenabschnitte (Code, WiesenCode, Aktiv, Gap, Flaeche) VALUES ('W1', 'WI', 0, 0, 1000)")
+        conn.Execute("INSERT INTO Bewaesserungen (Code, Wirtschaftsjahr) VALUES ('BW1', 2026)")
+        conn.Execute("INSERT INTO BewaesserungenWiesenabschnitte (Code, Wirtschaftsjahr, WiesenabschnittCode) VALUES ('BW1', 2026, 'W1')")
+        For Each a In {DialogResult.No, DialogResult.Yes}
+            Using d As New Dialogs With {.Answer = a}, f As frmEinstellungen = Open()
+                ClickOnTab(f.cmdDelDeaktivWAB)
+            End Using
+            Assert.Equal(If(a = DialogResult.No, 1L, 0L), CLng(TestRun.Scalar("SELECT COUNT(*) FROM BewaesserungenWiesenabschnitte")))
+        Next
+    End Sub
+
+    <Fact>
     Public Sub BookingsOfOneYearAreDeleted()
         TestRun.Open()
         Booking(1, 2026, "#3/15/2026#")
