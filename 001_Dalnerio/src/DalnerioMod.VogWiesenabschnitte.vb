@@ -113,9 +113,10 @@ Partial Module DalnerioMod
             uuid = ""
             fruchtcode = ""
             betriebsbogencodeSplit = Nothing
-            katastergemeindeagcodeSplit = Nothing
-            fruchtcodeSplit = Nothing
-            wiesencodeSplit = Nothing
+            ' An object without Pflanzdatum, Katastersorte or Anlage stores those parts empty.
+            katastergemeindeagcodeSplit = {""}
+            fruchtcodeSplit = {"", ""}
+            wiesencodeSplit = {"", ""}
 
             ' Field values sit two levels below each Object.
             For Each xmlNode_userNodes In xmlNode_GP.ChildNodes

@@ -191,7 +191,7 @@ Public Class ServerTests
         p.Start()
         Dim sUrl As String = "http://127.0.0.1:" & CType(p.LocalEndpoint, Net.IPEndPoint).Port & "/"
         p.Stop()
-        Dim sAlt As Object = sAwsUrl
+        Dim sAlt As Object = sAwsUrl, sAltKataster As Object = sAzureGetKatasterdatenUrl
         Using l As New Net.HttpListener
             l.Prefixes.Add(sUrl)
             l.Start()
@@ -202,12 +202,25 @@ Public Class ServerTests
                                   c.Response.Close()
                               End Sub, Nothing)
             sAwsUrl = sUrl & "?"
+            sAzureGetKatasterdatenUrl = sAwsUrl
             Try
                 GetType(frmMain).Assembly.GetType("Dalnerio.DalnerioMod").GetMethod(sJob, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).Invoke(Nothing, args)
             Finally
                 sAwsUrl = sAlt
+                sAzureGetKatasterdatenUrl = sAltKataster
             End Try
         End Using
+    End Sub
+
+    ' A planting without planting date, variety and plantation, after one with them, is stored with those empty.
+    <Fact>
+    Public Sub PlantingWithoutDateVarietyAndPlantationIsStoredWithThemEmpty()
+        TestRun.Open()
+        conn.Execute("INSERT INTO dwlwiesen (Code, Meereshoehe) VALUES ('67-175-1', 500)")
+        Dim sMasse As String = "<Field Name=""Betriebsbogenflaeche"">5000</Field><Field Name=""Nettoanbauflaeche"">4800</Field><Field Name=""AnzahlReihen"">1</Field><Field Name=""Pflanzabstand"">1</Field>"
+        Herunterladen("<Object><Fields><Field Name=""Code"">67-175-1-2</Field>" & sMasse & "<Field Name=""Pflanzdatum"">2015-03-01</Field><Field Name=""Katastersorte"">Sorte~GS</Field><Field Name=""Anlage"">Anlage~4711</Field></Fields></Object>" &
+                      "<Object><Fields><Field Name=""Code"">67-175-1-3</Field>" & sMasse & "</Fields></Object>", "get_dwlWiesenabschnitte_vog", "u", "p", "Bepflanzung", "", False)
+        Assert.Equal("||", Scalar("SELECT Pflanzdatum || '|' || Sortecode || '|' || wiesenabschnittstatuscode FROM dwlwiesenabschnitte WHERE Code = '67-175-1-3'"))
     End Sub
 
     ' A product with a maximum unit per use and one per year keeps both.
