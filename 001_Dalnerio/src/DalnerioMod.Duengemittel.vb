@@ -368,13 +368,13 @@ Partial Module DalnerioMod
             pname = ncontent.Name
             If pname = "root" Then
                 For Each nOuterNode In ncontent.ChildNodes
-                    sDuenge_id = ""
-                    sEigenschaft_id = ""
-                    sEinheit_id = ""
-                    dMenge = 0
-                    ' Fields are reset once per outer node, and one row is written per inner node
-                    ' after its fields are read.
+                    ' Fields are reset per inner node, and one row is written per inner node after
+                    ' its fields are read.
                     For Each nInnerNode In nOuterNode.ChildNodes
+                        sDuenge_id = ""
+                        sEigenschaft_id = ""
+                        sEinheit_id = ""
+                        dMenge = 0
                         For Each nLowNode In nInnerNode.ChildNodes
                             wert = nLowNode.Name
                             Select Case wert

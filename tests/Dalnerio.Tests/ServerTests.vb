@@ -244,6 +244,30 @@ Public Class ServerTests
         Assert.NotEqual(Scalar("SELECT last_change FROM duengemittel WHERE Handelsname = 'Fertimix'"), Scalar("SELECT last_change FROM duengemittel WHERE Handelsname = 'Kompost'"))
     End Sub
 
+    ' A fertiliser property of the local file without unit and amount, after one with them, is stored
+    ' without them (the job writes to the SQL Server database that sDBname names).
+    <Fact>
+    Public Sub FertiliserPropertyWithoutUnitAndAmountTakesNoneFromTheOneBefore()
+        Dim sRun As String = TestRun.Open()
+        Dim sAltDB As String = sDBname
+        Directory.CreateDirectory(Path.Combine(sRun, "json"))
+        File.WriteAllText(Path.Combine(sRun, "json", "data_duenge_eigenschaften_all.json"), "{""data"": [{""eigenschaft"": [" &
+                          "{""duenge_id"": ""4711"", ""eigenschaft_id"": ""1"", ""menge"": ""2.5"", ""einheit_id"": ""9""}, {""duenge_id"": ""4711"", ""eigenschaft_id"": ""2""}]}]}")
+        File.WriteAllBytes(Path.Combine(sRun, "Hof1.mdf"), New Byte() {})
+        Environment.SetEnvironmentVariable("DALNERIO_SQLSERVER_DIR", sRun)
+        Try
+            conn.Close()
+            conn.Open("Provider=SQLOLEDB;Data Source=(local);Initial Catalog=Hof1")
+            sDBname = "Hof1"
+            conn.Execute("CREATE TABLE dmd_eigenschaften_rel (duenge_id text(50), eigenschaft_id text(50), menge text(50), einheit_id text(50))")
+            GetType(frmMain).Assembly.GetType("Dalnerio.DalnerioMod").GetMethod("getDuengerEigenschaften", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).Invoke(Nothing, Nothing)
+            Assert.Equal("|0", Scalar("SELECT einheit_id || '|' || menge FROM dmd_eigenschaften_rel WHERE eigenschaft_id = '2'"))
+        Finally
+            sDBname = sAltDB
+            Environment.SetEnvironmentVariable("DALNERIO_SQLSERVER_DIR", Nothing)
+        End Try
+    End Sub
+
     ' The association's master data (menu Stammdaten herunterladen) for a VOG farm: every list it asks for.
     <Fact>
     Public Sub MasterDataOfTheAssociationAreDownloaded()
