@@ -82,6 +82,23 @@ Public Class frmBewaesserungDigitalTests
     End Sub
 
     <Fact>
+    Public Sub SaveWithAnEmptyFirstSectionRowAsksForASection()
+        TestRun.Open()
+        Basics()
+        Using d As New Dialogs, f As frmBewaesserungDigital = Open()
+            f.cmdNeueBewaesserung.PerformClick()
+            f.cmdAddRow.PerformClick()
+            Pick(f.cboArt, "Tropfbewässerung")
+            Pick(f.cboAnwender, "Gruber Anna")
+            f.txtDauer.Text = "3"
+            f.txtMenge.Text = "10"
+            f.cmdSaveBewaesserung.PerformClick()
+            Assert.Equal(1, d.Seen.Count)
+            Assert.Contains("Auswahl Wiesenabschnitt", d.Seen(0))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub SaveRefusesFrostWithAnotherTypeAndMoreThan35mm()
         TestRun.Open()
         Basics()
