@@ -104,6 +104,7 @@ Partial Public Class frmGlobalGapDrucken
                 rsCursor.Fields("wiese").Value = rsData.Fields("wiesenname").Value
                 rsCursor.Fields("sorte").Value = rsData.Fields("sortenname").Value
                 rsCursor.Fields("handelsname").Value = rsData.Fields("handelsname").Value
+                rsCursor.Fields("maxdosismittel").Value = rsData.Fields("maxdosisproanw").Value
                 rsCursor.Fields("flaeche").Value = rsData.Fields("flaeche").Value
                 rsCursor.Fields("einheit").Value = rsData.Fields("einheit").Value
                 rsCursor.Fields("gesamtmenge").Value = rsData.Fields("gesamtmenge").Value
