@@ -1109,7 +1109,7 @@ Partial Public Class frmGlobalGapDrucken
                     pflanzungendubletten = Mid(sdataveg, 2, sdataveg.Length - 4)
                     If sDatabew.Length > 0 Then
                         sdata = Mid(sDatabew, 33, sDatabew.Length - 35)
-                        sDatabew = pflanzungendubletten & "," & sdata & "]},"
+                        sDatabew = pflanzungendubletten & If(pflanzungendubletten.EndsWith("[") Or sdata = "", "", ",") & sdata & "]},"
                     Else
                         sDatabew = pflanzungendubletten & "]},"
                     End If
@@ -1125,7 +1125,7 @@ Partial Public Class frmGlobalGapDrucken
                 pflanzungendubletten = Mid(sdataveg, 2, sdataveg.Length - 4)
                 If sJsonPFL.Length > 0 Then
                     sdata = Mid(sJsonPFL, 32, sJsonPFL.Length - 34)
-                    sJsonPFL = pflanzungendubletten & "," & sdata & "]},"
+                    sJsonPFL = pflanzungendubletten & If(pflanzungendubletten.EndsWith("[") Or sdata = "", "", ",") & sdata & "]},"
                 Else
                     sJsonPFL = pflanzungendubletten & "]},"
                 End If
@@ -1135,7 +1135,7 @@ Partial Public Class frmGlobalGapDrucken
                 pflanzungendubletten = Mid(sdataveg, 2, sdataveg.Length - 4)
                 If sJsonHerb.Length > 0 Then
                     sdata = Mid(sJsonHerb, 33, sJsonHerb.Length - 35)
-                    sJsonHerb = pflanzungendubletten & "," & sdata & "]},"
+                    sJsonHerb = pflanzungendubletten & If(pflanzungendubletten.EndsWith("[") Or sdata = "", "", ",") & sdata & "]},"
                 Else
                     sJsonHerb = pflanzungendubletten & "]},"
                 End If
@@ -1145,7 +1145,7 @@ Partial Public Class frmGlobalGapDrucken
                 pflanzungendubletten = Mid(sdataveg, 2, sdataveg.Length - 4)
                 If sJsonDueng.Length > 0 Then
                     sdata = Mid(sJsonDueng, 26, sJsonDueng.Length - 28)
-                    sJsonDueng = pflanzungendubletten & "," & sdata & "]},"
+                    sJsonDueng = pflanzungendubletten & If(pflanzungendubletten.EndsWith("[") Or sdata = "", "", ",") & sdata & "]},"
                 Else
                     sJsonDueng = pflanzungendubletten & "]},"
                 End If
@@ -1155,7 +1155,7 @@ Partial Public Class frmGlobalGapDrucken
                 pflanzungendubletten = Mid(sdataveg, 2, sdataveg.Length - 4)
                 If sJsonAndereM.Length > 0 Then
                     sdata = Mid(sJsonAndereM, 33, sJsonAndereM.Length - 35)
-                    sJsonAndereM = pflanzungendubletten & "," & sdata & "]},"
+                    sJsonAndereM = pflanzungendubletten & If(pflanzungendubletten.EndsWith("[") Or sdata = "", "", ",") & sdata & "]},"
                 Else
                     sJsonAndereM = pflanzungendubletten & "]},"
                 End If
@@ -1165,7 +1165,7 @@ Partial Public Class frmGlobalGapDrucken
                 pflanzungendubletten = Mid(sdataveg, 2, sdataveg.Length - 4)
                 If sJsonAuszaehl.Length > 0 Then
                     sdata = Mid(sJsonAuszaehl, 29, sJsonAuszaehl.Length - 31)
-                    sJsonAuszaehl = pflanzungendubletten & "," & sdata & "]},"
+                    sJsonAuszaehl = pflanzungendubletten & If(pflanzungendubletten.EndsWith("[") Or sdata = "", "", ",") & sdata & "]},"
                 Else
                     sJsonAuszaehl = pflanzungendubletten & "]},"
                 End If
@@ -1176,7 +1176,7 @@ Partial Public Class frmGlobalGapDrucken
                 'bei bestimmten Betrieben keine Bewässerung eingegeben
                 If sJsonBewaesserung.Length > 31 And pflanzungendubletten <> "" Then
                     sdata = Mid(sJsonBewaesserung, 30, sJsonBewaesserung.Length - 32)
-                    sJsonBewaesserung = pflanzungendubletten & "," & sdata & "]},"
+                    sJsonBewaesserung = pflanzungendubletten & If(pflanzungendubletten.EndsWith("[") Or sdata = "", "", ",") & sdata & "]},"
                 ElseIf pflanzungendubletten = "" Then
                     sJsonBewaesserung = sJsonBewaesserung
                 Else

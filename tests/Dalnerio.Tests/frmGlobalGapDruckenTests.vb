@@ -823,4 +823,32 @@ Public Class frmGlobalGapDruckenTests
             Assert.Contains("Field Wiesenname = Leitenacker (Text)", Report("wirkstoffgruppenkontrolle"))
         End Using
     End Sub
+
+    ' VOG: the second submission adds the herbicide booking to the association's empty herbicide list (a
+    ' first submission without herbicides) as its only entry, with no empty entry before it.
+    <Fact>
+    Public Sub SecondSubmissionAddsHerbicideUsesToTheAssociationsEmptyList()
+        Dim sRun As String = Mitglied("VOG")
+        conn.Execute("INSERT INTO Einheiten (Code, Bezeichnung, Aktiv, VerbandCode) VALUES ('E1', 'kg', -1, 'KG')")
+        conn.Execute("INSERT INTO Mittel (Code, Bezeichnung, Mittelart, Einheitnr, Handelsregisternr, MittelcodeVB, Aktiv) VALUES ('M1', 'Blattdünger', '6', 'E1', '810', '810', -1)")
+        conn.Execute("INSERT INTO Maschinen (Code, Aktiv, Bezeichnung, Geraeteartcode, VerbandCode) VALUES ('MA1', -1, 'Herbizidbalken', '2', 'G-1')")
+        conn.Execute("INSERT INTO Buchung (Code, Buchungsnr, Wirtschaftsjahr, Buchungsdatum, BuchungsartCode, Gap, Gesamthl, GesamtFlaeche, Spritzvermerk) VALUES ('BU1', 1, 2026, '" & Format(Now.Date, "yyyy-MM-dd 00:00:00") & "', '6', -1, 5, 5000, '')")
+        conn.Execute("INSERT INTO BuchungMittel (Code, Buchungsnr, Wirtschaftsjahr, Mittelcode, Einheit, Menge_hl, Menge) VALUES ('BM1', 1, 2026, 'M1', 'kg', 0.2, 1)")
+        conn.Execute("INSERT INTO BuchungWiesenabschnitte (Code, Buchungsnr, Wirtschaftsjahr, WiesenabschnittCode, Flaeche, hl) VALUES ('BW1', 1, 2026, 'WAB1', 5000, 5)")
+        conn.Execute("INSERT INTO BuchungMaschinen (Code, Buchungsnr, Wirtschaftsjahr, Maschinencode) VALUES ('BMA1', 1, 2026, 'MA1')")
+        conn.Execute("INSERT INTO BuchungPersonen (Code, Buchungsnr, Wirtschaftsjahr, Personencode) VALUES ('BP1', 1, 2026, 'P1')")
+        File.WriteAllText(Path.Combine(sRun, "importprodata.json"), "{""Fields"": {""Erntejahr"": 2026, ""AgrarbetriebUUID"": ""c0ffee00-0067-0175-0000-000000000001"", ""Typ"": ""Abgabe""}, ""Collections"": {""Herbizideinsatz"": {""Data"": []}}}")
+        Using d As New Dialogs, f As frmGlobalGapDrucken = Open()
+            f.chkJsonImport.Checked = True
+            Senden(f, False)
+            f.chkJsonImport.Checked = False
+            dVogAbgabedatum = #5/3/2026# ' as the cockpit hands it on
+            f.radZweiteabgabe.Checked = True
+            f.dtFilterBis.Value = Now.Date
+            f.radHerbizid.Checked = True
+            f.cmdOnlineSend.PerformClick()
+        End Using
+        Dim held = Newtonsoft.Json.Linq.JObject.Parse(getDataAwsgetMongo("her", "67-175")).SelectTokens("Herbizideinsatz.Data[*]")
+        Assert.Equal({"1_67-175"}, held.Select(Function(t) CStr(t.SelectToken("Fields.AnwendungID"))))
+    End Sub
 End Class
