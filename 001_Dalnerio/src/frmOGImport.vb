@@ -641,6 +641,9 @@ Public Class frmOGImport
         ' Keeps only the fixed row 0. n starts at 1, so Item(n, …) addresses the row AddItem has
         ' just appended.
         Me.grdOgImport.Rows.Count = 1
+        ' The grid no longer holds a read file but the stored rows in this layout, which no save
+        ' routine reads, so Save and the close prompt write nothing until the next import.
+        importtyp = 0
         ' Painting stays off while the rows are filled and is switched back on at the end.
         Me.grdOgImport.Redraw = False
         Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
@@ -1010,7 +1013,7 @@ Public Class frmOGImport
     Private Sub cmdSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSave.Click
         ' importtyp chooses the save routine, both here and in the close prompt: the one its import
         ' used (the 2014 and 2015 imports set 5). Saving reads what the grid holds at that moment,
-        ' and after any import that is the layout filled by LoadDaten.
+        ' so it applies only while the grid still holds the read file; LoadDaten sets it back to 0.
         If importtyp = 1 Then
             SaveDaten("alt")
         ElseIf importtyp = 2 Then
