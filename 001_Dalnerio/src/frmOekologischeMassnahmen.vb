@@ -188,6 +188,9 @@ Public Class frmOekologischeMassnahmen
 
         clearfields()
         panMain.Enabled = True
+        ' The entry's year is selected, so that wnr is the year of the shown entry when it is saved,
+        ' deleted, copied or printed, also for an entry of another year listed by the section filter.
+        cboWirtschaftsjahr.Text = nWnr
 
         ' A pessimistic lock is used here even though this recordset is only read.
         myRec.Open("Select * from massnahmen where code ='" & SqlText(sCode) & "' and wirtschaftsjahr = " & nWnr, conn, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockPessimistic)

@@ -100,6 +100,25 @@ Public Class frmOekologischeMassnahmenTests
     End Sub
 
     <Fact>
+    Public Sub MeasureOfAnotherYearFoundBySectionIsSavedAndDeletedInItsYear()
+        TestRun.Open()
+        Sections()
+        Types()
+        Measure("M0", 2025, "2025-05-10 00:00:00", "WAB1", "40018")
+        Using d As New Dialogs With {.Answer = DialogResult.OK}, f As frmOekologischeMassnahmen = Open()
+            f.cboFilterWiesenabschnitt.SelectedIndex = 1
+            f.cmdFind.PerformClick()
+            Assert.Equal("Hecke M0", f.rchKommentar.Text)
+            f.rchKommentar.Text = "Hecke geschnitten"
+            f.cmdSaveMassnahme.PerformClick()
+            Assert.Equal("2025 Hecke geschnitten", TestRun.Scalar("SELECT group_concat(Wirtschaftsjahr || ' ' || Kommentar, '|') FROM Massnahmen"))
+            f.cmdDelMassnahme.PerformClick()
+            Assert.Equal(0L, TestRun.Scalar("SELECT COUNT(*) FROM Massnahmen"))
+            Assert.Equal(0L, TestRun.Scalar("SELECT COUNT(*) FROM MassnahmenWiesenabschnitte"))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub MeasuresOfAnEarlierYearAreCopiedIntoTheCurrentYear()
         TestRun.Open()
         Measure("M0", 2025, "2025-05-10 00:00:00", "WAB1", "40018")
