@@ -229,7 +229,7 @@ Partial Public Class frmSpritzmittel
                 ' literal.
                 rs.Open("Select * from dwlpositivliste where mittelcode='" & Replace(CStr(grdMittelliste.Item(grdMittelliste.Row, 9)), "'", "''") & "'", conn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockPessimistic)
                 If rs.EOF = False And rs.BOF = False Then
-                    sortstr = rs.Fields("zulassungsnr").Value
+                    sortstr = DalnerioMod.IstNull(rs.Fields("zulassungsnr").Value)
                 End If
                 rs.Close()
             End If

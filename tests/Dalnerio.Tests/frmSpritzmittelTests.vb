@@ -516,6 +516,23 @@ Public Class frmSpritzmittelTests
     End Sub
 
     <Fact>
+    Public Sub CodeOfAListedProductWithoutRegistrationNumberIsStoredAsBoth()
+        TestRun.Open()
+        conn.Execute("INSERT INTO dwlpositivliste (Code, Handelsname, MittelCode, Pflart, Dosierung, DosierungEinheitCode) VALUES ('P4713', 'Delan WG', '4713', '2', '0,2', 'L')")
+        Mittel("M2", "Delan", "1")
+        Gebucht("M2")
+        Using d As New Dialogs, f As frmSpritzmittel = Open()
+            Dim g As C1.Win.C1FlexGrid.C1FlexGrid = Member(f, "grdMittelliste")
+            ClickOnTab(Member(f, "cmdLoadListe"))
+            Assert.Equal("Delan", Listed(g))
+            g.Row = 1
+            g(1, 9) = "4713"
+            RaiseGrid(g, "AfterEdit", New C1.Win.C1FlexGrid.RowColEventArgs(1, 9))
+            Assert.Equal("4713|4713", TestRun.Scalar("SELECT MittelcodeVB || '|' || Handelsregisternr FROM Mittel WHERE Code = 'M2'"))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ChecksOfTheYearListTheProductsConcerned()
         TestRun.Open()
         conn.Execute("INSERT INTO Einheiten (Code, aktiv, Bezeichnung, VerbandCode) VALUES ('E1', -1, 'kg', 'KG')")
