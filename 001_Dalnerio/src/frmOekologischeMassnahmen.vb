@@ -725,10 +725,10 @@ Public Class frmOekologischeMassnahmen
         Dim nRow As Integer
         Dim sCode As String = ""
 
-        ' Every listed row is copied using wnr as the source year. When a section filter is
-        ' active, rows of other years are listed too, and those find no source rows, so nothing is
-        ' copied for them.
+        ' Every listed row is selected in turn, which loads it and selects its year as wnr, the
+        ' source year of the copy. So with a section filter, rows of other years are copied too.
         For nRow = 1 To grdResults.Rows.Count - 1
+            grdResults.Row = nRow
             sCode = grdResults.Item(nRow, 0)
             CopyDaten(sCode)
         Next

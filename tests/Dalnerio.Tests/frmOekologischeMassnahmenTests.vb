@@ -135,6 +135,21 @@ Public Class frmOekologischeMassnahmenTests
     End Sub
 
     <Fact>
+    Public Sub MeasuresOfTwoYearsFoundBySectionAreAllCopiedIntoTheCurrentYear()
+        TestRun.Open()
+        Sections()
+        Measure("M0", 2025, "2025-05-10 00:00:00", "WAB1", "40018")
+        Measure("M5", 2024, "2024-05-10 00:00:00", "WAB1", "40009")
+        Using d As New Dialogs, f As frmOekologischeMassnahmen = Open()
+            f.cboFilterWiesenabschnitt.SelectedIndex = 1
+            f.cmdFind.PerformClick()
+            Assert.Equal(3, f.grdResults.Rows.Count)
+            f.AlleEinträgeInsAktuelleWirtschaftsjahrKobierenToolStripMenuItem.PerformClick()
+            Assert.Equal("Hecke M0|Hecke M5", TestRun.Scalar("SELECT group_concat(Kommentar, '|') FROM (SELECT Kommentar FROM Massnahmen WHERE Wirtschaftsjahr = 2026 ORDER BY Kommentar)"))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub AutoFillStoresTheActiveGapSectionsWithTheTwoStandardMeasures()
         TestRun.Open()
         Sections()
