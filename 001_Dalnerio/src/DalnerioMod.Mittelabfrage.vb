@@ -476,12 +476,12 @@ Module DalnerioMod
                 rec3.Fields("Mittelnr").Value = mcode
 
                 If sAccess = 1 Then
-                    ' The amount is the part before the first "|". "." becomes "," before CSng,
-                    ' which reads it in the current culture, so "12.5|kg" gives 12.5 where "," is
-                    ' the decimal separator.
-                    rec3.Fields("Menge_einheit").Value = CSng(Replace(dictionary(key).Split("|"c)(0), ".", ","))
+                    ' The amount is the part before the first "|", written with a decimal point. It
+                    ' is read in the invariant culture, so "12.5|kg" gives 12.5 whatever the
+                    ' machine's decimal separator.
+                    rec3.Fields("Menge_einheit").Value = Single.Parse(dictionary(key).Split("|"c)(0), Globalization.NumberStyles.Float, Globalization.CultureInfo.InvariantCulture)
                 Else
-                    rec3.Fields("Menge_einheit").Value = CSng(Replace(dictionary(key).Split("|"c)(0), ".", ","))
+                    rec3.Fields("Menge_einheit").Value = Single.Parse(dictionary(key).Split("|"c)(0), Globalization.NumberStyles.Float, Globalization.CultureInfo.InvariantCulture)
                 End If
 
                 rec3.Fields("Naehrstoffnr").Value = key

@@ -304,6 +304,21 @@ Public Class ServerTests
         Assert.Equal(60.0, Scalar("SELECT Menge_Einheit FROM MittelNaehrstoffe WHERE NaehrstoffNr = '3'"))
     End Sub
 
+    ' On a machine whose decimal separator is a period, a fertiliser's fractional nutrient amount
+    ' (as the association's object gives it) is stored as it is.
+    <Fact>
+    Public Sub FractionalNutrientAmountIsStoredAsItIsUnderAPeriodCulture()
+        TestRun.Open()
+        Dim alt As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-US")
+        Try
+            NaehrstoffimportAktDuenger("4711", "M1", New Dictionary(Of String, String) From {{"3", "12.5|11|12.5"}, {"Hersteller", "H1"}})
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = alt
+        End Try
+        Assert.Equal(12.5, Scalar("SELECT Menge_Einheit FROM MittelNaehrstoffe WHERE MittelNr = 'M1' AND NaehrstoffNr = '3'"))
+    End Sub
+
     ' The ordering server (stubs/server/setup: its database for the SQLOLEDB stand-in) takes the
     ' order unpaid; the licence stays as it was.
     <Fact>
