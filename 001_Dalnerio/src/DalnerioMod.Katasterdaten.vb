@@ -221,13 +221,13 @@ Partial Module DalnerioMod
                                             sNettoflaeche = xmlnode_child_child_child.InnerText
                                         Case "Gesamtflaeche"
                                             If sAccess = 1 Then
-                                                sWAGesamtflaeche = CStr(CSng(Replace(xmlnode_child_child_child.InnerText, ".", ",")))
+                                                sWAGesamtflaeche = CStr(Single.Parse(xmlnode_child_child_child.InnerText, Globalization.NumberStyles.Float, Globalization.CultureInfo.InvariantCulture))
                                             Else
                                                 sWAGesamtflaeche = xmlnode_child_child_child.InnerText
                                             End If
                                         Case "LWNutzflaeche"
                                             If sAccess = 1 Then
-                                                sLWNutzflaeche = CStr(CSng(Replace(xmlnode_child_child_child.InnerText, ".", ",")))
+                                                sLWNutzflaeche = CStr(Single.Parse(xmlnode_child_child_child.InnerText, Globalization.NumberStyles.Float, Globalization.CultureInfo.InvariantCulture))
                                             Else
                                                 sLWNutzflaeche = xmlnode_child_child_child.InnerText
                                             End If

@@ -319,6 +319,56 @@ Public Class ServerTests
         Assert.Equal(12.5, Scalar("SELECT Menge_Einheit FROM MittelNaehrstoffe WHERE MittelNr = 'M1' AND NaehrstoffNr = '3'"))
     End Sub
 
+    ' Likewise a section's fractional total area in the cooperative's cadastral data (the service's
+    ' answers pass through a relay of the test's own that gives the first section half a square
+    ' metre more).
+    <Fact>
+    Public Sub FractionalSectionAreaIsStoredAsItIsUnderAPeriodCulture()
+        TestRun.Open()
+        Dim p As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        p.Start()
+        Dim sUrl As String = "http://127.0.0.1:" & CType(p.LocalEndpoint, Net.IPEndPoint).Port & "/"
+        p.Stop()
+        Dim svc As garvivo.betriebsheft.XWSNutriExchangeService = GetType(frmMain).Assembly.GetType("Dalnerio.DalnerioMod").GetProperty("sGARVIVOSoapDaten", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetValue(Nothing)
+        Dim sAlt As String = svc.Url
+        Dim alt As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Using l As New Net.HttpListener
+            l.Prefixes.Add(sUrl)
+            l.Start()
+            Dim relay As AsyncCallback = Nothing
+            relay = Sub(ar)
+                        Dim c As Net.HttpListenerContext
+                        Try
+                            c = l.EndGetContext(ar)
+                            l.BeginGetContext(relay, Nothing)
+                        Catch
+                            Return
+                        End Try
+                        Using w As New Net.WebClient With {.Encoding = Text.Encoding.UTF8}
+                            w.Headers("Content-Type") = c.Request.ContentType
+                            w.Headers("SOAPAction") = c.Request.Headers("SOAPAction")
+                            Dim b() As Byte = Text.Encoding.UTF8.GetBytes(w.UploadString(sAlt, New StreamReader(c.Request.InputStream).ReadToEnd()).Replace("<Gesamtflaeche>3200<", "<Gesamtflaeche>3200.5<"))
+                            c.Response.ContentType = "text/xml; charset=utf-8"
+                            c.Response.OutputStream.Write(b, 0, b.Length)
+                        End Using
+                        c.Response.Close()
+                    End Sub
+            l.BeginGetContext(relay, Nothing)
+            svc.Url = sUrl
+            Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-US")
+            Try
+                Using d As New Dialogs
+                    Katasterdaten_abholen(GetTicketid_user_pass("mitglied-67-175", "Apfelbaum1", "GARVIVO"), "GARVIVO", "")
+                    Assert.Contains(d.Seen, Function(s) s.Contains("Herunterladen der Katasterdaten erfolgreich abgeschlossen"))
+                End Using
+            Finally
+                Threading.Thread.CurrentThread.CurrentCulture = alt
+                svc.Url = sAlt
+            End Try
+        End Using
+        Assert.Equal(3200.5, Scalar("SELECT Gesamtflaeche FROM dwlWiesenabschnitte WHERE Code = '67-175-1011'"))
+    End Sub
+
     ' The ordering server (stubs/server/setup: its database for the SQLOLEDB stand-in) takes the
     ' order unpaid; the licence stays as it was.
     <Fact>
