@@ -974,7 +974,7 @@ Partial Public Class frmGlobalGapDrucken
 
             If verband = "VOG" Then
 
-                mArrB = Mid(mArrB, 1, mArrB.Length - 1)
+                If mArrB <> "" Then mArrB = Mid(mArrB, 1, mArrB.Length - 1)
                 mArrB = """Mittel"": { ""Data"" : [" & mArrB & "]}"
             End If
 

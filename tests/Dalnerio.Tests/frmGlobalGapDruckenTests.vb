@@ -851,4 +851,28 @@ Public Class frmGlobalGapDruckenTests
         Dim held = Newtonsoft.Json.Linq.JObject.Parse(getDataAwsgetMongo("her", "67-175")).SelectTokens("Herbizideinsatz.Data[*]")
         Assert.Equal({"1_67-175"}, held.Select(Function(t) CStr(t.SelectToken("Fields.AnwendungID"))))
     End Sub
+
+    ' VOG: a fertiliser booking whose fertiliser's unit is no longer among the units (a units import gives
+    ' them new codes) is sent, with an empty product list.
+    <Fact>
+    Public Sub FertiliserBookingWhoseFertilisersUnitIsGoneIsSent()
+        Dim sRun As String = Mitglied("VOG")
+        conn.Execute("INSERT INTO Mittel (Code, Bezeichnung, Mittelart, Einheitnr, Handelsregisternr, Aktiv) VALUES ('M1', 'Kalkammonsalpeter', '6', 'E1', '910', -1)")
+        conn.Execute("INSERT INTO Maschinen (Code, Aktiv, Bezeichnung, Geraeteartcode, VerbandCode) VALUES ('MA1', -1, 'Düngerstreuer', '1', 'G-1')")
+        conn.Execute("INSERT INTO Buchung (Code, Buchungsnr, Wirtschaftsjahr, Buchungsdatum, BuchungsartCode, Gap, GesamtFlaeche, Ausbringungcode, Spritzvermerk) VALUES ('BU1', 1, 2026, '" & Format(Now.Date, "yyyy-MM-dd 00:00:00") & "', '5', -1, 5000, '1', '')")
+        conn.Execute("INSERT INTO BuchungMittel (Code, Buchungsnr, Wirtschaftsjahr, Mittelcode, Einheit, Menge) VALUES ('BM1', 1, 2026, 'M1', 'kg', 100)")
+        conn.Execute("INSERT INTO BuchungWiesenabschnitte (Code, Buchungsnr, Wirtschaftsjahr, WiesenabschnittCode, Flaeche, hl) VALUES ('BW1', 1, 2026, 'WAB1', 5000, 5)")
+        conn.Execute("INSERT INTO BuchungMaschinen (Code, Buchungsnr, Wirtschaftsjahr, Maschinencode) VALUES ('BMA1', 1, 2026, 'MA1')")
+        conn.Execute("INSERT INTO BuchungPersonen (Code, Buchungsnr, Wirtschaftsjahr, Personencode) VALUES ('BP1', 1, 2026, 'P1')")
+        File.WriteAllText(Path.Combine(sRun, "importprodata.json"), "{""Fields"": {""Erntejahr"": 2026, ""AgrarbetriebUUID"": ""c0ffee00-0067-0175-0000-000000000001"", ""Typ"": ""Abgabe""}, ""Collections"": {}}")
+        Using d As New Dialogs, f As frmGlobalGapDrucken = Open()
+            f.chkJsonImport.Checked = True ' a former submission, which a send from December asks the association about
+            Senden(f, False)
+            f.chkJsonImport.Checked = False
+            f.radDuenger.Checked = True
+            f.cmdOnlineSend.PerformClick()
+        End Using
+        Dim held = Newtonsoft.Json.Linq.JObject.Parse(getDataAwsgetMongo("due", "67-175")).SelectTokens("Duengung.Data[*].Fields.AnwendungID")
+        Assert.Contains("1_67-175", held.Select(Function(t) CStr(t)))
+    End Sub
 End Class
