@@ -615,6 +615,29 @@ Public Class frmGlobalGapDruckenTests
         f.cmdOnlineSend.PerformClick()
     End Sub
 
+    ''' <summary>Has the association hold farm B1's former submission, whose Collections are sCollections
+    ''' (JSON): the first submission, sent from the file importprodata.json, as a send from December
+    ''' asks the association about it.</summary>
+    Private Sub FruehereAbgabe(ByVal f As frmGlobalGapDrucken, ByVal sRun As String, ByVal sCollections As String)
+        File.WriteAllText(Path.Combine(sRun, "importprodata.json"), "{""Fields"": {""Erntejahr"": 2026, ""AgrarbetriebUUID"": ""c0ffee00-0067-0175-0000-000000000001"", ""Typ"": ""Abgabe""}, ""Collections"": " & sCollections & "}")
+        f.chkJsonImport.Checked = True
+        Senden(f, False)
+        f.chkJsonImport.Checked = False
+    End Sub
+
+    ''' <summary>Herbicide booking 1 of today on WAB1 by P1 with device MA1, whose only product M1 is a foliar
+    ''' fertiliser.</summary>
+    Private Sub Herbizidbuchung()
+        conn.Execute("INSERT INTO Einheiten (Code, Bezeichnung, Aktiv, VerbandCode) VALUES ('E1', 'kg', -1, 'KG')")
+        conn.Execute("INSERT INTO Mittel (Code, Bezeichnung, Mittelart, Einheitnr, Handelsregisternr, MittelcodeVB, Aktiv) VALUES ('M1', 'Blattdünger', '6', 'E1', '810', '810', -1)")
+        conn.Execute("INSERT INTO Maschinen (Code, Aktiv, Bezeichnung, Geraeteartcode, VerbandCode) VALUES ('MA1', -1, 'Herbizidbalken', '2', 'G-1')")
+        conn.Execute("INSERT INTO Buchung (Code, Buchungsnr, Wirtschaftsjahr, Buchungsdatum, BuchungsartCode, Gap, Gesamthl, GesamtFlaeche, Spritzvermerk) VALUES ('BU1', 1, 2026, '" & Format(Now.Date, "yyyy-MM-dd 00:00:00") & "', '6', -1, 5, 5000, '')")
+        conn.Execute("INSERT INTO BuchungMittel (Code, Buchungsnr, Wirtschaftsjahr, Mittelcode, Einheit, Menge_hl, Menge) VALUES ('BM1', 1, 2026, 'M1', 'kg', 0.2, 1)")
+        conn.Execute("INSERT INTO BuchungWiesenabschnitte (Code, Buchungsnr, Wirtschaftsjahr, WiesenabschnittCode, Flaeche, hl) VALUES ('BW1', 1, 2026, 'WAB1', 5000, 5)")
+        conn.Execute("INSERT INTO BuchungMaschinen (Code, Buchungsnr, Wirtschaftsjahr, Maschinencode) VALUES ('BMA1', 1, 2026, 'MA1')")
+        conn.Execute("INSERT INTO BuchungPersonen (Code, Buchungsnr, Wirtschaftsjahr, Personencode) VALUES ('BP1', 1, 2026, 'P1')")
+    End Sub
+
     ' VOG: the second submission adds the ecological measure (two rows, each with an ID from the measure's
     ' code) to what the association holds of the first; a further send in the same window, from the day after
     ' the measure, sends them no second time.
@@ -627,12 +650,8 @@ Public Class frmGlobalGapDruckenTests
         For Each m In {"A1", "A2"}
             conn.Execute("INSERT INTO Massnahmenpunkte (Code, Wirtschaftsjahr, Massnahme) VALUES ('" & sCode & "', 2026, '" & m & "')")
         Next
-        File.WriteAllText(Path.Combine(sRun, "importprodata.json"), "{""Fields"": {""Erntejahr"": 2026, ""AgrarbetriebUUID"": ""c0ffee00-0067-0175-0000-000000000001"", ""Typ"": ""Abgabe""}, " &
-                          """Collections"": {""AndereMassnahme"": {""Data"": [{""Fields"": {""AnwendungID"": ""9_67-175"", ""Datum"": ""2026-05-02""}}]}}}")
         Using d As New Dialogs, f As frmGlobalGapDrucken = Open()
-            f.chkJsonImport.Checked = True
-            Senden(f, False)
-            f.chkJsonImport.Checked = False
+            FruehereAbgabe(f, sRun, "{""AndereMassnahme"": {""Data"": [{""Fields"": {""AnwendungID"": ""9_67-175"", ""Datum"": ""2026-05-02""}}]}}")
             dVogAbgabedatum = #5/3/2026# ' as the cockpit hands it on; from October the association's reply sets it
             f.radZweiteabgabe.Checked = True
             f.dtFilterBis.Value = Now.Date
@@ -655,12 +674,8 @@ Public Class frmGlobalGapDruckenTests
         conn.Execute("INSERT INTO Massnahmen (Code, Wirtschaftsjahr, Erstellungsdatum, Anwender) VALUES ('" & sCode & "', 2026, '" & Format(Now.Date, "yyyy-MM-dd 00:00:00") & "', 'P1')")
         conn.Execute("INSERT INTO MassnahmenWiesenabschnitte (Code, Wirtschaftsjahr, WiesenabschnittCode) VALUES ('" & sCode & "', 2026, 'WAB1')")
         conn.Execute("INSERT INTO Massnahmenpunkte (Code, Wirtschaftsjahr, Massnahme) VALUES ('" & sCode & "', 2026, 'A1')")
-        File.WriteAllText(Path.Combine(sRun, "importprodata.json"), "{""Fields"": {""Erntejahr"": 2026, ""AgrarbetriebUUID"": ""c0ffee00-0067-0175-0000-000000000001"", ""Typ"": ""Abgabe""}, " &
-                          """Collections"": {""AndereMassnahme"": {""Data"": [{""Fields"": {""AnwendungID"": ""9_67-175"", ""Datum"": ""2026-05-02""}}]}}}")
         Using d As New Dialogs, f As frmGlobalGapDrucken = Open()
-            f.chkJsonImport.Checked = True ' a former submission, which a send from December asks the association about
-            Senden(f, False)
-            f.chkJsonImport.Checked = False
+            FruehereAbgabe(f, sRun, "{""AndereMassnahme"": {""Data"": [{""Fields"": {""AnwendungID"": ""9_67-175"", ""Datum"": ""2026-05-02""}}]}}")
             f.radOeko.Checked = True
             f.cmdOnlineSend.PerformClick()
         End Using
@@ -672,19 +687,9 @@ Public Class frmGlobalGapDruckenTests
     <Fact>
     Public Sub HerbicideBookingWithOnlyAFoliarFertiliserIsSent()
         Dim sRun As String = Mitglied("VOG")
-        conn.Execute("INSERT INTO Einheiten (Code, Bezeichnung, Aktiv, VerbandCode) VALUES ('E1', 'kg', -1, 'KG')")
-        conn.Execute("INSERT INTO Mittel (Code, Bezeichnung, Mittelart, Einheitnr, Handelsregisternr, MittelcodeVB, Aktiv) VALUES ('M1', 'Blattdünger', '6', 'E1', '810', '810', -1)")
-        conn.Execute("INSERT INTO Maschinen (Code, Aktiv, Bezeichnung, Geraeteartcode, VerbandCode) VALUES ('MA1', -1, 'Herbizidbalken', '2', 'G-1')")
-        conn.Execute("INSERT INTO Buchung (Code, Buchungsnr, Wirtschaftsjahr, Buchungsdatum, BuchungsartCode, Gap, Gesamthl, GesamtFlaeche, Spritzvermerk) VALUES ('BU1', 1, 2026, '" & Format(Now.Date, "yyyy-MM-dd 00:00:00") & "', '6', -1, 5, 5000, '')")
-        conn.Execute("INSERT INTO BuchungMittel (Code, Buchungsnr, Wirtschaftsjahr, Mittelcode, Einheit, Menge_hl, Menge) VALUES ('BM1', 1, 2026, 'M1', 'kg', 0.2, 1)")
-        conn.Execute("INSERT INTO BuchungWiesenabschnitte (Code, Buchungsnr, Wirtschaftsjahr, WiesenabschnittCode, Flaeche, hl) VALUES ('BW1', 1, 2026, 'WAB1', 5000, 5)")
-        conn.Execute("INSERT INTO BuchungMaschinen (Code, Buchungsnr, Wirtschaftsjahr, Maschinencode) VALUES ('BMA1', 1, 2026, 'MA1')")
-        conn.Execute("INSERT INTO BuchungPersonen (Code, Buchungsnr, Wirtschaftsjahr, Personencode) VALUES ('BP1', 1, 2026, 'P1')")
-        File.WriteAllText(Path.Combine(sRun, "importprodata.json"), "{""Fields"": {""Erntejahr"": 2026, ""AgrarbetriebUUID"": ""c0ffee00-0067-0175-0000-000000000001"", ""Typ"": ""Abgabe""}, ""Collections"": {}}")
+        Herbizidbuchung()
         Using d As New Dialogs, f As frmGlobalGapDrucken = Open()
-            f.chkJsonImport.Checked = True ' a former submission, which a send from December asks the association about
-            Senden(f, False)
-            f.chkJsonImport.Checked = False
+            FruehereAbgabe(f, sRun, "{}")
             f.radHerbizid.Checked = True
             f.cmdOnlineSend.PerformClick()
         End Using
@@ -829,19 +834,9 @@ Public Class frmGlobalGapDruckenTests
     <Fact>
     Public Sub SecondSubmissionAddsHerbicideUsesToTheAssociationsEmptyList()
         Dim sRun As String = Mitglied("VOG")
-        conn.Execute("INSERT INTO Einheiten (Code, Bezeichnung, Aktiv, VerbandCode) VALUES ('E1', 'kg', -1, 'KG')")
-        conn.Execute("INSERT INTO Mittel (Code, Bezeichnung, Mittelart, Einheitnr, Handelsregisternr, MittelcodeVB, Aktiv) VALUES ('M1', 'Blattdünger', '6', 'E1', '810', '810', -1)")
-        conn.Execute("INSERT INTO Maschinen (Code, Aktiv, Bezeichnung, Geraeteartcode, VerbandCode) VALUES ('MA1', -1, 'Herbizidbalken', '2', 'G-1')")
-        conn.Execute("INSERT INTO Buchung (Code, Buchungsnr, Wirtschaftsjahr, Buchungsdatum, BuchungsartCode, Gap, Gesamthl, GesamtFlaeche, Spritzvermerk) VALUES ('BU1', 1, 2026, '" & Format(Now.Date, "yyyy-MM-dd 00:00:00") & "', '6', -1, 5, 5000, '')")
-        conn.Execute("INSERT INTO BuchungMittel (Code, Buchungsnr, Wirtschaftsjahr, Mittelcode, Einheit, Menge_hl, Menge) VALUES ('BM1', 1, 2026, 'M1', 'kg', 0.2, 1)")
-        conn.Execute("INSERT INTO BuchungWiesenabschnitte (Code, Buchungsnr, Wirtschaftsjahr, WiesenabschnittCode, Flaeche, hl) VALUES ('BW1', 1, 2026, 'WAB1', 5000, 5)")
-        conn.Execute("INSERT INTO BuchungMaschinen (Code, Buchungsnr, Wirtschaftsjahr, Maschinencode) VALUES ('BMA1', 1, 2026, 'MA1')")
-        conn.Execute("INSERT INTO BuchungPersonen (Code, Buchungsnr, Wirtschaftsjahr, Personencode) VALUES ('BP1', 1, 2026, 'P1')")
-        File.WriteAllText(Path.Combine(sRun, "importprodata.json"), "{""Fields"": {""Erntejahr"": 2026, ""AgrarbetriebUUID"": ""c0ffee00-0067-0175-0000-000000000001"", ""Typ"": ""Abgabe""}, ""Collections"": {""Herbizideinsatz"": {""Data"": []}}}")
+        Herbizidbuchung()
         Using d As New Dialogs, f As frmGlobalGapDrucken = Open()
-            f.chkJsonImport.Checked = True
-            Senden(f, False)
-            f.chkJsonImport.Checked = False
+            FruehereAbgabe(f, sRun, "{""Herbizideinsatz"": {""Data"": []}}")
             dVogAbgabedatum = #5/3/2026# ' as the cockpit hands it on
             f.radZweiteabgabe.Checked = True
             f.dtFilterBis.Value = Now.Date
@@ -864,11 +859,8 @@ Public Class frmGlobalGapDruckenTests
         conn.Execute("INSERT INTO BuchungWiesenabschnitte (Code, Buchungsnr, Wirtschaftsjahr, WiesenabschnittCode, Flaeche, hl) VALUES ('BW1', 1, 2026, 'WAB1', 5000, 5)")
         conn.Execute("INSERT INTO BuchungMaschinen (Code, Buchungsnr, Wirtschaftsjahr, Maschinencode) VALUES ('BMA1', 1, 2026, 'MA1')")
         conn.Execute("INSERT INTO BuchungPersonen (Code, Buchungsnr, Wirtschaftsjahr, Personencode) VALUES ('BP1', 1, 2026, 'P1')")
-        File.WriteAllText(Path.Combine(sRun, "importprodata.json"), "{""Fields"": {""Erntejahr"": 2026, ""AgrarbetriebUUID"": ""c0ffee00-0067-0175-0000-000000000001"", ""Typ"": ""Abgabe""}, ""Collections"": {}}")
         Using d As New Dialogs, f As frmGlobalGapDrucken = Open()
-            f.chkJsonImport.Checked = True ' a former submission, which a send from December asks the association about
-            Senden(f, False)
-            f.chkJsonImport.Checked = False
+            FruehereAbgabe(f, sRun, "{}")
             f.radDuenger.Checked = True
             f.cmdOnlineSend.PerformClick()
         End Using
