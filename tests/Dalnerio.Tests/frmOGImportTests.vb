@@ -40,19 +40,7 @@ Public Class frmOGImportTests
             f.cmdDateiEinlesen.PerformClick()
             Assert.Equal("B2 4711 15.09.2026 Gala Obere 950.5 0.45|B2 4712 20.09.2026 Fuji Untere 480.0 0.3", TestRun.Scalar("SELECT group_concat(Betriebscode || ' ' || Lieferschein || ' ' || Datum || ' ' || Sortebez || ' ' || Wiese || ' ' || Kg || ' ' || Preis, '|') FROM (SELECT * FROM Endabrechnung WHERE Wirtschaftsjahr = 2026 ORDER BY Lieferschein)"))
             Assert.Equal("2 Datensätze vorhanden", f.lblDatensaetze.Text)
-        End Using
-        File.Delete(Path.Combine(Application.StartupPath, "endabrechnung2026.txt"))
-    End Sub
-
-    <Fact>
-    Public Sub SavingAfterTheImportKeepsTheStoredSettlement()
-        Dim sRun As String = TestRun.Open()
-        Farms()
-        Using d As New Dialogs, f As frmOGImport = Open()
-            Pick(f.cboBetrieb, "Obsthof Huber ")
-            Pick(f.cbosysteme, "Raiffeisen 2015")
-            PickFile(f.OpenFile, SettlementFile(sRun))
-            f.cmdDateiEinlesen.PerformClick()
+            ' The grid now holds the stored rows, which a save leaves as they are.
             f.cmdSave.PerformClick()
             Assert.Equal("B2 4711 15.09.2026 Gala Obere I 950.5 0.45|B2 4712 20.09.2026 Fuji Untere II 480.0 0.3", TestRun.Scalar("SELECT group_concat(Betriebscode || ' ' || Lieferschein || ' ' || Datum || ' ' || Sortebez || ' ' || Wiese || ' ' || Klasse1 || ' ' || Kg || ' ' || Preis, '|') FROM (SELECT * FROM Endabrechnung WHERE Wirtschaftsjahr = 2026 ORDER BY Lieferschein)"))
         End Using
