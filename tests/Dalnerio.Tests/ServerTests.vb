@@ -37,6 +37,15 @@ Public Class ServerTests
         cbo.SelectedIndex = cbo.Items.Cast(Of mytxtItem).ToList.FindIndex(Function(i) i.mysData = sData)
     End Sub
 
+    ''' <summary>frmMaschinen on its tab Online senden, with farm B1 chosen.</summary>
+    Private Shared Function Geraete() As frmMaschinen
+        Dim f As New frmMaschinen
+        f.Show()
+        f.tabMain.SelectedTab = f.tabOnlineSenden
+        Pick(f.cboBetrieb, "B1")
+        Return f
+    End Function
+
     <Fact>
     Public Sub IrrigationTypesAreFetchedWhenNoneAreThere()
         TestRun.Open()
@@ -54,10 +63,7 @@ Public Class ServerTests
         Farm()
         Dim sCode As String = "G-" & Guid.NewGuid.ToString("N").Substring(0, 8)
         conn.Execute("INSERT INTO Maschinen (Code, Aktiv, Bezeichnung, Geraeteartcode, VerbandCode, Kaufjahr, Kennzeichen) VALUES ('M1', -1, 'Sprüher Lipco', '4', '" & sCode & "', 2020, 'BZ 1')")
-        Using d As New Dialogs, f As New frmMaschinen
-            f.Show()
-            f.tabMain.SelectedTab = f.tabOnlineSenden
-            Pick(f.cboBetrieb, "B1")
+        Using d As New Dialogs, f As frmMaschinen = Geraete()
             Pick(f.cboGeraetAuswahl, "M1")
             f.cmdSendGeraet.PerformClick()
             Assert.Contains(d.Seen, Function(s) s.Contains("Sprüher Lipco wurde erfolgreich übertragen"))
@@ -403,10 +409,7 @@ Public Class ServerTests
         Farm("VOG")
         Dim sCode As String = "V-" & Guid.NewGuid.ToString("N").Substring(0, 8)
         conn.Execute("INSERT INTO Maschinen (Code, Aktiv, Bezeichnung, Geraeteartcode, VerbandCode, Kennzeichen, Fahrgestellnummer) VALUES ('M1', -1, 'Sprüher Lipco', '4', '" & sCode & "', 'BZ 1', 'R-77')")
-        Using d As New Dialogs, f As New frmMaschinen
-            f.Show()
-            f.tabMain.SelectedTab = f.tabOnlineSenden
-            Pick(f.cboBetrieb, "B1")
+        Using d As New Dialogs, f As frmMaschinen = Geraete()
             Pick(f.cboGeraetAuswahl, "M1")
             f.cmdSendGeraet.PerformClick()
             Assert.Contains(d.Seen, Function(s) s.Contains(sCode & " gemeldet"))
@@ -598,10 +601,7 @@ Public Class ServerTests
         For Each g As String In {"1", "0"}
             Geraet_Senden_VOG("mitglied-67-175", "Apfelbaum1", "{""Fields"": {""Code"": """ & sCode & g & """, ""Geraeteart"": ""4"", ""Name"": ""Sprüher"", ""Rahmennummer"": ""R-7"", ""Gesperrt"": """ & g & """}}", False, False, sCode & g)
         Next
-        Using d As New Dialogs, f As New frmMaschinen
-            f.Show()
-            f.tabMain.SelectedTab = f.tabOnlineSenden
-            Pick(f.cboBetrieb, "B1")
+        Using d As New Dialogs, f As frmMaschinen = Geraete()
             f.cmdDownloadGeraete.PerformClick()
         End Using
         Assert.Equal("-1 0", Scalar("SELECT group_concat(Aktiv, ' ') FROM (SELECT Aktiv FROM dwlGeraete WHERE Code LIKE '" & sCode & "%' ORDER BY Code)"))
@@ -615,10 +615,7 @@ Public Class ServerTests
         Dim sCode As String = "V-" & Guid.NewGuid.ToString("N").Substring(0, 8)
         Geraet_Senden_VOG("mitglied-67-175", "Apfelbaum1", "{""Fields"": {""Code"": """ & sCode & "1"", ""Geraeteart"": ""4"", ""Name"": ""Sprüher"", ""Rahmennummer"": ""R-7"", ""Gesperrt"": ""1""}}", False, False, sCode & "1")
         conn.Execute("INSERT INTO Maschinen (Code, Aktiv, Bezeichnung, Geraeteartcode, VerbandCode, Kennzeichen, Fahrgestellnummer) VALUES ('M1', -1, 'Sprüher Lipco', '4', '" & sCode & "2', 'BZ 1', 'R-77')")
-        Using d As New Dialogs, f As New frmMaschinen
-            f.Show()
-            f.tabMain.SelectedTab = f.tabOnlineSenden
-            Pick(f.cboBetrieb, "B1")
+        Using d As New Dialogs, f As frmMaschinen = Geraete()
             Pick(f.cboGeraetAuswahl, "M1")
             f.cmdSendGeraet.PerformClick()
             f.cmdDownloadGeraete.PerformClick()
@@ -636,10 +633,7 @@ Public Class ServerTests
         Dim doc As New Xml.XmlDocument
         doc.LoadXml("<Geraete xmlns='http://localhost/nutriWebServices/v0003'><Geraet><Code>" & sCode & "A</Code><Fahrgestellnummer>R-77</Fahrgestellnummer><Aktiv>true</Aktiv></Geraet><Geraet><Code>" & sCode & "B</Code></Geraet></Geraete>")
         Call New garvivo.betriebsheft.XWSNutriExchangeService().insUpGeraet(GetTicketid_user_pass("mitglied-67-175", "Apfelbaum1", "GARVIVO"), doc.DocumentElement)
-        Using d As New Dialogs, f As New frmMaschinen
-            f.Show()
-            f.tabMain.SelectedTab = f.tabOnlineSenden
-            Pick(f.cboBetrieb, "B1")
+        Using d As New Dialogs, f As frmMaschinen = Geraete()
             f.cmdDownloadGeraete.PerformClick()
         End Using
         Assert.Equal("|0", Scalar("SELECT IFNULL(Fahrgestellnummer, '') || '|' || Aktiv FROM dwlGeraete WHERE Code = '" & sCode & "B'"))
